@@ -1,0 +1,64 @@
+Partial Friend Class f77ESOMonitSauTrab
+	Inherits VBLibrary.VB6Form
+#Region "Windows Form Designer generated code "
+	Public WithEvents picOk As VBLibrary.VB6PictureBox
+	Public WithEvents cmdExportacao As VBLibrary.VB6CommandButton
+	Public WithEvents frCompetencia As VBLibrary.VB6Frame
+	Public WithEvents txeCompet As VBLibrary.VB6MaskEdBox
+	Public WithEvents Label3 As VBLibrary.VB6Label
+	Public WithEvents SSTab1 As VBLibrary.VB6SSTab
+	Public WithEvents SSTab1_TabPage0 As System.Windows.Forms.TabPage
+	Public WithEvents cmdExames As VBLibrary.VB6CommandButton
+	Public WithEvents cmdExcluiEvento As VBLibrary.VB6CommandButton
+	Public WithEvents cmdSelecionaTodos As VBLibrary.VB6CommandButton
+	Public WithEvents cmdDesmarcaTodos As VBLibrary.VB6CommandButton
+	Public WithEvents cmdGeraExclEvento As VBLibrary.VB6CommandButton
+	Public WithEvents GridHeader As VBLibrary.VB6MSFlexGrid
+	Public WithEvents SSTab1_TabPage1 As System.Windows.Forms.TabPage
+	Public WithEvents frGeracao As VBLibrary.VB6Frame
+	Public WithEvents cmdAtualizacao As VBLibrary.VB6CommandButton
+	Public WithEvents frIntervaloGeracao As VBLibrary.VB6Frame
+	Public WithEvents txeDataInicial As VBLibrary.VB6MaskEdBox
+	Public WithEvents txeDataFinal As VBLibrary.VB6MaskEdBox
+	Public WithEvents Label2 As VBLibrary.VB6Label
+	Public WithEvents Label5 As VBLibrary.VB6Label
+	Public WithEvents SSTab2 As VBLibrary.VB6SSTab
+	Public WithEvents SSTab2_TabPage0 As System.Windows.Forms.TabPage
+	Public WithEvents cmdTodDes_000 As VBLibrary.VB6CommandButton
+	Public WithEvents cmdTodSel_000 As VBLibrary.VB6CommandButton
+	Public WithEvents lstDados_000 As VBLibrary.VB6CheckedListBox
+	Public WithEvents Label34 As VBLibrary.VB6Label
+	Public WithEvents SSTab2_TabPage1 As System.Windows.Forms.TabPage
+	Public WithEvents cmdTodDes_001 As VBLibrary.VB6CommandButton
+	Public WithEvents cmdTodSel_001 As VBLibrary.VB6CommandButton
+	Public WithEvents lstDados_001 As VBLibrary.VB6CheckedListBox
+	Public WithEvents SSTab2_TabPage2 As System.Windows.Forms.TabPage
+	Public WithEvents lstDados_002 As VBLibrary.VB6CheckedListBox
+	Public WithEvents cmdTodSel_002 As VBLibrary.VB6CommandButton
+	Public WithEvents cmdTodDes_002 As VBLibrary.VB6CommandButton
+	Public WithEvents SSTab2_TabPage3 As System.Windows.Forms.TabPage
+	Public WithEvents lstDados_003 As VBLibrary.VB6CheckedListBox
+	Public WithEvents cmdTodSel_003 As VBLibrary.VB6CommandButton
+	Public WithEvents cmdTodDes_003 As VBLibrary.VB6CommandButton
+	Public WithEvents CRMATR1 As CRSelMat80.CRMATR
+	Public WithEvents Frame1 As VBLibrary.VB6Frame
+	Public WithEvents txCampo_009 As VBLibrary.VB6TextBox
+	Public WithEvents txCampo_008 As VBLibrary.VB6TextBox
+	Public WithEvents txCampo_001 As VBLibrary.VB6TextBox
+	Public WithEvents txCampo_000 As VBLibrary.VB6TextBox
+	Public WithEvents Label8 As VBLibrary.VB6Label
+	Public WithEvents Label6 As VBLibrary.VB6Label
+	Public WithEvents Label11 As VBLibrary.VB6Label
+	Public WithEvents Label80 As VBLibrary.VB6Label
+	Public WithEvents Label79 As VBLibrary.VB6Label
+	Public WithEvents Label9 As VBLibrary.VB6Label
+	Public WithEvents Label10 As VBLibrary.VB6Label
+	Public WithEvents lstLista As VBLibrary.VB6ListBox
+	Public WithEvents CmdBusca As VBLibrary.VB6CommandButton
+	Public WithEvents CRTBAR1 As CRToolBar80.CRTBAR
+	Public WithEvents Picture1 As VBLibrary.VB6PictureBox
+	Public WithEvents lblDescrTitulo As VBLibrary.VB6Label
+	Public WithEvents lblTitulo As VBLibrary.VB6Label
+	Public WithEvents lblTitLista As VBLibrary.VB6Label
+#End Region 
+End Class

@@ -1,0 +1,67 @@
+Imports VBLibrary
+Partial Class f77ESOS1005TabEstabelecimentos
+    Inherits VB6Form
+
+    Public WithEvents CmdBusca As VB6CommandButton
+    Public WithEvents CRTBAR1 As CRToolBar80.CRTBAR
+    Public WithEvents Picture1 As VBLibrary.VB6PictureBox
+    Public WithEvents Label2 As VBLibrary.VB6Label
+    Public WithEvents Label1_000 As VBLibrary.VB6Label
+    Public WithEvents Frame1 As VBLibrary.VB6Frame
+    Public WithEvents txeCompet As VBLibrary.VB6MaskEdBox
+    Public WithEvents Label3 As VBLibrary.VB6Label
+    Public WithEvents cmdAtualizacao As VB6CommandButton
+    Public WithEvents cmdExportacao As VB6CommandButton
+    Public WithEvents SSTab1 As VBLibrary.VB6SSTab
+    Public WithEvents SSTab1_TabPage0 As System.Windows.Forms.TabPage
+    Public WithEvents Frame5 As VBLibrary.VB6Frame
+    Public WithEvents txcampo_020 As VBLibrary.VB6TextBox
+    Public WithEvents Label15 As VBLibrary.VB6Label
+    Public WithEvents Frame4 As VBLibrary.VB6Frame
+    Public WithEvents Frame7 As VBLibrary.VB6Frame
+    Public WithEvents optAlteracao_000 As VBLibrary.VB6OptionButton
+    Public WithEvents optAlteracao_001 As VBLibrary.VB6OptionButton
+    Public WithEvents Frame6 As VBLibrary.VB6Frame
+    Public WithEvents txcampo_009 As VBLibrary.VB6TextBox
+    Public WithEvents Label12 As VBLibrary.VB6Label
+    Public WithEvents txcampo_005 As VBLibrary.VB6TextBox
+    Public WithEvents txcampo_006 As VBLibrary.VB6TextBox
+    Public WithEvents txcampo_007 As VBLibrary.VB6TextBox
+    Public WithEvents Frame2 As VBLibrary.VB6Frame
+    Public WithEvents txeCampo_002 As VBLibrary.VB6MaskEdBox
+    Public WithEvents txeCampo_003 As VBLibrary.VB6MaskEdBox
+    Public WithEvents Label76 As VBLibrary.VB6Label
+    Public WithEvents Label77 As VBLibrary.VB6Label
+    Public WithEvents Label78 As VBLibrary.VB6Label
+    Public WithEvents Label5 As VBLibrary.VB6Label
+    Public WithEvents Label79 As VBLibrary.VB6Label
+    Public WithEvents Label9 As VBLibrary.VB6Label
+    Public WithEvents Label80 As VBLibrary.VB6Label
+    Public WithEvents Label10 As VBLibrary.VB6Label
+    Public WithEvents Frame3 As VBLibrary.VB6Frame
+    Public WithEvents txcampo_000 As VBLibrary.VB6TextBox
+    Public WithEvents txcampo_001 As VBLibrary.VB6TextBox
+    Public WithEvents txcampo_002 As VBLibrary.VB6TextBox
+    Public WithEvents txcampo_003 As VBLibrary.VB6TextBox
+    Public WithEvents txcampo_008 As VBLibrary.VB6TextBox
+    Public WithEvents txcampo_018 As VBLibrary.VB6TextBox
+    Public WithEvents txcampo_019 As VBLibrary.VB6TextBox
+    Public WithEvents txcampo_017 As VBLibrary.VB6TextBox
+    Public WithEvents txcampo_004 As VBLibrary.VB6TextBox
+    Public WithEvents txeCampo_000 As VBLibrary.VB6MaskEdBox
+    Public WithEvents txeCampo_001 As VBLibrary.VB6MaskEdBox
+    Public WithEvents Label7 As VBLibrary.VB6Label
+    Public WithEvents Label8 As VBLibrary.VB6Label
+    Public WithEvents Label22 As VBLibrary.VB6Label
+    Public WithEvents Label1_007 As VBLibrary.VB6Label
+    Public WithEvents Label11 As VBLibrary.VB6Label
+    Public WithEvents Label21 As VBLibrary.VB6Label
+    Public WithEvents Label4 As VBLibrary.VB6Label
+    Public WithEvents Label1_008 As VBLibrary.VB6Label
+    Public WithEvents Label17 As VBLibrary.VB6Label
+    Public WithEvents Label6 As VBLibrary.VB6Label
+    Public WithEvents lstLista As VBLibrary.VB6ListBox
+    Public WithEvents GridHeader As VBLibrary.VB6MSFlexGrid
+    Public WithEvents lblObj As VBLibrary.VB6Label
+    Public WithEvents Label95 As VBLibrary.VB6Label
+End Class

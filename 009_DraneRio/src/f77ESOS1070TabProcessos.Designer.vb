@@ -1,0 +1,978 @@
+Partial Friend Class f77ESOS1070TabProcessos
+	Inherits VBLibrary.VB6Form
+#Region "Windows Form Designer generated code "
+	<System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+		Me.components = New System.ComponentModel.Container
+		Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(f77ESOS1070TabProcessos))
+		Me.Frame1 = New VBLibrary.VB6Frame
+		Me.txeCompet = New VBLibrary.VB6MaskEdBox
+		Me.Label3 = New VBLibrary.VB6Label
+		Me.cmdAtualizacao = New VBLibrary.VB6CommandButton
+		Me.cmdExportacao = New VBLibrary.VB6CommandButton
+		Me.lstLista = New VBLibrary.VB6ListBox
+		Me.CmdBusca = New VBLibrary.VB6CommandButton
+		Me.GridHeader = New VBLibrary.VB6MSFlexGrid
+		Me.CRTBAR1 = New CRToolBar80.CRTBAR
+		Me.Picture1 = New VBLibrary.VB6PictureBox
+		Me.Label1_000 = New VBLibrary.VB6Label
+		Me.Label2 = New VBLibrary.VB6Label
+		Me.Label95 = New VBLibrary.VB6Label
+		Me.SSTab1 = New VBLibrary.VB6SSTab
+		Me.SSTab1_TabPage0 = New System.Windows.Forms.TabPage
+		Me.Frame4 = New VBLibrary.VB6Frame
+		Me.Frame7 = New VBLibrary.VB6Frame
+		Me.optAlteracao_000 = New VBLibrary.VB6OptionButton
+		Me.optAlteracao_001 = New VBLibrary.VB6OptionButton
+		Me.Frame2 = New VBLibrary.VB6Frame
+		Me.txeCampo_002 = New VBLibrary.VB6MaskEdBox
+		Me.txeCampo_003 = New VBLibrary.VB6MaskEdBox
+		Me.Label76 = New VBLibrary.VB6Label
+		Me.Label77 = New VBLibrary.VB6Label
+		Me.Frame6 = New VBLibrary.VB6Frame
+		Me.txcampo_016 = New VBLibrary.VB6TextBox
+		Me.Label14 = New VBLibrary.VB6Label
+		Me.txcampo_007 = New VBLibrary.VB6TextBox
+		Me.txcampo_006 = New VBLibrary.VB6TextBox
+		Me.txcampo_005 = New VBLibrary.VB6TextBox
+		Me.Label12 = New VBLibrary.VB6Label
+		Me.Label80 = New VBLibrary.VB6Label
+		Me.Label10 = New VBLibrary.VB6Label
+		Me.Label79 = New VBLibrary.VB6Label
+		Me.Label9 = New VBLibrary.VB6Label
+		Me.Label78 = New VBLibrary.VB6Label
+		Me.Frame3 = New VBLibrary.VB6Frame
+		Me.txcampo_004 = New VBLibrary.VB6TextBox
+		Me.txcampo_010 = New VBLibrary.VB6TextBox
+		Me.txcampo_011 = New VBLibrary.VB6TextBox
+		Me.txcampo_009 = New VBLibrary.VB6TextBox
+		Me.txcampo_008 = New VBLibrary.VB6TextBox
+		Me.txcampo_003 = New VBLibrary.VB6TextBox
+		Me.txcampo_002 = New VBLibrary.VB6TextBox
+		Me.txcampo_001 = New VBLibrary.VB6TextBox
+		Me.txcampo_000 = New VBLibrary.VB6TextBox
+		Me.txeCampo_000 = New VBLibrary.VB6MaskEdBox
+		Me.txeCampo_001 = New VBLibrary.VB6MaskEdBox
+		Me.Label6 = New VBLibrary.VB6Label
+		Me.Label17 = New VBLibrary.VB6Label
+		Me.Label1_008 = New VBLibrary.VB6Label
+		Me.Label5 = New VBLibrary.VB6Label
+		Me.Label4 = New VBLibrary.VB6Label
+		Me.Label11 = New VBLibrary.VB6Label
+		Me.Label1_007 = New VBLibrary.VB6Label
+		Me.Label22 = New VBLibrary.VB6Label
+		Me.Label8 = New VBLibrary.VB6Label
+		Me.Label7 = New VBLibrary.VB6Label
+		Me.Frame5 = New VBLibrary.VB6Frame
+		Me.txcampo_015 = New VBLibrary.VB6TextBox
+		Me.txcampo_014 = New VBLibrary.VB6TextBox
+		Me.txcampo_013 = New VBLibrary.VB6TextBox
+		Me.txcampo_012 = New VBLibrary.VB6TextBox
+		Me.Label24 = New VBLibrary.VB6Label
+		Me.Label35 = New VBLibrary.VB6Label
+		Me.Label21 = New VBLibrary.VB6Label
+		Me.Label13 = New VBLibrary.VB6Label
+		Me.Frame1.SuspendLayout()
+		CType(Me.GridHeader, System.ComponentModel.ISupportInitialize).BeginInit()
+		CType(Me.CRTBAR1, System.ComponentModel.ISupportInitialize).BeginInit()
+		CType(Me.Picture1, System.ComponentModel.ISupportInitialize).BeginInit()
+		Me.Picture1.SuspendLayout()
+		CType(Me.SSTab1, System.ComponentModel.ISupportInitialize).BeginInit()
+		Me.SSTab1.SuspendLayout()
+		Me.SSTab1_TabPage0.SuspendLayout()
+		Me.Frame4.SuspendLayout()
+		Me.Frame7.SuspendLayout()
+		Me.Frame2.SuspendLayout()
+		Me.Frame6.SuspendLayout()
+		Me.Frame3.SuspendLayout()
+		Me.Frame5.SuspendLayout()
+		Me.SuspendLayout()
+		'
+		'Frame1
+		'
+		Me.Frame1.BackColor = System.Drawing.SystemColors.Control
+		Me.Frame1.Controls.Add(Me.txeCompet)
+		Me.Frame1.Controls.Add(Me.Label3)
+		Me.Frame1.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.Frame1.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.Frame1.Location = New System.Drawing.Point(8, 84)
+		Me.Frame1.Name = "Frame1"
+		Me.Frame1.Size = New System.Drawing.Size(181, 37)
+		Me.Frame1.TabIndex = 10
+		Me.Frame1.TabStop = False
+		'
+		'txeCompet
+		'
+		Me.txeCompet.ClipMode = CType(1, VBLibrary.MSMask.ClipModeConstants)
+		Me.txeCompet.CutCopyMaskFormat = System.Windows.Forms.MaskFormat.ExcludePromptAndLiterals
+		Me.txeCompet.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.txeCompet.HidePromptOnLeave = True
+		Me.txeCompet.Location = New System.Drawing.Point(73, 12)
+		Me.txeCompet.Mask = "####/##"
+		Me.txeCompet.Name = "txeCompet"
+		Me.txeCompet.ResetOnPrompt = False
+		Me.txeCompet.ResetOnSpace = False
+		Me.txeCompet.Size = New System.Drawing.Size(65, 20)
+		Me.txeCompet.TabIndex = 0
+		Me.txeCompet.TextMaskFormat = System.Windows.Forms.MaskFormat.ExcludePromptAndLiterals
+		'
+		'Label3
+		'
+		Me.Label3.AutoSize = True
+		Me.Label3.BackColor = System.Drawing.SystemColors.Control
+		Me.Label3.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.Label3.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.Label3.Location = New System.Drawing.Point(11, 15)
+		Me.Label3.Name = "Label3"
+		Me.Label3.Size = New System.Drawing.Size(59, 13)
+		Me.Label3.TabIndex = 11
+		Me.Label3.Text = "Referência"
+		'
+		'cmdAtualizacao
+		'
+		Me.cmdAtualizacao.BackColor = System.Drawing.SystemColors.Control
+		Me.cmdAtualizacao.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.cmdAtualizacao.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.cmdAtualizacao.Location = New System.Drawing.Point(7, 284)
+		Me.cmdAtualizacao.Name = "cmdAtualizacao"
+		Me.cmdAtualizacao.Size = New System.Drawing.Size(183, 21)
+		Me.cmdAtualizacao.TabIndex = 9
+		Me.cmdAtualizacao.Text = "Apuração Atualizações Cadastrais"
+		Me.cmdAtualizacao.UseVisualStyleBackColor = False
+		'
+		'cmdExportacao
+		'
+		Me.cmdExportacao.BackColor = System.Drawing.SystemColors.Control
+		Me.cmdExportacao.Enabled = False
+		Me.cmdExportacao.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.cmdExportacao.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.cmdExportacao.Location = New System.Drawing.Point(7, 308)
+		Me.cmdExportacao.Name = "cmdExportacao"
+		Me.cmdExportacao.Size = New System.Drawing.Size(183, 21)
+		Me.cmdExportacao.TabIndex = 8
+		Me.cmdExportacao.Text = "Envio Evento Ambiente eSocial"
+		Me.cmdExportacao.UseVisualStyleBackColor = False
+		'
+		'lstLista
+		'
+		Me.lstLista.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.lstLista.Location = New System.Drawing.Point(8, 144)
+		Me.lstLista.Name = "lstLista"
+		Me.lstLista.Size = New System.Drawing.Size(181, 134)
+		Me.lstLista.TabIndex = 7
+		'
+		'CmdBusca
+		'
+		Me.CmdBusca.BackColor = System.Drawing.SystemColors.Control
+		Me.CmdBusca.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.CmdBusca.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.CmdBusca.Location = New System.Drawing.Point(876, 55)
+		Me.CmdBusca.Name = "CmdBusca"
+		Me.CmdBusca.Size = New System.Drawing.Size(81, 21)
+		Me.CmdBusca.TabIndex = 6
+		Me.CmdBusca.Text = "Busca"
+		Me.CmdBusca.UseVisualStyleBackColor = False
+		Me.CmdBusca.Visible = False
+		'
+		'GridHeader
+		'
+		Me.GridHeader.AllowBigSelection = False
+		Me.GridHeader.AllowUserResizing = VBLibrary.MSFlexGridLib.AllowUserResizeSettings.flexResizeColumns
+		Me.GridHeader.Appearance = VBLibrary.MSFlexGridLib.AppearanceSettings.flexFlat
+		Me.GridHeader.BackColorBkg = System.Drawing.Color.Empty
+		Me.GridHeader.BackColorFixed = System.Drawing.Color.Empty
+		Me.GridHeader.BackColorSel = System.Drawing.Color.Empty
+		Me.GridHeader.BorderStyle = VBLibrary.MSFlexGridLib.BorderStyleSettings.flexBorderNone
+		Me.GridHeader.Cols = 34
+		Me.GridHeader.FixedCols = 0
+		Me.GridHeader.FocusRect = VBLibrary.MSFlexGridLib.FocusRectSettings.flexFocusNone
+		Me.GridHeader.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.GridHeader.ForeColorFixed = System.Drawing.Color.Empty
+		Me.GridHeader.ForeColorSel = System.Drawing.Color.Empty
+		Me.GridHeader.FormatString = Nothing
+		Me.GridHeader.GridColor = System.Drawing.Color.Empty
+		Me.GridHeader.GridColorFixed = System.Drawing.Color.Empty
+		Me.GridHeader.GridLines = VBLibrary.MSFlexGridLib.GridLineSettings.flexGridNone
+		Me.GridHeader.GridLinesFixed = VBLibrary.MSFlexGridLib.GridLineSettings.flexGridNone
+		Me.GridHeader.GridLineWidth = CType(0, Short)
+		Me.GridHeader.HighLight = VBLibrary.MSFlexGridLib.HighLightSettings.flexHighlightNever
+		Me.GridHeader.Location = New System.Drawing.Point(196, 92)
+		Me.GridHeader.Name = "GridHeader"
+		Me.GridHeader.Redraw = False
+		Me.GridHeader.SelectionMode = VBLibrary.MSFlexGridLib.SelectionModeSettings.flexSelectionByRow
+		Me.GridHeader.Size = New System.Drawing.Size(761, 241)
+		Me.GridHeader.TabIndex = 5
+		'
+		'CRTBAR1
+		'
+		Me.CRTBAR1.Align = VBLibrary.VBRUN.AlignConstants.vbAlignTop
+		Me.CRTBAR1.BackColor = System.Drawing.SystemColors.Control
+		Me.CRTBAR1.Dock = System.Windows.Forms.DockStyle.Top
+		Me.CRTBAR1.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.CRTBAR1.Location = New System.Drawing.Point(0, 49)
+		Me.CRTBAR1.Name = "CRTBAR1"
+		Me.CRTBAR1.Size = New System.Drawing.Size(964, 39)
+		Me.CRTBAR1.TabIndex = 4
+		'
+		'Picture1
+		'
+		Me.Picture1.BackColor = System.Drawing.SystemColors.Window
+		Me.Picture1.BorderStyle = VBLibrary.VB6BorderStyleConstants.vb6FixedSingle
+		Me.Picture1.Controls.Add(Me.Label1_000)
+		Me.Picture1.Controls.Add(Me.Label2)
+		Me.Picture1.Dock = System.Windows.Forms.DockStyle.Top
+		Me.Picture1.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.Picture1.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.Picture1.Location = New System.Drawing.Point(0, 0)
+		Me.Picture1.Name = "Picture1"
+		Me.Picture1.Size = New System.Drawing.Size(964, 49)
+		Me.Picture1.TabIndex = 1
+		'
+		'Label1_000
+		'
+		Me.Label1_000.AutoSize = True
+		Me.Label1_000.BackColor = System.Drawing.SystemColors.Control
+		Me.Label1_000.BackStyle = VBLibrary.VB6BackStyleConstants.vb6Transparent
+		Me.Label1_000.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.Label1_000.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.Label1_000.Location = New System.Drawing.Point(8, 4)
+		Me.Label1_000.Name = "Label1_000"
+		Me.Label1_000.Size = New System.Drawing.Size(65, 13)
+		Me.Label1_000.TabIndex = 2
+		Me.Label1_000.Text = "Processos"
+		'
+		'Label2
+		'
+		Me.Label2.BackColor = System.Drawing.SystemColors.Control
+		Me.Label2.BackStyle = VBLibrary.VB6BackStyleConstants.vb6Transparent
+		Me.Label2.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.Label2.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.Label2.Location = New System.Drawing.Point(32, 24)
+		Me.Label2.Name = "Label2"
+		Me.Label2.Size = New System.Drawing.Size(211, 21)
+		Me.Label2.TabIndex = 3
+		Me.Label2.Text = "Rotina de geração dos processos."
+		'
+		'Label95
+		'
+		Me.Label95.AutoSize = True
+		Me.Label95.BackColor = System.Drawing.SystemColors.Control
+		Me.Label95.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.Label95.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.Label95.Location = New System.Drawing.Point(5, 128)
+		Me.Label95.Name = "Label95"
+		Me.Label95.Size = New System.Drawing.Size(107, 13)
+		Me.Label95.TabIndex = 12
+		Me.Label95.Text = "Lista de Atualizações"
+		'
+		'SSTab1
+		'
+		Me.SSTab1.Controls.Add(Me.SSTab1_TabPage0)
+		Me.SSTab1.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.SSTab1.ItemSize = New System.Drawing.Size(62, 20)
+		Me.SSTab1.Location = New System.Drawing.Point(9, 336)
+		Me.SSTab1.Multiline = True
+		Me.SSTab1.Name = "SSTab1"
+		Me.SSTab1.SelectedIndex = 0
+		Me.SSTab1.ShowToolTips = True
+		Me.SSTab1.Size = New System.Drawing.Size(947, 262)
+		Me.SSTab1.SizeMode = System.Windows.Forms.TabSizeMode.FillToRight
+		Me.SSTab1.Tab = 0
+		Me.SSTab1.TabCaptionAlignment = System.Drawing.StringAlignment.Center
+		Me.SSTab1.TabIndex = 14
+		Me.SSTab1.TabMaxWidth = 0
+		'
+		'SSTab1_TabPage0
+		'
+		Me.SSTab1_TabPage0.BackColor = System.Drawing.SystemColors.Control
+		Me.SSTab1_TabPage0.Controls.Add(Me.Frame4)
+		Me.SSTab1_TabPage0.Controls.Add(Me.Frame3)
+		Me.SSTab1_TabPage0.Controls.Add(Me.Frame5)
+		Me.SSTab1_TabPage0.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.SSTab1_TabPage0.Location = New System.Drawing.Point(4, 24)
+		Me.SSTab1_TabPage0.Name = "SSTab1_TabPage0"
+		Me.SSTab1_TabPage0.Size = New System.Drawing.Size(939, 234)
+		Me.SSTab1_TabPage0.TabIndex = 0
+		Me.SSTab1_TabPage0.Text = "Informações Processo"
+		'
+		'Frame4
+		'
+		Me.Frame4.BackColor = System.Drawing.SystemColors.Control
+		Me.Frame4.Controls.Add(Me.Frame7)
+		Me.Frame4.Controls.Add(Me.Frame2)
+		Me.Frame4.Controls.Add(Me.Frame6)
+		Me.Frame4.Controls.Add(Me.txcampo_007)
+		Me.Frame4.Controls.Add(Me.txcampo_006)
+		Me.Frame4.Controls.Add(Me.txcampo_005)
+		Me.Frame4.Controls.Add(Me.Label12)
+		Me.Frame4.Controls.Add(Me.Label80)
+		Me.Frame4.Controls.Add(Me.Label10)
+		Me.Frame4.Controls.Add(Me.Label79)
+		Me.Frame4.Controls.Add(Me.Label9)
+		Me.Frame4.Controls.Add(Me.Label78)
+		Me.Frame4.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.Frame4.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.Frame4.Location = New System.Drawing.Point(12, 144)
+		Me.Frame4.Name = "Frame4"
+		Me.Frame4.Size = New System.Drawing.Size(921, 85)
+		Me.Frame4.TabIndex = 37
+		Me.Frame4.TabStop = False
+		'
+		'Frame7
+		'
+		Me.Frame7.BackColor = System.Drawing.SystemColors.Control
+		Me.Frame7.Controls.Add(Me.optAlteracao_000)
+		Me.Frame7.Controls.Add(Me.optAlteracao_001)
+		Me.Frame7.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.Frame7.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.Frame7.Location = New System.Drawing.Point(376, 16)
+		Me.Frame7.Name = "Frame7"
+		Me.Frame7.Size = New System.Drawing.Size(121, 60)
+		Me.Frame7.TabIndex = 63
+		Me.Frame7.TabStop = False
+		Me.Frame7.Text = "Alteração"
+		'
+		'optAlteracao_000
+		'
+		Me.optAlteracao_000.BackColor = System.Drawing.SystemColors.Control
+		Me.optAlteracao_000.Checked = True
+		Me.optAlteracao_000.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.optAlteracao_000.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.optAlteracao_000.Location = New System.Drawing.Point(12, 16)
+		Me.optAlteracao_000.Name = "optAlteracao_000"
+		Me.optAlteracao_000.Size = New System.Drawing.Size(89, 17)
+		Me.optAlteracao_000.TabIndex = 65
+		Me.optAlteracao_000.TabStop = True
+		Me.optAlteracao_000.Text = "Individual"
+		Me.optAlteracao_000.UseVisualStyleBackColor = False
+		'
+		'optAlteracao_001
+		'
+		Me.optAlteracao_001.BackColor = System.Drawing.SystemColors.Control
+		Me.optAlteracao_001.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.optAlteracao_001.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.optAlteracao_001.Location = New System.Drawing.Point(12, 32)
+		Me.optAlteracao_001.Name = "optAlteracao_001"
+		Me.optAlteracao_001.Size = New System.Drawing.Size(89, 17)
+		Me.optAlteracao_001.TabIndex = 64
+		Me.optAlteracao_001.TabStop = True
+		Me.optAlteracao_001.Text = "Coletiva"
+		Me.optAlteracao_001.UseVisualStyleBackColor = False
+		'
+		'Frame2
+		'
+		Me.Frame2.BackColor = System.Drawing.SystemColors.Control
+		Me.Frame2.Controls.Add(Me.txeCampo_002)
+		Me.Frame2.Controls.Add(Me.txeCampo_003)
+		Me.Frame2.Controls.Add(Me.Label76)
+		Me.Frame2.Controls.Add(Me.Label77)
+		Me.Frame2.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.Frame2.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.Frame2.Location = New System.Drawing.Point(712, 16)
+		Me.Frame2.Name = "Frame2"
+		Me.Frame2.Size = New System.Drawing.Size(197, 60)
+		Me.Frame2.TabIndex = 58
+		Me.Frame2.TabStop = False
+		Me.Frame2.Text = "Alteração de Nova Validade"
+		'
+		'txeCampo_002
+		'
+		Me.txeCampo_002.AllowPromptAsInput = False
+		Me.txeCampo_002.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.txeCampo_002.Format = "yyyy-mm"
+		Me.txeCampo_002.HidePromptOnLeave = True
+		Me.txeCampo_002.Location = New System.Drawing.Point(12, 32)
+		Me.txeCampo_002.Name = "txeCampo_002"
+		Me.txeCampo_002.ResetOnPrompt = False
+		Me.txeCampo_002.ResetOnSpace = False
+		Me.txeCampo_002.Size = New System.Drawing.Size(81, 20)
+		Me.txeCampo_002.TabIndex = 59
+		Me.txeCampo_002.TextMaskFormat = System.Windows.Forms.MaskFormat.ExcludePromptAndLiterals
+		'
+		'txeCampo_003
+		'
+		Me.txeCampo_003.AllowPromptAsInput = False
+		Me.txeCampo_003.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.txeCampo_003.Format = "yyyy-mm"
+		Me.txeCampo_003.HidePromptOnLeave = True
+		Me.txeCampo_003.Location = New System.Drawing.Point(104, 32)
+		Me.txeCampo_003.Name = "txeCampo_003"
+		Me.txeCampo_003.ResetOnPrompt = False
+		Me.txeCampo_003.ResetOnSpace = False
+		Me.txeCampo_003.Size = New System.Drawing.Size(81, 20)
+		Me.txeCampo_003.TabIndex = 60
+		Me.txeCampo_003.TextMaskFormat = System.Windows.Forms.MaskFormat.ExcludePromptAndLiterals
+		'
+		'Label76
+		'
+		Me.Label76.AutoSize = True
+		Me.Label76.BackColor = System.Drawing.SystemColors.Control
+		Me.Label76.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.Label76.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.Label76.Location = New System.Drawing.Point(9, 16)
+		Me.Label76.Name = "Label76"
+		Me.Label76.Size = New System.Drawing.Size(34, 13)
+		Me.Label76.TabIndex = 62
+		Me.Label76.Text = "Início"
+		'
+		'Label77
+		'
+		Me.Label77.AutoSize = True
+		Me.Label77.BackColor = System.Drawing.SystemColors.Control
+		Me.Label77.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.Label77.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.Label77.Location = New System.Drawing.Point(101, 16)
+		Me.Label77.Name = "Label77"
+		Me.Label77.Size = New System.Drawing.Size(23, 13)
+		Me.Label77.TabIndex = 61
+		Me.Label77.Text = "Fim"
+		'
+		'Frame6
+		'
+		Me.Frame6.BackColor = System.Drawing.SystemColors.Control
+		Me.Frame6.Controls.Add(Me.txcampo_016)
+		Me.Frame6.Controls.Add(Me.Label14)
+		Me.Frame6.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.Frame6.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.Frame6.Location = New System.Drawing.Point(508, 16)
+		Me.Frame6.Name = "Frame6"
+		Me.Frame6.Size = New System.Drawing.Size(193, 60)
+		Me.Frame6.TabIndex = 55
+		Me.Frame6.TabStop = False
+		Me.Frame6.Text = "Alteração do Recibo"
+		'
+		'txcampo_016
+		'
+		Me.txcampo_016.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.txcampo_016.Location = New System.Drawing.Point(12, 32)
+		Me.txcampo_016.Name = "txcampo_016"
+		Me.txcampo_016.Size = New System.Drawing.Size(169, 20)
+		Me.txcampo_016.TabIndex = 56
+		'
+		'Label14
+		'
+		Me.Label14.AutoSize = True
+		Me.Label14.BackColor = System.Drawing.SystemColors.Control
+		Me.Label14.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.Label14.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.Label14.Location = New System.Drawing.Point(9, 16)
+		Me.Label14.Name = "Label14"
+		Me.Label14.Size = New System.Drawing.Size(105, 13)
+		Me.Label14.TabIndex = 57
+		Me.Label14.Text = "Nro. Recibo Retorno"
+		'
+		'txcampo_007
+		'
+		Me.txcampo_007.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.txcampo_007.Location = New System.Drawing.Point(120, 58)
+		Me.txcampo_007.Name = "txcampo_007"
+		Me.txcampo_007.Size = New System.Drawing.Size(36, 20)
+		Me.txcampo_007.TabIndex = 40
+		'
+		'txcampo_006
+		'
+		Me.txcampo_006.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.txcampo_006.Location = New System.Drawing.Point(120, 37)
+		Me.txcampo_006.Name = "txcampo_006"
+		Me.txcampo_006.Size = New System.Drawing.Size(36, 20)
+		Me.txcampo_006.TabIndex = 39
+		'
+		'txcampo_005
+		'
+		Me.txcampo_005.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.txcampo_005.Location = New System.Drawing.Point(120, 16)
+		Me.txcampo_005.Name = "txcampo_005"
+		Me.txcampo_005.Size = New System.Drawing.Size(36, 20)
+		Me.txcampo_005.TabIndex = 38
+		'
+		'Label12
+		'
+		Me.Label12.AutoSize = True
+		Me.Label12.BackColor = System.Drawing.SystemColors.Control
+		Me.Label12.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.Label12.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.Label12.Location = New System.Drawing.Point(10, 61)
+		Me.Label12.Name = "Label12"
+		Me.Label12.Size = New System.Drawing.Size(107, 13)
+		Me.Label12.TabIndex = 46
+		Me.Label12.Text = "Exportação Efetuada"
+		'
+		'Label80
+		'
+		Me.Label80.AutoSize = True
+		Me.Label80.BackColor = System.Drawing.SystemColors.Control
+		Me.Label80.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.Label80.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.Label80.Location = New System.Drawing.Point(164, 62)
+		Me.Label80.Name = "Label80"
+		Me.Label80.Size = New System.Drawing.Size(77, 13)
+		Me.Label80.TabIndex = 45
+		Me.Label80.Text = "(S-Sim N-Não )"
+		'
+		'Label10
+		'
+		Me.Label10.AutoSize = True
+		Me.Label10.BackColor = System.Drawing.SystemColors.Control
+		Me.Label10.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.Label10.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.Label10.Location = New System.Drawing.Point(14, 40)
+		Me.Label10.Name = "Label10"
+		Me.Label10.Size = New System.Drawing.Size(103, 13)
+		Me.Label10.TabIndex = 44
+		Me.Label10.Text = "Seleção Exportação"
+		'
+		'Label79
+		'
+		Me.Label79.AutoSize = True
+		Me.Label79.BackColor = System.Drawing.SystemColors.Control
+		Me.Label79.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.Label79.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.Label79.Location = New System.Drawing.Point(164, 41)
+		Me.Label79.Name = "Label79"
+		Me.Label79.Size = New System.Drawing.Size(77, 13)
+		Me.Label79.TabIndex = 43
+		Me.Label79.Text = "(S-Sim N-Não )"
+		'
+		'Label9
+		'
+		Me.Label9.AutoSize = True
+		Me.Label9.BackColor = System.Drawing.SystemColors.Control
+		Me.Label9.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.Label9.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.Label9.Location = New System.Drawing.Point(63, 19)
+		Me.Label9.Name = "Label9"
+		Me.Label9.Size = New System.Drawing.Size(54, 13)
+		Me.Label9.TabIndex = 42
+		Me.Label9.Text = "Operação"
+		'
+		'Label78
+		'
+		Me.Label78.AutoSize = True
+		Me.Label78.BackColor = System.Drawing.SystemColors.Control
+		Me.Label78.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.Label78.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.Label78.Location = New System.Drawing.Point(164, 20)
+		Me.Label78.Name = "Label78"
+		Me.Label78.Size = New System.Drawing.Size(175, 13)
+		Me.Label78.TabIndex = 41
+		Me.Label78.Text = "(I-Inc./A-Alt./E-Exc./N-Não Alterou)"
+		'
+		'Frame3
+		'
+		Me.Frame3.BackColor = System.Drawing.SystemColors.Control
+		Me.Frame3.Controls.Add(Me.txcampo_004)
+		Me.Frame3.Controls.Add(Me.txcampo_010)
+		Me.Frame3.Controls.Add(Me.txcampo_011)
+		Me.Frame3.Controls.Add(Me.txcampo_009)
+		Me.Frame3.Controls.Add(Me.txcampo_008)
+		Me.Frame3.Controls.Add(Me.txcampo_003)
+		Me.Frame3.Controls.Add(Me.txcampo_002)
+		Me.Frame3.Controls.Add(Me.txcampo_001)
+		Me.Frame3.Controls.Add(Me.txcampo_000)
+		Me.Frame3.Controls.Add(Me.txeCampo_000)
+		Me.Frame3.Controls.Add(Me.txeCampo_001)
+		Me.Frame3.Controls.Add(Me.Label6)
+		Me.Frame3.Controls.Add(Me.Label17)
+		Me.Frame3.Controls.Add(Me.Label1_008)
+		Me.Frame3.Controls.Add(Me.Label5)
+		Me.Frame3.Controls.Add(Me.Label4)
+		Me.Frame3.Controls.Add(Me.Label11)
+		Me.Frame3.Controls.Add(Me.Label1_007)
+		Me.Frame3.Controls.Add(Me.Label22)
+		Me.Frame3.Controls.Add(Me.Label8)
+		Me.Frame3.Controls.Add(Me.Label7)
+		Me.Frame3.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.Frame3.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.Frame3.Location = New System.Drawing.Point(12, 2)
+		Me.Frame3.Name = "Frame3"
+		Me.Frame3.Size = New System.Drawing.Size(921, 93)
+		Me.Frame3.TabIndex = 15
+		Me.Frame3.TabStop = False
+		'
+		'txcampo_004
+		'
+		Me.txcampo_004.BackColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
+		Me.txcampo_004.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.txcampo_004.Location = New System.Drawing.Point(12, 67)
+		Me.txcampo_004.Name = "txcampo_004"
+		Me.txcampo_004.Size = New System.Drawing.Size(596, 20)
+		Me.txcampo_004.TabIndex = 24
+		'
+		'txcampo_010
+		'
+		Me.txcampo_010.BackColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
+		Me.txcampo_010.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.txcampo_010.Location = New System.Drawing.Point(616, 28)
+		Me.txcampo_010.Name = "txcampo_010"
+		Me.txcampo_010.Size = New System.Drawing.Size(36, 20)
+		Me.txcampo_010.TabIndex = 23
+		'
+		'txcampo_011
+		'
+		Me.txcampo_011.BackColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
+		Me.txcampo_011.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.txcampo_011.Location = New System.Drawing.Point(616, 67)
+		Me.txcampo_011.Name = "txcampo_011"
+		Me.txcampo_011.Size = New System.Drawing.Size(196, 20)
+		Me.txcampo_011.TabIndex = 22
+		'
+		'txcampo_009
+		'
+		Me.txcampo_009.BackColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
+		Me.txcampo_009.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.txcampo_009.Location = New System.Drawing.Point(660, 28)
+		Me.txcampo_009.Name = "txcampo_009"
+		Me.txcampo_009.Size = New System.Drawing.Size(152, 20)
+		Me.txcampo_009.TabIndex = 21
+		'
+		'txcampo_008
+		'
+		Me.txcampo_008.BackColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
+		Me.txcampo_008.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.txcampo_008.Location = New System.Drawing.Point(432, 28)
+		Me.txcampo_008.Name = "txcampo_008"
+		Me.txcampo_008.Size = New System.Drawing.Size(176, 20)
+		Me.txcampo_008.TabIndex = 20
+		'
+		'txcampo_003
+		'
+		Me.txcampo_003.BackColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
+		Me.txcampo_003.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.txcampo_003.Location = New System.Drawing.Point(348, 28)
+		Me.txcampo_003.Name = "txcampo_003"
+		Me.txcampo_003.ReadOnly = True
+		Me.txcampo_003.Size = New System.Drawing.Size(76, 20)
+		Me.txcampo_003.TabIndex = 19
+		'
+		'txcampo_002
+		'
+		Me.txcampo_002.BackColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
+		Me.txcampo_002.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.txcampo_002.Location = New System.Drawing.Point(244, 28)
+		Me.txcampo_002.Name = "txcampo_002"
+		Me.txcampo_002.ReadOnly = True
+		Me.txcampo_002.Size = New System.Drawing.Size(96, 20)
+		Me.txcampo_002.TabIndex = 18
+		'
+		'txcampo_001
+		'
+		Me.txcampo_001.BackColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
+		Me.txcampo_001.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.txcampo_001.Location = New System.Drawing.Point(128, 28)
+		Me.txcampo_001.Name = "txcampo_001"
+		Me.txcampo_001.ReadOnly = True
+		Me.txcampo_001.Size = New System.Drawing.Size(108, 20)
+		Me.txcampo_001.TabIndex = 17
+		'
+		'txcampo_000
+		'
+		Me.txcampo_000.BackColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
+		Me.txcampo_000.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.txcampo_000.Location = New System.Drawing.Point(12, 28)
+		Me.txcampo_000.Name = "txcampo_000"
+		Me.txcampo_000.ReadOnly = True
+		Me.txcampo_000.Size = New System.Drawing.Size(108, 20)
+		Me.txcampo_000.TabIndex = 16
+		'
+		'txeCampo_000
+		'
+		Me.txeCampo_000.AllowPromptAsInput = False
+		Me.txeCampo_000.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.txeCampo_000.Format = "yyyy-mm"
+		Me.txeCampo_000.HidePromptOnLeave = True
+		Me.txeCampo_000.Location = New System.Drawing.Point(824, 28)
+		Me.txeCampo_000.Name = "txeCampo_000"
+		Me.txeCampo_000.ResetOnPrompt = False
+		Me.txeCampo_000.ResetOnSpace = False
+		Me.txeCampo_000.Size = New System.Drawing.Size(85, 20)
+		Me.txeCampo_000.TabIndex = 25
+		Me.txeCampo_000.TextMaskFormat = System.Windows.Forms.MaskFormat.ExcludePromptAndLiterals
+		'
+		'txeCampo_001
+		'
+		Me.txeCampo_001.AllowPromptAsInput = False
+		Me.txeCampo_001.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.txeCampo_001.Format = "yyyy-mm"
+		Me.txeCampo_001.HidePromptOnLeave = True
+		Me.txeCampo_001.Location = New System.Drawing.Point(824, 67)
+		Me.txeCampo_001.Name = "txeCampo_001"
+		Me.txeCampo_001.ResetOnPrompt = False
+		Me.txeCampo_001.ResetOnSpace = False
+		Me.txeCampo_001.Size = New System.Drawing.Size(85, 20)
+		Me.txeCampo_001.TabIndex = 26
+		Me.txeCampo_001.TextMaskFormat = System.Windows.Forms.MaskFormat.ExcludePromptAndLiterals
+		'
+		'Label6
+		'
+		Me.Label6.AutoSize = True
+		Me.Label6.BackColor = System.Drawing.SystemColors.Control
+		Me.Label6.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.Label6.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.Label6.Location = New System.Drawing.Point(821, 51)
+		Me.Label6.Name = "Label6"
+		Me.Label6.Size = New System.Drawing.Size(67, 13)
+		Me.Label6.TabIndex = 36
+		Me.Label6.Text = "Fim Validade"
+		'
+		'Label17
+		'
+		Me.Label17.AutoSize = True
+		Me.Label17.BackColor = System.Drawing.SystemColors.Control
+		Me.Label17.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.Label17.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.Label17.Location = New System.Drawing.Point(821, 12)
+		Me.Label17.Name = "Label17"
+		Me.Label17.Size = New System.Drawing.Size(78, 13)
+		Me.Label17.TabIndex = 35
+		Me.Label17.Text = "Início Validade"
+		'
+		'Label1_008
+		'
+		Me.Label1_008.AutoSize = True
+		Me.Label1_008.BackColor = System.Drawing.SystemColors.Control
+		Me.Label1_008.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.Label1_008.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.Label1_008.Location = New System.Drawing.Point(9, 51)
+		Me.Label1_008.Name = "Label1_008"
+		Me.Label1_008.Size = New System.Drawing.Size(78, 13)
+		Me.Label1_008.TabIndex = 34
+		Me.Label1_008.Text = "Descrição Filial"
+		'
+		'Label5
+		'
+		Me.Label5.AutoSize = True
+		Me.Label5.BackColor = System.Drawing.SystemColors.Control
+		Me.Label5.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.Label5.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.Label5.Location = New System.Drawing.Point(613, 12)
+		Me.Label5.Name = "Label5"
+		Me.Label5.Size = New System.Drawing.Size(107, 13)
+		Me.Label5.TabIndex = 33
+		Me.Label5.Text = "Tipo Inscrição Estab."
+		'
+		'Label4
+		'
+		Me.Label4.AutoSize = True
+		Me.Label4.BackColor = System.Drawing.SystemColors.Control
+		Me.Label4.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.Label4.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.Label4.Location = New System.Drawing.Point(613, 51)
+		Me.Label4.Name = "Label4"
+		Me.Label4.Size = New System.Drawing.Size(131, 13)
+		Me.Label4.TabIndex = 32
+		Me.Label4.Text = "Inscrição Estabelecimento"
+		'
+		'Label11
+		'
+		Me.Label11.AutoSize = True
+		Me.Label11.BackColor = System.Drawing.SystemColors.Control
+		Me.Label11.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.Label11.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.Label11.Location = New System.Drawing.Point(429, 12)
+		Me.Label11.Name = "Label11"
+		Me.Label11.Size = New System.Drawing.Size(77, 13)
+		Me.Label11.TabIndex = 31
+		Me.Label11.Text = "Código Evento"
+		'
+		'Label1_007
+		'
+		Me.Label1_007.AutoSize = True
+		Me.Label1_007.BackColor = System.Drawing.SystemColors.Control
+		Me.Label1_007.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.Label1_007.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.Label1_007.Location = New System.Drawing.Point(345, 12)
+		Me.Label1_007.Name = "Label1_007"
+		Me.Label1_007.Size = New System.Drawing.Size(50, 13)
+		Me.Label1_007.TabIndex = 30
+		Me.Label1_007.Text = "Nro. Filial"
+		'
+		'Label22
+		'
+		Me.Label22.AutoSize = True
+		Me.Label22.BackColor = System.Drawing.SystemColors.Control
+		Me.Label22.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.Label22.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.Label22.Location = New System.Drawing.Point(241, 12)
+		Me.Label22.Name = "Label22"
+		Me.Label22.Size = New System.Drawing.Size(73, 13)
+		Me.Label22.TabIndex = 29
+		Me.Label22.Text = "Cod. Empresa"
+		'
+		'Label8
+		'
+		Me.Label8.AutoSize = True
+		Me.Label8.BackColor = System.Drawing.SystemColors.Control
+		Me.Label8.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.Label8.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.Label8.Location = New System.Drawing.Point(125, 12)
+		Me.Label8.Name = "Label8"
+		Me.Label8.Size = New System.Drawing.Size(89, 13)
+		Me.Label8.TabIndex = 28
+		Me.Label8.Text = "Hora da Geração"
+		'
+		'Label7
+		'
+		Me.Label7.AutoSize = True
+		Me.Label7.BackColor = System.Drawing.SystemColors.Control
+		Me.Label7.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.Label7.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.Label7.Location = New System.Drawing.Point(9, 12)
+		Me.Label7.Name = "Label7"
+		Me.Label7.Size = New System.Drawing.Size(89, 13)
+		Me.Label7.TabIndex = 27
+		Me.Label7.Text = "Data da Geração"
+		'
+		'Frame5
+		'
+		Me.Frame5.BackColor = System.Drawing.SystemColors.Control
+		Me.Frame5.Controls.Add(Me.txcampo_015)
+		Me.Frame5.Controls.Add(Me.txcampo_014)
+		Me.Frame5.Controls.Add(Me.txcampo_013)
+		Me.Frame5.Controls.Add(Me.txcampo_012)
+		Me.Frame5.Controls.Add(Me.Label24)
+		Me.Frame5.Controls.Add(Me.Label35)
+		Me.Frame5.Controls.Add(Me.Label21)
+		Me.Frame5.Controls.Add(Me.Label13)
+		Me.Frame5.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.Frame5.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.Frame5.Location = New System.Drawing.Point(12, 96)
+		Me.Frame5.Name = "Frame5"
+		Me.Frame5.Size = New System.Drawing.Size(921, 45)
+		Me.Frame5.TabIndex = 14
+		Me.Frame5.TabStop = False
+		'
+		'txcampo_015
+		'
+		Me.txcampo_015.BackColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
+		Me.txcampo_015.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.txcampo_015.Location = New System.Drawing.Point(868, 16)
+		Me.txcampo_015.Name = "txcampo_015"
+		Me.txcampo_015.Size = New System.Drawing.Size(40, 20)
+		Me.txcampo_015.TabIndex = 53
+		'
+		'txcampo_014
+		'
+		Me.txcampo_014.BackColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
+		Me.txcampo_014.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.txcampo_014.Location = New System.Drawing.Point(696, 16)
+		Me.txcampo_014.Name = "txcampo_014"
+		Me.txcampo_014.Size = New System.Drawing.Size(120, 20)
+		Me.txcampo_014.TabIndex = 51
+		'
+		'txcampo_013
+		'
+		Me.txcampo_013.BackColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
+		Me.txcampo_013.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.txcampo_013.Location = New System.Drawing.Point(376, 16)
+		Me.txcampo_013.Name = "txcampo_013"
+		Me.txcampo_013.Size = New System.Drawing.Size(196, 20)
+		Me.txcampo_013.TabIndex = 49
+		'
+		'txcampo_012
+		'
+		Me.txcampo_012.BackColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
+		Me.txcampo_012.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.txcampo_012.Location = New System.Drawing.Point(100, 16)
+		Me.txcampo_012.Name = "txcampo_012"
+		Me.txcampo_012.Size = New System.Drawing.Size(156, 20)
+		Me.txcampo_012.TabIndex = 47
+		'
+		'Label24
+		'
+		Me.Label24.AutoSize = True
+		Me.Label24.BackColor = System.Drawing.SystemColors.Control
+		Me.Label24.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.Label24.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.Label24.Location = New System.Drawing.Point(819, 19)
+		Me.Label24.Name = "Label24"
+		Me.Label24.Size = New System.Drawing.Size(46, 13)
+		Me.Label24.TabIndex = 54
+		Me.Label24.Text = "UF Vara"
+		'
+		'Label35
+		'
+		Me.Label35.AutoSize = True
+		Me.Label35.BackColor = System.Drawing.SystemColors.Control
+		Me.Label35.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.Label35.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.Label35.Location = New System.Drawing.Point(579, 19)
+		Me.Label35.Name = "Label35"
+		Me.Label35.Size = New System.Drawing.Size(113, 13)
+		Me.Label35.TabIndex = 52
+		Me.Label35.Text = "Indicativo de Depósito"
+		'
+		'Label21
+		'
+		Me.Label21.AutoSize = True
+		Me.Label21.BackColor = System.Drawing.SystemColors.Control
+		Me.Label21.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.Label21.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.Label21.Location = New System.Drawing.Point(263, 19)
+		Me.Label21.Name = "Label21"
+		Me.Label21.Size = New System.Drawing.Size(106, 13)
+		Me.Label21.TabIndex = 50
+		Me.Label21.Text = "Número do Processo"
+		'
+		'Label13
+		'
+		Me.Label13.AutoSize = True
+		Me.Label13.BackColor = System.Drawing.SystemColors.Control
+		Me.Label13.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.Label13.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.Label13.Location = New System.Drawing.Point(7, 19)
+		Me.Label13.Name = "Label13"
+		Me.Label13.Size = New System.Drawing.Size(90, 13)
+		Me.Label13.TabIndex = 48
+		Me.Label13.Text = "Tipo de Processo"
+		'
+		'f77ESOS1070TabProcessos
+		'
+		Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
+		Me.BackgroundImage = CType(resources.GetObject("$this.BackgroundImage"), System.Drawing.Image)
+		Me.BorderStyle = VBLibrary.VBRUN.FormBorderStyleConstants.FixedSingle
+		Me.ClientSize = New System.Drawing.Size(964, 604)
+		Me.Controls.Add(Me.SSTab1)
+		Me.Controls.Add(Me.Frame1)
+		Me.Controls.Add(Me.cmdAtualizacao)
+		Me.Controls.Add(Me.cmdExportacao)
+		Me.Controls.Add(Me.lstLista)
+		Me.Controls.Add(Me.CmdBusca)
+		Me.Controls.Add(Me.GridHeader)
+		Me.Controls.Add(Me.CRTBAR1)
+		Me.Controls.Add(Me.Label95)
+		Me.Controls.Add(Me.Picture1)
+		Me.HelpContextID = 120307000
+		Me.Location = New System.Drawing.Point(85, 84)
+		Me.MaxButton = False
+		Me.MDIChild = True
+		Me.MinButton = False
+		Me.MinimizeBox = False
+		Me.Name = "f77ESOS1070TabProcessos"
+		Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
+		Me.Text = "Processos"
+		Me.Frame1.ResumeLayout(False)
+		Me.Frame1.PerformLayout()
+		CType(Me.GridHeader, System.ComponentModel.ISupportInitialize).EndInit()
+		CType(Me.CRTBAR1, System.ComponentModel.ISupportInitialize).EndInit()
+		CType(Me.Picture1, System.ComponentModel.ISupportInitialize).EndInit()
+		Me.Picture1.ResumeLayout(False)
+		Me.Picture1.PerformLayout()
+		CType(Me.SSTab1, System.ComponentModel.ISupportInitialize).EndInit()
+		Me.SSTab1.ResumeLayout(False)
+		Me.SSTab1_TabPage0.ResumeLayout(False)
+		Me.Frame4.ResumeLayout(False)
+		Me.Frame4.PerformLayout()
+		Me.Frame7.ResumeLayout(False)
+		Me.Frame2.ResumeLayout(False)
+		Me.Frame2.PerformLayout()
+		Me.Frame6.ResumeLayout(False)
+		Me.Frame6.PerformLayout()
+		Me.Frame3.ResumeLayout(False)
+		Me.Frame3.PerformLayout()
+		Me.Frame5.ResumeLayout(False)
+		Me.Frame5.PerformLayout()
+		Me.ResumeLayout(False)
+		Me.PerformLayout()
+
+	End Sub
+#End Region 
+End Class

@@ -1,0 +1,62 @@
+Imports VB6 = VBLibrary
+
+Partial Friend Class f77ESOS1210PagtoRendTrab
+    Inherits VB6.VB6Form
+
+    Public WithEvents picOk As VB6.VB6PictureBox
+    Public WithEvents cmdExportacao As VB6.VB6CommandButton
+    Public WithEvents frCompetencia As VB6.VB6Frame
+    Public WithEvents txeCompet As VB6.VB6MaskEdBox
+    Public WithEvents Label3 As VB6.VB6Label
+    Public WithEvents SSTab1 As VB6.VB6SSTab
+    Public WithEvents SSTab1_TabPage0 As System.Windows.Forms.TabPage
+    Public WithEvents CmdPagtoAntESocial As VB6.VB6CommandButton
+    Public WithEvents cmdRubricas As VB6.VB6CommandButton
+    Public WithEvents cmdExcluiEvento As VB6.VB6CommandButton
+    Public WithEvents cmdSelecionaTodos As VB6.VB6CommandButton
+    Public WithEvents cmdDesmarcaTodos As VB6.VB6CommandButton
+    Public WithEvents cmdGeraExclEvento As VB6.VB6CommandButton
+    Public WithEvents GridHeader As VB6.VB6MSFlexGrid
+    Public WithEvents GridDetalhe As VB6.VB6MSFlexGrid
+    Public WithEvents lblNomeColab As VB6.VB6Label
+    Public WithEvents lblCPF As VB6.VB6Label
+    Public WithEvents SSTab1_TabPage1 As System.Windows.Forms.TabPage
+    Public WithEvents Frame1 As VB6.VB6Frame
+    Public WithEvents txCampo_009 As VB6.VB6TextBox
+    Public WithEvents txCampo_008 As VB6.VB6TextBox
+    Public WithEvents txCampo_001 As VB6.VB6TextBox
+    Public WithEvents txCampo_000 As VB6.VB6TextBox
+    Public WithEvents Label8 As VB6.VB6Label
+    Public WithEvents Label6 As VB6.VB6Label
+    Public WithEvents Label11 As VB6.VB6Label
+    Public WithEvents Label80 As VB6.VB6Label
+    Public WithEvents Label79 As VB6.VB6Label
+    Public WithEvents Label9 As VB6.VB6Label
+    Public WithEvents Label10 As VB6.VB6Label
+    Public WithEvents frGeracao As VB6.VB6Frame
+    Public WithEvents Frame2 As VB6.VB6Frame
+    Public WithEvents txeCompetFiltro As VB6.VB6MaskEdBox
+    Public WithEvents Label1 As VB6.VB6Label
+    Public WithEvents Frame4 As VB6.VB6Frame
+    Public WithEvents opRet_001 As VB6.VB6OptionButton
+    Public WithEvents opRet_000 As VB6.VB6OptionButton
+    Public WithEvents cmdAtualizacao As VB6.VB6CommandButton
+    Public WithEvents SSTab2 As VB6.VB6SSTab
+    Public WithEvents SSTab2_TabPage0 As System.Windows.Forms.TabPage
+    Public WithEvents frTpPgto As VB6.VB6Frame
+    Public WithEvents lstDados_000 As VB6.VB6CheckedListBox
+    Public WithEvents SSTab2_TabPage1 As System.Windows.Forms.TabPage
+    Public WithEvents cmdTodDes_001 As VB6.VB6CommandButton
+    Public WithEvents cmdTodSel_001 As VB6.VB6CommandButton
+    Public WithEvents lstDados_001 As VB6.VB6CheckedListBox
+    Public WithEvents CRMATR1 As CRSelMat80.CRMATR
+    Public WithEvents lstLista As VB6.VB6ListBox
+    Public WithEvents CmdBusca As VB6.VB6CommandButton
+    Public WithEvents CRTBAR1 As CRToolBar80.CRTBAR
+    Public WithEvents Picture1 As VB6.VB6PictureBox
+    Public WithEvents lblDescrTitulo As VB6.VB6Label
+    Public WithEvents lblTitulo As VB6.VB6Label
+    Public WithEvents lblTitLista As VB6.VB6Label
+    Public WithEvents cmd5002 As VB6.VB6CommandButton
+    Public WithEvents lblOpcProc As VB6.VB6Label
+End Class

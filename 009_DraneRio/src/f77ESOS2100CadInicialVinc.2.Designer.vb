@@ -1,0 +1,66 @@
+Partial Friend Class f77ESOS2100CadInicialVinc
+    Inherits VBLibrary.VB6Form
+#Region "Windows Form Designer generated code "
+    Public WithEvents picOk As VBLibrary.VB6PictureBox
+    Public WithEvents cmdExportacao As VBLibrary.VB6CommandButton
+    Public WithEvents frCompetencia As VBLibrary.VB6Frame
+    Public WithEvents txeCompet As VBLibrary.VB6MaskEdBox
+    Public WithEvents Label3 As VBLibrary.VB6Label
+    Public WithEvents lstLista As VBLibrary.VB6ListBox
+    Public WithEvents CmdBusca As VBLibrary.VB6CommandButton
+    Public WithEvents CRTBAR1 As CRToolBar80.CRTBAR
+    Public WithEvents Picture1 As VBLibrary.VB6PictureBox
+    Public WithEvents lblDescrTitulo As VBLibrary.VB6Label
+    Public WithEvents lblTitulo As VBLibrary.VB6Label
+    Public WithEvents lblTitLista As VBLibrary.VB6Label
+    Public WithEvents frVisualizacaoBloco As VBLibrary.VB6Frame
+    Public WithEvents cmpProximo As VBLibrary.VB6CommandButton
+    Public WithEvents cmdAnterior As VBLibrary.VB6CommandButton
+    Public WithEvents SSTab1 As VBLibrary.VB6SSTab
+    Public WithEvents SSTab1_TabPage0 As System.Windows.Forms.TabPage
+    Public WithEvents GridHeader As VBLibrary.VB6MSFlexGrid
+    Public WithEvents cmdGeraExclEvento As VBLibrary.VB6CommandButton
+    Public WithEvents cmdDesmarcaTodos As VBLibrary.VB6CommandButton
+    Public WithEvents cmdSelecionaTodos As VBLibrary.VB6CommandButton
+    Public WithEvents cmdExcluiEvento As VBLibrary.VB6CommandButton
+    Public WithEvents cmdDependentes As VBLibrary.VB6CommandButton
+    Public WithEvents SSTab1_TabPage1 As System.Windows.Forms.TabPage
+    Public WithEvents Frame2 As VBLibrary.VB6Frame
+    Public WithEvents Frame4 As VBLibrary.VB6Frame
+    Public WithEvents opRet_000 As VBLibrary.VB6OptionButton
+    Public WithEvents opRet_001 As VBLibrary.VB6OptionButton
+    Public WithEvents lblOpcProc As VBLibrary.VB6Label
+    Public WithEvents frIntervaloGeracao As VBLibrary.VB6Frame
+    Public WithEvents txeDataInicial As VBLibrary.VB6MaskEdBox
+    Public WithEvents txeDataFinal As VBLibrary.VB6MaskEdBox
+    Public WithEvents Label2 As VBLibrary.VB6Label
+    Public WithEvents Label5 As VBLibrary.VB6Label
+    Public WithEvents cmdAtualizacao As VBLibrary.VB6CommandButton
+    Public WithEvents SSTab2 As VBLibrary.VB6SSTab
+    Public WithEvents SSTab2_TabPage0 As System.Windows.Forms.TabPage
+    Public WithEvents cmdTodDes_000 As VBLibrary.VB6CommandButton
+    Public WithEvents cmdTodSel_000 As VBLibrary.VB6CommandButton
+    Public WithEvents lstDados_000 As VBLibrary.VB6CheckedListBox
+    Public WithEvents Label34 As VBLibrary.VB6Label
+    Public WithEvents SSTab2_TabPage1 As System.Windows.Forms.TabPage
+    Public WithEvents lstDados_001 As VBLibrary.VB6CheckedListBox
+    Public WithEvents cmdTodSel_001 As VBLibrary.VB6CommandButton
+    Public WithEvents cmdTodDes_001 As VBLibrary.VB6CommandButton
+    Public WithEvents SSTab2_TabPage2 As System.Windows.Forms.TabPage
+    Public WithEvents cmdTodDes_002 As VBLibrary.VB6CommandButton
+    Public WithEvents cmdTodSel_002 As VBLibrary.VB6CommandButton
+    Public WithEvents lstDados_002 As VBLibrary.VB6CheckedListBox
+    Public WithEvents SSTab2_TabPage3 As System.Windows.Forms.TabPage
+    Public WithEvents lstDados_003 As VBLibrary.VB6CheckedListBox
+    Public WithEvents cmdTodSel_003 As VBLibrary.VB6CommandButton
+    Public WithEvents cmdTodDes_003 As VBLibrary.VB6CommandButton
+    Public WithEvents frDtReferencia As VBLibrary.VB6Frame
+    Public WithEvents txeDataReferencia As VBLibrary.VB6MaskEdBox
+    Public WithEvents Label1 As VBLibrary.VB6Label
+    Public WithEvents Label7 As VBLibrary.VB6Label
+    Public WithEvents frGeracao As VBLibrary.VB6Frame
+    Public WithEvents txcampo_004 As VBLibrary.VB6TextBox
+    Public WithEvents txcampo_000 As VBLibrary.VB6TextBox
+    Public WithEvents txcampo_001 As VBLibrary.VB6TextBox
+#End Region
+End Class

@@ -1,0 +1,59 @@
+Partial Friend Class f77GRPSCadastro
+    Inherits VBLibrary.VB6Form
+#Region "Windows Form Designer generated code "
+    Public WithEvents txESEndBairro As VBLibrary.VB6TextBox
+    Public WithEvents txESEndComplem As VBLibrary.VB6TextBox
+    Public WithEvents txESEndNumero As VBLibrary.VB6TextBox
+    Public WithEvents txESEndRua As VBLibrary.VB6TextBox
+    Public WithEvents txESCodTpLograd As VBLibrary.VB6TextBox
+    Public WithEvents cmdPList_004 As VBLibrary.VB6CommandButton
+    Public WithEvents txESDenTpLograd As VBLibrary.VB6TextBox
+    Public WithEvents SSTab2_TabPage1 As System.Windows.Forms.TabPage
+    Public WithEvents frContratante As VBLibrary.VB6Frame
+    Public WithEvents Frame2 As VBLibrary.VB6Frame
+    Public WithEvents opTipoInscrContratante_001 As VBLibrary.VB6OptionButton
+    Public WithEvents opTipoInscrContratante_000 As VBLibrary.VB6OptionButton
+    Public WithEvents txeESContrCNPJ As VBLibrary.VB6MaskEdBox
+    Public WithEvents txeESContrCPF As VBLibrary.VB6MaskEdBox
+    Public WithEvents frProprietario As VBLibrary.VB6Frame
+    Public WithEvents Frame3 As VBLibrary.VB6Frame
+    Public WithEvents opTipoInscrProprietario_001 As VBLibrary.VB6OptionButton
+    Public WithEvents opTipoInscrProprietario_000 As VBLibrary.VB6OptionButton
+    Public WithEvents txeESProprCNPJ As VBLibrary.VB6MaskEdBox
+    Public WithEvents txeESProprCPF As VBLibrary.VB6MaskEdBox
+    Public WithEvents SSTab2_TabPage2 As System.Windows.Forms.TabPage
+    Public WithEvents Frame7 As VBLibrary.VB6Frame
+    Public WithEvents Frame8 As VBLibrary.VB6Frame
+    Public WithEvents cmdAqsProducao As VBLibrary.VB6CommandButton
+    Public WithEvents cmdComProducao As VBLibrary.VB6CommandButton
+    Public WithEvents SSTab2_TabPage3 As System.Windows.Forms.TabPage
+    Public WithEvents frESTomador As VBLibrary.VB6Frame
+    Public WithEvents txeESCGCTom As VBLibrary.VB6MaskEdBox
+    Public WithEvents Frame5 As VBLibrary.VB6Frame
+    Public WithEvents opESTpEmpTom_001 As VBLibrary.VB6OptionButton
+    Public WithEvents opESTpEmpTom_000 As VBLibrary.VB6OptionButton
+    Public WithEvents txESRazaoSocial As VBLibrary.VB6TextBox
+    Public WithEvents txeESCPFTom As VBLibrary.VB6MaskEdBox
+    Public WithEvents lbESCEI As VBLibrary.VB6Label
+    Public WithEvents Label47 As VBLibrary.VB6Label
+    Public WithEvents lbESCGC As VBLibrary.VB6Label
+    Public WithEvents frBranco As VBLibrary.VB6Frame
+    Public WithEvents Label39 As VBLibrary.VB6Label
+    Public WithEvents frESCei As VBLibrary.VB6Frame
+    Public WithEvents Frame4 As VBLibrary.VB6Frame
+    Public WithEvents opIdSubstContrPatrObra_001 As VBLibrary.VB6OptionButton
+    Public WithEvents opIdSubstContrPatrObra_000 As VBLibrary.VB6OptionButton
+    Public WithEvents txeESCei As VBLibrary.VB6MaskEdBox
+    Public WithEvents Label48 As VBLibrary.VB6Label
+    Public WithEvents frESCAEPF As VBLibrary.VB6Frame
+    Public WithEvents Frame9 As VBLibrary.VB6Frame
+    Public WithEvents OpTpCaepf_002 As VBLibrary.VB6OptionButton
+    Public WithEvents OpTpCaepf_001 As VBLibrary.VB6OptionButton
+    Public WithEvents OpTpCaepf_000 As VBLibrary.VB6OptionButton
+    Public WithEvents Frame6 As VBLibrary.VB6Frame
+    Public WithEvents txeESCAEPF As VBLibrary.VB6MaskEdBox
+    Public WithEvents Label35 As VBLibrary.VB6Label
+    Public WithEvents cbESTipoRecolhimento As VBLibrary.VB6ComboBox
+    Public WithEvents frESCodGRPS As VBLibrary.VB6Frame
+#End Region
+End Class

@@ -1,0 +1,61 @@
+Partial Friend Class f77Gfip8Rateio
+    Inherits VBLibrary.VB6Form
+#Region "Windows Form Designer generated code "
+	Public WithEvents SSTab1_TabPage3 As System.Windows.Forms.TabPage
+	Public WithEvents Frame12 As VBLibrary.VB6Frame
+	Public WithEvents opFinalidade_005 As VBLibrary.VB6OptionButton
+	Public WithEvents opFinalidade_001 As VBLibrary.VB6OptionButton
+	Public WithEvents opFinalidade_002 As VBLibrary.VB6OptionButton
+	Public WithEvents opFinalidade_003 As VBLibrary.VB6OptionButton
+	Public WithEvents opFinalidade_004 As VBLibrary.VB6OptionButton
+	Public WithEvents SSTab1_TabPage4 As System.Windows.Forms.TabPage
+	Public WithEvents lstColab As VBLibrary.VB6CheckedListBox
+	Public WithEvents cmdSelColTodos As VBLibrary.VB6CommandButton
+	Public WithEvents cmdDesColTodos As VBLibrary.VB6CommandButton
+	Public WithEvents chkInclResc As VBLibrary.VB6CheckBox
+	Public WithEvents Label34 As VBLibrary.VB6Label
+	Public WithEvents Label35 As VBLibrary.VB6Label
+	Public WithEvents Label36 As VBLibrary.VB6Label
+	Public WithEvents SSTab1_TabPage5 As System.Windows.Forms.TabPage
+	Public WithEvents txPeriodoFim As VBLibrary.VB6TextBox
+	Public WithEvents txPeriodoInicio As VBLibrary.VB6TextBox
+	Public WithEvents txVaraJCJ As VBLibrary.VB6TextBox
+	Public WithEvents txAnoProcesso As VBLibrary.VB6TextBox
+	Public WithEvents txProcesso As VBLibrary.VB6TextBox
+	Public WithEvents Label46 As VBLibrary.VB6Label
+	Public WithEvents Label45 As VBLibrary.VB6Label
+	Public WithEvents Label43 As VBLibrary.VB6Label
+	Public WithEvents Label42 As VBLibrary.VB6Label
+	Public WithEvents Label41 As VBLibrary.VB6Label
+	Public WithEvents Label40 As VBLibrary.VB6Label
+	Public WithEvents Label39 As VBLibrary.VB6Label
+	Public WithEvents Label38 As VBLibrary.VB6Label
+	Public WithEvents Label37 As VBLibrary.VB6Label
+	Public WithEvents SSTab1_TabPage6 As System.Windows.Forms.TabPage
+	Public WithEvents lstFilial As VBLibrary.VB6CheckedListBox
+	Public WithEvents cmdSelFilTodos As VBLibrary.VB6CommandButton
+	Public WithEvents cmdDesmFilTodos As VBLibrary.VB6CommandButton
+	Public WithEvents Label44 As VBLibrary.VB6Label
+	Public WithEvents Label47 As VBLibrary.VB6Label
+	Public WithEvents Label48 As VBLibrary.VB6Label
+	Public WithEvents SSTab1_TabPage7 As System.Windows.Forms.TabPage
+	Public WithEvents lstLotac As VBLibrary.VB6CheckedListBox
+	Public WithEvents cmdSelLotacTodos As VBLibrary.VB6CommandButton
+	Public WithEvents cmdDesmLotacTodos As VBLibrary.VB6CommandButton
+	Public WithEvents Label49 As VBLibrary.VB6Label
+	Public WithEvents Label50 As VBLibrary.VB6Label
+	Public WithEvents Label51 As VBLibrary.VB6Label
+	Public WithEvents CMDialog1 As VBLibrary.VB6CommonDialog
+	Public WithEvents PL1 As CRPLst80.PL
+	Public WithEvents Label33 As VBLibrary.VB6Label
+	Public WithEvents Label13 As VBLibrary.VB6Label
+	Public WithEvents Label14 As VBLibrary.VB6Label
+	Public WithEvents Label16 As VBLibrary.VB6Label
+	Public WithEvents Frame13 As VBLibrary.VB6Frame
+	Public WithEvents chkRec13Sal As VBLibrary.VB6CheckBox
+	Public WithEvents txeCompet13 As VBLibrary.VB6MaskEdBox
+	Public WithEvents Label12 As VBLibrary.VB6Label
+	Public WithEvents Label18 As VBLibrary.VB6Label
+	Public WithEvents Label17 As VBLibrary.VB6Label
+#End Region 
+End Class

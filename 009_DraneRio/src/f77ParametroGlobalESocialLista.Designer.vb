@@ -1,0 +1,114 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class f77ParametroGlobalESocialLista
+    Inherits VBLibrary.VB6Form
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'Note: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then components.Dispose()
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(f77ParametroGlobalESocialLista))
+        Me.picTitulo = New VBLibrary.VB6PictureBox()
+        Me.lblTitulo = New VBLibrary.VB6Label()
+        Me.lblSubtitulo = New VBLibrary.VB6Label()
+        Me.grCot = New VBLibrary.VB6MSFlexGrid()
+        CType(Me.picTitulo,System.ComponentModel.ISupportInitialize).BeginInit
+        Me.picTitulo.SuspendLayout
+        CType(Me.grCot,System.ComponentModel.ISupportInitialize).BeginInit
+        Me.SuspendLayout
+        '
+        'picTitulo
+        '
+        Me.picTitulo.Align = VBLibrary.VBRUN.AlignConstants.vbAlignTop
+        Me.picTitulo.BackColor = System.Drawing.SystemColors.HighlightText
+        Me.picTitulo.BackgroundImageLayout = System.Windows.Forms.ImageLayout.None
+        Me.picTitulo.BorderStyle = VBLibrary.VB6BorderStyleConstants.vbFixedSingle
+        Me.picTitulo.Font = New System.Drawing.Font("Microsoft Sans Serif", 8!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0,Byte))
+        Me.picTitulo.Location = New System.Drawing.Point(0, 0)
+        Me.picTitulo.Name = "picTitulo"
+        Me.picTitulo.Size = New System.Drawing.Size(355, 49)
+        Me.picTitulo.TabIndex = 1
+        '
+        'lblTitulo
+        '
+        Me.lblTitulo.AutoSize = true
+        Me.lblTitulo.BackColor = System.Drawing.SystemColors.Control
+        Me.lblTitulo.BackStyle = VBLibrary.VB6BackStyleConstants.vbTransparent
+        Me.lblTitulo.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0,Byte))
+        Me.lblTitulo.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.lblTitulo.Location = New System.Drawing.Point(8, 8)
+        Me.lblTitulo.Name = "lblTitulo"
+        Me.lblTitulo.Size = New System.Drawing.Size(211, 13)
+        Me.lblTitulo.TabIndex = 3
+        Me.lblTitulo.Text = "Lista dos Parâmetros eSocial Globais"
+        '
+        'lblSubtitulo
+        '
+        Me.lblSubtitulo.AutoSize = true
+        Me.lblSubtitulo.BackColor = System.Drawing.SystemColors.Control
+        Me.lblSubtitulo.BackStyle = VBLibrary.VB6BackStyleConstants.vbTransparent
+        Me.lblSubtitulo.Font = New System.Drawing.Font("Microsoft Sans Serif", 8!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0,Byte))
+        Me.lblSubtitulo.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.lblSubtitulo.Location = New System.Drawing.Point(20, 28)
+        Me.lblSubtitulo.Name = "lblSubtitulo"
+        Me.lblSubtitulo.Size = New System.Drawing.Size(292, 13)
+        Me.lblSubtitulo.TabIndex = 2
+        Me.lblSubtitulo.Text = "Lista dos parâmetros eSocial globais pré-definidos no Sistema."
+        '
+        'grCot
+        '
+        Me.grCot.AllowBigSelection = false
+        Me.grCot.AllowUserResizing = VBLibrary.MSFlexGridLib.AllowUserResizeSettings.flexResizeColumns
+        Me.grCot.BackColor = System.Drawing.Color.White
+        Me.grCot.FixedCols = 0
+        Me.grCot.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0,Byte))
+        Me.grCot.Location = New System.Drawing.Point(4, 56)
+        Me.grCot.Name = "grCot"
+        Me.grCot.ScrollBars = VBLibrary.MSFlexGridLib.ScrollBarsSettings.flexScrollBarVertical
+        Me.grCot.SelectionMode = VBLibrary.MSFlexGridLib.SelectionModeSettings.flexSelectionByRow
+        Me.grCot.Size = New System.Drawing.Size(345, 425)
+        Me.grCot.TabIndex = 0
+        '
+        'f77ParametroGlobalESocialLista
+        '
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
+        Me.BorderStyle = VBLibrary.VBRUN.FormBorderStyleConstants.vbFixedSingle
+        Me.ClientSize = New System.Drawing.Size(355, 487)
+        Me.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.HelpContextID = 811000
+        Me.Icon = CType(resources.GetObject("$this.Icon"),System.Drawing.Icon)
+        Me.Location = New System.Drawing.Point(247, 98)
+        Me.MaxButton = false
+        Me.MinButton = false
+        Me.Name = "f77ParametroGlobalESocialLista"
+        Me.StartUpPosition = VBLibrary.VBRUN.StartUpPositionConstants.vbStartUpManual
+        Me.Text = "Parâmetros eSocial de Empresa"
+        Me.Controls.Add(Me.picTitulo)
+        Me.picTitulo.Controls.Add(Me.lblTitulo)
+        Me.picTitulo.Controls.Add(Me.lblSubtitulo)
+        Me.Controls.Add(Me.grCot)
+        Me.Controls.SetChildIndex(Me.picTitulo, 0)
+        CType(Me.picTitulo,System.ComponentModel.ISupportInitialize).EndInit
+        Me.picTitulo.ResumeLayout(false)
+        CType(Me.grCot,System.ComponentModel.ISupportInitialize).EndInit
+        Me.ResumeLayout(false)
+        Me.PerformLayout
+
+End Sub
+    Public WithEvents picTitulo As VBLibrary.VB6PictureBox
+    Public WithEvents lblTitulo As VBLibrary.VB6Label
+    Public WithEvents lblSubtitulo As VBLibrary.VB6Label
+    Public WithEvents grCot As VBLibrary.VB6MSFlexGrid
+End Class
