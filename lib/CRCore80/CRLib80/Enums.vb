@@ -84,16 +84,16 @@ Namespace CRLib80
         HANA = 4
     End Enum
 
-    ''' <summary>Classes of other engines the programs test for; none of them is one of the five above.</summary>
+    ''' <summary>
+    ''' The same five classes under the engine names of another naming (the programs' date query
+    ''' shows it: DATE()/TIME() for tbCache = Access, FROM DUMMY for tbSybase = HANA).
+    ''' </summary>
     Public Enum TLbBanco
-        tbAccess = 0
+        tbCache = 0
         tbOracle = 1
         tbSQLServer = 2
-        tbPostgreSQL = 3
-        tbHana = 4
-        tbCache = 5
-        tbInformix = 6
-        tbSybase = 7
+        tbInformix = 3
+        tbSybase = 4
     End Enum
 
 End Namespace
