@@ -1,0 +1,72 @@
+-- Seed rows of the local database (stand-in data, loaded by db/start.sh after schema.sql): a supervisor
+-- and an operator user, a station, one company with two branches, module options, parameters.
+-- Dates are written ISO (yyyy-mm-dd).
+
+INSERT INTO SIS_PERFIL (Codigo, Descricao, Supervisor) VALUES
+    ('SUPERVISOR', 'Supervisor', 1),
+    ('OPERADOR', 'Operador', 0);
+
+-- Passwords: SUPERVISOR / super123, OPERADOR / oper123.
+INSERT INTO SIS_USUARIO (Codigo, Nome, Senha, Situacao, Email, TentativasSemSucessoAtu, TentativasSemSucessoAnt,
+                         usrCodigo, usrNvlAcesso) VALUES
+    ('SUPERVISOR', 'Supervisor do sistema', 'super123', 1, 'supervisor@localhost', 0, 0, 'SUPERVISOR', 0),
+    ('OPERADOR', 'Operador de pessoal', 'oper123', 1, 'operador@localhost', 0, 0, 'OPERADOR', 1);
+
+INSERT INTO SIS_USUARIO_PERFIL (CodUsuario, CodPerfil) VALUES
+    ('SUPERVISOR', 'SUPERVISOR'),
+    ('OPERADOR', 'OPERADOR');
+
+INSERT INTO SIS_PERFIL_EMPRESA (CodPerfil, CodEmpresa) VALUES
+    ('SUPERVISOR', '01'),
+    ('OPERADOR', '01');
+
+INSERT INTO SIS_PERFIL_FILIAL (CodPerfil, CodEmpresa, NroFilial) VALUES
+    ('SUPERVISOR', '01', 1), ('SUPERVISOR', '01', 2),
+    ('OPERADOR', '01', 1), ('OPERADOR', '01', 2);
+
+INSERT INTO SIS_USUARIO_EMPRESA (CodUsuario, CodEmpresa) VALUES
+    ('SUPERVISOR', '01'),
+    ('OPERADOR', '01');
+
+-- Station 1 of company 01.
+INSERT INTO ESTACAO_TRABALHO (etbCodEmpresa, etbNroEstacao, etbLogin, etbLogout) VALUES ('01', 1, 0, 0);
+
+-- Module options: 9/3 user control off, 9/4 three login attempts, 9/5 no station limit, 9/9 last access shown.
+INSERT INTO SIS_OPCAO_MODULO (NroModulo, NroOpcao, Conteudo) VALUES
+    (9, 3, '0'),
+    (9, 4, '3'),
+    (9, 5, ''),
+    (9, 9, '1');
+
+INSERT INTO DB_VERSAO (dbvVersao, dbvDataGeracao) VALUES ('770', '2024-01-02');
+
+INSERT INTO EMPRESA (empCodEmpresa, empRazaoSocial, empNomeFantasia, empCodEmpresaMae, empTipoEmpresa,
+                     empNroLicenca, empNroEstacoes) VALUES
+    ('01', 'Empresa Modelo Ltda', 'Empresa Modelo', '01', '1', 0, 5);
+
+INSERT INTO FILIAL (filCodEmpresa, filNroFilial, filNomeFilial, filCGCCompleto, filCodTipoLogradouro, filEndRua,
+                    filEndNumero, filEndBairro, filEndCidade, filEndEstado, filEndCEP, filTelefone, filHabilitado) VALUES
+    ('01', 1, 'Matriz', '11222333000181', 'R', 'Rua das Flores', '100', 'Centro', 'Curitiba', 'PR', '80010-000',
+     '4133330000', 0),
+    ('01', 2, 'Filial Norte', '11222333000262', 'AV', 'Avenida Brasil', '2000', 'Boa Vista', 'Curitiba', 'PR',
+     '82540-000', '4133331111', 0);
+
+INSERT INTO EMPRESA_DESCRITOR (dcrCodEmpresa, dcrCodEmpBenef, dcrCodEmpCargo, dcrCodEmpCCusto, dcrCodEmpEquip,
+                               dcrCodEmpExMed, dcrCodEmpHorar, dcrCodEmpLotac, dcrCodEmpPrest, dcrCodEmpRubrica,
+                               dcrCodEmpTpFolha) VALUES
+    ('01', '01', '01', '01', '01', '01', '01', '01', '01', '01', '01');
+
+-- eSocial: global 1 = '4' (eSocial menu on), 3 = '1' (registration type); company 1 = branch of the
+-- employer; branch 630 = tpAmb 2 (restricted production).
+INSERT INTO PARAMETRO_ESOCIAL_GLOBAL (parGloNroSequencial, parGloNomeParametro, parGloConteudoParam) VALUES
+    (1, 'Versao do leiaute', '4'),
+    (3, 'Tipo de matricula eSocial', '1');
+
+INSERT INTO PARAMETRO_ESOCIAL_EMPRESA (parEmpCodEmpresa, parEmpNroSequencial, parEmpNomeParametro,
+                                       parEmpConteudoParam) VALUES
+    ('01', 1, 'Filial do empregador', '1');
+
+INSERT INTO PARAMETRO_ESOCIAL_FILIAL (parFilCodEmpresa, parFilNroFilial, parFilNroSequencial, parFilNomeParametro,
+                                      parFilConteudoParam) VALUES
+    ('01', 1, 630, 'Tipo de ambiente', '2'),
+    ('01', 2, 630, 'Tipo de ambiente', '2');
