@@ -45,7 +45,7 @@ Namespace ADODB
             Dim builder As New NpgsqlConnectionStringBuilder With {
                 .Host = settings("DB_HOST"), .Port = CInt(settings("DB_PORT")), .Database = settings("DB_NAME"),
                 .Username = settings("DB_USER"), .Password = settings("DB_PASSWORD"), .Options = SessionOptions,
-                .Enlist = False, .CommandTimeout = 0}
+                .Enlist = False, .CommandTimeout = 0, .SslMode = SslMode.Disable}
             mConnectionString = builder.ConnectionString
             Return mConnectionString
         End Function
