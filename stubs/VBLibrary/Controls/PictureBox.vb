@@ -1,0 +1,134 @@
+' Stand-in for the VB6 migration runtime: VB6PictureBox on a Windows Forms PictureBox that also holds other controls.
+Imports System.Drawing
+Imports System.Windows.Forms
+
+Namespace VBLibrary
+
+    Public Class VB6PictureBox
+        Inherits PictureBox
+
+        Private mAlign As VBRUN.AlignConstants
+
+        Public Property Picture() As Image
+            Get
+                Return Me.Image
+            End Get
+            Set(ByVal value As Image)
+                Me.Image = value
+            End Set
+        End Property
+
+        Public Property AutoRedraw() As Boolean
+
+        Public Property Appearance() As VB6AppearanceConstants
+
+        Public Property AutoScaleMode() As AutoScaleMode
+
+        Public Property ScaleMode() As VBRUN.ScaleModeConstants = VBRUN.ScaleModeConstants.vbTwips
+
+        ' VB6 Align: the picture box sticks to an edge of its form (0 none, 1 top, 2 bottom, 3 left, 4 right).
+        Public Property Align() As VBRUN.AlignConstants
+            Get
+                Return mAlign
+            End Get
+            Set(ByVal value As VBRUN.AlignConstants)
+                mAlign = value
+                Select Case CInt(value)
+                    Case 1 : Me.Dock = DockStyle.Top
+                    Case 2 : Me.Dock = DockStyle.Bottom
+                    Case 3 : Me.Dock = DockStyle.Left
+                    Case 4 : Me.Dock = DockStyle.Right
+                    Case Else : Me.Dock = DockStyle.None
+                End Select
+            End Set
+        End Property
+
+        ' The inner size in ScaleMode units (twips, or pixels with vbPixels).
+        Public ReadOnly Property ScaleWidth() As Single
+            Get
+                Return If(ScaleMode = VBRUN.ScaleModeConstants.vbPixels, Me.ClientSize.Width, VB6FormScale.ToTwips(Me.ClientSize.Width))
+            End Get
+        End Property
+
+        Public ReadOnly Property ScaleHeight() As Single
+            Get
+                Return If(ScaleMode = VBRUN.ScaleModeConstants.vbPixels, Me.ClientSize.Height, VB6FormScale.ToTwips(Me.ClientSize.Height))
+            End Get
+        End Property
+
+        Public Sub BeginInit()
+            CType(Me, System.ComponentModel.ISupportInitialize).BeginInit()
+        End Sub
+
+        Public Sub EndInit()
+            CType(Me, System.ComponentModel.ISupportInitialize).EndInit()
+        End Sub
+
+        Public ReadOnly Property hWnd() As Integer
+            Get
+                Return Me.Handle.ToInt32()
+            End Get
+        End Property
+
+        ' VB6 geometry in twips; Move(left, top, width, height) sets them together.
+        Public Shadows Property Left() As Integer
+            Get
+                Return VB6FormScale.ToTwips(MyBase.Left)
+            End Get
+            Set(ByVal value As Integer)
+                MyBase.Left = VB6FormScale.ToPixels(value)
+            End Set
+        End Property
+
+        Public Shadows Property Top() As Integer
+            Get
+                Return VB6FormScale.ToTwips(MyBase.Top)
+            End Get
+            Set(ByVal value As Integer)
+                MyBase.Top = VB6FormScale.ToPixels(value)
+            End Set
+        End Property
+
+        Public Shadows Property Width() As Integer
+            Get
+                Return VB6FormScale.ToTwips(MyBase.Width)
+            End Get
+            Set(ByVal value As Integer)
+                MyBase.Width = VB6FormScale.ToPixels(value)
+            End Set
+        End Property
+
+        Public Shadows Property Height() As Integer
+            Get
+                Return VB6FormScale.ToTwips(MyBase.Height)
+            End Get
+            Set(ByVal value As Integer)
+                MyBase.Height = VB6FormScale.ToPixels(value)
+            End Set
+        End Property
+
+        Public Sub Move(ByVal Left As Single, Optional ByVal Top As Object = Nothing, Optional ByVal Width As Object = Nothing, Optional ByVal Height As Object = Nothing)
+            VB6ControlSupport.Move(Me, Left, Top, Width, Height)
+        End Sub
+
+        ' VB6 Container: the control (frame, picture, form) that holds this one.
+        Public Shadows Property Container() As Control
+            Get
+                Return Me.Parent
+            End Get
+            Set(ByVal value As Control)
+                VB6ControlSupport.SetContainer(Me, value)
+            End Set
+        End Property
+
+        Public Sub SetFocus()
+            Me.Focus()
+        End Sub
+
+        Public Sub ZOrder(Optional ByVal Position As Integer = 0)
+            If Position = 0 Then Me.BringToFront() Else Me.SendToBack()
+        End Sub
+
+    End Class
+
+End Namespace

@@ -1,0 +1,132 @@
+' Stand-in for the VB6 migration runtime: VB6Form's VB6 events (QueryUnload, Unload, Activate, KeyDown, KeyPress) and Show(modal, owner).
+Imports System.Windows.Forms
+
+Namespace VBLibrary
+
+    Partial Public Class VB6Form
+
+        Public Event QueryUnload(ByRef Cancel As Short, ByRef UnloadMode As Short)
+        Public Event Unload(ByRef Cancel As Short)
+        Public Event Activate()
+        Public Shadows Event KeyDown(ByRef KeyCode As Short, ByRef Shift As Short)
+        Public Shadows Event KeyPress(ByRef KeyAscii As Short)
+
+        ' Set by Unload6 so QueryUnload tells vbFormCode; set when the form is gone so a modal Show disposes it.
+        Friend UnloadingByCode As Boolean
+        Private mUnloaded As Boolean
+
+        ' VB6 Show: 1 (vbModal) waits for the form; the owner is optional. MDI children join the MDI form.
+        Public Shadows Sub Show(Optional ByVal Modal As Object = Nothing, Optional ByVal OwnerForm As Object = Nothing)
+            Dim isModal As Boolean = Modal IsNot Nothing AndAlso Not TypeOf Modal Is Reflection.Missing AndAlso CInt(Modal) <> 0
+            Dim owner As IWin32Window = TryCast(OwnerForm, IWin32Window)
+            mUnloaded = False
+            If isModal Then
+                If Me.Visible Then Me.Visible = False
+                If owner Is Nothing Then owner = Form.ActiveForm
+                If owner Is Me Then owner = Nothing
+                Me.ShowDialog(owner)
+                ' A form unloaded while modal is gone, as in VB6; a hidden one keeps its state.
+                If mUnloaded AndAlso Not Me.IsDisposed Then Me.Dispose()
+            Else
+                If Me.MDIChild AndAlso Me.MdiParent Is Nothing AndAlso VB6MdiForm.Current IsNot Nothing AndAlso Not VB6MdiForm.Current.IsDisposed Then
+                    Me.MdiParent = VB6MdiForm.Current
+                End If
+                If owner IsNot Nothing AndAlso TypeOf owner Is Form AndAlso Me.MdiParent Is Nothing AndAlso owner IsNot Me Then
+                    Me.Owner = DirectCast(owner, Form)
+                End If
+                MyBase.Show()
+                Me.BringToFront()
+            End If
+        End Sub
+
+        Protected Overrides Sub OnFormClosing(ByVal e As FormClosingEventArgs)
+            MyBase.OnFormClosing(e)
+            If e.Cancel Then
+                UnloadingByCode = False
+                Return
+            End If
+            Dim mode As Short
+            Select Case e.CloseReason
+                Case CloseReason.MdiFormClosing : mode = 4
+                Case CloseReason.WindowsShutDown : mode = 2
+                Case CloseReason.TaskManagerClosing : mode = 3
+                Case CloseReason.FormOwnerClosing : mode = 5
+                Case CloseReason.ApplicationExitCall : mode = 1
+                Case Else : mode = If(UnloadingByCode, 1S, 0S)
+            End Select
+            UnloadingByCode = False
+            Dim cancel As Short = 0
+            RaiseEvent QueryUnload(cancel, mode)
+            If cancel = 0 Then RaiseEvent Unload(cancel)
+            If cancel <> 0 Then
+                e.Cancel = True
+            Else
+                mUnloaded = True
+            End If
+        End Sub
+
+        Protected Overrides Sub OnFormClosed(ByVal e As FormClosedEventArgs)
+            LoadedForms.Remove(Me)
+            MyBase.OnFormClosed(e)
+        End Sub
+
+        ' VB6 Unload of a form that was never shown: the events run and the form goes.
+        Friend Function UnloadHidden() As Boolean
+            Dim cancel As Short = 0
+            Dim mode As Short = 1
+            UnloadingByCode = False
+            RaiseEvent QueryUnload(cancel, mode)
+            If cancel = 0 Then RaiseEvent Unload(cancel)
+            If cancel <> 0 Then Return False
+            mUnloaded = True
+            LoadedForms.Remove(Me)
+            Return True
+        End Function
+
+        Protected Overrides Sub OnActivated(ByVal e As EventArgs)
+            MyBase.OnActivated(e)
+            RaiseEvent Activate()
+        End Sub
+
+        Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
+            MyBase.OnKeyDown(e)
+            If e.Handled Then Return
+            Dim keyCode As Short = CShort(e.KeyCode And Keys.KeyCode)
+            Dim shift As Short = VB6KeyArgs.ShiftOf(e)
+            RaiseEvent KeyDown(keyCode, shift)
+            If keyCode = 0 Then
+                e.Handled = True
+                e.SuppressKeyPress = True
+            End If
+        End Sub
+
+        Protected Overrides Sub OnKeyPress(ByVal e As KeyPressEventArgs)
+            MyBase.OnKeyPress(e)
+            If e.Handled Then Return
+            Dim keyAscii As Short = CShort(AscW(e.KeyChar))
+            RaiseEvent KeyPress(keyAscii)
+            VB6KeyArgs.Apply(e, keyAscii)
+        End Sub
+
+    End Class
+
+    ' VB6 key event arguments: KeyCode, Shift (1 shift, 2 ctrl, 4 alt) and KeyAscii, written back into the Windows Forms event.
+    Friend NotInheritable Class VB6KeyArgs
+        Public Shared Function ShiftOf(ByVal e As KeyEventArgs) As Short
+            Dim s As Short = 0
+            If e.Shift Then s = s Or 1S
+            If e.Control Then s = s Or 2S
+            If e.Alt Then s = s Or 4S
+            Return s
+        End Function
+
+        Public Shared Sub Apply(ByVal e As KeyPressEventArgs, ByVal keyAscii As Short)
+            If keyAscii = 0 Then
+                e.Handled = True
+            ElseIf keyAscii <> AscW(e.KeyChar) Then
+                e.KeyChar = ChrW(keyAscii)
+            End If
+        End Sub
+    End Class
+
+End Namespace

@@ -1,0 +1,75 @@
+' Stand-in for the VB6 migration runtime: VB6Form, the base of the migrated forms (lifecycle, loaded-forms list, control-array wiring).
+Imports System.Reflection
+Imports System.Windows.Forms
+
+Namespace VBLibrary
+
+    Partial Public Class VB6Form
+        Inherits Form
+
+        ' The VB6 Forms collection: every form loaded and not yet unloaded.
+        Friend Shared ReadOnly LoadedForms As New List(Of VB6Form)
+
+        Private mObjectIsInitializing As Boolean
+        Private mArraysWired As Boolean
+        Private mLoadRaised As Boolean
+
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
+        ' The designers' New calls this; the derived form runs InitializeComponent and builds its control arrays here.
+        Protected Overridable Sub InitializeComponents()
+        End Sub
+
+        ' True while InitializeComponents runs; when it turns False the control arrays get their handlers.
+        Public Property ObjectIsInitializing() As Boolean
+            Get
+                Return mObjectIsInitializing
+            End Get
+            Set(ByVal value As Boolean)
+                mObjectIsInitializing = value
+                If Not value Then WireControlArrays()
+            End Set
+        End Property
+
+        ' Joins each VB6ControlArray field of the form to the handlers named <array>_<Event>(Index, ...).
+        Private Sub WireControlArrays()
+            If mArraysWired Then Return
+            mArraysWired = True
+            Dim t As Type = Me.GetType()
+            While t IsNot Nothing AndAlso t IsNot GetType(VB6Form)
+                For Each f As FieldInfo In t.GetFields(BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.DeclaredOnly)
+                    Dim arr As IVB6ControlArray = TryCast(f.GetValue(Me), IVB6ControlArray)
+                    If arr IsNot Nothing Then arr.Wire(Me, f.Name)
+                Next
+                t = t.BaseType
+            End While
+        End Sub
+
+        ' VB6 Load: the Load event runs once, whether the form is loaded by Load6 or by its first Show.
+        Friend Sub LoadForm()
+            If mLoadRaised Then Return
+            Me.CreateControl()
+            If Not mLoadRaised Then OnLoad(EventArgs.Empty)
+        End Sub
+
+        Protected Overrides Sub OnLoad(ByVal e As EventArgs)
+            If mLoadRaised Then Return
+            mLoadRaised = True
+            If Not LoadedForms.Contains(Me) Then LoadedForms.Add(Me)
+            MyBase.OnLoad(e)
+        End Sub
+
+        Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+            LoadedForms.Remove(Me)
+            If disposing AndAlso mToolTip IsNot Nothing Then
+                mToolTip.Dispose()
+                mToolTip = Nothing
+            End If
+            MyBase.Dispose(disposing)
+        End Sub
+
+    End Class
+
+End Namespace

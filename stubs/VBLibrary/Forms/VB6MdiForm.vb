@@ -1,0 +1,25 @@
+' Stand-in for the VB6 migration runtime: VB6MdiForm, the base of the migrated MDI main windows.
+Imports System.Windows.Forms
+
+Namespace VBLibrary
+
+    Public Class VB6MdiForm
+        Inherits VB6Form
+
+        ' The application's MDI form: forms with MDIChild = True open inside it.
+        Friend Shared Current As VB6MdiForm
+
+        Public Sub New()
+            MyBase.New()
+            Me.IsMdiContainer = True
+            Current = Me
+        End Sub
+
+        Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+            If Current Is Me Then Current = Nothing
+            MyBase.Dispose(disposing)
+        End Sub
+
+    End Class
+
+End Namespace
