@@ -43,17 +43,36 @@ Namespace VBLibrary
             End Set
         End Property
 
-        ' The inner size in ScaleMode units (twips, or pixels with vbPixels).
-        Public ReadOnly Property ScaleWidth() As Single
+        ' The inner size in ScaleMode units (twips, pixels with vbPixels); setting it makes a user scale (vbUser).
+        Private mScaleWidth As Single
+        Private mScaleHeight As Single
+
+        Public Property ScaleWidth() As Single
             Get
-                Return If(ScaleMode = VBRUN.ScaleModeConstants.vbPixels, Me.ClientSize.Width, VB6FormScale.ToTwips(Me.ClientSize.Width))
+                Select Case ScaleMode
+                    Case VBRUN.ScaleModeConstants.vbPixels : Return Me.ClientSize.Width
+                    Case VBRUN.ScaleModeConstants.vbUser : If mScaleWidth <> 0 Then Return mScaleWidth
+                End Select
+                Return VB6FormScale.ToTwips(Me.ClientSize.Width)
             End Get
+            Set(ByVal value As Single)
+                mScaleWidth = value
+                ScaleMode = VBRUN.ScaleModeConstants.vbUser
+            End Set
         End Property
 
-        Public ReadOnly Property ScaleHeight() As Single
+        Public Property ScaleHeight() As Single
             Get
-                Return If(ScaleMode = VBRUN.ScaleModeConstants.vbPixels, Me.ClientSize.Height, VB6FormScale.ToTwips(Me.ClientSize.Height))
+                Select Case ScaleMode
+                    Case VBRUN.ScaleModeConstants.vbPixels : Return Me.ClientSize.Height
+                    Case VBRUN.ScaleModeConstants.vbUser : If mScaleHeight <> 0 Then Return mScaleHeight
+                End Select
+                Return VB6FormScale.ToTwips(Me.ClientSize.Height)
             End Get
+            Set(ByVal value As Single)
+                mScaleHeight = value
+                ScaleMode = VBRUN.ScaleModeConstants.vbUser
+            End Set
         End Property
 
         Public Sub BeginInit()

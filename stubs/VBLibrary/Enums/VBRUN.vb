@@ -153,36 +153,4 @@ Namespace VBLibrary.VBRUN
         vbAltMask = 4
     End Enum
 
-    Public Enum KeyCodeConstants
-        vbKeyBack = 8
-        vbKeyTab = 9
-        vbKeyReturn = 13
-        vbKeyShift = 16
-        vbKeyControl = 17
-        vbKeyEscape = 27
-        vbKeySpace = 32
-        vbKeyPageUp = 33
-        vbKeyPageDown = 34
-        vbKeyEnd = 35
-        vbKeyHome = 36
-        vbKeyLeft = 37
-        vbKeyUp = 38
-        vbKeyRight = 39
-        vbKeyDown = 40
-        vbKeyInsert = 45
-        vbKeyDelete = 46
-        vbKeyF1 = 112
-        vbKeyF2 = 113
-        vbKeyF3 = 114
-        vbKeyF4 = 115
-        vbKeyF5 = 116
-        vbKeyF6 = 117
-        vbKeyF7 = 118
-        vbKeyF8 = 119
-        vbKeyF9 = 120
-        vbKeyF10 = 121
-        vbKeyF11 = 122
-        vbKeyF12 = 123
-    End Enum
-
 End Namespace

@@ -15,6 +15,11 @@ Namespace VBLibrary
             Current = Me
         End Sub
 
+        ' VB6 App.PrevInstance, for the MDI form's start (the code imports this class to call it).
+        Public Shared Function PrevInstance() As Boolean
+            Return VisualBasic6_Support.App6.PrevInstance
+        End Function
+
         Protected Overrides Sub Dispose(ByVal disposing As Boolean)
             If Current Is Me Then Current = Nothing
             MyBase.Dispose(disposing)

@@ -69,16 +69,23 @@ Public Module VisualBasic6_Support
         Return VB6ArrayMethods.UBound6(Array, Dimension)
     End Function
 
-    ' A VB6 String * 1: always one character long (space-filled).
-    Public Class VB6FixedString_1
-        Private mValue As String = " "
+    ' A VB6 fixed-length string (String * n): always n characters, filled with spaces or cut.
+    Public Class FixedString
+        Private ReadOnly mLength As Integer
+        Private mValue As String
+
+        Public Sub New(ByVal Length As Integer)
+            mLength = Length
+            mValue = New String(" "c, Length)
+        End Sub
 
         Public Property Value() As String
             Get
                 Return mValue
             End Get
             Set(ByVal v As String)
-                mValue = Strings.Left(If(v, "") & " ", 1)
+                v = If(v, "")
+                mValue = If(v.Length >= mLength, v.Substring(0, mLength), v.PadRight(mLength))
             End Set
         End Property
 
@@ -86,15 +93,18 @@ Public Module VisualBasic6_Support
             Return mValue
         End Function
 
-        Public Shared Widening Operator CType(ByVal f As VB6FixedString_1) As String
+        Public Shared Widening Operator CType(ByVal f As FixedString) As String
             Return If(f Is Nothing, Nothing, f.Value)
         End Operator
+    End Class
 
-        Public Shared Widening Operator CType(ByVal s As String) As VB6FixedString_1
-            Dim f As New VB6FixedString_1()
-            f.Value = s
-            Return f
-        End Operator
+    ' A VB6 String * 1.
+    Public Class VB6FixedString_1
+        Inherits FixedString
+
+        Public Sub New()
+            MyBase.New(1)
+        End Sub
     End Class
 
     Public Class VB6App
