@@ -204,7 +204,11 @@ Namespace VBLibrary
             For i As Integer = 1 To n - 1
                 If i - 1 < extra.Length Then args(i) = extra(i - 1) Else args(i) = CShort(0)
             Next
-            mMethod.Invoke(mTarget, args)
+            Try
+                mMethod.Invoke(mTarget, args)
+            Catch ex As TargetInvocationException When ex.InnerException IsNot Nothing
+                Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(ex.InnerException).Throw()
+            End Try
             Return args
         End Function
 

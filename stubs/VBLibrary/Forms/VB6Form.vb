@@ -54,9 +54,16 @@ Namespace VBLibrary
             If Not mLoadRaised Then OnLoad(EventArgs.Empty)
         End Sub
 
+        Friend ReadOnly Property IsLoaded() As Boolean
+            Get
+                Return mLoadRaised
+            End Get
+        End Property
+
         Protected Overrides Sub OnLoad(ByVal e As EventArgs)
             If mLoadRaised Then Return
             mLoadRaised = True
+            WireControlArrays()
             If Not LoadedForms.Contains(Me) Then LoadedForms.Add(Me)
             MyBase.OnLoad(e)
         End Sub

@@ -66,7 +66,7 @@ Namespace VBLibrary
                     f.Close()
                     If f.Modal Then Return
                     If Not f.Visible AndAlso Not f.IsDisposed Then f.Dispose()
-                ElseIf f.UnloadHidden() Then
+                ElseIf Not f.IsLoaded OrElse f.UnloadHidden() Then
                     f.Dispose()
                 End If
                 Return

@@ -117,7 +117,7 @@ Public Module VisualBasic6_Support
         ' The program's folder, without a closing separator.
         Public ReadOnly Property Path() As String
             Get
-                Return IO.Path.GetDirectoryName(MainAssembly().Location).TrimEnd(IO.Path.DirectorySeparatorChar)
+                Return AppDomain.CurrentDomain.BaseDirectory.TrimEnd(IO.Path.DirectorySeparatorChar)
             End Get
         End Property
 
