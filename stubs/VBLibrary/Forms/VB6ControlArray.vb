@@ -9,7 +9,13 @@ Namespace VBLibrary
     Friend Interface IVB6ControlArray
         Sub Wire(ByVal form As Object, ByVal arrayName As String)
         Function ItemAt(ByVal index As Integer) As Object
+        Sub Remove(ByVal element As Object)
     End Interface
+
+    Friend NotInheritable Class VB6ControlArrays
+        ' The array each element belongs to, so that Unload6 of an element takes it out of its array.
+        Public Shared ReadOnly Owners As New Runtime.CompilerServices.ConditionalWeakTable(Of Object, IVB6ControlArray)
+    End Class
 
     Public Class VB6ControlArray(Of T)
         Implements IEnumerable(Of T), IVB6ControlArray
@@ -27,6 +33,7 @@ Namespace VBLibrary
                     Dim idx As Integer = IndexFromName(NameOf_(item))
                     If idx < 0 OrElse mItems.ContainsKey(idx) Then idx = position
                     mItems(idx) = item
+                    Register(item)
                 End If
                 position += 1
             Next
@@ -80,6 +87,18 @@ Namespace VBLibrary
             Return Me.Item(index)
         End Function
 
+        Private Sub Register(ByVal item As T)
+            VB6ControlArrays.Owners.Remove(item)
+            VB6ControlArrays.Owners.Add(item, Me)
+        End Sub
+
+        ' VB6 Unload arr(i): the element leaves the array.
+        Private Sub Remove(ByVal element As Object) Implements IVB6ControlArray.Remove
+            For Each kv As KeyValuePair(Of Integer, T) In mItems.ToList()
+                If Object.Equals(kv.Value, element) Then mItems.Remove(kv.Key)
+            Next
+        End Sub
+
         Friend Shared Function NameOf_(ByVal item As Object) As String
             If TypeOf item Is Control Then Return DirectCast(item, Control).Name
             If TypeOf item Is ToolStripItem Then Return DirectCast(item, ToolStripItem).Name
@@ -122,6 +141,7 @@ Namespace VBLibrary
                 If s.Owner IsNot Nothing Then s.Owner.Items.Insert(s.Owner.Items.IndexOf(s) + 1, d)
             End If
             mItems(index) = created
+            Register(created)
             If mForm IsNot Nothing Then WireElement(index, created)
             Return created
         End Function

@@ -71,10 +71,14 @@ Namespace VBLibrary
                 End If
                 Return
             End If
+            Dim arr As IVB6ControlArray = Nothing
+            If [Object] IsNot Nothing AndAlso VB6ControlArrays.Owners.TryGetValue([Object], arr) Then arr.Remove([Object])
             Dim c As Control = TryCast([Object], Control)
             If c IsNot Nothing Then
                 If c.Parent IsNot Nothing Then c.Parent.Controls.Remove(c)
-                c.Visible = False
+                c.Dispose()
+            ElseIf TypeOf [Object] Is ToolStripItem Then
+                DirectCast([Object], ToolStripItem).Dispose()
             End If
         End Sub
 
