@@ -166,7 +166,7 @@ Namespace VBLibrary
 
         Protected Overrides Sub OnCheckedChanged(ByVal e As EventArgs)
             MyBase.OnCheckedChanged(e)
-            If Me.Checked Then RaiseEvent Click(Me, e)
+            If Me.Checked AndAlso VB6ControlSupport.RaisesEvents(Me) Then RaiseEvent Click(Me, e)
         End Sub
 
         Protected Overrides Sub OnDoubleClick(ByVal e As EventArgs)
@@ -273,7 +273,7 @@ Namespace VBLibrary
 
         Protected Overrides Sub OnCheckStateChanged(ByVal e As EventArgs)
             MyBase.OnCheckStateChanged(e)
-            RaiseEvent Click(Me, e)
+            If VB6ControlSupport.RaisesEvents(Me) Then RaiseEvent Click(Me, e)
         End Sub
 
         ' VB6 geometry in twips; Move(left, top, width, height) sets them together.

@@ -103,7 +103,7 @@ Namespace VBLibrary
 
         Protected Overrides Sub OnSelectedIndexChanged(ByVal e As EventArgs)
             MyBase.OnSelectedIndexChanged(e)
-            RaiseEvent Click(Me, e)
+            If VB6ControlSupport.RaisesEvents(Me) Then RaiseEvent Click(Me, e)
         End Sub
 
         Protected Overrides Sub OnDoubleClick(ByVal e As EventArgs)
@@ -312,7 +312,7 @@ Namespace VBLibrary
         Protected Overrides Sub OnSelectedIndexChanged(ByVal e As EventArgs)
             MyBase.OnSelectedIndexChanged(e)
             mUserCheck = False
-            RaiseEvent Click(Me, e)
+            If VB6ControlSupport.RaisesEvents(Me) Then RaiseEvent Click(Me, e)
         End Sub
 
         Protected Overrides Sub OnItemCheck(ByVal ice As ItemCheckEventArgs)
@@ -536,7 +536,7 @@ Namespace VBLibrary
 
         Protected Overrides Sub OnSelectedIndexChanged(ByVal e As EventArgs)
             MyBase.OnSelectedIndexChanged(e)
-            RaiseEvent Click(Me, e)
+            If VB6ControlSupport.RaisesEvents(Me) Then RaiseEvent Click(Me, e)
         End Sub
 
         Protected Overrides Sub OnTextUpdate(ByVal e As EventArgs)

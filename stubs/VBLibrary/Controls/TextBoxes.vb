@@ -17,7 +17,7 @@ Namespace VBLibrary
 
         Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
             MyBase.OnTextChanged(e)
-            RaiseEvent Change(Me, e)
+            If VB6ControlSupport.RaisesEvents(Me) Then RaiseEvent Change(Me, e)
         End Sub
 
         Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
@@ -196,7 +196,7 @@ Namespace VBLibrary
 
         Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
             MyBase.OnTextChanged(e)
-            RaiseEvent Change(Me, e)
+            If VB6ControlSupport.RaisesEvents(Me) Then RaiseEvent Change(Me, e)
         End Sub
 
         Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)

@@ -83,8 +83,26 @@ Namespace VBLibrary
             Return True
         End Function
 
+        ' Activate runs when the form becomes the active one, and on its first showing even where no window
+        ' manager activates it (a bare X display); it does not run twice without a deactivation between.
+        Private mActive As Boolean
+
         Protected Overrides Sub OnActivated(ByVal e As EventArgs)
             MyBase.OnActivated(e)
+            If mActive Then Return
+            mActive = True
+            RaiseEvent Activate()
+        End Sub
+
+        Protected Overrides Sub OnDeactivate(ByVal e As EventArgs)
+            MyBase.OnDeactivate(e)
+            mActive = False
+        End Sub
+
+        Protected Overrides Sub OnShown(ByVal e As EventArgs)
+            MyBase.OnShown(e)
+            If mActive OrElse Me.IsDisposed OrElse Not Me.Visible Then Return
+            mActive = True
             RaiseEvent Activate()
         End Sub
 

@@ -169,18 +169,27 @@ Namespace VBLibrary
             End Set
         End Property
 
-        ' Inner size in twips (the default ScaleMode).
+        ' Inner size in twips (the default ScaleMode); an MDI form's is the area its children use.
         Public ReadOnly Property ScaleWidth() As Integer
             Get
-                Return VB6FormScale.ToTwips(Me.ClientSize.Width)
+                Return VB6FormScale.ToTwips(InnerArea().Width)
             End Get
         End Property
 
         Public ReadOnly Property ScaleHeight() As Integer
             Get
-                Return VB6FormScale.ToTwips(Me.ClientSize.Height)
+                Return VB6FormScale.ToTwips(InnerArea().Height)
             End Get
         End Property
+
+        Private Function InnerArea() As Size
+            If Me.IsMdiContainer Then
+                For Each c As Control In Me.Controls
+                    If TypeOf c Is MdiClient Then Return c.ClientSize
+                Next
+            End If
+            Return Me.ClientSize
+        End Function
 
         ' A control of the form by name (and index of a control array); also the wrappers (Toolbar, StatusBar).
         Public Function Controls6(ByVal Name As String, Optional ByVal Index As Object = Nothing) As Object
@@ -313,6 +322,14 @@ Namespace VBLibrary
                 Case 2 : Return Windows.Forms.HorizontalAlignment.Center
                 Case Else : Return Windows.Forms.HorizontalAlignment.Left
             End Select
+        End Function
+
+        ' VB6 raised no Change or Click for the values a form is designed with: none while the designer builds the form.
+        Public Shared Function RaisesEvents(ByVal c As Control) As Boolean
+            Dim f As Form = c.FindForm()
+            If f Is Nothing Then Return False
+            Dim vf As VB6Form = TryCast(f, VB6Form)
+            Return vf Is Nothing OrElse Not vf.ObjectIsInitializing
         End Function
 
         Public Shared Sub SetBold(ByVal c As Control, ByVal bold As Boolean)
