@@ -718,23 +718,20 @@ Namespace VBLibrary
             If text <> "" Then
                 Dim align As Integer = If(cell IsNot Nothing AndAlso cell.Alignment >= 0, cell.Alignment,
                                           If(r < mFixedRows, FixedAlignment(c), mColList(c).Alignment))
-                Dim flags As TextFormatFlags = TextFormatFlags.NoPrefix Or TextFormatFlags.NoPadding
+                Dim sf As New StringFormat(StringFormat.GenericTypographic)
+                sf.HotkeyPrefix = Drawing.Text.HotkeyPrefix.None
                 If align = 9 OrElse align < 0 OrElse align > 9 Then align = If(IsNumeric(text), 7, 1)
-                Select Case align \ 3
-                    Case 0 : flags = flags Or TextFormatFlags.Left
-                    Case 1 : flags = flags Or TextFormatFlags.HorizontalCenter
-                    Case Else : flags = flags Or TextFormatFlags.Right
-                End Select
-                Select Case align Mod 3
-                    Case 0 : flags = flags Or TextFormatFlags.Top
-                    Case 1 : flags = flags Or TextFormatFlags.VerticalCenter
-                    Case Else : flags = flags Or TextFormatFlags.Bottom
-                End Select
-                If WordWrap Then flags = flags Or TextFormatFlags.WordBreak Else flags = flags Or TextFormatFlags.SingleLine
+                sf.Alignment = CType(align \ 3, StringAlignment)
+                sf.LineAlignment = CType(align Mod 3, StringAlignment)
+                If Not WordWrap Then sf.FormatFlags = sf.FormatFlags Or StringFormatFlags.NoWrap
+                sf.FormatFlags = sf.FormatFlags Or StringFormatFlags.MeasureTrailingSpaces
                 Dim f As Font = Font
                 Dim bold As Boolean = cell IsNot Nothing AndAlso cell.FontBold >= 0 AndAlso (cell.FontBold = 1) <> Font.Bold
                 If bold Then f = New Font(Font, Font.Style Xor FontStyle.Bold)
-                TextRenderer.DrawText(g, text, f, inner, fore, flags)
+                Using br As New SolidBrush(fore)
+                    g.DrawString(text, f, br, inner, sf)
+                End Using
+                sf.Dispose()
                 If bold Then f.Dispose()
             End If
 
