@@ -17,11 +17,47 @@ Namespace VBLibrary
         End Function
     End Class
 
-    ' What the code asks of any control through a VB6Control cast: its name and its height in twips.
-    Public Interface VB6Control
-        Property Name As String
-        ReadOnly Property Height As Integer
-    End Interface
+    ' A control measured as VB6 measured it: Left, Top, Width and Height in twips. It is a class, not an
+    ' interface, because the code also names it in an Imports line.
+    Public Class VB6Control
+        Inherits Control
+
+        Public Shadows Property Height() As Integer
+            Get
+                Return VB6Twips.ToTwips(MyBase.Height)
+            End Get
+            Set(ByVal value As Integer)
+                MyBase.Height = VB6Twips.ToPixels(value)
+            End Set
+        End Property
+
+        Public Shadows Property Width() As Integer
+            Get
+                Return VB6Twips.ToTwips(MyBase.Width)
+            End Get
+            Set(ByVal value As Integer)
+                MyBase.Width = VB6Twips.ToPixels(value)
+            End Set
+        End Property
+
+        Public Shadows Property Top() As Integer
+            Get
+                Return VB6Twips.ToTwips(MyBase.Top)
+            End Get
+            Set(ByVal value As Integer)
+                MyBase.Top = VB6Twips.ToPixels(value)
+            End Set
+        End Property
+
+        Public Shadows Property Left() As Integer
+            Get
+                Return VB6Twips.ToTwips(MyBase.Left)
+            End Get
+            Set(ByVal value As Integer)
+                MyBase.Left = VB6Twips.ToPixels(value)
+            End Set
+        End Property
+    End Class
 
     ' A placeholder control that stands for a VB6 control whose work a real Windows Forms control does
     ' (the status bar's StatusStrip, the toolbar's ToolStrip); the designer adds both to the form.

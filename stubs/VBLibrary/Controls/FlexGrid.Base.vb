@@ -33,8 +33,8 @@ Namespace VBLibrary
     ' The MSFlexGrid's data: Rows x Cols cells, FixedRows/FixedCols headers, the current cell (Row, Col) and
     ' the selection's other corner (RowSel, ColSel). VB6 raised error 30009/30010 for a bad row/column.
     Partial Public Class VB6MSFlexGridBase
-        Inherits Control
-        Implements ISupportInitialize, VB6Control
+        Inherits VB6Control
+        Implements ISupportInitialize
 
         Friend ReadOnly mRowList As New List(Of VB6GridRow)
         Friend ReadOnly mColList As New List(Of VB6GridCol)
@@ -290,58 +290,6 @@ Namespace VBLibrary
 
         Friend mMouseRow As Integer
         Friend mMouseCol As Integer
-
-        Private Property VB6Control_Name() As String Implements VB6Control.Name
-            Get
-                Return MyBase.Name
-            End Get
-            Set(ByVal value As String)
-                MyBase.Name = value
-            End Set
-        End Property
-
-        Private ReadOnly Property VB6Control_Height() As Integer Implements VB6Control.Height
-            Get
-                Return Me.Height
-            End Get
-        End Property
-
-        ' Twips, as VB6 gave them.
-        Public Shadows Property Height() As Integer
-            Get
-                Return VB6Twips.ToTwips(MyBase.Height)
-            End Get
-            Set(ByVal value As Integer)
-                MyBase.Height = VB6Twips.ToPixels(value)
-            End Set
-        End Property
-
-        Public Shadows Property Width() As Integer
-            Get
-                Return VB6Twips.ToTwips(MyBase.Width)
-            End Get
-            Set(ByVal value As Integer)
-                MyBase.Width = VB6Twips.ToPixels(value)
-            End Set
-        End Property
-
-        Public Shadows Property Top() As Integer
-            Get
-                Return VB6Twips.ToTwips(MyBase.Top)
-            End Get
-            Set(ByVal value As Integer)
-                MyBase.Top = VB6Twips.ToPixels(value)
-            End Set
-        End Property
-
-        Public Shadows Property Left() As Integer
-            Get
-                Return VB6Twips.ToTwips(MyBase.Left)
-            End Get
-            Set(ByVal value As Integer)
-                MyBase.Left = VB6Twips.ToPixels(value)
-            End Set
-        End Property
 
         Public Property HelpContextID() As Integer
 
