@@ -223,15 +223,17 @@ Namespace VBLibrary
         End Property
 
         ' ---- look of the whole grid -----------------------------------------------------------------------------
-        ' The designer writes every property; those VB6 left at their defaults come as 0 or Color.Empty.
-        ' While it initialises the grid (BeginInit..EndInit) a 0 keeps the VB6 default; Color.Empty always does.
+        ' The designer writes the look properties of every grid; those VB6 left at their defaults come as 0, False
+        ' or Color.Empty (Redraw = False, GridLineWidth = 0 are no VB6 design values). While it initialises the grid
+        ' (BeginInit..EndInit) such a value keeps the VB6 default; Color.Empty always does. The code's own comments
+        ' expect the highlighted row ("ColSel across all columns highlights the whole clicked row").
 
         Public Property Redraw() As Boolean
             Get
                 Return mRedraw
             End Get
             Set(ByVal value As Boolean)
-                mRedraw = value
+                If Not (mInitializing AndAlso Not value) Then mRedraw = value
                 GridChanged()
             End Set
         End Property
