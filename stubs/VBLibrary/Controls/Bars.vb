@@ -222,14 +222,25 @@ Namespace VBLibrary
             mButtons = New VB6ToolbarButtons(Me)
         End Sub
 
+        ' The designer sets ToolStrip before it adds the buttons: each button is joined as it comes.
         Public Property ToolStrip() As ToolStrip
             Get
                 Return mStrip
             End Get
             Set(ByVal value As ToolStrip)
-                If mStrip IsNot Nothing Then RemoveHandler mStrip.ItemClicked, AddressOf Strip_ItemClicked
+                If mStrip IsNot Nothing Then
+                    RemoveHandler mStrip.ItemAdded, AddressOf Strip_ItemAdded
+                    For Each it As ToolStripItem In mStrip.Items
+                        RemoveHandler it.Click, AddressOf Item_Click
+                    Next
+                End If
                 mStrip = value
-                If mStrip IsNot Nothing Then AddHandler mStrip.ItemClicked, AddressOf Strip_ItemClicked
+                If mStrip IsNot Nothing Then
+                    AddHandler mStrip.ItemAdded, AddressOf Strip_ItemAdded
+                    For Each it As ToolStripItem In mStrip.Items
+                        AddHandler it.Click, AddressOf Item_Click
+                    Next
+                End If
             End Set
         End Property
 
@@ -253,9 +264,14 @@ Namespace VBLibrary
         Public Property ButtonHeight() As Single
         Public Property ButtonWidth() As Single
 
-        Private Sub Strip_ItemClicked(ByVal sender As Object, ByVal e As ToolStripItemClickedEventArgs)
-            If TypeOf e.ClickedItem Is ToolStripSeparator OrElse Not e.ClickedItem.Enabled Then Return
-            RaiseEvent ButtonClick(New VB6Button(e.ClickedItem, mStrip.Items.IndexOf(e.ClickedItem) + 1))
+        Private Sub Strip_ItemAdded(ByVal sender As Object, ByVal e As ToolStripItemEventArgs)
+            AddHandler e.Item.Click, AddressOf Item_Click
+        End Sub
+
+        Private Sub Item_Click(ByVal sender As Object, ByVal e As EventArgs)
+            Dim item As ToolStripItem = TryCast(sender, ToolStripItem)
+            If item Is Nothing OrElse TypeOf item Is ToolStripSeparator OrElse mStrip Is Nothing Then Return
+            RaiseEvent ButtonClick(New VB6Button(item, mStrip.Items.IndexOf(item) + 1))
         End Sub
     End Class
 

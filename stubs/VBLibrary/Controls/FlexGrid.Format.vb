@@ -38,10 +38,13 @@ Namespace VBLibrary
             Controls.Add(mHScroll)
         End Sub
 
-        ' Called after every change of content or look: lays out the scroll bars and repaints, unless Redraw is off.
+        ' Called after every change of content or look: repaints, unless Redraw is off; the scroll bars are laid
+        ' out once before the next painting (a fill of many cells costs one layout).
+        Private mLayoutDue As Boolean = True
+
         Friend Sub GridChanged()
+            mLayoutDue = True
             If Not mRedraw OrElse mInitializing Then Return
-            LayoutScrollBars()
             Invalidate()
         End Sub
 
@@ -438,6 +441,10 @@ Namespace VBLibrary
 
         ' The cells' area: the client area less the border and the shown scroll bars.
         Friend Function CellArea() As Rectangle
+            If mLayoutDue AndAlso mVScroll IsNot Nothing AndAlso Not mInitializing Then
+                mLayoutDue = False
+                LayoutScrollBars()
+            End If
             Dim b As Integer = BorderPx
             Dim w As Integer = ClientSize.Width - 2 * b - If(mVScroll.Visible, mVScroll.Width, 0)
             Dim h As Integer = ClientSize.Height - 2 * b - If(mHScroll.Visible, mHScroll.Height, 0)
@@ -635,6 +642,10 @@ Namespace VBLibrary
         End Function
 
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
+            If mLayoutDue Then
+                mLayoutDue = False
+                LayoutScrollBars()
+            End If
             Dim g As Graphics = e.Graphics
             g.Clear(BackColorBkg)
             Dim area As Rectangle = CellArea()
