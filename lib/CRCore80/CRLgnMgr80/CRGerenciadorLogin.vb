@@ -8,7 +8,7 @@ Namespace CRLgnMgr80
     ''' the password, Situacao 1 = disabled, last-access columns); a user whose profile
     ''' (SIS_USUARIO_PERFIL → SIS_PERFIL) has Supervisor &lt;&gt; 0 is level 0, any other level 1;
     ''' SIS_ADMIN.UserID marks system administrators. The station number is the first free
-    ''' ESTACAO_TRABALHO seat (etbLogout &lt;&gt; 0), taken at login.
+    ''' ESTACAO_TRABALHO seat (etbLogin = 0), taken at login (etbLogin -1, etbLogout 0).
     ''' </summary>
     Public Class CRGerenciadorLogin
 
@@ -181,7 +181,7 @@ Namespace CRLgnMgr80
                                                   Today, Format(Now, "HH:mm:ss"), "" & CR_NomeEstacao, pPerfil.CR_UserID)
             End If
             If mNroEstacao = 0 Then
-                Dim vSeat As Object = CRLibFAD80.modAcessoDados.Valor(oCnx, "SELECT MIN(etbNroEstacao) FROM ESTACAO_TRABALHO WHERE etbLogout <> 0")
+                Dim vSeat As Object = CRLibFAD80.modAcessoDados.Valor(oCnx, "SELECT MIN(etbNroEstacao) FROM ESTACAO_TRABALHO WHERE etbLogin = 0")
                 If vSeat IsNot Nothing AndAlso Not IsDBNull(vSeat) Then
                     mNroEstacao = CShort(vSeat)
                     CRLibFAD80.modAcessoDados.Executa(oCnx, "UPDATE ESTACAO_TRABALHO SET etbLogin = -1, etbLogout = 0 WHERE etbNroEstacao = ?", CInt(mNroEstacao))

@@ -1,7 +1,7 @@
 Namespace CROpcMgr80
 
     ''' <summary>
-    ''' Options of a module (SIS_OPCAO_MODULO: NroModulo, NroOpcao, Descricao, Conteudo), read
+    ''' Options of a module (SIS_OPCAO_MODULO: NroModulo, NroOpcao, Conteudo), read
     ''' by CRLibFAD80.CR_fGetOpcaoModulo; CR_Exibe lets a supervisor change them.
     ''' </summary>
     Public Class CRGerenciadorOpcoes
@@ -34,15 +34,13 @@ Namespace CROpcMgr80
             Dim oCnx As ADODB.Connection = Cnx()
             Dim grd As New DataGridView With {.Dock = DockStyle.Fill, .AllowUserToAddRows = False, .AllowUserToDeleteRows = False,
                                               .RowHeadersVisible = False, .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill}
-            grd.Columns.Add("NroOpcao", "Nº")
-            grd.Columns.Add("Descricao", "Opção")
+            grd.Columns.Add("NroOpcao", "Opção")
             grd.Columns.Add("Conteudo", "Conteúdo")
             grd.Columns(0).ReadOnly = True
-            grd.Columns(1).ReadOnly = True
-            grd.Columns(2).ReadOnly = CR_UserNivel <> 0
-            Dim oRs As ADODB.Recordset = CRLibFAD80.modAcessoDados.Consulta(oCnx, "SELECT NroOpcao, Descricao, Conteudo FROM SIS_OPCAO_MODULO WHERE NroModulo = ? ORDER BY NroOpcao", CInt(CR_NroModulo))
+            grd.Columns(1).ReadOnly = CR_UserNivel <> 0
+            Dim oRs As ADODB.Recordset = CRLibFAD80.modAcessoDados.Consulta(oCnx, "SELECT NroOpcao, Conteudo FROM SIS_OPCAO_MODULO WHERE NroModulo = ? ORDER BY NroOpcao", CInt(CR_NroModulo))
             Do While Not oRs.EOF
-                grd.Rows.Add(oRs.Fields("NroOpcao").Value, "" & oRs.Fields("Descricao").Value, "" & oRs.Fields("Conteudo").Value)
+                grd.Rows.Add(oRs.Fields("NroOpcao").Value, "" & oRs.Fields("Conteudo").Value)
                 oRs.MoveNext()
             Loop
             oRs.Close()
@@ -60,7 +58,7 @@ Namespace CROpcMgr80
             End Using
             For Each r As DataGridViewRow In grd.Rows
                 CRLibFAD80.modAcessoDados.Executa(oCnx, "UPDATE SIS_OPCAO_MODULO SET Conteudo = ? WHERE NroModulo = ? AND NroOpcao = ?",
-                                                  "" & r.Cells(2).Value, CInt(CR_NroModulo), CInt(r.Cells(0).Value))
+                                                  "" & r.Cells(1).Value, CInt(CR_NroModulo), CInt(r.Cells(0).Value))
             Next
             Return 1
         End Function
