@@ -21,7 +21,7 @@ Namespace CRCfgMgr80
 
         Private Shared Function ComBarra(ByVal pDir As String) As String
             pDir = Trim(pDir & "")
-            If pDir <> "" AndAlso Not pDir.EndsWith("\") AndAlso Not pDir.EndsWith("/") Then pDir = pDir & "\"
+            If pDir <> "" AndAlso Not pDir.EndsWith("\") AndAlso Not pDir.EndsWith("/") Then pDir = pDir & If(pDir.Contains("/") AndAlso Not pDir.Contains("\"), "/", "\")
             Return pDir
         End Function
 

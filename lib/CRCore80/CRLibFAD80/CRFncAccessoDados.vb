@@ -85,6 +85,33 @@ Namespace CRLibFAD80
             Return CR_fGetParamGEF(CShort(pTipo), pCodEmp, pFilial, pNroParam, pValor)
         End Function
 
+        ''' <summary>
+        ''' Places the range pValorIni..pValorFim in range table pCodTabela (TABELA_FAIXA: tfxCodTabela,
+        ''' tfxDtVigencia, tfxLimInferior, tfxLimSuperior, tfxValor) in force at pDtVigencia, and gives
+        ''' the value of that range in pVariacao. False (CR_CodErro 45) when no range holds it.
+        ''' pModo is 0 in every caller.
+        ''' </summary>
+        Public Function CR_fEnquadraValor(ByVal pValorIni As Double, ByVal pValorFim As Double, ByVal pModo As Short, ByVal pDtVigencia As Object, ByVal pCodTabela As String, ByRef pVariacao As Double) As Boolean
+            Try
+                Dim dVig As Date? = CRLib80.CRBiblioteca.LeData(pDtVigencia)
+                Dim v As Object = Valor("SELECT tfxValor FROM TABELA_FAIXA WHERE tfxCodTabela = ? AND tfxLimInferior <= ? AND tfxLimSuperior >= ?" &
+                                        " AND tfxDtVigencia = (SELECT MAX(tfxDtVigencia) FROM TABELA_FAIXA WHERE tfxCodTabela = ? AND tfxDtVigencia <= ?)",
+                                        "" & pCodTabela, pValorIni, pValorFim, "" & pCodTabela, If(dVig, Today))
+                If v Is Nothing OrElse IsDBNull(v) Then
+                    _CR_CodErro = 45
+                    _CR_MsgErro = "Valor " & pValorIni & " não enquadrado na tabela de faixas " & pCodTabela & "."
+                    _CR_OndeOcorreu = "CRFncAccessoDados.CR_fEnquadraValor"
+                    _CR_TipoErro = 1
+                    Return False
+                End If
+                pVariacao = CDbl(v)
+                Return True
+            Catch ex As Exception
+                Falha("CR_fEnquadraValor")
+                Return False
+            End Try
+        End Function
+
     End Class
 
 End Namespace
