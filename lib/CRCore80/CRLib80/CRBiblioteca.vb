@@ -95,18 +95,18 @@ Namespace CRLib80
 
         '---------------------------------------------------------------- competências (AAAAMM)
 
-        ''' <summary>Checks a competence "YYYYMM" (also "MM/YYYY"); month 13 (the 13th salary) is accepted.</summary>
+        ''' <summary>Checks a competence "YYYYMM" (also "MM/YYYY"); month 13 is refused (the callers let it pass themselves).</summary>
         Public Function CR_fValidaCompetencia(ByVal pCompet As Object) As crEnumValCompetencia
             Dim s As String = Trim("" & If(IsDBNull(pCompet), "", pCompet))
             If s Like "##/####" Then s = Right(s, 4) & Left(s, 2)
-            If Len(s) <> 6 OrElse Not (s Like "######") Then Return crEnumValCompetencia.crValCompetInformada
+            If Len(s) <> 6 OrElse Not (s Like "######") Then Return crEnumValCompetencia.crCompetenciaInvalida
             Dim iAno As Integer = CInt(Left(s, 4))
             Dim iMes As Integer = CInt(Right(s, 2))
-            If iMes < 1 OrElse iMes > 13 OrElse iAno < 1900 OrElse iAno > 2099 Then Return crEnumValCompetencia.crCompetenciaInvalida
+            If iMes < 1 OrElse iMes > 12 OrElse iAno < 1900 OrElse iAno > 2099 Then Return crEnumValCompetencia.crCompetenciaInvalida
             Return crEnumValCompetencia.crValCompOK
         End Function
 
-        ''' <summary>First day of the competence "YYYYMM" (month 13 gives December).</summary>
+        ''' <summary>First day of the competence "YYYYMM" (month 13, the 13th salary, gives December).</summary>
         Public Function CR_fExtendCompetencia(ByVal pCompet As Object) As Date
             Dim s As String = Trim(CStr(pCompet))
             Dim iMes As Integer = CInt(Right(s, 2))

@@ -15,12 +15,11 @@ Namespace CRLib80
         crEnumComptValida = 0
         crComValida = 0
         CR_VAL_COMP_OK = 0
-        ''' <summary>Not filled, not numeric or not six digits.</summary>
+        ''' <summary>Not filled, not YYYYMM (or MM/YYYY), month outside 01..12 or year outside 1900..2099.</summary>
         crValCompetInformada = 1
-        ''' <summary>Month outside 01..13 or year outside 1900..2099.</summary>
-        crCompetenciaInvalida = 2
-        crCritica = 2
-        crValCompetenciaErro = 2
+        crCompetenciaInvalida = 1
+        crCritica = 1
+        crValCompetenciaErro = 1
     End Enum
 
     Public Enum RetornoFuncao
