@@ -44,7 +44,6 @@ namespace MSMAPI {
 
 		public void Dispose()
 		{
-		    Finalize();
 		    GC.SuppressFinalize(this);
 		}
 	}

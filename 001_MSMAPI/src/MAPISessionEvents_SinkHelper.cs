@@ -43,7 +43,6 @@ namespace MSMAPI {
 		
 		public void Dispose()
 		{
-		    Finalize();
 		    GC.SuppressFinalize(this);
 		}
 	}
