@@ -387,10 +387,11 @@ namespace CrystalActiveXReportViewerLib13
         /// <summary>
         /// The handler receives the formula as out. It must assign a value, that value goes back to
         /// the viewer, and it cannot read the incoming text. With no handler, the string returns
-        /// unchanged.
+        /// null.
         /// </summary>
-        public void SelectionFormulaButtonClicked(ref string SelectionFormula, ref bool UseDefault)
+        public void SelectionFormulaButtonClicked(out string SelectionFormula, ref bool UseDefault)
         {
+            SelectionFormula = null;
             if (this.m_SelectionFormulaButtonClickedDelegate != null)
             {
                 this.m_SelectionFormulaButtonClickedDelegate(out SelectionFormula, ref UseDefault);
