@@ -60,9 +60,9 @@ namespace ZalvoNix
 
         public void RemoverDestinatario(string pDestinatarioEmail)
         {
-            // Removes only an exact "address;" match; if the same address was added twice, both
-            // copies are removed.
-            mDestinatariosEmail = mDestinatariosEmail.Replace(pDestinatarioEmail + ";", "");
+            // Removes only a whole "address;" entry (at the start or after a ";"); if the same
+            // address was added twice, both copies are removed.
+            mDestinatariosEmail = System.Text.RegularExpressions.Regex.Replace(mDestinatariosEmail, "(?<=^|;)" + System.Text.RegularExpressions.Regex.Escape(pDestinatarioEmail) + ";", "");
         }
 
 
