@@ -20,6 +20,7 @@ Public Class SoapNet
             Dim client As WebClient = New WebClient()
             Dim wsdlStream As Stream = client.OpenRead(webServiceAsmxUrl & "?wsdl")
             Dim description As ServiceDescription = ServiceDescription.Read(wsdlStream)
+            wsdlStream.Close()
             Dim importer As ServiceDescriptionImporter = New ServiceDescriptionImporter()
 
             'server type
@@ -75,6 +76,7 @@ Public Class SoapNet
             Dim client As WebClient = New WebClient()
             Dim wsdlStream As Stream = client.OpenRead(webServiceAsmxUrl & "?wsdl")
             Dim description As ServiceDescription = ServiceDescription.Read(wsdlStream)
+            wsdlStream.Close()
             Dim importer As ServiceDescriptionImporter = New ServiceDescriptionImporter()
 
             'server type
@@ -215,6 +217,7 @@ Public Class SoapNet
             Dim client As WebClient = New WebClient()
             Dim wsdlStream As Stream = client.OpenRead(webServiceAsmxUrl & "?wsdl")
             Dim description As ServiceDescription = ServiceDescription.Read(wsdlStream)
+            wsdlStream.Close()
             Dim importer As ServiceDescriptionImporter = New ServiceDescriptionImporter()
 
             'server type
