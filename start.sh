@@ -1,0 +1,25 @@
+#!/bin/bash
+# Starts one program of the suite under Mono, building it first when it is missing or older
+# than its sources:  ./start.sh DraneRio|QuabeRix|Etiquetas80|ElriDor [arguments...]
+set -u
+cd "$(dirname "$0")"
+root=$PWD
+case "${1:-}" in
+    DraneRio)    part=009_DraneRio ;;
+    QuabeRix)    part=006_QuabeRix ;;
+    Etiquetas80) part=003_Etiquetas80 ;;
+    ElriDor)     part=011_ElriDor ;;
+    *) echo "usage: ./start.sh DraneRio|QuabeRix|Etiquetas80|ElriDor [arguments...]"; exit 2 ;;
+esac
+name=$1
+shift
+proj=$part/src/$name.vbproj
+exe=$part/src/bin/Debug/$name.exe
+if [ ! -f "$exe" ] || [ -n "$(find "$part" lib stubs Directory.Build.props -newer "$exe" -type f -not -path '*/bin/*' -not -path '*/obj/*' -print -quit)" ]; then
+    dotnet build "$proj" -nologo -v q -clp:ErrorsOnly || exit 1
+fi
+[ -f "$exe" ] || { echo "$name does not build to a program yet ($exe is missing)"; exit 1; }
+export MONO_IOMAP=all
+export PATH="$root/stubs/vbnc:$PATH"
+cd "$(dirname "$exe")"
+exec mono "$name.exe" "$@"

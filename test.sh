@@ -1,0 +1,42 @@
+#!/bin/bash
+# Builds the whole suite (Enterprise.sln), starts the database when db/start.sh exists, runs every
+# test assembly tests/*/bin/**/*.Tests.dll under Mono with xunit.console (in Xvfb, as some tests
+# make forms) and ends with one line "N passed, N failed". Exits non-zero on any failure.
+set -u
+cd "$(dirname "$0")"
+root=$PWD
+export MONO_IOMAP=all
+export PATH="$root/stubs/vbnc:$PATH"
+
+if ! dotnet build Enterprise.sln -nologo -v q -clp:ErrorsOnly; then
+    echo "build failed"
+    exit 1
+fi
+
+if [ -f db/start.sh ]; then
+    bash db/start.sh || { echo "db/start.sh failed"; exit 1; }
+fi
+
+runner=${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe
+[ -f "$runner" ] || { echo "xunit.runner.console 2.9.3 not restored: $runner"; exit 1; }
+xvfb=()
+command -v xvfb-run >/dev/null && xvfb=(xvfb-run -a)
+
+passed=0
+failed=0
+for dll in $(find tests -path '*/bin/*' -name '*.Tests.dll' | sort); do
+    out=$(cd "$(dirname "$dll")" && "${xvfb[@]}" mono "$runner" "$(basename "$dll")" -noshadow 2>&1)
+    echo "$out"
+    summary=$(echo "$out" | grep -oE 'Total: [0-9]+, Errors: [0-9]+, Failed: [0-9]+, Skipped: [0-9]+' | tail -1)
+    if [ -z "$summary" ]; then
+        echo "no summary from $dll"
+        failed=$((failed + 1))
+        continue
+    fi
+    read -r total errors fails skipped <<<"$(echo "$summary" | grep -oE '[0-9]+' | tr '\n' ' ')"
+    passed=$((passed + total - fails - skipped))
+    failed=$((failed + fails + errors))
+done
+
+echo "$passed passed, $failed failed"
+[ "$failed" -eq 0 ] && [ "$passed" -gt 0 ]
