@@ -164,7 +164,11 @@ Namespace CRSelMat80
 
         ''' <summary>Shows the registration of the given person and answers as a typed one would.</summary>
         Public Sub CR_SetPessoa(ByVal pCodPessoa As Integer)
-            sResponde(fLe(" AND mteCodPessoa = ?", pCodPessoa))
+            Try
+                sResponde(fLe(" AND mteCodPessoa = ?", pCodPessoa))
+            Catch ex As Exception
+                RaiseEvent Erro(Err.Number, ex.Message, "CRSelMat80.CRMATR.CR_SetPessoa", 1)
+            End Try
         End Sub
 
         ' The filters asked for by CR_Cadastro, CR_Pessoa, CR_Situacao and CR_Candidato.
@@ -214,7 +218,6 @@ Namespace CRSelMat80
         End Sub
 
         Private Sub sResponde(ByVal pLinhas As List(Of String()))
-            If pLinhas Is Nothing Then Exit Sub
             If pLinhas.Count = 0 Then
                 sPreenche(Nothing)
                 lblNome.Text = "Matrícula não encontrada"
