@@ -46,11 +46,14 @@ Namespace HGeraXML.NS_ClsGeraXML
             txeSocial_eSocial_xsd = 3000
         End Enum
 
-        ' Error numbers of GerarArquivo and GerarLote.
-        Public Const ERRO_OBJETO As Integer = 1     ' no object, or not an eSocial event or batch
-        Public Const ERRO_ID As Integer = 2         ' the event has no Id
-        Public Const ERRO_PASTA As Integer = 3      ' CaminhoArquivo is not an existing folder
-        Public Const ERRO_GRAVACAO As Integer = 4   ' the XML could not be built or written
+        ' What GerarArquivo and GerarLote return.
+        Public Enum hErros
+            hSemErros = 0
+            hErroObjeto = 1     ' no object, or not an eSocial event or batch
+            hErroId = 2         ' the event has no Id
+            hErroPasta = 3      ' CaminhoArquivo is not an existing folder
+            hErroGravacao = 4   ' the XML could not be built or written
+        End Enum
 
         Private Const LAYOUT_EVENTOS As String = "v02_04_02"
         Private Const NS_LOTE As String = "http://www.esocial.gov.br/schema/lote/eventos/envio/v1_1_1"
@@ -81,20 +84,20 @@ Namespace HGeraXML.NS_ClsGeraXML
             Dim sId As String
             Dim oDoc As XmlDocument
 
-            If pObjeto Is Nothing Then Return ERRO_OBJETO
+            If pObjeto Is Nothing Then Return hErros.hErroObjeto
             oEvento = pObjeto.GetType().GetProperties().FirstOrDefault(Function(p) Eventos.ContainsKey(p.Name))
-            If pObjeto.GetType().Name <> "eSocial" OrElse oEvento Is Nothing Then Return ERRO_OBJETO
+            If pObjeto.GetType().Name <> "eSocial" OrElse oEvento Is Nothing Then Return hErros.hErroObjeto
             sId = CStr(If(oEvento.GetValue(pObjeto, Nothing)?.Id, ""))
-            If sId = "" Then Return ERRO_ID
-            If Not Directory.Exists(CaminhoLocal(CaminhoArquivo)) Then Return ERRO_PASTA
+            If sId = "" Then Return hErros.hErroId
+            If Not Directory.Exists(CaminhoLocal(CaminhoArquivo)) Then Return hErros.hErroPasta
             Try
                 oDoc = Serializa(pObjeto, "http://www.esocial.gov.br/schema/evt/" & oEvento.Name & "/" & LAYOUT_EVENTOS)
                 RetiraVazios(oDoc.DocumentElement)
                 Grava(oDoc, Eventos(oEvento.Name) & "_" & sId & ".xml")
             Catch ex As Exception
-                Return ERRO_GRAVACAO
+                Return hErros.hErroGravacao
             End Try
-            Return 0
+            Return hErros.hSemErros
         End Function
 
         ''' <summary>
@@ -102,15 +105,15 @@ Namespace HGeraXML.NS_ClsGeraXML
         ''' as &lt;CaminhoArquivo&gt;\&lt;pLoteControle&gt;.xml.
         ''' </summary>
         Public Function GerarLote(pTipo As hTipoArquivoXSD, pObjeto As Object, pLoteControle As String) As Integer
-            If Not TypeOf pObjeto Is NS_EnvioLoteEventos.eSocial OrElse String.IsNullOrEmpty(pLoteControle) Then Return ERRO_OBJETO
-            If Not Directory.Exists(CaminhoLocal(CaminhoArquivo)) Then Return ERRO_PASTA
+            If Not TypeOf pObjeto Is NS_EnvioLoteEventos.eSocial OrElse String.IsNullOrEmpty(pLoteControle) Then Return hErros.hErroObjeto
+            If Not Directory.Exists(CaminhoLocal(CaminhoArquivo)) Then Return hErros.hErroPasta
             Try
                 ' Nothing is pruned here: the events inside are signed as they stand.
                 Grava(Serializa(pObjeto, NS_LOTE), pLoteControle & ".xml")
             Catch ex As Exception
-                Return ERRO_GRAVACAO
+                Return hErros.hErroGravacao
             End Try
-            Return 0
+            Return hErros.hSemErros
         End Function
 
         Private Function Serializa(pObjeto As Object, pNamespace As String) As XmlDocument
