@@ -126,6 +126,10 @@ Public Class ServicosDormeFen
                     ' saved and drops the rest.
                     _InformePagamentoDAL.Salvar(InformeDTO)
                 Next
+                ' sucesso só depois de salvar todos
+                Retorno.Sucesso = True
+            Else ' seta erro
+                Retorno.Mensagem = Helpers.FormataMensagemRetornoAPI(retornoRest.ListaErros)
             End If
         Catch ex As Exception
             ' seta erro
