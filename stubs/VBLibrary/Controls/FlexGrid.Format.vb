@@ -82,7 +82,8 @@ Namespace VBLibrary
         Public Property ColWidth(ByVal Index As Integer) As Integer
             Get
                 If Index < 0 OrElse Index >= mColList.Count Then InvalidCol()
-                Return VB6Twips.ToTwips(ColPx(Index))
+                Dim w As Integer = mColList(Index).Width
+                Return If(w < 0, VB6Twips.ToTwips(ColPx(Index)), w)
             End Get
             Set(ByVal value As Integer)
                 If Index < 0 OrElse Index >= mColList.Count Then InvalidCol()
@@ -94,7 +95,8 @@ Namespace VBLibrary
         Public Property RowHeight(ByVal Index As Integer) As Integer
             Get
                 If Index < 0 OrElse Index >= mRowList.Count Then InvalidRow()
-                Return VB6Twips.ToTwips(RowPx(Index))
+                Dim h As Integer = mRowList(Index).Height
+                Return If(h < 0, VB6Twips.ToTwips(RowPx(Index)), h)
             End Get
             Set(ByVal value As Integer)
                 If Index < 0 OrElse Index >= mRowList.Count Then InvalidRow()
