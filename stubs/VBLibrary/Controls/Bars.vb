@@ -191,14 +191,23 @@ Namespace VBLibrary
             End Get
             Set(ByVal value As StatusStrip)
                 mStrip = value
-                If mStrip Is Nothing Then Return
-                ' A panel with AutoSize = sbrSpring (1) takes the room that is left.
-                For Each it As ToolStripItem In mStrip.Items
-                    Dim lbl As ToolStripStatusLabel = TryCast(it, ToolStripStatusLabel)
-                    If lbl IsNot Nothing AndAlso VB6TagProps.Value(lbl.Tag, "AutoSize") = "1" Then lbl.Spring = True
-                Next
+                ApplyPanelProps()
             End Set
         End Property
+
+        ' The designer fills the strip and the panels' Tags after it sets StatusStrip: they are read at EndInit.
+        Public Overrides Sub EndInit()
+            ApplyPanelProps()
+        End Sub
+
+        ' A panel with AutoSize = sbrSpring (1) takes the room that is left.
+        Private Sub ApplyPanelProps()
+            If mStrip Is Nothing Then Return
+            For Each it As ToolStripItem In mStrip.Items
+                Dim lbl As ToolStripStatusLabel = TryCast(it, ToolStripStatusLabel)
+                If lbl IsNot Nothing AndAlso VB6TagProps.Value(lbl.Tag, "AutoSize") = "1" Then lbl.Spring = True
+            Next
+        End Sub
 
         Public ReadOnly Property Panels() As VB6StatusBarPanels
             Get
