@@ -91,6 +91,7 @@ Public Class ServicosRest
                 Next
             End If
         Catch ex As JsonReaderException
+            ' corpo que não é um objeto JSON: vale o código HTTP abaixo
         End Try
         If erros.Count = 0 Then
             erros(CInt(Resposta.StatusCode).ToString()) = If(String.IsNullOrWhiteSpace(Texto), Resposta.ReasonPhrase, Texto)
