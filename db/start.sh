@@ -1,9 +1,9 @@
 #!/usr/bin/env bash
 # Starts the local PostgreSQL 15 that stands in for the customer's database server (database kind 3):
 # makes the cluster on first use, starts it on 127.0.0.1 and the port of db/settings.conf, makes the
-# role and the database, and loads db/schema.sql and db/seed.sql. Safe to run again: a running server
-# is left running, and the database is made anew only when schema.sql or seed.sql changed since it was
-# loaded (or with --reset).
+# role and the database, and loads db/schema.sql, the other db/*.sql files (tables of one part each) and
+# db/seed.sql. Safe to run again: a running server is left running, and the database is made anew only
+# when one of those files changed since it was loaded (or with --reset).
 #
 # Usage: db/start.sh [--reset]    start (and load if needed); --reset always makes the database anew
 #        db/start.sh --stop        stop the server
@@ -46,7 +46,8 @@ if ! as_owner "$pgbin/pg_ctl" -D "$DB_DATA" status >/dev/null 2>&1; then
         -o "-c listen_addresses=$DB_HOST -p $DB_PORT -c unix_socket_directories=''" start >/dev/null
 fi
 
-stamp=$(cat "$here/schema.sql" "$here/seed.sql" | md5sum | cut -d' ' -f1)
+sqlfiles=(schema.sql $(cd "$here" && ls *.sql | grep -vx "schema.sql\|seed.sql") seed.sql)
+stamp=$(cd "$here" && cat "${sqlfiles[@]}" | md5sum | cut -d' ' -f1)
 stampfile=$DB_DATA/loaded_$DB_NAME.md5
 exists=$(psql_su -d postgres -tAc "SELECT 1 FROM pg_database WHERE datname = '$DB_NAME'")
 if [[ ${1:-} == --reset || -z $exists || $(cat "$stampfile" 2>/dev/null) != "$stamp" ]]; then
@@ -60,7 +61,7 @@ END \$\$;
 DROP DATABASE IF EXISTS "$DB_NAME" WITH (FORCE);
 CREATE DATABASE "$DB_NAME" OWNER "$DB_USER";
 SQL
-    for f in schema.sql seed.sql; do
+    for f in "${sqlfiles[@]}"; do
         "$pgbin/psql" -X -q -v ON_ERROR_STOP=1 -h "$DB_HOST" -p "$DB_PORT" -U "$DB_USER" -d "$DB_NAME" \
             -f "$here/$f" >/dev/null
     done
