@@ -56,7 +56,9 @@ Namespace HAssinaXML
                 oAssinatura.KeyInfo = oChave
                 oAssinatura.ComputeSignature()
                 oDoc.DocumentElement.AppendChild(oDoc.ImportNode(oAssinatura.GetXml(), True))
-                oDoc.Save(sArquivo)
+                Using oEscritor As XmlWriter = XmlWriter.Create(sArquivo, New XmlWriterSettings With {.Encoding = New Text.UTF8Encoding(False)})
+                    oDoc.Save(oEscritor)
+                End Using
             Catch ex As Exception
                 Return ERRO_ASSINATURA
             End Try

@@ -122,8 +122,12 @@ Namespace HGeraXML.NS_ClsGeraXML
             Dim oDoc As New XmlDocument With {.PreserveWhitespace = True}
 
             oPrefixos.Add("", pNamespace)
+            ' Written without indentation: no whitespace enters the file, or the signed events a
+            ' batch carries.
             Using oTexto As New StringWriter()
-                oSerializador.Serialize(oTexto, pObjeto, oPrefixos)
+                Using oEscritor As XmlWriter = XmlWriter.Create(oTexto, New XmlWriterSettings With {.Indent = False})
+                    oSerializador.Serialize(oEscritor, pObjeto, oPrefixos)
+                End Using
                 oDoc.LoadXml(oTexto.ToString())
             End Using
             Return oDoc
