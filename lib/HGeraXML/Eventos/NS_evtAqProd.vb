@@ -41,17 +41,17 @@ Namespace HGeraXML.NS_evtAqProd
 
     Public Class EvtAqProdInfoAquisProdIdeEstabAdquirTpAquis
         Public Property indAquis As String
-        Public Property vlrTotAquis As Decimal
+        Public Property vlrTotAquis As Decimal?
         <XmlElement("ideProdutor")> Public Property ideProdutor As EvtAqProdInfoAquisProdIdeEstabAdquirTpAquisIdeProdutor()
     End Class
 
     Public Class EvtAqProdInfoAquisProdIdeEstabAdquirTpAquisIdeProdutor
         Public Property tpInscProd As String
         Public Property nrInscProd As String
-        Public Property vlrBruto As Decimal
-        Public Property vrCPDescPR As Decimal
-        Public Property vrRatDescPR As Decimal
-        Public Property vrSenarDesc As Decimal
+        Public Property vlrBruto As Decimal?
+        Public Property vrCPDescPR As Decimal?
+        Public Property vrRatDescPR As Decimal?
+        Public Property vrSenarDesc As Decimal?
         <XmlElement("nfs")> Public Property nfs As EvtAqProdInfoAquisProdIdeEstabAdquirTpAquisIdeProdutorNfs()
         <XmlElement("infoProcJud")> Public Property infoProcJud As EvtAqProdInfoAquisProdIdeEstabAdquirTpAquisIdeProdutorInfoProcJud()
     End Class
@@ -68,18 +68,18 @@ Namespace HGeraXML.NS_evtAqProd
                 _dtEmisNF = DataXML(value)
             End Set
         End Property
-        Public Property vlrBruto As Decimal
-        Public Property vrCPDescPR As Decimal
-        Public Property vrRatDescPR As Decimal
-        Public Property vrSenarDesc As Decimal
+        Public Property vlrBruto As Decimal?
+        Public Property vrCPDescPR As Decimal?
+        Public Property vrRatDescPR As Decimal?
+        Public Property vrSenarDesc As Decimal?
     End Class
 
     Public Class EvtAqProdInfoAquisProdIdeEstabAdquirTpAquisIdeProdutorInfoProcJud
         Public Property nrProcJud As String
         Public Property codSusp As String
-        Public Property vrCPNRet As Decimal
-        Public Property vrRatNRet As Decimal
-        Public Property vrSenarNRet As Decimal
+        Public Property vrCPNRet As Decimal?
+        Public Property vrRatNRet As Decimal?
+        Public Property vrSenarNRet As Decimal?
     End Class
 
 End Namespace

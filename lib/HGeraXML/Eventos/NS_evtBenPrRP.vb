@@ -44,7 +44,7 @@ Namespace HGeraXML.NS_evtBenPrRP
     Public Class EvtBenPrRPDmDevItens
         Public Property codRubr As String
         Public Property ideTabRubr As String
-        Public Property vrRubr As Decimal
+        Public Property vrRubr As Decimal?
     End Class
 
 End Namespace

@@ -59,7 +59,7 @@ Namespace HGeraXML.NS_evtCdBenPrRP
                 _dtIniBenef = DataXML(value)
             End Set
         End Property
-        Public Property vrBenef As Decimal
+        Public Property vrBenef As Decimal?
         Public Property infoPenMorte As New EvtCdBenPrRPInfoBeneficioAltBeneficioInfoPenMorte
     End Class
 

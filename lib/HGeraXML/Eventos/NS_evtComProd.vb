@@ -40,7 +40,7 @@ Namespace HGeraXML.NS_evtComProd
 
     Public Class EvtComProdInfoComProdIdeEstabelTpComerc
         Public Property indComerc As String
-        Public Property vrTotCom As Decimal
+        Public Property vrTotCom As Decimal?
         <XmlElement("ideAdquir")> Public Property ideAdquir As EvtComProdInfoComProdIdeEstabelTpComercIdeAdquir()
         <XmlElement("infoProcJud")> Public Property infoProcJud As EvtComProdInfoComProdIdeEstabelTpComercInfoProcJud()
     End Class
@@ -48,7 +48,7 @@ Namespace HGeraXML.NS_evtComProd
     Public Class EvtComProdInfoComProdIdeEstabelTpComercIdeAdquir
         Public Property tpInsc As String
         Public Property nrInsc As String
-        Public Property vrComerc As Decimal
+        Public Property vrComerc As Decimal?
         <XmlElement("nfs")> Public Property nfs As EvtComProdInfoComProdIdeEstabelTpComercIdeAdquirNfs()
     End Class
 
@@ -73,10 +73,10 @@ Namespace HGeraXML.NS_evtComProd
                 _dtEmisNF = DataXML(value)
             End Set
         End Property
-        Public Property vlrBruto As Decimal
-        Public Property vrCPDescPR As Decimal
-        Public Property vrRatDescPR As Decimal
-        Public Property vrSenarDesc As Decimal
+        Public Property vlrBruto As Decimal?
+        Public Property vrCPDescPR As Decimal?
+        Public Property vrRatDescPR As Decimal?
+        Public Property vrSenarDesc As Decimal?
     End Class
 
 End Namespace

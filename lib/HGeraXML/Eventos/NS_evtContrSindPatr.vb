@@ -32,7 +32,7 @@ Namespace HGeraXML.NS_evtContrSindPatr
     Public Class EvtContrSindPatrContribSind
         Public Property cnpjSindic As String
         Public Property tpContribSind As String
-        Public Property vlrContribSind As Decimal
+        Public Property vlrContribSind As Decimal?
     End Class
 
 End Namespace

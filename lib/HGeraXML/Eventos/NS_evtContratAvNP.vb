@@ -33,13 +33,13 @@ Namespace HGeraXML.NS_evtContratAvNP
         Public Property tpInsc As String
         Public Property nrInsc As String
         Public Property codLotacao As String
-        Public Property vrBcCp00 As Decimal
-        Public Property vrBcCp15 As Decimal
-        Public Property vrBcCp20 As Decimal
-        Public Property vrBcCp25 As Decimal
-        Public Property vrBcCp13 As Decimal
-        Public Property vrBcFgts As Decimal
-        Public Property vrDescCP As Decimal
+        Public Property vrBcCp00 As Decimal?
+        Public Property vrBcCp15 As Decimal?
+        Public Property vrBcCp20 As Decimal?
+        Public Property vrBcCp25 As Decimal?
+        Public Property vrBcCp13 As Decimal?
+        Public Property vrBcFgts As Decimal?
+        Public Property vrDescCP As Decimal?
     End Class
 
 End Namespace

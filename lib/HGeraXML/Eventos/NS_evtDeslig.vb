@@ -173,7 +173,7 @@ Namespace HGeraXML.NS_evtDeslig
         Public Property tpInsc As String
         Public Property nrInsc As String
         Public Property codCateg As String
-        Public Property vlrRemunOE As Decimal
+        Public Property vlrRemunOE As Decimal?
     End Class
 
     Public Class EvtDesligInfoDesligVerbasRescDmDevIdeEstabLotInfoAgNocivo
@@ -199,7 +199,7 @@ Namespace HGeraXML.NS_evtDeslig
     Public Class EvtDesligInfoDesligVerbasRescDmDevIdeEstabLotInfoSaudeColet
         Public Property cnpjOper As String
         Public Property regANS As String
-        Public Property vrPgTit As Decimal
+        Public Property vrPgTit As Decimal?
         <XmlElement("detPlano")> Public Property detPlano As EvtDesligInfoDesligVerbasRescDmDevIdeEstabLotInfoSaudeColetDetPlano()
     End Class
 
@@ -221,7 +221,7 @@ Namespace HGeraXML.NS_evtDeslig
                 _dtNascto = DataXML(value)
             End Set
         End Property
-        Public Property vlrPgDep As Decimal
+        Public Property vlrPgDep As Decimal?
     End Class
 
     Public Class EvtDesligInfoDesligVerbasRescDmDevIdeADCIdePeriodoIdeEstabLot

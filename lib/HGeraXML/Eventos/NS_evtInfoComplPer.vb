@@ -33,12 +33,12 @@ Namespace HGeraXML.NS_evtInfoComplPer
 
     Public Class EvtInfoComplPerInfoSubstPatr
         Public Property indSubstPatr As String
-        Public Property percRedContrib As Decimal
+        Public Property percRedContrib As Decimal?
     End Class
 
     Public Class EvtInfoComplPerInfoAtivConcom
-        Public Property fator13 As Decimal
-        Public Property fatorMes As Decimal
+        Public Property fator13 As Decimal?
+        Public Property fatorMes As Decimal?
     End Class
 
     Public Class EvtInfoComplPerInfoSubstPatrOpPort

@@ -260,7 +260,7 @@ Namespace HGeraXML.NS_evtInfoEmpregador
         Public Property codMunic As String
         Public Property indRPPS As String
         Public Property subteto As String
-        Public Property vrSubteto As Decimal
+        Public Property vrSubteto As Decimal?
     End Class
 
     Public Class EvtInfoEmpregadorInfoEmpregadorInclusaoInfoCadastroInfoComplementaresSituacaoPF
@@ -282,7 +282,7 @@ Namespace HGeraXML.NS_evtInfoEmpregador
         Public Property codMunic As String
         Public Property indRPPS As String
         Public Property subteto As String
-        Public Property vrSubteto As Decimal
+        Public Property vrSubteto As Decimal?
     End Class
 
     Public Class EvtInfoEmpregadorInfoEmpregadorAlteracaoInfoCadastroInfoComplementaresSituacaoPF

@@ -36,7 +36,7 @@ Namespace HGeraXML.NS_evtPgtos
     End Class
 
     Public Class EvtPgtosIdeBenefDeps
-        Public Property vrDedDep As Decimal
+        Public Property vrDedDep As Decimal?
     End Class
 
     Public Class EvtPgtosIdeBenefInfoPgto
@@ -62,7 +62,7 @@ Namespace HGeraXML.NS_evtPgtos
         Public Property perRef As String
         Public Property ideDmDev As String
         Public Property indPgtoTt As String
-        Public Property vrLiq As Decimal
+        Public Property vrLiq As Decimal?
         <XmlElement("retPgtoTot")> Public Property retPgtoTot As TRubrCaixa()
     End Class
 
@@ -70,7 +70,7 @@ Namespace HGeraXML.NS_evtPgtos
         Public Property perRef As String
         Public Property ideDmDev As String
         Public Property indPgtoTt As String
-        Public Property vrLiq As Decimal
+        Public Property vrLiq As Decimal?
         Public Property nrRecArq As String
         <XmlElement("retPgtoTot")> Public Property retPgtoTot As EvtPgtosIdeBenefInfoPgtoDetPgtoFlRetPgtoTot()
     End Class
@@ -87,8 +87,8 @@ Namespace HGeraXML.NS_evtPgtos
                 _dtIniGoz = DataXML(value)
             End Set
         End Property
-        Public Property qtDias As Decimal
-        Public Property vrLiq As Decimal
+        Public Property qtDias As Decimal?
+        Public Property vrLiq As Decimal?
         <XmlElement("detRubrFer")> Public Property detRubrFer As EvtPgtosIdeBenefInfoPgtoDetPgtoFerDetRubrFer()
     End Class
 
@@ -111,7 +111,7 @@ Namespace HGeraXML.NS_evtPgtos
         <XmlIgnore> Public Property fatorRubrSpecified As Boolean
         Public Property vrUnit As Decimal
         <XmlIgnore> Public Property vrUnitSpecified As Boolean
-        Public Property vrRubr As Decimal
+        Public Property vrRubr As Decimal?
     End Class
 
     Public Class EvtPgtosIdeBenefInfoPgtoDetPgtoFlRetPgtoTot
@@ -123,7 +123,7 @@ Namespace HGeraXML.NS_evtPgtos
         <XmlIgnore> Public Property fatorRubrSpecified As Boolean
         Public Property vrUnit As Decimal
         <XmlIgnore> Public Property vrUnitSpecified As Boolean
-        Public Property vrRubr As Decimal
+        Public Property vrRubr As Decimal?
         <XmlElement("penAlim")> Public Property penAlim As TPensaoAlim()
     End Class
 
@@ -136,13 +136,13 @@ Namespace HGeraXML.NS_evtPgtos
         <XmlIgnore> Public Property fatorRubrSpecified As Boolean
         Public Property vrUnit As Decimal
         <XmlIgnore> Public Property vrUnitSpecified As Boolean
-        Public Property vrRubr As Decimal
+        Public Property vrRubr As Decimal?
         <XmlElement("penAlim")> Public Property penAlim As TPensaoAlim()
     End Class
 
     Public Class EvtPgtosIdeBenefInfoPgtoDetPgtoAntInfoPgtoAnt
         Public Property tpBcIRRF As String
-        Public Property vrBcIRRF As Decimal
+        Public Property vrBcIRRF As Decimal?
     End Class
 
     Public Class EvtPgtosIdeBenefInfoPgtoIdePgtoExtIdePais
@@ -172,7 +172,7 @@ Namespace HGeraXML.NS_evtPgtos
             End Set
         End Property
         Public Property nmBenefic As String
-        Public Property vlrPensao As Decimal
+        Public Property vlrPensao As Decimal?
     End Class
 
 End Namespace

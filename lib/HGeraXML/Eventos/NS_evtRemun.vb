@@ -48,7 +48,7 @@ Namespace HGeraXML.NS_evtRemun
     End Class
 
     Public Class EvtRemunIdeTrabalhadorInfoInterm
-        Public Property qtdDiasInterm As Decimal
+        Public Property qtdDiasInterm As Decimal?
     End Class
 
     Public Class EvtRemunIdeTrabalhadorInfoMV
@@ -123,7 +123,7 @@ Namespace HGeraXML.NS_evtRemun
         Public Property tpInsc As String
         Public Property nrInsc As String
         Public Property codCateg As String
-        Public Property vlrRemunOE As Decimal
+        Public Property vlrRemunOE As Decimal?
     End Class
 
     Public Class EvtRemunIdeTrabalhadorInfocomplemSucessaoVinc
@@ -165,13 +165,13 @@ Namespace HGeraXML.NS_evtRemun
         <XmlIgnore> Public Property fatorRubrSpecified As Boolean
         Public Property vrUnit As Decimal
         <XmlIgnore> Public Property vrUnitSpecified As Boolean
-        Public Property vrRubr As Decimal
+        Public Property vrRubr As Decimal?
     End Class
 
     Public Class EvtRemunDmDevIdeEstabLotRemunPerApurInfoSaudeColet
         Public Property cnpjOper As String
         Public Property regANS As String
-        Public Property vrPgTit As Decimal
+        Public Property vrPgTit As Decimal?
         <XmlElement("detPlano")> Public Property detPlano As EvtRemunDmDevIdeEstabLotRemunPerApurInfoSaudeColetDetPlano()
     End Class
 
@@ -203,7 +203,7 @@ Namespace HGeraXML.NS_evtRemun
                 _dtNascto = DataXML(value)
             End Set
         End Property
-        Public Property vlrPgDep As Decimal
+        Public Property vlrPgDep As Decimal?
     End Class
 
     Public Class EvtRemunDmDevIdeADCIdePeriodoIdeEstabLotRemunPerAnt

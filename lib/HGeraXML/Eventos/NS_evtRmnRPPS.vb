@@ -99,13 +99,13 @@ Namespace HGeraXML.NS_evtRmnRPPS
         <XmlIgnore> Public Property fatorRubrSpecified As Boolean
         Public Property vrUnit As Decimal
         <XmlIgnore> Public Property vrUnitSpecified As Boolean
-        Public Property vrRubr As Decimal
+        Public Property vrRubr As Decimal?
     End Class
 
     Public Class TSaudeColDetOper
         Public Property cnpjOper As String
         Public Property regANS As String
-        Public Property vrPgTit As Decimal
+        Public Property vrPgTit As Decimal?
         <XmlElement("detPlano")> Public Property detPlano As TSaudeColDetOperDetPlano()
     End Class
 
@@ -128,7 +128,7 @@ Namespace HGeraXML.NS_evtRmnRPPS
                 _dtNascto = DataXML(value)
             End Set
         End Property
-        Public Property vlrPgDep As Decimal
+        Public Property vlrPgDep As Decimal?
     End Class
 
     Public Class EvtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt

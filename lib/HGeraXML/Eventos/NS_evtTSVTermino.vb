@@ -87,7 +87,7 @@ Namespace HGeraXML.NS_evtTSVTermino
         Public Property tpInsc As String
         Public Property nrInsc As String
         Public Property codCateg As String
-        Public Property vlrRemunOE As Decimal
+        Public Property vlrRemunOE As Decimal?
     End Class
 
     Public Class EvtTSVTerminoInfoTSVTerminoVerbasRescDmDevIdeEstabLot
@@ -109,7 +109,7 @@ Namespace HGeraXML.NS_evtTSVTermino
         <XmlIgnore> Public Property fatorRubrSpecified As Boolean
         Public Property vrUnit As Decimal
         <XmlIgnore> Public Property vrUnitSpecified As Boolean
-        Public Property vrRubr As Decimal
+        Public Property vrRubr As Decimal?
     End Class
 
     Public Class EvtTSVTerminoInfoTSVTerminoVerbasRescDmDevIdeEstabLotInfoAgNocivo
@@ -123,7 +123,7 @@ Namespace HGeraXML.NS_evtTSVTermino
     Public Class EvtTSVTerminoInfoTSVTerminoVerbasRescDmDevIdeEstabLotInfoSaudeColet
         Public Property cnpjOper As String
         Public Property regANS As String
-        Public Property vrPgTit As Decimal
+        Public Property vrPgTit As Decimal?
         <XmlElement("detPlano")> Public Property detPlano As EvtTSVTerminoInfoTSVTerminoVerbasRescDmDevIdeEstabLotInfoSaudeColetDetPlano()
     End Class
 
@@ -140,7 +140,7 @@ Namespace HGeraXML.NS_evtTSVTermino
                 _dtNascto = DataXML(value)
             End Set
         End Property
-        Public Property vlrPgDep As Decimal
+        Public Property vlrPgDep As Decimal?
     End Class
 
 End Namespace

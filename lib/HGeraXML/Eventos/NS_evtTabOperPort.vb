@@ -54,9 +54,9 @@ Namespace HGeraXML.NS_evtTabOperPort
     End Class
 
     Public Class EvtTabOperPortInfoOperPortuarioInclusaoDadosOperPortuario
-        Public Property aliqRat As Decimal
-        Public Property fap As Decimal
-        Public Property aliqRatAjust As Decimal
+        Public Property aliqRat As Decimal?
+        Public Property fap As Decimal?
+        Public Property aliqRatAjust As Decimal?
     End Class
 
     Public Class EvtTabOperPortInfoOperPortuarioAlteracaoIdeOperPortuario
@@ -66,9 +66,9 @@ Namespace HGeraXML.NS_evtTabOperPort
     End Class
 
     Public Class EvtTabOperPortInfoOperPortuarioAlteracaoDadosOperPortuario
-        Public Property aliqRat As Decimal
-        Public Property fap As Decimal
-        Public Property aliqRatAjust As Decimal
+        Public Property aliqRat As Decimal?
+        Public Property fap As Decimal?
+        Public Property aliqRatAjust As Decimal?
     End Class
 
     Public Class EvtTabOperPortInfoOperPortuarioAlteracaoNovaValidade
