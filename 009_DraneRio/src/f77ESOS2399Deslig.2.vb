@@ -1,7 +1,6 @@
 Imports VB = Microsoft.VisualBasic
 Imports VBLibrary
 Imports CR77Lib = CRLib80.clsCRLib
-Imports HGeraXML = HGeraXML2_4_02
 Imports CR77LibWS_eSocial = CRLib80.clsCRLibWS_eSocial
 Imports CR77LibLogin = CRLibLogin80.clsConexaoLogin
 
