@@ -8,7 +8,7 @@ Namespace HGeraXML.NS_evtAdmPrelim
     End Class
 
     Public Class EvtAdmPrelim
-        Public Property id As String
+        <XmlAttribute> Public Property Id As String
         Public Property ideEvento As New EvtAdmPrelimIdeEvento
         Public Property ideEmpregador As New EvtAdmPrelimIdeEmpregador
         Public Property infoRegPrelim As New EvtAdmPrelimInfoRegPrelim

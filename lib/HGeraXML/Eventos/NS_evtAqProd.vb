@@ -8,7 +8,7 @@ Namespace HGeraXML.NS_evtAqProd
     End Class
 
     Public Class EvtAqProd
-        Public Property id As String
+        <XmlAttribute> Public Property Id As String
         Public Property ideEvento As New EvtAqProdIdeEvento
         Public Property ideEmpregador As New EvtAqProdIdeEmpregador
         Public Property infoAquisProd As New EvtAqProdInfoAquisProd

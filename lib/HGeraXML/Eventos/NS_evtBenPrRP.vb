@@ -8,7 +8,7 @@ Namespace HGeraXML.NS_evtBenPrRP
     End Class
 
     Public Class EvtBenPrRP
-        Public Property id As String
+        <XmlAttribute> Public Property Id As String
         Public Property ideEvento As New EvtBenPrRPIdeEvento
         Public Property ideEmpregador As New EvtBenPrRPIdeEmpregador
         Public Property ideBenef As New EvtBenPrRPIdeBenef

@@ -8,7 +8,7 @@ Namespace HGeraXML.NS_evtCdBenPrRP
     End Class
 
     Public Class EvtCdBenPrRP
-        Public Property id As String
+        <XmlAttribute> Public Property Id As String
         Public Property ideEvento As New EvtCdBenPrRPIdeEvento
         Public Property ideEmpregador As New EvtCdBenPrRPIdeEmpregador
         Public Property ideBenef As New EvtCdBenPrRPIdeBenef

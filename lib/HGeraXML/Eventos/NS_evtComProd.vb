@@ -8,7 +8,7 @@ Namespace HGeraXML.NS_evtComProd
     End Class
 
     Public Class EvtComProd
-        Public Property id As String
+        <XmlAttribute> Public Property Id As String
         Public Property ideEvento As New EvtComProdIdeEvento
         Public Property ideEmpregador As New EvtComProdIdeEmpregador
         Public Property infoComProd As New EvtComProdInfoComProd

@@ -8,7 +8,7 @@ Namespace HGeraXML.NS_evtContratAvNP
     End Class
 
     Public Class EvtContratAvNP
-        Public Property id As String
+        <XmlAttribute> Public Property Id As String
         Public Property ideEvento As New EvtContratAvNPIdeEvento
         Public Property ideEmpregador As New EvtContratAvNPIdeEmpregador
         <XmlElement("remunAvNP")> Public Property remunAvNP As EvtContratAvNPRemunAvNP()

@@ -8,7 +8,7 @@ Namespace HGeraXML.NS_evtConvInterm
     End Class
 
     Public Class EvtConvInterm
-        Public Property id As String
+        <XmlAttribute> Public Property Id As String
         Public Property ideEvento As New EvtConvIntermIdeEvento
         Public Property ideEmpregador As New EvtConvIntermIdeEmpregador
         Public Property ideVinculo As New EvtConvIntermIdeVinculo

@@ -8,7 +8,7 @@ Namespace HGeraXML.NS_evtRmnRPPS
     End Class
 
     Public Class EvtRmnRPPS
-        Public Property id As String
+        <XmlAttribute> Public Property Id As String
         Public Property ideEvento As New EvtRmnRPPSIdeEvento
         Public Property ideEmpregador As New EvtRmnRPPSIdeEmpregador
         Public Property ideTrabalhador As New EvtRmnRPPSIdeTrabalhador

@@ -8,7 +8,7 @@ Namespace HGeraXML.NS_evtTSVTermino
     End Class
 
     Public Class EvtTSVTermino
-        Public Property id As String
+        <XmlAttribute> Public Property Id As String
         Public Property ideEvento As New EvtTSVTerminoIdeEvento
         Public Property ideEmpregador As New EvtTSVTerminoIdeEmpregador
         Public Property ideTrabSemVinculo As New EvtTSVTerminoIdeTrabSemVinculo

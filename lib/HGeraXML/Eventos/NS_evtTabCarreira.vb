@@ -8,7 +8,7 @@ Namespace HGeraXML.NS_evtTabCarreira
     End Class
 
     Public Class EvtTabCarreira
-        Public Property id As String
+        <XmlAttribute> Public Property Id As String
         Public Property ideEvento As New EvtTabCarreiraIdeEvento
         Public Property ideEmpregador As New EvtTabCarreiraIdeEmpregador
         Public Property infoCarreira As New EvtTabCarreiraInfoCarreira
