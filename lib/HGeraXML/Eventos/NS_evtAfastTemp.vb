@@ -98,7 +98,7 @@ Namespace HGeraXML.NS_evtAfastTemp
     Public Class EvtAfastTempInfoAfastamentoIniAfastamentoInfoAtestadoEmitente
         Public Property nmEmit As String
         Public Property ideOC As String
-        Public Property nrOc As String
+        Public Property nrOC As String
         Public Property ufOC As String
         <XmlIgnore> Public Property ufOCSpecified As Boolean
     End Class

@@ -115,6 +115,7 @@ Namespace HGeraXML.NS_evtAltContratual
     End Class
 
     Public Class EvtAltContratualAltContratualInfoContratoRemuneracao
+        Public Property vrSalFx As Decimal?
         Public Property undSalFixo As String
         Public Property dscSalVar As String
     End Class

@@ -37,7 +37,9 @@ Namespace HGeraXML.NS_evtCdBenPrRP
     Public Class EvtCdBenPrRPInfoBeneficio
         Public Property tpPlanRP As String
         Public Property altBeneficio As New EvtCdBenPrRPInfoBeneficioAltBeneficio
+        <XmlIgnore> Public Property altBeneficioSpecified As Boolean
         Public Property fimBeneficio As New EvtCdBenPrRPInfoBeneficioFimBeneficio
+        <XmlIgnore> Public Property fimBeneficioSpecified As Boolean
         Public Property iniBeneficio As String
         <XmlIgnore> Public Property iniBeneficioSpecified As Boolean
     End Class

@@ -74,7 +74,7 @@ Namespace HGeraXML.NS_evtExpRisco
             End Set
         End Property
         Public Property nisResp As String
-        Public Property nrOc As String
+        Public Property nrOC As String
         Public Property ufOC As String
     End Class
 

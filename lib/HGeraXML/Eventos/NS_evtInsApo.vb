@@ -37,14 +37,20 @@ Namespace HGeraXML.NS_evtInsApo
 
     Public Class EvtInsApoInsalPeric
         Public Property iniInsalPeric As New EvtInsApoInsalPericIniInsalPeric
+        <XmlIgnore> Public Property iniInsalPericSpecified As Boolean
         Public Property altInsalPeric As New EvtInsApoInsalPericAltInsalPeric
-        Public Property fiminsalperic As New EvtInsApoInsalPericFiminsalperic
+        <XmlIgnore> Public Property altInsalPericSpecified As Boolean
+        Public Property fimInsalPeric As New EvtInsApoInsalPericFimInsalPeric
+        <XmlIgnore> Public Property fimInsalPericSpecified As Boolean
     End Class
 
     Public Class EvtInsApoAposentEsp
         Public Property iniAposentEsp As New EvtInsApoAposentEspIniAposentEsp
+        <XmlIgnore> Public Property iniAposentEspSpecified As Boolean
         Public Property altAposentEsp As New EvtInsApoAposentEspAltAposentEsp
+        <XmlIgnore> Public Property altAposentEspSpecified As Boolean
         Public Property fimAposentEsp As New EvtInsApoAposentEspFimAposentEsp
+        <XmlIgnore> Public Property fimAposentEspSpecified As Boolean
     End Class
 
     Public Class EvtInsApoInsalPericIniInsalPeric
@@ -73,7 +79,7 @@ Namespace HGeraXML.NS_evtInsApo
         <XmlElement("infoAmb")> Public Property infoAmb As TinfoAmbiente()
     End Class
 
-    Public Class EvtInsApoInsalPericFiminsalperic
+    Public Class EvtInsApoInsalPericFimInsalPeric
         Private _dtFimCondicao As String
         Public Property dtFimCondicao As String
             Get

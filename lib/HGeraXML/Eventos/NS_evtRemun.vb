@@ -35,7 +35,7 @@ Namespace HGeraXML.NS_evtRemun
         Public Property nisTrab As String
         Public Property infoInterm As New EvtRemunIdeTrabalhadorInfoInterm
         Public Property infoMV As New EvtRemunIdeTrabalhadorInfoMV
-        Public Property infoComplem As New EvtRemunIdeTrabalhadorInfocomplem
+        Public Property infoComplem As New EvtRemunIdeTrabalhadorInfoComplem
         <XmlElement("procJudTrab")> Public Property procJudTrab As EvtRemunIdeTrabalhadorProcJudTrab()
     End Class
 
@@ -56,7 +56,7 @@ Namespace HGeraXML.NS_evtRemun
         <XmlElement("remunOutrEmpr")> Public Property remunOutrEmpr As EvtRemunIdeTrabalhadorInfoMVRemunOutrEmpr()
     End Class
 
-    Public Class EvtRemunIdeTrabalhadorInfocomplem
+    Public Class EvtRemunIdeTrabalhadorInfoComplem
         Public Property nmTrab As String
         Private _dtNascto As String
         Public Property dtNascto As String
@@ -67,7 +67,7 @@ Namespace HGeraXML.NS_evtRemun
                 _dtNascto = DataXML(value)
             End Set
         End Property
-        Public Property sucessaoVinc As New EvtRemunIdeTrabalhadorInfocomplemSucessaoVinc
+        Public Property sucessaoVinc As New EvtRemunIdeTrabalhadorInfoComplemSucessaoVinc
     End Class
 
     Public Class EvtRemunIdeTrabalhadorProcJudTrab
@@ -126,7 +126,7 @@ Namespace HGeraXML.NS_evtRemun
         Public Property vlrRemunOE As Decimal?
     End Class
 
-    Public Class EvtRemunIdeTrabalhadorInfocomplemSucessaoVinc
+    Public Class EvtRemunIdeTrabalhadorInfoComplemSucessaoVinc
         Public Property cnpjEmpregAnt As String
         Public Property matricAnt As String
         Private _dtAdm As String
