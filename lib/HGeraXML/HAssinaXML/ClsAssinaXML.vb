@@ -1,4 +1,5 @@
 Imports System.Globalization
+Imports System.Text.RegularExpressions
 Imports System.Security.Cryptography
 Imports System.Security.Cryptography.X509Certificates
 Imports System.Security.Cryptography.Xml
@@ -67,7 +68,7 @@ Namespace HAssinaXML
 
         ''' <summary>
         ''' Reads the A1 certificate file pCaminho (pTipo 0, the only kind the branch parameters
-        ''' use) and returns "PJ=&lt;CNPJ&gt;RZ=&lt;name&gt;DV=&lt;dd/MM/yyyy&gt;NS=&lt;serial&gt;", taken
+        ''' use) and returns "PJ=&lt;CNPJ&gt;RZ=&lt;name&gt;DV=&lt;expiry date&gt;NS=&lt;serial&gt;", taken
         ''' from its subject (CN "name:CNPJ"), its expiry date and its serial number; "" when
         ''' the file cannot be read.
         ''' </summary>
@@ -83,8 +84,15 @@ Namespace HAssinaXML
             iPos = sNome.LastIndexOf(":"c)
             Return "PJ=" & If(iPos >= 0, sNome.Substring(iPos + 1), "") &
                    "RZ=" & If(iPos >= 0, sNome.Substring(0, iPos), sNome) &
-                   "DV=" & oCert.NotAfter.ToString("dd/MM/yyyy", CultureInfo.InvariantCulture) &
+                   "DV=" & oCert.NotAfter.ToString(FormatoData()) &
                    "NS=" & oCert.SerialNumber
+        End Function
+
+        ' The caller reads the date as the 10 characters after "DV=" and converts it with the
+        ' current culture: day, month and year in that culture's order, padded (dd/MM/yyyy in pt-BR).
+        Private Function FormatoData() As String
+            Dim sPadrao As String = CultureInfo.CurrentCulture.DateTimeFormat.ShortDatePattern
+            Return Regex.Replace(Regex.Replace(Regex.Replace(sPadrao, "d+", "dd"), "M+", "MM"), "y+", "yyyy")
         End Function
 
         Private Function BuscaCertificado(pSerial As String, pCaminho As String) As X509Certificate2
