@@ -141,7 +141,7 @@ Namespace HGeraXML.NS_evtDeslig
         Public Property infoAgNocivo As New EvtDesligInfoDesligVerbasRescDmDevIdeEstabLotInfoAgNocivo
         Public Property infoSimples As New EvtDesligInfoDesligVerbasRescDmDevIdeEstabLotInfoSimples
         <XmlElement("detVerbas")> Public Property detVerbas As EvtDesligInfoDesligVerbasRescDmDevIdeEstabLotDetVerbas()
-        <XmlElement("infoSaudeColet")> Public Property infoSaudeColet As EvtDesligInfoDesligVerbasRescDmDevIdeEstabLotInfoSaudeColet()
+        <XmlArrayItem("detOper", IsNullable:=False)> Public Property infoSaudeColet As EvtDesligInfoDesligVerbasRescDmDevIdeEstabLotInfoSaudeColet()
     End Class
 
     Public Class EvtDesligInfoDesligVerbasRescDmDevIdeADC

@@ -146,7 +146,7 @@ Namespace HGeraXML.NS_evtRemun
         Public Property indSimples As Decimal
         <XmlIgnore> Public Property indSimplesSpecified As Boolean
         <XmlElement("itensRemun")> Public Property itensRemun As TItemRemuneracao()
-        <XmlElement("infoSaudeColet")> Public Property infoSaudeColet As EvtRemunDmDevIdeEstabLotRemunPerApurInfoSaudeColet()
+        <XmlArrayItem("detOper", IsNullable:=False)> Public Property infoSaudeColet As EvtRemunDmDevIdeEstabLotRemunPerApurInfoSaudeColet()
         Public Property infoAgNocivo As New EvtRemunDmDevIdeEstabLotRemunPerApurInfoAgNocivo
         <XmlElement("infoTrabInterm")> Public Property infoTrabInterm As EvtRemunDmDevIdeEstabLotRemunPerApurInfoTrabInterm()
     End Class

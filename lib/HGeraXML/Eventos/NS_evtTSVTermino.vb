@@ -97,7 +97,7 @@ Namespace HGeraXML.NS_evtTSVTermino
         <XmlElement("detVerbas")> Public Property detVerbas As EvtTSVTerminoInfoTSVTerminoVerbasRescDmDevIdeEstabLotDetVerbas()
         Public Property infoAgNocivo As New EvtTSVTerminoInfoTSVTerminoVerbasRescDmDevIdeEstabLotInfoAgNocivo
         Public Property infoSimples As New EvtTSVTerminoInfoTSVTerminoVerbasRescDmDevIdeEstabLotInfoSimples
-        <XmlElement("infoSaudeColet")> Public Property infoSaudeColet As EvtTSVTerminoInfoTSVTerminoVerbasRescDmDevIdeEstabLotInfoSaudeColet()
+        <XmlArrayItem("detOper", IsNullable:=False)> Public Property infoSaudeColet As EvtTSVTerminoInfoTSVTerminoVerbasRescDmDevIdeEstabLotInfoSaudeColet()
     End Class
 
     Public Class EvtTSVTerminoInfoTSVTerminoVerbasRescDmDevIdeEstabLotDetVerbas
