@@ -8,7 +8,7 @@ Namespace HGeraXML.NS_evtCdBenPrRP
     End Class
 
     Public Class EvtCdBenPrRP
-        Public Property id As String
+        <XmlAttribute> Public Property Id As String
         Public Property ideEvento As New EvtCdBenPrRPIdeEvento
         Public Property ideEmpregador As New EvtCdBenPrRPIdeEmpregador
         Public Property ideBenef As New EvtCdBenPrRPIdeBenef
@@ -37,7 +37,9 @@ Namespace HGeraXML.NS_evtCdBenPrRP
     Public Class EvtCdBenPrRPInfoBeneficio
         Public Property tpPlanRP As String
         Public Property altBeneficio As New EvtCdBenPrRPInfoBeneficioAltBeneficio
+        <XmlIgnore> Public Property altBeneficioSpecified As Boolean
         Public Property fimBeneficio As New EvtCdBenPrRPInfoBeneficioFimBeneficio
+        <XmlIgnore> Public Property fimBeneficioSpecified As Boolean
         Public Property iniBeneficio As String
         <XmlIgnore> Public Property iniBeneficioSpecified As Boolean
     End Class
@@ -59,7 +61,7 @@ Namespace HGeraXML.NS_evtCdBenPrRP
                 _dtIniBenef = DataXML(value)
             End Set
         End Property
-        Public Property vrBenef As Decimal
+        Public Property vrBenef As Decimal?
         Public Property infoPenMorte As New EvtCdBenPrRPInfoBeneficioAltBeneficioInfoPenMorte
     End Class
 
