@@ -36,6 +36,7 @@ Namespace VBLibrary
                 End If
                 MyBase.Show()
                 Me.BringToFront()
+                RunWhileFormsLoaded(Me)
             End If
         End Sub
 
@@ -66,7 +67,7 @@ Namespace VBLibrary
         End Sub
 
         Protected Overrides Sub OnFormClosed(ByVal e As FormClosedEventArgs)
-            LoadedForms.Remove(Me)
+            RemoveLoaded()
             MyBase.OnFormClosed(e)
         End Sub
 
@@ -79,7 +80,7 @@ Namespace VBLibrary
             If cancel = 0 Then RaiseEvent Unload(cancel)
             If cancel <> 0 Then Return False
             mUnloaded = True
-            LoadedForms.Remove(Me)
+            RemoveLoaded()
             Return True
         End Function
 

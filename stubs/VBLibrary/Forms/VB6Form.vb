@@ -65,11 +65,39 @@ Namespace VBLibrary
             mLoadRaised = True
             WireControlArrays()
             If Not LoadedForms.Contains(Me) Then LoadedForms.Add(Me)
-            MyBase.OnLoad(e)
+            LoadDepth += 1
+            Try
+                MyBase.OnLoad(e)
+            Finally
+                LoadDepth -= 1
+            End Try
+        End Sub
+
+        ' How many Load events are running now (a Show inside Form_Load is not the program's top level).
+        Private Shared LoadDepth As Integer
+        Private Shared LoopContext As ApplicationContext
+
+        Private Sub RemoveLoaded()
+            LoadedForms.Remove(Me)
+            If LoadedForms.Count = 0 AndAlso LoopContext IsNot Nothing Then LoopContext.ExitThread()
+        End Sub
+
+        ' A VB6 program goes on while any of its forms is loaded, after Sub Main has ended. When the program's own
+        ' Sub Main (not a test or another host) shows its first window, the message loop runs here until every form is unloaded.
+        Friend Shared Sub RunWhileFormsLoaded(ByVal f As VB6Form)
+            If LoopContext IsNot Nothing OrElse Application.MessageLoop OrElse LoadDepth > 0 Then Return
+            If f.IsDisposed OrElse Not f.Visible Then Return
+            If f.GetType().Assembly IsNot Assembly.GetEntryAssembly() Then Return
+            LoopContext = New ApplicationContext()
+            Try
+                Application.Run(LoopContext)
+            Finally
+                LoopContext = Nothing
+            End Try
         End Sub
 
         Protected Overrides Sub Dispose(ByVal disposing As Boolean)
-            LoadedForms.Remove(Me)
+            RemoveLoaded()
             If disposing AndAlso mToolTip IsNot Nothing Then
                 mToolTip.Dispose()
                 mToolTip = Nothing

@@ -53,7 +53,10 @@ Namespace VBLibrary
         ' VB6 Load: a form is loaded (its Load event runs) without being shown; a control array element is created by its index.
         Public Sub Load6(ByVal [Object] As Object)
             Dim f As VB6Form = TryCast([Object], VB6Form)
-            If f IsNot Nothing Then f.LoadForm()
+            If f IsNot Nothing Then
+                f.LoadForm()
+                VB6Form.RunWhileFormsLoaded(f)
+            End If
         End Sub
 
         ' VB6 Unload: QueryUnload and Unload run, and the form goes (a control array element is removed).
