@@ -21,8 +21,7 @@ Namespace VBLibrary
         End Sub
 
         Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
-            MyBase.OnKeyDown(e)
-            If e.Handled Then Return
+            ' The VB6 event comes first: KeyCode = 0 keeps the key from the control.
             Dim keyCode As Short = CShort(e.KeyCode And Keys.KeyCode)
             Dim shift As Short = VB6KeyArgs.ShiftOf(e)
             RaiseEvent KeyDown(keyCode, shift)
@@ -30,14 +29,15 @@ Namespace VBLibrary
                 e.Handled = True
                 e.SuppressKeyPress = True
             End If
+            MyBase.OnKeyDown(e)
         End Sub
 
         Protected Overrides Sub OnKeyPress(ByVal e As KeyPressEventArgs)
-            MyBase.OnKeyPress(e)
-            If e.Handled Then Return
+            ' The VB6 event comes first: a changed KeyAscii is the character the control gets, 0 none.
             Dim keyAscii As Short = CShort(AscW(e.KeyChar))
             RaiseEvent KeyPress(keyAscii)
             VB6KeyArgs.Apply(e, keyAscii)
+            MyBase.OnKeyPress(e)
         End Sub
 
         Protected Overrides Sub OnDoubleClick(ByVal e As EventArgs)
@@ -200,8 +200,7 @@ Namespace VBLibrary
         End Sub
 
         Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
-            MyBase.OnKeyDown(e)
-            If e.Handled Then Return
+            ' The VB6 event comes first: KeyCode = 0 keeps the key from the control.
             Dim keyCode As Short = CShort(e.KeyCode And Keys.KeyCode)
             Dim shift As Short = VB6KeyArgs.ShiftOf(e)
             RaiseEvent KeyDown(keyCode, shift)
@@ -209,14 +208,15 @@ Namespace VBLibrary
                 e.Handled = True
                 e.SuppressKeyPress = True
             End If
+            MyBase.OnKeyDown(e)
         End Sub
 
         Protected Overrides Sub OnKeyPress(ByVal e As KeyPressEventArgs)
-            MyBase.OnKeyPress(e)
-            If e.Handled Then Return
+            ' The VB6 event comes first: a changed KeyAscii is the character the control gets, 0 none.
             Dim keyAscii As Short = CShort(AscW(e.KeyChar))
             RaiseEvent KeyPress(keyAscii)
             VB6KeyArgs.Apply(e, keyAscii)
+            MyBase.OnKeyPress(e)
         End Sub
 
         Protected Overrides Sub OnDoubleClick(ByVal e As EventArgs)
