@@ -40,6 +40,11 @@ Public Module VisualBasic6_Support
     Public Const vbDefault As VBLibrary.VBRUN.MousePointerConstants = VBLibrary.VBRUN.MousePointerConstants.vbDefault
     Public Const vbHourglass As VBLibrary.VBRUN.MousePointerConstants = VBLibrary.VBRUN.MousePointerConstants.vbHourglass
     Public Const vbKeyF4 As Short = 115
+    Public Const vbKeyReturn As Short = 13
+
+    Public Function LoadPicture(Optional ByVal FileName As Object = Nothing) As System.Drawing.Image
+        Return VB6Methods.LoadPicture6(FileName)
+    End Function
 
     Public Function IsNull(ByVal Expression As Object) As Boolean
         Return VB6VariantMethods.IsNull6(Expression)
