@@ -15,6 +15,13 @@ Namespace VBLibrary
             Current = Me
         End Sub
 
+        ' VB6 MDIForm.ActiveForm: the active child form, Nothing when no child is open.
+        Public Shadows ReadOnly Property ActiveForm() As Form
+            Get
+                Return Me.ActiveMdiChild
+            End Get
+        End Property
+
         ' VB6 App.PrevInstance, for the MDI form's start (the code imports this class to call it).
         Public Shared Function PrevInstance() As Boolean
             Return VisualBasic6_Support.App6.PrevInstance

@@ -236,9 +236,12 @@ Public Module VisualBasic6_Support
             End Get
         End Property
 
+        ' The active window; inside an MDI form, its active child.
         Public ReadOnly Property ActiveForm() As Form
             Get
-                Return Form.ActiveForm
+                Dim f As Form = Form.ActiveForm
+                If f IsNot Nothing AndAlso f.IsMdiContainer AndAlso f.ActiveMdiChild IsNot Nothing Then Return f.ActiveMdiChild
+                Return f
             End Get
         End Property
 
