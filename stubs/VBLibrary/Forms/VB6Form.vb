@@ -79,11 +79,19 @@ Namespace VBLibrary
 
         Private Sub RemoveLoaded()
             LoadedForms.Remove(Me)
-            If LoadedForms.Count = 0 AndAlso LoopContext IsNot Nothing Then LoopContext.ExitThread()
+            If LoopContext IsNot Nothing Then AddHandler Application.Idle, AddressOf EndWhenNoWindow
         End Sub
 
-        ' A VB6 program goes on while any of its forms is loaded, after Sub Main has ended. When the program's own
-        ' Sub Main (not a test or another host) shows its first window, the message loop runs here until every form is unloaded.
+        ' Once the event that unloaded a form is over (it may show another one), the program ends if none of its windows is left on screen.
+        Private Shared Sub EndWhenNoWindow(ByVal sender As Object, ByVal e As EventArgs)
+            RemoveHandler Application.Idle, AddressOf EndWhenNoWindow
+            If LoopContext Is Nothing Then Return
+            If LoadedForms.Any(Function(f) Not f.IsDisposed AndAlso f.Visible) Then Return
+            LoopContext.ExitThread()
+        End Sub
+
+        ' A VB6 program goes on after Sub Main has ended while its forms are up. When the program's own Sub Main
+        ' (not a test or another host) shows its first window, the message loop runs here until no window of it is left.
         Friend Shared Sub RunWhileFormsLoaded(ByVal f As VB6Form)
             If LoopContext IsNot Nothing OrElse Application.MessageLoop OrElse LoadDepth > 0 Then Return
             If f.IsDisposed OrElse Not f.Visible Then Return
