@@ -8,6 +8,8 @@ Namespace VBLibrary
         Public Event QueryUnload(ByRef Cancel As Short, ByRef UnloadMode As Short)
         Public Event Unload(ByRef Cancel As Short)
         Public Event Activate()
+        ' VB6 Resize: when the form is first shown and whenever its size changes after Load (not while the designer builds it).
+        Public Shadows Event Resize As EventHandler
         Public Shadows Event KeyDown(ByRef KeyCode As Short, ByRef Shift As Short)
         Public Shadows Event KeyPress(ByRef KeyAscii As Short)
 
@@ -100,8 +102,14 @@ Namespace VBLibrary
             mActive = False
         End Sub
 
+        Protected Overrides Sub OnResize(ByVal e As EventArgs)
+            MyBase.OnResize(e)
+            If IsLoaded AndAlso Not ObjectIsInitializing Then RaiseEvent Resize(Me, e)
+        End Sub
+
         Protected Overrides Sub OnShown(ByVal e As EventArgs)
             MyBase.OnShown(e)
+            RaiseEvent Resize(Me, e)
             If mActive OrElse Me.IsDisposed OrElse Not Me.Visible Then Return
             mActive = True
             RaiseEvent Activate()
