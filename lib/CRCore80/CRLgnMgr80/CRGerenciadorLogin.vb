@@ -130,6 +130,10 @@ Namespace CRLgnMgr80
         Private Function Autentica(ByVal pUser As String, ByVal pSenha As String, ByVal pExigeSupervisor As Boolean, ByRef pPerfil As CRPerfil) As String
             pPerfil = Nothing
             pUser = UCase(Trim(pUser))
+            If CR_NroTentativasAcesso > 0 AndAlso CR_CtTentativas >= CR_NroTentativasAcesso Then
+                MsgBox("Número de tentativas esgotado.", MsgBoxStyle.Critical, "Login")
+                Return FrmLogin.FIM_TENTATIVAS
+            End If
             If pUser = "" Then Return "Informe o usuário."
             Dim oCnx As ADODB.Connection = Cnx()
             Dim oRs As ADODB.Recordset = CRLibFAD80.modAcessoDados.Consulta(oCnx, "SELECT Senha, Situacao FROM SIS_USUARIO WHERE Codigo = ?", pUser)
@@ -250,7 +254,9 @@ Namespace CRLgnMgr80
 
         ''' <summary>
         ''' Login of the dictionary tool with the user and password typed in its own dialog.
-        ''' Shows the reason and returns Nothing when refused.
+        ''' When refused it shows the reason and returns a profile with an empty CR_UserID (the
+        ''' internal login reads CR_UserID without testing for Nothing); the attempts count in
+        ''' CR_CtTentativas across calls, and none is accepted once CR_NroTentativasAcesso is reached.
         ''' </summary>
         Public Function CR_LoginDicionario(ByVal pBDTipo As Short, ByVal pCnx As ADODB.Connection, ByVal pUserID As String, ByVal pSenha As String) As CRPerfil
             CR_BDClasse = pBDTipo
@@ -259,7 +265,7 @@ Namespace CRLgnMgr80
             Dim sMsg As String = Autentica(pUserID, pSenha, False, oPerfil)
             If sMsg <> "" Then
                 If sMsg <> FrmLogin.FIM_TENTATIVAS Then MsgBox(sMsg, MsgBoxStyle.Critical, "Login")
-                Return Nothing
+                Return New CRPerfil
             End If
             RegistraAcesso(oPerfil)
             Return oPerfil
