@@ -95,9 +95,10 @@ Namespace CRLib80
 
         '---------------------------------------------------------------- competências (AAAAMM)
 
-        ''' <summary>Checks a competence "YYYYMM" (also "MM/YYYY"); month 13 is refused (the callers let it pass themselves).</summary>
+        ''' <summary>Checks a competence "YYYYMM" (also as the masks show it, "YYYY/MM", or "MM/YYYY"); month 13 is refused (the callers let it pass themselves).</summary>
         Public Function CR_fValidaCompetencia(ByVal pCompet As Object) As crEnumValCompetencia
             Dim s As String = Trim("" & If(IsDBNull(pCompet), "", pCompet))
+            If s Like "####/##" Then s = Left(s, 4) & Right(s, 2)
             If s Like "##/####" Then s = Right(s, 4) & Left(s, 2)
             If Len(s) <> 6 OrElse Not (s Like "######") Then Return crEnumValCompetencia.crCompetenciaInvalida
             Dim iAno As Integer = CInt(Left(s, 4))
