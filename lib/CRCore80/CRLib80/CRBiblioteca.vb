@@ -10,7 +10,7 @@ Namespace CRLib80
     Public Class CRBiblioteca
 
         Private Shared ReadOnly mCultBR As CultureInfo = CultureInfo.GetCultureInfo("pt-BR")
-        Private Shared ReadOnly mFormatosData As String() = {"dd/MM/yyyy", "dd/MM/yyyy HH:mm:ss", "dd/MM/yyyy H:mm:ss", "d/M/yyyy", "d/M/yyyy H:mm:ss", "dd/MM/yy", "yyyy-MM-dd", "yyyy-MM-dd HH:mm:ss", "yyyyMMdd"}
+        Private Shared ReadOnly mFormatosData As String() = {"dd/MM/yyyy", "dd/MM/yyyy HH:mm:ss", "dd/MM/yyyy H:mm:ss", "d/M/yyyy", "d/M/yyyy H:mm:ss", "dd/MM/yy", "yyyy-MM-dd", "yyyy-MM-dd HH:mm:ss", "yyyy/MM/dd", "yyyyMMdd"}
 
         ''' <summary>Date mask of the caller's screens (011 sets "mm/dd/yyyy").</summary>
         Public Property CR_MascaraData As String = "dd/mm/yyyy"
