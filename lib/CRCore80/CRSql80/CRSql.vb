@@ -224,7 +224,7 @@ Namespace CRSql80
         Private Shared Function FimData(ByVal s As String, ByVal p As Integer) As Integer
             Dim m = RegularExpressions.Regex.Match(s.Substring(p), "^\d{1,2}/\d{1,2}/\d{2,4}( \d{1,2}:\d{2}(:\d{2})?)?")
             If Not m.Success Then
-                m = RegularExpressions.Regex.Match(s.Substring(p), "^\d{4}-\d{2}-\d{2}( \d{1,2}:\d{2}(:\d{2})?)?")
+                m = RegularExpressions.Regex.Match(s.Substring(p), "^\d{4}[-/]\d{2}[-/]\d{2}( \d{1,2}:\d{2}(:\d{2})?)?")
             End If
             If m.Success Then Return p + m.Length
             Return p
