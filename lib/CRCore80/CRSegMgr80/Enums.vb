@@ -126,11 +126,14 @@ Namespace CRSegMgr80
         crFUNC_NULA = 0
     End Enum
 
-    ''' <summary>RecursoSistema.Retorno: 0 = a resource is current, 1 = no more, 2 = failure.</summary>
+    ''' <summary>
+    ''' RecursoSistema.Retorno: 0 = a resource is current, 2 = no (more) resources; 3 = failure.
+    ''' Both callers read 2 after the first search as "the user has no resources".
+    ''' </summary>
     Public Enum crEnumRetorno
         crOK = 0
-        crFimArquivo = 1
-        crErro = 2
+        crFimArquivo = 2
+        crErro = 3
     End Enum
 
     Public Enum crEnumUsrNivel

@@ -29,7 +29,7 @@ Namespace CRSegMgr80
             End Get
         End Property
 
-        ''' <summary>Loads the user's resources of the module and stands on the first (Retorno 0), or Retorno 1 (none) / 2 (failure).</summary>
+        ''' <summary>Loads the user's resources of the module and stands on the first (Retorno 0), or Retorno 2 (none) / 3 (failure).</summary>
         Public Sub BuscaRecurso(ByVal pModo As crEnumModoBusca)
             mItens.Clear()
             mPos = 0
