@@ -9,8 +9,8 @@ INSERT INTO SIS_PERFIL (Codigo, Descricao, Supervisor) VALUES
 -- Passwords: SUPERVISOR / super123, OPERADOR / oper123.
 INSERT INTO SIS_USUARIO (Codigo, Nome, Senha, Situacao, Email, TentativasSemSucessoAtu, TentativasSemSucessoAnt,
                          usrCodigo, usrNvlAcesso) VALUES
-    ('SUPERVISOR', 'Supervisor do sistema', 'super123', 1, 'supervisor@localhost', 0, 0, 'SUPERVISOR', 0),
-    ('OPERADOR', 'Operador de pessoal', 'oper123', 1, 'operador@localhost', 0, 0, 'OPERADOR', 1);
+    ('SUPERVISOR', 'Supervisor do sistema', 'super123', 0, 'supervisor@localhost', 0, 0, 'SUPERVISOR', 0),
+    ('OPERADOR', 'Operador de pessoal', 'oper123', 0, 'operador@localhost', 0, 0, 'OPERADOR', 1);
 
 INSERT INTO SIS_USUARIO_PERFIL (CodUsuario, CodPerfil) VALUES
     ('SUPERVISOR', 'SUPERVISOR'),
