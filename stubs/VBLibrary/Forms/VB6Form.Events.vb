@@ -27,6 +27,7 @@ Namespace VBLibrary
                 If owner Is Nothing Then owner = Form.ActiveForm
                 If owner Is Me Then owner = Nothing
                 Me.ShowDialog(owner)
+                mHiddenModal = False
                 ' A form unloaded while modal is gone, as in VB6; a hidden one keeps its state.
                 If mUnloaded AndAlso Not Me.IsDisposed Then Me.Dispose()
             Else
@@ -42,7 +43,19 @@ Namespace VBLibrary
             End If
         End Sub
 
+        ' Hiding a modal form ends its dialog; Mono then reports a closing, which is no VB6 Unload: the form stays loaded.
+        Private mHiddenModal As Boolean
+
+        Protected Overrides Sub SetVisibleCore(ByVal value As Boolean)
+            If Not value AndAlso Me.Modal AndAlso Not UnloadingByCode Then mHiddenModal = True
+            MyBase.SetVisibleCore(value)
+        End Sub
+
         Protected Overrides Sub OnFormClosing(ByVal e As FormClosingEventArgs)
+            If mHiddenModal AndAlso Not UnloadingByCode Then
+                MyBase.OnFormClosing(e)
+                Return
+            End If
             MyBase.OnFormClosing(e)
             If e.Cancel Then
                 UnloadingByCode = False
@@ -69,7 +82,7 @@ Namespace VBLibrary
         End Sub
 
         Protected Overrides Sub OnFormClosed(ByVal e As FormClosedEventArgs)
-            RemoveLoaded()
+            If Not mHiddenModal OrElse UnloadingByCode Then RemoveLoaded()
             MyBase.OnFormClosed(e)
         End Sub
 
