@@ -96,6 +96,8 @@ Namespace VBLibrary
         Inherits ListBox
 
         Private mNewIndex As Integer = -1
+        ' While the list itself changes (Clear, AddItem, RemoveItem) VB6 raised no Click.
+        Private mQuiet As Integer
 
         ' VB6 Click runs when the selection changes, by the user or by code.
         Public Shadows Event Click As EventHandler
@@ -103,7 +105,7 @@ Namespace VBLibrary
 
         Protected Overrides Sub OnSelectedIndexChanged(ByVal e As EventArgs)
             MyBase.OnSelectedIndexChanged(e)
-            If VB6ControlSupport.RaisesEvents(Me) Then RaiseEvent Click(Me, e)
+            If mQuiet = 0 AndAlso VB6ControlSupport.RaisesEvents(Me) Then RaiseEvent Click(Me, e)
         End Sub
 
         Protected Overrides Sub OnDoubleClick(ByVal e As EventArgs)
@@ -186,16 +188,31 @@ Namespace VBLibrary
         End Property
 
         Public Sub AddItem(ByVal Item As Object, Optional ByVal Index As Object = Nothing)
-            mNewIndex = VB6ListSupport.Add(Me.Items, Me.Sorted, Item, Index)
+            mQuiet += 1
+            Try
+                mNewIndex = VB6ListSupport.Add(Me.Items, Me.Sorted, Item, Index)
+            Finally
+                mQuiet -= 1
+            End Try
         End Sub
 
         Public Sub RemoveItem(ByVal Index As Integer)
-            Me.Items.RemoveAt(Index)
+            mQuiet += 1
+            Try
+                Me.Items.RemoveAt(Index)
+            Finally
+                mQuiet -= 1
+            End Try
         End Sub
 
         Public Sub Clear()
-            Me.Items.Clear()
-            mNewIndex = -1
+            mQuiet += 1
+            Try
+                Me.Items.Clear()
+                mNewIndex = -1
+            Finally
+                mQuiet -= 1
+            End Try
         End Sub
 
         Public WriteOnly Property ItemDataValues() As String
@@ -300,6 +317,8 @@ Namespace VBLibrary
         Inherits CheckedListBox
 
         Private mNewIndex As Integer = -1
+        ' While the list itself changes (Clear, AddItem, RemoveItem) VB6 raised no Click.
+        Private mQuiet As Integer
         Private mPendingIndex As Integer = -1
         Private mPendingValue As Boolean
         Private mByCode As Boolean
@@ -312,7 +331,7 @@ Namespace VBLibrary
         Protected Overrides Sub OnSelectedIndexChanged(ByVal e As EventArgs)
             MyBase.OnSelectedIndexChanged(e)
             mUserCheck = False
-            If VB6ControlSupport.RaisesEvents(Me) Then RaiseEvent Click(Me, e)
+            If mQuiet = 0 AndAlso VB6ControlSupport.RaisesEvents(Me) Then RaiseEvent Click(Me, e)
         End Sub
 
         Protected Overrides Sub OnItemCheck(ByVal ice As ItemCheckEventArgs)
@@ -414,16 +433,31 @@ Namespace VBLibrary
         End Property
 
         Public Sub AddItem(ByVal Item As Object, Optional ByVal Index As Object = Nothing)
-            mNewIndex = VB6ListSupport.Add(Me.Items, Me.Sorted, Item, Index)
+            mQuiet += 1
+            Try
+                mNewIndex = VB6ListSupport.Add(Me.Items, Me.Sorted, Item, Index)
+            Finally
+                mQuiet -= 1
+            End Try
         End Sub
 
         Public Sub RemoveItem(ByVal Index As Integer)
-            Me.Items.RemoveAt(Index)
+            mQuiet += 1
+            Try
+                Me.Items.RemoveAt(Index)
+            Finally
+                mQuiet -= 1
+            End Try
         End Sub
 
         Public Sub Clear()
-            Me.Items.Clear()
-            mNewIndex = -1
+            mQuiet += 1
+            Try
+                Me.Items.Clear()
+                mNewIndex = -1
+            Finally
+                mQuiet -= 1
+            End Try
         End Sub
 
         Public WriteOnly Property ItemDataValues() As String
@@ -527,6 +561,8 @@ Namespace VBLibrary
         Inherits ComboBox
 
         Private mNewIndex As Integer = -1
+        ' While the list itself changes (Clear, AddItem, RemoveItem) VB6 raised no Click.
+        Private mQuiet As Integer
 
         ' VB6 Click runs when an item is chosen (by the user or ListIndex); Change when the user edits the text.
         Public Shadows Event Click As EventHandler
@@ -536,7 +572,7 @@ Namespace VBLibrary
 
         Protected Overrides Sub OnSelectedIndexChanged(ByVal e As EventArgs)
             MyBase.OnSelectedIndexChanged(e)
-            If VB6ControlSupport.RaisesEvents(Me) Then RaiseEvent Click(Me, e)
+            If mQuiet = 0 AndAlso VB6ControlSupport.RaisesEvents(Me) Then RaiseEvent Click(Me, e)
         End Sub
 
         Protected Overrides Sub OnTextUpdate(ByVal e As EventArgs)
@@ -625,16 +661,31 @@ Namespace VBLibrary
         End Property
 
         Public Sub AddItem(ByVal Item As Object, Optional ByVal Index As Object = Nothing)
-            mNewIndex = VB6ListSupport.Add(Me.Items, Me.Sorted, Item, Index)
+            mQuiet += 1
+            Try
+                mNewIndex = VB6ListSupport.Add(Me.Items, Me.Sorted, Item, Index)
+            Finally
+                mQuiet -= 1
+            End Try
         End Sub
 
         Public Sub RemoveItem(ByVal Index As Integer)
-            Me.Items.RemoveAt(Index)
+            mQuiet += 1
+            Try
+                Me.Items.RemoveAt(Index)
+            Finally
+                mQuiet -= 1
+            End Try
         End Sub
 
         Public Sub Clear()
-            Me.Items.Clear()
-            mNewIndex = -1
+            mQuiet += 1
+            Try
+                Me.Items.Clear()
+                mNewIndex = -1
+            Finally
+                mQuiet -= 1
+            End Try
         End Sub
 
         Public WriteOnly Property ItemDataValues() As String
