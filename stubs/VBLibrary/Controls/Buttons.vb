@@ -63,11 +63,15 @@ Namespace VBLibrary
             End Set
         End Property
 
+        ' A graphical VB6 button shows its picture above the caption.
         Private Sub ShowPicture()
             If Not Me.Enabled AndAlso mDisabledPicture IsNot Nothing Then
                 Me.Image = mDisabledPicture
             Else
                 Me.Image = mPicture
+            End If
+            If mStyle = VBRUN.ButtonConstants.vbButtonGraphical AndAlso Me.Image IsNot Nothing AndAlso Me.Text <> "" Then
+                Me.TextImageRelation = TextImageRelation.ImageAboveText
             End If
         End Sub
 
