@@ -150,21 +150,26 @@ Namespace VBLibrary
         Private Sub Wire(ByVal form As Object, ByVal arrayName As String) Implements IVB6ControlArray.Wire
             mForm = form
             mName = arrayName
+            mHandlers = New List(Of MethodInfo)
+            Dim prefix As String = mName & "_"
+            Const flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
+            For Each m As MethodInfo In mForm.GetType().GetMethods(flags)
+                If Not m.Name.StartsWith(prefix, StringComparison.OrdinalIgnoreCase) Then Continue For
+                Dim ps() As ParameterInfo = m.GetParameters()
+                If ps.Length = 0 OrElse Not (ps(0).ParameterType Is GetType(Short) OrElse ps(0).ParameterType Is GetType(Short).MakeByRefType()) Then Continue For
+                mHandlers.Add(m)
+            Next
             For Each kv As KeyValuePair(Of Integer, T) In mItems.ToList()
                 WireElement(kv.Key, kv.Value)
             Next
         End Sub
 
+        Private mHandlers As List(Of MethodInfo)
+
         Private Sub WireElement(ByVal index As Integer, ByVal element As T)
-            If element Is Nothing Then Return
-            Dim prefix As String = mName & "_"
-            Const flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.IgnoreCase
-            For Each m As MethodInfo In mForm.GetType().GetMethods(flags)
-                If Not m.Name.StartsWith(prefix, StringComparison.OrdinalIgnoreCase) Then Continue For
-                Dim ps() As ParameterInfo = m.GetParameters()
-                If ps.Length = 0 OrElse Not (ps(0).ParameterType Is GetType(Short) OrElse ps(0).ParameterType Is GetType(Short).MakeByRefType()) Then Continue For
-                Dim evName As String = m.Name.Substring(prefix.Length)
-                Dim ev As EventInfo = FindEvent(element.GetType(), evName)
+            If element Is Nothing OrElse mHandlers Is Nothing Then Return
+            For Each m As MethodInfo In mHandlers
+                Dim ev As EventInfo = FindEvent(element.GetType(), m.Name.Substring(mName.Length + 1))
                 If ev Is Nothing Then Continue For
                 Dim sink As New ArrayEventSink(mForm, m, CShort(index))
                 Dim d As [Delegate] = sink.CreateHandler(ev.EventHandlerType)
