@@ -166,7 +166,8 @@ Public Module VisualBasic6_Support
 
         Public Property HelpFile() As String = ""
 
-        ' True when the same program was already running when this one started (a pid file in the temp folder records the running one).
+        ' True when the same program was already running when this one started (a file in the temp folder records
+        ' the running one's process id and start time, so that a reused id is not taken for it).
         Public ReadOnly Property PrevInstance() As Boolean
             Get
                 If Not mPrevInstance.HasValue Then mPrevInstance = CheckPrevInstance()
@@ -179,16 +180,19 @@ Public Module VisualBasic6_Support
             Dim pidFile As String = IO.Path.Combine(IO.Path.GetTempPath(), EXEName & ".vb6app.pid")
             Try
                 If File.Exists(pidFile) Then
+                    Dim parts() As String = File.ReadAllText(pidFile).Trim().Split(" "c)
                     Dim pid As Integer
-                    If Integer.TryParse(File.ReadAllText(pidFile).Trim(), pid) AndAlso pid <> me_.Id Then
+                    Dim started As Long
+                    If parts.Length = 2 AndAlso Integer.TryParse(parts(0), pid) AndAlso Long.TryParse(parts(1), started) AndAlso pid <> me_.Id Then
                         Try
                             Dim other As Process = Process.GetProcessById(pid)
-                            If Not other.HasExited Then Return True
+                            If Not other.HasExited AndAlso other.StartTime.Ticks = started Then Return True
                         Catch ex As ArgumentException
+                        Catch ex As InvalidOperationException
                         End Try
                     End If
                 End If
-                File.WriteAllText(pidFile, me_.Id.ToString())
+                File.WriteAllText(pidFile, me_.Id.ToString() & " " & me_.StartTime.Ticks.ToString())
             Catch ex As IOException
             Catch ex As UnauthorizedAccessException
             End Try
