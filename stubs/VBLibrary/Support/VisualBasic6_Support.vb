@@ -186,7 +186,7 @@ Public Module VisualBasic6_Support
                     If parts.Length = 2 AndAlso Integer.TryParse(parts(0), pid) AndAlso Long.TryParse(parts(1), started) AndAlso pid <> me_.Id Then
                         Try
                             Dim other As Process = Process.GetProcessById(pid)
-                            If Not other.HasExited AndAlso other.StartTime.Ticks = started Then Return True
+                            If Not other.HasExited AndAlso Math.Abs(other.StartTime.Ticks - started) < TimeSpan.TicksPerSecond Then Return True
                         Catch ex As ArgumentException
                         Catch ex As InvalidOperationException
                         End Try
