@@ -8,7 +8,7 @@ Namespace HGeraXML.NS_evtTSVTermino
     End Class
 
     Public Class EvtTSVTermino
-        Public Property id As String
+        <XmlAttribute> Public Property Id As String
         Public Property ideEvento As New EvtTSVTerminoIdeEvento
         Public Property ideEmpregador As New EvtTSVTerminoIdeEmpregador
         Public Property ideTrabSemVinculo As New EvtTSVTerminoIdeTrabSemVinculo
@@ -87,7 +87,7 @@ Namespace HGeraXML.NS_evtTSVTermino
         Public Property tpInsc As String
         Public Property nrInsc As String
         Public Property codCateg As String
-        Public Property vlrRemunOE As Decimal
+        Public Property vlrRemunOE As Decimal?
     End Class
 
     Public Class EvtTSVTerminoInfoTSVTerminoVerbasRescDmDevIdeEstabLot
@@ -97,7 +97,7 @@ Namespace HGeraXML.NS_evtTSVTermino
         <XmlElement("detVerbas")> Public Property detVerbas As EvtTSVTerminoInfoTSVTerminoVerbasRescDmDevIdeEstabLotDetVerbas()
         Public Property infoAgNocivo As New EvtTSVTerminoInfoTSVTerminoVerbasRescDmDevIdeEstabLotInfoAgNocivo
         Public Property infoSimples As New EvtTSVTerminoInfoTSVTerminoVerbasRescDmDevIdeEstabLotInfoSimples
-        <XmlElement("infoSaudeColet")> Public Property infoSaudeColet As EvtTSVTerminoInfoTSVTerminoVerbasRescDmDevIdeEstabLotInfoSaudeColet()
+        <XmlArrayItem("detOper", IsNullable:=False)> Public Property infoSaudeColet As EvtTSVTerminoInfoTSVTerminoVerbasRescDmDevIdeEstabLotInfoSaudeColet()
     End Class
 
     Public Class EvtTSVTerminoInfoTSVTerminoVerbasRescDmDevIdeEstabLotDetVerbas
@@ -109,7 +109,7 @@ Namespace HGeraXML.NS_evtTSVTermino
         <XmlIgnore> Public Property fatorRubrSpecified As Boolean
         Public Property vrUnit As Decimal
         <XmlIgnore> Public Property vrUnitSpecified As Boolean
-        Public Property vrRubr As Decimal
+        Public Property vrRubr As Decimal?
     End Class
 
     Public Class EvtTSVTerminoInfoTSVTerminoVerbasRescDmDevIdeEstabLotInfoAgNocivo
@@ -123,7 +123,7 @@ Namespace HGeraXML.NS_evtTSVTermino
     Public Class EvtTSVTerminoInfoTSVTerminoVerbasRescDmDevIdeEstabLotInfoSaudeColet
         Public Property cnpjOper As String
         Public Property regANS As String
-        Public Property vrPgTit As Decimal
+        Public Property vrPgTit As Decimal?
         <XmlElement("detPlano")> Public Property detPlano As EvtTSVTerminoInfoTSVTerminoVerbasRescDmDevIdeEstabLotInfoSaudeColetDetPlano()
     End Class
 
@@ -140,7 +140,7 @@ Namespace HGeraXML.NS_evtTSVTermino
                 _dtNascto = DataXML(value)
             End Set
         End Property
-        Public Property vlrPgDep As Decimal
+        Public Property vlrPgDep As Decimal?
     End Class
 
 End Namespace
