@@ -49,37 +49,37 @@ Namespace VBLibrary
         ' VB6 geometry in twips; Move(left, top, width, height) sets them together.
         Public Shadows Property Left() As Integer
             Get
-                Return VB6FormScale.ToTwips(MyBase.Left)
+                Return VB6Twips.ToTwips(MyBase.Left)
             End Get
             Set(ByVal value As Integer)
-                MyBase.Left = VB6FormScale.ToPixels(value)
+                MyBase.Left = VB6Twips.ToPixels(value)
             End Set
         End Property
 
         Public Shadows Property Top() As Integer
             Get
-                Return VB6FormScale.ToTwips(MyBase.Top)
+                Return VB6Twips.ToTwips(MyBase.Top)
             End Get
             Set(ByVal value As Integer)
-                MyBase.Top = VB6FormScale.ToPixels(value)
+                MyBase.Top = VB6Twips.ToPixels(value)
             End Set
         End Property
 
         Public Shadows Property Width() As Integer
             Get
-                Return VB6FormScale.ToTwips(MyBase.Width)
+                Return VB6Twips.ToTwips(MyBase.Width)
             End Get
             Set(ByVal value As Integer)
-                MyBase.Width = VB6FormScale.ToPixels(value)
+                MyBase.Width = VB6Twips.ToPixels(value)
             End Set
         End Property
 
         Public Shadows Property Height() As Integer
             Get
-                Return VB6FormScale.ToTwips(MyBase.Height)
+                Return VB6Twips.ToTwips(MyBase.Height)
             End Get
             Set(ByVal value As Integer)
-                MyBase.Height = VB6FormScale.ToPixels(value)
+                MyBase.Height = VB6Twips.ToPixels(value)
             End Set
         End Property
 
@@ -187,37 +187,37 @@ Namespace VBLibrary
         ' VB6 geometry in twips; Move(left, top, width, height) sets them together.
         Public Shadows Property Left() As Integer
             Get
-                Return VB6FormScale.ToTwips(MyBase.Left)
+                Return VB6Twips.ToTwips(MyBase.Left)
             End Get
             Set(ByVal value As Integer)
-                MyBase.Left = VB6FormScale.ToPixels(value)
+                MyBase.Left = VB6Twips.ToPixels(value)
             End Set
         End Property
 
         Public Shadows Property Top() As Integer
             Get
-                Return VB6FormScale.ToTwips(MyBase.Top)
+                Return VB6Twips.ToTwips(MyBase.Top)
             End Get
             Set(ByVal value As Integer)
-                MyBase.Top = VB6FormScale.ToPixels(value)
+                MyBase.Top = VB6Twips.ToPixels(value)
             End Set
         End Property
 
         Public Shadows Property Width() As Integer
             Get
-                Return VB6FormScale.ToTwips(MyBase.Width)
+                Return VB6Twips.ToTwips(MyBase.Width)
             End Get
             Set(ByVal value As Integer)
-                MyBase.Width = VB6FormScale.ToPixels(value)
+                MyBase.Width = VB6Twips.ToPixels(value)
             End Set
         End Property
 
         Public Shadows Property Height() As Integer
             Get
-                Return VB6FormScale.ToTwips(MyBase.Height)
+                Return VB6Twips.ToTwips(MyBase.Height)
             End Get
             Set(ByVal value As Integer)
-                MyBase.Height = VB6FormScale.ToPixels(value)
+                MyBase.Height = VB6Twips.ToPixels(value)
             End Set
         End Property
 

@@ -33,13 +33,7 @@ Namespace VBLibrary
             End Get
             Set(ByVal value As VBRUN.AlignConstants)
                 mAlign = value
-                Select Case CInt(value)
-                    Case 1 : Me.Dock = DockStyle.Top
-                    Case 2 : Me.Dock = DockStyle.Bottom
-                    Case 3 : Me.Dock = DockStyle.Left
-                    Case 4 : Me.Dock = DockStyle.Right
-                    Case Else : Me.Dock = DockStyle.None
-                End Select
+                Me.Dock = VB6UserControl.AlignToDock(value)
             End Set
         End Property
 
@@ -53,7 +47,7 @@ Namespace VBLibrary
                     Case VBRUN.ScaleModeConstants.vbPixels : Return Me.ClientSize.Width
                     Case VBRUN.ScaleModeConstants.vbUser : If mScaleWidth <> 0 Then Return mScaleWidth
                 End Select
-                Return VB6FormScale.ToTwips(Me.ClientSize.Width)
+                Return VB6Twips.ToTwips(Me.ClientSize.Width)
             End Get
             Set(ByVal value As Single)
                 mScaleWidth = value
@@ -67,7 +61,7 @@ Namespace VBLibrary
                     Case VBRUN.ScaleModeConstants.vbPixels : Return Me.ClientSize.Height
                     Case VBRUN.ScaleModeConstants.vbUser : If mScaleHeight <> 0 Then Return mScaleHeight
                 End Select
-                Return VB6FormScale.ToTwips(Me.ClientSize.Height)
+                Return VB6Twips.ToTwips(Me.ClientSize.Height)
             End Get
             Set(ByVal value As Single)
                 mScaleHeight = value
@@ -92,37 +86,37 @@ Namespace VBLibrary
         ' VB6 geometry in twips; Move(left, top, width, height) sets them together.
         Public Shadows Property Left() As Integer
             Get
-                Return VB6FormScale.ToTwips(MyBase.Left)
+                Return VB6Twips.ToTwips(MyBase.Left)
             End Get
             Set(ByVal value As Integer)
-                MyBase.Left = VB6FormScale.ToPixels(value)
+                MyBase.Left = VB6Twips.ToPixels(value)
             End Set
         End Property
 
         Public Shadows Property Top() As Integer
             Get
-                Return VB6FormScale.ToTwips(MyBase.Top)
+                Return VB6Twips.ToTwips(MyBase.Top)
             End Get
             Set(ByVal value As Integer)
-                MyBase.Top = VB6FormScale.ToPixels(value)
+                MyBase.Top = VB6Twips.ToPixels(value)
             End Set
         End Property
 
         Public Shadows Property Width() As Integer
             Get
-                Return VB6FormScale.ToTwips(MyBase.Width)
+                Return VB6Twips.ToTwips(MyBase.Width)
             End Get
             Set(ByVal value As Integer)
-                MyBase.Width = VB6FormScale.ToPixels(value)
+                MyBase.Width = VB6Twips.ToPixels(value)
             End Set
         End Property
 
         Public Shadows Property Height() As Integer
             Get
-                Return VB6FormScale.ToTwips(MyBase.Height)
+                Return VB6Twips.ToTwips(MyBase.Height)
             End Get
             Set(ByVal value As Integer)
-                MyBase.Height = VB6FormScale.ToPixels(value)
+                MyBase.Height = VB6Twips.ToPixels(value)
             End Set
         End Property
 

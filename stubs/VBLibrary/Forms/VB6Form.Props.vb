@@ -128,57 +128,57 @@ Namespace VBLibrary
         Public Shadows Property Left(Optional ByVal s As Object = Nothing, Optional ByVal n As Object = Nothing) As Object
             Get
                 If s IsNot Nothing OrElse n IsNot Nothing Then Return Strings.Left(CStr(s), CInt(n))
-                Return VB6FormScale.ToTwips(MyBase.Left)
+                Return VB6Twips.ToTwips(MyBase.Left)
             End Get
             Set(ByVal value As Object)
-                MyBase.Left = VB6FormScale.ToPixels(CDbl(value))
+                MyBase.Left = VB6Twips.ToPixels(CDbl(value))
             End Set
         End Property
 
         Public Shadows ReadOnly Property Right(Optional ByVal s As Object = Nothing, Optional ByVal n As Object = Nothing) As Object
             Get
                 If s IsNot Nothing OrElse n IsNot Nothing Then Return Strings.Right(CStr(s), CInt(n))
-                Return VB6FormScale.ToTwips(MyBase.Right)
+                Return VB6Twips.ToTwips(MyBase.Right)
             End Get
         End Property
 
         Public Shadows Property Top() As Integer
             Get
-                Return VB6FormScale.ToTwips(MyBase.Top)
+                Return VB6Twips.ToTwips(MyBase.Top)
             End Get
             Set(ByVal value As Integer)
-                MyBase.Top = VB6FormScale.ToPixels(value)
+                MyBase.Top = VB6Twips.ToPixels(value)
             End Set
         End Property
 
         Public Shadows Property Width() As Integer
             Get
-                Return VB6FormScale.ToTwips(MyBase.Width)
+                Return VB6Twips.ToTwips(MyBase.Width)
             End Get
             Set(ByVal value As Integer)
-                MyBase.Width = VB6FormScale.ToPixels(value)
+                MyBase.Width = VB6Twips.ToPixels(value)
             End Set
         End Property
 
         Public Shadows Property Height() As Integer
             Get
-                Return VB6FormScale.ToTwips(MyBase.Height)
+                Return VB6Twips.ToTwips(MyBase.Height)
             End Get
             Set(ByVal value As Integer)
-                MyBase.Height = VB6FormScale.ToPixels(value)
+                MyBase.Height = VB6Twips.ToPixels(value)
             End Set
         End Property
 
         ' Inner size in twips (the default ScaleMode); an MDI form's is the area its children use.
         Public ReadOnly Property ScaleWidth() As Integer
             Get
-                Return VB6FormScale.ToTwips(InnerArea().Width)
+                Return VB6Twips.ToTwips(InnerArea().Width)
             End Get
         End Property
 
         Public ReadOnly Property ScaleHeight() As Integer
             Get
-                Return VB6FormScale.ToTwips(InnerArea().Height)
+                Return VB6Twips.ToTwips(InnerArea().Height)
             End Get
         End Property
 
@@ -222,8 +222,8 @@ Namespace VBLibrary
         ' VB6 Line (x1, y1)-(x2, y2), color in twips; the lines stay drawn (AutoRedraw).
         Public Sub Line(ByVal Options As VBRUN.GraphicsOptions, ByVal X1 As Single, ByVal Y1 As Single, ByVal X2 As Single, ByVal Y2 As Single, Optional ByVal Color As Integer = -1)
             Dim c As Color = If(Color = -1, Me.ForeColor, ColorTranslator.FromOle(Color))
-            Dim p1 As New Point(VB6FormScale.ToPixels(X1), VB6FormScale.ToPixels(Y1))
-            Dim p2 As New Point(VB6FormScale.ToPixels(X2), VB6FormScale.ToPixels(Y2))
+            Dim p1 As New Point(VB6Twips.ToPixels(X1), VB6Twips.ToPixels(Y1))
+            Dim p2 As New Point(VB6Twips.ToPixels(X2), VB6Twips.ToPixels(Y2))
             If Options = VBRUN.GraphicsOptions.None Then
                 mLines.Add(Tuple.Create(p1, p2, c))
             Else
@@ -244,19 +244,6 @@ Namespace VBLibrary
             Next
         End Sub
 
-    End Class
-
-    ' Twips and pixels: 15 twips to a pixel at 96 dots per inch.
-    Friend NotInheritable Class VB6FormScale
-        Public Const TwipsPerPixel As Integer = 15
-
-        Public Shared Function ToPixels(ByVal twips As Double) As Integer
-            Return CInt(Math.Round(twips / TwipsPerPixel))
-        End Function
-
-        Public Shared Function ToTwips(ByVal pixels As Integer) As Integer
-            Return pixels * TwipsPerPixel
-        End Function
     End Class
 
     ' VB6 MousePointer values as Windows Forms cursors.
@@ -289,10 +276,10 @@ Namespace VBLibrary
     Friend NotInheritable Class VB6ControlSupport
         Public Shared Sub Move(ByVal c As Control, ByVal left As Single, ByVal top As Object, ByVal width As Object, ByVal height As Object)
             Dim b As Rectangle = c.Bounds
-            b.X = VB6FormScale.ToPixels(left)
-            If IsGiven(top) Then b.Y = VB6FormScale.ToPixels(CDbl(top))
-            If IsGiven(width) Then b.Width = VB6FormScale.ToPixels(CDbl(width))
-            If IsGiven(height) Then b.Height = VB6FormScale.ToPixels(CDbl(height))
+            b.X = VB6Twips.ToPixels(left)
+            If IsGiven(top) Then b.Y = VB6Twips.ToPixels(CDbl(top))
+            If IsGiven(width) Then b.Width = VB6Twips.ToPixels(CDbl(width))
+            If IsGiven(height) Then b.Height = VB6Twips.ToPixels(CDbl(height))
             c.Bounds = b
         End Sub
 

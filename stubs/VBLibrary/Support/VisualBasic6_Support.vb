@@ -218,25 +218,25 @@ Public Module VisualBasic6_Support
 
         Public ReadOnly Property TwipsPerPixelX() As Integer
             Get
-                Return VB6FormScale.TwipsPerPixel
+                Return VB6Twips.PerPixel
             End Get
         End Property
 
         Public ReadOnly Property TwipsPerPixelY() As Integer
             Get
-                Return VB6FormScale.TwipsPerPixel
+                Return VB6Twips.PerPixel
             End Get
         End Property
 
         Public ReadOnly Property Width() As Integer
             Get
-                Return VB6FormScale.ToTwips(Screen.PrimaryScreen.Bounds.Width)
+                Return VB6Twips.ToTwips(Screen.PrimaryScreen.Bounds.Width)
             End Get
         End Property
 
         Public ReadOnly Property Height() As Integer
             Get
-                Return VB6FormScale.ToTwips(Screen.PrimaryScreen.Bounds.Height)
+                Return VB6Twips.ToTwips(Screen.PrimaryScreen.Bounds.Height)
             End Get
         End Property
 
