@@ -22,6 +22,7 @@ Namespace VBLibrary
             Dim isModal As Boolean = Modal IsNot Nothing AndAlso Not TypeOf Modal Is Reflection.Missing AndAlso CInt(Modal) <> 0
             Dim owner As IWin32Window = TryCast(OwnerForm, IWin32Window)
             mUnloaded = False
+            mHiddenModal = False
             If isModal Then
                 If Me.Visible Then Me.Visible = False
                 If owner Is Nothing Then owner = Form.ActiveForm
