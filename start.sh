@@ -19,7 +19,7 @@ if [ ! -f "$exe" ] || [ -n "$(find "$part" lib stubs Directory.Build.props -newe
     dotnet build "$proj" -nologo -v q -clp:ErrorsOnly || exit 1
 fi
 [ -f "$exe" ] || { echo "$name does not build to a program yet ($exe is missing)"; exit 1; }
-export MONO_IOMAP=all
+export MONO_IOMAP=all LANG=pt_BR.UTF-8 LC_ALL=pt_BR.UTF-8  # the code expects Brazilian dates and numbers
 export PATH="$root/stubs/vbnc:$PATH"
 cd "$(dirname "$exe")"
 exec mono "$name.exe" "$@"

@@ -5,7 +5,7 @@
 set -u
 cd "$(dirname "$0")"
 root=$PWD
-export MONO_IOMAP=all
+export MONO_IOMAP=all LANG=pt_BR.UTF-8 LC_ALL=pt_BR.UTF-8  # the code expects Brazilian dates and numbers
 export PATH="$root/stubs/vbnc:$PATH"
 
 if ! dotnet build Enterprise.sln -nologo -v q -clp:ErrorsOnly; then

@@ -41,6 +41,7 @@ Namespace VBLibrary
                 Return CShort(If(p Is Nothing, 0, Math.Max(0, mPages.IndexOf(p))))
             End Get
             Set(ByVal value As Short)
+                If value = 0 AndAlso mPages.Count = 0 Then Return ' a designer sets tab 0 before it adds the pages
                 Dim p As TabPage = Page(value)
                 If TabPages.Contains(p) Then SelectedTab = p
             End Set
