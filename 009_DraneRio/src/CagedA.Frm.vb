@@ -120,6 +120,7 @@ Rot_Erro:
         RegA.cgaTotRegB = Format6(vr_TpB_Tot, "00000")
         RegA.cgaTotRegC = Format6(vr_TpC_Tot, "00000")
 
+        sAjustaRegFixo(RegA)
         RegAtx = RegA.cgaTpReg & RegA.cgaTpLayout & RegA.cgaFiller0 & RegA.cgaMeio
         RegAtx = RegAtx & RegA.cgaMes & RegA.cgaAno & RegA.cgaAltera
         RegAtx = RegAtx & RegA.cgaNumSeq & RegA.cgaTpIdent & RegA.cgaIdentif
@@ -176,6 +177,7 @@ Rot_Erro:
 
         RegB.cgb1Dia = Format6(vrTot1Dia, "00000")
 
+        sAjustaRegFixo(RegB)
         RegBtx = RegB.cgbTpReg & RegB.cgbTpIdent
         RegBtx = RegBtx & RegB.cgbIdentif & RegB.cgbNumSeq
         RegBtx = RegBtx & RegB.cgb1aDecla & RegB.cgbAlteracao & RegB.cgbCEP & RegB.cgbFiller0

@@ -666,6 +666,7 @@ GeraRegistro: 'Essa rotulo foi criado para organizar os desvios pela pilha(stack
 
         ' This concatenation order is the record layout. Moving or resizing a piece shifts every
         ' later column.
+        sAjustaRegFixo(RegC)
         RegCTx = RegC.cgcTpReg & RegC.cgcTpIdent
         RegCTx = RegCTx + RegC.cgcIdentif & RegC.cgcNumSeq
         RegCTx = RegCTx & RegC.cgcPisPasep

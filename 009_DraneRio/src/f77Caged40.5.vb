@@ -77,6 +77,7 @@ fGetCodRAIS_error:
 		'Item 2 da Carta SPPE_DES_DES N.02/08
 		RegA.cgaTotRegC = VB6Methods.Format6(vr_TpC_Tot, "00000")
 
+		sAjustaRegFixo(RegA)
 		RegAtx = RegA.cgaTpReg & RegA.cgaTpLayout
 		RegAtx = RegAtx & RegA.cgaFiller0
 		RegAtx = RegAtx & RegA.cgaMeio
@@ -147,6 +148,7 @@ fGRegSA_error:
 		RegB.cgb1Dia = VB6Methods.Format6(vrTot1Dia, "00000")
 
 		'ADMISSÕES:
+		sAjustaRegFixo(RegB)
 		RegBtx = RegB.cgbTpReg & RegB.cgbTpIdent
 		RegBtx = RegBtx & RegB.cgbIdentif
 		RegBtx = RegBtx & RegB.cgbNumSeq

@@ -875,6 +875,7 @@ __ProxUsu:
 
         ' The order of this concatenation is the fixed-width layout of the line, so fields must
         ' not be reordered or resized.
+        sAjustaRegFixo(RegC)
         RegCTx = RegC.cgcTpReg & _
             RegC.cgcTpIdent & _
             RegC.cgcIdentif & _
