@@ -371,6 +371,7 @@ TrataErro:
 		
 		' The order of concatenation defines the record layout. Changing it moves every later
 		' field.
+		sAjustaRegFixo(Reg00)
 		Reg00Tx = Reg00.grr00TpReg & Reg00.grr00Fill1 & Reg00.grr00TpRemessa & Reg00.grr00TpResp
         Reg00Tx = Reg00Tx & Reg00.grr00NrResp & Reg00.grr00EmpResp & Reg00.grr00Contato
         Reg00Tx = Reg00Tx & Reg00.grr00Lograd & Reg00.grr00Bairro & Reg00.grr00CdCep

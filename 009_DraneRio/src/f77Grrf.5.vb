@@ -336,6 +336,7 @@ Partial Friend Class f77Grrf
 422:    Reg40.grr40Fill2 = Space(39)
 424:    Reg40.grr40FinalLin = "*"
 
+sAjustaRegFixo(Reg40)
 426:    Reg40Tx = Reg40.grr40TpReg & Reg40.grr40TpInscr & Reg40.grr40NrInscr
 428:    Reg40Tx = Reg40Tx & Reg40.grr40TpInscrTom & Reg40.grr40NrInscrTom & Reg40.grr40NrFun
 430:    Reg40Tx = Reg40Tx & Reg40.grr40DtAdm & Reg40.grr40CatTrab & Reg40.grr40NoFun

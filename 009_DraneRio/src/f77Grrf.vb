@@ -96,6 +96,7 @@ Partial Friend Class f77Grrf
 		
 		'*************** Escreve reg42 ****************
 		
+		sAjustaRegFixo(Reg42)
 		Reg42Tx = Reg42.grr42TpReg & Reg42.grr42TpInscr & Reg42.grr42NrInscr & Reg42.grr42TpInscrTom & Reg42.grr42NrInscrTom & Reg42.grr42NrFun & Reg42.grr42DtAdm & Reg42.grr42CatTrab & Reg42.grr42DenCred1
 		' Concatenation order is the record layout: 2+1+14+1+14+11+8+2 = 53 characters, then seven
 		' name/amount pairs of 15+15 = 210, then 96 filler and the "*" marker, giving 360
@@ -263,6 +264,7 @@ Trata_Erro:
             Return 0
         End If
 
+        sAjustaRegFixo(Reg10)
         Reg10Tx = Reg10.grr10TpReg + Reg10.grr10TpInscr + Reg10.grr10NrInscr + Reg10.grr10Fill1 + Reg10.grr10NoEmp + Reg10.grr10Lograd + Reg10.grr10Bairro + Reg10.grr10CdCep + Reg10.grr10Cidade + Reg10.grr10UF + Reg10.grr10Telef + Reg10.grr10AtvEc + Reg10.grr10Simples + Reg10.grr10FPAS + Reg10.grr10Fill2 + Reg10.grr10FinalLin
 
         With oGrrf
@@ -312,6 +314,7 @@ sTrata_Erro:
         Reg90.grr90FinalLin = "*"
         '*************** Escreve reg90 ****************
 
+        sAjustaRegFixo(Reg90)
         Reg90Tx = Reg90.grr90TpReg & Reg90.grr90MarcaFin & Reg90.grr90Fill2 & Reg90.grr90FinalLin
 
         With oGrrf

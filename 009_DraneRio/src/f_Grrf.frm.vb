@@ -105,6 +105,7 @@ Partial Friend Class f77Grrf
 		' The order of concatenation is the record layout. With every field at its width, the
 		' record is 360 characters, including the 53-space filler and the closing "*". Reordering
 		' or resizing any field shifts every field after it.
+		sAjustaRegFixo(Reg41)
 		Reg41Tx = Reg41.grr41TpReg & Reg41.grr41TpInscr & Reg41.grr41NrInscr
 		Reg41Tx = Reg41Tx & Reg41.grr41TpInscrTom & Reg41.grr41NrInscrTom & Reg41.grr41NrFun
 		Reg41Tx = Reg41Tx & Reg41.grr41DtAdm & Reg41.grr41CatTrab & Reg41.grr41DSaldoSalario
