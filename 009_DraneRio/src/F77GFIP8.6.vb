@@ -92,6 +92,7 @@ Partial Friend Class f77Gfip8
 		
 		' The order of these fields is the fixed-width layout, so each part must already have its
 		' full width.
+		sAjustaRegFixo(Reg32)
 		Reg32Tx = Reg32.sfp32TpReg & Reg32.sfp32TpInscr & Reg32.sfp32NrInscr
 		Reg32Tx = Reg32Tx & Reg32.sfp32TpInscrTom & Reg32.sfp32NrInscrTom
 		Reg32Tx = Reg32Tx & Reg32.sfp32NrFun & Reg32.sfp32DtAdm
@@ -159,6 +160,7 @@ trata_erro:
 		Reg90.sfp90MarcaFin = String6(51, "9")
 		Reg90.sfp90Fill2 = Space(306)
 		Reg90.sfp90FinalLin = "*"
+		sAjustaRegFixo(Reg90)
 		Reg90Tx = Reg90.sfp90TpReg & Reg90.sfp90MarcaFin & Reg90.sfp90Fill2
 		Reg90Tx = Reg90Tx & Reg90.sfp90FinalLin
 		With oSefip

@@ -125,6 +125,7 @@ Partial Friend Class f77Gfip8
 		Reg14.sfp14Fill2 = VB.Space(103)
 		Reg14.sfp14FinalLin = "*"
 		
+		sAjustaRegFixo(Reg14)
 		Reg14Tx = Reg14.sfp14TpReg & Reg14.sfp14TpInscr & Reg14.sfp14NrInscr
 		Reg14Tx = Reg14Tx & Reg14.sfp14Fill1 & Reg14.sfp14NrFun & Reg14.sfp14DtAdm
 		Reg14Tx = Reg14Tx & Reg14.sfp14CatTrab

@@ -355,6 +355,7 @@ Partial Friend Class f77Gfip8
 
         ' The order of concatenation is the record layout. Moving a field or changing a width
         ' shifts every later field and breaks the 250-character split.
+        sAjustaRegFixo(Reg30)
         Reg30Tx = Reg30.sfp30TpReg & Reg30.sfp30TpInscr & Reg30.sfp30NrInscr
         Reg30Tx = Reg30Tx & Reg30.sfp30TpInscrTom & Reg30.sfp30NrInscrTom & Reg30.sfp30NrFun
         Reg30Tx = Reg30Tx & Reg30.sfp30DtAdm & Reg30.sfp30CatTrab & Reg30.sfp30NoFun

@@ -381,6 +381,7 @@ TrataErro:
 
         ' The concatenation order fixes each field's position in the header record. Moving a field
         ' shifts every field after it.
+        sAjustaRegFixo(Reg10)
         Reg10Tx = Reg10.sfp10TpReg & Reg10.sfp10TpInscr & Reg10.sfp10NrInscr
         Reg10Tx = Reg10Tx & Reg10.sfp10Fill1 & Reg10.sfp10NoEmp & Reg10.sfp10Lograd
         Reg10Tx = Reg10Tx & Reg10.sfp10Bairro & Reg10.sfp10CdCep & Reg10.sfp10Cidade

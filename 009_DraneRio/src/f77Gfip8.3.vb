@@ -28,6 +28,7 @@ Partial Friend Class f77Gfip8
 		Reg12.sfp12Ded13LicMat = Left(Format6(TtSalMat13, "0000000000000.00"), 13) & Right(Format6(TtSalMat13, "0000000000000.00"), 2)
 		' Reg12 must already be filled by fGeraReg12I. Only the compensation and maternity
 		' 13th-salary fields are set here.
+		sAjustaRegFixo(Reg12)
 		Reg12Tx = Reg12.sfp12TpReg & Reg12.sfp12TpInscr & Reg12.sfp12NrInscr
 		Reg12Tx = Reg12Tx & Reg12.sfp12Fill1 & Reg12.sfp12Ded13LicMat & Reg12.sfp12RecEvento
 		Reg12Tx = Reg12Tx & Reg12.sfp12IdOrigemRec & Reg12.sfp12ComProdRurPF & Reg12.sfp12ComProdRurPJ
@@ -280,6 +281,7 @@ Trata_Erro:
 		Reg13.sfp13Fill2 = Space(94) ''<37>
 		Reg13.sfp13FinalLin = "*" ''<38>
 		
+		sAjustaRegFixo(Reg13)
 		Reg13Tx = Reg13.sfp13TpReg & Reg13.sfp13TpInscr & Reg13.sfp13NrInscr
 		Reg13Tx = Reg13Tx & Reg13.sfp13Fill1 & Reg13.sfp13NrFun & Reg13.sfp13DtAdm
 		Reg13Tx = Reg13Tx & Reg13.sfp13CatTrab

@@ -26,6 +26,7 @@ Partial Friend Class f77Gfip8
 
         ' The concatenation order fixes each field's position in the fixed-width line, so
         ' reordering shifts every later field.
+        sAjustaRegFixo(Reg20)
         Reg20Tx = Reg20.sfp20TpReg & Reg20.sfp20TpInscr & Reg20.sfp20NrInscr
         Reg20Tx = Reg20Tx & Reg20.sfp20TpInscrTom & Reg20.sfp20NrInscrTom & Reg20.sfp20Fill1
         Reg20Tx = Reg20Tx & Reg20.sfp20NoEmpTom & Reg20.sfp20Lograd & Reg20.sfp20Bairro
@@ -95,6 +96,7 @@ Trata_Erro:
                     Exit Function
                 End If
 
+                sAjustaRegFixo(Reg21)
                 Reg21Tx = Reg21.sfp21TpReg & Reg21.sfp21TpInscr & Reg21.sfp21NrInscr
                 Reg21Tx = Reg21Tx & Reg21.sfp21TpInscrTom & Reg21.sfp21NrInscrTom
                 Reg21Tx = Reg21Tx & Reg21.sfp21Fill1

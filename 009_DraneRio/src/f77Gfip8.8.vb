@@ -338,6 +338,7 @@ TrataErro:
 		
 		' The concatenation order is the record layout. ModParcel sits between IdRecFgts and
 		' DtRecFgts, unlike the assignment order above.
+		sAjustaRegFixo(Reg00)
 		Reg00Tx = Reg00.sfp00TpReg & Reg00.sfp00Fill1 & Reg00.sfp00TpRemessa & Reg00.sfp00TpResp
 		Reg00Tx = Reg00Tx & Reg00.sfp00NrResp & Reg00.sfp00EmpResp & Reg00.sfp00Contato
 		Reg00Tx = Reg00Tx & Reg00.sfp00Lograd & Reg00.sfp00Bairro & Reg00.sfp00CdCep
