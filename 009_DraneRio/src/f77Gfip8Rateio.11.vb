@@ -121,6 +121,7 @@ Partial Class f77Gfip8Rateio
         ' The order of concatenation is the file layout. Parte1 takes the first 250 characters and
         ' Parte2 the next 110. The padded widths above add up to 359 plus the inscription type,
         ' e.g. one character gives 360.
+        sAjustaRegFixo(Reg14)
         Reg14Tx = Reg14.sfp14TpReg & Reg14.sfp14TpInscr & Reg14.sfp14NrInscr
         Reg14Tx = Reg14Tx & Reg14.sfp14Fill1 & Reg14.sfp14NrFun & Reg14.sfp14DtAdm
         Reg14Tx = Reg14Tx & Reg14.sfp14CatTrab

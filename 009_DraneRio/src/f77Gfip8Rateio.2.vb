@@ -46,6 +46,7 @@ Partial Friend Class f77Gfip8Rateio
 			End Select
 		End If
 		
+		sAjustaRegFixo(Reg10)
 		Reg10Tx = Reg10.sfp10TpReg & Reg10.sfp10TpInscr & Reg10.sfp10NrInscr
 		Reg10Tx = Reg10Tx & Reg10.sfp10Fill1 & Reg10.sfp10NoEmp & Reg10.sfp10Lograd
 		Reg10Tx = Reg10Tx & Reg10.sfp10Bairro & Reg10.sfp10CdCep & Reg10.sfp10Cidade
@@ -136,6 +137,7 @@ ErrorHandler:
 		
 		Reg12.sfp12Ded13LicMat = Strings.Left(Format6(TtSalMat13, "0000000000000.00", 0, 0), 13) & Strings.Right(Format6(TtSalMat13, "0000000000000.00", 0, 0), 2)
 		
+		sAjustaRegFixo(Reg12)
 		Reg12Tx = Reg12.sfp12TpReg & Reg12.sfp12TpInscr & Reg12.sfp12NrInscr
 		Reg12Tx = Reg12Tx & Reg12.sfp12Fill1 & Reg12.sfp12Ded13LicMat & Reg12.sfp12RecEvento
 		Reg12Tx = Reg12Tx & Reg12.sfp12IdOrigemRec & Reg12.sfp12ComProdRurPF & Reg12.sfp12ComProdRurPJ

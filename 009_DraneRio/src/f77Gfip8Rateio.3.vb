@@ -99,6 +99,7 @@ Partial Friend Class f77Gfip8Rateio
 		Reg13.sfp13Fill2 = Space(94)
 		Reg13.sfp13FinalLin = "*"
 		
+		sAjustaRegFixo(Reg13)
 		Reg13Tx = Reg13.sfp13TpReg & Reg13.sfp13TpInscr & Reg13.sfp13NrInscr
 		Reg13Tx = Reg13Tx & Reg13.sfp13Fill1 & Reg13.sfp13NrFun & Reg13.sfp13DtAdm
 		Reg13Tx = Reg13Tx & Reg13.sfp13CatTrab
@@ -183,6 +184,7 @@ Trata_Erro:
 			Reg20.sfp20SalFam = VB.Left(VB6Methods.Format6(TtSalFam, "0000000000000.00", 0, 0), 13) & VB.Right(VB6Methods.Format6(TtSalFam, "0000000000000.00", 0, 0), 2)
 		End If
 		
+		sAjustaRegFixo(Reg20)
 		Reg20Tx = Reg20.sfp20TpReg & Reg20.sfp20TpInscr & Reg20.sfp20NrInscr
 		Reg20Tx = Reg20Tx & Reg20.sfp20TpInscrTom & Reg20.sfp20NrInscrTom & Reg20.sfp20Fill1
 		Reg20Tx = Reg20Tx & Reg20.sfp20NoEmpTom & Reg20.sfp20Lograd & Reg20.sfp20Bairro
@@ -259,6 +261,7 @@ Trata_Erro:
 					Exit Function
 				End If
 				
+				sAjustaRegFixo(Reg21)
 				Reg21Tx = Reg21.sfp21TpReg & Reg21.sfp21TpInscr & Reg21.sfp21NrInscr
 				Reg21Tx = Reg21Tx & Reg21.sfp21TpInscrTom & Reg21.sfp21NrInscrTom
 				Reg21Tx = Reg21Tx & Reg21.sfp21Fill1

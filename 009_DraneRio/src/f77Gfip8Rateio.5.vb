@@ -106,6 +106,7 @@ Partial Class f77Gfip8Rateio
                 IdAfastAcidSM = True
         End Select
 
+        sAjustaRegFixo(Reg32)
         Reg32Tx = Reg32.sfp32TpReg & Reg32.sfp32TpInscr & Reg32.sfp32NrInscr
         Reg32Tx = Reg32Tx & Reg32.sfp32TpInscrTom & Reg32.sfp32NrInscrTom
         Reg32Tx = Reg32Tx & Reg32.sfp32NrFun & Reg32.sfp32DtAdm
@@ -179,6 +180,7 @@ EndTrataErro:
         Reg90.sfp90Fill2 = Space(306)
         Reg90.sfp90FinalLin = "*"
 
+        sAjustaRegFixo(Reg90)
         Reg90Tx = Reg90.sfp90TpReg & Reg90.sfp90MarcaFin & Reg90.sfp90Fill2
         Reg90Tx = Reg90Tx & Reg90.sfp90FinalLin
 

@@ -265,6 +265,7 @@ RotErro:
 		Reg00.sfp00Fill2 = Space(18)
 		Reg00.sfp00FinalLin = String6(1, "*")
 		
+		sAjustaRegFixo(Reg00)
 		Reg00Tx = Reg00.sfp00TpReg & Reg00.sfp00Fill1 & Reg00.sfp00TpRemessa & Reg00.sfp00TpResp
 		Reg00Tx = Reg00Tx & Reg00.sfp00NrResp & Reg00.sfp00EmpResp & Reg00.sfp00Contato
 		Reg00Tx = Reg00Tx & Reg00.sfp00Lograd & Reg00.sfp00Bairro & Reg00.sfp00CdCep

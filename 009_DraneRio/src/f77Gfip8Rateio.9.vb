@@ -535,6 +535,7 @@ Partial Friend Class f77Gfip8Rateio
 
         'Grava o TXT
         'Linha 1
+        sAjustaRegFixo(Reg30)
         Reg30Tx = Reg30.sfp30TpReg & Reg30.sfp30TpInscr & Reg30.sfp30NrInscr
 
         'Linha 2
