@@ -50,8 +50,9 @@ Partial Friend Class f77Gfip8
 			Exit Sub
 		End If
 
-		'Folhas da competência
+		'Folhas da competência marcadas na lista (coluna 2; 3 e 4 para o 13º salário)
 		If Not fFolhasCarregadas Then sBuscaFolhas()
+		sSelFolhas()
 		If VB6ArrayMethods.UBound6(vtCodFolha, 1) < 1 Then
 			iRet = oErr.CR_Msg(267, 16, "Crítica")
 			SSTab1.Tab = 2
@@ -264,6 +265,68 @@ TrataErro:
 				Resume Next
 		End Select
 		Resume Saida
+	End Sub
+
+	''' <summary>
+	''' Reads the payrolls marked on the Folhas tab (grCot: code "01.01", marks in columns 2, 3 and 4,
+	''' validity in 5 and 6, characteristic in 7) into the arrays the builders filter by: column 2
+	''' gives the competence's payrolls (vtCodFolha...), 3 the 13th salary (vtCodFolha13...) and 4 the
+	''' complementary 13th (vtCodFolhaCp13...). Each set starts at index 1; index 0 stays empty.
+	''' </summary>
+	Private Sub sSelFolhas()
+		Dim iLin As Short
+		Dim iMarca As Short
+		Dim iQtd As Short
+		Dim sCodFolha As String
+		Dim sIni As String
+		Dim sFim As String
+		Dim iTpFol As Short
+		Dim iCarac As Short
+
+		For iMarca = 2 To 4
+			iQtd = 0
+			Select Case iMarca
+				Case 2
+					ReDim vtCodFolha(0) : ReDim vtCompetFolha(0) : ReDim vtDtInicVigencia(0) : ReDim vtDtFimVigencia(0) : ReDim vtTpFol(0) : ReDim vtCaracFolha(0)
+				Case 3
+					ReDim vtCodFolha13(0) : ReDim vtCompetFolha13(0) : ReDim vtDtInicVigencia13(0) : ReDim vtDtFimVigencia13(0) : ReDim vtTpFol13(0) : ReDim vtCaracFolha13(0)
+				Case 4
+					ReDim vtCodFolhaCp13(0) : ReDim vtCompetFolhaCp13(0) : ReDim vtDtInicVigenciaCp13(0) : ReDim vtDtFimVigenciaCp13(0) : ReDim vtTpFolCp13(0) : ReDim vtCaracFolhaCp13(0)
+			End Select
+			For iLin = 1 To grCot.Rows - 1
+				grCot.Row = iLin
+				grCot.Col = iMarca
+				If Trim(grCot.Text) = "X" Then
+					iQtd = iQtd + 1
+					grCot.Col = 0
+					sCodFolha = VB.Left(grCot.Text, InStr(grCot.Text, ".") - 1) & VB.Right(grCot.Text, 2)
+					grCot.Col = 5
+					sIni = grCot.Text
+					grCot.Col = 6
+					sFim = grCot.Text
+					grCot.Col = 7
+					iTpFol = CR77Lib.oModObj.CR_fGetTipoFolha(CR77Lib.P_EmpTpFolha, sCodFolha)
+					iCarac = CR77Lib.CR_fCaracFolhaNum(grCot.Text, iTpFol)
+					Select Case iMarca
+						Case 2
+							ReDim Preserve vtCodFolha(iQtd) : ReDim Preserve vtCompetFolha(iQtd) : ReDim Preserve vtDtInicVigencia(iQtd)
+							ReDim Preserve vtDtFimVigencia(iQtd) : ReDim Preserve vtTpFol(iQtd) : ReDim Preserve vtCaracFolha(iQtd)
+							vtCodFolha(iQtd) = sCodFolha : vtDtInicVigencia(iQtd) = sIni : vtDtFimVigencia(iQtd) = sFim
+							vtCompetFolha(iQtd) = Year(CDate(sIni)) * 100 + Month(CDate(sIni)) : vtTpFol(iQtd) = iTpFol : vtCaracFolha(iQtd) = iCarac
+						Case 3
+							ReDim Preserve vtCodFolha13(iQtd) : ReDim Preserve vtCompetFolha13(iQtd) : ReDim Preserve vtDtInicVigencia13(iQtd)
+							ReDim Preserve vtDtFimVigencia13(iQtd) : ReDim Preserve vtTpFol13(iQtd) : ReDim Preserve vtCaracFolha13(iQtd)
+							vtCodFolha13(iQtd) = sCodFolha : vtDtInicVigencia13(iQtd) = sIni : vtDtFimVigencia13(iQtd) = sFim
+							vtCompetFolha13(iQtd) = Year(CDate(sIni)) * 100 + Month(CDate(sIni)) : vtTpFol13(iQtd) = iTpFol : vtCaracFolha13(iQtd) = iCarac
+						Case 4
+							ReDim Preserve vtCodFolhaCp13(iQtd) : ReDim Preserve vtCompetFolhaCp13(iQtd) : ReDim Preserve vtDtInicVigenciaCp13(iQtd)
+							ReDim Preserve vtDtFimVigenciaCp13(iQtd) : ReDim Preserve vtTpFolCp13(iQtd) : ReDim Preserve vtCaracFolhaCp13(iQtd)
+							vtCodFolhaCp13(iQtd) = sCodFolha : vtDtInicVigenciaCp13(iQtd) = sIni : vtDtFimVigenciaCp13(iQtd) = sFim
+							vtCompetFolhaCp13(iQtd) = Year(CDate(sIni)) * 100 + Month(CDate(sIni)) : vtTpFolCp13(iQtd) = iTpFol : vtCaracFolhaCp13(iQtd) = iCarac
+					End Select
+				End If
+			Next iLin
+		Next iMarca
 	End Sub
 
 	''' <summary>Saves the 20/21 records of the tomador just finished (only when it is one).</summary>
