@@ -35,7 +35,7 @@ Namespace HGeraXML.NS_evtRemun
         Public Property nisTrab As String
         Public Property infoInterm As New EvtRemunIdeTrabalhadorInfoInterm
         Public Property infoMV As New EvtRemunIdeTrabalhadorInfoMV
-        Public Property infoComplem As New EvtRemunIdeTrabalhadorInfocomplem
+        Public Property infoComplem As New EvtRemunIdeTrabalhadorInfoComplem
         <XmlElement("procJudTrab")> Public Property procJudTrab As EvtRemunIdeTrabalhadorProcJudTrab()
     End Class
 
@@ -48,7 +48,7 @@ Namespace HGeraXML.NS_evtRemun
     End Class
 
     Public Class EvtRemunIdeTrabalhadorInfoInterm
-        Public Property qtdDiasInterm As Decimal
+        Public Property qtdDiasInterm As Decimal?
     End Class
 
     Public Class EvtRemunIdeTrabalhadorInfoMV
@@ -56,7 +56,7 @@ Namespace HGeraXML.NS_evtRemun
         <XmlElement("remunOutrEmpr")> Public Property remunOutrEmpr As EvtRemunIdeTrabalhadorInfoMVRemunOutrEmpr()
     End Class
 
-    Public Class EvtRemunIdeTrabalhadorInfocomplem
+    Public Class EvtRemunIdeTrabalhadorInfoComplem
         Public Property nmTrab As String
         Private _dtNascto As String
         Public Property dtNascto As String
@@ -67,7 +67,7 @@ Namespace HGeraXML.NS_evtRemun
                 _dtNascto = DataXML(value)
             End Set
         End Property
-        Public Property sucessaoVinc As New EvtRemunIdeTrabalhadorInfocomplemSucessaoVinc
+        Public Property sucessaoVinc As New EvtRemunIdeTrabalhadorInfoComplemSucessaoVinc
     End Class
 
     Public Class EvtRemunIdeTrabalhadorProcJudTrab
@@ -123,10 +123,10 @@ Namespace HGeraXML.NS_evtRemun
         Public Property tpInsc As String
         Public Property nrInsc As String
         Public Property codCateg As String
-        Public Property vlrRemunOE As Decimal
+        Public Property vlrRemunOE As Decimal?
     End Class
 
-    Public Class EvtRemunIdeTrabalhadorInfocomplemSucessaoVinc
+    Public Class EvtRemunIdeTrabalhadorInfoComplemSucessaoVinc
         Public Property cnpjEmpregAnt As String
         Public Property matricAnt As String
         Private _dtAdm As String
@@ -146,7 +146,7 @@ Namespace HGeraXML.NS_evtRemun
         Public Property indSimples As Decimal
         <XmlIgnore> Public Property indSimplesSpecified As Boolean
         <XmlElement("itensRemun")> Public Property itensRemun As TItemRemuneracao()
-        <XmlElement("infoSaudeColet")> Public Property infoSaudeColet As EvtRemunDmDevIdeEstabLotRemunPerApurInfoSaudeColet()
+        <XmlArrayItem("detOper", IsNullable:=False)> Public Property infoSaudeColet As EvtRemunDmDevIdeEstabLotRemunPerApurInfoSaudeColet()
         Public Property infoAgNocivo As New EvtRemunDmDevIdeEstabLotRemunPerApurInfoAgNocivo
         <XmlElement("infoTrabInterm")> Public Property infoTrabInterm As EvtRemunDmDevIdeEstabLotRemunPerApurInfoTrabInterm()
     End Class
@@ -165,13 +165,13 @@ Namespace HGeraXML.NS_evtRemun
         <XmlIgnore> Public Property fatorRubrSpecified As Boolean
         Public Property vrUnit As Decimal
         <XmlIgnore> Public Property vrUnitSpecified As Boolean
-        Public Property vrRubr As Decimal
+        Public Property vrRubr As Decimal?
     End Class
 
     Public Class EvtRemunDmDevIdeEstabLotRemunPerApurInfoSaudeColet
         Public Property cnpjOper As String
         Public Property regANS As String
-        Public Property vrPgTit As Decimal
+        Public Property vrPgTit As Decimal?
         <XmlElement("detPlano")> Public Property detPlano As EvtRemunDmDevIdeEstabLotRemunPerApurInfoSaudeColetDetPlano()
     End Class
 
@@ -203,7 +203,7 @@ Namespace HGeraXML.NS_evtRemun
                 _dtNascto = DataXML(value)
             End Set
         End Property
-        Public Property vlrPgDep As Decimal
+        Public Property vlrPgDep As Decimal?
     End Class
 
     Public Class EvtRemunDmDevIdeADCIdePeriodoIdeEstabLotRemunPerAnt
