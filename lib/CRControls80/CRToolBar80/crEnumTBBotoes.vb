@@ -25,6 +25,7 @@ Namespace CRToolBar80
         crTBIncluir = 3
         crTBBTNNew = 3
         tbrINCLUIR = 3
+        crOpcoes = 3
 
         ' EDITA: double-clicks and row selections that go through the toolbar's edit path.
         EDITA = 4
@@ -37,7 +38,6 @@ Namespace CRToolBar80
         crTBEdita = 4
         crtbExibe = 4
         tbAltera = 4
-        crOpcoes = 4
 
         ' EXCLUI
         tbExclui = 5
@@ -107,16 +107,19 @@ Namespace CRToolBar80
         crHABILITADO = 1
         crDESABILITADO = 2
 
-        crBotaoHabil = 1
         crTBSTEnabled = 1
         crTBSTSEnable = 1
         crNORMAL = 1
         crLiberado = 1
         ebtnEnabled = 1
 
-        crBotaoSuprimido = 2
         crTBSTDisabled = 2
         ebtnDesabled = 2
+
+        ' The process list sets these after a row click (CANCELA, EXCLUI on; INCLUI off) and back
+        ' after CANCELA, EDITA or EXCLUI (INCLUI on, the others off), as "1222200" does.
+        crBotaoSuprimido = 1
+        crBotaoHabil = 2
     End Enum
 
 End Namespace
