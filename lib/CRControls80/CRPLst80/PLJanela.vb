@@ -98,6 +98,13 @@ Namespace CRPLst80
             Me.DialogResult = DialogResult.OK
         End Sub
 
+        ' Centred on a small form near the screen's edge, the window would start partly off screen.
+        Protected Overrides Sub OnShown(ByVal e As EventArgs)
+            MyBase.OnShown(e)
+            Dim area As Rectangle = Screen.FromControl(Me).WorkingArea
+            Me.Location = New Point(Math.Max(area.Left, Math.Min(Me.Left, area.Right - Me.Width)), Math.Max(area.Top, Math.Min(Me.Top, area.Bottom - Me.Height)))
+        End Sub
+
         Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
             MyBase.OnKeyDown(e)
             If e.KeyCode = Keys.Enter Then
