@@ -80,7 +80,7 @@ TrataErro:
                         ByVal pCodEmpresa As String, _
                         ByVal pNroVaga As Integer, _
                         ByVal pCodPessoa As Integer, _
-                        ByVal pDataOcupacao, _
+                        ByVal pDataOcupacao As Object, _
                         Optional ByRef pNroRequisicao As Integer = 0 _
                 ) As Boolean
 

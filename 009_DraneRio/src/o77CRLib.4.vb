@@ -570,7 +570,7 @@ Erro_Latin:
 
     'Retorna Nome Tabela de Salário Referencia
     Public Function CR_f76GetNomeTabSalRef(ByVal pEmp As String, _
-                                            ByVal pCodGrupo, _
+                                            ByVal pCodGrupo As Object, _
                                             ByVal pCodTab As String) As String
 
         Dim vSql As String
@@ -724,9 +724,9 @@ CR_Erro:
     'FUNÇÃO PARA BUSCAR O SALARIO DO PARTICIPANTE NO HISTÓRICO SALARIAL.
     Public Function CR_f76GetSalarioDoHistorico(ByVal pCodPessoa As Integer, _
                                                ByVal pCodHistDissidio As String, _
-                                               ByVal pDataDissidio, _
+                                               ByVal pDataDissidio As Object, _
                                                ByVal pCodHistAdmissao As String, _
-                                               ByVal pDataProxDissidio, _
+                                               ByVal pDataProxDissidio As Object, _
                                                ByRef rSalario As Double) As Boolean
 
         Dim vSql As String

@@ -1,0 +1,2 @@
+Friend Module CR77LibView
+End Module
