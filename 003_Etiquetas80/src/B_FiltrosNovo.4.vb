@@ -13,7 +13,7 @@ Partial Module B_FiltrosNovo
     ''' in rIdxFolha, rIdxBanco and rIdxRubri the pFiltros index of the payroll sheet, bank and pay
     ''' item filters. These are filter indices, not tab positions.
     ''' </summary>
-    Public Sub sAjustaControles(ByRef pFrm As VB6Form,
+    Public Sub sAjustaControles(ByRef pFrm As Object,
                                 ByRef pFiltros() As TEstruturaFiltros,
                                 ByRef rIdxFolha As Short,
                                 ByRef rIdxBanco As Short,

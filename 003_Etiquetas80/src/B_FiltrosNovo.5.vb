@@ -10,7 +10,7 @@ Partial Module B_FiltrosNovo
 	''' Scans grid rows from 1, skipping row 0, and copies only rows whose column 7 shows the picOk
 	''' picture. It leaves the grid's Row and Col moved.
 	''' </summary>
-	Sub sCarregaVetorFolha(ByRef pFrm As VB6.VB6Form)
+	Sub sCarregaVetorFolha(ByRef pFrm As Object)
 		'------------------------------------------------------------------------------------
 		'   OBJETIVO: Carrega em vetor folhas selecionadas para serem geradas as etiquetas
 		'------------------------------------------------------------------------------------

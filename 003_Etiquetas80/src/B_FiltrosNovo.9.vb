@@ -16,7 +16,7 @@ Partial Module B_FiltrosNovo
 	''' join must also add exactly one "(" in front of everything built so far. If the counts don't
 	''' balance, the SQL is invalid rather than just missing a table.
 	''' </summary>
-	Private Sub sMontaFROMCrSql(ByRef pFrm As VBLibrary.VB6Form)
+	Private Sub sMontaFROMCrSql(ByRef pFrm As Object)
 		'-----------------------------------------------
 		On Error GoTo Trata_Erro
 

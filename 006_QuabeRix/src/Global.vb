@@ -236,4 +236,5 @@ Friend Structure TFolha
     Dim DtInicVigencia As Object
     Dim DtFimVigencia As Object
     Dim CaracFolha As Short
+    Dim DataCompet As Integer
 End Structure

@@ -1,2 +1,565 @@
+Imports VBLibrary
+
+''' <summary>
+''' Program library shared by the suite's programs (compiled into each one): the global objects of
+''' the maker's libraries, the installation and company parameters (P_Ins*, P_Emp*), and the start
+''' steps Main and the main window run: connection, licence, boot-up, initialisation, company
+''' list and company switch.
+''' </summary>
 Friend Module CR77Lib
+
+    Public oErr As New CRErro80.CRGerenciadorDeErros
+    Public oLib As New CRLib80.CRBiblioteca
+    Public oSQL As New CRSql80.CRSql
+    Public oModObj As New o77CRLib
+    Public oFAD As New CRLibFAD80.CRFncAccessoDados
+    Public oAudit As New CRAudit80.CRTrilhaAuditoria
+    Public oRegistry As New CRRegMgr80.CRRegistry
+    Public oSegMgr As New CRSegMgr80.CRGerenciadorSeguranca
+    Public oCalend As New CRCalUnv80.CRCalendarioUniversal
+    Public oLicMgr As New CRLicMgr80.CRLCM
+    Public oProgresso As New CRProg80.CRProgresso
+
+    'Conexão ativa (fonte de dados, usuário e senha do banco)
+    Public CR_oRegConexao As CRCfgMgr80.CRRegConexao
+    Public gsCommand As String = ""
+
+    'Tabelas compartilhadas ("000") ou da empresa (código da empresa cujas tabelas são usadas)
+    Public P_EmpLotac As String = ""
+    Public P_EmpCCusto As String = ""
+    Public P_EmpCargo As String = ""
+    Public P_EmpTabSalar As String = ""
+    Public P_EmpCurso As String = ""
+    Public P_EmpPrest As String = ""
+    Public P_EmpPlnContbl As String = ""
+    Public P_EmpRubrica As String = ""
+    Public P_EmpTpFolha As String = ""
+    Public P_EmpHorar As String = ""
+    Public P_EmpBenef As String = ""
+    Public P_EmpEquip As String = ""
+    Public P_EmpExMed As String = ""
+    Public P_InsCIPA As Short
+    Public P_InsNumMatr As Short
+    Public P_InsControleMatricula As Short
+    Public P_InsMatriculaPorAgrupamento As Short
+
+    'Opções do módulo e variáveis de controle
+    Public I_TempoMaxInatividade As Short
+    Public I_ModBloqInatRestAcesso As Boolean
+    Public I_RestricaoHorario As Short
+    Public I_TempoAnterior As Integer
+    Public I_sPrivilegiosCustom As String = ""
+    Public I_TpMatrESocial As Short
+    Public I_AprovAdmissao As Short
+    Public I_sCodTbFaixas As String = ""
+    Public I_dDtVigTbFaixas As Object
+
+    'Dimensões da janela de visualização dos relatórios
+    Public RP_iTop As Short
+    Public RP_iLeft As Short
+    Public RP_iHeight As Short
+    Public RP_iWidth As Short
+
+    Public CR_vModulo() As TD_Modulo
+
+    Public Enum TD_CodModulo
+        ADG = 9
+    End Enum
+
+    Public Enum TD_CodGrupoOpcao
+        LOGIN = 3
+    End Enum
+
+    Public Enum TD_RdSeguranca
+        SegPorUsuario = 0
+        SegPorEstacao = 1
+    End Enum
+
+    ''' <summary>
+    ''' Opens the database of the configured connection record (Bin\HSeg80.cnx of the version);
+    ''' when that fails, asks the user for the connection unless pSilencioso. Fills HSIS.BD*,
+    ''' CR_oRegConexao and oConexaoAtiva and hands the connection to the global objects.
+    ''' </summary>
+    Public Function CR_f77AbreConexao(ByVal pModo As Short, ByVal pSilencioso As Boolean, ByVal pOpcao As Short, ByVal pFlag As Boolean, Optional ByVal pUser As String = "", Optional ByVal pPwd As String = "") As Boolean
+
+        On Error GoTo TrataErro
+
+        Dim oCnxMgr As New CRCnxMgr80.CRGerenciadorConexao
+
+        CR_f77AbreConexao = False
+        HSIS.BDAberto = False
+
+        With oCnxMgr
+            .CR_Versao = HSIS.VERSAO
+            If Not .CR_AbreConexao(pModo, True, pOpcao, pFlag) Then
+                If pSilencioso Then Exit Function
+                If Not .CR_AbreConexao(pModo, False, pOpcao, pFlag) Then Exit Function
+            End If
+
+            CR_oRegConexao = .CR_BDRegConexao
+            HSIS.BDConexao = .CR_BDConexao
+            HSIS.BDCnxString = .CR_BDCnxString
+            HSIS.BDCnxStrRelat = .CR_BDCnxString
+        End With
+
+        With CR_oRegConexao
+            HSIS.BDClasse = .TipoBD
+            HSIS.BDDSN = .FonteDados
+            HSIS.BDMetodo = 0
+            oConexaoAtiva.Ativo = True
+            oConexaoAtiva.FonteDados = .FonteDados
+            oConexaoAtiva.TipoBD = .TipoBD
+            oConexaoAtiva.UserID = .UserID
+            oConexaoAtiva.UserPWD = .UserPWD
+        End With
+        HSIS.BDAberto = True
+
+        oFAD.CR_ClasseBD = HSIS.BDClasse
+        oFAD.CR_StrConexao = HSIS.BDCnxString
+        With oModObj
+            .CR_Cnx = HSIS.BDConexao
+            .CR_TpBanco = HSIS.BDClasse
+            .CR_DirSistema = HSIS.DiretorioRoot
+        End With
+
+        CR_f77AbreConexao = True
+        Exit Function
+
+TrataErro:
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Abertura da Conexão", 0)
+        CR_f77AbreConexao = False
+    End Function
+
+    ''' <summary>
+    ''' Licence of module pNroModulo with key pChave (0, 0 = this program: HSIS.NroModulo and
+    ''' HSIS.NroChaveModKey), asked of the licence manager. A refusal is shown here, as the callers
+    ''' end without a message.
+    ''' </summary>
+    Public Function CR_f77VerificaLicenca(ByVal pNroModulo As Short, ByVal pChave As Integer) As Boolean
+
+        On Error GoTo TrataErro
+
+        CR_f77VerificaLicenca = False
+        If pNroModulo = 0 Then pNroModulo = HSIS.NroModulo
+        If pChave = 0 Then pChave = HSIS.NroChaveModKey
+
+        With oLicMgr
+            .CR_BDClasse = HSIS.BDClasse
+            .CR_BDConexao = HSIS.BDConexao
+            If .CR_VerificaLicenca(pNroModulo, pChave) Then
+                CR_f77VerificaLicenca = True
+            Else
+                VB6Methods.MsgBox6(.CR_MsgErro, MsgBoxStyle.Critical, "Licença de Uso")
+            End If
+        End With
+        Exit Function
+
+TrataErro:
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Verificação da Licença", 0)
+        CR_f77VerificaLicenca = False
+    End Function
+
+    ''' <summary>
+    ''' Set-up after the login: the user's station limit and time restriction, the installation's
+    ''' customisation, the module objects and the audit trail.
+    ''' </summary>
+    Public Function CR_f77BootUp() As Boolean
+
+        On Error GoTo TrataErro
+
+        Dim oRs As ADODB.Recordset
+
+        CR_f77BootUp = False
+
+        If Not fVerificaEntradaEstacao() Then Exit Function
+        If HSIS.UsrNivel <> 0 Then
+            If fVerificaRestrHorario() Then
+                Call oErr.CR_Msg(852, 16, "Inicialização")
+                Exit Function
+            End If
+        End If
+        Call sSalvaEntradaModulo()
+
+        'Customização da instalação
+        oRs = fConsulta("SELECT CD_CUSTOM_ID FROM CST_CUSTOMIZACAO ORDER BY CD_CUSTOM_ID")
+        If Not oRs.EOF Then HSIS.CustomID = Trim("" & oRs.Fields("CD_CUSTOM_ID").Value)
+        oRs.Close()
+
+        With oModObj
+            .CR_Cnx = HSIS.BDConexao
+            .CR_TpBanco = HSIS.BDClasse
+            .CR_UsrNome = HSIS.UsrNome
+            .CR_UsrNivel = HSIS.UsrNivel
+            .CR_DBEsquema = oLib.CR_fGetOwner(HSIS.BDClasse)
+            .CR_DirSistema = HSIS.DiretorioRoot
+            .CR_CustomID = HSIS.CustomID
+            .CR_NroModulo = HSIS.NroModulo
+            .CR_NroWSAtual = HSIS.NroEstacao
+        End With
+        oAudit.CR_aUserID = HSIS.UsrNome
+
+        CR_f77BootUp = True
+        Exit Function
+
+TrataErro:
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Inicialização", 0)
+        CR_f77BootUp = False
+    End Function
+
+    ''' <summary>
+    ''' Start of the main window: refuses a second instance (message 5) and loads the installation
+    ''' parameters (PARAMETRO_INSTALACAO 1 to 16) into P_Emp* and P_Ins*.
+    ''' </summary>
+    Public Function CR_f77Inicializa(ByVal pPrevInstance As Object, ByVal pCommand As String, ByVal pNroModulo As Short) As Boolean
+
+        On Error GoTo TrataErro
+
+        CR_f77Inicializa = False
+        If CBool(pPrevInstance) Then
+            Call oErr.CR_Msg(5, 16, "Inicialização")
+            Exit Function
+        End If
+
+        If Not fCarregaParametros(HSIS.CodEmpresa) Then
+            Call oErr.CR_Msg(23, 16, "Inicialização")
+            Exit Function
+        End If
+        Call CR_sGetRPreviewDim()
+
+        CR_f77Inicializa = True
+        Exit Function
+
+TrataErro:
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Inicialização", 0)
+        CR_f77Inicializa = False
+    End Function
+
+    ''' <summary>
+    ''' Switches to the company already put in HSIS.CodEmpresa/NomeEmpresa: checks it exists and
+    ''' loads its table scopes (P_Emp*); tells the module objects and the audit trail.
+    ''' </summary>
+    Public Function CR_f77IniciaEmpresa() As Boolean
+
+        On Error GoTo TrataErro
+
+        Dim oRs As ADODB.Recordset
+
+        CR_f77IniciaEmpresa = False
+        If Trim(HSIS.CodEmpresa & "") = "" Then
+            Call oErr.CR_Msg(504, 16, "Seleção de Empresa")
+            Exit Function
+        End If
+
+        oRs = fConsulta("SELECT empRazaoSocial FROM EMPRESA WHERE empCodEmpresa = ?", HSIS.CodEmpresa)
+        If oRs.EOF Then
+            oRs.Close()
+            Call oErr.CR_Msg(504, 16, "Seleção de Empresa")
+            Exit Function
+        End If
+        oRs.Close()
+
+        If Not fCarregaParametros(HSIS.CodEmpresa) Then Exit Function
+
+        oModObj.CR_CodEmpresa = HSIS.CodEmpresa
+        oModObj.CR_CodEmpTabela = P_EmpTpFolha
+        oAudit.CR_aCodEmpresa = HSIS.CodEmpresa
+
+        CR_f77IniciaEmpresa = True
+        Exit Function
+
+TrataErro:
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Seleção de Empresa", 0)
+        CR_f77IniciaEmpresa = False
+    End Function
+
+    ''' <summary>
+    ''' Fills the main window's company list (cbEmpresa) with the companies the user may reach,
+    ''' selecting the one chosen last (registry UltimaSelecao\Empresa). False when there is none.
+    ''' </summary>
+    Public Function CR_f76CarregaEmpresasUsuario() As Boolean
+
+        On Error GoTo TrataErro
+
+        Dim cbEmp As VB6ComboBox = CR77LibView.FMDI.cbEmpresa
+        Dim sUltima As String
+
+        With oRegistry
+            .CR_HKEY = CRRegMgr80.crEnumTipoHKEY.CR_HKEY_LOCAL_MACHINE
+            .CR_PermanentKey = "SOFTWARE"
+            .CR_SubKey = "Mitadex\" & HSIS.VERSAO
+            sUltima = .CR_LeValor("UltimaSelecao", "Empresa")
+        End With
+
+        cbEmp.Clear()
+        Call CR_sCarregaEmpresas(cbEmp, HSIS.UsrNome, HSIS.UsrNivel, sUltima)
+        CR_f76CarregaEmpresasUsuario = cbEmp.ListCount > 0
+        Exit Function
+
+TrataErro:
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Carga das Empresas", 0)
+        CR_f76CarregaEmpresasUsuario = False
+    End Function
+
+    ''' <summary>Asks to confirm leaving the module when so configured; returns the Cancel value (1 = stay).</summary>
+    Public Function CR_f76ConfirmaEncerramento() As Short
+        CR_f76ConfirmaEncerramento = 0
+        If HSIS.ConfEncModulo = 1 Then
+            If VB6Methods.MsgBox6("Confirma o encerramento do módulo?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "Encerramento") <> MsgBoxResult.Yes Then
+                CR_f76ConfirmaEncerramento = 1
+            End If
+        End If
+    End Function
+
+    ''' <summary>Shows the current error (pErr) with its catalogue text.</summary>
+    Public Sub CR_s77ExibeMsg(ByVal pErr As ErrObject, ByVal pTitulo As String)
+        Call oErr.CR_ExibeErros(pErr.Number, pErr.Description, 16, pTitulo, 1)
+    End Sub
+
+    ''' <summary>pCod 0 shows pTexto as a "please wait" note; any other value takes it away.</summary>
+    Public Sub CR_sExibeMsg(ByVal pCod As Short, ByVal pTexto As String)
+        If pCod = 0 Then
+            oErr.CR_ShowStaticMsg(pTexto)
+        Else
+            oErr.CR_HideStaticMsg(pTexto)
+        End If
+    End Sub
+
+    Public Function CR_fGetNomeComputador() As String
+        On Error Resume Next
+        CR_fGetNomeComputador = "Unknown"
+        CR_fGetNomeComputador = Environment.MachineName
+    End Function
+
+    Public Function CR_fGetWindowsDir() As String
+        Dim sDir As String = Environment.GetFolderPath(Environment.SpecialFolder.Windows)
+        If sDir = "" Then sDir = Environ("SystemRoot")
+        If sDir = "" Then sDir = "C:\WINDOWS"
+        If Right(sDir, 1) <> "\" Then sDir = sDir & "\"
+        CR_fGetWindowsDir = sDir
+    End Function
+
+    ''' <summary>pResp gets the name of the active system user pUsrID (upper-cased), "" when unknown.</summary>
+    Public Sub CR_fGetUsuarioSistema(ByRef pUsrID As String, ByRef pResp As String)
+        On Error GoTo TrataErro
+        Dim oRs As ADODB.Recordset
+
+        pResp = ""
+        pUsrID = UCase(Trim(pUsrID & ""))
+        oRs = fConsulta("SELECT Nome, Situacao FROM SIS_USUARIO WHERE Codigo = ?", pUsrID)
+        If Not oRs.EOF Then
+            If Val("" & oRs.Fields("Situacao").Value) <> 1 Then pResp = Trim("" & oRs.Fields("Nome").Value)
+            If pResp = "" And Val("" & oRs.Fields("Situacao").Value) <> 1 Then pResp = pUsrID
+        End If
+        oRs.Close()
+        Exit Sub
+TrataErro:
+        pResp = ""
+    End Sub
+
+    ''' <summary>
+    ''' Station number of a login by station (security per station): the first free seat of
+    ''' ESTACAO_TRABALHO, taken for this login; 0 when every seat is taken.
+    ''' </summary>
+    Public Function CR_f77GetIDEstacao(ByVal pUsrID As String, ByVal pNomeEstacao As String) As Short
+        On Error GoTo TrataErro
+        Dim oRs As ADODB.Recordset
+
+        CR_f77GetIDEstacao = 0
+        oRs = fConsulta("SELECT MIN(etbNroEstacao) AS N FROM ESTACAO_TRABALHO WHERE etbLogin = 0")
+        If Not oRs.EOF Then
+            If Not IsDBNull(oRs.Fields("N").Value) Then CR_f77GetIDEstacao = CShort(oRs.Fields("N").Value)
+        End If
+        oRs.Close()
+        If CR_f77GetIDEstacao <> 0 Then
+            fConsulta("UPDATE ESTACAO_TRABALHO SET etbLogin = -1, etbLogout = 0 WHERE etbNroEstacao = ?", CInt(CR_f77GetIDEstacao))
+        End If
+        Exit Function
+TrataErro:
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Identificação da Estação", 0)
+        CR_f77GetIDEstacao = 0
+    End Function
+
+    ''' <summary>Full path of a report file in the system folder; pComExtensao False adds ".rpt".</summary>
+    Public Function CR_f76MontaNomeExterno(ByVal pNome As String, ByVal pComExtensao As Boolean, ByVal pOpcao As Short) As String
+        If Not pComExtensao Then pNome = pNome & ".rpt"
+        CR_f76MontaNomeExterno = HSIS.DiretorioRoot & pNome
+    End Function
+
+    ''' <summary>Label of payroll characteristic pCarac for payroll type pTipoFolha (3 = 13th salary).</summary>
+    Public Function CR_fCaracFolhaLit(ByVal pCarac As Object, ByVal pTipoFolha As Object) As String
+        Dim vLit() As String = If(Val(pTipoFolha) = 3, {"1ª Parcela", "2ª Parcela", "Complementar"}, {"Normal", "Complementar"})
+        Dim i As Integer = CInt(Val(pCarac & ""))
+        CR_fCaracFolhaLit = If(i >= 0 And i <= UBound(vLit), vLit(i), "")
+    End Function
+
+    ''' <summary>Payroll characteristic of a label (text, or the current cell of a grid) for payroll type pTipoFolha.</summary>
+    Public Function CR_fCaracFolhaNum(ByVal pCarac As Object, ByVal pTipoFolha As Object) As Short
+        Dim sTexto As String = If(TypeOf pCarac Is VB6MSFlexGrid, CType(pCarac, VB6MSFlexGrid).Text, CStr(pCarac & ""))
+        Dim i As Short
+        CR_fCaracFolhaNum = 0
+        For i = 0 To 2
+            If CR_fCaracFolhaLit(i, pTipoFolha) <> "" And Trim(sTexto) = CR_fCaracFolhaLit(i, pTipoFolha) Then
+                CR_fCaracFolhaNum = i
+                Exit Function
+            End If
+        Next
+    End Function
+
+    ''' <summary>
+    ''' SQL condition keeping only the branches (pCmpFilial) and lotações (pCmpLotacao) that the
+    ''' user's profiles allow in company pCodEmp, for restriction type pTipoRestricao (2 branch,
+    ''' 3 branch and lotação); "" for no restriction.
+    ''' </summary>
+    Public Function CR_GetSqlAplRestricao(ByVal pCodEmp As String, ByVal pCmpFilial As String, ByVal pCmpLotacao As String, ByVal pTipoRestricao As Short) As String
+        Dim sUsr As String = Replace(UCase(HSIS.UsrNome & ""), "'", "''")
+        Dim sEmp As String = Replace(pCodEmp & "", "'", "''")
+        Dim sSql As String = ""
+
+        If pTipoRestricao >= 2 And pCmpFilial <> "" Then
+            sSql = sSql & " AND " & pCmpFilial & " IN (SELECT PF.NroFilial FROM SIS_PERFIL_FILIAL PF, SIS_USUARIO_PERFIL UP"
+            sSql = sSql & " WHERE UP.CodUsuario = '" & sUsr & "' AND UP.CodPerfil = PF.CodPerfil AND PF.CodEmpresa = '" & sEmp & "')"
+        End If
+        If pTipoRestricao >= 3 And pCmpLotacao <> "" Then
+            sSql = sSql & " AND " & pCmpLotacao & " IN (SELECT PL.CodLotacao FROM SIS_PERFIL_LOTACAO PL, SIS_USUARIO_PERFIL UP"
+            sSql = sSql & " WHERE UP.CodUsuario = '" & sUsr & "' AND UP.CodPerfil = PL.CodPerfil AND PL.CodEmpresa = '" & sEmp & "')"
+        End If
+        CR_GetSqlAplRestricao = sSql
+    End Function
+
+    '--------------------------------------------------------------------------------------------
+    ' Internos
+    '--------------------------------------------------------------------------------------------
+
+    ''' <summary>Runs pSQL on the program's connection with "?" parameters.</summary>
+    Private Function fConsulta(ByVal pSQL As String, ByVal ParamArray pValores() As Object) As ADODB.Recordset
+        Dim oCmd As New ADODB.Command
+        Dim v As Object
+        oCmd.ActiveConnection = HSIS.BDConexao
+        oCmd.CommandText = pSQL
+        oCmd.CommandType = ADODB.CommandTypeEnum.adCmdText
+        For Each v In pValores
+            If TypeOf v Is Integer Or TypeOf v Is Short Then
+                oCmd.Parameters.Append(oCmd.CreateParameter("", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 0, v))
+            Else
+                oCmd.Parameters.Append(oCmd.CreateParameter("", ADODB.DataTypeEnum.adVarChar, ADODB.ParameterDirectionEnum.adParamInput, Math.Max(1, Len(v & "")), v & ""))
+            End If
+        Next
+        fConsulta = oCmd.Execute()
+    End Function
+
+    ''' <summary>
+    ''' Reads PARAMETRO_INSTALACAO: tables 1-10, 12, 13 shared by every company ("1" = "000")
+    ''' or kept per company, where EMPRESA_DESCRITOR tells which company's tables pCodEmp uses;
+    ''' 11 CIPA, 14 numbering of matrículas, 15 matrícula control, 16 matrícula by grouping.
+    ''' </summary>
+    Private Function fCarregaParametros(ByVal pCodEmp As String) As Boolean
+        Dim oRs As ADODB.Recordset
+        Dim oDcr As ADODB.Recordset
+        Dim bDcr As Boolean
+
+        pCodEmp = Trim(pCodEmp & "")
+        oDcr = fConsulta("SELECT * FROM EMPRESA_DESCRITOR WHERE dcrCodEmpresa = ?", pCodEmp)
+        bDcr = Not oDcr.EOF
+
+        oRs = fConsulta("SELECT parInsNroSequencial, parInsConteudoParam FROM PARAMETRO_INSTALACAO ORDER BY parInsNroSequencial")
+        Do While Not oRs.EOF
+            Dim sConteudo As String = Trim("" & oRs.Fields("parInsConteudoParam").Value)
+            Select Case CInt(oRs.Fields("parInsNroSequencial").Value)
+                Case 1 : P_EmpLotac = fEmpTabela(sConteudo, pCodEmp, oDcr, bDcr, "dcrCodEmpLotac")
+                Case 2 : P_EmpCCusto = fEmpTabela(sConteudo, pCodEmp, oDcr, bDcr, "dcrCodEmpCCusto")
+                Case 3
+                    P_EmpCargo = fEmpTabela(sConteudo, pCodEmp, oDcr, bDcr, "dcrCodEmpCargo")
+                    P_EmpTabSalar = P_EmpCargo
+                Case 4 : P_EmpCurso = fEmpTabela(sConteudo, pCodEmp, oDcr, bDcr, "")
+                Case 5 : P_EmpPrest = fEmpTabela(sConteudo, pCodEmp, oDcr, bDcr, "dcrCodEmpPrest")
+                Case 6 : P_EmpPlnContbl = fEmpTabela(sConteudo, pCodEmp, oDcr, bDcr, "")
+                Case 7 : P_EmpRubrica = fEmpTabela(sConteudo, pCodEmp, oDcr, bDcr, "dcrCodEmpRubrica")
+                Case 8 : P_EmpTpFolha = fEmpTabela(sConteudo, pCodEmp, oDcr, bDcr, "dcrCodEmpTpFolha")
+                Case 9 : P_EmpHorar = fEmpTabela(sConteudo, pCodEmp, oDcr, bDcr, "dcrCodEmpHorar")
+                Case 10 : P_EmpBenef = fEmpTabela(sConteudo, pCodEmp, oDcr, bDcr, "dcrCodEmpBenef")
+                Case 11 : P_InsCIPA = CShort(Val(sConteudo))
+                Case 12 : P_EmpEquip = fEmpTabela(sConteudo, pCodEmp, oDcr, bDcr, "dcrCodEmpEquip")
+                Case 13 : P_EmpExMed = fEmpTabela(sConteudo, pCodEmp, oDcr, bDcr, "dcrCodEmpExMed")
+                Case 14 : P_InsNumMatr = CShort(Val(sConteudo))
+                Case 15 : P_InsControleMatricula = CShort(Val(sConteudo))
+                Case 16 : P_InsMatriculaPorAgrupamento = CShort(Val(sConteudo))
+            End Select
+            oRs.MoveNext()
+        Loop
+        oRs.Close()
+        oDcr.Close()
+        fCarregaParametros = True
+    End Function
+
+    Private Function fEmpTabela(ByVal pConteudo As String, ByVal pCodEmp As String, ByVal pDcr As ADODB.Recordset, ByVal pTemDcr As Boolean, ByVal pCampoDcr As String) As String
+        If pConteudo = "1" Then Return "000"
+        If pTemDcr And pCampoDcr <> "" Then
+            If Trim("" & pDcr.Fields(pCampoDcr).Value) <> "" Then Return Trim("" & pDcr.Fields(pCampoDcr).Value)
+        End If
+        Return pCodEmp
+    End Function
+
+    ''' <summary>Station limit of the user (module option 9/5): a new station over the limit is refused (message 848).</summary>
+    Private Function fVerificaEntradaEstacao() As Boolean
+        Dim sEstWS As String = ""
+        Dim oRs As ADODB.Recordset
+        Dim iNroRegs As Short
+
+        fVerificaEntradaEstacao = True
+        Call oFAD.CR_fGetOpcaoModulo(TD_CodModulo.ADG, 5, sEstWS)
+        If Val(sEstWS) <= 0 Then Exit Function
+
+        oRs = fConsulta("SELECT COUNT(*) AS N FROM SIS_USUARIO_ESTACAO WHERE Codigo = ? AND Estacao = ?", UCase(HSIS.UsrNome), HSIS.NomeEstacao)
+        iNroRegs = CShort(oRs.Fields("N").Value)
+        oRs.Close()
+        If iNroRegs > 0 Then Exit Function
+
+        oRs = fConsulta("SELECT COUNT(DISTINCT Estacao) AS N FROM SIS_USUARIO_ESTACAO WHERE Codigo = ?", UCase(HSIS.UsrNome))
+        iNroRegs = CShort(oRs.Fields("N").Value)
+        oRs.Close()
+        If iNroRegs >= Val(sEstWS) Then
+            Call oErr.CR_Msg(848, 16, "Inicialização")
+            fVerificaEntradaEstacao = False
+        End If
+    End Function
+
+    ''' <summary>Records this user's station for this module when the station limit is in force.</summary>
+    Private Sub sSalvaEntradaModulo()
+        Dim sEstWS As String = ""
+        Dim oRs As ADODB.Recordset
+        Dim bExiste As Boolean
+
+        Call oFAD.CR_fGetOpcaoModulo(TD_CodModulo.ADG, 5, sEstWS)
+        If Val(sEstWS) <= 0 Then Exit Sub
+        oRs = fConsulta("SELECT Codigo FROM SIS_USUARIO_ESTACAO WHERE Codigo = ? AND Estacao = ? AND Modulo = ?", UCase(HSIS.UsrNome), HSIS.NomeEstacao, CInt(HSIS.NroModulo))
+        bExiste = Not oRs.EOF
+        oRs.Close()
+        If Not bExiste Then
+            fConsulta("INSERT INTO SIS_USUARIO_ESTACAO (Codigo, Estacao, Modulo) VALUES (?, ?, ?)", UCase(HSIS.UsrNome), HSIS.NomeEstacao, CInt(HSIS.NroModulo))
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' True when now falls in a restricted time of the user's non-supervisor profiles for today
+    ''' (SIS_PERFIL_RESTRICAO, HHMM); sets I_RestricaoHorario when the user has restrictions.
+    ''' </summary>
+    Private Function fVerificaRestrHorario() As Boolean
+        Dim oRs As ADODB.Recordset
+        Dim sHora As String = Format(Now, "HHmm")
+
+        fVerificaRestrHorario = False
+        I_RestricaoHorario = 0
+        oRs = fConsulta("SELECT PR.InicioRestricao, PR.FimRestricao FROM SIS_PERFIL_RESTRICAO PR, SIS_USUARIO_PERFIL UP, SIS_PERFIL P" &
+                        " WHERE UP.CodUsuario = ? AND UP.CodPerfil = PR.CodPerfil AND UP.CodPerfil = P.Codigo AND P.Supervisor = 0" &
+                        " AND PR.DiaSemana = ?", UCase(HSIS.UsrNome), CInt(Weekday(Today, FirstDayOfWeek.Sunday)))
+        Do While Not oRs.EOF
+            I_RestricaoHorario = 1
+            If sHora >= Trim("" & oRs.Fields("InicioRestricao").Value) And sHora <= Trim("" & oRs.Fields("FimRestricao").Value) Then
+                fVerificaRestrHorario = True
+            End If
+            oRs.MoveNext()
+        Loop
+        oRs.Close()
+    End Function
+
 End Module

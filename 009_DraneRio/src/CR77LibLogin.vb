@@ -4,6 +4,12 @@ Friend Module CR77LibLogin
     Public HSIS As TD_MITADEX 'Struct de configuraçao do n5 baseadas no aplicativo e BD ativo
     Public oConexaoAtiva As CRCnxMgr80.TD_ConexaoAtiva
     Public HConexLoginAtivo As CRLgnMgr80.CRGerenciadorLogin.TD_ConexLoginAtivo 'Passada via parametro. 04/03/2010
+    ''' <summary>HSIS under the name some callers give it.</summary>
+    Public ReadOnly Property ZENTATRA As TD_MITADEX
+        Get
+            Return HSIS
+        End Get
+    End Property
 
     Public Structure TD_ConexLoginAtivo
         Dim CodEmpresa As String

@@ -1,2 +1,55 @@
+Imports VBLibrary
+
+''' <summary>
+''' The program's main window as the other windows reach it (FMDI), centring of child windows and
+''' the progress window.
+''' </summary>
 Friend Module CR77LibView
+
+    ''' <summary>The program's MDI window (each program's own MDI form: its menus are read late-bound).</summary>
+    Public FMDI As Object
+
+    ''' <summary>Keeps pForm as the program's main window and shows the user in its title.</summary>
+    Public Sub CR_s76SetMDI(ByVal pForm As Object)
+        FMDI = pForm
+        If Trim(HSIS.UsrNome & "") <> "" Then
+            pForm.Text = pForm.Text & " - " & HSIS.UsrNome
+        End If
+    End Sub
+
+    ''' <summary>Centres pForm in the main window (on the screen when there is none).</summary>
+    Public Sub CR_s76CenterForm(ByVal pForm As Object)
+        On Error Resume Next
+        If FMDI Is Nothing Then
+            pForm.Left = (VisualBasic6_Support.Screen6.Width - pForm.Width) / 2
+            pForm.Top = (VisualBasic6_Support.Screen6.Height - pForm.Height) / 2
+        Else
+            pForm.Left = (FMDI.ScaleWidth - pForm.Width) / 2
+            pForm.Top = (FMDI.ScaleHeight - pForm.Height) / 2
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Progress window: modes 0 and 2 open it at 0% (2 without interruption), other modes report
+    ''' pPerc. Errors leave the result False.
+    ''' </summary>
+    Public Function CR_fSetProgresso(ByVal pCap As String, ByVal pModo As Short, ByVal pProc As String, Optional ByVal pTitulo As String = "", Optional ByVal pPerc As Short = 0) As Boolean
+        On Error Resume Next
+        With oProgresso
+            .CR_iTituloJanela = pCap
+            .CR_iTituloProcesso = pTitulo
+            If pModo = 0 Or pModo = 2 Then
+                If pModo = 2 Then .CR_iPermiteInterromper = False
+                CR_fSetProgresso = .CR_SetProgresso(pProc, 0)
+            Else
+                CR_fSetProgresso = .CR_SetProgresso(pProc, pPerc)
+            End If
+        End With
+    End Function
+
+    Public Sub CR_sResetProgresso()
+        On Error Resume Next
+        oProgresso.CR_Termina()
+    End Sub
+
 End Module
