@@ -8,6 +8,8 @@ Namespace VBLibrary
         Public Event QueryUnload(ByRef Cancel As Short, ByRef UnloadMode As Short)
         Public Event Unload(ByRef Cancel As Short)
         Public Event Activate()
+        ' VB6 Resize: when the form is first shown and whenever its size changes after Load (not while the designer builds it).
+        Public Shadows Event Resize As EventHandler
         Public Shadows Event KeyDown(ByRef KeyCode As Short, ByRef Shift As Short)
         Public Shadows Event KeyPress(ByRef KeyAscii As Short)
 
@@ -36,6 +38,7 @@ Namespace VBLibrary
                 End If
                 MyBase.Show()
                 Me.BringToFront()
+                RunWhileFormsLoaded(Me)
             End If
         End Sub
 
@@ -66,7 +69,7 @@ Namespace VBLibrary
         End Sub
 
         Protected Overrides Sub OnFormClosed(ByVal e As FormClosedEventArgs)
-            LoadedForms.Remove(Me)
+            RemoveLoaded()
             MyBase.OnFormClosed(e)
         End Sub
 
@@ -79,7 +82,7 @@ Namespace VBLibrary
             If cancel = 0 Then RaiseEvent Unload(cancel)
             If cancel <> 0 Then Return False
             mUnloaded = True
-            LoadedForms.Remove(Me)
+            RemoveLoaded()
             Return True
         End Function
 
@@ -99,16 +102,21 @@ Namespace VBLibrary
             mActive = False
         End Sub
 
+        Protected Overrides Sub OnResize(ByVal e As EventArgs)
+            MyBase.OnResize(e)
+            If IsLoaded AndAlso Not ObjectIsInitializing Then RaiseEvent Resize(Me, e)
+        End Sub
+
         Protected Overrides Sub OnShown(ByVal e As EventArgs)
             MyBase.OnShown(e)
+            RaiseEvent Resize(Me, e)
             If mActive OrElse Me.IsDisposed OrElse Not Me.Visible Then Return
             mActive = True
             RaiseEvent Activate()
         End Sub
 
         Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
-            MyBase.OnKeyDown(e)
-            If e.Handled Then Return
+            ' The VB6 event comes first: KeyCode = 0 keeps the key from the control.
             Dim keyCode As Short = CShort(e.KeyCode And Keys.KeyCode)
             Dim shift As Short = VB6KeyArgs.ShiftOf(e)
             RaiseEvent KeyDown(keyCode, shift)
@@ -116,14 +124,15 @@ Namespace VBLibrary
                 e.Handled = True
                 e.SuppressKeyPress = True
             End If
+            MyBase.OnKeyDown(e)
         End Sub
 
         Protected Overrides Sub OnKeyPress(ByVal e As KeyPressEventArgs)
-            MyBase.OnKeyPress(e)
-            If e.Handled Then Return
+            ' The VB6 event comes first: a changed KeyAscii is the character the control gets, 0 none.
             Dim keyAscii As Short = CShort(AscW(e.KeyChar))
             RaiseEvent KeyPress(keyAscii)
             VB6KeyArgs.Apply(e, keyAscii)
+            MyBase.OnKeyPress(e)
         End Sub
 
     End Class
