@@ -1,6 +1,7 @@
 #!/bin/bash
 # Starts one program of the suite under Mono, building it first when it is missing or older
-# than its sources:  ./start.sh DraneRio|QuabeRix|Etiquetas80|ElriDor [arguments...]
+# than its sources, after starting the database (db/start.sh) and writing the configuration its
+# start reads (db/settings.sh):  ./start.sh DraneRio|QuabeRix|Etiquetas80|ElriDor [arguments...]
 set -u
 cd "$(dirname "$0")"
 root=$PWD
@@ -15,10 +16,12 @@ name=$1
 shift
 proj=$part/src/$name.vbproj
 exe=$part/src/bin/Debug/$name.exe
-if [ ! -f "$exe" ] || [ -n "$(find "$part" lib stubs Directory.Build.props -newer "$exe" -type f -not -path '*/bin/*' -not -path '*/obj/*' -print -quit)" ]; then
+if [ ! -f "$exe" ] || [ -n "$(find "$part" 009_DraneRio/src 006_QuabeRix/src/Global.vb lib stubs Directory.Build.props -newer "$exe" -type f -not -path '*/bin/*' -not -path '*/obj/*' -print -quit)" ]; then
     dotnet build "$proj" -nologo -v q -clp:ErrorsOnly || exit 1
 fi
 [ -f "$exe" ] || { echo "$name does not build to a program yet ($exe is missing)"; exit 1; }
+bash db/start.sh >/dev/null || { echo "db/start.sh failed"; exit 1; }
+bash db/settings.sh "$exe" || exit 1
 export MONO_IOMAP=all
 export PATH="$root/stubs/vbnc:$PATH"
 cd "$(dirname "$exe")"

@@ -6,11 +6,11 @@ INSERT INTO SIS_PERFIL (Codigo, Descricao, Supervisor) VALUES
     ('SUPERVISOR', 'Supervisor', 1),
     ('OPERADOR', 'Operador', 0);
 
--- Passwords: SUPERVISOR / super123, OPERADOR / oper123.
+-- Passwords: SUPERVISOR / super123, OPERADOR / oper123. Situacao 0 = active (1 = disabled, as CRLgnMgr80 reads it).
 INSERT INTO SIS_USUARIO (Codigo, Nome, Senha, Situacao, Email, TentativasSemSucessoAtu, TentativasSemSucessoAnt,
                          usrCodigo, usrNvlAcesso) VALUES
-    ('SUPERVISOR', 'Supervisor do sistema', 'super123', 1, 'supervisor@localhost', 0, 0, 'SUPERVISOR', 0),
-    ('OPERADOR', 'Operador de pessoal', 'oper123', 1, 'operador@localhost', 0, 0, 'OPERADOR', 1);
+    ('SUPERVISOR', 'Supervisor do sistema', 'super123', 0, 'supervisor@localhost', 0, 0, 'SUPERVISOR', 0),
+    ('OPERADOR', 'Operador de pessoal', 'oper123', 0, 'operador@localhost', 0, 0, 'OPERADOR', 1);
 
 INSERT INTO SIS_USUARIO_PERFIL (CodUsuario, CodPerfil) VALUES
     ('SUPERVISOR', 'SUPERVISOR'),
@@ -70,3 +70,14 @@ INSERT INTO PARAMETRO_ESOCIAL_FILIAL (parFilCodEmpresa, parFilNroFilial, parFilN
                                       parFilConteudoParam) VALUES
     ('01', 1, 630, 'Tipo de ambiente', '2'),
     ('01', 2, 630, 'Tipo de ambiente', '2');
+
+-- Installation parameters read at the programs' start (CR_f77Inicializa): 1-10, 12, 13 = '1' when that
+-- table is shared by every company ('000'), else kept per company (EMPRESA_DESCRITOR); 11 CIPA; 14
+-- numbering of matrículas; 15 matrícula control ('2' global); 16 matrícula by grouping.
+INSERT INTO PARAMETRO_INSTALACAO (parInsNroSequencial, parInsNomeParametro, parInsConteudoParam) VALUES
+    (1, 'Lotacao compartilhada', '0'), (2, 'Centro de custo compartilhado', '0'), (3, 'Cargo compartilhado', '0'),
+    (4, 'Curso compartilhado', '0'), (5, 'Prestador compartilhado', '0'), (6, 'Plano contabil compartilhado', '0'),
+    (7, 'Rubrica compartilhada', '0'), (8, 'Tipo de folha compartilhado', '0'), (9, 'Horario compartilhado', '0'),
+    (10, 'Beneficio compartilhado', '0'), (11, 'CIPA', '0'), (12, 'Equipamento compartilhado', '0'),
+    (13, 'Exame medico compartilhado', '0'), (14, 'Numeracao de matriculas', '1'), (15, 'Controle de matricula', '1'),
+    (16, 'Matricula por agrupamento', '0');

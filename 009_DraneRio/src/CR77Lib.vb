@@ -449,54 +449,46 @@ TrataErro:
 
     ''' <summary>
     ''' Reads PARAMETRO_INSTALACAO: tables 1-10, 12, 13 shared by every company ("1" = "000")
-    ''' or kept per company, where EMPRESA_DESCRITOR tells which company's tables pCodEmp uses;
-    ''' 11 CIPA, 14 numbering of matrículas, 15 matrícula control, 16 matrícula by grouping.
+    ''' or kept per company, where EMPRESA_DESCRITOR tells which company's tables pCodEmp uses
+    ''' (pCodEmp's own when it names none); 11 CIPA, 14 numbering of matrículas, 15 matrícula
+    ''' control, 16 matrícula by grouping.
     ''' </summary>
     Private Function fCarregaParametros(ByVal pCodEmp As String) As Boolean
         Dim oRs As ADODB.Recordset
-        Dim oDcr As ADODB.Recordset
-        Dim bDcr As Boolean
+        Dim vPar(16) As String
+        Dim vTab(13) As String
+        Dim vEmp() As String = {"", "dcrCodEmpLotac", "dcrCodEmpCCusto", "dcrCodEmpCargo", "", "dcrCodEmpPrest", "", "dcrCodEmpRubrica",
+                                "dcrCodEmpTpFolha", "dcrCodEmpHorar", "dcrCodEmpBenef", "", "dcrCodEmpEquip", "dcrCodEmpExMed"}
+        Dim i As Integer
 
-        pCodEmp = Trim(pCodEmp & "")
-        oDcr = fConsulta("SELECT * FROM EMPRESA_DESCRITOR WHERE dcrCodEmpresa = ?", pCodEmp)
-        bDcr = Not oDcr.EOF
-
-        oRs = fConsulta("SELECT parInsNroSequencial, parInsConteudoParam FROM PARAMETRO_INSTALACAO ORDER BY parInsNroSequencial")
+        oRs = fConsulta("SELECT parInsNroSequencial, parInsConteudoParam FROM PARAMETRO_INSTALACAO WHERE parInsNroSequencial BETWEEN 1 AND 16")
         Do While Not oRs.EOF
-            Dim sConteudo As String = Trim("" & oRs.Fields("parInsConteudoParam").Value)
-            Select Case CInt(oRs.Fields("parInsNroSequencial").Value)
-                Case 1 : P_EmpLotac = fEmpTabela(sConteudo, pCodEmp, oDcr, bDcr, "dcrCodEmpLotac")
-                Case 2 : P_EmpCCusto = fEmpTabela(sConteudo, pCodEmp, oDcr, bDcr, "dcrCodEmpCCusto")
-                Case 3
-                    P_EmpCargo = fEmpTabela(sConteudo, pCodEmp, oDcr, bDcr, "dcrCodEmpCargo")
-                    P_EmpTabSalar = P_EmpCargo
-                Case 4 : P_EmpCurso = fEmpTabela(sConteudo, pCodEmp, oDcr, bDcr, "")
-                Case 5 : P_EmpPrest = fEmpTabela(sConteudo, pCodEmp, oDcr, bDcr, "dcrCodEmpPrest")
-                Case 6 : P_EmpPlnContbl = fEmpTabela(sConteudo, pCodEmp, oDcr, bDcr, "")
-                Case 7 : P_EmpRubrica = fEmpTabela(sConteudo, pCodEmp, oDcr, bDcr, "dcrCodEmpRubrica")
-                Case 8 : P_EmpTpFolha = fEmpTabela(sConteudo, pCodEmp, oDcr, bDcr, "dcrCodEmpTpFolha")
-                Case 9 : P_EmpHorar = fEmpTabela(sConteudo, pCodEmp, oDcr, bDcr, "dcrCodEmpHorar")
-                Case 10 : P_EmpBenef = fEmpTabela(sConteudo, pCodEmp, oDcr, bDcr, "dcrCodEmpBenef")
-                Case 11 : P_InsCIPA = CShort(Val(sConteudo))
-                Case 12 : P_EmpEquip = fEmpTabela(sConteudo, pCodEmp, oDcr, bDcr, "dcrCodEmpEquip")
-                Case 13 : P_EmpExMed = fEmpTabela(sConteudo, pCodEmp, oDcr, bDcr, "dcrCodEmpExMed")
-                Case 14 : P_InsNumMatr = CShort(Val(sConteudo))
-                Case 15 : P_InsControleMatricula = CShort(Val(sConteudo))
-                Case 16 : P_InsMatriculaPorAgrupamento = CShort(Val(sConteudo))
-            End Select
+            vPar(CInt(oRs.Fields("parInsNroSequencial").Value)) = Trim("" & oRs.Fields("parInsConteudoParam").Value)
             oRs.MoveNext()
         Loop
         oRs.Close()
-        oDcr.Close()
-        fCarregaParametros = True
-    End Function
 
-    Private Function fEmpTabela(ByVal pConteudo As String, ByVal pCodEmp As String, ByVal pDcr As ADODB.Recordset, ByVal pTemDcr As Boolean, ByVal pCampoDcr As String) As String
-        If pConteudo = "1" Then Return "000"
-        If pTemDcr And pCampoDcr <> "" Then
-            If Trim("" & pDcr.Fields(pCampoDcr).Value) <> "" Then Return Trim("" & pDcr.Fields(pCampoDcr).Value)
-        End If
-        Return pCodEmp
+        pCodEmp = Trim(pCodEmp & "")
+        oRs = fConsulta("SELECT * FROM EMPRESA_DESCRITOR WHERE dcrCodEmpresa = ?", pCodEmp)
+        For i = 1 To 13
+            If vPar(i) = "1" Then
+                vTab(i) = "000"
+            ElseIf vEmp(i) <> "" AndAlso Not oRs.EOF AndAlso Trim("" & oRs.Fields(vEmp(i)).Value) <> "" Then
+                vTab(i) = Trim("" & oRs.Fields(vEmp(i)).Value)
+            Else
+                vTab(i) = pCodEmp
+            End If
+        Next
+        oRs.Close()
+
+        P_EmpLotac = vTab(1) : P_EmpCCusto = vTab(2) : P_EmpCargo = vTab(3) : P_EmpTabSalar = vTab(3)
+        P_EmpCurso = vTab(4) : P_EmpPrest = vTab(5) : P_EmpPlnContbl = vTab(6) : P_EmpRubrica = vTab(7)
+        P_EmpTpFolha = vTab(8) : P_EmpHorar = vTab(9) : P_EmpBenef = vTab(10) : P_EmpEquip = vTab(12) : P_EmpExMed = vTab(13)
+        P_InsCIPA = CShort(Val(vPar(11)))
+        P_InsNumMatr = CShort(Val(vPar(14)))
+        P_InsControleMatricula = CShort(Val(vPar(15)))
+        P_InsMatriculaPorAgrupamento = CShort(Val(vPar(16)))
+        fCarregaParametros = True
     End Function
 
     ''' <summary>Station limit of the user (module option 9/5): a new station over the limit is refused (message 848).</summary>
