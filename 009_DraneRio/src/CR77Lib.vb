@@ -300,6 +300,50 @@ TrataErro:
         CR_f76CarregaEmpresasUsuario = False
     End Function
 
+    ''' <summary>
+    ''' Version check of the running program against SIS_VERSAO_PROGRAMA: 0 = first run recorded or
+    ''' same version, 1 = newer program (the record is updated), 2 = the database records a newer
+    ''' version than this program (shown; the caller stops), -1 = the check failed.
+    ''' </summary>
+    Public Function CR_f77VerificaAtualizacao() As Short
+        On Error GoTo TrataErro
+        Dim oRs As ADODB.Recordset
+        Dim sPrograma As String = UCase(VisualBasic6_Support.App6.EXEName)
+        Dim sVersao As String = VisualBasic6_Support.App6.Major & "." & VisualBasic6_Support.App6.Minor & "." & VisualBasic6_Support.App6.Revision
+        Dim sRegistrada As String
+
+        CR_f77VerificaAtualizacao = 0
+        oRs = fConsulta("SELECT vpgVersao FROM SIS_VERSAO_PROGRAMA WHERE vpgNomePrograma = ?", sPrograma)
+        If oRs.EOF Then
+            oRs.Close()
+            fConsulta("INSERT INTO SIS_VERSAO_PROGRAMA (vpgNomePrograma, vpgVersao, vpgDataHora) VALUES (?, ?, ?)", sPrograma, sVersao, Format(Now, "dd/MM/yyyy HH:mm:ss"))
+            Exit Function
+        End If
+        sRegistrada = Trim("" & oRs.Fields("vpgVersao").Value)
+        oRs.Close()
+
+        If sRegistrada = sVersao Then Exit Function
+        If New Version(sRegistrada) > New Version(sVersao) Then
+            VB6Methods.MsgBox6("Este programa (versão " & sVersao & ") está desatualizado: o banco de dados registra a versão " & sRegistrada & ".", MsgBoxStyle.Critical, "Atualização")
+            CR_f77VerificaAtualizacao = 2
+        Else
+            fConsulta("UPDATE SIS_VERSAO_PROGRAMA SET vpgVersao = ?, vpgDataHora = ? WHERE vpgNomePrograma = ?", sVersao, Format(Now, "dd/MM/yyyy HH:mm:ss"), sPrograma)
+            CR_f77VerificaAtualizacao = 1
+        End If
+        Exit Function
+TrataErro:
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Verificação da Versão", 0)
+        CR_f77VerificaAtualizacao = -1
+    End Function
+
+    ''' <summary>Full path of the help file pArquivoChm in the system folder ("" when it is not there).</summary>
+    Public Function CR_f76SetCaminhoAjuda(ByVal pArquivoChm As String) As String
+        CR_f76SetCaminhoAjuda = ""
+        If VB6Methods.Dir6(HSIS.DiretorioRoot & pArquivoChm, FileAttribute.Normal) <> "" Then
+            CR_f76SetCaminhoAjuda = HSIS.DiretorioRoot & pArquivoChm
+        End If
+    End Function
+
     ''' <summary>Asks to confirm leaving the module when so configured; returns the Cancel value (1 = stay).</summary>
     Public Function CR_f76ConfirmaEncerramento() As Short
         CR_f76ConfirmaEncerramento = 0

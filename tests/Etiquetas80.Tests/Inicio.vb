@@ -28,6 +28,7 @@ Friend Class Inicio
         Configura()
         CR77LibLogin.HSIS = Nothing
         CR77LibLogin.HConexLoginAtivo = Nothing
+        CR77LibView.FMDI = Nothing
         AddHandler mTimer.Tick, AddressOf Responde
         mTimer.Start()
     End Sub
