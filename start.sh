@@ -22,7 +22,7 @@ fi
 [ -f "$exe" ] || { echo "$name does not build to a program yet ($exe is missing)"; exit 1; }
 bash db/start.sh >/dev/null || { echo "db/start.sh failed"; exit 1; }
 bash db/settings.sh "$exe" || exit 1
-export MONO_IOMAP=all
+export MONO_IOMAP=all LANG=pt_BR.UTF-8 LC_ALL=pt_BR.UTF-8  # the code expects Brazilian dates and numbers
 export PATH="$root/stubs/vbnc:$PATH"
 cd "$(dirname "$exe")"
 exec mono "$name.exe" "$@"

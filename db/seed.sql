@@ -6,7 +6,7 @@ INSERT INTO SIS_PERFIL (Codigo, Descricao, Supervisor) VALUES
     ('SUPERVISOR', 'Supervisor', 1),
     ('OPERADOR', 'Operador', 0);
 
--- Passwords: SUPERVISOR / super123, OPERADOR / oper123. Situacao 0 = active (1 = disabled, as CRLgnMgr80 reads it).
+-- Passwords: SUPERVISOR / super123, OPERADOR / oper123.
 INSERT INTO SIS_USUARIO (Codigo, Nome, Senha, Situacao, Email, TentativasSemSucessoAtu, TentativasSemSucessoAnt,
                          usrCodigo, usrNvlAcesso) VALUES
     ('SUPERVISOR', 'Supervisor do sistema', 'super123', 0, 'supervisor@localhost', 0, 0, 'SUPERVISOR', 0),
