@@ -61,6 +61,7 @@ Friend Module CR77Lib
     Public RP_iWidth As Short
 
     Public CR_vModulo() As TD_Modulo
+    Public gVersaoLicenca As String = ""
 
     Public Enum TD_CodModulo
         ADG = 9
@@ -342,6 +343,54 @@ TrataErro:
         If VB6Methods.Dir6(HSIS.DiretorioRoot & pArquivoChm, FileAttribute.Normal) <> "" Then
             CR_f76SetCaminhoAjuda = HSIS.DiretorioRoot & pArquivoChm
         End If
+    End Function
+
+    ''' <summary>
+    ''' True when privilege string pUsrPriv allows operation pOper; otherwise False, with message
+    ''' 470 naming the privilege unless pQuieto = 1.
+    ''' </summary>
+    Public Function CR_f76ChecaUsrPriv(ByVal pUsrPriv As String, ByVal pOper As CRSegMgr80.crEnumPrivilegios, Optional ByVal pQuieto As Short = 0) As Boolean
+        With oSegMgr
+            If Not .CR_ValidaPrivilegioUsuario(pUsrPriv, pOper) Then
+                CR_f76ChecaUsrPriv = False
+                If pQuieto <> 1 Then
+                    Call oErr.CR_ExibeErros(470, "", vbCritical, .CR_NomePrivilegio(pOper), 1)
+                End If
+            Else
+                CR_f76ChecaUsrPriv = True
+            End If
+        End With
+    End Function
+
+    ''' <summary>
+    ''' Version shown in the main window's status bar: the highest database version (DB_VERSAO).
+    ''' The client's key kept at the maker's licence server cannot be had here; it is not fetched.
+    ''' </summary>
+    Public Sub fBuscaChaveClienteNaMitadex()
+        On Error GoTo TrataErro
+        Dim oRs As ADODB.Recordset
+
+        gVersaoLicenca = ""
+        oRs = fConsulta("SELECT MAX(dbvVersao) AS V FROM DB_VERSAO")
+        If Not oRs.EOF Then gVersaoLicenca = Trim("" & oRs.Fields("V").Value)
+        oRs.Close()
+        Exit Sub
+TrataErro:
+        gVersaoLicenca = ""
+    End Sub
+
+    ''' <summary>Name of the substring function of database class pTipoBanco.</summary>
+    Public Function GetFormatoSubstring(ByVal pTipoBanco As Short) As String
+        Select Case pTipoBanco
+            Case 0 : GetFormatoSubstring = "MID"
+            Case 1, 3 : GetFormatoSubstring = "SUBSTR"
+            Case Else : GetFormatoSubstring = "SUBSTRING"
+        End Select
+    End Function
+
+    Public Function IsDBNullToDouble(ByVal pValor As Object) As Double
+        If pValor Is Nothing OrElse IsDBNull(pValor) Then Return 0
+        Return CDbl(pValor)
     End Function
 
     ''' <summary>Asks to confirm leaving the module when so configured; returns the Cancel value (1 = stay).</summary>

@@ -17,6 +17,23 @@ Friend Module CR77LibView
         End If
     End Sub
 
+    ''' <summary>Screen (0, 1) the main window lies on, kept by the main window.</summary>
+    Public FMDINroTela As Short
+
+    ''' <summary>
+    ''' Background of the main window: Bin\FUNDO&lt;pCustomID&gt;.JPG of the system folder for a
+    ''' customised installation, else Bin\FUNDO.JPG; none when the file is not there.
+    ''' </summary>
+    Public Sub CR_s76SetaImgFundo(ByVal pCustomID As String)
+        On Error Resume Next
+        Dim sArq As String = HSIS.DiretorioRoot & "Bin\FUNDO" & Trim(pCustomID & "") & ".JPG"
+        If FMDI Is Nothing Then Exit Sub
+        If VB6Methods.Dir6(sArq, FileAttribute.Normal) = "" Then sArq = HSIS.DiretorioRoot & "Bin\FUNDO.JPG"
+        If VB6Methods.Dir6(sArq, FileAttribute.Normal) <> "" Then
+            FMDI.BackgroundImage = VB6Methods.LoadPicture6(sArq)
+        End If
+    End Sub
+
     ''' <summary>Centres pForm in the main window (on the screen when there is none).</summary>
     Public Sub CR_s76CenterForm(ByVal pForm As Object)
         On Error Resume Next
