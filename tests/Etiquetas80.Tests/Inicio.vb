@@ -21,6 +21,7 @@ Friend Class Inicio
     Private ReadOnly mSenha As String
 
     Private Shared mConfigurado As Boolean
+    Private mEsperas As Integer
 
     Public Sub New(pUser As String, pSenha As String)
         mUser = pUser
@@ -68,6 +69,15 @@ Friend Class Inicio
                     Mensagens.Add(CStr(If(fld Is Nothing, f.Text, fld.GetValue(f))))
                     f.DialogResult = DialogResult.OK
                     f.Close()
+                Case Else
+                    ' any other dialog left open (a test going wrong) is noted and closed, so no test hangs
+                    If f.Modal Then
+                        mEsperas += 1
+                        If mEsperas > 50 Then
+                            Mensagens.Add("(" & f.Text & ")")
+                            f.DialogResult = DialogResult.Cancel
+                        End If
+                    End If
             End Select
         Next
     End Sub
