@@ -16,6 +16,22 @@ Public Class InicioTests
     End Sub
 
     <Fact>
+    Public Sub Main_SemBinHSeg80cnxParaAntesDoLogin()
+        Using d As New Inicio("SUPERVISOR", "super123")
+            Dim sVersao As String = VisualBasic6_Support.App6.Major & "." & VisualBasic6_Support.App6.Minor
+            Dim sArq As String = New CRCfgMgr80.CRGerenciadorConfiguracao().CR_CarregaCfgAplicativo(sVersao).CR_DirSistema.Replace("\", "/") & "Bin/HSeg80.cnx"
+            IO.File.Move(sArq, sArq & ".bak")
+            Try
+                A_Main.Main()
+            Finally
+                IO.File.Move(sArq & ".bak", sArq)
+            End Try
+            Assert.Equal(0, d.LoginsMostrados)
+            Assert.StartsWith("Erro 662: Arquivo de configuração Bin\HSeg80.cnx não encontrado.", Assert.Single(d.Mensagens))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Login_RecusaSenhaErrada()
         Using d As New Inicio("OPERADOR", "errada")
             A_Main.Main()
