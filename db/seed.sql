@@ -70,3 +70,14 @@ INSERT INTO PARAMETRO_ESOCIAL_FILIAL (parFilCodEmpresa, parFilNroFilial, parFilN
                                       parFilConteudoParam) VALUES
     ('01', 1, 630, 'Tipo de ambiente', '2'),
     ('01', 2, 630, 'Tipo de ambiente', '2');
+
+-- Installation parameters read at the programs' start (CR_f77Inicializa): 1-10, 12, 13 = '1' when that
+-- table is shared by every company ('000'), else kept per company (EMPRESA_DESCRITOR); 11 CIPA; 14
+-- numbering of matrículas; 15 matrícula control ('2' global); 16 matrícula by grouping.
+INSERT INTO PARAMETRO_INSTALACAO (parInsNroSequencial, parInsNomeParametro, parInsConteudoParam) VALUES
+    (1, 'Lotacao compartilhada', '0'), (2, 'Centro de custo compartilhado', '0'), (3, 'Cargo compartilhado', '0'),
+    (4, 'Curso compartilhado', '0'), (5, 'Prestador compartilhado', '0'), (6, 'Plano contabil compartilhado', '0'),
+    (7, 'Rubrica compartilhada', '0'), (8, 'Tipo de folha compartilhado', '0'), (9, 'Horario compartilhado', '0'),
+    (10, 'Beneficio compartilhado', '0'), (11, 'CIPA', '0'), (12, 'Equipamento compartilhado', '0'),
+    (13, 'Exame medico compartilhado', '0'), (14, 'Numeracao de matriculas', '1'), (15, 'Controle de matricula', '1'),
+    (16, 'Matricula por agrupamento', '0');
