@@ -205,10 +205,12 @@ LoopdlgFile:
 			IdMovDef = False
 
 			If fGetVlrGfipFicha() = -1 Then GoTo Saida
-			If fGeraReg13I() = -1 Then GoTo Saida
-			If dsetrml.EOF Then
-				If fGeraReg14() = -1 Then GoTo Saida
+			' Changes (13) are compared with the last snapshot; without one only the snapshot is
+			' taken. The address record (14) makes its own comparison.
+			If Not dsetrml.EOF Or chkGrAlt.Value = VBRUN.CheckBoxConstants.vbUnchecked Then
+				If fGeraReg13I() = -1 Then GoTo Saida
 			End If
+			If fGeraReg14() = -1 Then GoTo Saida
 			If fGeraReg30() = -1 Then GoTo Saida
 			If fGeraReg32I() = -1 Then GoTo Saida
 
