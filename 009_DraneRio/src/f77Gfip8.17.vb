@@ -192,10 +192,8 @@ LoopdlgFile:
 				GrTp2021 = False
 			End If
 
-			'Dados do trabalhador: contrato e filial, e o último retrato gravado (REMAG_LOG)
-			sSql = "SELECT * FROM PESSOA_FIS_FUNC, FILIAL WHERE pffCodPessoa = ?"
-			sSql = sSql & " AND filCodEmpresa = ? AND filNroFilial = ?"
-			dsetpff = fAbreSql(sSql, dsetrmo.Fields("rmtCodPessoa").Value, sCodEmp, iFilAnt)
+			'Dados do trabalhador: contrato, e o último retrato gravado (REMAG_LOG)
+			dsetpff = fAbreSql("SELECT * FROM PESSOA_FIS_FUNC WHERE pffCodPessoa = ?", dsetrmo.Fields("rmtCodPessoa").Value)
 			sSql = "SELECT * FROM REMAG_LOG WHERE rmlCodPessoa = ? AND rmlDataCompet < ?"
 			sSql = sSql & " ORDER BY rmlDataCompet DESC"
 			dsetrml = fAbreSql(sSql, dsetrmo.Fields("rmtCodPessoa").Value, llCompetencia)
