@@ -11,8 +11,10 @@ Imports System.Reflection
 ''' </summary>
 Friend Module L_RegFixo
 
-    Friend Sub sAjustaRegFixo(Of T)(ByRef pReg As T)
-        Dim oReg As Object = pReg
+    Friend Sub sAjustaRegFixo(Of T As Structure)(ByRef pReg As T)
+        ' A ValueType variable keeps one box: an Object one would be copied on each pass to
+        ' SetValue, and the widths would be set on the copies.
+        Dim oReg As ValueType = pReg
         Dim oTam As VBFixedStringAttribute
         Dim sValor As String
 

@@ -142,7 +142,7 @@ TrataErros:
     ''' <summary>
     ''' Rebuilds one 240-column line from the two stored parts. fGravaCAGED leaves out columns
     ''' 17-21 (the sequence, written here as the line number) and the blank or zero columns of
-    ''' fGeraRegB (filler 32-36, DDD and telephone 156-167) and fGeraRegC (filler 44-47 and
+    ''' fGeraRegB (filler 32-36, telephone 156-163) and fGeraRegC (filler 44-47 and
     ''' 122-128); every other column comes from Parte1 and Parte2, and blanks end the line.
     ''' </summary>
     Private Function fMontaLinhaCAGED(ByVal pTpReg As String, ByVal pParte1 As String, ByVal pParte2 As String, ByVal pNrLinha As Integer) As String
@@ -155,7 +155,7 @@ TrataErros:
             Case "A"
                 sLinha = sLinha & VB.Left(sParte2, 129)
             Case "B"
-                sLinha = sLinha & VB.Left(sParte2, 10) & Space(5) & Mid(sParte2, 11, 119) & VB6Methods.String6(4, "0") & VB6Methods.String6(8, "0")
+                sLinha = sLinha & VB.Left(sParte2, 10) & Space(5) & Mid(sParte2, 11, 119) & VB6Methods.String6(8, "0")
             Case "C"
                 sLinha = sLinha & VB.Left(sParte2, 22) & Space(4) & Mid(sParte2, 23, 74) & Space(7) & Mid(sParte2, 97)
         End Select
