@@ -46,7 +46,7 @@ Partial Friend Class f77Gfip8
 		End If
 		If Trim(txCodRec.Text) = "" Then
 			iRet = oErr.CR_Msg(24, 16, "Crítica")
-			SSTab1.Tab = 0
+			SSTab1.Tab = 1
 			Exit Sub
 		End If
 
@@ -78,7 +78,7 @@ Partial Friend Class f77Gfip8
 		Next i
 		If VB6ArrayMethods.UBound6(vFilial, 1) < 1 Then
 			iRet = oErr.CR_Msg(149, 16, "Crítica")
-			SSTab1.Tab = 1
+			SSTab1.Tab = 6
 			Exit Sub
 		End If
 

@@ -47,7 +47,7 @@ Partial Friend Class f77Gfip8Rateio
 		End If
 		If Trim(txCodRec.Text) = "" Then
 			iRet = CR77Lib.oErr.CR_Msg(24, 16, "Crítica")
-			SSTab1.Tab = 0
+			SSTab1.Tab = 1
 			Exit Sub
 		End If
 		If iMetodoRateio <> 1 And iMetodoRateio <> 2 Then
@@ -76,7 +76,7 @@ Partial Friend Class f77Gfip8Rateio
 		Next i
 		If VB6ArrayMethods.UBound6(vFilial, 1) < 1 Then
 			iRet = CR77Lib.oErr.CR_Msg(149, 16, "Crítica")
-			SSTab1.Tab = 1
+			SSTab1.Tab = 6
 			Exit Sub
 		End If
 
