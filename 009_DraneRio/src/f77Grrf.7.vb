@@ -47,7 +47,7 @@ Partial Friend Class f77Grrf
 		'Data do recolhimento
 		If Not VB6Methods.IsDate6(txeDtRec.FormattedText) Then
 			iRet = oErr.CR_Msg(22, 64, "Crítica")
-			SSTab1.Tab = 0
+			SSTab1.Tab = 1
 			txeDtRec.SetFocus()
 			Exit Sub
 		End If
@@ -57,7 +57,7 @@ Partial Friend Class f77Grrf
 			wgCodGrupo = 12
 		ElseIf wgCodGrupo = 0 Then
 			iRet = oErr.CR_Msg(126, 16, "Crítica")
-			SSTab1.Tab = 0
+			SSTab1.Tab = 1
 			Exit Sub
 		End If
 
