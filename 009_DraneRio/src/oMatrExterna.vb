@@ -1,36 +1,20 @@
 ''' <summary>
-''' One MATRICULA_EXTERNA row (an employee's matrícula in a company and branch), written by Salva.
-''' Retorno: 0 saved, 1 not saved (the error was shown).
+''' The writing side of oMatrExterna (011_ElriDor/src/oMatrExterna.cls.vb holds the reading side):
+''' Salva inserts the MATRICULA_EXTERNA row of the properties. Retorno: 0 saved, 1 not saved (the
+''' error was shown).
 ''' </summary>
-Friend Class oMatrExterna
-
-    Private mBD As ADODB.Connection
-    Private mRetorno As Short
+Partial Friend Class oMatrExterna
 
     Public Property TipoBanco As Short
-    Public Property CodEmpresa As String = ""
-    Public Property NroFilialChave As Short
-    Public Property NroFilial As Short
-    Public Property CodAgrupMatr As String = ""
-    Public Property Candidato As Short
-    Public Property NroMatrExterno As Integer
-    Public Property CodPessoa As Integer
-    Public Property NomeExtenso As String = ""
-    Public Property UltSituacao As String = ""
 
-    ''' <summary>Connection of the row (the program's when not given).</summary>
-    Public Property BD As ADODB.Connection
-        Get
-            Return mBD
-        End Get
-        Set(ByVal Value As ADODB.Connection)
-            mBD = Value
-        End Set
-    End Property
+    ' The reading side asks 011's HDIC for the database kind; in the programs it is the session's.
+    Private Structure TD_ConexaoPrograma
+        Dim BDTipo As Short
+    End Structure
 
-    Public ReadOnly Property Retorno As Short
+    Private ReadOnly Property HDIC As TD_ConexaoPrograma
         Get
-            Return mRetorno
+            Return New TD_ConexaoPrograma With {.BDTipo = CR77LibLogin.HSIS.BDClasse}
         End Get
     End Property
 
@@ -39,10 +23,10 @@ Friend Class oMatrExterna
         Dim oCmd As New ADODB.Command
 
         On Error GoTo TrataErro
-        mRetorno = 1
-        If mBD Is Nothing Then mBD = CR77LibLogin.HSIS.BDConexao
+        mvarRetorno = 1
+        If mvarCn.State = 0 Then mvarCn = CR77LibLogin.HSIS.BDConexao
 
-        oCmd.ActiveConnection = mBD
+        oCmd.ActiveConnection = mvarCn
         oCmd.CommandType = ADODB.CommandTypeEnum.adCmdText
         oCmd.CommandText = "INSERT INTO MATRICULA_EXTERNA (mteCodEmpresa, mteNroFilialChave, mteNroFilial, mteCodAgrupMatr, mteCandidato," &
                            " mteNroMatrExterno, mteCodPessoa, mteNomeExtenso, mteUltSituacao) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?)"
@@ -55,12 +39,12 @@ Friend Class oMatrExterna
             End If
         Next
         oCmd.Execute()
-        mRetorno = 0
+        mvarRetorno = 0
         Exit Sub
 
 TrataErro:
         Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Matrícula Externa: Salva", 0)
-        mRetorno = 1
+        mvarRetorno = 1
     End Sub
 
 End Class

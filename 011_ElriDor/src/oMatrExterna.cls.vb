@@ -7,7 +7,7 @@ Imports ADODB
 ''' before a MontaSet call, and each row read is copied back into them. Retorno is 0 when a row was
 ''' read, 1 when none remains and 2 after an error.
 ''' </summary>
-Friend Class oMatrExterna
+Partial Friend Class oMatrExterna
 	Implements IDisposable
 	
 	Private mvarCn As New ADODB.Connection
@@ -307,7 +307,10 @@ RotErro:
 	''' <summary>
 	''' A new connection also turns TotalSet on and BuscaBloco off.
 	''' </summary>
-	Public WriteOnly Property BD() As ADODB.Connection
+	Public Property BD() As ADODB.Connection
+		Get
+			BD = mvarCn
+		End Get
 		Set(ByVal Value As ADODB.Connection)
 			
 			mvarCn = Value
