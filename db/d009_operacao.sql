@@ -335,6 +335,10 @@ CREATE TABLE IF NOT EXISTS CAD_AREA_LOTACAO (CodArea VARCHAR);
 ALTER TABLE CAD_AREA_LOTACAO ADD COLUMN IF NOT EXISTS CodEmpresa VARCHAR,
     ADD COLUMN IF NOT EXISTS CodLotacao VARCHAR;
 
+CREATE TABLE IF NOT EXISTS CAUSARES (cadCodDetAssunto VARCHAR);
+ALTER TABLE CAUSARES ADD COLUMN IF NOT EXISTS cadDenominacao VARCHAR, ADD COLUMN IF NOT EXISTS cadReserva VARCHAR,
+    ADD COLUMN IF NOT EXISTS cadCodRAIS VARCHAR;
+
 CREATE TABLE IF NOT EXISTS TPLOGRAD (cadCodDetAssunto VARCHAR);
 ALTER TABLE TPLOGRAD ADD COLUMN IF NOT EXISTS CadCodRais VARCHAR,
     ADD COLUMN IF NOT EXISTS cadDenominacao VARCHAR,
@@ -904,6 +908,8 @@ INSERT INTO TIPO_PESSOA (tppCodTipoPessoa, tppDenominacao, tppTipoFisJur) VALUES
     ON CONFLICT DO NOTHING;
 
 INSERT INTO TPLOGRAD (cadCodDetAssunto, cadDenominacao, cadCodRAIS) VALUES ('R', 'Rua', 'RUA'), ('AV', 'Avenida', 'AV');
+INSERT INTO CAUSARES (cadCodDetAssunto, cadDenominacao, cadCodRAIS) VALUES
+    ('SJ2', 'Despedida sem justa causa, pelo empregador', '11'), ('PD0', 'Pedido de demissão', '21');
 
 INSERT INTO LOTACAO (lotCodEmpresa, lotCodLotacao, lotDenominacao, lotHabilitado) VALUES
     ('01', 'ADM', 'Administração', 0), ('01', 'PRD', 'Produção', 0) ON CONFLICT DO NOTHING;
@@ -950,8 +956,9 @@ INSERT INTO MATRICULA_EXTERNA (mteCodPessoa, mteCodEmpresa, mteNroFilial, mteNro
 
 -- The dismissal of Bruno (GRRF, HomologNet).
 INSERT INTO SELECAO_RESCISAO (rscCodPessoa, rscCompetRescisao, rscIdSelecao, rscCausaRescisao, rscCausaRscFGTS,
-                              rscCausaRscCAGED, rscCodigoSaque, rscAvisoIndenizado, rscNroDiasAviso, rscReposVaga) VALUES
-    (9002, 202403, 'R202403', '02', 'I1', '31', '01', 1, 30, 0);
+                              rscCausaRscCAGED, rscCausaRscHomologNet, rscCodigoSaque, rscAvisoIndenizado, rscNroDiasAviso,
+                              rscReposVaga) VALUES
+    (9002, 202403, 'R202403', '02', 'I1', '31', 'SJ2', '01', 1, 30, 0);
 
 -- Payroll 01.01 of 2024/03 and its sheets.
 INSERT INTO TIPOFOLHA (tflCodEmpresa, tflCodFolha, tflDenominFolha, tflTipoFolha, tflHabilitado) VALUES
