@@ -904,7 +904,7 @@ CREATE TABLE IF NOT EXISTS GRRF_TRAB (LIKE HOMOLOG_TRAB);
 -- ---------------------------------------------------------------------------------------------
 -- Seed
 -- ---------------------------------------------------------------------------------------------
-INSERT INTO TIPO_PESSOA (tppCodTipoPessoa, tppDenominacao, tppTipoFisJur) VALUES ('01', 'Empregado', 1)
+INSERT INTO TIPO_PESSOA (tppCodTipoPessoa, tppDenominacao, tppTipoFisJur, tppPesFisCadastro) VALUES ('01', 'Empregado', 1, 1)
     ON CONFLICT DO NOTHING;
 
 INSERT INTO TPLOGRAD (cadCodDetAssunto, cadDenominacao, cadCodRAIS) VALUES ('R', 'Rua', 'RUA'), ('AV', 'Avenida', 'AV');

@@ -6,7 +6,7 @@ Imports ADODB.CursorOptionEnum
 Partial Friend Class f77Caged40Port768
 	Inherits VBLibrary.VB6Form
 
-	Private Function fGetCBOCargo(ByRef pCodcargo As String) As String
+	Private Function fGetCBOCargo(ByVal pCodcargo As String) As String
 		
 		Dim sSql As String
 		sSql = ""
