@@ -40,6 +40,11 @@ Public Module VisualBasic6_Support
     Public Const vbDefault As VBLibrary.VBRUN.MousePointerConstants = VBLibrary.VBRUN.MousePointerConstants.vbDefault
     Public Const vbHourglass As VBLibrary.VBRUN.MousePointerConstants = VBLibrary.VBRUN.MousePointerConstants.vbHourglass
     Public Const vbKeyF4 As Short = 115
+    Public Const vbKeyReturn As Short = 13
+
+    Public Function LoadPicture(Optional ByVal FileName As Object = Nothing) As System.Drawing.Image
+        Return VB6Methods.LoadPicture6(FileName)
+    End Function
 
     Public Function IsNull(ByVal Expression As Object) As Boolean
         Return VB6VariantMethods.IsNull6(Expression)
@@ -231,9 +236,12 @@ Public Module VisualBasic6_Support
             End Get
         End Property
 
+        ' The active window; inside an MDI form, its active child.
         Public ReadOnly Property ActiveForm() As Form
             Get
-                Return Form.ActiveForm
+                Dim f As Form = Form.ActiveForm
+                If f IsNot Nothing AndAlso f.IsMdiContainer AndAlso f.ActiveMdiChild IsNot Nothing Then Return f.ActiveMdiChild
+                Return f
             End Get
         End Property
 
