@@ -1,0 +1,156 @@
+-- 011 ElriDor (data dictionary): the dictionary tables DCN_*, with the column types that the program's own
+-- converter (DIC_ConvBD, CR_fTpDado for PostgreSQL) gives them, and a small dictionary that describes some
+-- tables of this database. Field types (cmpTipo) are the DAO codes the program lists: 3 INT, 4 LONGO,
+-- 6 SINGLE, 7 DOUBLE, 8 DATA, 10 CHAR, 12 MEMO. Table classes (tabClasse): 0 characteristic, 1 general
+-- register, 2 individual register, 3 individual storage, 4 relationship, 5 system, 6 temporary; tabTipo 0 =
+-- current, 1 = obsolete.
+
+CREATE TABLE DCN_TABELA (
+    tabNome VARCHAR(40) NOT NULL,
+    tabDescricao VARCHAR(60),
+    tabObserv VARCHAR(255),
+    tabClasse SMALLINT,
+    tabOcorrencias INTEGER,
+    tabTamRegistro SMALLINT,
+    tabNomeExterno VARCHAR(12),
+    tabTipo SMALLINT,
+    tabNomeSegmento VARCHAR(30),
+    tabFatorIndividual SMALLINT,
+    tabDono SMALLINT,
+    tabPodeImportar SMALLINT,
+    tabFamiliaDados SMALLINT,
+    tabOrdemImport SMALLINT,
+    tabGeraChave SMALLINT,
+    tabMantemConteudo SMALLINT,
+    CONSTRAINT PK_DCN_TABELA PRIMARY KEY (tabNome)
+);
+
+CREATE TABLE DCN_CAMPO (
+    cmpTabNome VARCHAR(40) NOT NULL,
+    cmpNroCampo SMALLINT NOT NULL,
+    cmpNome VARCHAR(40) NOT NULL,
+    cmpDescricao VARCHAR(60),
+    cmpTipo SMALLINT,
+    cmpTamanho SMALLINT,
+    cmpTamLayOut DECIMAL(18,6),
+    cmpChaveEstrang SMALLINT,
+    cmpTabChvEstrang VARCHAR(40),
+    cmpObserv VARCHAR(255),
+    cmpChavePrimaria SMALLINT,
+    cmpObrigatorio SMALLINT,
+    cmpAlias VARCHAR(5),
+    cmpLista SMALLINT,
+    CONSTRAINT PK_DCN_CAMPO PRIMARY KEY (cmpTabNome, cmpNroCampo, cmpNome)
+);
+CREATE INDEX IX1_DCN_CAMPO ON DCN_CAMPO (cmpTabChvEstrang);
+
+CREATE TABLE DCN_INDICE (
+    idxTabNome VARCHAR(40) NOT NULL,
+    idxNome VARCHAR(15) NOT NULL,
+    idxUnico SMALLINT,
+    idxPrimario SMALLINT,
+    idxObserv VARCHAR(255),
+    idxNomeSegmento VARCHAR(30),
+    CONSTRAINT PK_DCN_INDICE PRIMARY KEY (idxTabNome, idxNome)
+);
+
+CREATE TABLE DCN_CMPINDICE (
+    cixTabNome VARCHAR(40) NOT NULL,
+    cixIdxNome VARCHAR(15) NOT NULL,
+    cixPosicao SMALLINT NOT NULL,
+    cixNomeCampo VARCHAR(40),
+    cixOrdClassif SMALLINT,
+    CONSTRAINT PK_DCN_CMPINDICE PRIMARY KEY (cixTabNome, cixIdxNome, cixPosicao)
+);
+
+CREATE TABLE DCN_TIPODADO (
+    tpdTipoBanco SMALLINT NOT NULL,
+    tpdTipoDadoVB SMALLINT NOT NULL,
+    tpdTipoDadoODBC VARCHAR(20),
+    CONSTRAINT PK_DCN_TIPODADO PRIMARY KEY (tpdTipoBanco, tpdTipoDadoVB)
+);
+CREATE INDEX IX1_DCN_TIPODADO ON DCN_TIPODADO (tpdTipoDadoVB);
+
+CREATE TABLE DCN_RELATORIO (
+    relCodigo VARCHAR(6) NOT NULL,
+    relTipo VARCHAR(1),
+    relDescricao VARCHAR(50),
+    CONSTRAINT PK_DCN_RELATORIO PRIMARY KEY (relCodigo)
+);
+
+CREATE TABLE DCN_IMPORTACAO (
+    impFamiliaDados SMALLINT NOT NULL,
+    impTabela VARCHAR(30) NOT NULL,
+    impOrdem SMALLINT,
+    impGeraChave SMALLINT,
+    impNomeExterno VARCHAR(12),
+    CONSTRAINT PK_DCN_IMPORTACAO PRIMARY KEY (impFamiliaDados, impTabela)
+);
+
+-- The dictionary: five current tables and one obsolete one. Volumes (tabOcorrencias x tabFatorIndividual x
+-- tabTamRegistro over the current tables): general registers 5x1x120 + 2x1x220 + 20x1x100 + 40x1x90 = 6640
+-- bytes; individual storage 1000x12x20 = 240000 bytes.
+INSERT INTO DCN_TABELA (tabNome, tabDescricao, tabObserv, tabClasse, tabOcorrencias, tabTamRegistro, tabNomeExterno,
+                        tabTipo, tabNomeSegmento, tabFatorIndividual, tabDono, tabPodeImportar, tabFamiliaDados,
+                        tabOrdemImport, tabGeraChave, tabMantemConteudo) VALUES
+    ('EMPRESA', 'Empresas', 'Cadastro das empresas do grupo', 1, 5, 120, 'EMPRESA', 0, NULL, 1, 0, 1, 0, 1, 0, 0),
+    ('FILIAL', 'Filiais das empresas', NULL, 1, 2, 220, 'FILIAL', 0, NULL, 1, 0, 1, 0, 2, 0, 0),
+    ('SIS_USUARIO', 'Usuários do sistema', NULL, 5, 20, 100, NULL, 0, NULL, 1, 0, 0, 0, 0, 0, 0),
+    ('DCN_RELATORIO', 'Lista de relatórios', NULL, 5, 40, 90, NULL, 0, NULL, 1, 0, 0, 0, 0, 0, 0),
+    ('FICHAFINANC_HEADER', 'Ficha financeira (cabeçalho)', NULL, 3, 1000, 20, NULL, 0, NULL, 12, 0, 0, 7, 0, 0, 0),
+    ('TABELA_ANTIGA', 'Tabela obsoleta', NULL, 1, 10, 50, NULL, 1, NULL, 1, 0, 0, 0, 0, 0, 0);
+
+INSERT INTO DCN_CAMPO (cmpTabNome, cmpNroCampo, cmpNome, cmpDescricao, cmpTipo, cmpTamanho, cmpTamLayOut,
+                       cmpChaveEstrang, cmpTabChvEstrang, cmpObserv, cmpChavePrimaria, cmpObrigatorio, cmpAlias,
+                       cmpLista) VALUES
+    ('EMPRESA', 1, 'empCodEmpresa', 'Código da empresa', 10, 10, 10, 0, NULL, NULL, 1, 1, NULL, 0),
+    ('EMPRESA', 2, 'empRazaoSocial', 'Razão social', 10, 60, 60, 0, NULL, NULL, 0, 1, NULL, 0),
+    ('EMPRESA', 3, 'empNomeFantasia', 'Nome fantasia', 10, 40, 40, 0, NULL, NULL, 0, 0, NULL, 0),
+    ('EMPRESA', 4, 'empNroEstacoes', 'Número de estações', 3, 2, 4, 0, NULL, NULL, 0, 0, NULL, 0),
+    ('FILIAL', 1, 'filCodEmpresa', 'Código da empresa', 10, 10, 10, 1, 'EMPRESA', NULL, 1, 1, NULL, 0),
+    ('FILIAL', 2, 'filNroFilial', 'Número da filial', 3, 2, 4, 0, NULL, NULL, 1, 1, NULL, 0),
+    ('FILIAL', 3, 'filNomeFilial', 'Nome da filial', 10, 60, 60, 0, NULL, NULL, 0, 0, NULL, 0),
+    ('FILIAL', 4, 'filEndCidade', 'Cidade', 10, 40, 40, 0, NULL, NULL, 0, 0, NULL, 0),
+    ('SIS_USUARIO', 1, 'Codigo', 'Código do usuário', 10, 20, 0, 0, NULL, NULL, 1, 1, NULL, 0),
+    ('SIS_USUARIO', 2, 'Nome', 'Nome do usuário', 10, 60, 0, 0, NULL, NULL, 0, 0, NULL, 0),
+    ('SIS_USUARIO', 3, 'DataAcessoAtu', 'Data do último acesso', 8, 8, 0, 0, NULL, NULL, 0, 0, NULL, 0),
+    ('DCN_RELATORIO', 1, 'relCodigo', 'Código do relatório', 10, 6, 0, 0, NULL, NULL, 1, 1, NULL, 0),
+    ('DCN_RELATORIO', 2, 'relTipo', 'Tipo do relatório', 10, 1, 0, 0, NULL, NULL, 0, 0, NULL, 0),
+    ('DCN_RELATORIO', 3, 'relDescricao', 'Descrição do relatório', 10, 50, 0, 0, NULL, NULL, 0, 0, NULL, 0),
+    ('FICHAFINANC_HEADER', 1, 'ffhCodPessoa', 'Código da pessoa', 4, 4, 8, 0, NULL, NULL, 1, 1, NULL, 0),
+    ('FICHAFINANC_HEADER', 2, 'ffhCompetencia', 'Competência', 4, 4, 6, 0, NULL, NULL, 1, 1, NULL, 0),
+    ('FICHAFINANC_HEADER', 3, 'ffhValorLiquido', 'Valor líquido', 7, 8, 14, 0, NULL, NULL, 0, 0, NULL, 0),
+    ('TABELA_ANTIGA', 1, 'antCodigo', 'Código', 3, 2, 0, 0, NULL, NULL, 1, 1, NULL, 0);
+
+INSERT INTO DCN_INDICE (idxTabNome, idxNome, idxUnico, idxPrimario, idxObserv, idxNomeSegmento) VALUES
+    ('EMPRESA', 'EmpresaPK', 1, 1, NULL, NULL),
+    ('EMPRESA', 'EmpresaRazao', 0, 0, NULL, NULL),
+    ('FILIAL', 'FilialPK', 1, 1, NULL, NULL),
+    ('SIS_USUARIO', 'UsuarioPK', 1, 1, NULL, NULL),
+    ('DCN_RELATORIO', 'RelatorioPK', 1, 1, NULL, NULL),
+    ('FICHAFINANC_HEADER', 'FichaFinPK', 1, 1, NULL, NULL),
+    ('TABELA_ANTIGA', 'AntigaPK', 1, 1, NULL, NULL);
+
+INSERT INTO DCN_CMPINDICE (cixTabNome, cixIdxNome, cixPosicao, cixNomeCampo, cixOrdClassif) VALUES
+    ('EMPRESA', 'EmpresaPK', 1, 'empCodEmpresa', 0),
+    ('EMPRESA', 'EmpresaRazao', 1, 'empRazaoSocial', 0),
+    ('FILIAL', 'FilialPK', 1, 'filCodEmpresa', 0),
+    ('FILIAL', 'FilialPK', 2, 'filNroFilial', 0),
+    ('SIS_USUARIO', 'UsuarioPK', 1, 'Codigo', 0),
+    ('DCN_RELATORIO', 'RelatorioPK', 1, 'relCodigo', 0),
+    ('FICHAFINANC_HEADER', 'FichaFinPK', 1, 'ffhCodPessoa', 0),
+    ('FICHAFINANC_HEADER', 'FichaFinPK', 2, 'ffhCompetencia', 0),
+    ('TABELA_ANTIGA', 'AntigaPK', 1, 'antCodigo', 0);
+
+-- ODBC type names per database kind (0 Access, 1 Oracle, 2 SQL Server, 3 PostgreSQL) and DAO type code.
+INSERT INTO DCN_TIPODADO (tpdTipoBanco, tpdTipoDadoVB, tpdTipoDadoODBC) VALUES
+    (0, 3, 'SHORT'), (0, 4, 'LONG'), (0, 7, 'DOUBLE'), (0, 8, 'DATETIME'), (0, 10, 'TEXT'), (0, 12, 'MEMO'),
+    (1, 3, 'NUMBER'), (1, 4, 'NUMBER'), (1, 7, 'NUMBER'), (1, 8, 'DATE'), (1, 10, 'VARCHAR2'), (1, 12, 'LONG'),
+    (2, 3, 'smallint'), (2, 4, 'int'), (2, 7, 'numeric'), (2, 8, 'datetime'), (2, 10, 'varchar'), (2, 12, 'text'),
+    (3, 3, 'int2'), (3, 4, 'int4'), (3, 7, 'numeric'), (3, 8, 'date'), (3, 10, 'varchar'), (3, 12, 'text');
+
+INSERT INTO DCN_RELATORIO (relCodigo, relTipo, relDescricao) VALUES
+    ('RDTBGR', 'G', 'Tabelas do dicionário'),
+    ('RDESTR', 'G', 'Estrutura das tabelas'),
+    ('RDINDC', 'G', 'Índices das tabelas'),
+    ('RDLAYT', 'G', 'Layout de importação');
