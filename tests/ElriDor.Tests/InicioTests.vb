@@ -1,0 +1,58 @@
+Imports ElriDor
+Imports Microsoft.Win32
+Imports Xunit
+
+Public Class InicioTests
+
+    <Fact>
+    Public Sub Login_SupervisorEntraEMenusSeguemPrivilegios()
+        Using s As New Sessao()
+            s.Entra()
+            Assert.Empty(s.Mensagens)
+            Assert.Equal("SUPERVISOR", CRLibCnx.HDIC.UsrID)
+            Assert.Equal(0, CRLibCnx.I_iUsrNivel)
+            Assert.True(s.MDI.mnuDicion.Enabled)
+            Assert.True(s.MDI.mnuTools.Enabled)
+            Assert.False(s.MDI.mnuArqOpc_000.Enabled)
+            Assert.True(s.MDI.mnuArqOpc_003.Visible)
+            Assert.Equal("SUPERVISOR", s.MDI.stBar.Panels(2).Text)
+
+            s.MDI.mnuArqOpc_001.PerformClick()
+            Assert.False(s.MDI.mnuDicion.Enabled)
+            Assert.True(s.MDI.mnuArqOpc_000.Enabled)
+            Assert.Null(CRLibCnx.HDIC.Cnx)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Login_SenhaErradaRecusada()
+        Using s As New Sessao() With {.Senha = "errada"}
+            s.Entra()
+            Assert.Equal({"Usuário ou senha inválidos."}, s.Mensagens)
+            Assert.False(s.MDI.mnuDicion.Enabled)
+            Assert.True(s.MDI.mnuArqOpc_000.Enabled)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Main_SemDirSistemaAvisaQueNaoEstaInstalada()
+        Dim sChave As String = "SOFTWARE\Mitadex\" & VisualBasic6_Support.App6.Major & "." & VisualBasic6_Support.App6.Minor & "\Aplicativo"
+        Dim sDir As String
+        Using k As RegistryKey = Registry.LocalMachine.OpenSubKey(sChave, True)
+            sDir = CStr(k.GetValue("DirSistema"))
+            k.DeleteValue("DirSistema")
+        End Using
+        Try
+            Using s As New Sessao()
+                DCMAIN.MAIN()
+                Assert.Equal({"Versão 8.0 do Mitadex não está instalada!"}, s.Mensagens)
+                Assert.DoesNotContain(Application.OpenForms.Cast(Of Form), Function(f) TypeOf f Is MDIDicionario)
+            End Using
+        Finally
+            Using k As RegistryKey = Registry.LocalMachine.OpenSubKey(sChave, True)
+                k.SetValue("DirSistema", sDir)
+            End Using
+        End Try
+    End Sub
+
+End Class

@@ -1,0 +1,147 @@
+Imports System.Diagnostics
+Imports System.IO
+Imports System.Reflection
+Imports ElriDor
+Imports Xunit
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' The program in the test process: writes the configuration its start reads (db/settings.sh, for
+''' the version of the running program, as ./start.sh does), runs DCMAIN.MAIN and answers its
+''' dialogs from a timer of the test's thread: the connection dialog takes the configured
+''' connection, DIC_Login gets a user and password, each message box is noted and answered, and a
+''' test may act on other forms it expects (Acoes, by form name) while they are shown modally.
+''' </summary>
+Friend Class Sessao
+    Implements IDisposable
+
+    Public ReadOnly Mensagens As New List(Of String)
+    Public ReadOnly Acoes As New Dictionary(Of String, Action(Of Form))
+    Public Resposta As DialogResult = DialogResult.Yes
+    Public Usuario As String = "SUPERVISOR"
+    Public Senha As String = "super123"
+
+    Private ReadOnly mTimer As New Timer With {.Interval = 100}
+    Private Shared mConfigurado As Boolean
+
+    Public Sub New()
+        Configura()
+        AddHandler mTimer.Tick, AddressOf Responde
+        mTimer.Start()
+    End Sub
+
+    Public Shared ReadOnly Property Raiz As String
+        Get
+            Dim s As String = AppDomain.CurrentDomain.BaseDirectory
+            Do Until File.Exists(Path.Combine(s, "db", "settings.sh"))
+                s = Path.GetDirectoryName(s.TrimEnd(Path.DirectorySeparatorChar))
+            Loop
+            Return s
+        End Get
+    End Property
+
+    Public Shared Sub Configura()
+        If mConfigurado Then Exit Sub
+        Dim sPrograma As String = If(Assembly.GetEntryAssembly(), GetType(DCMAIN).Assembly).Location
+        Using p = Process.Start(New ProcessStartInfo("bash", $"""{Path.Combine(Raiz, "db", "settings.sh")}"" ""{sPrograma}""") With {.UseShellExecute = False})
+            p.WaitForExit()
+            If p.ExitCode <> 0 Then Throw New InvalidOperationException("db/settings.sh failed")
+        End Using
+        mConfigurado = True
+    End Sub
+
+    Public ReadOnly Property MDI As MDIDicionario
+        Get
+            Return Global.ElriDor.My.MyProject.Forms.MDIDicionario
+        End Get
+    End Property
+
+    ''' <summary>The start as users run it, then Arquivo ▸ Login.</summary>
+    Public Sub Entra()
+        DCMAIN.MAIN()
+        MDI.mnuArqOpc_000.PerformClick()
+    End Sub
+
+    Private Sub Responde(sender As Object, e As EventArgs)
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If f.IsDisposed OrElse Not f.Visible Then Continue For
+            Dim sNome As String = f.GetType().Name
+            If Acoes.ContainsKey(sNome) AndAlso f.Tag Is Nothing Then
+                f.Tag = "respondido"
+                Dim acao As Action(Of Form) = Acoes(sNome)
+                Dim alvo As Form = f
+                Adiante(f, Sub() acao(alvo))
+                Continue For
+            End If
+            Select Case sNome
+                Case "FrmConexao"
+                    f.DialogResult = DialogResult.OK
+                Case "DIC_Login"
+                    Dim oLogin As DIC_Login = DirectCast(f, DIC_Login)
+                    If f.Tag Is Nothing Then
+                        f.Tag = "respondido"
+                        oLogin.txUserID.Text = Usuario
+                        oLogin.txUserPWD.Text = Senha
+                        Adiante(f, Sub() oLogin.cmdLogin.PerformClick())
+                    ElseIf CStr(f.Tag) = "respondido" Then
+                        ' still up after its answer: the login was refused, so the user leaves it
+                        f.Tag = "saindo"
+                        Adiante(f, Sub() oLogin.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crSAI))
+                    End If
+                Case "MessageBoxForm"
+                    Dim fld As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+                    Mensagens.Add(CStr(If(fld Is Nothing, f.Text, fld.GetValue(f))))
+                    f.DialogResult = Resposta
+                    f.Close()
+            End Select
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Runs a user's action after this tick: an action that opens a message box or a modal form
+    ''' must not run inside the timer's handler, or the timer cannot answer that box.
+    ''' </summary>
+    Private Shared Sub Adiante(f As Form, pAcao As Action)
+        f.BeginInvoke(New MethodInvoker(Sub() pAcao()))
+    End Sub
+
+    ''' <summary>First column of the first row of a query on the test's own connection.</summary>
+    Public Shared Function Valor(pSQL As String) As Object
+        Dim oCnx As New ADODB.Connection
+        oCnx.Open("DSN=suite")
+        Try
+            Dim oRs As ADODB.Recordset = oCnx.Execute(pSQL)
+            Return If(oRs.EOF, Nothing, oRs.Fields(0).Value)
+        Finally
+            oCnx.Close()
+        End Try
+    End Function
+
+    Public Shared Sub Executa(pSQL As String)
+        Dim oCnx As New ADODB.Connection
+        oCnx.Open("DSN=suite")
+        Try
+            oCnx.Execute(pSQL)
+        Finally
+            oCnx.Close()
+        End Try
+    End Sub
+
+    ''' <summary>Logs out when logged in and closes the program's windows, so the next test starts anew.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Try
+            For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                If TypeOf f Is VBLibrary.VB6Form AndAlso Not TypeOf f Is MDIDicionario Then VBLibrary.VB6Methods.Unload6(f)
+            Next
+            If CRLibCnx.HDIC.BDAberto AndAlso MDI.mnuArqOpc_001.Enabled Then MDI.mnuArqOpc_001.PerformClick()
+            MDI.Close()
+            MDI.Dispose()
+        Finally
+            mTimer.Stop()
+            mTimer.Dispose()
+            Application.DoEvents()
+        End Try
+    End Sub
+
+End Class
