@@ -71,7 +71,14 @@ Friend Class Sessao
                 f.Tag = "respondido"
                 Dim acao As Action(Of Form) = Acoes(sNome)
                 Dim alvo As Form = f
-                Adiante(f, Sub() acao(alvo))
+                Adiante(f, Sub()
+                               ' A DoEvents inside the form's Load runs this too early: wait for the next tick.
+                               If New StackTrace().GetFrames().Any(Function(q) q.GetMethod().Name = "OnLoad") Then
+                                   alvo.Tag = Nothing
+                               Else
+                                   acao(alvo)
+                               End If
+                           End Sub)
                 Continue For
             End If
             Select Case sNome
