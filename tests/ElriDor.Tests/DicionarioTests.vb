@@ -38,8 +38,11 @@ Public Class DicionarioTests
 
             Assert.Equal({"filCodEmpresa:CHAR:10", "filNroFilial:INT:5", "filNomeFilial:CHAR:60", "filEndCidade:CHAR:40"}, vCampos)
             Assert.Equal("115", sRegistro)
+            ' closing the fields window records the record size in the dictionary
+            Assert.Equal(115, CInt(Sessao.Valor("SELECT tabTamRegistro FROM DCN_TABELA WHERE tabNome = 'FILIAL'")))
             Assert.Empty(s.Mensagens)
         End Using
+        Sessao.Executa("UPDATE DCN_TABELA SET tabTamRegistro = 220 WHERE tabNome = 'FILIAL'")
     End Sub
 
     <Fact>
