@@ -154,3 +154,74 @@ INSERT INTO DCN_RELATORIO (relCodigo, relTipo, relDescricao) VALUES
     ('RDESTR', 'G', 'Estrutura das tabelas'),
     ('RDINDC', 'G', 'Índices das tabelas'),
     ('RDLAYT', 'G', 'Layout de importação');
+
+-- ---------------------------------------------------------------------------------------------
+-- People read by the Exclusor (EXC_PessAcesso, EXC_Exclusao) and the rows it deletes. These tables are
+-- shared with the other parts, so each is made when missing and given the columns 011 reads.
+-- ---------------------------------------------------------------------------------------------
+CREATE TABLE IF NOT EXISTS TIPO_PESSOA (tppCodTipoPessoa VARCHAR, PRIMARY KEY (tppCodTipoPessoa));
+ALTER TABLE TIPO_PESSOA ADD COLUMN IF NOT EXISTS tppDenominacao VARCHAR,
+    ADD COLUMN IF NOT EXISTS tppTipoFisJur INTEGER,
+    ADD COLUMN IF NOT EXISTS tppPesFisCadastro INTEGER,
+    ADD COLUMN IF NOT EXISTS tppCodAgrupMatr VARCHAR,
+    ADD COLUMN IF NOT EXISTS tppCodRetencao VARCHAR;
+
+CREATE TABLE IF NOT EXISTS MATRICULA_EXTERNA (mteCodPessoa INTEGER, PRIMARY KEY (mteCodPessoa));
+ALTER TABLE MATRICULA_EXTERNA ADD COLUMN IF NOT EXISTS mteCodEmpresa VARCHAR,
+    ADD COLUMN IF NOT EXISTS mteNroFilialChave INTEGER,
+    ADD COLUMN IF NOT EXISTS mteCodAgrupMatr VARCHAR,
+    ADD COLUMN IF NOT EXISTS mteCandidato INTEGER,
+    ADD COLUMN IF NOT EXISTS mteNroMatrExterno INTEGER,
+    ADD COLUMN IF NOT EXISTS mteNomeExtenso VARCHAR,
+    ADD COLUMN IF NOT EXISTS mteNroFilial INTEGER,
+    ADD COLUMN IF NOT EXISTS mteUltSituacao VARCHAR(2);
+
+CREATE TABLE IF NOT EXISTS PESSOA_PESS (pesCodPessoa INTEGER, PRIMARY KEY (pesCodPessoa));
+ALTER TABLE PESSOA_PESS ADD COLUMN IF NOT EXISTS pesNomeExtenso VARCHAR,
+    ADD COLUMN IF NOT EXISTS pesMatrExterna INTEGER,
+    ADD COLUMN IF NOT EXISTS pesTipoPessoa VARCHAR;
+
+CREATE TABLE IF NOT EXISTS PESSOA_FISICA (pfiCodPessoa INTEGER, PRIMARY KEY (pfiCodPessoa));
+ALTER TABLE PESSOA_FISICA ADD COLUMN IF NOT EXISTS pfiNomeMae VARCHAR,
+    ADD COLUMN IF NOT EXISTS pfiNomePai VARCHAR,
+    ADD COLUMN IF NOT EXISTS pfiDataNascim DATE,
+    ADD COLUMN IF NOT EXISTS pfiLocalNascim VARCHAR,
+    ADD COLUMN IF NOT EXISTS pfiEstadoNascim VARCHAR;
+
+CREATE TABLE IF NOT EXISTS PESSOA_FUNC (pfuCodPessoa INTEGER, PRIMARY KEY (pfuCodPessoa));
+ALTER TABLE PESSOA_FUNC ADD COLUMN IF NOT EXISTS pfuDtInicioContrato DATE,
+    ADD COLUMN IF NOT EXISTS pfuCodLotacao VARCHAR;
+
+CREATE TABLE IF NOT EXISTS PESSOA_FIS_FUNC (pffCodPessoa INTEGER, PRIMARY KEY (pffCodPessoa));
+ALTER TABLE PESSOA_FIS_FUNC ADD COLUMN IF NOT EXISTS pffCodCargo VARCHAR;
+
+CREATE TABLE IF NOT EXISTS LOTACAO (lotCodEmpresa VARCHAR, lotCodLotacao VARCHAR);
+ALTER TABLE LOTACAO ADD COLUMN IF NOT EXISTS lotDenominacao VARCHAR;
+
+CREATE TABLE IF NOT EXISTS CES_CARGO (CodEmpresa VARCHAR, CodCargo VARCHAR);
+ALTER TABLE CES_CARGO ADD COLUMN IF NOT EXISTS Denominacao VARCHAR;
+
+CREATE TABLE IF NOT EXISTS SITUACAO_PESSOA (sitCodPessoa INTEGER, sitDataInicio DATE);
+ALTER TABLE SITUACAO_PESSOA ADD COLUMN IF NOT EXISTS sitCodSituacao VARCHAR,
+    ADD COLUMN IF NOT EXISTS sitDataFim DATE;
+
+CREATE TABLE IF NOT EXISTS SITUACAO (cadCodDetAssunto VARCHAR);
+ALTER TABLE SITUACAO ADD COLUMN IF NOT EXISTS cadDenominacao VARCHAR;
+
+-- One apprentice of company 01, branch 1 (matrícula 501, numbered across branches: key branch 0, as
+-- PARAMETRO_INSTALACAO 14 = '1' says), for the Exclusor.
+INSERT INTO TIPO_PESSOA (tppCodTipoPessoa, tppDenominacao, tppTipoFisJur, tppPesFisCadastro, tppCodAgrupMatr, tppCodRetencao)
+    VALUES ('AP', 'Aprendiz', 1, 1, 'AP', NULL) ON CONFLICT DO NOTHING;
+INSERT INTO LOTACAO (lotCodEmpresa, lotCodLotacao, lotDenominacao) VALUES ('01', 'ADM', 'Administração');
+INSERT INTO CES_CARGO (CodEmpresa, CodCargo, Denominacao) VALUES ('01', 'APR', 'Aprendiz administrativo');
+INSERT INTO SITUACAO (cadCodDetAssunto, cadDenominacao) VALUES ('01', 'Ativo');
+INSERT INTO MATRICULA_EXTERNA (mteCodPessoa, mteCodEmpresa, mteNroFilialChave, mteCodAgrupMatr, mteCandidato,
+                               mteNroMatrExterno, mteNomeExtenso, mteNroFilial, mteUltSituacao)
+    VALUES (9101, '01', 0, 'AP', 0, 501, 'JOAO DA SILVA APRENDIZ', 1, '01');
+INSERT INTO PESSOA_PESS (pesCodPessoa, pesNomeExtenso, pesMatrExterna, pesTipoPessoa)
+    VALUES (9101, 'JOAO DA SILVA APRENDIZ', 501, 'AP');
+INSERT INTO PESSOA_FISICA (pfiCodPessoa, pfiNomeMae, pfiNomePai, pfiDataNascim, pfiLocalNascim, pfiEstadoNascim)
+    VALUES (9101, 'MARIA DA SILVA', 'JOSE DA SILVA', '2006-04-10', 'Curitiba', 'PR');
+INSERT INTO PESSOA_FUNC (pfuCodPessoa, pfuDtInicioContrato, pfuCodLotacao) VALUES (9101, '2024-02-01', 'ADM');
+INSERT INTO PESSOA_FIS_FUNC (pffCodPessoa, pffCodCargo) VALUES (9101, 'APR');
+INSERT INTO SITUACAO_PESSOA (sitCodPessoa, sitDataInicio, sitCodSituacao, sitDataFim) VALUES (9101, '2024-02-01', '01', NULL);

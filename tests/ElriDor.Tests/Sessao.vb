@@ -73,7 +73,7 @@ Friend Class Sessao
                 Dim alvo As Form = f
                 Adiante(f, Sub()
                                ' A DoEvents inside the form's Load runs this too early: wait for the next tick.
-                               If New StackTrace().GetFrames().Any(Function(q) q.GetMethod().Name = "OnLoad") Then
+                               If New StackTrace().GetFrames().Any(Function(q) q.GetMethod() IsNot Nothing AndAlso q.GetMethod().Name = "OnLoad") Then
                                    alvo.Tag = Nothing
                                Else
                                    acao(alvo)
@@ -109,8 +109,20 @@ Friend Class Sessao
     ''' Runs a user's action after this tick: an action that opens a message box or a modal form
     ''' must not run inside the timer's handler, or the timer cannot answer that box.
     ''' </summary>
-    Private Shared Sub Adiante(f As Form, pAcao As Action)
-        f.BeginInvoke(New MethodInvoker(Sub() pAcao()))
+    Private Sub Adiante(f As Form, pAcao As Action)
+        f.BeginInvoke(New MethodInvoker(Sub()
+                                            Try
+                                                pAcao()
+                                            Catch ex As Exception
+                                                Mensagens.Add("(teste) " & ex.Message)
+                                            End Try
+                                        End Sub))
+    End Sub
+
+    ''' <summary>Presses a button of a form's toolbar as the user does (nothing happens while it is disabled).</summary>
+    Public Shared Sub Botao(pBarra As CRToolBar80.CRTBAR, pChave As String)
+        Dim oItem As ToolStripItem = DirectCast(pBarra.Controls(0), ToolStrip).Items("btn" & pChave)
+        If oItem.Enabled Then pBarra.CR_ClicaBotao(CType([Enum].Parse(GetType(CRToolBar80.crEnumTBBotoes), "cr" & pChave), CRToolBar80.crEnumTBBotoes))
     End Sub
 
     ''' <summary>First column of the first row of a query on the test's own connection.</summary>

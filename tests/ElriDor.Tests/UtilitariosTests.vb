@@ -74,4 +74,39 @@ Public Class UtilitariosTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub Exclusor_ApagaAsLinhasDaPessoaEscolhida()
+        Dim sContagem As String = "SELECT (SELECT COUNT(*) FROM MATRICULA_EXTERNA WHERE mteCodPessoa = 9101) + (SELECT COUNT(*) FROM PESSOA_PESS WHERE pesCodPessoa = 9101)" &
+            " + (SELECT COUNT(*) FROM PESSOA_FISICA WHERE pfiCodPessoa = 9101) + (SELECT COUNT(*) FROM PESSOA_FUNC WHERE pfuCodPessoa = 9101)" &
+            " + (SELECT COUNT(*) FROM PESSOA_FIS_FUNC WHERE pffCodPessoa = 9101) + (SELECT COUNT(*) FROM SITUACAO_PESSOA WHERE sitCodPessoa = 9101)"
+        Assert.Equal(6L, CLng(Sessao.Valor(sContagem)))
+        Using s As New Sessao()
+            Dim sNome As String = ""
+            s.Acoes("EXC_SelEmpresa") = Sub(f)
+                                            Dim oSel As EXC_SelEmpresa = DirectCast(f, EXC_SelEmpresa)
+                                            oSel.CREMP1.CR_CodEmpresa = "01"
+                                            oSel.cmdOK.PerformClick()
+                                        End Sub
+            s.Acoes("EXC_Exclusao") = Sub(f)
+                                          Dim oExc As EXC_Exclusao = DirectCast(f, EXC_Exclusao)
+                                          sNome = oExc.lblNome.Caption
+                                          Sessao.Botao(oExc.CRTBAR1, "EXCLUI")
+                                          Sessao.Botao(oExc.CRTBAR1, "SAI")
+                                      End Sub
+            s.Entra()
+            s.MDI.mnuToolOpc_006.PerformClick()
+            Assert.Equal("01", Exclusor.I_sCodEmp)
+            Dim oPes As EXC_PessAcesso = Global.ElriDor.My.MyProject.Forms.EXC_PessAcesso
+            oPes.cbTpPess.ListIndex = Enumerable.Range(0, oPes.cbTpPess.ListCount).First(Function(i) oPes.cbTpPess.get_List(i).StartsWith("AP-"))
+            Dim oNo As VBLibrary.VB6Node = oPes.LWMatr.Nodes.Item("P501")
+            Assert.Equal("501 - JOAO DA SILVA APRENDIZ", oNo.Text)
+            GetType(TreeView).GetMethod("OnAfterSelect", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(oPes.LWMatr, {New TreeViewEventArgs(DirectCast(oPes.LWMatr, TreeView).Nodes.Find("P501", True).Single(), TreeViewAction.ByKeyboard)})
+
+            Assert.Equal("JOAO DA SILVA APRENDIZ", sNome)
+            Assert.Equal({"Confirma a Exclusão?"}, s.Mensagens)
+            Assert.True(Exclusor.E_fHouveExclusao)
+        End Using
+        Assert.Equal(0L, CLng(Sessao.Valor(sContagem)))
+    End Sub
+
 End Class
