@@ -8,11 +8,11 @@ Partial Friend Class f77ESOS1005TabEstabelecimentos
     Private oParFil As New o77ParametroFilialEsocial
     Private oFilial As New o76Filial
     Private oGRPS As New oGRPS
-    Private sTipoEmpresa As String = "", sNrInEmpresa As String = ""
+    Private sTipoEmpresa As String = ""
 
-    Private HtpInscEstab As String = "", HnrInscEstab As String = "", Hfpas As String = "", HcodTerceiros As String = "", HcnaePreponderante As String = "", HindSubstPatronalObra As String = "", HnrProcAdmJudRat As String = "", HnrProcAdmJudFap As String = "", HcodSuspAdmJudRat As String = ""
-    Private HcodSuspAdmJudFap As String = "", HnrProcInfoApr As String = "", HcontEntEd As String = "", HnrInscEntEduc0 As String = "", HnrInscEntEduc1 As String = "", HnrInscEntEduc2 As String = "", HnrInscEntEduc3 As String = "", HnrInscEntEduc4 As String = "", HnrInscEntEduc5 As String = ""
-    Private HnrInscEntEduc6 As String = "", HnrInscEntEduc7 As String = "", HnrInscEntEduc8 As String = "", HnrInscEntEduc9 As String = "", HnrProcJudPCD As String = ""
+    Private HtpInscEstab As String = ""
+    Private HcodSuspAdmJudFap As String = ""
+    Private HnrInscEntEduc6 As String = ""
     Private iIdentifAmbiente As String = ""
     Private sNatJuridica As String = ""
 

@@ -21,31 +21,6 @@ Partial Friend Class f77ESOS1050TabHorarios
     Public txeCampo As VBLibrary.VB6ControlArray(Of VBLibrary.VB6MaskEdBox)
     Public Label1 As VBLibrary.VB6ControlArray(Of VBLibrary.VB6Label)
 
-    Public WithEvents GridHeader As VBLibrary.VB6MSFlexGrid
-    Public WithEvents Label1_000 As VBLibrary.VB6Label
-    Public WithEvents txcampo_013 As VBLibrary.VB6TextBox
-    Public WithEvents txcampo_012 As VBLibrary.VB6TextBox
-    Public WithEvents optAlteracao_001 As VBLibrary.VB6OptionButton
-    Public WithEvents optAlteracao_000 As VBLibrary.VB6OptionButton
-    Public WithEvents txeCampo_002 As VBLibrary.VB6MaskEdBox
-    Public WithEvents txeCampo_003 As VBLibrary.VB6MaskEdBox
-    Public WithEvents txcampo_014 As VBLibrary.VB6TextBox
-    Public WithEvents txcampo_005 As VBLibrary.VB6TextBox
-    Public WithEvents txcampo_006 As VBLibrary.VB6TextBox
-    Public WithEvents txcampo_007 As VBLibrary.VB6TextBox
-    Public WithEvents txcampo_000 As VBLibrary.VB6TextBox
-    Public WithEvents txcampo_001 As VBLibrary.VB6TextBox
-    Public WithEvents txcampo_002 As VBLibrary.VB6TextBox
-    Public WithEvents txcampo_003 As VBLibrary.VB6TextBox
-    Public WithEvents txcampo_008 As VBLibrary.VB6TextBox
-    Public WithEvents txcampo_009 As VBLibrary.VB6TextBox
-    Public WithEvents txcampo_011 As VBLibrary.VB6TextBox
-    Public WithEvents txcampo_010 As VBLibrary.VB6TextBox
-    Public WithEvents txcampo_004 As VBLibrary.VB6TextBox
-    Public WithEvents txeCampo_000 As VBLibrary.VB6MaskEdBox
-    Public WithEvents txeCampo_001 As VBLibrary.VB6MaskEdBox
-    Public WithEvents Label1_007 As VBLibrary.VB6Label
-    Public WithEvents Label1_008 As VBLibrary.VB6Label
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Public Sub New()

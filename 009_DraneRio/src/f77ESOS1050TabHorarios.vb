@@ -25,23 +25,13 @@ Partial Class f77ESOS1050TabHorarios
 
     Dim sTipoEmpresa As String
 
-    Dim dtIniValidade,
-        HdtIniValidade, HdtFimValidade As Object
+    Dim dtIniValidade As Object
 
-    Dim HhoraEntrada,
-        HhoraSaida As String
+    Dim HhoraEntrada As String
     Dim HtpIntervalo, HdurIntervalo As Short
     Dim HinicioIntervalo, HterminoIntervalo As String, HdurJornada As Short, HperHorFlexivel As String
-    Dim HtpIntervaloAd1, HdurIntervaloAd1, HtpIntervaloAd2,
-        HdurIntervaloAd2, HtpIntervaloAd3, HdurIntervaloAd3,
-        HtpIntervaloAd4, HdurIntervaloAd4, HtpIntervaloAd5,
-        HdurIntervaloAd5, HtpIntervaloAd6, HdurIntervaloAd6,
-        HtpIntervaloAd7, HdurIntervaloAd7, HtpIntervaloAd8,
-        HdurIntervaloAd8 As Short
-    Dim HinicioIntervaloAd1, HterminoIntervaloAd1, HinicioIntervaloAd2, HterminoIntervaloAd2,
-        HinicioIntervaloAd3, HterminoIntervaloAd3, HinicioIntervaloAd4, HterminoIntervaloAd4,
-        HinicioIntervaloAd5, HterminoIntervaloAd5, HinicioIntervaloAd6, HterminoIntervaloAd6,
-        HinicioIntervaloAd7, HterminoIntervaloAd7, HinicioIntervaloAd8, HterminoIntervaloAd8 As String
+    Dim HtpIntervaloAd1 As Short
+    Dim HinicioIntervaloAd1 As String
 
     Dim iFilialResp As Short
 
@@ -53,11 +43,6 @@ Partial Class f77ESOS1050TabHorarios
     Private oResumo As CRResMgr80.CRGerenciadorResumos
 
 #Region "Windows Form Designer generated code "
-    Private components As System.ComponentModel.IContainer
-    Public txCampo As VBLibrary.VB6ControlArray(Of VBLibrary.VB6TextBox)
-    Public optAlteracao As VBLibrary.VB6ControlArray(Of VBLibrary.VB6OptionButton)
-    Public txeCampo As VBLibrary.VB6ControlArray(Of VBLibrary.VB6MaskEdBox)
-    Public Label1 As VBLibrary.VB6ControlArray(Of VBLibrary.VB6Label)
 #End Region
 
     ''' <summary>

@@ -15,14 +15,9 @@ Partial Class f77ESOS1060AmbTrabalho
     Inherits VBLibrary.VB6Form
 
 #Region "Variáveis Formulário"
-    Public WithEvents lstLista As VBLibrary.VB6ListBox
 #End Region
 
 #Region "Variáveis Módulo"
-    Dim oParFil As o77ParametroFilialEsocial
-    Dim lsUsrPrivInd As String
-    Dim dtIniValidade As Object
-    Dim iFilialResp As Short
 
 #End Region
 

@@ -229,7 +229,7 @@ Partial Class f77ESOS1200RemRec
         '
         'txCampo_001
         '
-        Me.txCampo_001.BackColor = System.Drawing.Color.FromArgb((CType((224, Byte), Integer)), (CType((224, Byte), Integer)), (CType((224, Byte), Integer)))
+        Me.txCampo_001.BackColor = System.Drawing.Color.FromArgb((CType(CType(224, Byte), Integer)), (CType(CType(224, Byte), Integer)), (CType(CType(224, Byte), Integer)))
         Me.txCampo_001.Enabled = False
         Me.txCampo_001.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txCampo_001.Location = New System.Drawing.Point(360, 28)
@@ -239,7 +239,7 @@ Partial Class f77ESOS1200RemRec
         '
         'txCampo_000
         '
-        Me.txCampo_000.BackColor = System.Drawing.Color.FromArgb((CType((224, Byte), Integer)), (CType((224, Byte), Integer)), (CType((224, Byte), Integer)))
+        Me.txCampo_000.BackColor = System.Drawing.Color.FromArgb((CType(CType(224, Byte), Integer)), (CType(CType(224, Byte), Integer)), (CType(CType(224, Byte), Integer)))
         Me.txCampo_000.Enabled = False
         Me.txCampo_000.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txCampo_000.Location = New System.Drawing.Point(184, 28)
@@ -249,7 +249,7 @@ Partial Class f77ESOS1200RemRec
         '
         'txCampo_037
         '
-        Me.txCampo_037.BackColor = System.Drawing.Color.FromArgb((CType((224, Byte), Integer)), (CType((224, Byte), Integer)), (CType((224, Byte), Integer)))
+        Me.txCampo_037.BackColor = System.Drawing.Color.FromArgb((CType(CType(224, Byte), Integer)), (CType(CType(224, Byte), Integer)), (CType(CType(224, Byte), Integer)))
         Me.txCampo_037.Enabled = False
         Me.txCampo_037.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txCampo_037.Location = New System.Drawing.Point(12, 28)

@@ -217,8 +217,8 @@ Friend Class f77ESOS1300CSindPatr
         Do While Timer <= lDblTempo + 1
         Loop
 
-        ldtDataGer = CDate(Format(Today, "dd/mm/yyyy"))
-        lhorGer = Format$(TimeOfDay, "hh:mm:ss")
+        ldtDataGer = CDate(VB.Format(Today, "dd/mm/yyyy"))
+        lhorGer = VB.Format$(TimeOfDay, "hh:mm:ss")
         liTotReg = 0
 
         With oProgresso
@@ -569,7 +569,7 @@ TrataErro:
                                    .DataGeracao & vbTab & _
                                    .HoraGeracao & vbTab & _
                                    .CodEmpresa & vbTab & _
-                                   Format(.Competencia, "0000/00") & vbTab & _
+                                   VB.Format(.Competencia, "0000/00") & vbTab & _
                                    .NroFilial & vbTab & _
                                    oModObj.CR_f77GetNomeFilial(.CodEmpresa, .NroFilial) & vbTab & _
                                    .IndExportacao & vbTab & _
@@ -586,11 +586,11 @@ TrataErro:
                                    "" & vbTab & _
                                    .verProc & vbTab & _
                                    .tpInscricao & vbTab & _
-                                   Format(.nrInscricao, lsMascInsc) & vbTab & _
-                                   Format(.cnpjSindic, lsMascInsc) & vbTab & _
+                                   VB.Format(.nrInscricao, lsMascInsc) & vbTab & _
+                                   VB.Format(.cnpjSindic, lsMascInsc) & vbTab & _
                                    lsContrSind & vbTab & _
                                    "" & vbTab & _
-                                   Format(.vlrContribSind, "#,##0.00") & vbTab & _
+                                   VB.Format(.vlrContribSind, "#,##0.00") & vbTab & _
                                    "" & vbTab & _
                                    .nrReciboRetorno)
 
@@ -894,8 +894,8 @@ TrataErro:
         Do While Timer <= lDblTempo + 1
         Loop
 
-        ldtDataGer = CDate(Format(Today, "dd/mm/yyyy"))
-        lhorGer = Format$(TimeOfDay, "hh:mm:ss")
+        ldtDataGer = CDate(VB.Format(Today, "dd/mm/yyyy"))
+        lhorGer = VB.Format$(TimeOfDay, "hh:mm:ss")
         liCodEmp = 0
         liBusca = False
 
@@ -1161,7 +1161,7 @@ Err_Processa:
 
         Call sDefineTamCampo()
         '--- REALCAR MES/ANO QUANDO CARREGAR A TELA
-        txeCompet.Text = Year(Today) & Format(Month(Today), "0#")
+        txeCompet.Text = Year(Today) & VB.Format(Month(Today), "0#")
 
     End Sub
     ''' <summary>
@@ -1299,7 +1299,7 @@ TrataErro:
         ElseIf Index = 2 Then
             'FOLHA MENSAL
             If txeCompet.Text <> "" Then
-                txeCompet.Text = VB.Left(txeCompet.ClipText, 4) & Format(Month(Today), "0#")
+                txeCompet.Text = VB.Left(txeCompet.ClipText, 4) & VB.Format(Month(Today), "0#")
 
             End If
             '--- CARREGA A LISTA DE ARQUIVOS GERADOS
@@ -1361,9 +1361,9 @@ TrataErro:
             liAno = CShort(VB.Left(txeCompet.ClipText, 4))
             liMes = CShort(VB.Right(txeCompet.ClipText, 2))
             ' First day of the competence month. The list scan uses it as its cut-off.
-            ldtProcAux = Format("01/" & Format(liMes, "0#") & "/" & liAno, "dd/mm/yyyy")
+            ldtProcAux = VB.Format("01/" & VB.Format(liMes, "0#") & "/" & liAno, "dd/mm/yyyy")
             liUltDia = oLib.CR_fUltimoDiaMes(liMes, liAno)
-            ldtDtAux = Format(liUltDia & "/" & Format(liMes, "0#") & "/" & liAno, "dd/mm/yyyy")
+            ldtDtAux = VB.Format(liUltDia & "/" & VB.Format(liMes, "0#") & "/" & liAno, "dd/mm/yyyy")
         End If
         '-----------------------------------------------------------------
 
@@ -1375,7 +1375,7 @@ TrataErro:
         If CShort(VB.Right(txeCompet.ClipText, 2)) <> 13 Then
             ' For a normal month the competence is rebuilt from the month's last day. For 2024/02
             ' the last day is 29/02/2024, giving 202402.
-            lsSql = lsSql & " AND Competencia = " & CStr(Year(ldtDtAux)) & Format(Month(ldtDtAux), "0#")
+            lsSql = lsSql & " AND Competencia = " & CStr(Year(ldtDtAux)) & VB.Format(Month(ldtDtAux), "0#")
         Else
             '13o
             lsSql = lsSql & " AND Competencia = " & VB.Left(txeCompet.ClipText, 4) & "13"
@@ -1388,7 +1388,7 @@ TrataErro:
         If Not lrAux.EOF Then
             llCont = 0
             Do While Not lrAux.EOF
-                lstLista.AddItem(lrAux!DataGeracao & " - " & lrAux!HoraGeracao & " - " & Format(lrAux!NroFilial, "000#"))
+                lstLista.AddItem(lrAux!DataGeracao & " - " & lrAux!HoraGeracao & " - " & VB.Format(lrAux!NroFilial, "000#"))
                 ' Stops after adding the first generation dated before the competence's first day.
                 ' Older generations are not listed.
                 If DateDiff("d", lrAux!DataGeracao, ldtProcAux) > 0 Then

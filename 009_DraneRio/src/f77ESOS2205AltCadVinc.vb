@@ -11,8 +11,6 @@ Partial Friend Class f77ESOS2205AltCadVinc
 	Dim bHistAnterior As Boolean
 
 	Dim X As Short
-    Dim sNrInEmpresa As String
-	Dim lsUsrPrivInd As String
 
 	Dim vtESTipoCategoria() As TD_ESTipoCategoria
 	Dim vtESTipoVinculo() As TD_ESTipoVinculo
