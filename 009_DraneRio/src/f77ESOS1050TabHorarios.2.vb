@@ -12,45 +12,29 @@ Partial Friend Class f77ESOS1050TabHorarios
 	''' </summary>
 	Private HdtIniValidade As Object
 	Private HdtFimValidade As Object
-	Private HhoraSaida As String
 
 	Private HdurIntervaloAd1 As Short
-	Private HterminoIntervaloAd1 As String
 
 	Private HtpIntervaloAd2 As Short
 	Private HdurIntervaloAd2 As Short
-	Private HinicioIntervaloAd2 As String
-	Private HterminoIntervaloAd2 As String
 
 	Private HtpIntervaloAd3 As Short
 	Private HdurIntervaloAd3 As Short
-	Private HinicioIntervaloAd3 As String
-	Private HterminoIntervaloAd3 As String
 
 	Private HtpIntervaloAd4 As Short
 	Private HdurIntervaloAd4 As Short
-	Private HinicioIntervaloAd4 As String
-	Private HterminoIntervaloAd4 As String
 
 	Private HtpIntervaloAd5 As Short
 	Private HdurIntervaloAd5 As Short
-	Private HinicioIntervaloAd5 As String
-	Private HterminoIntervaloAd5 As String
 
 	Private HtpIntervaloAd6 As Short
 	Private HdurIntervaloAd6 As Short
-	Private HinicioIntervaloAd6 As String
-	Private HterminoIntervaloAd6 As String
 
 	Private HtpIntervaloAd7 As Short
 	Private HdurIntervaloAd7 As Short
-	Private HinicioIntervaloAd7 As String
-	Private HterminoIntervaloAd7 As String
 
 	Private HtpIntervaloAd8 As Short
 	Private HdurIntervaloAd8 As Short
-	Private HinicioIntervaloAd8 As String
-	Private HterminoIntervaloAd8 As String
 
 	''' <summary>
 	''' Loads the newest exported, receipted record of pCodJornada for the company and branch into

@@ -54,10 +54,6 @@ Partial Friend Class f77ESOS1050TabHorarios
         End Try
     End Sub
 
-#If Produto = "RHE" Then
-    ''' <summary>
-    ''' These members exist only when the Produto constant is "RHE".
-    ''' </summary>
     Private midEvento As String = ""
     Private oEsoS1050 As New o77ESOS1050Horario
     Public oEmp As New CREmpMgr80.CRGerenciadorEmpresas
@@ -312,5 +308,4 @@ Partial Friend Class f77ESOS1050TabHorarios
 
     End Function
 
-#End If
 End Class

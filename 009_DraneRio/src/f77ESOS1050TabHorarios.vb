@@ -3,19 +3,11 @@ Partial Class f77ESOS1050TabHorarios
     Inherits VBLibrary.VB6Form
 
 
-    Private midEvento As String
 
-    Private oEsoS1050 As o77ESOS1050Horario
 
-    Public oEmp As CREmpMgr80.CRGerenciadorEmpresas
 
-    Private oParFil As o77ParametroFilialEsocial '' Parâmetros da Filial/Matriz
-    Private oFilial As o76Filial
 
-    Private oHorar As o76Horarios
-    Private oHorarDia As o76HorarioDia
 
-    Private lsUsrPrivInd As String
 
     Dim X As Short
 
@@ -23,15 +15,11 @@ Partial Class f77ESOS1050TabHorarios
 
     Dim iExclGeracao As Boolean
 
-    Dim sTipoEmpresa As String
 
-    Dim dtIniValidade As Object
 
-    Dim HhoraEntrada As String
     Dim HtpIntervalo, HdurIntervalo As Short
-    Dim HinicioIntervalo, HterminoIntervalo As String, HdurJornada As Short, HperHorFlexivel As String
+    Dim HdurJornada As Short
     Dim HtpIntervaloAd1 As Short
-    Dim HinicioIntervaloAd1 As String
 
     Dim iFilialResp As Short
 
