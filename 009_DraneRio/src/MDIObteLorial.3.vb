@@ -418,7 +418,7 @@ TrataFim:
 
 TrataErro:
 
-        Call CShort(CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 0, "Relatórios", 0))
+        Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 0, "Relatórios", 0)
         ' Resuming at TrataFim restores the pointer after the error is shown.
         Resume TrataFim
 

@@ -75,7 +75,7 @@ Friend Partial Class f77ESOS1020TabLotacoes
         sSql = sSql & " AND Exportado = 'S'"
         ' Restricting to the current environment keeps rows sent to a different tpAmb from being
         ' used as history.
-        sSql = sSql & " AND tpAmb = " & VB.CStr(CR77LibWS_eSocial.gTipoAmbAtualeSocial)
+        sSql = sSql & " AND tpAmb = " & CStr(CR77LibWS_eSocial.gTipoAmbAtualeSocial)
         sSql = sSql & " AND nroRecibo Is not Null"
         ' When BDClasse is 1, only the null check applies to nroRecibo. For every other class, a
         ' row must also have a non-empty receipt to be picked.
