@@ -357,7 +357,7 @@ TrataErro:
             .CR_MostraTitulo = HSIS.MostraTituloTBar
 
             ' The dialog result is discarded; the options are reloaded afterwards either way.
-            Call CShort(.CR_Exibe)
+            Call .CR_Exibe()
         End With
 
         Call L_LIB.L_sCarregaOpcoes()

@@ -83,7 +83,7 @@ Partial Class f77ProcessoCadastro
 
             Me.CRTBAR1.CR_SetBotao(crCancela, crBotaoHabil)
             Me.CRTBAR1.CR_SetBotao(crGravaGrid, crBotaoHabil)
-            Me.CRTBAR1.CR_SetBotao(crExclui, crBotaoHabil)
+            Me.CRTBAR1.CR_SetBotao(CRToolBar80.crEnumTBBotoes.crExclui, crBotaoHabil)
             Me.grProgPC.Clear()
             Call sMontaCabec()
 
@@ -136,7 +136,7 @@ Partial Class f77ProcessoCadastro
                 End If
                 Me.CRTBAR1.CR_SetBotao(crCancela, crBotaoHabil)
                 Me.CRTBAR1.CR_SetBotao(crGravaGrid, crBotaoHabil)
-                Me.CRTBAR1.CR_SetBotao(crExclui, crBotaoHabil)
+                Me.CRTBAR1.CR_SetBotao(CRToolBar80.crEnumTBBotoes.crExclui, crBotaoHabil)
                 Me.CRTBAR1.CR_SetBotao(crOpcoes, crBotaoSuprimido)
 
                 P_eprNrProcesso = Me.grProgPC.Text
@@ -152,7 +152,7 @@ Partial Class f77ProcessoCadastro
                     Exit Sub
                 End If
                 Me.CRTBAR1.CR_SetBotao(crCancela, crBotaoHabil)
-                Me.CRTBAR1.CR_SetBotao(crExclui, crBotaoHabil)
+                Me.CRTBAR1.CR_SetBotao(CRToolBar80.crEnumTBBotoes.crExclui, crBotaoHabil)
                 Me.CRTBAR1.CR_SetBotao(crGravaGrid, crBotaoHabil)
                 Me.CRTBAR1.CR_SetBotao(crOpcoes, crBotaoSuprimido)
 
@@ -181,7 +181,7 @@ Partial Class f77ProcessoCadastro
             Case "CANCELA"
                 Me.CRTBAR1.CR_SetBotao(crCancela, crBotaoHabil)
                 Me.CRTBAR1.CR_SetBotao(crGravaGrid, crBotaoHabil)
-                Me.CRTBAR1.CR_SetBotao(crExclui, crBotaoHabil)
+                Me.CRTBAR1.CR_SetBotao(CRToolBar80.crEnumTBBotoes.crExclui, crBotaoHabil)
                 Me.CRTBAR1.CR_SetBotao(crOpcoes, crBotaoSuprimido)
             Case "IMPRIME"
                 If CR_f76ChecaUsrPriv(lsUsrPrivInd, crUsrImprime, 0) = False Then
@@ -339,7 +339,7 @@ TrataErro:
 
         Me.CRTBAR1.CR_SetBotao(crCancela, crBotaoSuprimido)
         Me.CRTBAR1.CR_SetBotao(crGravaGrid, crBotaoSuprimido)
-        Me.CRTBAR1.CR_SetBotao(crExclui, crBotaoSuprimido)
+        Me.CRTBAR1.CR_SetBotao(CRToolBar80.crEnumTBBotoes.crExclui, crBotaoSuprimido)
         Me.CRTBAR1.CR_SetBotao(crOpcoes, crBotaoHabil)
 
         P_eprNroFilial = Me.iNroFilial
@@ -376,7 +376,7 @@ TrataErro:
             If CR_f76ChecaUsrPriv(lsUsrPrivInd, crUsrAltera, 0) = True Then
                 Me.CRTBAR1.CR_SetBotao(crCancela, crBotaoHabil)
                 Me.CRTBAR1.CR_SetBotao(crGravaGrid, crBotaoHabil)
-                Me.CRTBAR1.CR_SetBotao(crExclui, crBotaoHabil)
+                Me.CRTBAR1.CR_SetBotao(CRToolBar80.crEnumTBBotoes.crExclui, crBotaoHabil)
                 Me.CRTBAR1.CR_SetBotao(crOpcoes, crBotaoSuprimido)
 
                 P_eprNrProcesso = Me.grProgPC.Text
