@@ -42,7 +42,7 @@ Partial Friend Class f77ESOMonitSauTrab
         End Set
     End Property
 
-    Private Sub Form_Activate()
+    Private Sub Form_Activate() Handles Me.Activate
         ' The screen is loaded for a single batch only when an id was set through CR_IdEvento.
         ' With an empty id nothing is loaded here.
         If midEvento <> "" Then
