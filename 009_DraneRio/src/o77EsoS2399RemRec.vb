@@ -594,7 +594,6 @@ Private Sub Class_Terminate_VB6()
   On Error Resume Next
   mDset = Nothing
   mCnx = Nothing
-  Call Class_Terminate()
 End Sub
 
 Public Sub New()
