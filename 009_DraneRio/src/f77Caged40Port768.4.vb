@@ -3,7 +3,7 @@ Option Explicit On
 
 Imports VBLibrary
 Partial Friend Class f77Caged40Port768
-	Inherits VB6.VB6Form
+	Inherits VBLibrary.VB6Form
 	
 	
 	Private Sub cmdRelEsp_Click() Handles cmdRelEsp.Click

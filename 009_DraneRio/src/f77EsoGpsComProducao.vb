@@ -209,7 +209,7 @@ L_CRTBAR1_Clicado_ERR:
 		
 		' With an empty current cell, F4 moves to row 1, column 2 and starts an insert.
 		' Otherwise the grid is passed to GridToXcell.
-		If KeyCode = VB6.KeyCodeConstants.vbKeyF4 Then
+		If KeyCode = VBLibrary.KeyCodeConstants.vbKeyF4 Then
 			With grCot
 				If Trim(.Text) = "" Then
 					.Col = 2
@@ -217,7 +217,7 @@ L_CRTBAR1_Clicado_ERR:
 					Call CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.CR_TB_INCLUI)
 					Exit Sub
 				End If
-				If KeyCode = VB6.KeyCodeConstants.vbKeyF4 Then GridToXcell(grCot, nomeform)
+				If KeyCode = VBLibrary.KeyCodeConstants.vbKeyF4 Then GridToXcell(grCot, nomeform)
 			End With
 		End If
 	End Sub
