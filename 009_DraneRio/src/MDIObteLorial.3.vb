@@ -357,7 +357,7 @@ TrataErro:
             .CR_MostraTitulo = HSIS.MostraTituloTBar
 
             ' The dialog result is discarded; the options are reloaded afterwards either way.
-            Call CShort(.CR_Exibe)
+            Call .CR_Exibe()
         End With
 
         Call L_LIB.L_sCarregaOpcoes()
@@ -418,7 +418,7 @@ TrataFim:
 
 TrataErro:
 
-        Call CShort(CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 0, "Relatórios", 0))
+        Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 0, "Relatórios", 0)
         ' Resuming at TrataFim restores the pointer after the error is shown.
         Resume TrataFim
 
