@@ -108,8 +108,7 @@ Module CRLibDicion
 
     Public LoginInternoOK As Boolean
 
-    Public Declare Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileStringA" (ByVal SS As String, ByVal EE As String, ByVal dd As String, ByVal BB As String, ByVal sz As Short, ByVal FF As String) As Short
-    Public Declare Function WritePrivateprofileString Lib "kernel32" Alias "WritePrivateProfileStringA" (ByVal SS As String, ByVal EE As String, ByVal lpString As String, ByVal FF As String) As Short
+    ' GetPrivateProfileString and WritePrivateprofileString (kernel32's INI files) are in CRLibDicion.2.vb.
 
     Public Const DB_SYSTEMOBJECT As Integer = -2147483646
 

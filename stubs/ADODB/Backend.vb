@@ -4,7 +4,8 @@
 ' Every connection string the code builds (DSN=..., Driver=..., Provider=...) opens the one PostgreSQL
 ' that db/settings.conf names (DB_HOST, DB_PORT, DB_NAME, DB_USER, DB_PASSWORD). The file is found by
 ' DB_SETTINGS=<file>, else as db/settings.conf in the program's folder or one above it (or above the
-' current folder); an environment variable of a key's name wins over the file.
+' current folder); an environment variable of a key's name wins over the file. A data source that a
+' setting DB_DSN_<NAME> names (DSN=<name>) opens that other database of the same server instead.
 Imports System.Collections.Generic
 Imports System.Globalization
 Imports System.IO
@@ -22,6 +23,24 @@ Namespace ADODB
             "-c DateStyle=ISO,DMY -c standard_conforming_strings=off -c escape_string_warning=off"
 
         Private mConnectionString As String
+        Private mSettings As Dictionary(Of String, String)
+
+        ''' <summary>The connection for the code's connection string: the settings' database, or the one
+        ''' that DB_DSN_&lt;NAME&gt; gives its data source.</summary>
+        Friend Function PgConnectionString(codeConnectionString As String) As String
+            Dim main As String = PgConnectionString()
+            Dim dsn As String = Nothing
+            For Each part As String In If(codeConnectionString, "").Split(";"c)
+                Dim eq As Integer = part.IndexOf("="c)
+                If eq > 0 AndAlso part.Substring(0, eq).Trim().Equals("DSN", StringComparison.OrdinalIgnoreCase) Then dsn = part.Substring(eq + 1).Trim()
+            Next
+            If String.IsNullOrEmpty(dsn) Then Return main
+            Dim key As String = "DB_DSN_" & dsn.ToUpperInvariant()
+            Dim database As String = Environment.GetEnvironmentVariable(key)
+            If String.IsNullOrEmpty(database) AndAlso mSettings.ContainsKey(key) Then database = mSettings(key)
+            If String.IsNullOrEmpty(database) Then Return main
+            Return New NpgsqlConnectionStringBuilder(main) With {.Database = database}.ConnectionString
+        End Function
 
         Friend Function PgConnectionString() As String
             If mConnectionString IsNot Nothing Then Return mConnectionString
@@ -46,6 +65,7 @@ Namespace ADODB
                 .Host = settings("DB_HOST"), .Port = CInt(settings("DB_PORT")), .Database = settings("DB_NAME"),
                 .Username = settings("DB_USER"), .Password = settings("DB_PASSWORD"), .Options = SessionOptions,
                 .Enlist = False, .CommandTimeout = 0, .SslMode = SslMode.Disable}
+            mSettings = settings
             mConnectionString = builder.ConnectionString
             Return mConnectionString
         End Function

@@ -44,7 +44,7 @@ Namespace ADODB
                         Optional Password As String = "", Optional Options As Integer = -1)
             If mDb IsNot Nothing Then Throw AdoError(ErrorValueEnum.adErrObjectOpen, "Operation is not allowed when the object is open.")
             If Not String.IsNullOrEmpty(ConnectionString) Then Me.ConnectionString = ConnectionString
-            Dim db As New NpgsqlConnection(PgConnectionString())
+            Dim db As New NpgsqlConnection(PgConnectionString(Me.ConnectionString))
             Try
                 db.Open()
             Catch ex As Exception

@@ -137,6 +137,24 @@ Friend Class Sessao
         End Try
     End Function
 
+    ''' <summary>The PostgreSQL connection that the ADO stand-in opens for the configured database.</summary>
+    Public Shared Function CadeiaPostgres() As String
+        Dim oCnx As New ADODB.Connection
+        oCnx.Open("DSN=suite")
+        Try
+            Dim oRs As ADODB.Recordset = oCnx.Execute("SELECT current_database(), current_user, inet_server_port()")
+            Dim sSenha As String = ""
+            For Each sLinha As String In File.ReadAllLines(Path.Combine(Raiz, "db", "settings.conf"))
+                If sLinha.StartsWith("DB_PASSWORD=") Then sSenha = sLinha.Substring(12)
+            Next
+            If Environment.GetEnvironmentVariable("DB_PASSWORD") <> "" Then sSenha = Environment.GetEnvironmentVariable("DB_PASSWORD")
+            Return New Npgsql.NpgsqlConnectionStringBuilder With {.Host = "127.0.0.1", .Port = CInt(oRs.Fields(2).Value), .Database = CStr(oRs.Fields(0).Value),
+                                                               .Username = CStr(oRs.Fields(1).Value), .Password = sSenha}.ConnectionString
+        Finally
+            oCnx.Close()
+        End Try
+    End Function
+
     Public Shared Sub Executa(pSQL As String)
         Dim oCnx As New ADODB.Connection
         oCnx.Open("DSN=suite")

@@ -1,4 +1,5 @@
 Imports System.IO
+Imports Microsoft.Win32
 Imports System.Reflection
 Imports ElriDor
 Imports Xunit
@@ -79,6 +80,18 @@ Public Class UtilitariosTests
         Dim sContagem As String = "SELECT (SELECT COUNT(*) FROM MATRICULA_EXTERNA WHERE mteCodPessoa = 9101) + (SELECT COUNT(*) FROM PESSOA_PESS WHERE pesCodPessoa = 9101)" &
             " + (SELECT COUNT(*) FROM PESSOA_FISICA WHERE pfiCodPessoa = 9101) + (SELECT COUNT(*) FROM PESSOA_FUNC WHERE pfuCodPessoa = 9101)" &
             " + (SELECT COUNT(*) FROM PESSOA_FIS_FUNC WHERE pffCodPessoa = 9101) + (SELECT COUNT(*) FROM SITUACAO_PESSOA WHERE sitCodPessoa = 9101)"
+        If CLng(Sessao.Valor(sContagem)) = 0 Then
+            ' an earlier run deleted the seeded apprentice (db/elridor.sql): the same rows again
+            For Each sComando As String In {
+                    "INSERT INTO MATRICULA_EXTERNA (mteCodPessoa, mteCodEmpresa, mteNroFilialChave, mteCodAgrupMatr, mteCandidato, mteNroMatrExterno, mteNomeExtenso, mteNroFilial, mteUltSituacao) VALUES (9101, '01', 0, 'AP', 0, 501, 'JOAO DA SILVA APRENDIZ', 1, '01')",
+                    "INSERT INTO PESSOA_PESS (pesCodPessoa, pesNomeExtenso, pesMatrExterna, pesTipoPessoa) VALUES (9101, 'JOAO DA SILVA APRENDIZ', 501, 'AP')",
+                    "INSERT INTO PESSOA_FISICA (pfiCodPessoa, pfiNomeMae, pfiNomePai, pfiDataNascim, pfiLocalNascim, pfiEstadoNascim) VALUES (9101, 'MARIA DA SILVA', 'JOSE DA SILVA', '2006-04-10', 'Curitiba', 'PR')",
+                    "INSERT INTO PESSOA_FUNC (pfuCodPessoa, pfuDtInicioContrato, pfuCodLotacao) VALUES (9101, '2024-02-01', 'ADM')",
+                    "INSERT INTO PESSOA_FIS_FUNC (pffCodPessoa, pffCodCargo) VALUES (9101, 'APR')",
+                    "INSERT INTO SITUACAO_PESSOA (sitCodPessoa, sitDataInicio, sitCodSituacao, sitDataFim) VALUES (9101, '2024-02-01', '01', NULL)"}
+                Sessao.Executa(sComando)
+            Next
+        End If
         Assert.Equal(6L, CLng(Sessao.Valor(sContagem)))
         Using s As New Sessao()
             Dim sNome As String = ""
@@ -107,6 +120,68 @@ Public Class UtilitariosTests
             Assert.True(Exclusor.E_fHouveExclusao)
         End Using
         Assert.Equal(0L, CLng(Sessao.Valor(sContagem)))
+    End Sub
+
+    <Fact>
+    Public Sub ImportacaoDeOutroBD_CopiaAsTabelasMarcadas()
+        ' The origin is a second database of the local server, reached through its ODBC data source
+        ' "origem" (HKLM\SOFTWARE\ODBC\ODBC.INI), which the ADO stand-in maps by DB_DSN_ORIGEM.
+        Dim oPrincipal As New Npgsql.NpgsqlConnectionStringBuilder(Sessao.CadeiaPostgres())
+        Dim sOrigem As String = oPrincipal.Database & "_origem"
+        Using oSu As New Npgsql.NpgsqlConnection(New Npgsql.NpgsqlConnectionStringBuilder(oPrincipal.ConnectionString) With {.Username = "postgres", .Database = "postgres", .Password = ""}.ConnectionString)
+            oSu.Open()
+            For Each sComando As String In {"DROP DATABASE IF EXISTS " & sOrigem & " WITH (FORCE)", "CREATE DATABASE " & sOrigem & " OWNER " & oPrincipal.Username}
+                Using oCmd As New Npgsql.NpgsqlCommand(sComando, oSu)
+                    oCmd.ExecuteNonQuery()
+                End Using
+            Next
+        End Using
+        Environment.SetEnvironmentVariable("DB_DSN_ORIGEM", sOrigem)
+        Dim oOrig As New ADODB.Connection
+        oOrig.Open("DSN=ORIGEM")
+        For Each sComando As String In {
+                "CREATE TABLE DB_VERSAO (dbvVersao VARCHAR(10), dbvDataGeracao DATE)",
+                "INSERT INTO DB_VERSAO VALUES ('770', '2024-01-02')",
+                "CREATE TABLE DCN_TABELA (tabNome VARCHAR(40) PRIMARY KEY, tabDescricao VARCHAR(60), tabObserv VARCHAR(255), tabClasse SMALLINT, tabOcorrencias INTEGER, tabTamRegistro SMALLINT, tabNomeExterno VARCHAR(12), tabTipo SMALLINT, tabFatorIndividual SMALLINT, tabDono SMALLINT, tabPodeImportar SMALLINT, tabFamiliaDados SMALLINT, tabOrdemImport SMALLINT, tabGeraChave SMALLINT)",
+                "INSERT INTO DCN_TABELA VALUES ('CES_CARGO', 'Cargos', NULL, 1, 10, 80, NULL, 0, 1, 0, 0, 0, 0, 0)",
+                "CREATE TABLE CES_CARGO (CodEmpresa VARCHAR(10), CodCargo VARCHAR(10), Denominacao VARCHAR(60))",
+                "INSERT INTO CES_CARGO VALUES ('01', 'ANL', 'Analista de sistemas'), ('01', 'APR', 'Aprendiz')"}
+            oOrig.Execute(sComando)
+        Next
+        oOrig.Close()
+        Registry.LocalMachine.CreateSubKey("SOFTWARE\ODBC\ODBC.INI\origem").Dispose()
+
+        Try
+            Using s As New Sessao()
+                s.Acoes("DIC_ConexaoIndep") = Sub(f)
+                                                  Dim oCnx As DIC_ConexaoIndep = DirectCast(f, DIC_ConexaoIndep)
+                                                  oCnx.cbBanco.ListIndex = 3
+                                                  oCnx.cbDSN.ListIndex = Enumerable.Range(0, oCnx.cbDSN.ListCount).First(Function(i) oCnx.cbDSN.get_List(i) = "origem")
+                                                  oCnx.txUserID.Text = oPrincipal.Username
+                                                  oCnx.txUserPWD.Text = oPrincipal.Password
+                                                  oCnx.cmdAbreBD.PerformClick()
+                                              End Sub
+                s.Entra()
+                File.Delete(CRLibCnx.I_sSisPath.Replace("\", "/") & "DbExp70.ini")
+                s.MDI.mnuToolOpc_003.PerformClick()
+                Dim oImp As IMP_ImpTabs = Global.ElriDor.My.MyProject.Forms.IMP_ImpTabs
+                oImp.optBDConvCnx(1).Value = True
+                oImp.cmdConectaBDConv.PerformClick()
+                Assert.Equal("Conectado: origem (POSTGRESQL)", oImp.lblConvStatus.Caption)
+                Assert.Equal({"CES_CARGO"}, oImp.List1.Items.Cast(Of Object).Select(Function(x) x.ToString()))
+                Assert.True(oImp.List1.get_Selected(0))
+                oImp.cmdProcessa.PerformClick()
+                Assert.Equal("Concluído com sucesso!", oImp.lblStatus.Caption)
+                Assert.Empty(s.Mensagens)
+            End Using
+            Assert.Equal(2L, CLng(Sessao.Valor("SELECT COUNT(*) FROM CES_CARGO WHERE CodEmpresa = '01'")))
+            Assert.Equal("Analista de sistemas", Sessao.Valor("SELECT Denominacao FROM CES_CARGO WHERE CodCargo = 'ANL'"))
+            Assert.Equal("Aprendiz", Sessao.Valor("SELECT Denominacao FROM CES_CARGO WHERE CodCargo = 'APR'"))
+        Finally
+            Sessao.Executa("DELETE FROM CES_CARGO WHERE CodEmpresa = '01'")
+            Sessao.Executa("INSERT INTO CES_CARGO (CodEmpresa, CodCargo, Denominacao) VALUES ('01', 'APR', 'Aprendiz administrativo')")
+            Environment.SetEnvironmentVariable("DB_DSN_ORIGEM", Nothing)
+        End Try
     End Sub
 
 End Class
