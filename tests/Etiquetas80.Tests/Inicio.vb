@@ -2,6 +2,7 @@ Imports System.Diagnostics
 Imports System.IO
 Imports System.Reflection
 Imports Etiquetas80
+Imports Xunit
 
 ''' <summary>
 ''' The program's start in the test process: writes the configuration the start reads
@@ -15,6 +16,8 @@ Friend Class Inicio
     Public ReadOnly Mensagens As New List(Of String)
     Public LoginsMostrados As Integer
     Public MsgLogin As String = ""
+    ''' <summary>Answers another dialog (a modal form) the program opens; left alone, it is closed after a while.</summary>
+    Public Dialogo As Action(Of Form)
 
     Private ReadOnly mTimer As New Timer With {.Interval = 100}
     Private ReadOnly mUser As String
@@ -71,7 +74,9 @@ Friend Class Inicio
                     f.Close()
                 Case Else
                     ' any other dialog left open (a test going wrong) is noted and closed, so no test hangs
-                    If f.Modal Then
+                    If f.Modal AndAlso Dialogo IsNot Nothing Then
+                        Dialogo(f)
+                    ElseIf f.Modal Then
                         mEsperas += 1
                         If mEsperas > 50 Then
                             Mensagens.Add("(" & f.Text & ")")
@@ -90,9 +95,31 @@ Friend Class Inicio
                CR77LibLogin.CR_f77Login(False, False, "")
     End Function
 
+    ''' <summary>Behind the licence: the start steps, CR_f77BootUp and the main window (MDICustom) loaded.</summary>
+    Public Function Mdi() As MDICustom
+        Assert.True(AteLicenca() AndAlso CR77Lib.CR_f77BootUp(), String.Join(" | ", Mensagens))
+        VBLibrary.VB6Methods.Load6(Global.Etiquetas80.My.MyProject.Forms.MDICustom)
+        Assert.True(Global.Etiquetas80.My.MyProject.Forms.MDICustom.Visible, String.Join(" | ", Mensagens))
+        Return Global.Etiquetas80.My.MyProject.Forms.MDICustom
+    End Function
+
+    ''' <summary>The lines the renderer stand-in wrote for report pRpt (its text file in the temp folder).</summary>
+    Public Shared Function Relatorio(ByVal pRpt As String) As String()
+        Dim sArq As String = Path.Combine(Path.GetTempPath(), pRpt & ".txt")
+        Return If(File.Exists(sArq), File.ReadAllLines(sArq), New String() {})
+    End Function
+
+    Public Shared Sub ApagaRelatorio(ByVal pRpt As String)
+        File.Delete(Path.Combine(Path.GetTempPath(), pRpt & ".txt"))
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         mTimer.Stop()
         mTimer.Dispose()
+        ' the windows a test left open (main window, report previews)
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            f.Close()
+        Next
     End Sub
 
 End Class

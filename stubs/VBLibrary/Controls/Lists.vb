@@ -48,7 +48,8 @@ Namespace VBLibrary
         ' AddItem: at the end, at Index, or in order for a sorted list; gives the new position (NewIndex).
         Public Shared Function Add(ByVal items As IList, ByVal sorted As Boolean, ByVal item As Object, ByVal index As Object) As Integer
             Dim entry As New VB6ListItem(If(item Is Nothing OrElse TypeOf item Is DBNull, "", CStr(item)), 0)
-            If Not sorted AndAlso index IsNot Nothing AndAlso Not TypeOf index Is Reflection.Missing Then
+            ' An index of -1 is how the migrated code writes an omitted one: the item goes last.
+            If Not sorted AndAlso index IsNot Nothing AndAlso Not TypeOf index Is Reflection.Missing AndAlso CInt(index) <> -1 Then
                 Dim i As Integer = CInt(index)
                 items.Insert(i, entry)
                 Return i
