@@ -50,8 +50,7 @@ Partial Module B_FiltrosNovo
     ''' <summary>
     ''' Fills the list of the tab of kind pDados: the company's branches, its lotações (disabled
     ''' ones only while the tab's "show disabled" box is ticked) or its employees
-    ''' (company - branch - matrícula - name - situation), limited to the rows this station's
-    ''' restriction (SIS_RESTRICAO_EFL_USR) allows when it has any. Other kinds keep their list.
+    ''' (company - branch - matrícula - name - situation). Other kinds keep their list.
     ''' </summary>
     Public Sub sCarregaDados(ByRef pFrm As Object, ByRef pFiltros() As TEstruturaFiltros, ByVal pDados As Short, ByVal pLoad As Boolean)
         Dim n As Short = fIdxFiltro(pFiltros, pDados)

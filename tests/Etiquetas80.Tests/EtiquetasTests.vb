@@ -68,14 +68,16 @@ Public Class EtiquetasTests
     End Sub
 
     <Fact>
-    Public Sub Ajuda_SobreMostraASessao()
+    Public Sub Ajuda_SobreMostraASessao_Modelo6182SoParaCST0083()
         Using d As New Inicio("OPERADOR", "oper123")
             Dim sTexto As String = Nothing
             d.Dialogo = Sub(f)
                             sTexto = String.Join(vbLf, f.Controls.Cast(Of Control).Select(Function(c) c.Text))
                             f.Close()
                         End Sub
-            d.Mdi().mnuAjuOpc(3).PerformClick()
+            Dim mdi As MDICustom = d.Mdi()
+            Assert.False(mdi.mnuEtiquetaOpcao(3).Visible)
+            mdi.mnuAjuOpc(3).PerformClick()
             Assert.Contains("Usuário: OPERADOR", sTexto)
             Assert.Contains("Empresa: 01 - Empresa Modelo Ltda", sTexto)
             Assert.Empty(d.Mensagens)
@@ -149,7 +151,9 @@ Public Class EtiquetasTests
         Using d As New Inicio("OPERADOR", "oper123")
             Assert.True(d.AteLicenca())
             Dim cnx As ADODB.Connection = CR77LibLogin.HSIS.BDConexao
+            Dim sEst As String = "01/" & CR77LibLogin.HSIS.NroEstacao & ":"
             cnx.Execute("DELETE FROM SIS_RESTRICAO_EFL_USR")
+            cnx.Execute("INSERT INTO SIS_RESTRICAO_EFL_USR VALUES ('01', " & CR77LibLogin.HSIS.NroEstacao & ", '01', 9, 'OLD'), ('01', 77, '01', 1, 'ADM')")
             cnx.Execute("INSERT INTO CST_CUSTOMIZACAO (CD_CUSTOM_ID, NM_CUSTOM) VALUES ('CST0083', 'Etiqueta 6182')")
             Dim mdi As MDICustom
             Try
@@ -158,14 +162,14 @@ Public Class EtiquetasTests
                 cnx.Execute("DELETE FROM CST_CUSTOMIZACAO WHERE CD_CUSTOM_ID = 'CST0083'")
             End Try
             Assert.True(mdi.mnuEtiquetaOpcao(3).Visible)
-            ' this station's pairs: company 01's branches by its lotações; company 02 is outside the operator's profile
+            ' this station's rows made anew: company 01's branches by its lotações (company 02 is outside
+            ' the operator's profile); station 77's row stays
             Dim rs As ADODB.Recordset = cnx.Execute("SELECT CodEmpresaLocal || '/' || NroEstacaoLocal || ':' || CodEmpresa || '-' || NroFilial || '-' || CodLotacao FROM SIS_RESTRICAO_EFL_USR ORDER BY 1")
             Dim vLinhas As New List(Of String)
             Do Until rs.EOF
                 vLinhas.Add(rs.Fields(0).Value) : rs.MoveNext()
             Loop
-            Dim sEst As String = "01/" & CR77LibLogin.HSIS.NroEstacao & ":01-"
-            Assert.Equal({sEst & "1-ADM", sEst & "1-ANT", sEst & "1-PRD", sEst & "2-ADM", sEst & "2-ANT", sEst & "2-PRD"}, vLinhas)
+            Assert.Equal({sEst & "01-1-ADM", sEst & "01-1-ANT", sEst & "01-1-PRD", sEst & "01-2-ADM", sEst & "01-2-ANT", sEst & "01-2-PRD", "01/77:01-1-ADM"}, vLinhas)
 
             Inicio.ApagaRelatorio("EtiquetaModelo6182")
             mdi.mnuEtiquetaOpcao(3).PerformClick()
