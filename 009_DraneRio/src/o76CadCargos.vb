@@ -1,0 +1,57 @@
+Option Strict Off
+Option Explicit On
+
+''' <summary>
+''' Positions of a company (table CARGO) with their eSocial data (S-1030 positions, S-1035 public
+''' careers). MontaSetESocial reads all of the company's positions (TotalSet True) or one
+''' (CodCargo), ordered by code: as numbers when CargoNumerico is 1, as text otherwise. Habilitado 1
+''' keeps the positions in use; SomenteCargoPublico keeps the public positions (crgESCargoPublico 1).
+''' </summary>
+Friend Class o76CadCargos
+    Inherits o76DadosSet
+
+    Public Property CodEmpresa As String = ""
+    Public Property CodCargo As String = ""
+    Public Property Habilitado As Short = 9
+    Public Property CargoNumerico As Short
+    Public Property SomenteCargoPublico As Boolean
+    Public Property OrdemSet As Short
+    Public Property Denominacao As String = ""
+    Public Property CodCBO As String = ""
+    Public Property ESacumCargo As String = ""
+    Public Property EScontagemEsp As String = ""
+    Public Property ESdedicExcl As String = ""
+    Public Property ESnrLei As String = ""
+    Public Property ESdtLei As String = ""
+    Public Property ESsitCargo As String = ""
+
+    Public Sub MontaSetESocial()
+        Dim mSQL As String = "SELECT * FROM CARGO WHERE crgCodEmpresa = ?"
+        If Habilitado = 1 Then mSQL = mSQL & " AND (crgHabilitado = 0 OR crgHabilitado IS NULL)"
+        If SomenteCargoPublico Then mSQL = mSQL & " AND crgESCargoPublico = 1"
+        If Not mTotalSet Then mSQL = mSQL & " AND crgCodCargo = ?"
+        If CargoNumerico = 1 Then
+            mSQL = mSQL & " ORDER BY CAST(crgCodCargo AS INTEGER)"
+        Else
+            mSQL = mSQL & " ORDER BY crgCodCargo"
+        End If
+        If mTotalSet Then
+            AbreSet("MontaSetESocial", mSQL, CodEmpresa)
+        Else
+            AbreSet("MontaSetESocial", mSQL, CodEmpresa, CodCargo)
+        End If
+    End Sub
+
+    Protected Overrides Sub sMoveDados()
+        CodCargo = Txt("crgCodCargo")
+        Denominacao = Txt("crgDenominacao")
+        CodCBO = Txt("crgCodCBO")
+        ESacumCargo = Txt("crgESacumCargo")
+        EScontagemEsp = Txt("crgEScontagemEsp")
+        ESdedicExcl = Txt("crgESdedicExcl")
+        ESnrLei = Txt("crgESnrLei")
+        ESdtLei = Dat("crgESdtLei")
+        ESsitCargo = Txt("crgESsitCargo")
+    End Sub
+
+End Class
