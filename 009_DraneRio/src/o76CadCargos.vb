@@ -18,12 +18,12 @@ Friend Class o76CadCargos
     Public Property OrdemSet As Short
     Public Property Denominacao As String = ""
     Public Property CodCBO As String = ""
-    Public Property ESacumCargo As String = ""
-    Public Property EScontagemEsp As String = ""
+    Public Property ESacumCargo As Short
+    Public Property EScontagemEsp As Short
     Public Property ESdedicExcl As String = ""
     Public Property ESnrLei As String = ""
     Public Property ESdtLei As String = ""
-    Public Property ESsitCargo As String = ""
+    Public Property ESsitCargo As Short
 
     Public Sub MontaSetESocial()
         Dim mSQL As String = "SELECT * FROM CARGO WHERE crgCodEmpresa = ?"
@@ -46,12 +46,12 @@ Friend Class o76CadCargos
         CodCargo = Txt("crgCodCargo")
         Denominacao = Txt("crgDenominacao")
         CodCBO = Txt("crgCodCBO")
-        ESacumCargo = Txt("crgESacumCargo")
-        EScontagemEsp = Txt("crgEScontagemEsp")
+        ESacumCargo = Num("crgESacumCargo")
+        EScontagemEsp = Num("crgEScontagemEsp")
         ESdedicExcl = Txt("crgESdedicExcl")
         ESnrLei = Txt("crgESnrLei")
         ESdtLei = Dat("crgESdtLei")
-        ESsitCargo = Txt("crgESsitCargo")
+        ESsitCargo = Num("crgESsitCargo")
     End Sub
 
 End Class
