@@ -25,10 +25,10 @@ Partial Friend Class f77ESOSaneamentoInfo
     Private oParFil As New o77ParametroFilialEsocial
     Private oParGlo As New o77ParametroGlobalESocial
     Private oParEmp As New o77ParametroEmpresaESocial
-    Private oTpPess As New CR77DAO.o77TipoPessoa
-    Private oDep As New CR77DAO.o76Dependente
-    Private oHorar As New CR77DAO.o76Horarios
-    Private oHorarDia As New CR77DAO.o76HorarioDia
+    Private oTpPess As New o77TipoPessoa
+    Private oDep As New o76Dependente
+    Private oHorar As New o76Horarios
+    Private oHorarDia As New o76HorarioDia
 
 #Region "Windows Form Designer generated code "
 
@@ -223,7 +223,7 @@ Trata_Erro:
 		oParEmp.BD = CR77LibLogin.HSIS.BDConexao
 		oParEmp.TipoBanco = CR77LibLogin.HSIS.BDClasse
 		
-		oRub = New CR77DAO.o76Rubricas
+		oRub = New o76Rubricas
 		oRub.BD = CR77LibLogin.HSIS.BDConexao
 		
 		oDep.BD = CR77LibLogin.HSIS.BDConexao
