@@ -307,7 +307,10 @@ RotErro:
 	''' <summary>
 	''' A new connection also turns TotalSet on and BuscaBloco off.
 	''' </summary>
-	Public WriteOnly Property BD() As ADODB.Connection
+	Public Property BD() As ADODB.Connection
+		Get
+			BD = mvarCn
+		End Get
 		Set(ByVal Value As ADODB.Connection)
 			
 			mvarCn = Value
