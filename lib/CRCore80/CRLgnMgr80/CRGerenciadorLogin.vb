@@ -8,7 +8,7 @@ Namespace CRLgnMgr80
     ''' the password, Situacao 1 = disabled, last-access columns); a user whose profile
     ''' (SIS_USUARIO_PERFIL → SIS_PERFIL) has Supervisor &lt;&gt; 0 is level 0, any other level 1;
     ''' SIS_ADMIN.UserID marks system administrators. The station number is the first free
-    ''' ESTACAO_TRABALHO seat (etbLogout &lt;&gt; 0), taken at login.
+    ''' ESTACAO_TRABALHO seat (etbLogin = 0), taken at login (etbLogin -1, etbLogout 0).
     ''' </summary>
     Public Class CRGerenciadorLogin
 
@@ -130,6 +130,10 @@ Namespace CRLgnMgr80
         Private Function Autentica(ByVal pUser As String, ByVal pSenha As String, ByVal pExigeSupervisor As Boolean, ByRef pPerfil As CRPerfil) As String
             pPerfil = Nothing
             pUser = UCase(Trim(pUser))
+            If CR_NroTentativasAcesso > 0 AndAlso CR_CtTentativas >= CR_NroTentativasAcesso Then
+                MsgBox("Número de tentativas esgotado.", MsgBoxStyle.Critical, "Login")
+                Return FrmLogin.FIM_TENTATIVAS
+            End If
             If pUser = "" Then Return "Informe o usuário."
             Dim oCnx As ADODB.Connection = Cnx()
             Dim oRs As ADODB.Recordset = CRLibFAD80.modAcessoDados.Consulta(oCnx, "SELECT Senha, Situacao FROM SIS_USUARIO WHERE Codigo = ?", pUser)
@@ -181,7 +185,7 @@ Namespace CRLgnMgr80
                                                   Today, Format(Now, "HH:mm:ss"), "" & CR_NomeEstacao, pPerfil.CR_UserID)
             End If
             If mNroEstacao = 0 Then
-                Dim vSeat As Object = CRLibFAD80.modAcessoDados.Valor(oCnx, "SELECT MIN(etbNroEstacao) FROM ESTACAO_TRABALHO WHERE etbLogout <> 0")
+                Dim vSeat As Object = CRLibFAD80.modAcessoDados.Valor(oCnx, "SELECT MIN(etbNroEstacao) FROM ESTACAO_TRABALHO WHERE etbLogin = 0")
                 If vSeat IsNot Nothing AndAlso Not IsDBNull(vSeat) Then
                     mNroEstacao = CShort(vSeat)
                     CRLibFAD80.modAcessoDados.Executa(oCnx, "UPDATE ESTACAO_TRABALHO SET etbLogin = -1, etbLogout = 0 WHERE etbNroEstacao = ?", CInt(mNroEstacao))
@@ -250,7 +254,9 @@ Namespace CRLgnMgr80
 
         ''' <summary>
         ''' Login of the dictionary tool with the user and password typed in its own dialog.
-        ''' Shows the reason and returns Nothing when refused.
+        ''' When refused it shows the reason and returns a profile with an empty CR_UserID (the
+        ''' internal login reads CR_UserID without testing for Nothing); the attempts count in
+        ''' CR_CtTentativas across calls, and none is accepted once CR_NroTentativasAcesso is reached.
         ''' </summary>
         Public Function CR_LoginDicionario(ByVal pBDTipo As Short, ByVal pCnx As ADODB.Connection, ByVal pUserID As String, ByVal pSenha As String) As CRPerfil
             CR_BDClasse = pBDTipo
@@ -259,7 +265,7 @@ Namespace CRLgnMgr80
             Dim sMsg As String = Autentica(pUserID, pSenha, False, oPerfil)
             If sMsg <> "" Then
                 If sMsg <> FrmLogin.FIM_TENTATIVAS Then MsgBox(sMsg, MsgBoxStyle.Critical, "Login")
-                Return Nothing
+                Return New CRPerfil
             End If
             RegistraAcesso(oPerfil)
             Return oPerfil

@@ -21,8 +21,7 @@ Namespace VBLibrary
         End Sub
 
         Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
-            MyBase.OnKeyDown(e)
-            If e.Handled Then Return
+            ' The VB6 event comes first: KeyCode = 0 keeps the key from the control.
             Dim keyCode As Short = CShort(e.KeyCode And Keys.KeyCode)
             Dim shift As Short = VB6KeyArgs.ShiftOf(e)
             RaiseEvent KeyDown(keyCode, shift)
@@ -30,14 +29,15 @@ Namespace VBLibrary
                 e.Handled = True
                 e.SuppressKeyPress = True
             End If
+            MyBase.OnKeyDown(e)
         End Sub
 
         Protected Overrides Sub OnKeyPress(ByVal e As KeyPressEventArgs)
-            MyBase.OnKeyPress(e)
-            If e.Handled Then Return
+            ' The VB6 event comes first: a changed KeyAscii is the character the control gets, 0 none.
             Dim keyAscii As Short = CShort(AscW(e.KeyChar))
             RaiseEvent KeyPress(keyAscii)
             VB6KeyArgs.Apply(e, keyAscii)
+            MyBase.OnKeyPress(e)
         End Sub
 
         Protected Overrides Sub OnDoubleClick(ByVal e As EventArgs)
@@ -125,37 +125,37 @@ Namespace VBLibrary
         ' VB6 geometry in twips; Move(left, top, width, height) sets them together.
         Public Shadows Property Left() As Integer
             Get
-                Return VB6FormScale.ToTwips(MyBase.Left)
+                Return VB6Twips.ToTwips(MyBase.Left)
             End Get
             Set(ByVal value As Integer)
-                MyBase.Left = VB6FormScale.ToPixels(value)
+                MyBase.Left = VB6Twips.ToPixels(value)
             End Set
         End Property
 
         Public Shadows Property Top() As Integer
             Get
-                Return VB6FormScale.ToTwips(MyBase.Top)
+                Return VB6Twips.ToTwips(MyBase.Top)
             End Get
             Set(ByVal value As Integer)
-                MyBase.Top = VB6FormScale.ToPixels(value)
+                MyBase.Top = VB6Twips.ToPixels(value)
             End Set
         End Property
 
         Public Shadows Property Width() As Integer
             Get
-                Return VB6FormScale.ToTwips(MyBase.Width)
+                Return VB6Twips.ToTwips(MyBase.Width)
             End Get
             Set(ByVal value As Integer)
-                MyBase.Width = VB6FormScale.ToPixels(value)
+                MyBase.Width = VB6Twips.ToPixels(value)
             End Set
         End Property
 
         Public Shadows Property Height() As Integer
             Get
-                Return VB6FormScale.ToTwips(MyBase.Height)
+                Return VB6Twips.ToTwips(MyBase.Height)
             End Get
             Set(ByVal value As Integer)
-                MyBase.Height = VB6FormScale.ToPixels(value)
+                MyBase.Height = VB6Twips.ToPixels(value)
             End Set
         End Property
 
@@ -200,8 +200,7 @@ Namespace VBLibrary
         End Sub
 
         Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
-            MyBase.OnKeyDown(e)
-            If e.Handled Then Return
+            ' The VB6 event comes first: KeyCode = 0 keeps the key from the control.
             Dim keyCode As Short = CShort(e.KeyCode And Keys.KeyCode)
             Dim shift As Short = VB6KeyArgs.ShiftOf(e)
             RaiseEvent KeyDown(keyCode, shift)
@@ -209,14 +208,15 @@ Namespace VBLibrary
                 e.Handled = True
                 e.SuppressKeyPress = True
             End If
+            MyBase.OnKeyDown(e)
         End Sub
 
         Protected Overrides Sub OnKeyPress(ByVal e As KeyPressEventArgs)
-            MyBase.OnKeyPress(e)
-            If e.Handled Then Return
+            ' The VB6 event comes first: a changed KeyAscii is the character the control gets, 0 none.
             Dim keyAscii As Short = CShort(AscW(e.KeyChar))
             RaiseEvent KeyPress(keyAscii)
             VB6KeyArgs.Apply(e, keyAscii)
+            MyBase.OnKeyPress(e)
         End Sub
 
         Protected Overrides Sub OnDoubleClick(ByVal e As EventArgs)
@@ -329,37 +329,37 @@ Namespace VBLibrary
         ' VB6 geometry in twips; Move(left, top, width, height) sets them together.
         Public Shadows Property Left() As Integer
             Get
-                Return VB6FormScale.ToTwips(MyBase.Left)
+                Return VB6Twips.ToTwips(MyBase.Left)
             End Get
             Set(ByVal value As Integer)
-                MyBase.Left = VB6FormScale.ToPixels(value)
+                MyBase.Left = VB6Twips.ToPixels(value)
             End Set
         End Property
 
         Public Shadows Property Top() As Integer
             Get
-                Return VB6FormScale.ToTwips(MyBase.Top)
+                Return VB6Twips.ToTwips(MyBase.Top)
             End Get
             Set(ByVal value As Integer)
-                MyBase.Top = VB6FormScale.ToPixels(value)
+                MyBase.Top = VB6Twips.ToPixels(value)
             End Set
         End Property
 
         Public Shadows Property Width() As Integer
             Get
-                Return VB6FormScale.ToTwips(MyBase.Width)
+                Return VB6Twips.ToTwips(MyBase.Width)
             End Get
             Set(ByVal value As Integer)
-                MyBase.Width = VB6FormScale.ToPixels(value)
+                MyBase.Width = VB6Twips.ToPixels(value)
             End Set
         End Property
 
         Public Shadows Property Height() As Integer
             Get
-                Return VB6FormScale.ToTwips(MyBase.Height)
+                Return VB6Twips.ToTwips(MyBase.Height)
             End Get
             Set(ByVal value As Integer)
-                MyBase.Height = VB6FormScale.ToPixels(value)
+                MyBase.Height = VB6Twips.ToPixels(value)
             End Set
         End Property
 

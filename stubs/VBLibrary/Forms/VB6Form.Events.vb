@@ -8,6 +8,8 @@ Namespace VBLibrary
         Public Event QueryUnload(ByRef Cancel As Short, ByRef UnloadMode As Short)
         Public Event Unload(ByRef Cancel As Short)
         Public Event Activate()
+        ' VB6 Resize: when the form is first shown and whenever its size changes after Load (not while the designer builds it).
+        Public Shadows Event Resize As EventHandler
         Public Shadows Event KeyDown(ByRef KeyCode As Short, ByRef Shift As Short)
         Public Shadows Event KeyPress(ByRef KeyAscii As Short)
 
@@ -20,11 +22,13 @@ Namespace VBLibrary
             Dim isModal As Boolean = Modal IsNot Nothing AndAlso Not TypeOf Modal Is Reflection.Missing AndAlso CInt(Modal) <> 0
             Dim owner As IWin32Window = TryCast(OwnerForm, IWin32Window)
             mUnloaded = False
+            mHiddenModal = False
             If isModal Then
                 If Me.Visible Then Me.Visible = False
                 If owner Is Nothing Then owner = Form.ActiveForm
                 If owner Is Me Then owner = Nothing
                 Me.ShowDialog(owner)
+                mHiddenModal = False
                 ' A form unloaded while modal is gone, as in VB6; a hidden one keeps its state.
                 If mUnloaded AndAlso Not Me.IsDisposed Then Me.Dispose()
             Else
@@ -36,10 +40,23 @@ Namespace VBLibrary
                 End If
                 MyBase.Show()
                 Me.BringToFront()
+                RunWhileFormsLoaded(Me)
             End If
         End Sub
 
+        ' Hiding a modal form ends its dialog; Mono then reports a closing, which is no VB6 Unload: the form stays loaded.
+        Private mHiddenModal As Boolean
+
+        Protected Overrides Sub SetVisibleCore(ByVal value As Boolean)
+            If Not value AndAlso Me.Modal AndAlso Not UnloadingByCode Then mHiddenModal = True
+            MyBase.SetVisibleCore(value)
+        End Sub
+
         Protected Overrides Sub OnFormClosing(ByVal e As FormClosingEventArgs)
+            If mHiddenModal AndAlso Not UnloadingByCode Then
+                MyBase.OnFormClosing(e)
+                Return
+            End If
             MyBase.OnFormClosing(e)
             If e.Cancel Then
                 UnloadingByCode = False
@@ -66,7 +83,7 @@ Namespace VBLibrary
         End Sub
 
         Protected Overrides Sub OnFormClosed(ByVal e As FormClosedEventArgs)
-            LoadedForms.Remove(Me)
+            If Not mHiddenModal OrElse UnloadingByCode Then RemoveLoaded()
             MyBase.OnFormClosed(e)
         End Sub
 
@@ -79,7 +96,7 @@ Namespace VBLibrary
             If cancel = 0 Then RaiseEvent Unload(cancel)
             If cancel <> 0 Then Return False
             mUnloaded = True
-            LoadedForms.Remove(Me)
+            RemoveLoaded()
             Return True
         End Function
 
@@ -99,16 +116,21 @@ Namespace VBLibrary
             mActive = False
         End Sub
 
+        Protected Overrides Sub OnResize(ByVal e As EventArgs)
+            MyBase.OnResize(e)
+            If IsLoaded AndAlso Not ObjectIsInitializing Then RaiseEvent Resize(Me, e)
+        End Sub
+
         Protected Overrides Sub OnShown(ByVal e As EventArgs)
             MyBase.OnShown(e)
+            RaiseEvent Resize(Me, e)
             If mActive OrElse Me.IsDisposed OrElse Not Me.Visible Then Return
             mActive = True
             RaiseEvent Activate()
         End Sub
 
         Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
-            MyBase.OnKeyDown(e)
-            If e.Handled Then Return
+            ' The VB6 event comes first: KeyCode = 0 keeps the key from the control.
             Dim keyCode As Short = CShort(e.KeyCode And Keys.KeyCode)
             Dim shift As Short = VB6KeyArgs.ShiftOf(e)
             RaiseEvent KeyDown(keyCode, shift)
@@ -116,14 +138,15 @@ Namespace VBLibrary
                 e.Handled = True
                 e.SuppressKeyPress = True
             End If
+            MyBase.OnKeyDown(e)
         End Sub
 
         Protected Overrides Sub OnKeyPress(ByVal e As KeyPressEventArgs)
-            MyBase.OnKeyPress(e)
-            If e.Handled Then Return
+            ' The VB6 event comes first: a changed KeyAscii is the character the control gets, 0 none.
             Dim keyAscii As Short = CShort(AscW(e.KeyChar))
             RaiseEvent KeyPress(keyAscii)
             VB6KeyArgs.Apply(e, keyAscii)
+            MyBase.OnKeyPress(e)
         End Sub
 
     End Class
