@@ -45,6 +45,163 @@ Friend Module L_Definicoes
         CR_ADO_CHAVE_NAO_EXISTE = 45
     End Enum
 
+    ' Operations checked by CR_f76ChecaUsrPriv, as each screen names them (one character of the
+    ' privilege string each: 1 read/execute, 2 save/include/alter/generate/export, 3 delete, 4 print
+    ' or special).
+    Public Const crSEG_Executar As Short = 1
+    Public Const crPrivConsultar As Short = 1
+    Public Const crPrivPodeConsultar As Short = 1
+    Public Const crPrivRead As Short = 1
+    Public Const crPRIV_NOPRIV As Short = 1
+    Public Const crCL_NIVEL_ACESSO_CONSULTA As Short = 1
+    Public Const etaIncluir As Short = 2
+    Public Const crPRIV_INCLUI As Short = 2
+    Public Const crPRIV_ALTERA As Short = 2
+    Public Const crPrivAltera As Short = 2
+    Public Const crPrivEdita As Short = 2
+    Public Const crPrivExportar As Short = 2
+    Public Const crPrivInd As Short = 2
+    Public Const crAcessoTI As Short = 2
+    Public Const crPrvGeracao As Short = 2
+    Public Const crPrvMantem As Short = 2
+    Public Const crPriGravar As Short = 2
+    Public Const crGravar As Short = 2
+    Public Const crExportar As Short = 2
+    Public Const crPromocao As Short = 2
+    Public Const crPrivGerarEmLote As Short = 2
+    Public Const crePrivInclui As Short = 2
+    Public Const crinclusao As Short = 2
+    Public Const crUsrAltera As Short = 2
+    Public Const privInclui As Short = 2
+    Public Const pGravacao As Short = 2
+    Public Const gAtualiza As Short = 2
+    Public Const Com_Edicao As Short = 2
+    Public Const cpEscrita As Short = 2
+    Public Const crPRIV_EXCLUI As Short = 3
+    Public Const crPrivExclui As Short = 3
+    Public Const crPrivExclusao As Short = 3
+    Public Const crSegExclusao As Short = 3
+    Public Const crExclusao As Short = 3
+    Public Const crUsrExclui As Short = 3
+    Public Const privExclui As Short = 3
+    Public Const pExclusao As Short = 3
+    Public Const gExclusao As Short = 3
+    Public Const Com_Exclui As Short = 3
+    Public Const crPRIV_IMPRIME As Short = 4
+    Public Const crUsrImprime As Short = 4
+    Public Const crSegRelatorio As Short = 4
+    Public Const crPrivGerencia As Short = 4
+
+    ' Toolbar buttons clicked by code (CRTBAR.CR_ClicaBotao / CR_BotaoAtivo): 3 include, 4 edit,
+    ' 6 save, 7 cancel (back to the list).
+    Public Const crbIncluir As Short = 3
+    Public Const CrTBInclusao As Short = 3
+    Public Const crTBNovo As Short = 3
+    Public Const crTBEdita As Short = 4
+    Public Const crTBAR_EDITA As Short = 4
+    Public Const crTBAR_GRAVA As Short = 6
+    Public Const crTB_MATR_SALVAR As Short = 6
+    Public Const crTBAR_REFRESH As Short = 7
+    Public Const crBotConsulta As Short = 7
+
+    ' Registration selector (CRMATR) settings: Cadastro 0 all / 1 employees, Pessoa 0 all / 1
+    ' natural persons, Situacao 0 any / 1 active.
+    Public Const crEnum_TP_CADASTRO_FICHA_NORMAL As Short = 0
+    Public Const crTpCadAtivo As Short = 1
+    Public Const crCADASTRO_FC As Short = 1
+    Public Const crTipCadFun As Short = 1
+    Public Const crTCADEmpregado As Short = 1
+    Public Const crPESSOA_FORDAEMPREGADO As Short = 0
+    Public Const crPessoaFisica As Short = 1
+    Public Const crTipPesFis As Short = 1
+    Public Const crEnopTipoPessoaFisica As Short = 1
+    Public Const crTPESCFIS As Short = 1
+    Public Const crUltimaSit As Short = 0
+    Public Const crUltSitNone As Short = 0
+    Public Const crEnum_ULTSIT_TODOS As Short = 0
+    Public Const crTUSINTodos As Short = 0
+    Public Const crAPENASATIVOS As Short = 1
+
+    ' Pick list kind (0 a table) and summary file name (0 without date and time).
+    Public Const crePickList As Short = 0
+    Public Const crRESTexto As Short = 0
+    Public Const crRESApenasNome As Short = 0
+    Public Const sreqINT As Short = 0
+
+    ' Results: competence validation (0 valid, 1 invalid), library and company returns (0 OK),
+    ' CR_f77GetFolhaProcesso (1 the payroll goes to eSocial, 2 it does not).
+    Public Const crCompOK As Short = 0
+    Public Const crOK As Short = 0
+    Public Const crValCompetenciaOK As Short = 0
+    Public Const eCRVALIDAOK As Short = 0
+    Public Const croOK As Short = 0
+    Public Const crInvalida As Short = 1
+    Public Const crValFolhasEsocial As Short = 1
+    Public Const crValCadFolhasNaoEsocial As Short = 2
+    Public Const crNulo As Short = 0
+    Public Const crTextoNulo As String = ""
+
+    ' Error display: MsgBox style (16 critical), catalogue message 12 ("Confirma a exclusão do
+    ' registro?") with its Yes/No buttons (292), display modes, answers of CR_TrataErros.
+    Public Const crELocal As Integer = MsgBoxStyle.Critical
+    Public Const MsgCritico As Integer = MsgBoxStyle.Critical
+    Public Const crErroCritico As Integer = MsgBoxStyle.Critical
+    Public Const asCritica As Integer = MsgBoxStyle.Critical
+    Public Const eERR__ERRO_FATAL As Integer = MsgBoxStyle.Critical
+    Public Const ConstantesCriticalMessage As Integer = MsgBoxStyle.Critical
+    Public Const msgAtencao As Integer = 12
+    Public Const cr_msgERRO As Integer = 12
+    Public Const msgDeleta As Integer = 292
+    Public Const eMODO__Rotina As Short = 0
+    Public Const eMODO__Erro As Short = 1
+    Public Const ConstantesSimples As Short = 0
+    Public Const ConstantesMetodoPrivado As String = "Método"
+    Public Const ConstantesRetornoErro As Short = 2
+    Public Const eGERAIS__Conexao_nao_foi_definida As Integer = 1002
+    Public Const eCONEXAO__Erro_de_Transacao_em_Banco_de_Dados As Integer = 1019
+    Public Const eCONEXAO__Nao_foi_definida_o_tipo_de_Banco__SQLServer__Oracle___ As Integer = 1020
+    Public Const crResume As Short = 4
+    Public Const crResumeNext As Short = 5
+    Public Const cCR_OK As Short = 0
+    Public Const cCR_FIMARQ As Short = 1
+    Public Const cCR_ERRO As Short = 2
+
+    ' Database kinds (HSIS.BDClasse); -1 not yet given.
+    Public Const bdDefinir As Short = -1
+    Public Const cCR_ORACLE As Short = 1
+    Public Const eORACLE As Short = 1
+    Public Const cCR_SQLSERVER As Short = 2
+    Public Const SQL_SERVER As Short = 2
+    Public Const bdSQLServer As Short = 2
+
+    ' This program (HSIS.NroModulo) and the help topic of the GFIP code history (the menu's).
+    Public Const crMODULO_ESOCIAL As Short = 19
+    Public Const crHELP_ESO_HIST_GFIP_ESOCIAL As Integer = 60401000
+    Public Const crHELP_CAD_HIST_GFIP_ESOCIAL As Integer = 60401000
+
+    ' Event of the contract change of a worker without a bond; list kinds of the S-2205 filter.
+    Public Const cteAltContrSemVinc As String = "S-2306"
+    Public Const pFilial As Short = 0
+    Public Const pLotac As Short = 1
+    Public Const pTipoPess As Short = 2
+
+    Public Const VK_TAB As Integer = 9
+    Public Const SW_SHOWNORMAL As Integer = 1
+
+    ''' <summary>Last answer of oErr.CR_ExibeErros in the classes that keep it.</summary>
+    Public giEXK2_ErrorNum As Short
+
+    Public Enum RetFunc
+        OK = 0
+        SemInf = 1
+        Erro = 2
+    End Enum
+
+    ''' <summary>MsgBox style of the warnings.</summary>
+    Public Enum ERROR_Renamed
+        CR_EXCLAMACAO = MsgBoxStyle.Exclamation
+    End Enum
+
     Public Enum eRet
         OK = 0
         NaoExiste = 1
