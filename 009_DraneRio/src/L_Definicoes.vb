@@ -202,6 +202,45 @@ Friend Module L_Definicoes
         CR_EXCLAMACAO = MsgBoxStyle.Exclamation
     End Enum
 
+    ' More names of the same codes: competence valid (0), selector settings (0 any), privilege
+    ' operations (2 save, 3 delete), toolbar buttons (3 include / next, 7 back to the list).
+    Public Const CR_VAL_COMPETENCIA_OK As Short = 0
+    Public Const CR_TUDO_OK As Short = 0
+    Public Const CR_TCADNulo As Short = 0
+    Public Const CR_Nula As Short = 0
+    Public Const CR_SitNula As Short = 0
+    Public Const CR_Mnt As Short = 2
+    Public Const CR_AltPriv As Short = 2
+    Public Const CR_crUsrPriv_ALT As Short = 2
+    Public Const CR_ExcPriv As Short = 3
+    Public Const CR_Mais As Short = 3
+    Public Const CR_btProximo As Short = 3
+    Public Const CR_Bt_Atualiza As Short = 7
+
+    ''' <summary>indRetificacao of a rectifying event.</summary>
+    Public Const ESO_INDRETIF_RETIFICACAO As Short = 2
+
+    ''' <summary>Twips in a screen pixel (the forms place themselves in twips).</summary>
+    Public Const twips_per_pixelx As Integer = 15
+    Public Const twips_per_pixely As Integer = 15
+
+    ''' <summary>Tax of a judicial process (eSocial tpTrib): 1 IRRF.</summary>
+    Public Enum ESO_INDPROCJUDTRIB
+        INDPROCJUDTRIB_IRRF = 1
+    End Enum
+
+    ''' <summary>Numbers of the report formulas: 0 company name, 1 title, 2 subtitle.</summary>
+    Public Enum RFormula
+        frNone = 0
+        frTitle = 1
+        frSubTitle = 2
+    End Enum
+
+    ''' <summary>CR_SetProgresso answers True (-1) when the user interrupted.</summary>
+    Public Enum CDONET
+        CD_ERRO = -1
+    End Enum
+
     Public Enum eRet
         OK = 0
         NaoExiste = 1
