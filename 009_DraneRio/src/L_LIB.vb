@@ -72,6 +72,9 @@ Module L_LIB
     Public P_hcgNroMatricula As Integer
     Public P_hafFilial As Short 'opcao PORFILIAL
 
+    ''' <summary>Folder chosen in f77SelDiretorio (HomologNet's output folder).</summary>
+    Public gsDiretorio As String = ""
+
     ''' <summary>Reads this module's options into F_Opcoes (an option set to "1" or "S" is on).</summary>
     Public Sub L_sCarregaOpcoes()
         F_Opcoes.ProcGfipFolhaEncerrada = fOpcaoLigada(HSIS.NroModulo, 1)
