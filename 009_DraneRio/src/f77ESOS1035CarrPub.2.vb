@@ -62,7 +62,6 @@ Partial Friend Class f77ESOS1035CarrPub
 		'Fim 0824803-30.2020
 
 		'20140205 - Inicio
-		Dim o30CadPessoal As o30CadPessoal
 		Dim lsCPF As String
 		'20140205 - Fim
 		Dim bCodBuscaCarreiraNumerico As Boolean
