@@ -266,7 +266,7 @@ L1:
 			
 			' Verificação para desbloquear coluna rscGeracaoGRRF
 			' (Caso o p_Attrib não tenha sido ajustado)
-			If f77ExisteColunaTabela("SELECAO_RESCISAO", "rscGeracaoGRRF") Then
+			If oModObj.CR_f77ExisteColunaTabela("SELECAO_RESCISAO", "rscGeracaoGRRF") Then
 				bVerificaCol = True
 				ChkReprocessado.Value = VBRUN.CheckBoxConstants.vbChecked
 				ChkReprocessado.Visible = True
