@@ -2,8 +2,8 @@ Option Strict Off
 Option Explicit On
 
 ''' <summary>
-''' The workers of a SEFIP file (table REMAG_TRAB). The SEFIP screen gives it its connection and database kind
-''' when it loads.
+''' The workers of a SEFIP file (table REMAG_TRAB). The SEFIP screen gives it its connection and
+''' database kind when it loads.
 ''' </summary>
 Friend Class oRemagTrab
 
