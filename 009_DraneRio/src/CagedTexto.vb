@@ -1,0 +1,35 @@
+Option Strict Off
+Option Explicit On
+
+''' <summary>
+''' The lines of the CAGED file (records A header, B establishment, C movement; 240 columns) from the
+''' CAGED_APOIO rows the CAGED screens store. A row keeps the record without its sequence number
+''' (columns 17-21) and, for B, without the blank columns 32-36 and, for C, without the blank
+''' columns 44-47 and 122-128; the line puts them back, the sequence being the line's place in its
+''' file.
+''' </summary>
+Friend Module CagedTexto
+
+    Public Function fLinhaCAGED(ByVal pTipoReg As String, ByVal pParte1 As String, ByVal pParte2 As String, ByVal pSeq As Integer) As String
+        Dim sLinha As String = Left(pParte1 & Space(16), 16) & Format(pSeq, "00000")
+        Select Case pTipoReg
+            Case "B"
+                sLinha = sLinha & Left(pParte2, 10) & Space(5) & Mid(pParte2, 11)
+            Case "C"
+                sLinha = sLinha & Left(pParte2, 22) & Space(4) & Mid(pParte2, 23, 74) & Space(7) & Mid(pParte2, 97)
+            Case Else
+                sLinha = sLinha & pParte2
+        End Select
+        Return Left(sLinha & Space(240), 240)
+    End Function
+
+    ''' <summary>
+    ''' The header A of a file holding one establishment: its totals (columns 139-143 B lines,
+    ''' 144-148 C lines, i.e. 118 and 123 of the stored part) become that file's.
+    ''' </summary>
+    Public Function fParte2AFilial(ByVal pParte2 As String, ByVal pTotB As Integer, ByVal pTotC As Integer) As String
+        Dim s As String = Left(pParte2 & Space(129), 129)
+        Return Left(s, 117) & Format(pTotB, "00000") & Format(pTotC, "00000") & Mid(s, 128)
+    End Function
+
+End Module
