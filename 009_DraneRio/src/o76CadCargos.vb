@@ -2,10 +2,10 @@ Option Strict Off
 Option Explicit On
 
 ''' <summary>
-''' Positions of a company (table CARGO) with their eSocial data (S-1030 positions, S-1035 public
+''' Positions of a company (table CES_CARGO) with their eSocial data (S-1030 positions, S-1035 public
 ''' careers). MontaSetESocial reads all of the company's positions (TotalSet True) or one
 ''' (CodCargo), ordered by code: as numbers when CargoNumerico is 1, as text otherwise. Habilitado 1
-''' keeps the positions in use; SomenteCargoPublico keeps the public positions (crgESCargoPublico 1).
+''' keeps the positions in use; SomenteCargoPublico keeps the public positions (ESCargoPublico 1).
 ''' </summary>
 Friend Class o76CadCargos
     Inherits o76DadosSet
@@ -26,14 +26,14 @@ Friend Class o76CadCargos
     Public Property ESsitCargo As Short
 
     Public Sub MontaSetESocial()
-        Dim mSQL As String = "SELECT * FROM CARGO WHERE crgCodEmpresa = ?"
-        If Habilitado = 1 Then mSQL = mSQL & " AND (crgHabilitado = 0 OR crgHabilitado IS NULL)"
-        If SomenteCargoPublico Then mSQL = mSQL & " AND crgESCargoPublico = 1"
-        If Not mTotalSet Then mSQL = mSQL & " AND crgCodCargo = ?"
+        Dim mSQL As String = "SELECT * FROM CES_CARGO WHERE CodEmpresa = ?"
+        If Habilitado = 1 Then mSQL = mSQL & " AND (Habilitado = 0 OR Habilitado IS NULL)"
+        If SomenteCargoPublico Then mSQL = mSQL & " AND ESCargoPublico = 1"
+        If Not mTotalSet Then mSQL = mSQL & " AND CodCargo = ?"
         If CargoNumerico = 1 Then
-            mSQL = mSQL & " ORDER BY CAST(crgCodCargo AS INTEGER)"
+            mSQL = mSQL & " ORDER BY CAST(CodCargo AS INTEGER)"
         Else
-            mSQL = mSQL & " ORDER BY crgCodCargo"
+            mSQL = mSQL & " ORDER BY CodCargo"
         End If
         If mTotalSet Then
             AbreSet("MontaSetESocial", mSQL, CodEmpresa)
@@ -43,15 +43,15 @@ Friend Class o76CadCargos
     End Sub
 
     Protected Overrides Sub sMoveDados()
-        CodCargo = Txt("crgCodCargo")
-        Denominacao = Txt("crgDenominacao")
-        CodCBO = Txt("crgCodCBO")
-        ESacumCargo = Num("crgESacumCargo")
-        EScontagemEsp = Num("crgEScontagemEsp")
-        ESdedicExcl = Txt("crgESdedicExcl")
-        ESnrLei = Txt("crgESnrLei")
-        ESdtLei = Dat("crgESdtLei")
-        ESsitCargo = Num("crgESsitCargo")
+        CodCargo = Txt("CodCargo")
+        Denominacao = Txt("Denominacao")
+        CodCBO = Txt("CodCBO")
+        ESacumCargo = Num("ESacumCargo")
+        EScontagemEsp = Num("EScontagemEsp")
+        ESdedicExcl = Txt("ESdedicExcl")
+        ESnrLei = Txt("ESnrLei")
+        ESdtLei = Dat("ESdtLei")
+        ESsitCargo = Num("ESsitCargo")
     End Sub
 
 End Class
