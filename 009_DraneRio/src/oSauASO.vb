@@ -4,8 +4,8 @@ Option Explicit On
 ''' <summary>
 ''' The occupational health certificate (ASO) of a person's medical exam and its rows (table
 ''' SAU_ASO): TipoReg tells the row's kind (3 = a complementary exam, with its code and date). The
-''' exam's name and procedure come from the exam register (EXAME_MEDICO) of the company that keeps
-''' the exams (P_EmpExMed). MontaSetSauExames reads the rows of one exam (CodExameMedico and
+''' exam's name comes from the exam register (EXAME_MEDICO) of the company that keeps the exams
+''' (P_EmpExMed), its procedure from the person's exam (EXAME_MEDICO_PESSOA). MontaSetSauExames reads the rows of one exam (CodExameMedico and
 ''' DataExame given) or of all the person's exams, in date order; LeProximoSauExames walks them.
 ''' </summary>
 Friend Class oSauASO
@@ -23,6 +23,7 @@ Friend Class oSauASO
 
     Public Sub MontaSetSauExames()
         Dim mSQL As String = "SELECT * FROM SAU_ASO LEFT JOIN EXAME_MEDICO ON exmCodEmpresa = ? AND exmCodExameMedico = asoCodExameMedicoCompl"
+        mSQL = mSQL & " LEFT JOIN EXAME_MEDICO_PESSOA ON expCodPessoa = asoCodPessoa AND expCodExameMedico = asoCodExameMedicoCompl AND expDataExame = asoDataExameCompl"
         Dim vPar As New List(Of Object) From {CStr(CR77Lib.P_EmpExMed), CodPessoa}
         mSQL = mSQL & " WHERE asoCodPessoa = ?"
         If Trim(CodExameMedico) <> "" Then
@@ -46,7 +47,7 @@ Friend Class oSauASO
         CodExameMedicoCompl = Txt("asoCodExameMedicoCompl")
         DataExameCompl = Dat("asoDataExameCompl")
         DenomExame = Txt("exmDenominacao")
-        ESprocRealizado = Txt("exmESprocRealizado")
+        ESprocRealizado = Txt("expESProcRealizado")
     End Sub
 
 End Class
