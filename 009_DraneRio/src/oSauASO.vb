@@ -5,8 +5,9 @@ Option Explicit On
 ''' The occupational health certificate (ASO) of a person's medical exam and its rows (table
 ''' SAU_ASO): TipoReg tells the row's kind (3 = a complementary exam, with its code and date). The
 ''' exam's name comes from the exam register (EXAME_MEDICO) of the company that keeps the exams
-''' (P_EmpExMed), its procedure from the person's exam (EXAME_MEDICO_PESSOA). MontaSetSauExames reads the rows of one exam (CodExameMedico and
-''' DataExame given) or of all the person's exams, in date order; LeProximoSauExames walks them.
+''' (P_EmpExMed), its procedure from the person's exam (EXAME_MEDICO_PESSOA). MontaSetSauExames
+''' reads the rows of one exam (CodExameMedico and DataExame given) or of all the person's exams,
+''' in date order; LeProximoSauExames walks them.
 ''' </summary>
 Friend Class oSauASO
     Inherits o76DadosSet
