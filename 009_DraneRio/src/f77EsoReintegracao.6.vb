@@ -142,6 +142,7 @@ Partial Friend Class f77EsoReintegracao
 
 	Private Sub CRTBAR1_Clicado(ByVal Button As VBLibrary.VB6Button) Handles CRTBAR1.Clicado
 		On Error GoTo CRTBAR1_Clicado_Err
+		Dim iRetorno As Short
 
 		Select Case Button.Key
 			Case "SAI"
@@ -463,6 +464,7 @@ CRTBAR1_Clicado_Err:
 		On Error GoTo GridHeader_Click_Err
 
 		Dim sIdEvento As String = ""
+		Dim iRetorno As Short
 
 		With GridHeader
 			.Col = 1
