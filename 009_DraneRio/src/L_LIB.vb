@@ -104,8 +104,9 @@ Module L_LIB
     ''' keeps each screen's privilege in P_Priv for the screens' own checks. Every screen starts
     ''' with the user's level privilege; the security component's individual privileges override
     ''' it. A menu header (CADASTRO, OPERACAO, ESOCIAL, HISTORICO, RELAT) refused disables its whole
-    ''' menu. Returns False only when the component knows
-    ''' no resource of the user for the module; then nothing is disabled. Supervisors keep all.
+    ''' menu. Returns False only when the component knows no resource of the user for the module;
+    ''' then nothing is disabled. Supervisors keep all. Menus are only disabled here: the main
+    ''' window enables them first (sSetStatus), and its own checks (tables, parameters) stand.
     ''' </summary>
     Public Function L_fVerificaAcesso() As Boolean
 
