@@ -18,6 +18,9 @@ Module CR77LibWS_eSocial
 	Private oFilial As New o76Filial
 	Private oParFil As New o77ParametroFilialEsocial
 	Public gTipoAmbAtualeSocial As Integer
+	' eSocial environments (tpAmb, branch parameter 630): 1 production, 2 restricted production (tests).
+	Public Const iCOD_PRODU_AMB_eSocial As Integer = 1
+	Public Const iCOD_TESTE_AMB_eSocial As Integer = 2
 	Public gAbrirSomenteEvento As Boolean
 	
 	Public Declare Function ShellExecute Lib "shell32.dll" Alias "ShellExecuteA" (ByVal hWnd As Integer, ByVal lpOperation As String, ByVal lpFile As String, ByVal lpParameters As String, ByVal lpDirectory As String, ByVal nShowCmd As Integer) As Integer
