@@ -101,6 +101,8 @@ Friend Class DIC_Login
 			    ' Verifica privilégio do usuário (Login)
                 If (UsuarioControle = False AndAlso (I_iUsrNivel > 0 And MeuLogin.CR_UserNivel <> 2)) Then
                     MsgBox6("Usuário não tem privilégio para acesso ao Dicionário do Sistema!", MsgBoxStyle.Critical, "Login")
+                    ' Refused: closing the form must not keep the connection open as a login.
+                    LoginOK = False
                     Exit Sub
                 End If
                 MousePointer = 0

@@ -35,6 +35,17 @@ Public Class InicioTests
     End Sub
 
     <Fact>
+    Public Sub Login_OperadorSemNivelDeSupervisorRecusado()
+        Using s As New Sessao() With {.Usuario = "OPERADOR", .Senha = "oper123", .SaiPelaJanela = True}
+            s.Entra()
+            Assert.Equal({"Usuário não tem privilégio para acesso ao Dicionário do Sistema!"}, s.Mensagens)
+            Assert.False(s.MDI.mnuDicion.Enabled)
+            Assert.True(s.MDI.mnuArqOpc_000.Enabled)
+            Assert.Null(CRLibCnx.HDIC.Cnx)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Main_SemDirSistemaAvisaQueNaoEstaInstalada()
         Dim sChave As String = "SOFTWARE\Mitadex\" & VisualBasic6_Support.App6.Major & "." & VisualBasic6_Support.App6.Minor & "\Aplicativo"
         Dim sDir As String

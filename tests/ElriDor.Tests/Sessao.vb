@@ -21,6 +21,8 @@ Friend Class Sessao
     Public Resposta As DialogResult = DialogResult.Yes
     Public Usuario As String = "SUPERVISOR"
     Public Senha As String = "super123"
+    ''' <summary>A refused login is left by closing (unloading) its window instead of by the toolbar's SAI.</summary>
+    Public SaiPelaJanela As Boolean
 
     Private ReadOnly mTimer As New Timer With {.Interval = 100}
     Private Shared mConfigurado As Boolean
@@ -91,10 +93,14 @@ Friend Class Sessao
                         oLogin.txUserID.Text = Usuario
                         oLogin.txUserPWD.Text = Senha
                         Adiante(f, Sub() oLogin.cmdLogin.PerformClick())
-                    ElseIf CStr(f.Tag) = "respondido" Then
+                    ElseIf CStr(f.Tag) = "respondido" AndAlso Not Application.OpenForms.Cast(Of Form).Any(Function(m) m.GetType().Name = "MessageBoxForm") Then
                         ' still up after its answer: the login was refused, so the user leaves it
                         f.Tag = "saindo"
-                        Adiante(f, Sub() oLogin.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crSAI))
+                        If SaiPelaJanela Then
+                            Adiante(f, Sub() VBLibrary.VB6Methods.Unload6(oLogin))
+                        Else
+                            Adiante(f, Sub() oLogin.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crSAI))
+                        End If
                     End If
                 Case "MessageBoxForm"
                     Dim fld As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
