@@ -147,8 +147,7 @@ Module CRLibDicion
     Public Const SWP_SHOWWINDOW As Short = &H40S
 
     Public Declare Function FindWindow Lib "user32" Alias "FindWindowA" (ByVal lpClassName As Integer, ByVal lpWindowName As String) As Integer
-    Public Declare Function GetTickCount Lib "kernel32" () As Integer
-    Public Declare Function GetLastInputInfo Lib "user32" (ByRef plii As LASTINPUTINFO) As Integer
+    ' GetTickCount and GetLastInputInfo (the inactivity lock's clock) are in CRLibDicion.2.vb.
 
     Public Function CR_fGetNomeComputador() As String
         On Error Resume Next
