@@ -157,7 +157,8 @@ INSERT INTO DCN_RELATORIO (relCodigo, relTipo, relDescricao) VALUES
 
 -- ---------------------------------------------------------------------------------------------
 -- People read by the Exclusor (EXC_PessAcesso, EXC_Exclusao) and the rows it deletes. These tables are
--- shared with the other parts, so each is made when missing and given the columns 011 reads.
+-- shared with the other parts, so each is made when missing (with the columns the other parts' files give it)
+-- and given the columns 011 reads.
 -- ---------------------------------------------------------------------------------------------
 CREATE TABLE IF NOT EXISTS TIPO_PESSOA (tppCodTipoPessoa VARCHAR, PRIMARY KEY (tppCodTipoPessoa));
 ALTER TABLE TIPO_PESSOA ADD COLUMN IF NOT EXISTS tppDenominacao VARCHAR,
@@ -166,7 +167,9 @@ ALTER TABLE TIPO_PESSOA ADD COLUMN IF NOT EXISTS tppDenominacao VARCHAR,
     ADD COLUMN IF NOT EXISTS tppCodAgrupMatr VARCHAR,
     ADD COLUMN IF NOT EXISTS tppCodRetencao VARCHAR;
 
-CREATE TABLE IF NOT EXISTS MATRICULA_EXTERNA (mteCodPessoa INTEGER, PRIMARY KEY (mteCodPessoa));
+CREATE TABLE IF NOT EXISTS MATRICULA_EXTERNA (mteCodPessoa INTEGER PRIMARY KEY, mteCodEmpresa VARCHAR(10), mteNroFilial INTEGER,
+    mteNroFilialChave INTEGER, mteNroMatrExterno INTEGER, mteNomeExtenso VARCHAR(100), mteUltSituacao VARCHAR(2),
+    mteCandidato INTEGER, mteCodAgrupMatr VARCHAR(10), mteReserva VARCHAR(60));
 ALTER TABLE MATRICULA_EXTERNA ADD COLUMN IF NOT EXISTS mteCodEmpresa VARCHAR,
     ADD COLUMN IF NOT EXISTS mteNroFilialChave INTEGER,
     ADD COLUMN IF NOT EXISTS mteCodAgrupMatr VARCHAR,
@@ -188,17 +191,20 @@ ALTER TABLE PESSOA_FISICA ADD COLUMN IF NOT EXISTS pfiNomeMae VARCHAR,
     ADD COLUMN IF NOT EXISTS pfiLocalNascim VARCHAR,
     ADD COLUMN IF NOT EXISTS pfiEstadoNascim VARCHAR;
 
-CREATE TABLE IF NOT EXISTS PESSOA_FUNC (pfuCodPessoa INTEGER, PRIMARY KEY (pfuCodPessoa));
+CREATE TABLE IF NOT EXISTS PESSOA_FUNC (pfuCodPessoa INTEGER PRIMARY KEY, pfuCodLotacao VARCHAR(20), pfuDtInicioContrato DATE,
+    pfuDtTerminoContrato DATE, pfuTipoContrato VARCHAR(2), pfuTipoSalario VARCHAR(2));
 ALTER TABLE PESSOA_FUNC ADD COLUMN IF NOT EXISTS pfuDtInicioContrato DATE,
     ADD COLUMN IF NOT EXISTS pfuCodLotacao VARCHAR;
 
 CREATE TABLE IF NOT EXISTS PESSOA_FIS_FUNC (pffCodPessoa INTEGER, PRIMARY KEY (pffCodPessoa));
 ALTER TABLE PESSOA_FIS_FUNC ADD COLUMN IF NOT EXISTS pffCodCargo VARCHAR;
 
-CREATE TABLE IF NOT EXISTS LOTACAO (lotCodEmpresa VARCHAR, lotCodLotacao VARCHAR);
+CREATE TABLE IF NOT EXISTS LOTACAO (lotCodEmpresa VARCHAR(10), lotCodlotacao VARCHAR(20), lotDenominacao VARCHAR(60),
+    lotHabilitado INTEGER, lotCodResponsavel VARCHAR(20), lotNodoPai VARCHAR(20), PRIMARY KEY (lotCodEmpresa, lotCodlotacao));
 ALTER TABLE LOTACAO ADD COLUMN IF NOT EXISTS lotDenominacao VARCHAR;
 
-CREATE TABLE IF NOT EXISTS CES_CARGO (CodEmpresa VARCHAR, CodCargo VARCHAR);
+CREATE TABLE IF NOT EXISTS CES_CARGO (CodEmpresa VARCHAR(10), CodCargo VARCHAR(20), Denominacao VARCHAR(60), CodCBO VARCHAR(10),
+    ElegivelFuncConf INTEGER, PRIMARY KEY (CodEmpresa, CodCargo));
 ALTER TABLE CES_CARGO ADD COLUMN IF NOT EXISTS Denominacao VARCHAR;
 
 CREATE TABLE IF NOT EXISTS SITUACAO_PESSOA (sitCodPessoa INTEGER, sitDataInicio DATE);
@@ -212,9 +218,8 @@ ALTER TABLE SITUACAO ADD COLUMN IF NOT EXISTS cadDenominacao VARCHAR;
 -- PARAMETRO_INSTALACAO 14 = '1' says), for the Exclusor.
 INSERT INTO TIPO_PESSOA (tppCodTipoPessoa, tppDenominacao, tppTipoFisJur, tppPesFisCadastro, tppCodAgrupMatr, tppCodRetencao)
     VALUES ('AP', 'Aprendiz', 1, 1, 'AP', NULL) ON CONFLICT DO NOTHING;
-INSERT INTO LOTACAO (lotCodEmpresa, lotCodLotacao, lotDenominacao) VALUES ('01', 'ADM', 'Administração');
-INSERT INTO CES_CARGO (CodEmpresa, CodCargo, Denominacao) VALUES ('01', 'APR', 'Aprendiz administrativo');
-INSERT INTO SITUACAO (cadCodDetAssunto, cadDenominacao) VALUES ('01', 'Ativo');
+INSERT INTO CES_CARGO (CodEmpresa, CodCargo, Denominacao) VALUES ('01', 'APR', 'Aprendiz administrativo') ON CONFLICT DO NOTHING;
+INSERT INTO SITUACAO (cadCodDetAssunto, cadDenominacao) VALUES ('01', 'Ativo') ON CONFLICT DO NOTHING;
 INSERT INTO MATRICULA_EXTERNA (mteCodPessoa, mteCodEmpresa, mteNroFilialChave, mteCodAgrupMatr, mteCandidato,
                                mteNroMatrExterno, mteNomeExtenso, mteNroFilial, mteUltSituacao)
     VALUES (9101, '01', 0, 'AP', 0, 501, 'JOAO DA SILVA APRENDIZ', 1, '01');

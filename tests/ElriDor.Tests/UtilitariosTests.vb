@@ -143,9 +143,9 @@ Public Class UtilitariosTests
                 "CREATE TABLE DB_VERSAO (dbvVersao VARCHAR(10), dbvDataGeracao DATE)",
                 "INSERT INTO DB_VERSAO VALUES ('770', '2024-01-02')",
                 "CREATE TABLE DCN_TABELA (tabNome VARCHAR(40) PRIMARY KEY, tabDescricao VARCHAR(60), tabObserv VARCHAR(255), tabClasse SMALLINT, tabOcorrencias INTEGER, tabTamRegistro SMALLINT, tabNomeExterno VARCHAR(12), tabTipo SMALLINT, tabFatorIndividual SMALLINT, tabDono SMALLINT, tabPodeImportar SMALLINT, tabFamiliaDados SMALLINT, tabOrdemImport SMALLINT, tabGeraChave SMALLINT)",
-                "INSERT INTO DCN_TABELA VALUES ('CES_CARGO', 'Cargos', NULL, 1, 10, 80, NULL, 0, 1, 0, 0, 0, 0, 0)",
-                "CREATE TABLE CES_CARGO (CodEmpresa VARCHAR(10), CodCargo VARCHAR(10), Denominacao VARCHAR(60))",
-                "INSERT INTO CES_CARGO VALUES ('01', 'ANL', 'Analista de sistemas'), ('01', 'APR', 'Aprendiz')"}
+                "INSERT INTO DCN_TABELA VALUES ('DCN_RELATORIO', 'Lista de relatórios', NULL, 5, 40, 90, NULL, 0, 1, 0, 0, 0, 0, 0)",
+                "CREATE TABLE DCN_RELATORIO (relCodigo VARCHAR(6) PRIMARY KEY, relTipo VARCHAR(1), relDescricao VARCHAR(50))",
+                "INSERT INTO DCN_RELATORIO VALUES ('RFOLHA', 'G', 'Folha de pagamento'), ('RDTBGR', 'G', 'Tabelas (origem)')"}
             oOrig.Execute(sComando)
         Next
         oOrig.Close()
@@ -168,18 +168,19 @@ Public Class UtilitariosTests
                 oImp.optBDConvCnx(1).Value = True
                 oImp.cmdConectaBDConv.PerformClick()
                 Assert.Equal("Conectado: origem (POSTGRESQL)", oImp.lblConvStatus.Caption)
-                Assert.Equal({"CES_CARGO"}, oImp.List1.Items.Cast(Of Object).Select(Function(x) x.ToString()))
+                Assert.Equal({"DCN_RELATORIO"}, oImp.List1.Items.Cast(Of Object).Select(Function(x) x.ToString()))
                 Assert.True(oImp.List1.get_Selected(0))
                 oImp.cmdProcessa.PerformClick()
                 Assert.Equal("Concluído com sucesso!", oImp.lblStatus.Caption)
                 Assert.Empty(s.Mensagens)
             End Using
-            Assert.Equal(2L, CLng(Sessao.Valor("SELECT COUNT(*) FROM CES_CARGO WHERE CodEmpresa = '01'")))
-            Assert.Equal("Analista de sistemas", Sessao.Valor("SELECT Denominacao FROM CES_CARGO WHERE CodCargo = 'ANL'"))
-            Assert.Equal("Aprendiz", Sessao.Valor("SELECT Denominacao FROM CES_CARGO WHERE CodCargo = 'APR'"))
+            ' the destination table now holds the origin's rows, and only them
+            Assert.Equal(2L, CLng(Sessao.Valor("SELECT COUNT(*) FROM DCN_RELATORIO")))
+            Assert.Equal("Folha de pagamento", Sessao.Valor("SELECT relDescricao FROM DCN_RELATORIO WHERE relCodigo = 'RFOLHA'"))
+            Assert.Equal("Tabelas (origem)", Sessao.Valor("SELECT relDescricao FROM DCN_RELATORIO WHERE relCodigo = 'RDTBGR'"))
         Finally
-            Sessao.Executa("DELETE FROM CES_CARGO WHERE CodEmpresa = '01'")
-            Sessao.Executa("INSERT INTO CES_CARGO (CodEmpresa, CodCargo, Denominacao) VALUES ('01', 'APR', 'Aprendiz administrativo')")
+            Sessao.Executa("DELETE FROM DCN_RELATORIO")
+            Sessao.Executa("INSERT INTO DCN_RELATORIO (relCodigo, relTipo, relDescricao) VALUES ('RDTBGR', 'G', 'Tabelas do dicionário'), ('RDESTR', 'G', 'Estrutura das tabelas'), ('RDINDC', 'G', 'Índices das tabelas'), ('RDLAYT', 'G', 'Layout de importação')")
             Environment.SetEnvironmentVariable("DB_DSN_ORIGEM", Nothing)
         End Try
     End Sub
