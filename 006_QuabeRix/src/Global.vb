@@ -74,6 +74,7 @@ Public Enum crEnumPtoCompensacao
 End Enum
 Public Enum crEnumCCustoSelectSet
     cr0CCusto
+    crCCustoTabelaPrincipal = cr0CCusto ' o76CentroCusto names the main table so
     cr1Estrutura
 End Enum
 ''' <summary>

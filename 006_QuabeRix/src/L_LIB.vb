@@ -1660,7 +1660,8 @@ L1:
     '************************************************************************************
     '* Parâmetros: pFrm -> Form onde está o grid de Linhas, Col 3 = Flag de Seleção     *
     '************************************************************************************
-    Public Sub sCarregaVetorFolha(ByRef pFrm As VB6Form)
+    ' pFrm is late bound (Object): its grid grCot and picture picOk are members of the caller's form, not of VB6Form.
+    Public Sub sCarregaVetorFolha(ByRef pFrm As Object)
 
 
         ' Rebuilds vFolha from the grid rows whose column 3 shows the picOk picture. Index 0 stays
