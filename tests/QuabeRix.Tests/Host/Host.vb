@@ -4,8 +4,9 @@ Imports QuabeRix
 ''' <summary>
 ''' Runs QuabeRix's own start steps (L_Main.Main) up to the licence check, which it leaves out
 ''' (the licence manager always refuses), then CR_f77BootUp and the main window MDIProcInd, whose
-''' Load ends the process. The command line is the program's, as users give it. Message boxes are
-''' answered at once and their text written to standard output ("MSGBOX: ...").
+''' Load ends the process. The command line is the program's, as users give it. The login dialog gets the
+''' user and password of QUABERIX_USER and QUABERIX_PWD; message boxes are answered at once and their
+''' text written to standard output ("MSGBOX: ...").
 ''' </summary>
 Module Host
 
@@ -44,7 +45,13 @@ Module Host
 
     Private Sub FechaMensagens(sender As Object, e As EventArgs)
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If f.GetType().Name = "MessageBoxForm" Then
+            If f.GetType().Name = "FrmLogin" AndAlso f.Tag Is Nothing Then
+                f.Tag = "respondido"
+                Console.WriteLine("LOGIN DIALOG")
+                f.Controls.Find("txUserID", True)(0).Text = Environment.GetEnvironmentVariable("QUABERIX_USER")
+                f.Controls.Find("txUserPWD", True)(0).Text = Environment.GetEnvironmentVariable("QUABERIX_PWD")
+                CType(f.Controls.Find("cmdOK", True)(0), Button).PerformClick()
+            ElseIf f.GetType().Name = "MessageBoxForm" Then
                 Dim fld As Reflection.FieldInfo = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
                 Console.WriteLine("MSGBOX: " & CStr(If(fld Is Nothing, f.Text, fld.GetValue(f))))
                 f.DialogResult = DialogResult.OK

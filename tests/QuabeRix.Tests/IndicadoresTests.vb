@@ -1,0 +1,91 @@
+Imports System.IO
+Imports Xunit
+
+''' <summary>
+''' The four indicators of the scheduled processing (/S/n), through the program's start behind the
+''' licence, on the seed of db/quaberix.sql: managers Ana (station 1006001: Bruno, Carla, Davi,
+''' Elisa) and Bruno (station 1006002: Carla, admitted four months ago, and Davi, dismissed two
+''' months ago). Rows of the general break (TipoQuebraRelatorio 1).
+''' </summary>
+Public Class IndicadoresTests
+
+    ''' <summary>The yyyymm number of pMeses months ago, in SQL.</summary>
+    Private Shared Function Compet(ByVal pMeses As Integer) As String
+        Return $"to_char(date_trunc('month', CURRENT_DATE) - INTERVAL '{pMeses} months', 'YYYYMM')::int"
+    End Function
+
+    Private Shared Function Dias(ByVal pMeses As Integer) As Integer
+        Dim d As Date = Today.AddMonths(-pMeses)
+        Return Date.DaysInMonth(d.Year, d.Month)
+    End Function
+
+    <Fact>
+    Public Sub Movimentacao_AdmissoesDemissoesEAtivosPorGestor()
+        Dim sSaida As String = Executa("/S/1")
+
+        Assert.DoesNotContain("STOP", sSaida)
+        Dim sMov As String = "SELECT ValorInteiro FROM RGL_GRAF_MOVIMENTO WHERE CodRelatorio = 'GRAFMOV' AND TipoQuebraRelatorio = 1 AND CodPessoa = 1 AND "
+        Assert.Equal(1, CInt(Valor(sMov & $"NroEstacao = 1006002 AND CodQuebra = 2 AND Competencia = {Compet(4)}")))
+        Assert.Equal(1, CInt(Valor(sMov & $"NroEstacao = 1006002 AND CodQuebra = 3 AND Competencia = {Compet(2)}")))
+        Assert.Equal(3, CInt(Valor(sMov & $"NroEstacao = 1006001 AND CodQuebra = 1 AND Competencia = {Compet(0)}")))
+        Assert.Contains(": /S/1", File.ReadAllText(Path.Combine(PastaHost, "C:", "Rh800", "HToolProcIn__S_1.log")))
+    End Sub
+
+    <Fact>
+    Public Sub Afastamento_DiasEPessoasAfastadasPorTipo()
+        Executa("/S/2")
+
+        Dim sAf As String = "SELECT SUM(Valor) FROM RGL_GRAF_AFASTAMENTO WHERE CodRelatorio = 'GRFAFAST' AND TipoQuebraRelatorio = 1 AND "
+        ' Carla: accident (15) since the 25th of last month, not back yet; CodGPS 0 days, 1 people.
+        Assert.Equal(Dias(1) - 24, CInt(Valor(sAf & $"NroEstacao = 1006002 AND TipoAfastamento = '15' AND CodGPS = 0 AND Competencia = {Compet(1)}")))
+        Assert.Equal(Dias(0), CInt(Valor(sAf & $"NroEstacao = 1006002 AND TipoAfastamento = '15' AND CodGPS = 0 AND Competencia = {Compet(0)}")))
+        Assert.Equal(1, CInt(Valor(sAf & $"NroEstacao = 1006002 AND TipoAfastamento = '15' AND CodGPS = 1 AND Competencia = {Compet(0)}")))
+        ' Elisa (Ana's): sickness (10), five days three months ago.
+        Assert.Equal(5, CInt(Valor(sAf & $"NroEstacao = 1006001 AND TipoAfastamento = '10' AND CodGPS = 0 AND Competencia = {Compet(3)}")))
+        Assert.Equal(0, CInt(Valor(sAf & "NroEstacao = 1006002 AND TipoAfastamento = '10'")))
+    End Sub
+
+    <Fact>
+    Public Sub Absenteismo_HorasEDiasDeFalta()
+        Executa("/S /3")
+
+        ' Elisa's absences three months ago: 40 hours (subgroup 1, ValorFinanc), 5 days (subgroup 2, ValorInteiro).
+        Dim sAbs As String = $"FROM GRAF_FINANCEIRO WHERE CodRelatorio = 'GRFABS' AND TipoQuebraRelatorio = 1 AND NroEstacao = 1006001 AND CodPessoa = 6013 AND CodQuebra = 1 AND Competencia = {Compet(3)}"
+        Assert.Equal(40D, CDec(Valor("SELECT ValorFinanc " & sAbs)))
+        Assert.Equal(5, CInt(Valor("SELECT ValorInteiro " & sAbs)))
+        Assert.Null(Valor("SELECT ValorInteiro FROM GRAF_FINANCEIRO WHERE CodRelatorio = 'GRFABS' AND NroEstacao = 1006002"))
+    End Sub
+
+    <Fact>
+    Public Sub Financeiro_SalariosEHorasExtrasDoAno()
+        Executa("/S/4")
+
+        Dim sFin As String = "SELECT SUM(ValorFinanc) FROM GRAF_FINANCEIRO WHERE CodRelatorio = 'GRFFIN' AND TipoQuebraRelatorio = 1 AND "
+        ' Bruno's: Carla five months and Davi ten months of 3000; Carla's overtime 500 in three months.
+        Assert.Equal(45000D, CDec(Valor(sFin & "NroEstacao = 1006002 AND CodQuebra = 1")))
+        Assert.Equal(1500D, CDec(Valor(sFin & "NroEstacao = 1006002 AND CodQuebra = 2")))
+        ' Ana's add Bruno (9000) and Elisa (4000) over twelve months.
+        Assert.Equal(201000D, CDec(Valor(sFin & "NroEstacao = 1006001 AND CodQuebra = 1")))
+    End Sub
+
+    <Fact>
+    Public Sub SemS_SoProcessamentoAgendado()
+        Dim sSaida As String = Executa("", "OPERADOR", "oper123")
+
+        Assert.Contains("LOGIN: OPERADOR", sSaida)
+        Assert.Contains("MSGBOX: Rotina permite somente o processamento agendado", sSaida)
+    End Sub
+
+    <Fact>
+    Public Sub IndicadorForaDaFaixa_NadaEGravado()
+        Const sTotal As String = "SELECT (SELECT COUNT(*) FROM RGL_GRAF_MOVIMENTO) + (SELECT COUNT(*) FROM RGL_GRAF_AFASTAMENTO) + (SELECT COUNT(*) FROM GRAF_FINANCEIRO)"
+        Dim lAntes As Long = CLng(Valor(sTotal))
+
+        Dim sSaida As String = Executa("/S/9")
+
+        Assert.Contains("LOGIN: SUPERVISOR", sSaida)
+        Assert.DoesNotContain("MSGBOX", sSaida)
+        Assert.Equal(lAntes, CLng(Valor(sTotal)))
+    End Sub
+
+End Class
