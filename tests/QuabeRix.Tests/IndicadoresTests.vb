@@ -69,6 +69,15 @@ Public Class IndicadoresTests
     End Sub
 
     <Fact>
+    Public Sub Inicio_ComoUsuarios_LoginSilenciosoETerminaNaLicenca()
+        Dim sSaida As String = Executa("/S/1", pComoUsuarios:=True)
+
+        Assert.DoesNotContain("LOGIN DIALOG", sSaida)
+        Assert.Contains("MSGBOX: Licen", sSaida)
+        Assert.Contains("STOP: L_Main.Main returned", sSaida)
+    End Sub
+
+    <Fact>
     Public Sub SemS_SoProcessamentoAgendado()
         Dim sSaida As String = Executa("", "OPERADOR", "oper123")
 

@@ -13,16 +13,21 @@ Friend Module Processamento
     Public ReadOnly PastaHost As String = AppDomain.CurrentDomain.BaseDirectory
     Private mConfigurado As Boolean
 
-    ''' <summary>Runs the program with pArgs; returns what it wrote (login, message boxes).</summary>
-    Public Function Executa(ByVal pArgs As String, Optional ByVal pUser As String = "", Optional ByVal pSenha As String = "") As String
+    ''' <summary>
+    ''' Runs the program with pArgs (behind the licence; with pComoUsuarios, L_Main.Main as users run
+    ''' it); returns what it wrote (login, message boxes).
+    ''' </summary>
+    Public Function Executa(ByVal pArgs As String, Optional ByVal pUser As String = "", Optional ByVal pSenha As String = "", Optional ByVal pComoUsuarios As Boolean = False) As String
         Configura()
         Directory.CreateDirectory(Path.Combine(PastaHost, "C:", "Rh800"))
         Dim psi As New ProcessStartInfo("mono", "QuabeRix.TestHost.exe " & pArgs) With {
             .WorkingDirectory = PastaHost, .UseShellExecute = False, .RedirectStandardOutput = True}
         psi.EnvironmentVariables("MONO_IOMAP") = "all"
         psi.EnvironmentVariables("LANG") = "pt_BR.UTF-8"
+        psi.EnvironmentVariables("LC_ALL") = "pt_BR.UTF-8"
         psi.EnvironmentVariables("QUABERIX_USER") = pUser
         psi.EnvironmentVariables("QUABERIX_PWD") = pSenha
+        psi.EnvironmentVariables("QUABERIX_MAIN") = If(pComoUsuarios, "1", "")
         Using p As Process = Process.Start(psi)
             Dim sSaida As String = p.StandardOutput.ReadToEnd()
             If Not p.WaitForExit(600000) Then p.Kill()

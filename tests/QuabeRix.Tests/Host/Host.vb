@@ -3,7 +3,7 @@ Imports QuabeRix
 
 ''' <summary>
 ''' Runs QuabeRix's own start steps (L_Main.Main) up to the licence check, which it leaves out
-''' (the licence manager always refuses), then CR_f77BootUp and the main window MDIProcInd, whose
+''' (the licence manager always refuses; QUABERIX_MAIN=1 runs L_Main.Main itself), then CR_f77BootUp and the main window MDIProcInd, whose
 ''' Load ends the process. The command line is the program's, as users give it. The login dialog gets the
 ''' user and password of QUABERIX_USER and QUABERIX_PWD; message boxes are answered at once and their
 ''' text written to standard output ("MSGBOX: ...").
@@ -15,6 +15,12 @@ Module Host
         Dim oFecha As New Timer With {.Interval = 100}
         AddHandler oFecha.Tick, AddressOf FechaMensagens
         oFecha.Start()
+
+        If Environment.GetEnvironmentVariable("QUABERIX_MAIN") = "1" Then
+            ' the start as users run it, licence included
+            L_Main.Main()
+            Fim("L_Main.Main returned")
+        End If
 
         VisualBasic6_Support.EnsureVB6LibraryInitialization()
         HSIS.VERSAO = CStr(VisualBasic6_Support.App6.Major) & "." & CStr(VisualBasic6_Support.App6.Minor)
