@@ -366,6 +366,20 @@ TrataErro:
     ''' Version shown in the main window's status bar: the highest database version (DB_VERSAO).
     ''' The client's key kept at the maker's licence server cannot be had here; it is not fetched.
     ''' </summary>
+    ''' <summary>The root key the main windows write the last company selection under.</summary>
+    Public Const crKey_HKEY_LOCAL_MACHINE As CRRegMgr80.crEnumTipoHKEY = CRRegMgr80.crEnumTipoHKEY.CR_HKEY_LOCAL_MACHINE
+
+    ''' <summary>
+    ''' After a company switch: the selected company's licence number (EMPRESA.empNroLicenca) as its
+    ''' key (HSIS.NroChaveEmpresa). Verifying it is the licence server's (CRLicMgr80), not done here.
+    ''' </summary>
+    Public Sub fVerificaChaveCripto()
+        On Error Resume Next
+        HSIS.NroChaveEmpresa = 0
+        Call oModObj.CR_fBuscaEmpNome(HSIS.CodEmpresa)
+        HSIS.NroChaveEmpresa = oModObj.CR_NroLicenca
+    End Sub
+
     Public Sub fBuscaChaveClienteNaMitadex()
         On Error GoTo TrataErro
         Dim oRs As ADODB.Recordset
