@@ -14,6 +14,14 @@ Public Class IndicadoresTests
         Return $"to_char(date_trunc('month', CURRENT_DATE) - INTERVAL '{pMeses} months', 'YYYYMM')::int"
     End Function
 
+    ''' <summary>Runs an indicator: the program gets to f80Processa with no message and ends.</summary>
+    Private Shared Sub Processa(ByVal pArgs As String)
+        Dim sSaida As String = Executa(pArgs)
+        Assert.Contains("LOGIN: SUPERVISOR", sSaida)
+        Assert.DoesNotContain("MSGBOX", sSaida)
+        Assert.DoesNotContain("STOP", sSaida)
+    End Sub
+
     Private Shared Function Dias(ByVal pMeses As Integer) As Integer
         Dim d As Date = Today.AddMonths(-pMeses)
         Return Date.DaysInMonth(d.Year, d.Month)
@@ -21,9 +29,8 @@ Public Class IndicadoresTests
 
     <Fact>
     Public Sub Movimentacao_AdmissoesDemissoesEAtivosPorGestor()
-        Dim sSaida As String = Executa("/S/1")
+        Processa("/S/1")
 
-        Assert.DoesNotContain("STOP", sSaida)
         Dim sMov As String = "SELECT ValorInteiro FROM RGL_GRAF_MOVIMENTO WHERE CodRelatorio = 'GRAFMOV' AND TipoQuebraRelatorio = 1 AND CodPessoa = 1 AND "
         Assert.Equal(1, CInt(Valor(sMov & $"NroEstacao = 1006002 AND CodQuebra = 2 AND Competencia = {Compet(4)}")))
         Assert.Equal(1, CInt(Valor(sMov & $"NroEstacao = 1006002 AND CodQuebra = 3 AND Competencia = {Compet(2)}")))
@@ -33,7 +40,7 @@ Public Class IndicadoresTests
 
     <Fact>
     Public Sub Afastamento_DiasEPessoasAfastadasPorTipo()
-        Executa("/S/2")
+        Processa("/S/2")
 
         Dim sAf As String = "SELECT SUM(Valor) FROM RGL_GRAF_AFASTAMENTO WHERE CodRelatorio = 'GRFAFAST' AND TipoQuebraRelatorio = 1 AND "
         ' Carla: accident (15) since the 25th of last month, not back yet; CodGPS 0 days, 1 people.
@@ -47,7 +54,7 @@ Public Class IndicadoresTests
 
     <Fact>
     Public Sub Absenteismo_HorasEDiasDeFalta()
-        Executa("/S /3")
+        Processa("/S /3")
 
         ' Elisa's absences three months ago: 40 hours (subgroup 1, ValorFinanc), 5 days (subgroup 2, ValorInteiro).
         Dim sAbs As String = $"FROM GRAF_FINANCEIRO WHERE CodRelatorio = 'GRFABS' AND TipoQuebraRelatorio = 1 AND NroEstacao = 1006001 AND CodPessoa = 6013 AND CodQuebra = 1 AND Competencia = {Compet(3)}"
@@ -58,7 +65,7 @@ Public Class IndicadoresTests
 
     <Fact>
     Public Sub Financeiro_SalariosEHorasExtrasDoAno()
-        Executa("/S/4")
+        Processa("/S/4")
 
         Dim sFin As String = "SELECT SUM(ValorFinanc) FROM GRAF_FINANCEIRO WHERE CodRelatorio = 'GRFFIN' AND TipoQuebraRelatorio = 1 AND "
         ' Bruno's: Carla five months and Davi ten months of 3000; Carla's overtime 500 in three months.
