@@ -31,7 +31,11 @@ Module Host
         Dim bExec As Boolean = InStr(Trim(UCase(Command())), "/S") > 0
         Dim nPspExecOpcao As Short = 0
         CR77Lib.gsCommand = Command()
-        GetType(L_Main).GetMethod("sLogInicio", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, Nothing)
+        Try
+            GetType(L_Main).GetMethod("sLogInicio", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, Nothing)
+        Catch ex As Reflection.TargetInvocationException
+            ' as in Main, a log that can't be written does not stop the start
+        End Try
         Dim ArrayComando() As String = CR77Lib.gsCommand.Split("/"c)
         If UBound(ArrayComando) = 2 Then Short.TryParse(Right(Trim(ArrayComando(1)), 1), nPspExecOpcao)
 
