@@ -291,8 +291,8 @@ INSERT INTO HIST_AFASTAMENTO (hafCodPessoa, hafCodEmpresa, hafNroFilial, hafTipo
                           (date_trunc('month', CURRENT_DATE) - INTERVAL '3 months' + INTERVAL '6 days')::date),
     (6011, '01', 2, '15', (date_trunc('month', CURRENT_DATE) - INTERVAL '1 month' + INTERVAL '24 days')::date, NULL);
 
--- Groups: 1 payroll (subgroup 1 salary, 2 overtime), 2 absenteeism (subgroup 1 hours absent, 2 days
--- absent), all 'R'eference or amount lines with factor 1.
+-- Groups: 1 payroll (subgroup 1 salary, 2 overtime; amounts), 2 absenteeism (subgroup 1 hours absent,
+-- 2 days absent; 'R'eferences); every pay code with factor 1.
 INSERT INTO GRUPAMENTO (gsgCodEmpresa, gsgCodGrupo, gsgCodSubGrupo, gsgCodGrupamento, gsgDenomGrupamento) VALUES
     ('000', 1, 1, 'V', 'Salários'),
     ('000', 1, 2, 'V', 'Horas extras'),
