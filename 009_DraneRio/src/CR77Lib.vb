@@ -362,10 +362,6 @@ TrataErro:
         End With
     End Function
 
-    ''' <summary>
-    ''' Version shown in the main window's status bar: the highest database version (DB_VERSAO).
-    ''' The client's key kept at the maker's licence server cannot be had here; it is not fetched.
-    ''' </summary>
     ''' <summary>The root key the main windows write the last company selection under.</summary>
     Public Const crKey_HKEY_LOCAL_MACHINE As CRRegMgr80.crEnumTipoHKEY = CRRegMgr80.crEnumTipoHKEY.CR_HKEY_LOCAL_MACHINE
 
@@ -380,6 +376,10 @@ TrataErro:
         HSIS.NroChaveEmpresa = oModObj.CR_NroLicenca
     End Sub
 
+    ''' <summary>
+    ''' Version shown in the main window's status bar: the highest database version (DB_VERSAO).
+    ''' The client's key kept at the maker's licence server cannot be had here; it is not fetched.
+    ''' </summary>
     Public Sub fBuscaChaveClienteNaMitadex()
         On Error GoTo TrataErro
         Dim oRs As ADODB.Recordset
