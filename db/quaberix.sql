@@ -1,10 +1,12 @@
 -- 006_QuabeRix (batch indicator processing): the tables its four indicators read and write, and seed
--- rows. Loaded by db/start.sh after schema.sql and before seed.sql (company 01, its branches 1 and 2 and
--- its EMPRESA_DESCRITOR row come from those files).
+-- rows. Loaded by db/start.sh after schema.sql and before seed.sql. The seed is a company of its own
+-- (06), so that the other parts' lists of company 01 stay as their seed makes them.
 -- People, contracts, payroll and leave tables are shared with other parts: they are made only when
 -- missing, and the columns 006 reads are added when missing, so another part's file may make them too.
 -- Dates of the seed are relative to the day the database is loaded (the charts cover the last twelve
 -- months, the current one included); payroll months (…DataCompet) are yyyymm numbers.
+
+SET client_min_messages = warning;  -- the tables other parts made already are no news
 
 -- ---------------------------------------------------------------------------------------------
 -- People, contracts, structure (read)
@@ -212,9 +214,23 @@ CREATE TABLE GRAF_FINANCEIRO_TMP (
 CREATE TABLE GRAF_FINANCEIRO (LIKE GRAF_FINANCEIRO_TMP);
 
 -- ---------------------------------------------------------------------------------------------
--- Seed: company 01; manager 6001 (Ana, branch 1) over manager 6002 (Bruno, branch 2) and employee
--- 6013; Bruno over employees 6011 and 6012. Person type '01' (employee).
+-- Seed: company 06 (no user is given it: the batch goes through every company); manager 6001 (Ana,
+-- branch 1) over manager 6002 (Bruno, branch 2) and employee 6013; Bruno over employees 6011 and 6012.
+-- Person type '01' (employee).
 -- ---------------------------------------------------------------------------------------------
+INSERT INTO EMPRESA (empCodEmpresa, empRazaoSocial, empNomeFantasia, empCodEmpresaMae, empTipoEmpresa, empNroLicenca,
+                     empNroEstacoes) VALUES
+    ('06', 'Indicadores Modelo Ltda', 'Indicadores Modelo', '06', '1', 0, 5);
+
+INSERT INTO FILIAL (filCodEmpresa, filNroFilial, filNomeFilial, filCGCCompleto, filEndCidade, filEndEstado, filHabilitado) VALUES
+    ('06', 1, 'Matriz', '44555666000106', 'Curitiba', 'PR', 0),
+    ('06', 2, 'Filial Norte', '44555666000297', 'Curitiba', 'PR', 0);
+
+INSERT INTO EMPRESA_DESCRITOR (dcrCodEmpresa, dcrCodEmpBenef, dcrCodEmpCargo, dcrCodEmpCCusto, dcrCodEmpEquip,
+                               dcrCodEmpExMed, dcrCodEmpHorar, dcrCodEmpLotac, dcrCodEmpPrest, dcrCodEmpRubrica,
+                               dcrCodEmpTpFolha) VALUES
+    ('06', '06', '06', '06', '06', '06', '06', '06', '06', '06', '06');
+
 -- Global parameters of the batch: 102/103 person types of the movement / leave charts, 104 leave
 -- types (codes or from:to ranges), 106/107 payroll group and its subgroups, 108 secondary payroll
 -- types, 109/110/111 absenteeism group and its two subgroups.
@@ -226,10 +242,10 @@ INSERT INTO TIPO_PESSOA (tppCodTipoPessoa, tppDenominacao) VALUES ('01', 'Empreg
     ON CONFLICT DO NOTHING;
 
 INSERT INTO LOTACAO (lotCodEmpresa, lotCodLotacao, lotDenominacao, lotHabilitado) VALUES
-    ('01', 'ADM', 'Administração', 0), ('01', 'PRD', 'Produção', 0) ON CONFLICT DO NOTHING;
+    ('06', 'ADM', 'Administração', 0), ('06', 'PRD', 'Produção', 0) ON CONFLICT DO NOTHING;
 
 INSERT INTO CES_CARGO (CodEmpresa, CodCargo, Denominacao) VALUES
-    ('01', 'GER', 'Gerente'), ('01', 'ANL', 'Analista') ON CONFLICT DO NOTHING;
+    ('06', 'GER', 'Gerente'), ('06', 'ANL', 'Analista') ON CONFLICT DO NOTHING;
 
 INSERT INTO PESSOA_PESS (pesCodPessoa, pesTipoPessoa, pesNomeExtenso, pesNroFilial, pesMatrExterna) VALUES
     (6001, '01', 'Ana Gestora', 1, 601),
@@ -260,24 +276,24 @@ INSERT INTO PESSOA_FIS_FUNC (pffCodPessoa, pffCodCargo, pffDtRescisao, pffCAGEDC
 
 INSERT INTO MATRICULA_EXTERNA (mteCodPessoa, mteCodEmpresa, mteNroFilial, mteNroMatrExterno, mteCodAgrupMatr,
                                mteNomeExtenso, mteUltSituacao, mteCandidato) VALUES
-    (6001, '01', 1, 601, '01', 'Ana Gestora', '1', 0),
-    (6002, '01', 2, 602, '01', 'Bruno Gestor', '1', 0),
-    (6011, '01', 2, 611, '01', 'Carla Souza', '1', 0),
-    (6012, '01', 2, 612, '01', 'Davi Lima', '1', 0),
-    (6013, '01', 1, 613, '01', 'Elisa Rocha', '1', 0);
+    (6001, '06', 1, 601, '01', 'Ana Gestora', '1', 0),
+    (6002, '06', 2, 602, '01', 'Bruno Gestor', '1', 0),
+    (6011, '06', 2, 611, '01', 'Carla Souza', '1', 0),
+    (6012, '06', 2, 612, '01', 'Davi Lima', '1', 0),
+    (6013, '06', 1, 613, '01', 'Elisa Rocha', '1', 0);
 
 INSERT INTO ESTRUTURA_CHEFIAS (eccCodPessoa, eccCodEmpresa, eccNroFilial, eccCodLotacao, eccCodCargo, eccCodEmpCargo,
                                eccCodEmpLotac, eccCodGPS, eccNivelChefia, eccEstrutEspecifica, eccEstrutNavegacao) VALUES
-    (6001, '01', 1, 'ADM', 'GER', '01', '01', 1, 1, 'Ana', '000000006001'),
-    (6002, '01', 2, 'PRD', 'GER', '01', '01', 1, 2, 'Ana/Bruno', '000000006001000000006002'),
-    (6011, '01', 2, 'PRD', 'ANL', '01', '01', 0, 3, 'Ana/Bruno/Carla', '000000006001000000006002000000006011'),
-    (6012, '01', 2, 'PRD', 'ANL', '01', '01', 0, 3, 'Ana/Bruno/Davi', '000000006001000000006002000000006012'),
-    (6013, '01', 1, 'ADM', 'ANL', '01', '01', 0, 2, 'Ana/Elisa', '000000006001000000006013');
+    (6001, '06', 1, 'ADM', 'GER', '06', '06', 1, 1, 'Ana', '000000006001'),
+    (6002, '06', 2, 'PRD', 'GER', '06', '06', 1, 2, 'Ana/Bruno', '000000006001000000006002'),
+    (6011, '06', 2, 'PRD', 'ANL', '06', '06', 0, 3, 'Ana/Bruno/Carla', '000000006001000000006002000000006011'),
+    (6012, '06', 2, 'PRD', 'ANL', '06', '06', 0, 3, 'Ana/Bruno/Davi', '000000006001000000006002000000006012'),
+    (6013, '06', 1, 'ADM', 'ANL', '06', '06', 0, 2, 'Ana/Elisa', '000000006001000000006013');
 
 INSERT INTO HIST_MOVIMENTACAO (hmvCodPessoa, hmvCodEmpresa, hmvNroFilial, hmvDataMovimentacao, hmvTipoMovimentacao,
                                hmvNroMatrExterno) VALUES
-    (6011, '01', 2, (date_trunc('month', CURRENT_DATE) - INTERVAL '4 months' + INTERVAL '9 days')::date, 'CE', 611),
-    (6012, '01', 2, (date_trunc('month', CURRENT_DATE) - INTERVAL '2 months' + INTERVAL '19 days')::date, 'CS', 612);
+    (6011, '06', 2, (date_trunc('month', CURRENT_DATE) - INTERVAL '4 months' + INTERVAL '9 days')::date, 'CE', 611),
+    (6012, '06', 2, (date_trunc('month', CURRENT_DATE) - INTERVAL '2 months' + INTERVAL '19 days')::date, 'CS', 612);
 
 -- Leave types: 10 sickness, 15 accident (both charted by parameter 104 = 10:20), 60 not charted.
 INSERT INTO TIPO_AFASTAMENTO (tafTipoAfastamento, tafDenominacao) VALUES
@@ -287,9 +303,9 @@ INSERT INTO TIPO_AFASTAMENTO (tafTipoAfastamento, tafDenominacao) VALUES
 -- last month, not returned yet.
 INSERT INTO HIST_AFASTAMENTO (hafCodPessoa, hafCodEmpresa, hafNroFilial, hafTipoAfastamento, hafDataInicioAfast,
                               hafDataRetorno) VALUES
-    (6013, '01', 1, '10', (date_trunc('month', CURRENT_DATE) - INTERVAL '3 months' + INTERVAL '2 days')::date,
+    (6013, '06', 1, '10', (date_trunc('month', CURRENT_DATE) - INTERVAL '3 months' + INTERVAL '2 days')::date,
                           (date_trunc('month', CURRENT_DATE) - INTERVAL '3 months' + INTERVAL '6 days')::date),
-    (6011, '01', 2, '15', (date_trunc('month', CURRENT_DATE) - INTERVAL '1 month' + INTERVAL '24 days')::date, NULL);
+    (6011, '06', 2, '15', (date_trunc('month', CURRENT_DATE) - INTERVAL '1 month' + INTERVAL '24 days')::date, NULL);
 
 -- Groups: 1 payroll (subgroup 1 salary, 2 overtime; amounts), 2 absenteeism (subgroup 1 hours absent,
 -- 2 days absent; 'R'eferences); every pay code with factor 1.
@@ -311,7 +327,7 @@ INSERT INTO GRUPAMENTO_RUBRICA (grrCodEmpresa, grrCodGrupo, grrCodSubGrupo, grrC
 -- 401 days) three months ago.
 INSERT INTO FICHAFINANC_HEADER (fihCodEmpresa, fihCodPessoa, fihDataCompet, fihTipoFolha, fihTipoFolhaSecund,
                                 fihDtInicVigencia, fihDtFimVigencia, fihCaracFolha, fihNroFilial, fihCodLotacao)
-SELECT '01', p.cod, to_char(m.ini, 'YYYYMM')::int, '1', '00', m.ini::date,
+SELECT '06', p.cod, to_char(m.ini, 'YYYYMM')::int, '1', '00', m.ini::date,
        (m.ini + INTERVAL '1 month' - INTERVAL '1 day')::date, 1, p.fil, p.lot
   FROM (VALUES (6002, 2, 'PRD', 0), (6011, 2, 'PRD', 4), (6012, 2, 'PRD', 0), (6013, 1, 'ADM', 0)) AS p (cod, fil, lot, desde),
        LATERAL (SELECT date_trunc('month', CURRENT_DATE) - make_interval(months => n) AS ini

@@ -309,11 +309,13 @@ Public Class f80Processa
 
     ''' <summary>
     ''' Fills mGestores from the company's chief structure, one entry per manager with the manager's
-    ''' subordinate list. Entries already in mGestores, matched by CodPessoa, are not added again,
-    ''' and the array is not cleared between calls.
+    ''' subordinate list. Entries already in mGestores, matched by CodPessoa, are not added again.
     ''' </summary>
     Private Sub sCarregaChefias(ByVal pTipoIndicador As Int16)
         On Error GoTo Erro
+        ' The managers of every company are loaded for each company, with the subordinates of that
+        ' company: kept from an earlier company, a manager would keep that company's (empty) list.
+        mGestores = Nothing
 
         oEstrChefia.CodEmpresa = L_Main.sCodEmpSel & ""
         oEstrChefia.TotalSet = True

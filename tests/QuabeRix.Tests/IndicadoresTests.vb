@@ -3,7 +3,7 @@ Imports Xunit
 
 ''' <summary>
 ''' The four indicators of the scheduled processing (/S/n), through the program's start behind the
-''' licence, on the seed of db/quaberix.sql: managers Ana (station 1006001: Bruno, Carla, Davi,
+''' licence, on the seed of db/quaberix.sql (company 06): managers Ana (station 1006001: Bruno, Carla, Davi,
 ''' Elisa) and Bruno (station 1006002: Carla, admitted four months ago, and Davi, dismissed two
 ''' months ago). Rows of the general break (TipoQuebraRelatorio 1).
 ''' </summary>
