@@ -29,9 +29,9 @@ Friend Module Processamento
         psi.EnvironmentVariables("QUABERIX_PWD") = pSenha
         psi.EnvironmentVariables("QUABERIX_MAIN") = If(pComoUsuarios, "1", "")
         Using p As Process = Process.Start(psi)
-            Dim sSaida As String = p.StandardOutput.ReadToEnd()
+            Dim tSaida As Threading.Tasks.Task(Of String) = p.StandardOutput.ReadToEndAsync()
             If Not p.WaitForExit(600000) Then p.Kill()
-            Return sSaida
+            Return tSaida.Result
         End Using
     End Function
 

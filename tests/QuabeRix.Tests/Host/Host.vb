@@ -3,10 +3,11 @@ Imports QuabeRix
 
 ''' <summary>
 ''' Runs QuabeRix's own start steps (L_Main.Main) up to the licence check, which it leaves out
-''' (the licence manager always refuses; QUABERIX_MAIN=1 runs L_Main.Main itself), then CR_f77BootUp and the main window MDIProcInd, whose
-''' Load ends the process. The command line is the program's, as users give it. The login dialog gets the
-''' user and password of QUABERIX_USER and QUABERIX_PWD; message boxes are answered at once and their
-''' text written to standard output ("MSGBOX: ...").
+''' (the licence manager always refuses; QUABERIX_MAIN=1 runs L_Main.Main itself), then
+''' CR_f77BootUp and the main window MDIProcInd, whose Load ends the process. The command line is the
+''' program's, as users give it. The login dialog gets the user and password of QUABERIX_USER and
+''' QUABERIX_PWD; message boxes are answered at once and their text written to standard output
+''' ("MSGBOX: ...").
 ''' </summary>
 Module Host
 
