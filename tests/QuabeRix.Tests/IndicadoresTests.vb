@@ -76,10 +76,16 @@ Public Class IndicadoresTests
     End Sub
 
     <Fact>
-    Public Sub Inicio_ComoUsuarios_LoginSilenciosoETerminaNaLicenca()
+    Public Sub Inicio_ComoUsuarios_LoginSilenciosoComSDialogoSemS_TerminaNaLicenca()
         Dim sSaida As String = Executa("/S/1", pComoUsuarios:=True)
 
         Assert.DoesNotContain("LOGIN DIALOG", sSaida)
+        Assert.Contains("MSGBOX: Licen", sSaida)
+        Assert.Contains("STOP: L_Main.Main returned", sSaida)
+
+        sSaida = Executa("", "OPERADOR", "oper123", pComoUsuarios:=True)
+
+        Assert.Contains("LOGIN DIALOG", sSaida)
         Assert.Contains("MSGBOX: Licen", sSaida)
         Assert.Contains("STOP: L_Main.Main returned", sSaida)
     End Sub
