@@ -63,6 +63,47 @@ Friend Module CR77Lib
     Public CR_vModulo() As TD_Modulo
     Public gVersaoLicenca As String = ""
 
+    'Processos de geração de arquivo em andamento (SEFIP, GRRF, CAGED, HomologNet): o bloqueio
+    'por inatividade da janela principal espera por eles
+    Public I_ProcGeracaoAtivo As Short
+    'Data devolvida pelo calendário da barra de ferramentas
+    Public I_dArgRet As String = ""
+    'Endereço achado pelo CEP (CR_f77BuscaLogradouro)
+    Public I_LogrCep As TD_LogrCep
+
+    'Retornos e modos de gravação das classes de dados
+    Public Const CR_RET_OK As Short = 0
+    Public Const CR_ERR_NO_EXISTE As Short = 1
+    Public Const CR_ERR_CANCELA As Short = 2
+    Public Const CR_ERR_INVALIDO As Short = 3
+    Public Const CR_ERR_EXISTIR As Short = 4
+    Public Const CR_ERR_NOEXISTIR As Short = 5
+    Public Const CR_MOA_INCLUSAO As Short = 1
+    Public Const CR_MOA_ALTERACAO As Short = 2
+
+    ''' <summary>Retorno of the data classes: rAffects done, rNoData nothing found, rDeny failed; rRetry is the Retry button.</summary>
+    Public Enum FuncReturn
+        rAffects = 0
+        rNoData = 1
+        rDeny = 2
+        rRetry = 4
+    End Enum
+
+    Public Enum CR_EnumTpAcessoGravacao
+        crTpAcessoInclusao = 1
+        crTpAcessoAlteracao = 2
+    End Enum
+
+    Public Enum enModoSalva
+        enIncluir = 1
+        enAlterar = 2
+    End Enum
+
+    Public Enum Modo
+        Incluir = 1
+        Alterar = 2
+    End Enum
+
     Public Enum TD_CodModulo
         ADG = 9
     End Enum
@@ -520,8 +561,502 @@ TrataErro:
     End Function
 
     '--------------------------------------------------------------------------------------------
+    ' Erros e formatação chamados sem o objeto (oErr / oLib)
+    '--------------------------------------------------------------------------------------------
+
+    Public Function CR_TrataErros(ByVal pCod As Integer, ByVal pDescr As String, Optional ByVal pEstilo As Integer = 0, Optional ByVal pOnde As String = "") As Short
+        CR_TrataErros = oErr.CR_TrataErros(pCod, pDescr, pEstilo, pOnde)
+    End Function
+
+    Public Function CR_ExibeErros(ByVal pCod As Integer, Optional ByVal pDescr As String = "", Optional ByVal pEstilo As Integer = 16, Optional ByVal pOnde As String = "", Optional ByVal pModo As Short = 0) As Short
+        CR_ExibeErros = oErr.CR_ExibeErros(pCod, pDescr, pEstilo, pOnde, pModo)
+    End Function
+
+    Public Function CR_fCheckTexto(ByVal pTexto As Object) As String
+        CR_fCheckTexto = oLib.CR_fCheckTexto(pTexto)
+    End Function
+
+    Public Function CR_FormatData(ByVal pData As Object, ByVal pBDClasse As Short) As String
+        CR_FormatData = oLib.CR_FormatData(pData, pBDClasse)
+    End Function
+
+    Public Function CR_FormatDataEdit(ByVal pData As Object, ByVal pBDClasse As Short, Optional ByVal pMasc As String = "") As String
+        CR_FormatDataEdit = oLib.CR_FormatDataEdit(pData, pBDClasse, pMasc)
+    End Function
+
+    Public Function CR_DesformatVlr(ByVal pValor As Object) As String
+        CR_DesformatVlr = oLib.CR_DesformatVlr(pValor)
+    End Function
+
+    Public Function CR_fFormataValor(ByVal pValor As Object) As Double
+        CR_fFormataValor = oLib.CR_fFormataValor(pValor)
+    End Function
+
+    Public Sub CR_sResetProgresso()
+        On Error Resume Next
+        oProgresso.CR_Termina()
+    End Sub
+
+    '--------------------------------------------------------------------------------------------
+    ' eSocial
+    '--------------------------------------------------------------------------------------------
+
+    ''' <summary>
+    ''' Text as the eSocial layout takes it: line breaks, tabs and other control characters become
+    ''' blanks, repeated blanks become one, trimmed and cut to pTamMax characters (0 = no cut).
+    ''' </summary>
+    Public Function ESO_Valida_Texto(ByVal pTexto As Object, ByVal pTamMax As Short) As String
+        Dim sb As New System.Text.StringBuilder
+        Dim c As Char
+
+        ESO_Valida_Texto = ""
+        If pTexto Is Nothing OrElse IsDBNull(pTexto) Then Exit Function
+        For Each c In CStr(pTexto)
+            If Char.IsControl(c) Then c = " "c
+            If c = " "c AndAlso (sb.Length = 0 OrElse sb(sb.Length - 1) = " "c) Then Continue For
+            sb.Append(c)
+        Next
+        ESO_Valida_Texto = Trim(sb.ToString())
+        If pTamMax > 0 AndAlso Len(ESO_Valida_Texto) > pTamMax Then ESO_Valida_Texto = Trim(Left(ESO_Valida_Texto, pTamMax))
+    End Function
+
+    ''' <summary>Number (text with either decimal separator, or a number) rounded to pDecimais places; Null gives 0.</summary>
+    Public Function ESO_Valida_Valor(ByVal pValor As Object, ByVal pDecimais As Short) As Double
+        ESO_Valida_Valor = Math.Round(oLib.CR_fFormataValor(pValor), pDecimais, MidpointRounding.AwayFromZero)
+    End Function
+
+    ''' <summary>Date as the eSocial layout writes it (AAAA-MM-DD); "" when empty or not a date.</summary>
+    Public Function ESO_Valida_Data(ByVal pData As Object) As String
+        Dim vData As Object = fLeData(pData)
+        ESO_Valida_Data = If(vData Is Nothing, "", Format(CDate(vData), "yyyy-MM-dd"))
+    End Function
+
+    ''' <summary>
+    ''' Hours in the HHMM form of the layout (horasTrabAntesAcidente): "8:30", "0830", "830" and
+    ''' 8.5 all give "0830"; "" when empty.
+    ''' </summary>
+    Public Function ESO_Converte_Hora(ByVal pHoras As Object) As String
+        Dim s As String = Trim(pHoras & "")
+        Dim iHora As Integer
+        Dim iMin As Integer
+
+        ESO_Converte_Hora = ""
+        If s = "" Then Exit Function
+        If InStr(s, ":") > 0 Then
+            iHora = CInt(Val(Split(s, ":")(0)))
+            iMin = CInt(Val(Split(s, ":")(1)))
+        ElseIf InStr(s, ",") > 0 Or InStr(s, ".") > 0 Then
+            Dim dHoras As Double = oLib.CR_fFormataValor(s)
+            iHora = CInt(Int(dHoras))
+            iMin = CInt(Math.Round((dHoras - iHora) * 60))
+        ElseIf Len(s) > 2 Then
+            iHora = CInt(Val(Left(s, Len(s) - 2)))
+            iMin = CInt(Val(Right(s, 2)))
+        Else
+            iHora = CInt(Val(s))
+        End If
+        ESO_Converte_Hora = Format(iHora, "00") & Format(iMin, "00")
+    End Function
+
+    ''' <summary>
+    ''' Registration number of the employer as eSocial identifies it: for a CNPJ (pTpInsc 1) its
+    ''' root (8 digits), the whole CNPJ for the federal direct public administration (legal
+    ''' natures 101-5, 104-0, 107-4, 116-3 and 134-1); any other kind whole. Digits only.
+    ''' </summary>
+    Public Function ESO_NrInsc_NatJur(ByVal pTpInsc As Short, ByVal pNatJur As Short, ByVal pNrInsc As String) As String
+        Dim sNr As String = ""
+        Dim c As Char
+
+        For Each c In pNrInsc & ""
+            If Char.IsDigit(c) Then sNr = sNr & c
+        Next
+        ESO_NrInsc_NatJur = sNr
+        If pTpInsc = 1 Then
+            Select Case pNatJur
+                Case 1015, 1040, 1074, 1163, 1341
+                Case Else
+                    ESO_NrInsc_NatJur = Left(sNr, 8)
+            End Select
+        End If
+    End Function
+
+    ''' <summary>
+    ''' Rows of one generation batch (pDataGer, pHoraGer) of company pCodEmp in event table
+    ''' pTabela; when the branch parameter pParam is "1" only those not yet exported, as the
+    ''' callers' own SELECT filters them. 0 when the count fails.
+    ''' </summary>
+    Public Function ESO_ContaReg(ByVal pDataGer As Object, ByVal pHoraGer As String, ByVal pCodEmp As String, ByVal pTabela As String, ByVal pParam As Object) As Integer
+        On Error GoTo TrataErro
+        Dim oRs As ADODB.Recordset
+        Dim sSql As String
+
+        ESO_ContaReg = 0
+        sSql = "SELECT COUNT(*) AS N FROM " & pTabela & " WHERE DataGeracao = ? AND HoraGeracao = ? AND CodEmpresa = ?"
+        If Trim(pParam & "") = "1" Then sSql = sSql & " AND (Exportado IS NULL OR Exportado <> 'S')"
+        oRs = fConsulta(sSql, fLeData(pDataGer), Trim(pHoraGer & ""), Trim(pCodEmp & ""))
+        If Not oRs.EOF Then ESO_ContaReg = CInt(Val("" & oRs.Fields("N").Value))
+        oRs.Close()
+        Exit Function
+TrataErro:
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Contagem de Registros - " & pTabela, 0)
+        ESO_ContaReg = 0
+    End Function
+
+    ''' <summary>
+    ''' True while the company's S-1000 (employer information) has no receipt from eSocial yet:
+    ''' the table events must wait for it. Also True when the check cannot be made.
+    ''' </summary>
+    Public Function ESO_Valida_Sem_Retorno_S1000() As Boolean
+        On Error GoTo TrataErro
+        Dim oRs As ADODB.Recordset
+
+        ESO_Valida_Sem_Retorno_S1000 = True
+        oRs = fConsulta("SELECT COUNT(*) AS N FROM ESO_S1000_TAB_EMPREGADOR WHERE CodEmpresa = ? AND nroRecibo IS NOT NULL AND nroRecibo <> ''", HSIS.CodEmpresa)
+        If Not oRs.EOF Then ESO_Valida_Sem_Retorno_S1000 = Val("" & oRs.Fields("N").Value) = 0
+        oRs.Close()
+        Exit Function
+TrataErro:
+        ESO_Valida_Sem_Retorno_S1000 = True
+    End Function
+
+    ''' <summary>True when the worker of CPF pCPF has a registration event (S-2200/S-2300 ...) of the company already sent to eSocial.</summary>
+    Public Function CR_f77VerificaCadeSocial(ByVal pCPF As Object) As Boolean
+        On Error GoTo TrataErro
+        Dim oRs As ADODB.Recordset
+        Dim sCPF As String = ""
+        Dim c As Char
+
+        CR_f77VerificaCadeSocial = False
+        For Each c In pCPF & ""
+            If Char.IsDigit(c) Then sCPF = sCPF & c
+        Next
+        If sCPF = "" Then Exit Function
+        oRs = fConsulta("SELECT COUNT(*) AS N FROM ESO_CAD_TRABALHADOR WHERE cpfTrab = ? AND CodEmpresa = ? AND Exportado = 'S'", sCPF, HSIS.CodEmpresa)
+        If Not oRs.EOF Then CR_f77VerificaCadeSocial = Val("" & oRs.Fields("N").Value) > 0
+        oRs.Close()
+        Exit Function
+TrataErro:
+        CR_f77VerificaCadeSocial = False
+    End Function
+
+    ''' <summary>State (UF) as eSocial takes it: the upper-case abbreviation of a Brazilian state; "" for anything else.</summary>
+    Public Function CR_f77GetUFeSocial(ByVal pUF As Object) As String
+        Dim sUF As String = UCase(Trim(pUF & ""))
+        Const UFS As String = "|AC|AL|AP|AM|BA|CE|DF|ES|GO|MA|MT|MS|MG|PA|PB|PR|PE|PI|RJ|RN|RS|RO|RR|SC|SP|SE|TO|"
+        CR_f77GetUFeSocial = If(Len(sUF) = 2 AndAlso InStr(UFS, "|" & sUF & "|") > 0, sUF, "")
+    End Function
+
+    ''' <summary>
+    ''' Return events pEvtRet (S-5001, S-5002, S-5011, S-5012) of the events pEvtOrig listed in
+    ''' pGrid: each listed row that has the receipt of eSocial's return (column pColRecibo) goes,
+    ''' with its company, period, branch, worker, assessment and registration columns, into this
+    ''' station's rows of ESO_TEMP_RETORNO_5000; the return report of pEvtRet (eso_5001 ...) is
+    ''' then printed from them.
+    ''' </summary>
+    Public Sub pCarregaTempRetorno(ByVal pEvtOrig As String, ByVal pEvtRet As String, ByVal pGrid As Object, ByVal pColRecibo As Short, ByVal pColEmp As Short, ByVal pColCompet As Short, ByVal pColFilial As Short, ByVal pColCPF As Short, ByVal pColNome As Short, ByVal pColIndApur As Short, ByVal pColPerApur As Short, ByVal pColTpInsc As Short, ByVal pColNrInsc As Short)
+        On Error GoTo TrataErro
+        Dim oRel As CRRelMgr80.CRGerenciadorRelatorios
+        Dim iLin As Integer
+        Dim iQtd As Integer
+        Dim sRecibo As String
+
+        fConsulta("DELETE FROM ESO_TEMP_RETORNO_5000 WHERE NroEstacao = ?", CInt(HSIS.NroEstacao))
+        For iLin = 1 To pGrid.Rows - 1
+            sRecibo = Trim(pGrid.TextMatrix(iLin, pColRecibo) & "")
+            If Trim(pGrid.TextMatrix(iLin, 1) & "") <> "" And sRecibo <> "" Then
+                fConsulta("INSERT INTO ESO_TEMP_RETORNO_5000 (NroEstacao, Evento, EventoRetorno, nrRecibo, CodEmpresa, Competencia, NroFilial, cpfTrab, nomeTrab, indApuracao, perApuracao, tpInscricao, nrInscricao)" &
+                          " VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)", CInt(HSIS.NroEstacao), pEvtOrig, pEvtRet, sRecibo,
+                          fCelula(pGrid, iLin, pColEmp), fCelula(pGrid, iLin, pColCompet), fCelula(pGrid, iLin, pColFilial), fCelula(pGrid, iLin, pColCPF),
+                          fCelula(pGrid, iLin, pColNome), fCelula(pGrid, iLin, pColIndApur), fCelula(pGrid, iLin, pColPerApur), fCelula(pGrid, iLin, pColTpInsc),
+                          fCelula(pGrid, iLin, pColNrInsc))
+                iQtd = iQtd + 1
+            End If
+        Next
+
+        If iQtd = 0 Then
+            VB6Methods.MsgBox6("Nenhum evento " & pEvtOrig & " da lista tem recibo de retorno do eSocial.", MsgBoxStyle.Information, "Retorno " & pEvtRet)
+            Exit Sub
+        End If
+
+        oRel = New CRRelMgr80.CRGerenciadorRelatorios
+        oRel.LogOnServer(CR_oRegConexao.FonteDados, CR_oRegConexao.UserID, CR_oRegConexao.UserPWD)
+        oRel.SelectionFormula = "{ESO_TEMP_RETORNO_5000.NroEstacao} = " & HSIS.NroEstacao & " AND {ESO_TEMP_RETORNO_5000.EventoRetorno} = '" & pEvtRet & "'"
+        oRel.SetFormula("NomEmpr= '" & Replace(HSIS.NomeEmpresa & "", "'", "''") & "'", 1)
+        oRel.ReportFileName = CR_f76MontaNomeExterno("eso_" & Replace(Mid(pEvtRet, 3), "-", ""), False, 0)
+        If Not oRel.Action(1) Then
+            Call oErr.CR_ExibeErros(oRel.CodErro, oRel.MsgErro, 16, "Retorno " & pEvtRet, 0)
+        End If
+        Exit Sub
+TrataErro:
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Retorno " & pEvtRet, 0)
+    End Sub
+
+    ''' <summary>
+    ''' The grid's contents as a spreadsheet (F4 of the eSocial screens): the visible columns
+    ''' (width above 0) of every row that holds something, separated by ";", written to
+    ''' &lt;DiretorioTemp&gt;pNomePlanilha.csv, which Excel opens; the user is told where it is.
+    ''' </summary>
+    Public Sub GridToXcell(ByVal pGrid As Object, ByVal pNomePlanilha As String)
+        On Error GoTo TrataErro
+        Dim sDir As String = Trim(HSIS.DiretorioTemp & "")
+        Dim sArq As String
+        Dim sLinha As String
+        Dim sCel As String
+        Dim bTem As Boolean
+        Dim iLin As Integer
+        Dim iCol As Integer
+        Dim oSaida As New System.Text.StringBuilder
+
+        If sDir = "" Then sDir = System.IO.Path.GetTempPath()
+        If Right(sDir, 1) <> "\" And Right(sDir, 1) <> "/" Then sDir = sDir & "\"
+        sArq = sDir & Trim(pNomePlanilha & "") & ".csv"
+
+        For iLin = 0 To pGrid.Rows - 1
+            sLinha = ""
+            bTem = False
+            For iCol = 0 To pGrid.Cols - 1
+                If pGrid.ColWidth(iCol) > 0 Then
+                    sCel = Trim(pGrid.TextMatrix(iLin, iCol) & "")
+                    If sCel <> "" Then bTem = True
+                    If InStr(sCel, ";") > 0 Or InStr(sCel, """") > 0 Then sCel = """" & Replace(sCel, """", """""") & """"
+                    sLinha = sLinha & If(sLinha = "" And iCol = 0, "", ";") & sCel
+                End If
+            Next
+            If bTem Then oSaida.AppendLine(sLinha)
+        Next
+
+        System.IO.File.WriteAllText(sArq.Replace("\"c, System.IO.Path.DirectorySeparatorChar), oSaida.ToString(), New System.Text.UTF8Encoding(True))
+        VB6Methods.MsgBox6("Planilha gravada em " & sArq, MsgBoxStyle.Information, "Exporta para Excel")
+        Exit Sub
+TrataErro:
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Exporta para Excel", 0)
+    End Sub
+
+    ''' <summary>
+    ''' Address of a postal code among the addresses already registered (PESSOA_PESS): street
+    ''' type, street, district, city, state and IBGE town code go into pLogrCep. Without a postal
+    ''' code the street name pRua is looked for. False when nothing is found.
+    ''' </summary>
+    Public Function CR_f77BuscaLogradouro(ByVal pRua As String, ByVal pCep As String, ByRef pLogrCep As TD_LogrCep) As Boolean
+        On Error GoTo TrataErro
+        Dim oRs As ADODB.Recordset
+        Const sCampos As String = "SELECT PESESEndTpLogradouro, pesEndRua, pesEndBairro, pesEndCidade, pesEndEstado, PESESEndCodMunicipio FROM PESSOA_PESS"
+
+        CR_f77BuscaLogradouro = False
+        pCep = Trim(pCep & "")
+        If pCep <> "" Then
+            oRs = fConsulta(sCampos & " WHERE pesEndCEP = ? AND pesEndRua IS NOT NULL ORDER BY PESESEndCodMunicipio DESC", pCep)
+        ElseIf Trim(pRua & "") <> "" Then
+            oRs = fConsulta(sCampos & " WHERE UPPER(pesEndRua) = ? AND pesEndCEP IS NOT NULL ORDER BY PESESEndCodMunicipio DESC", UCase(Trim(pRua)))
+        Else
+            Exit Function
+        End If
+        If Not oRs.EOF Then
+            pLogrCep.TpLogr = Trim("" & oRs.Fields("PESESEndTpLogradouro").Value)
+            pLogrCep.NoLogr = Trim("" & oRs.Fields("pesEndRua").Value)
+            pLogrCep.Bairro = Trim("" & oRs.Fields("pesEndBairro").Value)
+            pLogrCep.Cidade = Trim("" & oRs.Fields("pesEndCidade").Value)
+            pLogrCep.UnidFed = Trim("" & oRs.Fields("pesEndEstado").Value)
+            pLogrCep.CodMun = Trim("" & oRs.Fields("PESESEndCodMunicipio").Value)
+            CR_f77BuscaLogradouro = True
+        End If
+        oRs.Close()
+        Exit Function
+TrataErro:
+        CR_f77BuscaLogradouro = False
+    End Function
+
+    ''' <summary>
+    ''' Function (elcCodFuncao) registered for lotação pCodLotacao and cargo pCodCargo of company
+    ''' pCodEmpresa (lotação of pCodEmpLot) in ESO_ATIV_LOTACAO_CARGO, the latest first; for one
+    ''' person when pCodPessoa is not 0. pCodFuncao gets the code (0 = none), pFuncao its text.
+    ''' </summary>
+    Public Function CR_fGetFuncao(ByVal pCodEmpresa As String, ByVal pCodEmpLot As String, ByVal pCodLotacao As String, ByVal pCodCargo As String, ByVal pCodPessoa As Integer, ByRef pCodFuncao As Short, ByRef pFuncao As String) As Boolean
+        On Error GoTo TrataErro
+        Dim oRs As ADODB.Recordset
+        Dim sSql As String = "SELECT elcCodFuncao FROM ESO_ATIV_LOTACAO_CARGO WHERE elcCodEmpresa = ? AND elcCodEmpresaLot = ? AND elcCodLotacao = ? AND elcCodCargo = ? AND elcCodFuncao IS NOT NULL"
+
+        CR_fGetFuncao = False
+        pCodFuncao = 0
+        pFuncao = ""
+        If pCodPessoa <> 0 Then
+            oRs = fConsulta(sSql & " AND elcCodPessoa = ? ORDER BY elcDataAlteracao DESC", pCodEmpresa, pCodEmpLot, pCodLotacao, pCodCargo, pCodPessoa)
+        Else
+            oRs = fConsulta(sSql & " ORDER BY elcDataAlteracao DESC", pCodEmpresa, pCodEmpLot, pCodLotacao, pCodCargo)
+        End If
+        If Not oRs.EOF Then
+            pCodFuncao = CShort(Val("" & oRs.Fields("elcCodFuncao").Value))
+            pFuncao = CStr(pCodFuncao)
+            CR_fGetFuncao = pCodFuncao <> 0
+        End If
+        oRs.Close()
+        Exit Function
+TrataErro:
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Busca da Função", 0)
+        CR_fGetFuncao = False
+    End Function
+
+    ''' <summary>
+    ''' SQL of a report's selection formula keeping the branches (pCmpFilial) and lotações
+    ''' (pCmpLotacao) the user's profiles allow in company pCodEmp, for restriction type
+    ''' pTipoRestricao (2 branch, 3 branch and lotação); "" for no restriction.
+    ''' </summary>
+    Public Function CR_GetSqlRelRestricao(ByVal pCodEmp As String, ByVal pCmpFilial As String, ByVal pCmpLotacao As String, ByVal pTipoRestricao As Short) As String
+        On Error GoTo TrataErro
+        Dim oRs As ADODB.Recordset
+        Dim sLista As String
+        Dim sSql As String = ""
+
+        If pTipoRestricao >= 2 And pCmpFilial <> "" Then
+            sLista = ""
+            oRs = fConsulta("SELECT DISTINCT PF.NroFilial FROM SIS_PERFIL_FILIAL PF, SIS_USUARIO_PERFIL UP WHERE UP.CodUsuario = ? AND UP.CodPerfil = PF.CodPerfil AND PF.CodEmpresa = ?", UCase(HSIS.UsrNome & ""), pCodEmp & "")
+            Do While Not oRs.EOF
+                sLista = sLista & If(sLista = "", "", ", ") & Val("" & oRs.Fields("NroFilial").Value)
+                oRs.MoveNext()
+            Loop
+            oRs.Close()
+            sSql = sSql & " AND " & pCmpFilial & " IN [" & If(sLista = "", "-1", sLista) & "]"
+        End If
+        If pTipoRestricao >= 3 And pCmpLotacao <> "" Then
+            sLista = ""
+            oRs = fConsulta("SELECT DISTINCT PL.CodLotacao FROM SIS_PERFIL_LOTACAO PL, SIS_USUARIO_PERFIL UP WHERE UP.CodUsuario = ? AND UP.CodPerfil = PL.CodPerfil AND PL.CodEmpresa = ?", UCase(HSIS.UsrNome & ""), pCodEmp & "")
+            Do While Not oRs.EOF
+                sLista = sLista & If(sLista = "", "", ", ") & "'" & Replace(Trim("" & oRs.Fields("CodLotacao").Value), "'", "''") & "'"
+                oRs.MoveNext()
+            Loop
+            oRs.Close()
+            sSql = sSql & " AND " & pCmpLotacao & " IN [" & If(sLista = "", "''", sLista) & "]"
+        End If
+        CR_GetSqlRelRestricao = sSql
+        Exit Function
+TrataErro:
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Restrição de Acesso", 0)
+        CR_GetSqlRelRestricao = ""
+    End Function
+
+    ''' <summary>Version of the database and its last update service: "770 (SP754)".</summary>
+    Public Function CR_f76GetDBVersao() As String
+        On Error GoTo TrataErro
+        Dim oRs As ADODB.Recordset
+        Dim sVersao As String = ""
+
+        CR_f76GetDBVersao = ""
+        oRs = fConsulta("SELECT MAX(dbvVersao) AS V FROM DB_VERSAO")
+        If Not oRs.EOF Then sVersao = Trim("" & oRs.Fields("V").Value)
+        oRs.Close()
+        oRs = fConsulta("SELECT MAX(NroServico) AS S FROM SIS_CONTROLE_SERVICO WHERE Versao = ?", sVersao)
+        CR_f76GetDBVersao = sVersao & " (SP" & If(oRs.EOF, "0", Val("" & oRs.Fields("S").Value)) & ")"
+        oRs.Close()
+        Exit Function
+TrataErro:
+        CR_f76GetDBVersao = ""
+    End Function
+
+    ''' <summary>
+    ''' Warns when the digital certificate of the company's responsible branch
+    ''' (ESO_CERTIFICADO_DIGITAL) has expired or expires within 30 days; nothing when none is
+    ''' registered.
+    ''' </summary>
+    Public Sub fVerificaChaveCripto()
+        On Error GoTo TrataErro
+        Dim oRs As ADODB.Recordset
+        Dim vValidade As Object = Nothing
+
+        oRs = fConsulta("SELECT ChaveCript, Validade FROM ESO_CERTIFICADO_DIGITAL WHERE CodEmpresa = ? AND NroFilial = ?", HSIS.CodEmpresa, CInt(Val(oModObj.CR_f77GetParamEmpESocial(HSIS.CodEmpresa, 1))))
+        If Not oRs.EOF Then
+            If Trim("" & oRs.Fields("ChaveCript").Value) <> "" Then vValidade = fLeData(oRs.Fields("Validade").Value)
+        End If
+        oRs.Close()
+        If vValidade Is Nothing Then Exit Sub
+        If CDate(vValidade) < Today Then
+            VB6Methods.MsgBox6("O certificado digital da empresa venceu em " & Format(CDate(vValidade), "dd/MM/yyyy") & ".", MsgBoxStyle.Exclamation, "Certificado Digital")
+        ElseIf CDate(vValidade) <= Today.AddDays(30) Then
+            VB6Methods.MsgBox6("O certificado digital da empresa vence em " & Format(CDate(vValidade), "dd/MM/yyyy") & ".", MsgBoxStyle.Information, "Certificado Digital")
+        End If
+        Exit Sub
+TrataErro:
+    End Sub
+
+    '--------------------------------------------------------------------------------------------
+    ' Customizações: programas da instalação registrados para o módulo, na chave
+    ' Mitadex\<versão>\Customizacoes\Modulo<n>\<título> (valor Comando)
+    '--------------------------------------------------------------------------------------------
+
+    ''' <summary>
+    ''' Puts the module's customisations in the main window's Customizações menu (title, command in
+    ''' Tag); with none the menu keeps "&lt;lista vazia&gt;". Returns how many there are.
+    ''' </summary>
+    Public Function CR_f77CarregaCustomizacoes() As Short
+        On Error GoTo TrataErro
+        Dim sSecao As String = "Customizacoes\Modulo" & HSIS.NroModulo
+        Dim sTitulo As String
+        Dim i As Short
+
+        CR_f77CarregaCustomizacoes = 0
+        With oRegistry
+            .CR_HKEY = CRRegMgr80.crEnumTipoHKEY.CR_HKEY_LOCAL_MACHINE
+            .CR_PermanentKey = "SOFTWARE"
+            .CR_SubKey = "Mitadex\" & HSIS.VERSAO
+            If Not .CR_ListaChaves(sSecao) Then Exit Function
+            sTitulo = .CR_GetChave(0)
+            Do While sTitulo <> ""
+                With CR77LibView.FMDI.mnuCustomOpc(i)
+                    .Caption = sTitulo
+                    .Tag = oRegistry.CR_LeValor(sSecao & "\" & sTitulo, "Comando")
+                    .Visible = True
+                End With
+                i = i + 1
+                sTitulo = .CR_GetChave(i)
+            Loop
+        End With
+        CR_f77CarregaCustomizacoes = i
+        Exit Function
+TrataErro:
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Customizações", 0)
+    End Function
+
+    ''' <summary>Runs the customisation whose command is pTag (nothing for the empty list).</summary>
+    Public Sub CR_s77ExecutaCustomizacao(ByVal pNroModulo As Short, ByVal pTag As Object)
+        On Error GoTo TrataErro
+        If Trim(pTag & "") = "" Then Exit Sub
+        Shell(Trim(pTag & ""), AppWinStyle.NormalFocus)
+        Exit Sub
+TrataErro:
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Customização do módulo " & pNroModulo, 0)
+    End Sub
+
+    ''' <summary>Takes the customisations out of the menu when the main window closes, leaving "&lt;lista vazia&gt;".</summary>
+    Public Sub CR_s77FechaCustomizacoes()
+        On Error Resume Next
+        Dim oMenu As Object
+        For Each oMenu In CR77LibView.FMDI.mnuCustomOpc
+            oMenu.Tag = ""
+        Next
+        CR77LibView.FMDI.mnuCustomOpc(0).Caption = "<lista vazia>"
+    End Sub
+
+    '--------------------------------------------------------------------------------------------
     ' Internos
     '--------------------------------------------------------------------------------------------
+
+    ''' <summary>A date given as Date or as text (dd/mm/yyyy, ISO); Nothing when empty or not a date.</summary>
+    Private Function fLeData(ByVal pData As Object) As Object
+        Dim d As Date
+        Dim s As String
+
+        fLeData = Nothing
+        If pData Is Nothing OrElse IsDBNull(pData) Then Exit Function
+        If TypeOf pData Is Date Then Return CDate(pData)
+        s = Trim(CStr(pData))
+        If Date.TryParseExact(s, {"dd/MM/yyyy", "dd/MM/yyyy HH:mm:ss", "yyyy-MM-dd", "yyyy-MM-dd HH:mm:ss", "yyyyMMdd"}, Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, d) Then Return d
+        If Date.TryParse(s, Globalization.CultureInfo.GetCultureInfo("pt-BR"), Globalization.DateTimeStyles.None, d) Then Return d
+    End Function
+
+    ''' <summary>Text of a grid cell; "" when the column is not there.</summary>
+    Private Function fCelula(ByVal pGrid As Object, ByVal pLin As Integer, ByVal pCol As Short) As String
+        fCelula = ""
+        If pCol >= 0 And pCol < pGrid.Cols Then fCelula = Trim(pGrid.TextMatrix(pLin, pCol) & "")
+    End Function
 
     ''' <summary>Runs pSQL on the program's connection with "?" parameters.</summary>
     Private Function fConsulta(ByVal pSQL As String, ByVal ParamArray pValores() As Object) As ADODB.Recordset
@@ -533,6 +1068,8 @@ TrataErro:
         For Each v In pValores
             If TypeOf v Is Integer Or TypeOf v Is Short Then
                 oCmd.Parameters.Append(oCmd.CreateParameter("", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 0, v))
+            ElseIf TypeOf v Is Date Or v Is Nothing Then
+                oCmd.Parameters.Append(oCmd.CreateParameter("", ADODB.DataTypeEnum.adDBTimeStamp, ADODB.ParameterDirectionEnum.adParamInput, 0, v))
             Else
                 oCmd.Parameters.Append(oCmd.CreateParameter("", ADODB.DataTypeEnum.adVarChar, ADODB.ParameterDirectionEnum.adParamInput, Math.Max(1, Len(v & "")), v & ""))
             End If

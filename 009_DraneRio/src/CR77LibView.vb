@@ -64,9 +64,4 @@ Friend Module CR77LibView
         End With
     End Function
 
-    Public Sub CR_sResetProgresso()
-        On Error Resume Next
-        oProgresso.CR_Termina()
-    End Sub
-
 End Module

@@ -35,6 +35,7 @@ Friend Module CR77Lib_Definicoes
     Public Enum EBDClasse
         bdcAccess = 0
         bdcOracle = 1
+        ADOOracle = 1
         bdcSQLServer = 2
         bdcPostgreSQL = 3
         bdcHana = 4

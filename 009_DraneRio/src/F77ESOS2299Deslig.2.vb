@@ -69,7 +69,7 @@ Partial Friend Class f77ESOS2299Deslig
 		If CR77Lib.CR_f76ChecaUsrPriv(lsUsrPrivInd, CRSegMgr80.crEnumPrivilegios.gCRPRV_Exportar) = False Then Exit Sub
 		
 		'BUSCA DADOS DO PARAMETRO DA EMPRESA - PARA SETAR VARIAVEL CAMINHO ARQUIVOS XML
-		iFilialResp = Val(CR77Lib.oModObj.CR_f77GetParamEmpESocial(CR77LibLogin.HSIS.CodEmpresa))
+		iFilialResp = Val(CR77Lib.oModObj.CR_f77GetParamEmpESocial(CR77LibLogin.HSIS.CodEmpresa, 1))
 		oParFil.FilCodEmpresa = CR77LibLogin.HSIS.CodEmpresa
 		oParFil.FilNroFilial = iFilialResp
 		'FILIAL RESPONSÁVEL

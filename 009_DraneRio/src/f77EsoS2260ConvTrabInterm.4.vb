@@ -59,7 +59,7 @@ Partial Friend Class f77EsoS2260ConvTrabInterm
 
         On Error GoTo Trata_Erro
 
-        If CR_f76ChecaUsrPriv((lsUsrPrivInd)) = False Then Exit Sub
+        If CR_f76ChecaUsrPriv(lsUsrPrivInd, CRSegMgr80.crEnumPrivilegios.crPrivExportacao, 0) = False Then Exit Sub
 
         '------ Inicializacao de Variaveis
         Const sEvento As String = "S-2260"
