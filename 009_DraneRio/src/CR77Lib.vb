@@ -403,6 +403,20 @@ TrataErro:
         End With
     End Function
 
+    ''' <summary>The root key the main windows write the last company selection under.</summary>
+    Public Const crKey_HKEY_LOCAL_MACHINE As CRRegMgr80.crEnumTipoHKEY = CRRegMgr80.crEnumTipoHKEY.CR_HKEY_LOCAL_MACHINE
+
+    ''' <summary>
+    ''' After a company switch: the selected company's licence number (EMPRESA.empNroLicenca) as its
+    ''' key (HSIS.NroChaveEmpresa). Verifying it is the licence server's (CRLicMgr80), not done here.
+    ''' </summary>
+    Public Sub fVerificaChaveCripto()
+        On Error Resume Next
+        HSIS.NroChaveEmpresa = 0
+        Call oModObj.CR_fBuscaEmpNome(HSIS.CodEmpresa)
+        HSIS.NroChaveEmpresa = oModObj.CR_NroLicenca
+    End Sub
+
     ''' <summary>
     ''' Version shown in the main window's status bar: the highest database version (DB_VERSAO).
     ''' The client's key kept at the maker's licence server cannot be had here; it is not fetched.
@@ -951,31 +965,6 @@ TrataErro:
 TrataErro:
         CR_f76GetDBVersao = ""
     End Function
-
-    ''' <summary>
-    ''' Warns when the digital certificate of the company's responsible branch
-    ''' (ESO_CERTIFICADO_DIGITAL) has expired or expires within 30 days; nothing when none is
-    ''' registered.
-    ''' </summary>
-    Public Sub fVerificaChaveCripto()
-        On Error GoTo TrataErro
-        Dim oRs As ADODB.Recordset
-        Dim vValidade As Object = Nothing
-
-        oRs = fConsulta("SELECT ChaveCript, Validade FROM ESO_CERTIFICADO_DIGITAL WHERE CodEmpresa = ? AND NroFilial = ?", HSIS.CodEmpresa, CInt(Val(oModObj.CR_f77GetParamEmpESocial(HSIS.CodEmpresa, 1))))
-        If Not oRs.EOF Then
-            If Trim("" & oRs.Fields("ChaveCript").Value) <> "" Then vValidade = fLeData(oRs.Fields("Validade").Value)
-        End If
-        oRs.Close()
-        If vValidade Is Nothing Then Exit Sub
-        If CDate(vValidade) < Today Then
-            VB6Methods.MsgBox6("O certificado digital da empresa venceu em " & Format(CDate(vValidade), "dd/MM/yyyy") & ".", MsgBoxStyle.Exclamation, "Certificado Digital")
-        ElseIf CDate(vValidade) <= Today.AddDays(30) Then
-            VB6Methods.MsgBox6("O certificado digital da empresa vence em " & Format(CDate(vValidade), "dd/MM/yyyy") & ".", MsgBoxStyle.Information, "Certificado Digital")
-        End If
-        Exit Sub
-TrataErro:
-    End Sub
 
     '--------------------------------------------------------------------------------------------
     ' Customizações: programas da instalação registrados para o módulo, na chave

@@ -39,6 +39,12 @@ Friend Module CR77Lib_Definicoes
         bdcSQLServer = 2
         bdcPostgreSQL = 3
         bdcHana = 4
+        ' the same classes as some data classes name them (CRLib80.eBDClasse, which this enum hides)
+        indAccess = 0
+        indOracle = 1
+        indSqlServer = 2
+        indPostgres = 3
+        indHana = 4
     End Enum
 
 End Module

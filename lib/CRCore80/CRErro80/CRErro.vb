@@ -12,7 +12,6 @@ Namespace CRErro80
         ''' pCod: catalogue number (pModo 1, or numbers from 1000 up) or a runtime error number.
         ''' pEstilo: MsgBox style (16 critical, 64 information, 292 Yes/No...); 0 gives
         ''' Abort/Retry/Ignore, as the callers that answer 4 (retry) and 5 (resume next) expect.
-        ''' pDescr may be left out (data classes show a catalogue number alone).
         ''' </summary>
         Public Function CR_ExibeErros(ByVal pCod As Integer, Optional ByVal pDescr As String = "", Optional ByVal pEstilo As Integer = 16, Optional ByVal pOnde As String = "", Optional ByVal pModo As Short = 0) As Short
             Dim sTexto As String = ""
