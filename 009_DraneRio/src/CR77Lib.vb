@@ -967,18 +967,18 @@ TrataErro:
     End Function
 
     '--------------------------------------------------------------------------------------------
-    ' Customizações: programas da instalação registrados para o módulo, na chave
-    ' Mitadex\<versão>\Customizacoes\Modulo<n>\<título> (valor Comando)
+    ' Customizações: programas da instalação registrados para o módulo, uma chave cada em
+    ' Mitadex\<versão>\Customizacoes\Modulo<n>\<chave> (valores Titulo e Comando)
     '--------------------------------------------------------------------------------------------
 
     ''' <summary>
-    ''' Puts the module's customisations in the main window's Customizações menu (title, command in
-    ''' Tag); with none the menu keeps "&lt;lista vazia&gt;". Returns how many there are.
+    ''' Puts the module's customisations in the main window's Customizações menu (title as the
+    ''' caption, key in Tag); with none the menu keeps "&lt;lista vazia&gt;". Returns how many there are.
     ''' </summary>
     Public Function CR_f77CarregaCustomizacoes() As Short
         On Error GoTo TrataErro
         Dim sSecao As String = "Customizacoes\Modulo" & HSIS.NroModulo
-        Dim sTitulo As String
+        Dim sChave As String
         Dim i As Short
 
         CR_f77CarregaCustomizacoes = 0
@@ -987,15 +987,16 @@ TrataErro:
             .CR_PermanentKey = "SOFTWARE"
             .CR_SubKey = "Mitadex\" & HSIS.VERSAO
             If Not .CR_ListaChaves(sSecao) Then Exit Function
-            sTitulo = .CR_GetChave(0)
-            Do While sTitulo <> ""
+            sChave = .CR_GetChave(0)
+            Do While sChave <> ""
                 With CR77LibView.FMDI.mnuCustomOpc(i)
-                    .Caption = sTitulo
-                    .Tag = oRegistry.CR_LeValor(sSecao & "\" & sTitulo, "Comando")
+                    .Caption = oRegistry.CR_LeValor(sSecao & "\" & sChave, "Titulo")
+                    If .Caption = "" Then .Caption = sChave
+                    .Tag = sChave
                     .Visible = True
                 End With
                 i = i + 1
-                sTitulo = .CR_GetChave(i)
+                sChave = .CR_GetChave(i)
             Loop
         End With
         CR_f77CarregaCustomizacoes = i
@@ -1004,11 +1005,20 @@ TrataErro:
         Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Customizações", 0)
     End Function
 
-    ''' <summary>Runs the customisation whose command is pTag (nothing for the empty list).</summary>
+    ''' <summary>Runs the command of customisation pTag of module pNroModulo (nothing for the empty list).</summary>
     Public Sub CR_s77ExecutaCustomizacao(ByVal pNroModulo As Short, ByVal pTag As Object)
         On Error GoTo TrataErro
+        Dim sComando As String
+
         If Trim(pTag & "") = "" Then Exit Sub
-        Shell(Trim(pTag & ""), AppWinStyle.NormalFocus)
+        With oRegistry
+            .CR_HKEY = CRRegMgr80.crEnumTipoHKEY.CR_HKEY_LOCAL_MACHINE
+            .CR_PermanentKey = "SOFTWARE"
+            .CR_SubKey = "Mitadex\" & HSIS.VERSAO
+            sComando = Trim(.CR_LeValor("Customizacoes\Modulo" & pNroModulo & "\" & Trim(pTag & ""), "Comando"))
+        End With
+        If sComando = "" Then Exit Sub
+        Shell(sComando, AppWinStyle.NormalFocus)
         Exit Sub
 TrataErro:
         Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Customização do módulo " & pNroModulo, 0)
