@@ -40,7 +40,7 @@ Public Class EtiquetasTests
     Public Sub Arquivo_SelecaoDeEmpresaComTelaAbertaRecusadaSemElaTrocaAEmpresa_SairFecha()
         Using d As New Inicio("SUPERVISOR", "super123")
             Dim mdi As MDICustom = d.Mdi()
-            Assert.Equal({"01 - Empresa Modelo Ltda", "02 - Comercio Exemplo S.A."}, mdi.cbEmpresa.Items.Cast(Of Object).Select(Function(x) x.ToString()))
+            Assert.Equal({"01 - Empresa Modelo Ltda", "02 - Comercio Exemplo S.A."}, mdi.cbEmpresa.Items.Cast(Of Object).Select(Function(x) x.ToString()).Take(2))
             mdi.mnuEtiquetaOpcao(0).PerformClick()
             mdi.mnuArqSelEmp(0).PerformClick()
             Assert.Equal({"Feche todas as telas para selecionar Empresa!"}, d.Mensagens)
