@@ -1,165 +1,112 @@
 Option Strict Off
 Option Explicit On
 
-Imports VB = Microsoft.VisualBasic
-Imports VBLibrary
-
 Partial Friend Class f77Caged40Port768
-    Inherits VBLibrary.VB6Form
 
     ''' <summary>
-    ''' Writes the complete CAGED file (ArqCAGED, opened by cmdGeraCaged) from the CAGED_APOIO rows
-    ''' stored by fGravaCAGED: the A header first, then each branch's B record followed by its C
-    ''' records. Returns 0 when written and -1 on a read or write failure.
+    ''' Writes the CAGED file opened as ArqCAGED from the CAGED_APOIO rows (all companies' in a
+    ''' global run, else the company's): the header A first, then each establishment B with its
+    ''' movements C. 0 done, -1 failed (the error was shown).
     ''' </summary>
     Private Function fGravaTxCAGED() As Short
-        Dim sHeader() As String = Nothing
-        Dim lstRegs As New List(Of String())
-        Dim iNrLinha As Integer
+        Dim iSeq As Integer
+        Dim iPassada As Short
 
-        On Error GoTo TrataErros
-
-        fGravaTxCAGED = fLeApoioCAGED(sHeader, lstRegs)
-        If fGravaTxCAGED = -1 Then Exit Function
-
-        If Not sHeader Is Nothing Then
-            iNrLinha = iNrLinha + 1
-            VB6FileMethods.FilePrintLine6(ArqCAGED, fMontaLinhaCAGED(sHeader(2), sHeader(3), sHeader(4), iNrLinha))
-        End If
-        For Each sReg As String() In lstRegs
-            iNrLinha = iNrLinha + 1
-            VB6FileMethods.FilePrintLine6(ArqCAGED, fMontaLinhaCAGED(sReg(2), sReg(3), sReg(4), iNrLinha))
-        Next
-
+        On Error GoTo fGravaTxCAGED_error
+        fGravaTxCAGED = 0
+        For iPassada = 1 To 2
+            With oCagApoio
+                .CodEmpresa = HSIS.CodEmpresa
+                .MontaSet(If(chkGlobal.Value = CheckBoxConstants.vbChecked, 1, 0))
+                If .Retorno = 2 Then GoTo fGravaTxCAGED_falha
+                Do While .Retorno = 0
+                    ' Pass 1 writes the header, pass 2 the rest in establishment order.
+                    If (iPassada = 1) = (.TipoReg = "A") Then
+                        iSeq = iSeq + 1
+                        VB6FileMethods.FilePrintLine6(ArqCAGED, fLinhaCAGED(.TipoReg, .Parte1, .Parte2, iSeq))
+                    End If
+                    .LeProximo()
+                Loop
+            End With
+        Next iPassada
         Exit Function
-TrataErros:
-        Dim iResp As Short = CR77Lib.oErr.CR_TrataErros(Err.Number, ErrorToString(), 0, "Geração CAGED-Arquivo")
-        Select Case iResp
-            Case 4
-                Resume
-            Case 5
-                Resume Next
-        End Select
+
+fGravaTxCAGED_error:
+        CR77Lib.oErr.CR_TrataErros(Err.Number, ErrorToString(), 0, "Geração CAGED-Arquivo")
+fGravaTxCAGED_falha:
         fGravaTxCAGED = -1
     End Function
 
     ''' <summary>
-    ''' Writes one CAGED file per company and branch. The name chosen in the dialog carries
-    ''' "Emp_Filial", which becomes the company code and the branch number (CGED2024_001_2.M03).
-    ''' Each file opens with the A header, whose B and C totals count that branch only, then the
-    ''' branch's B record and its C records. Returns 0 when written and -1 on failure.
+    ''' One CAGED file per establishment, named as the one chosen in the dialog with "Emp" and
+    ''' "Filial" replaced by the company code and the branch number (CGED2024_01_3.M03). Each holds
+    ''' the header A, with that file's totals, and the establishment's B and C lines.
+    ''' 0 done, -1 failed (the error was shown).
     ''' </summary>
     Private Function fGravaTxCAGEDFilial() As Short
-        Dim sHeader() As String = Nothing
-        Dim lstRegs As New List(Of String())
-        Dim sNomeArq As String
-        Dim sChave As String = ""
+        Dim sTipo As New List(Of String)
+        Dim sParte1 As New List(Of String)
+        Dim sParte2 As New List(Of String)
+        Dim sChave As New List(Of String)
+        Dim sParte1A As String = ""
+        Dim sParte2A As String = ""
+        Dim sPasta As String
+        Dim sNome As String
         Dim iArq As Short
-        Dim iNrLinha As Integer
-        Dim iTotC As Integer
-        Dim ind As Integer
         Dim i As Integer
-        Dim sLinhaA As String
+        Dim j As Integer
+        Dim iSeq As Integer
+        Dim iTotC As Integer
 
-        On Error GoTo TrataErros
+        On Error GoTo fGravaTxCAGEDFilial_error
+        fGravaTxCAGEDFilial = 0
 
-        fGravaTxCAGEDFilial = fLeApoioCAGED(sHeader, lstRegs)
-        If fGravaTxCAGEDFilial = -1 Or sHeader Is Nothing Then Exit Function
-
-        ind = 0
-        Do While ind < lstRegs.Count
-            sChave = lstRegs(ind)(0) & "_" & lstRegs(ind)(1)
-            iTotC = 0
-            i = ind
-            Do While i < lstRegs.Count
-                If lstRegs(i)(0) & "_" & lstRegs(i)(1) <> sChave Then Exit Do
-                If lstRegs(i)(2) = "C" Then iTotC = iTotC + 1
-                i = i + 1
-            Loop
-
-            sNomeArq = CMDialog1.FileName
-            If InStr(sNomeArq, "Emp_Filial") > 0 Then
-                sNomeArq = Replace(sNomeArq, "Emp_Filial", sChave)
-            Else
-                sNomeArq = sNomeArq & "_" & sChave
-            End If
-            iArq = VB6FileMethods.FreeFile6(0)
-            VB6FileMethods.FileOpen6(iArq, sNomeArq, OpenMode.Output, OpenAccess.Default, OpenShare.Default, 240)
-
-            ' Header columns 139-143 and 144-148 hold the B and C totals (Parte2 positions 118-127).
-            sLinhaA = VB.Left(sHeader(4) & Space(129), 129)
-            sLinhaA = VB.Left(sLinhaA, 117) & VB6Methods.Format6(1, "00000", 0, 0) & VB6Methods.Format6(iTotC, "00000", 0, 0) & Mid(sLinhaA, 128)
-            iNrLinha = 1
-            VB6FileMethods.FilePrintLine6(iArq, fMontaLinhaCAGED("A", sHeader(3), sLinhaA, iNrLinha))
-            Do While ind < i
-                iNrLinha = iNrLinha + 1
-                VB6FileMethods.FilePrintLine6(iArq, fMontaLinhaCAGED(lstRegs(ind)(2), lstRegs(ind)(3), lstRegs(ind)(4), iNrLinha))
-                ind = ind + 1
-            Loop
-            VB6FileMethods.FileClose6(iArq)
-        Loop
-
-        Exit Function
-TrataErros:
-        Dim iResp As Short = CR77Lib.oErr.CR_TrataErros(Err.Number, ErrorToString(), 0, "Geração CAGED-Arquivo Filial")
-        Select Case iResp
-            Case 4
-                Resume
-            Case 5
-                Resume Next
-        End Select
-        fGravaTxCAGEDFilial = -1
-    End Function
-
-    ''' <summary>
-    ''' Reads CAGED_APOIO (all companies in a global run, else sCodEmp) ordered by company, branch,
-    ''' type and sequence: the A header into pHeader and every B and C row into pRegs, each as
-    ''' company, branch, type, Parte1, Parte2. Returns 0, or -1 when the read fails.
-    ''' </summary>
-    Private Function fLeApoioCAGED(ByRef pHeader() As String, ByVal pRegs As List(Of String())) As Short
-        Dim iModo As Short
-
-        If chkGlobal.Value = VBRUN.CheckBoxConstants.vbChecked Then iModo = 1 Else iModo = 0
         With oCagApoio
-            .CodEmpresa = sCodEmp
-            .MontaSet(iModo)
+            .CodEmpresa = HSIS.CodEmpresa
+            .MontaSet(If(chkGlobal.Value = CheckBoxConstants.vbChecked, 1, 0))
+            If .Retorno = 2 Then GoTo fGravaTxCAGEDFilial_falha
             Do While .Retorno = 0
                 If .TipoReg = "A" Then
-                    pHeader = New String() {.CodEmpresa, CStr(.NroFilial), .TipoReg, .Parte1, .Parte2}
+                    sParte1A = .Parte1
+                    sParte2A = .Parte2
                 Else
-                    pRegs.Add(New String() {.CodEmpresa, CStr(.NroFilial), .TipoReg, .Parte1, .Parte2})
+                    sTipo.Add(.TipoReg)
+                    sParte1.Add(.Parte1)
+                    sParte2.Add(.Parte2)
+                    sChave.Add(.CodEmpresa & "_" & .NroFilial)
                 End If
                 .LeProximo()
             Loop
-            If .Retorno = 2 Then
-                fLeApoioCAGED = -1
-                Exit Function
-            End If
         End With
-        fLeApoioCAGED = 0
-    End Function
 
-    ''' <summary>
-    ''' Rebuilds one 240-column line from the two stored parts. fGravaCAGED leaves out columns
-    ''' 17-21 (the sequence, written here as the line number) and the blank or zero columns of
-    ''' fGeraRegB (filler 32-36, telephone 156-163) and fGeraRegC (filler 44-47 and
-    ''' 122-128); every other column comes from Parte1 and Parte2, and blanks end the line.
-    ''' </summary>
-    Private Function fMontaLinhaCAGED(ByVal pTpReg As String, ByVal pParte1 As String, ByVal pParte2 As String, ByVal pNrLinha As Integer) As String
-        Dim sLinha As String
-        Dim sParte2 As String
+        sPasta = System.IO.Path.GetDirectoryName(CMDialog1.FileName)
+        sNome = System.IO.Path.GetFileName(CMDialog1.FileName)
+        i = 0
+        Do While i < sChave.Count
+            ' Rows come by company and branch: i..j-1 are one establishment's.
+            j = i
+            iTotC = 0
+            Do While j < sChave.Count AndAlso sChave(j) = sChave(i)
+                If sTipo(j) = "C" Then iTotC = iTotC + 1
+                j = j + 1
+            Loop
+            iArq = VB6FileMethods.FreeFile6(0)
+            VB6FileMethods.FileOpen6(iArq, System.IO.Path.Combine(sPasta, Replace(sNome, "Emp_Filial", sChave(i))), OpenMode.Output, OpenAccess.Default, OpenShare.Default, 240)
+            iSeq = 1
+            VB6FileMethods.FilePrintLine6(iArq, fLinhaCAGED("A", sParte1A, fParte2AFilial(sParte2A, 1, iTotC), iSeq))
+            Do While i < j
+                iSeq = iSeq + 1
+                VB6FileMethods.FilePrintLine6(iArq, fLinhaCAGED(sTipo(i), sParte1(i), sParte2(i), iSeq))
+                i = i + 1
+            Loop
+            VB6FileMethods.FileClose6(iArq)
+        Loop
+        Exit Function
 
-        sParte2 = VB.Left(pParte2 & Space(181), 181)
-        sLinha = VB.Left(pParte1 & Space(16), 16) & VB6Methods.Format6(pNrLinha, "00000", 0, 0)
-        Select Case pTpReg
-            Case "A"
-                sLinha = sLinha & VB.Left(sParte2, 129)
-            Case "B"
-                sLinha = sLinha & VB.Left(sParte2, 10) & Space(5) & Mid(sParte2, 11, 119) & VB6Methods.String6(8, "0")
-            Case "C"
-                sLinha = sLinha & VB.Left(sParte2, 22) & Space(4) & Mid(sParte2, 23, 74) & Space(7) & Mid(sParte2, 97)
-        End Select
-        fMontaLinhaCAGED = VB.Left(sLinha & Space(240), 240)
+fGravaTxCAGEDFilial_error:
+        CR77Lib.oErr.CR_TrataErros(Err.Number, ErrorToString(), 0, "Geração CAGED-Arquivo por Filial")
+fGravaTxCAGEDFilial_falha:
+        fGravaTxCAGEDFilial = -1
     End Function
 
 End Class
