@@ -14,7 +14,8 @@ Friend Module CagedTexto
         Dim sLinha As String = Left(pParte1 & Space(16), 16) & Format(pSeq, "00000")
         Select Case pTipoReg
             Case "B"
-                sLinha = sLinha & Left(pParte2, 10) & Space(5) & Mid(pParte2, 11)
+                ' The stored part ends with the DDD (column 155); fGeraRegB zero-fills the telephone.
+                sLinha = sLinha & Left(pParte2, 10) & Space(5) & Mid(pParte2, 11, 119) & New String("0"c, 8)
             Case "C"
                 sLinha = sLinha & Left(pParte2, 22) & Space(4) & Mid(pParte2, 23, 74) & Space(7) & Mid(pParte2, 97)
             Case Else
