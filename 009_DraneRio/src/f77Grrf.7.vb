@@ -200,9 +200,6 @@ Saida:
 			VB6FileMethods.FileClose6(Arqgrrf)
 		End If
 		Me.MousePointer = VBRUN.MousePointerConstants.vbDefault
-		If lgOcorr = 1 Then
-			VB6Methods.MsgBox6("Existem ocorrências na geração da GRRF (GRRF_OCORR). Verifique.", MsgBoxStyle.Exclamation, "GRRF")
-		End If
 		oAudit.CR_Registra("Geração GRRF")
 		Exit Sub
 

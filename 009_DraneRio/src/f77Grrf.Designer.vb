@@ -25,9 +25,9 @@ Partial Friend Class f77Grrf
 	Private compet_ant As Integer
 	Private datai As String
 	Private dataf As String
-	Private dd As Short
-	Private mm As Short
-	Private aa As Short
+	Private dd As String
+	Private mm As String
+	Private aa As String
 	Private contSens As Short
 	Private lgOcorr As Short
 	Private Arqgrrf As Short
