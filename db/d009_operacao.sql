@@ -957,8 +957,8 @@ INSERT INTO MATRICULA_EXTERNA (mteCodPessoa, mteCodEmpresa, mteNroFilial, mteNro
 -- The dismissal of Bruno (GRRF, HomologNet).
 INSERT INTO SELECAO_RESCISAO (rscCodPessoa, rscCompetRescisao, rscIdSelecao, rscCausaRescisao, rscCausaRscFGTS,
                               rscCausaRscCAGED, rscCausaRscHomologNet, rscCodigoSaque, rscAvisoIndenizado, rscNroDiasAviso,
-                              rscReposVaga) VALUES
-    (9002, 202403, 'R202403', '02', 'I1', '31', 'SJ2', '01', 1, 30, 0);
+                              rscReposVaga, rscComplementar, rscIdRecMesAnt) VALUES
+    (9002, 202403, 'R202403', '02', 'I1', '31', 'SJ2', '01', 1, 30, 0, 0, 0);
 
 -- Payroll 01.01 of 2024/03 and its sheets.
 INSERT INTO TIPOFOLHA (tflCodEmpresa, tflCodFolha, tflDenominFolha, tflTipoFolha, tflHabilitado) VALUES
@@ -1023,9 +1023,9 @@ INSERT INTO REMAG_LOG (rmlCodPessoa, rmlDataCompet, rmlNomeColab, rmlPIS, rmlCTP
                        rmlDtAdmissao, rmlDtNascim, rmlDtOpcao, rmlCodCBO, rmlCPF, rmlUnidTrab, rmlEndLograd, rmlEndBairro,
                        rmlEndCidade, rmlEndEstado, rmlEndCEP) VALUES
     (9001, 202402, 'ANA PAULA SOUZA', '12345678919', '1234567', '00012', '901', '2015-03-02', '1985-06-15', '2015-03-02',
-     '2521', '52998224725', 'ADM', 'RUA DAS PALMEIRAS 45', 'CENTRO', 'CURITIBA', 'PR', '80020000'),
+     '252105', '52998224725', 'ADM', 'RUA DAS PALMEIRAS 45', 'CENTRO', 'CURITIBA', 'PR', '80020000'),
     (9002, 202402, 'BRUNO LIMA COSTA', '10987654321', '7654321', '00034', '902', '2018-08-01', '1990-11-20', '2018-08-01',
-     '7842', '11144477735', 'PRD', 'AV SETE DE SETEMBRO 1200 AP 3', 'BATEL', 'CURITIBA', 'PR', '80230000');
+     '784205', '11144477735', 'PRD', 'AV SETE DE SETEMBRO 1200 AP 3', 'BATEL', 'CURITIBA', 'PR', '80230000');
 
 -- Company 01: SEFIP/GRRF (3 CNPJ, 4 responsible branch, 5 contact, 6 phone, 10 e-mail, 11 Simples, 12/13
 -- payroll supplier) and CAGED (15 inscription type, 16 branch of the agreement, 17 agreement, 18 small

@@ -200,11 +200,11 @@ LoopdlgFile:
 			IdMovDef = False
 
 			If fGetVlrGfipFicha() = -1 Then GoTo Saida
-			' Changes (13) are compared with the last snapshot; without one only the snapshot is
-			' taken. The address record (14) makes its own comparison.
-			If Not dsetrml.EOF Or chkGrAlt.Value = VBRUN.CheckBoxConstants.vbUnchecked Then
-				If fGeraReg13I() = -1 Then GoTo Saida
-			End If
+			' Without a snapshot the history is set aside (vrDespr_hre 1): the builders take the
+			' current data, no change (13) is compared and the snapshot is taken.
+			If dsetrml.EOF Then vrDespr_hre = 1 Else vrDespr_hre = 0
+
+			If fGeraReg13I() = -1 Then GoTo Saida
 			If fGeraReg14() = -1 Then GoTo Saida
 			If fGeraReg30() = -1 Then GoTo Saida
 			If fGeraReg32I() = -1 Then GoTo Saida
