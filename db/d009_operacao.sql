@@ -1023,7 +1023,7 @@ INSERT INTO REMAG_LOG (rmlCodPessoa, rmlDataCompet, rmlNomeColab, rmlPIS, rmlCTP
                        rmlDtAdmissao, rmlDtNascim, rmlDtOpcao, rmlCodCBO, rmlCPF, rmlUnidTrab, rmlEndLograd, rmlEndBairro,
                        rmlEndCidade, rmlEndEstado, rmlEndCEP) VALUES
     (9001, 202402, 'ANA PAULA SOUZA', '12345678919', '1234567', '00012', '901', '2015-03-02', '1985-06-15', '2015-03-02',
-     '252105', '52998224725', 'ADM', 'RUA DAS PALMEIRAS 45', 'CENTRO', 'CURITIBA', 'PR', '80020000'),
+     '252105', '52998224725', 'ADM', 'RUA DAS PALMEIRAS 45 ', 'CENTRO', 'CURITIBA', 'PR', '80020000'),
     (9002, 202402, 'BRUNO LIMA COSTA', '10987654321', '7654321', '00034', '902', '2018-08-01', '1990-11-20', '2018-08-01',
      '784205', '11144477735', 'PRD', 'AV SETE DE SETEMBRO 1200 AP 3', 'BATEL', 'CURITIBA', 'PR', '80230000');
 

@@ -241,9 +241,6 @@ Saida:
 			VB6FileMethods.FileClose6(ArqSefip)
 		End If
 		Me.MousePointer = VBRUN.MousePointerConstants.vbDefault
-		If lgOcorr = 1 Then
-			VB6Methods.MsgBox6("Existem ocorrências na geração da SEFIP (REMAG_OCORR). Verifique.", MsgBoxStyle.Exclamation, "SEFIP")
-		End If
 		oAudit.CR_Registra("Geração Sefip")
 		Exit Sub
 

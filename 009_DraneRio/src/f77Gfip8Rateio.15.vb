@@ -238,9 +238,6 @@ Saida:
 			VB6FileMethods.FileClose6(ArqSefip)
 		End If
 		Me.MousePointer = VBRUN.MousePointerConstants.vbDefault
-		If lgOcorr = 1 Then
-			VB6Methods.MsgBox6("Existem ocorrências na geração da SEFIP (REMAG_OCORR). Verifique.", MsgBoxStyle.Exclamation, "SEFIP Rateio")
-		End If
 		CR77Lib.oAudit.CR_Registra("Geração Sefip Rateio")
 		Exit Sub
 
