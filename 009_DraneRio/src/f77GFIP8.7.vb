@@ -382,7 +382,7 @@ TrataErro:
     ''' Returns 1 for pregnancy/adoption codes and for return codes. This includes O3, which
     ''' fTpAfatDiasDesc does not list.
     ''' </summary>
-    Private Function fVerifGrav(ByRef pCodAfast As String) As Short
+    Private Function fVerifGrav(ByVal pCodAfast As String) As Short
 
 
         Dim CodAfast As String

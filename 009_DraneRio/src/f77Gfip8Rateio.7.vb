@@ -325,7 +325,7 @@ TrataErro:
 	''' spaces collapse to one. Leading spaces are trimmed but a trailing one can remain; e.g. "João
 	''' d'Ávila!" gives "JOAO D AVILA ".
 	''' </summary>
-	Function fElimMaiEsp(ByRef ptexto As String) As String
+	Function fElimMaiEsp(ByVal ptexto As String) As String
 		
 		Dim Indice As Short
 		Dim pTextoTrimeado As String
