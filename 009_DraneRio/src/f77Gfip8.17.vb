@@ -77,7 +77,7 @@ Partial Friend Class f77Gfip8
 			End If
 		Next i
 		If VB6ArrayMethods.UBound6(vFilial, 1) < 1 Then
-			iRet = oErr.CR_Msg(149, 16, "Crítica")
+			iRet = oErr.CR_Msg(267, 16, "Crítica")
 			SSTab1.Tab = 6
 			Exit Sub
 		End If
