@@ -125,7 +125,7 @@ INSERT INTO LOTACAO (lotCodEmpresa, lotCodlotacao, lotDenominacao, lotHabilitado
     ('01', 'ADM', 'Administracao', 0),
     ('01', 'PRD', 'Producao', 0),
     ('01', 'ANT', 'Setor desativado', 1),
-    ('02', 'VEN', 'Vendas', 0);
+    ('02', 'VEN', 'Vendas', 0) ON CONFLICT DO NOTHING;
 
 INSERT INTO CES_CARGO (CodEmpresa, CodCargo, Denominacao, CodCBO) VALUES
     ('01', '001', 'Analista de pessoal', '252105'),

@@ -45,11 +45,11 @@ INSERT INTO EMPRESA (empCodEmpresa, empRazaoSocial, empNomeFantasia, empCodEmpre
     ('01', 'Empresa Modelo Ltda', 'Empresa Modelo', '01', '1', 0, 5);
 
 INSERT INTO FILIAL (filCodEmpresa, filNroFilial, filNomeFilial, filCGCCompleto, filCodTipoLogradouro, filEndRua,
-                    filEndNumero, filEndBairro, filEndCidade, filEndEstado, filEndCEP, filTelefone, filHabilitado) VALUES
-    ('01', 1, 'Matriz', '11222333000181', 'R', 'Rua das Flores', '100', 'Centro', 'Curitiba', 'PR', '80010-000',
-     '4133330000', 0),
+                    filEndNumero, filEndBairro, filEndCidade, filEndEstado, filEndCEP, filTelefone, filEndComplem, filRamal, filHabilitado) VALUES
+    ('01', 1, 'Matriz', '11222333000181', 'R', 'Rua das Flores', '100', 'Centro', 'Curitiba', 'PR', '80010000',
+     '41-33330000', '', '', 0),
     ('01', 2, 'Filial Norte', '11222333000262', 'AV', 'Avenida Brasil', '2000', 'Boa Vista', 'Curitiba', 'PR',
-     '82540-000', '4133331111', 0);
+     '82540000', '41-33331111', '', '', 0);
 
 INSERT INTO EMPRESA_DESCRITOR (dcrCodEmpresa, dcrCodEmpBenef, dcrCodEmpCargo, dcrCodEmpCCusto, dcrCodEmpEquip,
                                dcrCodEmpExMed, dcrCodEmpHorar, dcrCodEmpLotac, dcrCodEmpPrest, dcrCodEmpRubrica,
