@@ -161,6 +161,43 @@ Friend Class Sessao
         End Try
     End Function
 
+    ''' <summary>
+    ''' A second, empty database of the local server, reached as the ODBC data source pDSN (listed
+    ''' under HKLM\SOFTWARE\ODBC\ODBC.INI, opened by the ADO stand-in through DB_DSN_&lt;DSN&gt;).
+    ''' </summary>
+    Public Shared Sub CriaBaseLocal(pDSN As String)
+        Dim oPrincipal As New Npgsql.NpgsqlConnectionStringBuilder(CadeiaPostgres())
+        Dim sBase As String = oPrincipal.Database & "_" & pDSN
+        Using oSu As New Npgsql.NpgsqlConnection(New Npgsql.NpgsqlConnectionStringBuilder(oPrincipal.ConnectionString) With {.Username = "postgres", .Database = "postgres", .Password = ""}.ConnectionString)
+            oSu.Open()
+            For Each sComando As String In {"DROP DATABASE IF EXISTS " & sBase & " WITH (FORCE)", "CREATE DATABASE " & sBase & " OWNER " & oPrincipal.Username}
+                Using oCmd As New Npgsql.NpgsqlCommand(sComando, oSu)
+                    oCmd.ExecuteNonQuery()
+                End Using
+            Next
+        End Using
+        Environment.SetEnvironmentVariable("DB_DSN_" & pDSN.ToUpperInvariant(), sBase)
+        Microsoft.Win32.Registry.LocalMachine.CreateSubKey("SOFTWARE\ODBC\ODBC.INI\" & pDSN).Dispose()
+    End Sub
+
+    ''' <summary>DIC_ConexaoIndep's answer: a PostgreSQL data source, with the configured login.</summary>
+    Public Shared Sub ConectaDSN(f As Form, pDSN As String)
+        Dim oCnx As DIC_ConexaoIndep = DirectCast(f, DIC_ConexaoIndep)
+        Dim oPrincipal As New Npgsql.NpgsqlConnectionStringBuilder(CadeiaPostgres())
+        oCnx.cbBanco.ListIndex = 3
+        oCnx.cbDSN.ListIndex = Enumerable.Range(0, oCnx.cbDSN.ListCount).First(Function(i) oCnx.cbDSN.get_List(i) = pDSN)
+        oCnx.txUserID.Text = oPrincipal.Username
+        oCnx.txUserPWD.Text = oPrincipal.Password
+        oCnx.cmdAbreBD.PerformClick()
+    End Sub
+
+    ''' <summary>Types pCaminho into the file dialog being shown and presses its Open/Save button.</summary>
+    Public Shared Sub EscolheArquivo(pDialogo As FileDialog, pCaminho As String)
+        Dim bf As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
+        DirectCast(GetType(FileDialog).GetField("fileNameComboBox", bf).GetValue(pDialogo), Control).Text = pCaminho
+        DirectCast(GetType(FileDialog).GetField("openSaveButton", bf).GetValue(pDialogo), Button).PerformClick()
+    End Sub
+
     Public Shared Sub Executa(pSQL As String)
         Dim oCnx As New ADODB.Connection
         oCnx.Open("DSN=suite")

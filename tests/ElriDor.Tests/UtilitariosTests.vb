@@ -1,17 +1,9 @@
 Imports System.IO
-Imports Microsoft.Win32
 Imports System.Reflection
 Imports ElriDor
 Imports Xunit
 
 Public Class UtilitariosTests
-
-    ''' <summary>Types pCaminho into the file dialog shown in pForm and presses its Open/Save button.</summary>
-    Private Shared Sub EscolheArquivo(pDialogo As FileDialog, pCaminho As String)
-        Dim bf As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
-        DirectCast(GetType(FileDialog).GetField("fileNameComboBox", bf).GetValue(pDialogo), Control).Text = pCaminho
-        DirectCast(GetType(FileDialog).GetField("openSaveButton", bf).GetValue(pDialogo), Button).PerformClick()
-    End Sub
 
     <Fact>
     Public Sub GeracaoDoEsquema_EscreveOScriptDoDicionario()
@@ -26,9 +18,9 @@ Public Class UtilitariosTests
             Dim oEsq As DIC_EsquemaBD = Nothing
             s.Acoes("DialogForm") = Sub(f)
                                         If f.Text = "Abre BD MS Access" Then
-                                            EscolheArquivo(oEsq.CMDialog1.OpenFileDialog, Path.Combine(sDir, "HumDBIni77.mdb"))
+                                            Sessao.EscolheArquivo(oEsq.CMDialog1.OpenFileDialog, Path.Combine(sDir, "HumDBIni77.mdb"))
                                         Else
-                                            EscolheArquivo(oEsq.CMDialog1.SaveFileDialog, Path.Combine(sDir, "esquema.sql"))
+                                            Sessao.EscolheArquivo(oEsq.CMDialog1.SaveFileDialog, Path.Combine(sDir, "esquema.sql"))
                                         End If
                                     End Sub
             s.Entra()
@@ -126,17 +118,7 @@ Public Class UtilitariosTests
     Public Sub ImportacaoDeOutroBD_CopiaAsTabelasMarcadas()
         ' The origin is a second database of the local server, reached through its ODBC data source
         ' "origem" (HKLM\SOFTWARE\ODBC\ODBC.INI), which the ADO stand-in maps by DB_DSN_ORIGEM.
-        Dim oPrincipal As New Npgsql.NpgsqlConnectionStringBuilder(Sessao.CadeiaPostgres())
-        Dim sOrigem As String = oPrincipal.Database & "_origem"
-        Using oSu As New Npgsql.NpgsqlConnection(New Npgsql.NpgsqlConnectionStringBuilder(oPrincipal.ConnectionString) With {.Username = "postgres", .Database = "postgres", .Password = ""}.ConnectionString)
-            oSu.Open()
-            For Each sComando As String In {"DROP DATABASE IF EXISTS " & sOrigem & " WITH (FORCE)", "CREATE DATABASE " & sOrigem & " OWNER " & oPrincipal.Username}
-                Using oCmd As New Npgsql.NpgsqlCommand(sComando, oSu)
-                    oCmd.ExecuteNonQuery()
-                End Using
-            Next
-        End Using
-        Environment.SetEnvironmentVariable("DB_DSN_ORIGEM", sOrigem)
+        Sessao.CriaBaseLocal("origem")
         Dim oOrig As New ADODB.Connection
         oOrig.Open("DSN=ORIGEM")
         For Each sComando As String In {
@@ -149,18 +131,10 @@ Public Class UtilitariosTests
             oOrig.Execute(sComando)
         Next
         oOrig.Close()
-        Registry.LocalMachine.CreateSubKey("SOFTWARE\ODBC\ODBC.INI\origem").Dispose()
 
         Try
             Using s As New Sessao()
-                s.Acoes("DIC_ConexaoIndep") = Sub(f)
-                                                  Dim oCnx As DIC_ConexaoIndep = DirectCast(f, DIC_ConexaoIndep)
-                                                  oCnx.cbBanco.ListIndex = 3
-                                                  oCnx.cbDSN.ListIndex = Enumerable.Range(0, oCnx.cbDSN.ListCount).First(Function(i) oCnx.cbDSN.get_List(i) = "origem")
-                                                  oCnx.txUserID.Text = oPrincipal.Username
-                                                  oCnx.txUserPWD.Text = oPrincipal.Password
-                                                  oCnx.cmdAbreBD.PerformClick()
-                                              End Sub
+                s.Acoes("DIC_ConexaoIndep") = Sub(f) Sessao.ConectaDSN(f, "origem")
                 s.Entra()
                 File.Delete(CRLibCnx.I_sSisPath.Replace("\", "/") & "DbExp70.ini")
                 s.MDI.mnuToolOpc_003.PerformClick()
@@ -182,6 +156,43 @@ Public Class UtilitariosTests
             Sessao.Executa("DELETE FROM DCN_RELATORIO")
             Sessao.Executa("INSERT INTO DCN_RELATORIO (relCodigo, relTipo, relDescricao) VALUES ('RDTBGR', 'G', 'Tabelas do dicionário'), ('RDESTR', 'G', 'Estrutura das tabelas'), ('RDINDC', 'G', 'Índices das tabelas'), ('RDLAYT', 'G', 'Layout de importação')")
             Environment.SetEnvironmentVariable("DB_DSN_ORIGEM", Nothing)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ConverteBD_AplicaOServicePackECopiaODicionario()
+        ' A database without version (no DB_VERSAO) as the target; the structure database is read,
+        ' through the ADO stand-in, from the configured database, which has no reference tables: the
+        ' conversion stops at the first of them (CARACTERISTICA_HEADER), which only HumDBIni77.mdb has.
+        Sessao.CriaBaseLocal("destino")
+        Dim sDir As String = Path.Combine(Path.GetTempPath(), "elridor_conversao")
+        Directory.CreateDirectory(sDir)
+        File.WriteAllBytes(Path.Combine(sDir, "HumDBIni77.mdb"), {})
+        Try
+            Using s As New Sessao()
+                Dim oConv As DIC_ConvBD = Nothing
+                s.Acoes("DIC_ConexaoIndep") = Sub(f) Sessao.ConectaDSN(f, "destino")
+                s.Acoes("DialogForm") = Sub(f) Sessao.EscolheArquivo(oConv.CMDialog1.OpenFileDialog, Path.Combine(sDir, "HumDBIni77.mdb"))
+                DCMAIN.MAIN()
+                s.MDI.mnuArqOpc_005.PerformClick()
+                oConv = Global.ElriDor.My.MyProject.Forms.DIC_ConvBD
+                oConv.optBDConvCnx(1).Value = True
+                oConv.cmdConectaBDConv.PerformClick()
+                Assert.Equal("Conectado: destino (POSTGRESQL)", oConv.lblConvStatus.Caption)
+                Assert.Equal("", oConv.lblBDVersao.Caption)
+                oConv.cmdBuscaBDEstrutura.PerformClick()
+                oConv.cmdConverte.PerformClick()
+                Assert.Equal("Interrompido por erro!", oConv.stBar.Panels(1).Text)
+                Assert.Contains("caracteristica_header", Assert.Single(s.Mensagens))
+            End Using
+            Dim oDest As New ADODB.Connection
+            oDest.Open("DSN=destino")
+            Assert.Equal("770", oDest.Execute("SELECT MAX(dbvVersao) FROM DB_VERSAO").Fields(0).Value)
+            Assert.Equal(6L, CLng(oDest.Execute("SELECT COUNT(*) FROM DCN_TABELA").Fields(0).Value))
+            Assert.Equal(18L, CLng(oDest.Execute("SELECT COUNT(*) FROM DCN_CAMPO").Fields(0).Value))
+            oDest.Close()
+        Finally
+            Environment.SetEnvironmentVariable("DB_DSN_DESTINO", Nothing)
         End Try
     End Sub
 
