@@ -87,7 +87,8 @@ CREATE TABLE DCN_IMPORTACAO (
     CONSTRAINT PK_DCN_IMPORTACAO PRIMARY KEY (impFamiliaDados, impTabela)
 );
 
--- The dictionary: five current tables and one obsolete one. Volumes (tabOcorrencias x tabFatorIndividual x
+-- The dictionary: six current tables (LOTACAO importable from its text file LOTACAO.TXT: company 3,
+-- lotação 10, name 40 and in-use flag 1 characters a line) and one obsolete one. Volumes (tabOcorrencias x tabFatorIndividual x
 -- tabTamRegistro over the current tables): general registers 5x1x120 + 2x1x220 + 20x1x100 + 40x1x90 = 6640
 -- bytes; individual storage 1000x12x20 = 240000 bytes.
 INSERT INTO DCN_TABELA (tabNome, tabDescricao, tabObserv, tabClasse, tabOcorrencias, tabTamRegistro, tabNomeExterno,
@@ -98,6 +99,7 @@ INSERT INTO DCN_TABELA (tabNome, tabDescricao, tabObserv, tabClasse, tabOcorrenc
     ('SIS_USUARIO', 'Usuários do sistema', NULL, 5, 20, 100, NULL, 0, NULL, 1, 0, 0, 0, 0, 0, 0),
     ('DCN_RELATORIO', 'Lista de relatórios', NULL, 5, 40, 90, NULL, 0, NULL, 1, 0, 0, 0, 0, 0, 0),
     ('FICHAFINANC_HEADER', 'Ficha financeira (cabeçalho)', NULL, 3, 1000, 20, NULL, 0, NULL, 12, 0, 0, 7, 0, 0, 0),
+    ('LOTACAO', 'Lotações', NULL, 1, 0, 71, 'LOTACAO.TXT', 0, NULL, 1, 0, 1, 0, 3, 0, 0),
     ('TABELA_ANTIGA', 'Tabela obsoleta', NULL, 1, 10, 50, NULL, 1, NULL, 1, 0, 0, 0, 0, 0, 0);
 
 INSERT INTO DCN_CAMPO (cmpTabNome, cmpNroCampo, cmpNome, cmpDescricao, cmpTipo, cmpTamanho, cmpTamLayOut,
@@ -120,6 +122,10 @@ INSERT INTO DCN_CAMPO (cmpTabNome, cmpNroCampo, cmpNome, cmpDescricao, cmpTipo, 
     ('FICHAFINANC_HEADER', 1, 'ffhCodPessoa', 'Código da pessoa', 4, 4, 8, 0, NULL, NULL, 1, 1, NULL, 0),
     ('FICHAFINANC_HEADER', 2, 'ffhCompetencia', 'Competência', 4, 4, 6, 0, NULL, NULL, 1, 1, NULL, 0),
     ('FICHAFINANC_HEADER', 3, 'ffhValorLiquido', 'Valor líquido', 7, 8, 14, 0, NULL, NULL, 0, 0, NULL, 0),
+    ('LOTACAO', 1, 'lotCodEmpresa', 'Código da empresa', 10, 10, 3, 0, NULL, NULL, 1, 1, NULL, 0),
+    ('LOTACAO', 2, 'lotCodlotacao', 'Código da lotação', 10, 20, 10, 0, NULL, NULL, 1, 1, NULL, 0),
+    ('LOTACAO', 3, 'lotDenominacao', 'Denominação', 10, 60, 40, 0, NULL, NULL, 0, 1, NULL, 0),
+    ('LOTACAO', 4, 'lotHabilitado', 'Habilitada (0 = em uso)', 3, 2, 1, 0, NULL, NULL, 0, 0, NULL, 0),
     ('TABELA_ANTIGA', 1, 'antCodigo', 'Código', 3, 2, 0, 0, NULL, NULL, 1, 1, NULL, 0);
 
 INSERT INTO DCN_INDICE (idxTabNome, idxNome, idxUnico, idxPrimario, idxObserv, idxNomeSegmento) VALUES
@@ -129,6 +135,7 @@ INSERT INTO DCN_INDICE (idxTabNome, idxNome, idxUnico, idxPrimario, idxObserv, i
     ('SIS_USUARIO', 'UsuarioPK', 1, 1, NULL, NULL),
     ('DCN_RELATORIO', 'RelatorioPK', 1, 1, NULL, NULL),
     ('FICHAFINANC_HEADER', 'FichaFinPK', 1, 1, NULL, NULL),
+    ('LOTACAO', 'LotacaoPK', 1, 1, NULL, NULL),
     ('TABELA_ANTIGA', 'AntigaPK', 1, 1, NULL, NULL);
 
 INSERT INTO DCN_CMPINDICE (cixTabNome, cixIdxNome, cixPosicao, cixNomeCampo, cixOrdClassif) VALUES
@@ -140,6 +147,8 @@ INSERT INTO DCN_CMPINDICE (cixTabNome, cixIdxNome, cixPosicao, cixNomeCampo, cix
     ('DCN_RELATORIO', 'RelatorioPK', 1, 'relCodigo', 0),
     ('FICHAFINANC_HEADER', 'FichaFinPK', 1, 'ffhCodPessoa', 0),
     ('FICHAFINANC_HEADER', 'FichaFinPK', 2, 'ffhCompetencia', 0),
+    ('LOTACAO', 'LotacaoPK', 1, 'lotCodEmpresa', 0),
+    ('LOTACAO', 'LotacaoPK', 2, 'lotCodlotacao', 0),
     ('TABELA_ANTIGA', 'AntigaPK', 1, 'antCodigo', 0);
 
 -- ODBC type names per database kind (0 Access, 1 Oracle, 2 SQL Server, 3 PostgreSQL) and DAO type code.

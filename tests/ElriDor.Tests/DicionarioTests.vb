@@ -25,9 +25,9 @@ Public Class DicionarioTests
             s.Entra()
             s.MDI.mnuDicOpc_000.PerformClick()
             Dim oTabs As DIC_Tabelas = Global.ElriDor.My.MyProject.Forms.DIC_Tabelas
-            Assert.Equal({"DCN_RELATORIO", "EMPRESA", "FICHAFINANC_HEADER", "FILIAL", "SIS_USUARIO", "TABELA_ANTIGA"},
-                         Enumerable.Range(1, 6).Select(Function(i) oTabs.grTab.TextMatrix(i, 0)))
-            Assert.Equal("Obsoleta", oTabs.grTab.TextMatrix(6, 3))
+            Assert.Equal({"DCN_RELATORIO", "EMPRESA", "FICHAFINANC_HEADER", "FILIAL", "LOTACAO", "SIS_USUARIO", "TABELA_ANTIGA"},
+                         Enumerable.Range(1, 7).Select(Function(i) oTabs.grTab.TextMatrix(i, 0)))
+            Assert.Equal("Obsoleta", oTabs.grTab.TextMatrix(7, 3))
             Assert.Equal("Cadastro Geral", oTabs.grTab.TextMatrix(2, 2))
 
             oTabs.grTab.Row = 4

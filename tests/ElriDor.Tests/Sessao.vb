@@ -69,7 +69,7 @@ Friend Class Sessao
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             If f.IsDisposed OrElse Not f.Visible Then Continue For
             Dim sNome As String = f.GetType().Name
-            If Acoes.ContainsKey(sNome) AndAlso f.Tag Is Nothing Then
+            If Acoes.ContainsKey(sNome) AndAlso f.Tag Is Nothing AndAlso Mostrada(f) Then
                 f.Tag = "respondido"
                 Dim acao As Action(Of Form) = Acoes(sNome)
                 Dim alvo As Form = f
@@ -110,6 +110,12 @@ Friend Class Sessao
             End Select
         Next
     End Sub
+
+    ''' <summary>True once the form's Load is over and it is on screen (Mono's Form raised Shown).</summary>
+    Private Shared Function Mostrada(f As Form) As Boolean
+        Dim fld As FieldInfo = GetType(Form).GetField("shown_raised", BindingFlags.Instance Or BindingFlags.NonPublic)
+        Return fld Is Nothing OrElse CBool(fld.GetValue(f))
+    End Function
 
     ''' <summary>
     ''' Runs a user's action after this tick: an action that opens a message box or a modal form

@@ -29,7 +29,7 @@ Public Class UtilitariosTests
             oEsq.cmdConectaBDConv.PerformClick()
             Assert.Equal("Conectado: suite (POSTGRESQL)", oEsq.lblConvStatus.Caption)
             oEsq.cmdBuscaBDEstrutura.PerformClick()
-            Assert.Equal({"DCN_RELATORIO", "EMPRESA", "FICHAFINANC_HEADER", "FILIAL", "SIS_USUARIO"}, oEsq.List1.Items.Cast(Of Object).Select(Function(x) x.ToString()))
+            Assert.Equal({"DCN_RELATORIO", "EMPRESA", "FICHAFINANC_HEADER", "FILIAL", "LOTACAO", "SIS_USUARIO"}, oEsq.List1.Items.Cast(Of Object).Select(Function(x) x.ToString()))
             For i As Integer = 0 To oEsq.List1.ListCount - 1
                 oEsq.List1.set_Selected(i, oEsq.List1.get_List(i) = "EMPRESA" Or oEsq.List1.get_List(i) = "FILIAL")
             Next
@@ -188,11 +188,57 @@ Public Class UtilitariosTests
             Dim oDest As New ADODB.Connection
             oDest.Open("DSN=destino")
             Assert.Equal("770", oDest.Execute("SELECT MAX(dbvVersao) FROM DB_VERSAO").Fields(0).Value)
-            Assert.Equal(6L, CLng(oDest.Execute("SELECT COUNT(*) FROM DCN_TABELA").Fields(0).Value))
-            Assert.Equal(18L, CLng(oDest.Execute("SELECT COUNT(*) FROM DCN_CAMPO").Fields(0).Value))
+            Assert.Equal(7L, CLng(oDest.Execute("SELECT COUNT(*) FROM DCN_TABELA").Fields(0).Value))
+            Assert.Equal(22L, CLng(oDest.Execute("SELECT COUNT(*) FROM DCN_CAMPO").Fields(0).Value))
             oDest.Close()
         Finally
             Environment.SetEnvironmentVariable("DB_DSN_DESTINO", Nothing)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ImportacaoUniversal_GravaAsLinhasDoArquivoDaTabela()
+        ' The menu item is hidden in the main window; the form is the program's own.
+        Dim sDir As String = Path.Combine(Path.GetTempPath(), "elridor_importacao")
+        Directory.CreateDirectory(sDir)
+        File.WriteAllLines(Path.Combine(sDir, "LOTACAO.TXT"), {
+            "01 FIN       Financeiro                              0",
+            "01 JUR       Juridico                                1",
+            "01 FIN       Financeiro (repetida)                   0"})
+        Sessao.Executa("DELETE FROM LOTACAO WHERE lotCodlotacao IN ('FIN', 'JUR')")
+        Try
+            Using s As New Sessao()
+                Dim sLog As String = ""
+                s.Acoes("EXP_LogProcesso") = Sub(f)
+                                                 sLog = DirectCast(f, EXP_LogProcesso).txMsg.Text
+                                                 VBLibrary.VB6Methods.Unload6(f)
+                                             End Sub
+                s.Entra()
+                Dim oImp As IMP_ImportColetiva = Global.ElriDor.My.MyProject.Forms.IMP_ImportColetiva
+                oImp.Show()
+                oImp.cbEmpresa.ListIndex = 0
+                oImp.cbFamilia.ListIndex = 0
+                Assert.Equal({"EMPRESA", "FILIAL", "LOTACAO"}, oImp.List1.Items.Cast(Of Object).Select(Function(x) x.ToString()).OrderBy(Function(x) x))
+                For i As Integer = 0 To oImp.List1.ListCount - 1
+                    oImp.List1.Selected(i) = (oImp.List1.get_List(i) = "LOTACAO")
+                Next
+                oImp.txDiretorio.Text = sDir
+                ' "Atualiza dados Pré-Existentes" (checked): the repeated key updates the row
+                oImp.cmdImporta.PerformClick()
+                Assert.Equal({"Importação concluída."}, s.Mensagens)
+                Assert.Equal("3", oImp.lblRegGravados.Caption)
+                Assert.Equal("Financeiro (repetida)", Sessao.Valor("SELECT lotDenominacao FROM LOTACAO WHERE lotCodEmpresa = '01' AND lotCodlotacao = 'FIN'"))
+                Assert.Equal(1, CInt(Sessao.Valor("SELECT lotHabilitado FROM LOTACAO WHERE lotCodEmpresa = '01' AND lotCodlotacao = 'JUR'")))
+
+                ' unchecked: existing keys are refused, and the log says which lines
+                oImp.chkAtu.Value = VBLibrary.VBRUN.CheckBoxConstants.vbUnchecked
+                oImp.cmdImporta.PerformClick()
+                Assert.Equal("0", oImp.lblRegGravados.Caption)
+                Assert.Equal({"1 - Registro já Existente", "2 - Registro já Existente", "3 - Registro já Existente", "LOTACAO - Lidos: 3  Gravados: 0"},
+                             sLog.Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries))
+            End Using
+        Finally
+            Sessao.Executa("DELETE FROM LOTACAO WHERE lotCodlotacao IN ('FIN', 'JUR')")
         End Try
     End Sub
 
