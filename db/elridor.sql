@@ -239,3 +239,29 @@ INSERT INTO PESSOA_FISICA (pfiCodPessoa, pfiNomeMae, pfiNomePai, pfiDataNascim, 
 INSERT INTO PESSOA_FUNC (pfuCodPessoa, pfuDtInicioContrato, pfuCodLotacao) VALUES (9101, '2024-02-01', 'ADM');
 INSERT INTO PESSOA_FIS_FUNC (pffCodPessoa, pffCodCargo) VALUES (9101, 'APR');
 INSERT INTO SITUACAO_PESSOA (sitCodPessoa, sitDataInicio, sitCodSituacao, sitDataFim) VALUES (9101, '2024-02-01', '01', NULL);
+
+-- The audit trail that CRAudit80 writes (every job of 011 records its use), and the e-mail notice control
+-- that EXC_Exclusao posts to when module option 9/18 names the user to be told of deletions.
+CREATE TABLE IF NOT EXISTS SIS_TRILHA_AUDITORIA (
+    DataHora TIMESTAMP,
+    CodUsuario VARCHAR(20),
+    CodEmpresa VARCHAR(10),
+    NroModulo INTEGER,
+    NroEstacao INTEGER,
+    Estacao VARCHAR(60),
+    Descricao VARCHAR(255)
+);
+
+CREATE TABLE IF NOT EXISTS EML_CONTROLE_AVISO (
+    ecaTipoAviso INTEGER,
+    ecaDataAviso DATE,
+    ecaHoraAviso VARCHAR(8),
+    ecaCodUsuario VARCHAR(20),
+    ecaCodIsolam INTEGER,
+    ecaCodPessoa INTEGER,
+    ecaCodUsuarioNovo VARCHAR(20),
+    ecaTextoMens VARCHAR(255),
+    ecaSituacao INTEGER                     -- 0: open (not yet sent)
+);
+
+INSERT INTO SIS_OPCAO_MODULO (NroModulo, NroOpcao, Conteudo) VALUES (9, 18, 'SUPERVISOR');

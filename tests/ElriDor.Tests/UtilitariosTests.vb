@@ -112,6 +112,11 @@ Public Class UtilitariosTests
             Assert.True(Exclusor.E_fHouveExclusao)
         End Using
         Assert.Equal(0L, CLng(Sessao.Valor(sContagem)))
+        ' audited, and the user of option 9/18 gets an open notice
+        Assert.Equal("Dicionário - Exclusão Física -  Empresa: 01 Colaborador Tipo Pessoa: AP-Aprendiz Matr.: 501 Nome:  JOAO DA SILVA APRENDIZ",
+                     Sessao.Valor("SELECT Descricao FROM SIS_TRILHA_AUDITORIA WHERE Descricao LIKE 'Dicionário - Exclusão Física%' ORDER BY DataHora DESC"))
+        Assert.Equal("Exclusão de Colaborador Empresa: 01-Empresa Modelo Ltda Matrícula: 501-JOAO DA SILVA APRENDIZ(AP)",
+                     Sessao.Valor("SELECT ecaTextoMens FROM EML_CONTROLE_AVISO WHERE ecaCodPessoa = 9101 AND ecaTipoAviso = 3 AND ecaSituacao = 0 ORDER BY ecaDataAviso DESC, ecaHoraAviso DESC"))
     End Sub
 
     <Fact>
