@@ -247,4 +247,39 @@ Public Class UtilitariosTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub GeraEsquemaInicial_CriaAsTabelasNumBancoVazio()
+        Sessao.CriaBaseLocal("inicial")
+        Dim sDir As String = Path.Combine(Path.GetTempPath(), "elridor_inicial")
+        Directory.CreateDirectory(sDir)
+        File.WriteAllBytes(Path.Combine(sDir, "HumDBIni77.mdb"), {})
+        Try
+            Using s As New Sessao()
+                Dim oEsq As DIC_EsquemaBD = Nothing
+                s.Acoes("DIC_ConexaoIndep") = Sub(f) Sessao.ConectaDSN(f, "inicial")
+                s.Acoes("DialogForm") = Sub(f) Sessao.EscolheArquivo(oEsq.CMDialog1.OpenFileDialog, Path.Combine(sDir, "HumDBIni77.mdb"))
+                DCMAIN.MAIN()
+                s.MDI.mnuArqOpc_006.PerformClick()
+                oEsq = Global.ElriDor.My.MyProject.Forms.DIC_EsquemaBD
+                oEsq.optBDConvCnx(1).Value = True
+                oEsq.cmdConectaBDConv.PerformClick()
+                oEsq.cmdBuscaBDEstrutura.PerformClick()
+                oEsq.cmdMarca.PerformClick()
+                ' "Direto no BD" is the default: the DDL runs on the empty target
+                oEsq.cmdGera.PerformClick()
+                Assert.Empty(s.Mensagens)
+            End Using
+            Dim oDest As New ADODB.Connection
+            oDest.Open("DSN=inicial")
+            Assert.Equal("dcn_relatorio,empresa,fichafinanc_header,filial,lotacao,sis_usuario",
+                         oDest.Execute("SELECT string_agg(table_name, ',' ORDER BY table_name) FROM information_schema.tables WHERE table_schema = 'public'").Fields(0).Value)
+            ' key columns are NOT NULL; LONGO is INTEGER and DOUBLE NUMERIC(18,6) on PostgreSQL
+            Assert.Equal("ffhcodpessoa integer NO,ffhcompetencia integer NO,ffhvalorliquido numeric YES",
+                         oDest.Execute("SELECT string_agg(column_name || ' ' || data_type || ' ' || is_nullable, ',' ORDER BY ordinal_position) FROM information_schema.columns WHERE table_name = 'fichafinanc_header'").Fields(0).Value)
+            oDest.Close()
+        Finally
+            Environment.SetEnvironmentVariable("DB_DSN_INICIAL", Nothing)
+        End Try
+    End Sub
+
 End Class
