@@ -165,7 +165,8 @@ INSERT INTO DCN_RELATORIO (relCodigo, relTipo, relDescricao) VALUES
     ('RDLAYT', 'G', 'Layout de importação');
 
 -- ---------------------------------------------------------------------------------------------
--- People read by the Exclusor (EXC_PessAcesso, EXC_Exclusao) and the rows it deletes. These tables are
+-- People read by the Exclusor (EXC_PessAcesso, EXC_Exclusao) and the rows it deletes (its test brings its
+-- own person, so that the other parts' lists of people stay as their seeds make them). These tables are
 -- shared with the other parts, so each is made when missing (with the columns the other parts' files give it)
 -- and given the columns 011 reads.
 -- ---------------------------------------------------------------------------------------------
@@ -223,22 +224,6 @@ ALTER TABLE SITUACAO_PESSOA ADD COLUMN IF NOT EXISTS sitCodSituacao VARCHAR,
 CREATE TABLE IF NOT EXISTS SITUACAO (cadCodDetAssunto VARCHAR);
 ALTER TABLE SITUACAO ADD COLUMN IF NOT EXISTS cadDenominacao VARCHAR;
 
--- One apprentice of company 01, branch 1 (matrícula 501, numbered across branches: key branch 0, as
--- PARAMETRO_INSTALACAO 14 = '1' says), for the Exclusor.
-INSERT INTO TIPO_PESSOA (tppCodTipoPessoa, tppDenominacao, tppTipoFisJur, tppPesFisCadastro, tppCodAgrupMatr, tppCodRetencao)
-    VALUES ('AP', 'Aprendiz', 1, 1, 'AP', NULL) ON CONFLICT DO NOTHING;
-INSERT INTO CES_CARGO (CodEmpresa, CodCargo, Denominacao) VALUES ('01', 'APR', 'Aprendiz administrativo') ON CONFLICT DO NOTHING;
-INSERT INTO SITUACAO (cadCodDetAssunto, cadDenominacao) VALUES ('01', 'Ativo') ON CONFLICT DO NOTHING;
-INSERT INTO MATRICULA_EXTERNA (mteCodPessoa, mteCodEmpresa, mteNroFilialChave, mteCodAgrupMatr, mteCandidato,
-                               mteNroMatrExterno, mteNomeExtenso, mteNroFilial, mteUltSituacao)
-    VALUES (9101, '01', 0, 'AP', 0, 501, 'JOAO DA SILVA APRENDIZ', 1, '01');
-INSERT INTO PESSOA_PESS (pesCodPessoa, pesNomeExtenso, pesMatrExterna, pesTipoPessoa)
-    VALUES (9101, 'JOAO DA SILVA APRENDIZ', 501, 'AP');
-INSERT INTO PESSOA_FISICA (pfiCodPessoa, pfiNomeMae, pfiNomePai, pfiDataNascim, pfiLocalNascim, pfiEstadoNascim)
-    VALUES (9101, 'MARIA DA SILVA', 'JOSE DA SILVA', '2006-04-10', 'Curitiba', 'PR');
-INSERT INTO PESSOA_FUNC (pfuCodPessoa, pfuDtInicioContrato, pfuCodLotacao) VALUES (9101, '2024-02-01', 'ADM');
-INSERT INTO PESSOA_FIS_FUNC (pffCodPessoa, pffCodCargo) VALUES (9101, 'APR');
-INSERT INTO SITUACAO_PESSOA (sitCodPessoa, sitDataInicio, sitCodSituacao, sitDataFim) VALUES (9101, '2024-02-01', '01', NULL);
 
 -- The audit trail that CRAudit80 writes (every job of 011 records its use), and the e-mail notice control
 -- that EXC_Exclusao posts to when module option 9/18 names the user to be told of deletions.
