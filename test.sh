@@ -25,6 +25,15 @@ command -v xvfb-run >/dev/null && xvfb=(xvfb-run -a)
 passed=0
 failed=0
 for dll in $(find tests -path '*/bin/*' -name '*.Tests.dll' | sort); do
+    # each part's tests get a database of their own: schema.sql, that part's db files, seed.sql
+    part=$(basename "$dll" .Tests.dll)
+    case $part in
+        DraneRio) files=$(cd db && ls d009_*.sql 2>/dev/null | tr '\n' ' ') ;;
+        BelneTecAPI) files=belnetec.sql ;;
+        *) files=$(cd db && ls 2>/dev/null | grep -ix "${part%80}.sql") ;;
+    esac
+    export DB_NAME=test_${part,,} DB_FILES="$files"
+    bash db/start.sh >/dev/null || { echo "db/start.sh failed for $part"; failed=$((failed + 1)); continue; }
     out=$(cd "$(dirname "$dll")" && "${xvfb[@]}" mono "$runner" "$(basename "$dll")" -noshadow 2>&1)
     echo "$out"
     summary=$(echo "$out" | grep -oE 'Total: [0-9]+, Errors: [0-9]+, Failed: [0-9]+, Skipped: [0-9]+' | tail -1)

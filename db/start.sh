@@ -7,6 +7,8 @@
 #
 # Usage: db/start.sh [--reset]    start (and load if needed); --reset always makes the database anew
 #        db/start.sh --stop        stop the server
+# DB_FILES="a.sql b.sql" loads only those part files between schema.sql and seed.sql (the tests give
+# each part a database of its own).
 # Settings: db/settings.conf (DB_HOST, DB_PORT, DB_NAME, DB_USER, DB_PASSWORD, DB_DATA); environment
 # variables of the same names win, and DB_SETTINGS=<file> names another settings file.
 set -euo pipefail
@@ -46,7 +48,7 @@ if ! as_owner "$pgbin/pg_ctl" -D "$DB_DATA" status >/dev/null 2>&1; then
         -o "-c listen_addresses=$DB_HOST -p $DB_PORT -c unix_socket_directories=''" start >/dev/null
 fi
 
-sqlfiles=(schema.sql $(cd "$here" && ls *.sql | grep -vx "schema.sql\|seed.sql") seed.sql)
+sqlfiles=(schema.sql ${DB_FILES-$(cd "$here" && ls *.sql | grep -vx "schema.sql\|seed.sql")} seed.sql)
 stamp=$(cd "$here" && cat "${sqlfiles[@]}" | md5sum | cut -d' ' -f1)
 stampfile=$DB_DATA/loaded_$DB_NAME.md5
 exists=$(psql_su -d postgres -tAc "SELECT 1 FROM pg_database WHERE datname = '$DB_NAME'")
