@@ -89,6 +89,7 @@ Namespace HGeraXML.NS_evtInsApo
                 _dtFimCondicao = DataXML(value)
             End Set
         End Property
+        <XmlElement("infoAmb")> Public Property infoAmb As EvtInsApoInsalPericFimInsalPericInfoAmb()
     End Class
 
     Public Class EvtInsApoAposentEspIniAposentEsp
@@ -131,6 +132,10 @@ Namespace HGeraXML.NS_evtInsApo
     Public Class TinfoAmbiente
         Public Property codAmb As String
         <XmlElement("fatRisco")> Public Property fatRisco As TinfoAmbienteFatRisco()
+    End Class
+
+    Public Class EvtInsApoInsalPericFimInsalPericInfoAmb
+        Public Property codAmb As String
     End Class
 
     Public Class EvtInsApoAposentEspFimAposentEspInfoAmb

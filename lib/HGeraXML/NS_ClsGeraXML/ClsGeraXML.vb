@@ -29,10 +29,13 @@ Namespace HGeraXML.NS_ClsGeraXML
             hSchemaXSD1_2_02_down = 1260
             SAXCom = 1270
             XSD_EvtInfoComplPer = 1280
+            hS1295TotConting = 1295
             hS1298ReabreEvPer = 1298
             e2_4_02eSocial = 1299
             TAXSDNome_eSocial_EvtContrSindPatr = 1300
             eXSD = 2190
+            hS2200Admissao = 2200
+            hS2205AltCadastral = 2205
             THeS2200 = 2206
             EvtCAT = 2210
             evtMonit = 2220
@@ -41,6 +44,8 @@ Namespace HGeraXML.NS_ClsGeraXML
             theS2250 = 2250
             arquivoXML_S2260 = 2260
             hS2298 = 2298
+            hS2300TSVInicio = 2300
+            hS2306TSVAltContr = 2306
             txS2399 = 2399
             TXSD_eSocial_S_2400 = 2400
             txeSocial_eSocial_xsd = 3000
@@ -71,7 +76,9 @@ Namespace HGeraXML.NS_ClsGeraXML
             {"evtCAT", "S2210"}, {"evtMonit", "S2220"}, {"evtAfastTemp", "S2230"},
             {"evtExpRisco", "S2240"}, {"evtInsApo", "S2241"}, {"evtAvPrevio", "S2250"},
             {"evtConvInterm", "S2260"}, {"evtReintegr", "S2298"}, {"evtDeslig", "S2299"},
-            {"evtTSVTermino", "S2399"}, {"evtCdBenPrRP", "S2400"}, {"evtExclusao", "S3000"}}
+            {"evtTSVTermino", "S2399"}, {"evtCdBenPrRP", "S2400"}, {"evtExclusao", "S3000"},
+            {"evtTotConting", "S1295"}, {"evtAdmissao", "S2200"}, {"evtAltCadastral", "S2205"},
+            {"evtTSVInicio", "S2300"}, {"evtTSVAltContr", "S2306"}}
 
         ''' <summary>Folder the files are written to (the callers end it with "\").</summary>
         Public Property CaminhoArquivo As String = ""
