@@ -166,6 +166,7 @@ vError:
             .Id = fCpoXML(rs, "idEvento")
             pPreencheIdeEvento(.ideEvento, .ideEmpregador, rs)
 
+            .trabalhador.cpfTrab = fCpoXML(rs, "cpfTrab")
             .trabalhador.indPriEmpr = fCpoXML(rs, "indPrimeiroEmprego")
             pPreencheTrabalhador(.trabalhador, rs)
             .trabalhador.aposentadoria.trabAposent = fCpoXML(rs, "trabAposentado")
@@ -329,6 +330,7 @@ vError:
             .Id = fCpoXML(rs, "idEvento")
             pPreencheIdeEvento(.ideEvento, .ideEmpregador, rs)
 
+            .trabalhador.cpfTrab = fCpoXML(rs, "cpfTrab")
             pPreencheTrabalhador(.trabalhador, rs)
             rsDep = fBuscaDependentes(rs)
             Do While Not rsDep.EOF
@@ -373,32 +375,7 @@ vError:
                             .infoTrabCedido.tpRegPrev = fCpoXML(rs, "tpRegPrevCedente")
                             .infoTrabCedido.infOnus = fCpoXML(rs, "infoOnusCedente")
                         Case "8"
-                            With .infoEstagiario
-                                .natEstagio = fCpoXML(rs, "natEstagioTSVES")
-                                .nivEstagio = fCpoXML(rs, "nivEstagioTSVES")
-                                .areaAtuacao = fCpoXML(rs, "areaAtuacaoTSVES")
-                                .nrApol = fCpoXML(rs, "nrApoliceTSVES")
-                                .vlrBolsa = If(IsNull6(rs.Fields("vlrBolsaTSVES").Value), 0, CR77Lib.ESO_Valida_Valor(rs.Fields("vlrBolsaTSVES").Value, 2))
-                                .dtPrevTerm = fDataXML(rs, "dtPrevistoTerminoTSVES")
-                                .instEnsino.cnpjInstEnsino = fCpoXML(rs, "cnpjInstEnsinoTSVES")
-                                .instEnsino.nmRazao = fCpoXML(rs, "nomeRazaoInstEnsTSVES")
-                                .instEnsino.dscLograd = fCpoXML(rs, "descLogradouroInstEnsTSVES")
-                                .instEnsino.nrLograd = fCpoXML(rs, "nrLogradouroInstEnsTSVES")
-                                .instEnsino.bairro = fCpoXML(rs, "bairroInstEnsTSVES")
-                                .instEnsino.cep = fCpoXML(rs, "cepInstEnsTSVES")
-                                .instEnsino.codMunic = fCpoXML(rs, "codMunicipioInstEnsTSVES")
-                                .instEnsino.uf = fCpoXML(rs, "ufInstEnsTSVES")
-                                .ageIntegracao.cnpjAgntInteg = fCpoXML(rs, "cnpjAgIntTSVES")
-                                .ageIntegracao.nmRazao = fCpoXML(rs, "nomeRazaoAgIntTSVES")
-                                .ageIntegracao.dscLograd = fCpoXML(rs, "descLogradouroAgIntTSVES")
-                                .ageIntegracao.nrLograd = fCpoXML(rs, "nrLogradouroAgIntTSVES")
-                                .ageIntegracao.bairro = fCpoXML(rs, "bairroAgIntTSVES")
-                                .ageIntegracao.cep = fCpoXML(rs, "cepAgIntTSVES")
-                                .ageIntegracao.codMunic = fCpoXML(rs, "codMunicipioAgIntTSVES")
-                                .ageIntegracao.uf = fCpoXML(rs, "ufAgIntTSVES")
-                                .supervisorEstagio.cpfSupervisor = fCpoXML(rs, "cpfCoordenadorTSVES")
-                                .supervisorEstagio.nmSuperv = fCpoXML(rs, "nomeCoordenadorTSVES")
-                            End With
+                            pPreencheEstagiario(.infoEstagiario, rs)
                     End Select
                 End With
                 If fCpoXML(rs, "codMotAfast") <> "" Then
@@ -412,7 +389,7 @@ vError:
     End Function
 
     ' ideEvento and ideEmpregador: the receipt goes only with a rectification (2).
-    Private Sub pPreencheIdeEvento(ByVal oIdeEvento As Object, ByVal oIdeEmpregador As Object, ByVal rs As ADODB.Recordset)
+    Friend Shared Sub pPreencheIdeEvento(ByVal oIdeEvento As Object, ByVal oIdeEmpregador As Object, ByVal rs As ADODB.Recordset)
         oIdeEvento.indRetif = fCpoXML(rs, "indRetificacao")
         If oIdeEvento.indRetif = "2" Then oIdeEvento.nrRecibo = fCpoXML(rs, "nrRecibo")
         oIdeEvento.tpAmb = fCpoXML(rs, "tpAmb")
@@ -422,9 +399,8 @@ vError:
         oIdeEmpregador.nrInsc = fCpoXML(rs, "nrInscricao")
     End Sub
 
-    ' The worker's personal groups, the same in S-2200 and S-2300.
-    Private Sub pPreencheTrabalhador(ByVal oTrab As Object, ByVal rs As ADODB.Recordset)
-        oTrab.cpfTrab = fCpoXML(rs, "cpfTrab")
+    ' The worker's personal groups, the same in S-2200, S-2205 and S-2300 (the caller sets cpfTrab).
+    Friend Shared Sub pPreencheTrabalhador(ByVal oTrab As Object, ByVal rs As ADODB.Recordset)
         oTrab.nisTrab = fCpoXML(rs, "nisTrab")
         oTrab.nmTrab = fCpoXML(rs, "nomeTrab")
         oTrab.sexo = fCpoXML(rs, "sexo")
@@ -523,8 +499,36 @@ vError:
         oTrab.contato.emailAlternat = fCpoXML(rs, "emaiAlternativoContato")
     End Sub
 
+    ' The intern's group, the same in S-2300 and S-2306.
+    Friend Shared Sub pPreencheEstagiario(ByVal oEst As Object, ByVal rs As ADODB.Recordset)
+        oEst.natEstagio = fCpoXML(rs, "natEstagioTSVES")
+        oEst.nivEstagio = fCpoXML(rs, "nivEstagioTSVES")
+        oEst.areaAtuacao = fCpoXML(rs, "areaAtuacaoTSVES")
+        oEst.nrApol = fCpoXML(rs, "nrApoliceTSVES")
+        oEst.vlrBolsa = If(IsNull6(rs.Fields("vlrBolsaTSVES").Value), 0, CR77Lib.ESO_Valida_Valor(rs.Fields("vlrBolsaTSVES").Value, 2))
+        oEst.dtPrevTerm = fDataXML(rs, "dtPrevistoTerminoTSVES")
+        oEst.instEnsino.cnpjInstEnsino = fCpoXML(rs, "cnpjInstEnsinoTSVES")
+        oEst.instEnsino.nmRazao = fCpoXML(rs, "nomeRazaoInstEnsTSVES")
+        oEst.instEnsino.dscLograd = fCpoXML(rs, "descLogradouroInstEnsTSVES")
+        oEst.instEnsino.nrLograd = fCpoXML(rs, "nrLogradouroInstEnsTSVES")
+        oEst.instEnsino.bairro = fCpoXML(rs, "bairroInstEnsTSVES")
+        oEst.instEnsino.cep = fCpoXML(rs, "cepInstEnsTSVES")
+        oEst.instEnsino.codMunic = fCpoXML(rs, "codMunicipioInstEnsTSVES")
+        oEst.instEnsino.uf = fCpoXML(rs, "ufInstEnsTSVES")
+        oEst.ageIntegracao.cnpjAgntInteg = fCpoXML(rs, "cnpjAgIntTSVES")
+        oEst.ageIntegracao.nmRazao = fCpoXML(rs, "nomeRazaoAgIntTSVES")
+        oEst.ageIntegracao.dscLograd = fCpoXML(rs, "descLogradouroAgIntTSVES")
+        oEst.ageIntegracao.nrLograd = fCpoXML(rs, "nrLogradouroAgIntTSVES")
+        oEst.ageIntegracao.bairro = fCpoXML(rs, "bairroAgIntTSVES")
+        oEst.ageIntegracao.cep = fCpoXML(rs, "cepAgIntTSVES")
+        oEst.ageIntegracao.codMunic = fCpoXML(rs, "codMunicipioAgIntTSVES")
+        oEst.ageIntegracao.uf = fCpoXML(rs, "ufAgIntTSVES")
+        oEst.supervisorEstagio.cpfSupervisor = fCpoXML(rs, "cpfCoordenadorTSVES")
+        oEst.supervisorEstagio.nmSuperv = fCpoXML(rs, "nomeCoordenadorTSVES")
+    End Sub
+
     ' The dependants cmdAtualizacao wrote beside the worker's row (same generation and key).
-    Private Function fBuscaDependentes(ByVal rs As ADODB.Recordset) As ADODB.Recordset
+    Friend Shared Function fBuscaDependentes(ByVal rs As ADODB.Recordset) As ADODB.Recordset
         Dim sSql As String = ""
         sSql = sSql & " SELECT * FROM ESO_CAD_TRABALHADOR_DEP "
         sSql = sSql & " WHERE DataGeracao = @" & rs.Fields("DataGeracao").Value
@@ -537,7 +541,7 @@ vError:
         Return CR77LibLogin.HSIS.BDConexao.Execute(CR77Lib.oSQL.CR_SQLGerado, , 0)
     End Function
 
-    Private Sub pPreencheDependente(ByVal oDep As Object, ByVal rsDep As ADODB.Recordset)
+    Friend Shared Sub pPreencheDependente(ByVal oDep As Object, ByVal rsDep As ADODB.Recordset)
         oDep.tpDep = fCpoXML(rsDep, "tpDep")
         oDep.nmDep = fCpoXML(rsDep, "nomeDep")
         oDep.dtNascto = fDataXML(rsDep, "dtNascto")
@@ -549,7 +553,7 @@ vError:
 
     ' A field's text for the XML: a null or blank field (and, with pZeroVazio, a zero) gives "",
     ' which the generator leaves out.
-    Private Function fCpoXML(ByVal rs As ADODB.Recordset, ByVal pCampo As String, Optional ByVal pZeroVazio As Boolean = False) As String
+    Friend Shared Function fCpoXML(ByVal rs As ADODB.Recordset, ByVal pCampo As String, Optional ByVal pZeroVazio As Boolean = False) As String
         Dim sValor As String
         If IsNull6(rs.Fields(pCampo).Value) Then Return ""
         sValor = Trim(CStr(rs.Fields(pCampo).Value))
@@ -557,7 +561,7 @@ vError:
         Return sValor
     End Function
 
-    Private Function fDataXML(ByVal rs As ADODB.Recordset, ByVal pCampo As String) As String
+    Friend Shared Function fDataXML(ByVal rs As ADODB.Recordset, ByVal pCampo As String) As String
         If fCpoXML(rs, pCampo) = "" Then Return ""
         Return CR77Lib.ESO_Valida_Data(rs.Fields(pCampo).Value)
     End Function
