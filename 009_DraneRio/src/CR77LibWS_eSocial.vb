@@ -119,7 +119,7 @@ TrataErro:
         Dim hValuesS5003 As Object = Nothing
 
 
-        Dim iValues() As Object
+        Dim iValues() As TArquivoEsocial
         Dim vTpNrInsc As String = ""
         Dim vNrInsc As String = ""
         Dim vTpNrInscTrans As String = ""
@@ -474,6 +474,7 @@ ArquivoCopiado:
                             vEventos.ideTransmissor.nrInsc = vTipoProcEventos
                             vEventos.Grupo = 1
                             VBLibrary.VB6ArrayMethods.RedimPreserve6(iValues, 0, xCont)
+                            iValues(xCont) = New TArquivoEsocial
                             iValues(xCont).id = UCase(vS5001(xCont))
                             iValues(xCont).Any = oPubFunc.LoadXmlFromXmlElement(CR_77BuscaArquivoEvento(vS5001(xCont)))
 
@@ -545,6 +546,7 @@ ArquivoCopiado:
                             vEventos.ideTransmissor.nrInsc = vTipoProcEventos
                             vEventos.Grupo = 2
                             VBLibrary.VB6ArrayMethods.RedimPreserve6(iValues, 0, xCont)
+                            iValues(xCont) = New TArquivoEsocial
                             iValues(xCont).id = UCase(vS5002(xCont))
                             iValues(xCont).Any = oPubFunc.LoadXmlFromXmlElement(CR_77BuscaArquivoEvento(vS5002(xCont)))
 
@@ -594,6 +596,7 @@ ArquivoCopiado:
                             vEventos.ideTransmissor.nrInsc = vTipoProcEventos
                             vEventos.Grupo = 3
                             VBLibrary.VB6ArrayMethods.RedimPreserve6(iValues, 0, xCont)
+                            iValues(xCont) = New TArquivoEsocial
                             iValues(xCont).id = UCase(vS5003(xCont))
                             iValues(xCont).Any = oPubFunc.LoadXmlFromXmlElement(CR_77BuscaArquivoEvento(vS5003(xCont)))
 
@@ -688,7 +691,7 @@ Trata_Erro:
         Dim hValuesS5003 As Object = Nothing
 
 
-        Dim iValues() As Object
+        Dim iValues() As TArquivoEsocial
        
         Dim vTpNrInsc As String = ""
         Dim vNrInsc As String = ""
@@ -968,6 +971,7 @@ ArquivoCopiado:
                             vEventos.ideTransmissor.nrInsc = vTipoProcEventos
                             vEventos.Grupo = 1
                             VBLibrary.VB6ArrayMethods.RedimPreserve6(iValues, 0, xCont)
+                            iValues(xCont) = New TArquivoEsocial
                             iValues(xCont).id = vS5001(xCont)
                             iValues(xCont).Any = oPubFunc.LoadXmlFromXmlElement(CR_77BuscaArquivoEvento(vS5001(xCont)))
 
@@ -1018,6 +1022,7 @@ ArquivoCopiado:
                             vEventos.ideTransmissor.nrInsc = vTipoProcEventos
                             vEventos.Grupo = 2
                             VBLibrary.VB6ArrayMethods.RedimPreserve6(iValues, 0, xCont)
+                            iValues(xCont) = New TArquivoEsocial
                             iValues(xCont).id = vS5002(xCont)
                             iValues(xCont).Any = oPubFunc.LoadXmlFromXmlElement(CR_77BuscaArquivoEvento(vS5002(xCont)))
 
@@ -1067,6 +1072,7 @@ ArquivoCopiado:
                             vEventos.ideTransmissor.nrInsc = vTipoProcEventos
                             vEventos.Grupo = 3
                             VBLibrary.VB6ArrayMethods.RedimPreserve6(iValues, 0, xCont)
+                            iValues(xCont) = New TArquivoEsocial
                             iValues(xCont).id = vS5003(xCont)
                             iValues(xCont).Any = oPubFunc.LoadXmlFromXmlElement(CR_77BuscaArquivoEvento(vS5003(xCont)))
 

@@ -16,13 +16,13 @@ Partial Friend Class f77ESOS2299Deslig
 		Dim vIdeEstabLot() As HGeraXML.NS_evtDeslig.EvtDesligInfoDesligVerbasRescDmDevIdeEstabLot
 		Dim vDetVerbas() As HGeraXML.NS_evtDeslig.EvtDesligInfoDesligVerbasRescDmDevIdeEstabLotDetVerbas
 		Dim vProcJudTrab() As HGeraXML.NS_evtDeslig.EvtDesligInfoDesligVerbasRescProcJudTrab
-		Dim vPenAlimPrestAlim() As Object
-		Dim vDependentes() As Object
+		Dim vPenAlimPrestAlim() As HGeraXML.NS_evtDeslig.EvtDesligInfoDesligVerbasRescDmDevIdeEstabLotInfoSaudeColet
+		Dim vDependentes() As HGeraXML.NS_evtDeslig.EvtDesligInfoDesligVerbasRescDmDevIdeEstabLotInfoSaudeColetDetPlano
 		Dim vADC() As HGeraXML.NS_evtDeslig.EvtDesligInfoDesligVerbasRescDmDevIdeADC
 		Dim vPeri() As HGeraXML.NS_evtDeslig.EvtDesligInfoDesligVerbasRescDmDevIdeADCIdePeriodo
 		Dim vIdeEstabLotPA() As HGeraXML.NS_evtDeslig.EvtDesligInfoDesligVerbasRescDmDevIdeADCIdePeriodoIdeEstabLot
 		Dim vDetVerbasPA() As HGeraXML.NS_evtDeslig.EvtDesligInfoDesligVerbasRescDmDevIdeADCIdePeriodoIdeEstabLotDetVerbas
-		Dim vRemunOutrEmpr() As Object
+		Dim vRemunOutrEmpr() As HGeraXML.NS_evtDeslig.EvtDesligInfoDesligVerbasRescInfoMVRemunOutrEmpr
 		Dim vObsLista() As HGeraXML.NS_evtDeslig.EvtDesligInfoDesligObservacoes
 		Dim vConsigFGTS() As HGeraXML.NS_evtDeslig.EvtDesligInfoDesligConsigFGTS
 		Dim lReturnXmlDocumento As Short
@@ -461,6 +461,7 @@ Partial Friend Class f77ESOS2299Deslig
 							
 							Do While Not loRs5.EOF
 								RedimPreserve6(vPenAlimPrestAlim, 0, UBound6(vPenAlimPrestAlim, 1) + 1)
+								vPenAlimPrestAlim(UBound6(vPenAlimPrestAlim, 1)) = New HGeraXML.NS_evtDeslig.EvtDesligInfoDesligVerbasRescDmDevIdeEstabLotInfoSaudeColet
 								
 								vPenAlimPrestAlim(UBound6(vPenAlimPrestAlim, 1)).cnpjOper = If(IsNull6(loRs5.Fields("cnpjOper").Value), "", loRs5.Fields("cnpjOper").Value)
 								vPenAlimPrestAlim(UBound6(vPenAlimPrestAlim, 1)).regANS = If(IsNull6(loRs5.Fields("regANS").Value), "", loRs5.Fields("regANS").Value)
@@ -489,6 +490,7 @@ Partial Friend Class f77ESOS2299Deslig
 									Redim6(vDependentes, 0, 0)
 									Do While Not loRs11.EOF
 										RedimPreserve6(vDependentes, 0, UBound6(vDependentes, 1) + 1)
+										vDependentes(UBound6(vDependentes, 1)) = New HGeraXML.NS_evtDeslig.EvtDesligInfoDesligVerbasRescDmDevIdeEstabLotInfoSaudeColetDetPlano
 										
 										vDependentes(UBound6(vDependentes, 1)).tpDep = If(IsNull6(loRs11.Fields("tpDep").Value), "", loRs11.Fields("tpDep").Value)
 										vDependentes(UBound6(vDependentes, 1)).cpfDep = If(IsNull6(loRs11.Fields("cpfDep").Value), Empty6, If(loRs11.Fields("cpfDep").Value = "", Empty6, loRs11.Fields("cpfDep").Value))
@@ -730,6 +732,7 @@ Partial Friend Class f77ESOS2299Deslig
 						Redim6(vRemunOutrEmpr, 0, 0)
 						Do While Not loRs10.EOF
 							RedimPreserve6(vRemunOutrEmpr, 0, UBound6(vRemunOutrEmpr, 1) + 1)
+							vRemunOutrEmpr(UBound6(vRemunOutrEmpr, 1)) = New HGeraXML.NS_evtDeslig.EvtDesligInfoDesligVerbasRescInfoMVRemunOutrEmpr
 							
 							vRemunOutrEmpr(UBound6(vRemunOutrEmpr, 1)).tpInsc = If(IsNull6(loRs10.Fields("OutrRemTpInsc").Value), 0, loRs10.Fields("OutrRemTpInsc").Value)
 							vRemunOutrEmpr(UBound6(vRemunOutrEmpr, 1)).nrInsc = If(IsNull6(loRs10.Fields("OutrRemNrInsc").Value), "", loRs10.Fields("OutrRemNrInsc").Value)

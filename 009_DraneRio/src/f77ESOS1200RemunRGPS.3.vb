@@ -15,15 +15,15 @@ Partial Friend Class f77ESOS1200RemunRGPS
 	''' agreements, all read from the staging tables with the same generation date and time.
 	''' </summary>
 	Private Sub pGeraXML1200()
-		Dim aRemunOutrEmpr() As Object
+		Dim aRemunOutrEmpr() As HGeraXML.NS_evtRemun.EvtRemunIdeTrabalhadorInfoMVRemunOutrEmpr
 		Dim aProcJudTrab() As HGeraXML.NS_evtRemun.EvtRemunIdeTrabalhadorProcJudTrab
 		Dim aDmDev() As HGeraXML.NS_evtRemun.EvtRemunDmDev
 		Dim aIdeEstabLot() As HGeraXML.NS_evtRemun.EvtRemunDmDevIdeEstabLot
 		Dim aRemunPerApur() As HGeraXML.NS_evtRemun.EvtRemunDmDevIdeEstabLotRemunPerApur
 		Dim aInfoTrabInterm() As HGeraXML.NS_evtRemun.EvtRemunDmDevIdeEstabLotRemunPerApurInfoTrabInterm
 		Dim aItensRemun() As HGeraXML.NS_evtRemun.TItemRemuneracao
-		Dim aInfoSaudeColet() As Object
-		Dim aDetPlano() As Object
+		Dim aInfoSaudeColet() As HGeraXML.NS_evtRemun.EvtRemunDmDevIdeEstabLotRemunPerApurInfoSaudeColet
+		Dim aDetPlano() As HGeraXML.NS_evtRemun.EvtRemunDmDevIdeEstabLotRemunPerApurInfoSaudeColetDetPlano
 		Dim aIdeADC() As HGeraXML.NS_evtRemun.EvtRemunDmDevIdeADC
 		Dim aIdePeriodo() As HGeraXML.NS_evtRemun.EvtRemunDmDevIdeADCIdePeriodo
 		Dim aIdeEstabLotPerAnt() As HGeraXML.NS_evtRemun.EvtRemunDmDevIdeADCIdePeriodoIdeEstabLot
@@ -203,6 +203,7 @@ Partial Friend Class f77ESOS1200RemunRGPS
 						Redim6(aRemunOutrEmpr, 0, 0)
 						Do While Not rsTrabOutrRem.EOF
 							RedimPreserve6(aRemunOutrEmpr, 0, UBound6(aRemunOutrEmpr, 1) + 1)
+							aRemunOutrEmpr(UBound6(aRemunOutrEmpr, 1)) = New HGeraXML.NS_evtRemun.EvtRemunIdeTrabalhadorInfoMVRemunOutrEmpr
 							'Preenche dados do sub1200_OutrRem_RemunOE
 							aRemunOutrEmpr(UBound6(aRemunOutrEmpr, 1)).tpInsc = If(IsNull6(rsTrabOutrRem.Fields("OutrRemTpInsc").Value), 0, rsTrabOutrRem.Fields("OutrRemTpInsc").Value)
 							aRemunOutrEmpr(UBound6(aRemunOutrEmpr, 1)).nrInsc = If(IsNull6(rsTrabOutrRem.Fields("OutrRemNrInsc").Value), "", rsTrabOutrRem.Fields("OutrRemNrInsc").Value)
@@ -527,6 +528,7 @@ Partial Friend Class f77ESOS1200RemunRGPS
 									Redim6(aInfoSaudeColet, 0, 0)
 									Do While Not rsTrabRemPlSaud.EOF
 										RedimPreserve6(aInfoSaudeColet, 0, UBound6(aInfoSaudeColet, 1) + 1)
+										aInfoSaudeColet(UBound6(aInfoSaudeColet, 1)) = New HGeraXML.NS_evtRemun.EvtRemunDmDevIdeEstabLotRemunPerApurInfoSaudeColet
 										aInfoSaudeColet(UBound6(aInfoSaudeColet, 1)).cnpjOper = If(IsNull6(rsTrabRemPlSaud.Fields("cnpjOper").Value), "", rsTrabRemPlSaud.Fields("cnpjOper").Value)
 										aInfoSaudeColet(UBound6(aInfoSaudeColet, 1)).regANS = If(IsNull6(rsTrabRemPlSaud.Fields("regANS").Value), "", rsTrabRemPlSaud.Fields("regANS").Value)
 										aInfoSaudeColet(UBound6(aInfoSaudeColet, 1)).vrPgTit = If(IsNull6(rsTrabRemPlSaud.Fields("vrPgTit").Value), 0, CR77Lib.ESO_Valida_Valor(rsTrabRemPlSaud.Fields("vrPgTit").Value, 2))
@@ -560,6 +562,7 @@ Partial Friend Class f77ESOS1200RemunRGPS
 										If Not rsOper.EOF Then
 											Do While Not rsOper.EOF
 												RedimPreserve6(aDetPlano, 0, UBound6(aDetPlano, 1) + 1)
+												aDetPlano(UBound6(aDetPlano, 1)) = New HGeraXML.NS_evtRemun.EvtRemunDmDevIdeEstabLotRemunPerApurInfoSaudeColetDetPlano
 												aDetPlano(UBound6(aDetPlano, 1)).tpDep = If(IsNull6(rsOper.Fields("tpDep").Value), "", rsOper.Fields("tpDep").Value)
 												' A null or empty dependent CPF becomes Empty6,
 												' while a missing name is sent as "".

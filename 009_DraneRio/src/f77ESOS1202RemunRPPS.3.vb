@@ -48,8 +48,8 @@ Partial Friend Class f77ESOS1202RemunRPPS
 
 		Dim itensRemun() As HGeraXML.NS_evtRmnRPPS.TItemRemunRPPS
 
-		Dim detPlanoTit() As Object
-		Dim detPlanoDep() As Object
+		Dim detPlanoTit() As HGeraXML.NS_evtRmnRPPS.TSaudeColDetOper
+		Dim detPlanoDep() As HGeraXML.NS_evtRmnRPPS.TSaudeColDetOperDetPlano
 
 
 		Dim evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstab() As HGeraXML.NS_evtRmnRPPS.EvtRmnRPPSDmDevIdeADCIdePeriodoIdeEstab
@@ -432,6 +432,7 @@ Partial Friend Class f77ESOS1202RemunRPPS
                                     If Not rsT4.EOF Then
                                         Do While Not rsT4.EOF
                                             ReDim Preserve detPlanoTit(UBound(detPlanoTit) + 1)
+                                            detPlanoTit(UBound(detPlanoTit)) = New HGeraXML.NS_evtRmnRPPS.TSaudeColDetOper
 
                                             detPlanoTit(UBound(detPlanoTit)).cnpjOper = If(IsDBNull(rsT4.Fields("cnpjOper").Value), "", rsT4.Fields("cnpjOper").Value)
                                             detPlanoTit(UBound(detPlanoTit)).regANS = If(IsDBNull(rsT4.Fields("regANS").Value), "", rsT4.Fields("regANS").Value)
@@ -472,6 +473,7 @@ Partial Friend Class f77ESOS1202RemunRPPS
 
                                                 Do While Not rsT5.EOF
                                                     ReDim Preserve detPlanoDep(UBound(detPlanoDep) + 1)
+                                                    detPlanoDep(UBound(detPlanoDep)) = New HGeraXML.NS_evtRmnRPPS.TSaudeColDetOperDetPlano
                                                     detPlanoDep(UBound(detPlanoDep)).tpDep = If(IsDBNull(rsT5.Fields("tpDep").Value), "", If(rsT5.Fields("tpDep").Value = "", "", rsT5.Fields("tpDep").Value))
                                                     detPlanoDep(UBound(detPlanoDep)).cpfDep = If(IsDBNull(rsT5.Fields("cpfDep").Value), VB6VariantMethods.Empty6, If(rsT5.Fields("cpfDep").Value = "", VB6VariantMethods.Empty6, rsT5.Fields("cpfDep").Value))
                                                     detPlanoDep(UBound(detPlanoDep)).nmDep = If(IsDBNull(rsT5.Fields("nmDep").Value), "", rsT5.Fields("nmDep").Value)

@@ -30,7 +30,7 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
         ' These two objects are created once for the whole run, not per worker or group. Each use
         ' overwrites their fields.
         Dim vInfoPgtoBenPr As New NS_evtPgtos.EvtPgtosIdeBenefInfoPgtoDetPgtoBenPr
-        Dim vIdePgtoExt As Object = New Object
+        Dim vIdePgtoExt As Object = New HGeraXML.NS_evtPgtos.EvtPgtosIdeBenefInfoPgtoIdePgtoExt
         Dim vInfoPgto() As NS_evtPgtos.EvtPgtosIdeBenefInfoPgto
         Dim vInfoPgtoFl() As NS_evtPgtos.EvtPgtosIdeBenefInfoPgtoDetPgtoFl
         Dim vInfoPgtoFlRetPgtoTot() As NS_evtPgtos.EvtPgtosIdeBenefInfoPgtoDetPgtoFlRetPgtoTot

@@ -13,8 +13,8 @@ Partial Friend Class f77ESOS2205AltCadVinc
 		Dim steSocQ As String
 		Dim rdoQ As ADODB.Recordset
 		Dim vVersaoeSocial As Object
-		Dim grupoLocalTrab As New Object
-		Dim grupoEndereco As New Object
+		Dim grupoLocalTrab As New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoLocalTrabalhoLocalTrabGeral
+		Dim grupoEndereco As New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoLocalTrabalhoLocalTrabDom
 		Dim alvoGUI As New HGeraXML.NS_ClsGeraXML.ClsGeraXML
 		Dim alvoHAssinaXML As New HAssinaXML.ClsAssinaXML
 		Dim vRetAssina As Short
@@ -25,7 +25,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
 		Dim alvoGrupoFiliacaoSindical() As HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoFiliacaoSindical
 		Dim alvoGrupoObservacoes() As HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoObservacoes
 		Dim nCnt As Short
-		Dim vVetorJornada() As Object
+		Dim vVetorJornada() As HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoHorContratualHorario
 		Dim sTmp() As String
 		Dim nCT As Integer
 
@@ -416,9 +416,11 @@ Partial Friend Class f77ESOS2205AltCadVinc
 					'PASSANDO POR PARAMETRO PARA A FUNCAO PARA GERACAO DO XML
 					'-------------------------------------------------------------------------------
 					Redim6(vVetorJornada, 0, 0)
+					vVetorJornada(UBound6(vVetorJornada, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoHorContratualHorario
 					If Not IsNull6(rdoQ.Fields("codJornadaSegTFix").Value) And rdoQ.Fields("codJornadaSegTFix").Value <> "" Then
 						If vVetorJornada(0).dia > 0 Then
 							RedimPreserve6(vVetorJornada, 0, UBound6(vVetorJornada, 1) + 1)
+							vVetorJornada(UBound6(vVetorJornada, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoHorContratualHorario
 						End If
 						' dia 1 to 7 follow the column order Seg, Ter, Qua, Qui, Sex, Sab, Dom,
 						' and 8 marks entries taken from codJornadaDiaVarTFix. For example, Seg
@@ -432,6 +434,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
 					If Not IsNull6(rdoQ.Fields("codJornadaTerTFix").Value) And rdoQ.Fields("codJornadaTerTFix").Value <> "" Then
 						If vVetorJornada(0).dia > 0 Then
 							RedimPreserve6(vVetorJornada, 0, UBound6(vVetorJornada, 1) + 1)
+							vVetorJornada(UBound6(vVetorJornada, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoHorContratualHorario
 						End If
 						vVetorJornada(UBound6(vVetorJornada, 1)).dia = 2
 						vVetorJornada(UBound6(vVetorJornada, 1)).CodHorContrat = If(IsNull6(rdoQ.Fields("codJornadaTerTFix").Value), "",
@@ -441,6 +444,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
 					If Not IsNull6(rdoQ.Fields("codJornadaQuaTFix").Value) And rdoQ.Fields("codJornadaQuaTFix").Value <> "" Then
 						If vVetorJornada(0).dia > 0 Then
 							RedimPreserve6(vVetorJornada, 0, UBound6(vVetorJornada, 1) + 1)
+							vVetorJornada(UBound6(vVetorJornada, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoHorContratualHorario
 						End If
 						vVetorJornada(UBound6(vVetorJornada, 1)).dia = 3
 						vVetorJornada(UBound6(vVetorJornada, 1)).CodHorContrat = If(IsNull6(rdoQ.Fields("codJornadaQuaTFix").Value), "",
@@ -450,6 +454,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
 					If Not IsNull6(rdoQ.Fields("codJornadaQuiTFix").Value) And rdoQ.Fields("codJornadaQuiTFix").Value <> "" Then
 						If vVetorJornada(0).dia > 0 Then
 							RedimPreserve6(vVetorJornada, 0, UBound6(vVetorJornada, 1) + 1)
+							vVetorJornada(UBound6(vVetorJornada, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoHorContratualHorario
 						End If
 						vVetorJornada(UBound6(vVetorJornada, 1)).dia = 4
 						vVetorJornada(UBound6(vVetorJornada, 1)).CodHorContrat = If(IsNull6(rdoQ.Fields("codJornadaQuiTFix").Value), "",
@@ -459,6 +464,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
 					If Not IsNull6(rdoQ.Fields("codJornadaSexTFix").Value) And rdoQ.Fields("codJornadaSexTFix").Value <> "" Then
 						If vVetorJornada(0).dia > 0 Then
 							RedimPreserve6(vVetorJornada, 0, UBound6(vVetorJornada, 1) + 1)
+							vVetorJornada(UBound6(vVetorJornada, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoHorContratualHorario
 						End If
 						vVetorJornada(UBound6(vVetorJornada, 1)).dia = 5
 						vVetorJornada(UBound6(vVetorJornada, 1)).CodHorContrat = If(IsNull6(rdoQ.Fields("codJornadaSexTFix").Value), "",
@@ -468,6 +474,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
 					If Not IsNull6(rdoQ.Fields("codJornadaSabTFix").Value) And rdoQ.Fields("codJornadaSabTFix").Value <> "" Then
 						If vVetorJornada(0).dia > 0 Then
 							RedimPreserve6(vVetorJornada, 0, UBound6(vVetorJornada, 1) + 1)
+							vVetorJornada(UBound6(vVetorJornada, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoHorContratualHorario
 						End If
 						vVetorJornada(UBound6(vVetorJornada, 1)).dia = 6
 						vVetorJornada(UBound6(vVetorJornada, 1)).CodHorContrat = If(IsNull6(rdoQ.Fields("codJornadaSabTFix").Value), "",
@@ -477,6 +484,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
 					If Not IsNull6(rdoQ.Fields("codJornadaDomTFix").Value) And rdoQ.Fields("codJornadaDomTFix").Value <> "" Then
 						If vVetorJornada(0).dia > 0 Then
 							RedimPreserve6(vVetorJornada, 0, UBound6(vVetorJornada, 1) + 1)
+							vVetorJornada(UBound6(vVetorJornada, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoHorContratualHorario
 						End If
 						vVetorJornada(UBound6(vVetorJornada, 1)).dia = 7
 						vVetorJornada(UBound6(vVetorJornada, 1)).CodHorContrat = If(IsNull6(rdoQ.Fields("codJornadaDomTFix").Value), "",
@@ -493,6 +501,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
 						For nCT = 0 To UBound6(sTmp, 1)
 							If vVetorJornada(0).dia > 0 Then
 								RedimPreserve6(vVetorJornada, 0, UBound6(vVetorJornada, 1) + 1)
+								vVetorJornada(UBound6(vVetorJornada, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoHorContratualHorario
 							End If
 							vVetorJornada(UBound6(vVetorJornada, 1)).dia = 8
 							vVetorJornada(UBound6(vVetorJornada, 1)).CodHorContrat = sTmp(nCT)
@@ -515,6 +524,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
 				'FILIACAO SINDICAL
 				'-------------------------------------------------------------------------------
 				Redim6(alvoGrupoFiliacaoSindical, 0, 0)
+				alvoGrupoFiliacaoSindical(0) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoFiliacaoSindical
 				If Not IsNull6(rdoQ.Fields("cnpjSindTrabalhador").Value) And rdoQ.Fields("cnpjSindTrabalhador").Value <> "" Then
 					alvoGrupoFiliacaoSindical(UBound6(alvoGrupoFiliacaoSindical, 1)).cnpjSindTrab = If(IsNull6(rdoQ.Fields("cnpjSindTrabalhador").Value), "",
 																																																	rdoQ.Fields("cnpjSindTrabalhador").Value)
@@ -536,86 +546,107 @@ Partial Friend Class f77ESOS2205AltCadVinc
 				'OBSERVACOES CONTRATUAIS
 				If Not IsNull6(rdoQ.Fields("obsContrTrab0").Value) And rdoQ.Fields("obsContrTrab0").Value <> "" Then
 					Redim6(alvoGrupoObservacoes, 0, 0)
+					alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoObservacoes
 					alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)).observacao = rdoQ.Fields("obsContrTrab0").Value
 
 					If Not IsNull6(rdoQ.Fields("obsContrTrab1").Value) And rdoQ.Fields("obsContrTrab1").Value <> "" Then
 						RedimPreserve6(alvoGrupoObservacoes, 0, UBound6(alvoGrupoObservacoes, 1) + 1)
+						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoObservacoes
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)).observacao = rdoQ.Fields("obsContrTrab1").Value
 					End If
 					If Not IsNull6(rdoQ.Fields("obsContrTrab2").Value) And rdoQ.Fields("obsContrTrab2").Value <> "" Then
 						RedimPreserve6(alvoGrupoObservacoes, 0, UBound6(alvoGrupoObservacoes, 1) + 1)
+						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoObservacoes
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)).observacao = rdoQ.Fields("obsContrTrab2").Value
 					End If
 					If Not IsNull6(rdoQ.Fields("obsContrTrab3").Value) And rdoQ.Fields("obsContrTrab3").Value <> "" Then
 						RedimPreserve6(alvoGrupoObservacoes, 0, UBound6(alvoGrupoObservacoes, 1) + 1)
+						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoObservacoes
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)).observacao = rdoQ.Fields("obsContrTrab3").Value
 					End If
 					If Not IsNull6(rdoQ.Fields("obsContrTrab4").Value) And rdoQ.Fields("obsContrTrab4").Value <> "" Then
 						RedimPreserve6(alvoGrupoObservacoes, 0, UBound6(alvoGrupoObservacoes, 1) + 1)
+						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoObservacoes
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)).observacao = rdoQ.Fields("obsContrTrab4").Value
 					End If
 					If Not IsNull6(rdoQ.Fields("obsContrTrab5").Value) And rdoQ.Fields("obsContrTrab5").Value <> "" Then
 						RedimPreserve6(alvoGrupoObservacoes, 0, UBound6(alvoGrupoObservacoes, 1) + 1)
+						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoObservacoes
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)).observacao = rdoQ.Fields("obsContrTrab5").Value
 					End If
 					If Not IsNull6(rdoQ.Fields("obsContrTrab6").Value) And rdoQ.Fields("obsContrTrab6").Value <> "" Then
 						RedimPreserve6(alvoGrupoObservacoes, 0, UBound6(alvoGrupoObservacoes, 1) + 1)
+						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoObservacoes
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)).observacao = rdoQ.Fields("obsContrTrab6").Value
 					End If
 					If Not IsNull6(rdoQ.Fields("obsContrTrab7").Value) And rdoQ.Fields("obsContrTrab7").Value <> "" Then
 						RedimPreserve6(alvoGrupoObservacoes, 0, UBound6(alvoGrupoObservacoes, 1) + 1)
+						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoObservacoes
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)).observacao = rdoQ.Fields("obsContrTrab7").Value
 					End If
 					If Not IsNull6(rdoQ.Fields("obsContrTrab8").Value) And rdoQ.Fields("obsContrTrab8").Value <> "" Then
 						RedimPreserve6(alvoGrupoObservacoes, 0, UBound6(alvoGrupoObservacoes, 1) + 1)
+						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoObservacoes
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)).observacao = rdoQ.Fields("obsContrTrab8").Value
 					End If
 					If Not IsNull6(rdoQ.Fields("obsContrTrab9").Value) And rdoQ.Fields("obsContrTrab9").Value <> "" Then
 						RedimPreserve6(alvoGrupoObservacoes, 0, UBound6(alvoGrupoObservacoes, 1) + 1)
+						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoObservacoes
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)).observacao = rdoQ.Fields("obsContrTrab9").Value
 					End If
 					If Not IsNull6(rdoQ.Fields("obsContrTrab10").Value) And rdoQ.Fields("obsContrTrab10").Value <> "" Then
 						RedimPreserve6(alvoGrupoObservacoes, 0, UBound6(alvoGrupoObservacoes, 1) + 1)
+						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoObservacoes
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)).observacao = rdoQ.Fields("obsContrTrab10").Value
 					End If
 					If Not IsNull6(rdoQ.Fields("obsContrTrab11").Value) And rdoQ.Fields("obsContrTrab11").Value <> "" Then
 						RedimPreserve6(alvoGrupoObservacoes, 0, UBound6(alvoGrupoObservacoes, 1) + 1)
+						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoObservacoes
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)).observacao = rdoQ.Fields("obsContrTrab11").Value
 					End If
 					If Not IsNull6(rdoQ.Fields("obsContrTrab12").Value) And rdoQ.Fields("obsContrTrab12").Value <> "" Then
 						RedimPreserve6(alvoGrupoObservacoes, 0, UBound6(alvoGrupoObservacoes, 1) + 1)
+						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoObservacoes
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)).observacao = rdoQ.Fields("obsContrTrab12").Value
 					End If
 					If Not IsNull6(rdoQ.Fields("obsContrTrab13").Value) And rdoQ.Fields("obsContrTrab13").Value <> "" Then
 						RedimPreserve6(alvoGrupoObservacoes, 0, UBound6(alvoGrupoObservacoes, 1) + 1)
+						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoObservacoes
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)).observacao = rdoQ.Fields("obsContrTrab13").Value
 					End If
 					If Not IsNull6(rdoQ.Fields("obsContrTrab14").Value) And rdoQ.Fields("obsContrTrab14").Value <> "" Then
 						RedimPreserve6(alvoGrupoObservacoes, 0, UBound6(alvoGrupoObservacoes, 1) + 1)
+						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoObservacoes
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)).observacao = rdoQ.Fields("obsContrTrab14").Value
 					End If
 					If Not IsNull6(rdoQ.Fields("obsContrTrab15").Value) And rdoQ.Fields("obsContrTrab15").Value <> "" Then
 						RedimPreserve6(alvoGrupoObservacoes, 0, UBound6(alvoGrupoObservacoes, 1) + 1)
+						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoObservacoes
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)).observacao = rdoQ.Fields("obsContrTrab15").Value
 					End If
 					If Not IsNull6(rdoQ.Fields("obsContrTrab16").Value) And rdoQ.Fields("obsContrTrab16").Value <> "" Then
 						RedimPreserve6(alvoGrupoObservacoes, 0, UBound6(alvoGrupoObservacoes, 1) + 1)
+						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoObservacoes
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)).observacao = rdoQ.Fields("obsContrTrab16").Value
 					End If
 					If Not IsNull6(rdoQ.Fields("obsContrTrab17").Value) And rdoQ.Fields("obsContrTrab17").Value <> "" Then
 						RedimPreserve6(alvoGrupoObservacoes, 0, UBound6(alvoGrupoObservacoes, 1) + 1)
+						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoObservacoes
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)).observacao = rdoQ.Fields("obsContrTrab17").Value
 					End If
 					If Not IsNull6(rdoQ.Fields("obsContrTrab18").Value) And rdoQ.Fields("obsContrTrab18").Value <> "" Then
 						RedimPreserve6(alvoGrupoObservacoes, 0, UBound6(alvoGrupoObservacoes, 1) + 1)
+						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoObservacoes
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)).observacao = rdoQ.Fields("obsContrTrab18").Value
 					End If
 					If Not IsNull6(rdoQ.Fields("obsContrTrab19").Value) And rdoQ.Fields("obsContrTrab19").Value <> "" Then
 						RedimPreserve6(alvoGrupoObservacoes, 0, UBound6(alvoGrupoObservacoes, 1) + 1)
+						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoObservacoes
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)).observacao = rdoQ.Fields("obsContrTrab19").Value
 					End If
 					If Not IsNull6(rdoQ.Fields("obsContrTrab20").Value) And rdoQ.Fields("obsContrTrab20").Value <> "" Then
 						RedimPreserve6(alvoGrupoObservacoes, 0, UBound6(alvoGrupoObservacoes, 1) + 1)
+						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoObservacoes
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)).observacao = rdoQ.Fields("obsContrTrab20").Value
 					End If
 

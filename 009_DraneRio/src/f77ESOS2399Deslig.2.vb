@@ -21,10 +21,10 @@ Partial Friend Class f77ESOS2399Deslig
         Dim vetDmDev() As HGeraXML.NS_evtTSVTermino.EvtTSVTerminoInfoTSVTerminoVerbasRescDmDev
         Dim vetEstabLot() As HGeraXML.NS_evtTSVTermino.EvtTSVTerminoInfoTSVTerminoVerbasRescDmDevIdeEstabLot
         Dim vetDetVerbas() As HGeraXML.NS_evtTSVTermino.EvtTSVTerminoInfoTSVTerminoVerbasRescDmDevIdeEstabLotDetVerbas
-        Dim vetDetSaudeColet() As Object
-        Dim vetDetPlano() As Object
+        Dim vetDetSaudeColet() As HGeraXML.NS_evtTSVTermino.EvtTSVTerminoInfoTSVTerminoVerbasRescDmDevIdeEstabLotInfoSaudeColet
+        Dim vetDetPlano() As HGeraXML.NS_evtTSVTermino.EvtTSVTerminoInfoTSVTerminoVerbasRescDmDevIdeEstabLotInfoSaudeColetDetPlano
         Dim vetProcJud() As HGeraXML.NS_evtTSVTermino.EvtTSVTerminoInfoTSVTerminoVerbasRescProcJudTrab
-        Dim vetRemunOutrEmpr() As Object
+        Dim vetRemunOutrEmpr() As HGeraXML.NS_evtTSVTermino.EvtTSVTerminoInfoTSVTerminoVerbasRescInfoMVRemunOutrEmpr
         Dim QryRecPgto As ADODB.Recordset
         Dim QrySaudeColet As ADODB.Recordset
         Dim QryPlanoSaude As ADODB.Recordset
@@ -362,6 +362,7 @@ Partial Friend Class f77ESOS2399Deslig
                         If Not QrySaudeColet.EOF Then
                             While Not QrySaudeColet.EOF
                                 VB6ArrayMethods.RedimPreserve6(vetDetSaudeColet, 0, VB6ArrayMethods.UBound6(vetDetSaudeColet, 1) + 1)
+                                vetDetSaudeColet(VB6ArrayMethods.UBound6(vetDetSaudeColet, 1)) = New HGeraXML.NS_evtTSVTermino.EvtTSVTerminoInfoTSVTerminoVerbasRescDmDevIdeEstabLotInfoSaudeColet
 
                                 vetDetSaudeColet(VB6ArrayMethods.UBound6(vetDetSaudeColet, 1)).cnpjOper = If(VB6VariantMethods.IsNull6(QrySaudeColet.Fields("cnpjOper").Value), "", QrySaudeColet.Fields("cnpjOper").Value)
                                 vetDetSaudeColet(VB6ArrayMethods.UBound6(vetDetSaudeColet, 1)).regANS = If(VB6VariantMethods.IsNull6(QrySaudeColet.Fields("regANS").Value), "", QrySaudeColet.Fields("regANS").Value)
@@ -394,6 +395,7 @@ Partial Friend Class f77ESOS2399Deslig
                                 If Not QryPlanoSaude.EOF Then
                                     While Not QryPlanoSaude.EOF
                                         VB6ArrayMethods.RedimPreserve6(vetDetPlano, 0, VB6ArrayMethods.UBound6(vetDetPlano, 1) + 1)
+                                        vetDetPlano(VB6ArrayMethods.UBound6(vetDetPlano, 1)) = New HGeraXML.NS_evtTSVTermino.EvtTSVTerminoInfoTSVTerminoVerbasRescDmDevIdeEstabLotInfoSaudeColetDetPlano
 
                                         vetDetPlano(VB6ArrayMethods.UBound6(vetDetPlano, 1)).cpfDep = If(VB6VariantMethods.IsNull6(QryPlanoSaude.Fields("cpfDep").Value), VB6VariantMethods.Empty6, If(QryPlanoSaude.Fields("cpfDep").Value = "", VB6VariantMethods.Empty6, QryPlanoSaude.Fields("cpfDep").Value))
                                         vetDetPlano(VB6ArrayMethods.UBound6(vetDetPlano, 1)).tpDep = If(VB6VariantMethods.IsNull6(QryPlanoSaude.Fields("tpDep").Value), "", QryPlanoSaude.Fields("tpDep").Value)
@@ -464,6 +466,7 @@ Partial Friend Class f77ESOS2399Deslig
                                 VB6ArrayMethods.Redim6(vetRemunOutrEmpr, 0, 0)
                                 While Not QryOE.EOF
                                     VB6ArrayMethods.RedimPreserve6(vetRemunOutrEmpr, 0, VB6ArrayMethods.UBound6(vetRemunOutrEmpr, 1) + 1)
+                                    vetRemunOutrEmpr(VB6ArrayMethods.UBound6(vetRemunOutrEmpr, 1)) = New HGeraXML.NS_evtTSVTermino.EvtTSVTerminoInfoTSVTerminoVerbasRescInfoMVRemunOutrEmpr
                                     vetRemunOutrEmpr(VB6ArrayMethods.UBound6(vetRemunOutrEmpr, 1)).tpInsc = If(VB6VariantMethods.IsNull6(QryOE.Fields("OutrRemTpInsc").Value), 0, QryOE.Fields("OutrRemTpInsc").Value)
                                     vetRemunOutrEmpr(VB6ArrayMethods.UBound6(vetRemunOutrEmpr, 1)).nrInsc = If(VB6VariantMethods.IsNull6(QryOE.Fields("OutrRemNrInsc").Value), "", QryOE.Fields("OutrRemNrInsc").Value)
                                     vetRemunOutrEmpr(VB6ArrayMethods.UBound6(vetRemunOutrEmpr, 1)).codCateg = If(VB6VariantMethods.IsNull6(QryOE.Fields("codCateg").Value), 0, QryOE.Fields("codCateg").Value)

@@ -25,8 +25,8 @@ Partial Friend Class f77EsoS2400BenefPrevid
         Dim oGeraXML As HGeraXML.NS_ClsGeraXML.ClsGeraXML = New HGeraXML.NS_ClsGeraXML.ClsGeraXML
         'Objeto referência do assinador HAssinaXML 
         Dim oAssinaXML As HAssinaXML.ClsAssinaXML = New HAssinaXML.ClsAssinaXML
-        Dim oEndL As Object = New Object
-        Dim oEndB As Object = New Object
+        Dim oEndL As Object = New HGeraXML.NS_evtCdBenPrRP.TEnderecoExterior
+        Dim oEndB As Object = New HGeraXML.NS_evtCdBenPrRP.TEnderecoBrasil
 
         Dim iRetorno As Short
         Dim iContReg As Integer
