@@ -34,6 +34,7 @@ Partial Friend Class f77ESOS2100CadInicialVinc
         Dim lsUnicFilial As String = ""
         Dim nCont As Short
         Dim sArquivo As String = ""
+        Dim dGeracao As Date
 
         On Error GoTo vError
 
@@ -56,41 +57,20 @@ Partial Friend Class f77ESOS2100CadInicialVinc
             vBarraTitulo = 100 / vContReg
         End If
 
-        sSql = ""
-        sSql = sSql & " SELECT * FROM ESO_CAD_TRABALHADOR "
-        sSql = sSql & " WHERE DataGeracao = @" & VB.Left(lstLista.Text, 10)
-        sSql = sSql & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-        sSql = sSql & " AND CodEmpresa = $[" & CR77LibLogin.HSIS.CodEmpresa & "]"
-        sSql = sSql & " AND Evento = $[" & pEvento & "]"
+        dGeracao = fDataLista(lstLista.Text)
+        sSql = "SELECT * FROM ESO_CAD_TRABALHADOR WHERE DataGeracao = ? AND HoraGeracao = ? AND CodEmpresa = ? AND Evento = ?"
         If lsUnicFilial = "1" Then
-            sSql = sSql & " AND (Exportado Is Null OR Exportado <> $[S]) "
+            sSql = sSql & " AND (Exportado Is Null OR Exportado <> 'S') "
         End If
-        If CR77Lib.oSQL.CR_Traduz(sSql, False) Then
-            rs77 = CR77LibLogin.HSIS.BDConexao.Execute(CR77Lib.oSQL.CR_SQLGerado, , 0)
-        Else
-            nStatus = CR77Lib.oErr.CR_ExibeErros(1019, CR77Lib.oSQL.CR_MsgErro & vbCrLf & CR77Lib.oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
-            Exit Sub
-        End If
+        rs77 = fExecutaSQL(sSql, dGeracao, Mid(lstLista.Text, 14, 8), CR77LibLogin.HSIS.CodEmpresa, pEvento)
 
         If Not rs77.EOF Then
             IsOk = True
             nCont = 0
             While Not rs77.EOF
 
-                sSql = ""
-                sSql = sSql & " UPDATE ESO_CAD_TRABALHADOR SET "
-                sSql = sSql & " Exportado = $[S] "
-                sSql = sSql & " WHERE DataGeracao = @" & VB.Left(lstLista.Text, 10)
-                sSql = sSql & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-                sSql = sSql & " AND CodEmpresa = $[" & CR77LibLogin.HSIS.CodEmpresa & "]"
-                sSql = sSql & " AND Evento = $[" & pEvento & "]"
-                sSql = sSql & " AND idEvento = $[" & rs77.Fields("idEvento").Value & "]"
-                If CR77Lib.oSQL.CR_Traduz(sSql, False) Then
-                    CR77LibLogin.HSIS.BDConexao.Execute(CR77Lib.oSQL.CR_SQLGerado)
-                Else
-                    nStatus = CR77Lib.oErr.CR_ExibeErros(1019, CR77Lib.oSQL.CR_MsgErro & vbCrLf & CR77Lib.oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
-                    Exit Sub
-                End If
+                fExecutaSQL("UPDATE ESO_CAD_TRABALHADOR SET Exportado = 'S' WHERE DataGeracao = ? AND HoraGeracao = ? AND CodEmpresa = ? AND Evento = ? AND idEvento = ?",
+                            dGeracao, Mid(lstLista.Text, 14, 8), CR77LibLogin.HSIS.CodEmpresa, pEvento, rs77.Fields("idEvento").Value)
 
                 nCont = nCont + 1
                 If pEvento = "S-2200" Then
@@ -529,16 +509,8 @@ vError:
 
     ' The dependants cmdAtualizacao wrote beside the worker's row (same generation and key).
     Friend Shared Function fBuscaDependentes(ByVal rs As ADODB.Recordset) As ADODB.Recordset
-        Dim sSql As String = ""
-        sSql = sSql & " SELECT * FROM ESO_CAD_TRABALHADOR_DEP "
-        sSql = sSql & " WHERE DataGeracao = @" & rs.Fields("DataGeracao").Value
-        sSql = sSql & " AND HoraGeracao = $[" & rs.Fields("HoraGeracao").Value & "]"
-        sSql = sSql & " AND CodEmpresa = $[" & rs.Fields("CodEmpresa").Value & "]"
-        sSql = sSql & " AND NroFilial = %" & rs.Fields("NroFilial").Value
-        sSql = sSql & " AND chvIdentificacao = $[" & rs.Fields("chvIdentificacao").Value & "]"
-        sSql = sSql & " ORDER BY NroDependente "
-        If Not CR77Lib.oSQL.CR_Traduz(sSql, False) Then Err.Raise(1019, , CR77Lib.oSQL.CR_MsgErro)
-        Return CR77LibLogin.HSIS.BDConexao.Execute(CR77Lib.oSQL.CR_SQLGerado, , 0)
+        Return fExecutaSQL("SELECT * FROM ESO_CAD_TRABALHADOR_DEP WHERE DataGeracao = ? AND HoraGeracao = ? AND CodEmpresa = ? AND NroFilial = ? AND chvIdentificacao = ? ORDER BY NroDependente",
+                           rs.Fields("DataGeracao").Value, rs.Fields("HoraGeracao").Value, rs.Fields("CodEmpresa").Value, rs.Fields("NroFilial").Value, rs.Fields("chvIdentificacao").Value)
     End Function
 
     Friend Shared Sub pPreencheDependente(ByVal oDep As Object, ByVal rsDep As ADODB.Recordset)
@@ -559,6 +531,20 @@ vError:
         sValor = Trim(CStr(rs.Fields(pCampo).Value))
         If pZeroVazio And Val(sValor) = 0 Then Return ""
         Return sValor
+    End Function
+
+    ' Runs a statement of the exports with its values as "?" parameters.
+    Friend Shared Function fExecutaSQL(ByVal pSQL As String, ByVal ParamArray pValores() As Object) As ADODB.Recordset
+        Dim oCmd As New ADODB.Command
+        oCmd.ActiveConnection = CR77LibLogin.HSIS.BDConexao
+        oCmd.CommandText = pSQL
+        oCmd.CommandType = ADODB.CommandTypeEnum.adCmdText
+        Return oCmd.Execute(, pValores)
+    End Function
+
+    ' The generation date of a list item ("dd/mm/yyyy - hh:mm:ss ...").
+    Friend Shared Function fDataLista(ByVal pTexto As String) As Date
+        Return DateSerial(Val(Mid(pTexto, 7, 4)), Val(Mid(pTexto, 4, 2)), Val(VB.Left(pTexto, 2)))
     End Function
 
     Friend Shared Function fDataXML(ByVal rs As ADODB.Recordset, ByVal pCampo As String) As String

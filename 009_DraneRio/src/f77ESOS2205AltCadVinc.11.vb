@@ -32,6 +32,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
 		Dim vSucesso As Boolean
 		Dim nCnt As Short
 		Dim vTodosRetornos As String = ""
+		Dim dGeracao As Date
 
 		On Error GoTo TrataErro
 
@@ -56,22 +57,12 @@ Partial Friend Class f77ESOS2205AltCadVinc
 			vProgresso = 100 / iQtdTotal
 		End If
 
-		steSocQ = ""
-		steSocQ = steSocQ & " SELECT * FROM ESO_CAD_TRABALHADOR "
-		steSocQ = steSocQ & " WHERE DataGeracao = @" & VB.Left(lstLista.Text, 10)
-		steSocQ = steSocQ & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-		steSocQ = steSocQ & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-		steSocQ = steSocQ & " AND Evento = $[" & pEvento & "]"
+		dGeracao = f77ESOS2100CadInicialVinc.fDataLista(lstLista.Text)
+		steSocQ = "SELECT * FROM ESO_CAD_TRABALHADOR WHERE DataGeracao = ? AND HoraGeracao = ? AND CodEmpresa = ? AND Evento = ?"
 		If vFilial = "1" Then
-			steSocQ = steSocQ & " AND (Exportado Is Null OR Exportado <> $[S]) "
+			steSocQ = steSocQ & " AND (Exportado Is Null OR Exportado <> 'S') "
 		End If
-
-		If oSQL.CR_Traduz(steSocQ, False) Then
-			rdoQ = HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , 0)
-		Else
-			vRetorno = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, vbCritical, "Método: MontaSet", 0)
-			Exit Sub
-		End If
+		rdoQ = f77ESOS2100CadInicialVinc.fExecutaSQL(steSocQ, dGeracao, Mid(lstLista.Text, 14, 8), HSIS.CodEmpresa, pEvento)
 
 		If Not rdoQ.EOF Then
 
@@ -81,20 +72,8 @@ Partial Friend Class f77ESOS2205AltCadVinc
 			Do While Not rdoQ.EOF
 
 				'MARCA COMO EXPORTADO
-				steSocQ = ""
-				steSocQ = steSocQ & " UPDATE ESO_CAD_TRABALHADOR SET "
-				steSocQ = steSocQ & " Exportado = $[S] "
-				steSocQ = steSocQ & " WHERE DataGeracao = @" & VB.Left(lstLista.Text, 10)
-				steSocQ = steSocQ & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-				steSocQ = steSocQ & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-				steSocQ = steSocQ & " AND Evento = $[" & pEvento & "]"
-				steSocQ = steSocQ & " AND idEvento = $[" & rdoQ.Fields("idEvento").Value & "]"
-				If oSQL.CR_Traduz(steSocQ, False) Then
-					Call HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , -1)
-				Else
-					vRetorno = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, vbCritical, "Método: MontaSet", 0)
-					Exit Sub
-				End If
+				f77ESOS2100CadInicialVinc.fExecutaSQL("UPDATE ESO_CAD_TRABALHADOR SET Exportado = 'S' WHERE DataGeracao = ? AND HoraGeracao = ? AND CodEmpresa = ? AND Evento = ? AND idEvento = ?",
+													   dGeracao, Mid(lstLista.Text, 14, 8), HSIS.CodEmpresa, pEvento, rdoQ.Fields("idEvento").Value)
 
 				nCnt = nCnt + 1
 				If pEvento = "S-2205" Then
