@@ -150,6 +150,8 @@ vError:
             .trabalhador.indPriEmpr = fCpoXML(rs, "indPrimeiroEmprego")
             pPreencheTrabalhador(.trabalhador, rs)
             .trabalhador.aposentadoria.trabAposent = fCpoXML(rs, "trabAposentado")
+            ' The quota goes with the disability group (S-2200 and S-2205 only).
+            If .trabalhador.infoDeficiencia.defFisica <> "" Then .trabalhador.infoDeficiencia.infoCota = fCpoXML(rs, "infoCota")
             rsDep = fBuscaDependentes(rs)
             Do While Not rsDep.EOF
                 oDep = New HGeraXML.NS_evtAdmissao.EvtAdmissaoTrabalhadorDependente
@@ -186,7 +188,8 @@ vError:
                         .natAtividade = fCpoXML(rs, "natAtividade")
                         .dtBase = fCpoXML(rs, "mesDataBase", True)
                         .cnpjSindCategProf = fCpoXML(rs, "cnpjSindCategProf")
-                        .FGTS.opcFGTS = fCpoXML(rs, "optanteFGTS")
+                        ' 1 optante, 2 não optante.
+                        .FGTS.opcFGTS = If(fCpoXML(rs, "optanteFGTS") = "1", "1", "2")
                         .FGTS.dtOpcFGTS = fDataXML(rs, "dtOpcaoFGTS")
                         ' Temporary work (Lei 6.019) only when a legal hypothesis was given.
                         If fCpoXML(rs, "hipLeg", True) <> "" Then
@@ -379,7 +382,8 @@ vError:
         oIdeEmpregador.nrInsc = fCpoXML(rs, "nrInscricao")
     End Sub
 
-    ' The worker's personal groups, the same in S-2200, S-2205 and S-2300 (the caller sets cpfTrab).
+    ' The worker's personal groups, the same in S-2200, S-2205 and S-2300 (the caller sets cpfTrab
+    ' and, where the event has it, infoCota).
     Friend Shared Sub pPreencheTrabalhador(ByVal oTrab As Object, ByVal rs As ADODB.Recordset)
         oTrab.nisTrab = fCpoXML(rs, "nisTrab")
         oTrab.nmTrab = fCpoXML(rs, "nomeTrab")
@@ -469,7 +473,6 @@ vError:
             oTrab.infoDeficiencia.defMental = fCpoXML(rs, "defMentalInfoDefic")
             oTrab.infoDeficiencia.defIntelectual = fCpoXML(rs, "defIntelectualInfoDefic")
             oTrab.infoDeficiencia.reabReadap = fCpoXML(rs, "reabilitacaoInfoDefic")
-            oTrab.infoDeficiencia.infoCota = fCpoXML(rs, "infoCota")
             oTrab.infoDeficiencia.observacao = fCpoXML(rs, "ObservacaoInfoDefic")
         End If
 

@@ -157,6 +157,7 @@ TrataErro:
 			.alteracao.dtAlteracao = f77ESOS2100CadInicialVinc.fDataXML(rs, "dtAlteracao")
 			f77ESOS2100CadInicialVinc.pPreencheTrabalhador(.alteracao.dadosTrabalhador, rs)
 			.alteracao.dadosTrabalhador.aposentadoria.trabAposent = f77ESOS2100CadInicialVinc.fCpoXML(rs, "trabAposentado")
+			If .alteracao.dadosTrabalhador.infoDeficiencia.defFisica <> "" Then .alteracao.dadosTrabalhador.infoDeficiencia.infoCota = f77ESOS2100CadInicialVinc.fCpoXML(rs, "infoCota")
 			rsDep = f77ESOS2100CadInicialVinc.fBuscaDependentes(rs)
 			Do While Not rsDep.EOF
 				oDep = New HGeraXML.NS_evtAltCadastral.EvtAltCadastralAlteracaoDadosTrabalhadorDependente

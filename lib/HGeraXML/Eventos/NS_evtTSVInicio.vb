@@ -225,7 +225,6 @@ Namespace HGeraXML.NS_evtTSVInicio
         Public Property defMental As String
         Public Property defIntelectual As String
         Public Property reabReadap As String
-        Public Property infoCota As String
         Public Property observacao As String
     End Class
 
