@@ -108,8 +108,7 @@ Module CRLibDicion
 
     Public LoginInternoOK As Boolean
 
-    Public Declare Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileStringA" (ByVal SS As String, ByVal EE As String, ByVal dd As String, ByVal BB As String, ByVal sz As Short, ByVal FF As String) As Short
-    Public Declare Function WritePrivateprofileString Lib "kernel32" Alias "WritePrivateProfileStringA" (ByVal SS As String, ByVal EE As String, ByVal lpString As String, ByVal FF As String) As Short
+    ' GetPrivateProfileString and WritePrivateprofileString (kernel32's INI files) are in CRLibDicion.2.vb.
 
     Public Const DB_SYSTEMOBJECT As Integer = -2147483646
 
@@ -148,8 +147,7 @@ Module CRLibDicion
     Public Const SWP_SHOWWINDOW As Short = &H40S
 
     Public Declare Function FindWindow Lib "user32" Alias "FindWindowA" (ByVal lpClassName As Integer, ByVal lpWindowName As String) As Integer
-    Public Declare Function GetTickCount Lib "kernel32" () As Integer
-    Public Declare Function GetLastInputInfo Lib "user32" (ByRef plii As LASTINPUTINFO) As Integer
+    ' GetTickCount and GetLastInputInfo (the inactivity lock's clock) are in CRLibDicion.2.vb.
 
     Public Function CR_fGetNomeComputador() As String
         On Error Resume Next
