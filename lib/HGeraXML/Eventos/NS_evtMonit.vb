@@ -83,7 +83,7 @@ Namespace HGeraXML.NS_evtMonit
             End Set
         End Property
         Public Property indResult As String
-        <XmlElement("respMonit")> Public Property respMonit As EvtMonitAsoExameRespMonit()
+        Public Property respMonit As New EvtMonitAsoExameRespMonit
     End Class
 
     Public Class EvtMonitAsoIdeServSaude

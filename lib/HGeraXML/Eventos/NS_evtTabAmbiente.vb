@@ -58,7 +58,7 @@ Namespace HGeraXML.NS_evtTabAmbiente
         Public Property localAmb As String
         Public Property tpInsc As String
         Public Property nrInsc As String
-        Public Property fatorRisco As Decimal?
+        <XmlElement("fatorRisco")> Public Property fatorRisco As TDadosAmbienteFatorRisco()
     End Class
 
     Public Class EvtTabAmbienteInfoAmbienteAlteracaoIdeAmbiente
