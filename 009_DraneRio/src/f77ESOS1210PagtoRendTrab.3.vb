@@ -30,7 +30,7 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
         ' These two objects are created once for the whole run, not per worker or group. Each use
         ' overwrites their fields.
         Dim vInfoPgtoBenPr As New NS_evtPgtos.EvtPgtosIdeBenefInfoPgtoDetPgtoBenPr
-        Dim vIdePgtoExt As Object = New HGeraXML.NS_evtPgtos.EvtPgtosIdeBenefInfoPgtoIdePgtoExt
+        Dim vIdePgtoExt As Object = New Object
         Dim vInfoPgto() As NS_evtPgtos.EvtPgtosIdeBenefInfoPgto
         Dim vInfoPgtoFl() As NS_evtPgtos.EvtPgtosIdeBenefInfoPgtoDetPgtoFl
         Dim vInfoPgtoFlRetPgtoTot() As NS_evtPgtos.EvtPgtosIdeBenefInfoPgtoDetPgtoFlRetPgtoTot
@@ -629,6 +629,7 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
                                 ' idePgtoExt on the same infoPgto entry. The last detail row of
                                 ' the group decides the result. The block is filled only when
                                 ' codPaisExt is non-empty.
+                                vIdePgtoExt = New HGeraXML.NS_evtPgtos.EvtPgtosIdeBenefInfoPgtoIdePgtoExt
                                 If Not IsNull6(rsDet.Fields("codPaisExt").Value) AndAlso rsDet.Fields("codPaisExt").Value <> "" Then
                                     vIdePgtoExt.idePais.codPais = If(IsNull6(rsDet.Fields("codPaisExt").Value), "", rsDet.Fields("codPaisExt").Value)
                                     vIdePgtoExt.idePais.indNIF = If(IsNull6(rsDet.Fields("indNIFExt").Value), 0, rsDet.Fields("indNIFExt").Value)
