@@ -629,6 +629,7 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
                                 ' idePgtoExt on the same infoPgto entry. The last detail row of
                                 ' the group decides the result. The block is filled only when
                                 ' codPaisExt is non-empty.
+                                vIdePgtoExt = New HGeraXML.NS_evtPgtos.EvtPgtosIdeBenefInfoPgtoIdePgtoExt
                                 If Not IsNull6(rsDet.Fields("codPaisExt").Value) AndAlso rsDet.Fields("codPaisExt").Value <> "" Then
                                     vIdePgtoExt.idePais.codPais = If(IsNull6(rsDet.Fields("codPaisExt").Value), "", rsDet.Fields("codPaisExt").Value)
                                     vIdePgtoExt.idePais.indNIF = If(IsNull6(rsDet.Fields("indNIFExt").Value), 0, rsDet.Fields("indNIFExt").Value)
