@@ -978,7 +978,7 @@ TrataErro:
     Public Function CR_f77CarregaCustomizacoes() As Short
         On Error GoTo TrataErro
         Dim sSecao As String = "Customizacoes\Modulo" & HSIS.NroModulo
-        Dim sChave As String
+        Dim vChaves As New List(Of String)
         Dim i As Short
 
         CR_f77CarregaCustomizacoes = 0
@@ -987,19 +987,20 @@ TrataErro:
             .CR_PermanentKey = "SOFTWARE"
             .CR_SubKey = "Mitadex\" & HSIS.VERSAO
             If Not .CR_ListaChaves(sSecao) Then Exit Function
-            sChave = .CR_GetChave(0)
-            Do While sChave <> ""
-                With CR77LibView.FMDI.mnuCustomOpc(i)
-                    .Caption = oRegistry.CR_LeValor(sSecao & "\" & sChave, "Titulo")
-                    If .Caption = "" Then .Caption = sChave
-                    .Tag = sChave
-                    .Visible = True
-                End With
-                i = i + 1
-                sChave = .CR_GetChave(i)
+            Do While .CR_GetChave(vChaves.Count) <> ""
+                vChaves.Add(.CR_GetChave(vChaves.Count))
             Loop
         End With
-        CR_f77CarregaCustomizacoes = i
+        vChaves.Sort(StringComparer.OrdinalIgnoreCase)
+        For i = 0 To vChaves.Count - 1
+            With CR77LibView.FMDI.mnuCustomOpc(i)
+                .Caption = oRegistry.CR_LeValor(sSecao & "\" & vChaves(i), "Titulo")
+                If .Caption = "" Then .Caption = vChaves(i)
+                .Tag = vChaves(i)
+                .Visible = True
+            End With
+        Next
+        CR_f77CarregaCustomizacoes = vChaves.Count
         Exit Function
 TrataErro:
         Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Customizações", 0)
