@@ -912,22 +912,9 @@ TrataErro:
         CR_GetSqlRelRestricao = ""
     End Function
 
-    ''' <summary>Version of the database and its last update service: "770 (SP754)".</summary>
+    ''' <summary>Version of the database ("7.7.10(SP03) - dd/mm/yyyy"), as the module object reads it.</summary>
     Public Function CR_f76GetDBVersao() As String
-        On Error GoTo TrataErro
-        Dim oRs As ADODB.Recordset
-        Dim sVersao As String = ""
-
-        CR_f76GetDBVersao = ""
-        oRs = fConsulta("SELECT MAX(dbvVersao) AS V FROM DB_VERSAO")
-        If Not oRs.EOF Then sVersao = Trim("" & oRs.Fields("V").Value)
-        oRs.Close()
-        oRs = fConsulta("SELECT MAX(NroServico) AS S FROM SIS_CONTROLE_SERVICO WHERE Versao = ?", sVersao)
-        CR_f76GetDBVersao = sVersao & " (SP" & If(oRs.EOF, "0", Val("" & oRs.Fields("S").Value)) & ")"
-        oRs.Close()
-        Exit Function
-TrataErro:
-        CR_f76GetDBVersao = ""
+        CR_f76GetDBVersao = oModObj.CR_f76GetDBVersao()
     End Function
 
     '--------------------------------------------------------------------------------------------
