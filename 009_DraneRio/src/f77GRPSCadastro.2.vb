@@ -227,7 +227,7 @@ Partial Friend Class f77GRPSCadastro
 		Me.MousePointer = VBRUN.MousePointerConstants.vbDefault
 	End Sub
 	
-	Private Sub CmdInfCplBco_Click() Handles cmdComProducao.Click
+	Private Sub CmdInfCplBco_Click() Handles CmdInfCplBco.Click
 		' ctltela flips between 0 and 1 on each click, swapping the CEI/contractor frame with the
 		' guide code and complementary info frames.
 		If Not ctltela = 1 Then
