@@ -1,21 +1,20 @@
-Option Strict Off
-Option Explicit On
-
-Imports VB = Microsoft.VisualBasic
 Imports VBLibrary
+Imports VBLibrary.VB6Methods
+Imports VBLibrary.VB6VariantMethods
 
 Partial Friend Class f77ESORegPrelimS2190
   Inherits VB6Form
 
   ''' <summary>
-  ''' The toolbar of the register frame. INCLUI opens a blank record with the next code; EDITA opens
-  ''' the record picked in the grid; SALVA checks and writes it to ESO_REG_PRELIMINAR; EXCLUI
-  ''' deletes the picked record; CANCELA closes the frame; IMPRIME prints; SAI closes the screen.
-  ''' After a save or a delete the competence's list is read again.
+  ''' The toolbar of the preliminary registrations. INCLUI opens a blank record under the next
+  ''' code, EDITA opens the record picked in the grid, SALVA checks and writes the record,
+  ''' EXCLUI deletes it after confirmation, CANCELA drops the typing, IMPRIME prints the list and
+  ''' SAI closes. Each write is audited and the grid of the competence is read again.
   ''' </summary>
   Private Sub CRTBAR1_Clicado(ByVal Button As VBLibrary.VB6Button) Handles CRTBAR1.Clicado
+    Dim iCodigo As Integer
+
     On Error GoTo Trata_Erro
-    Dim iModo As Short
 
     Select Case Button.Key
       Case "SAI"
@@ -23,21 +22,19 @@ Partial Friend Class f77ESORegPrelimS2190
         Exit Sub
 
       Case "INCLUI"
-        If Not CR_f76ChecaUsrPriv(lsUsrPrivInd, CRSegMgr80.crEnumPrivilegios.crATUALIZACAO, 0) Then Exit Sub
+        If CR_f76ChecaUsrPriv(lsUsrPrivInd, CRSegMgr80.crEnumPrivilegios.crPrivInclui, 0) = False Then Exit Sub
+        iCodigo = oRegPrelim.ProximoRegistro()
+        If iCodigo < 0 Then Exit Sub
         sLimpaTela()
-        lfLoading = True
-        txCodigo.Text = CStr(oRegPrelim.ProximoRegistro())
-        If cbFilial.ListCount > 0 Then cbFilial.ListIndex = 0
-        lfLoading = False
+        txCodigo.Text = CStr(iCodigo)
         lfModoEdicao = 1
-        txCodigo.Enabled = False
         frEdicao.Enabled = True
         CRTBAR1.CR_SetBarra("2221101")
         txNome.SetFocus()
 
       Case "EDITA"
-        If Not CR_f76ChecaUsrPriv(lsUsrPrivInd, CRSegMgr80.crEnumPrivilegios.crATUALIZACAO, 0) Then Exit Sub
         If Trim(txCodigo.Text) = "" Then Exit Sub
+        If CR_f76ChecaUsrPriv(lsUsrPrivInd, CRSegMgr80.crEnumPrivilegios.crPrivAltera, 0) = False Then Exit Sub
         sMostraRegPrelim()
         lfModoEdicao = 2
         frEdicao.Enabled = True
@@ -45,70 +42,77 @@ Partial Friend Class f77ESORegPrelimS2190
 
       Case "SALVA"
         If Trim(txNome.Text) = "" Then
-          MsgBox6("Informe o nome do trabalhador!", MsgBoxStyle.Information, "Crítica")
+          oErr.CR_Msg(24, 64, "Crítica")
           txNome.SetFocus()
           Exit Sub
         End If
         If cbFilial.ListIndex < 0 Then
-          MsgBox6("Informe a filial!", MsgBoxStyle.Information, "Crítica")
+          oErr.CR_Msg(24, 64, "Crítica")
           cbFilial.SetFocus()
           Exit Sub
         End If
-        If Len6(txCPF.ClipText) <> 11 OrElse Not oLib.CR_fCalcDgCPF(txCPF.ClipText) Then
+        If Not oLib.CR_fCalcDgCPF(txCPF.ClipText) Then
           oErr.CR_Msg(275, 64, "Crítica")
           txCPF.SetFocus()
           Exit Sub
         End If
         If Not IsDate6(txDtNascimento.FormattedText) Then
-          MsgBox6("Data de nascimento inválida!", MsgBoxStyle.Information, "Crítica")
+          oErr.CR_Msg(24, 64, "Crítica")
           txDtNascimento.SetFocus()
           Exit Sub
         End If
         If Not IsDate6(txDtAdmissao.FormattedText) Then
-          MsgBox6("Data de admissão inválida!", MsgBoxStyle.Information, "Crítica")
+          oErr.CR_Msg(24, 64, "Crítica")
           txDtAdmissao.SetFocus()
           Exit Sub
         End If
 
         Me.MousePointer = VBRUN.MousePointerConstants.vbHourglass
-        ' A new record is written with mode 1, a picked one with mode 2 (it keeps the Admitido
-        ' flag sMostraRegPrelim read).
-        iModo = If(lfModoEdicao = 1, 1, 2)
         With oRegPrelim
           .Codigo = CInt(txCodigo.Text)
           .CodEmpresa = HSIS.CodEmpresa
-          .NroFilial = cbFilial.ItemData(cbFilial.ListIndex)
+          .NroFilial = CShort(cbFilial.List(cbFilial.ListIndex))
           .NomeExtenso = Trim(txNome.Text)
           .NroCPF = txCPF.ClipText
           .DtNascimento = txDtNascimento.FormattedText
           .DtAdmissao = txDtAdmissao.FormattedText
           .Gerado = chkEvtGerado.Value
           .Desabilitado = chkDesabilitado.Value
-          If iModo = 1 Then .Admitido = 0
-          .BuscaChave()
-          .Salva(iModo)
+          If lfModoEdicao = 1 Then .Admitido = 0
+
+          If .BuscaChave() Then
+            .Salva(2)
+          Else
+            .Salva(1)
+          End If
+
           If .Retorno = 0 Then
-            oAudit.CR_Registra("Registro Preliminar S-2190/" & If(iModo = 1, "Inclui", "Altera") & "/Código: " & .Codigo & " CPF: " & .NroCPF)
-            oModObj.CR_f77CtrGerEventoAlt("S-2190")
-            CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crCancelar)
+            oAudit.CR_Registra("Registro Preliminar S-2190/" & If(lfModoEdicao = 1, "Inclui", "Altera") & "/Cód.: " & .Codigo & " CPF: " & .NroCPF)
+            lfModoEdicao = 0
+            frEdicao.Enabled = False
+            CRTBAR1.CR_SetBarra("1222201")
             sBuscaRegPrelim()
           End If
         End With
 
       Case "EXCLUI"
-        If Not CR_f76ChecaUsrPriv(lsUsrPrivInd, CRSegMgr80.crEnumPrivilegios.crEXCLUSAO, 0) Then Exit Sub
         If Trim(txCodigo.Text) = "" Then Exit Sub
-        If oErr.CR_Msg(12, 292, "Exclusão") <> MsgBoxResult.Yes Then Exit Sub
-        Me.MousePointer = VBRUN.MousePointerConstants.vbHourglass
-        With oRegPrelim
-          .Codigo = CInt(txCodigo.Text)
-          .Exclui()
-          If .Retorno = 0 Then
-            oAudit.CR_Registra("Registro Preliminar S-2190/Exclui/Código: " & .Codigo)
-            CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crCancelar)
-            sBuscaRegPrelim()
-          End If
-        End With
+        If CR_f76ChecaUsrPriv(lsUsrPrivInd, CRSegMgr80.crEnumPrivilegios.crPrivExclui, 0) = False Then Exit Sub
+        If oErr.CR_Msg(12, 292, "Exclusão") = vbYes Then
+          Me.MousePointer = VBRUN.MousePointerConstants.vbHourglass
+          With oRegPrelim
+            .Codigo = CInt(txCodigo.Text)
+            .Exclui()
+            If .Retorno = 0 Then
+              oAudit.CR_Registra("Registro Preliminar S-2190/Exclui/Cód.: " & .Codigo)
+              sLimpaTela()
+              txCodigo.Text = ""
+              frEdicao.Enabled = False
+              CRTBAR1.CR_SetBarra("1222201")
+              sBuscaRegPrelim()
+            End If
+          End With
+        End If
 
       Case "CANCELA"
         sLimpaTela()
@@ -117,7 +121,6 @@ Partial Friend Class f77ESORegPrelimS2190
         CRTBAR1.CR_SetBarra("1222201")
 
       Case "IMPRIME"
-        If Not CR_f76ChecaUsrPriv(lsUsrPrivInd, CRSegMgr80.crEnumPrivilegios.crIMPRESSAO, 0) Then Exit Sub
         sImprime()
 
     End Select
