@@ -106,6 +106,7 @@ Namespace CRSegMgr80
         crIMPRESSAO = 4
         ePrvImpressao = 4
         crPrivImprimir = 4
+        Imprime = 4
         porPrv_Especial = 4
         crOpcEspecifica = 4
         crPrivGerencia = 4
