@@ -606,6 +606,10 @@ ALTER TABLE GRAUINST ADD COLUMN IF NOT EXISTS CadGrauInstESocial VARCHAR;
 ALTER TABLE TIPOSAL ADD COLUMN IF NOT EXISTS cadTipoSalESocial VARCHAR, ADD COLUMN IF NOT EXISTS cadTipoSalHmlg INTEGER;
 ALTER TABLE TIPCONTR ADD COLUMN IF NOT EXISTS cadcodTipoContreSocial VARCHAR, ADD COLUMN IF NOT EXISTS cadCodTipoContrTRCT VARCHAR;
 
+-- The pay-code base the register check (f77ESOSaneamentoInfo) joins with RUBRICA and GRUPAMENTO_RUBRICA.
+CREATE TABLE IF NOT EXISTS BASE (basCodigoRubricaBase INTEGER);
+ALTER TABLE BASE ADD COLUMN IF NOT EXISTS basCodigoRubricaIncid INTEGER;
+
 -- ---------------------------------------------------------------------------------------------
 -- Seed rows
 -- ---------------------------------------------------------------------------------------------
