@@ -46,9 +46,10 @@ Namespace VBLibrary
         End Sub
 
         ' AddItem: at the end, at Index, or in order for a sorted list; gives the new position (NewIndex).
+        ' The migrated code passes -1 for "no Index": that is the end too.
         Public Shared Function Add(ByVal items As IList, ByVal sorted As Boolean, ByVal item As Object, ByVal index As Object) As Integer
             Dim entry As New VB6ListItem(If(item Is Nothing OrElse TypeOf item Is DBNull, "", CStr(item)), 0)
-            If Not sorted AndAlso index IsNot Nothing AndAlso Not TypeOf index Is Reflection.Missing Then
+            If Not sorted AndAlso index IsNot Nothing AndAlso Not TypeOf index Is Reflection.Missing AndAlso CInt(index) >= 0 Then
                 Dim i As Integer = CInt(index)
                 items.Insert(i, entry)
                 Return i
