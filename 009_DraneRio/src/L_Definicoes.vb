@@ -96,12 +96,14 @@ Friend Module L_Definicoes
     ' 6 save, 7 cancel (back to the list).
     Public Const crbIncluir As Short = 3
     Public Const CrTBInclusao As Short = 3
-    Public Const crTBNovo As Short = 3
     Public Const crTBEdita As Short = 4
     Public Const crTBAR_EDITA As Short = 4
     Public Const crTBAR_GRAVA As Short = 6
     Public Const crTB_MATR_SALVAR As Short = 6
     Public Const crTBAR_REFRESH As Short = 7
+    ' The global parameters' list after a save or on an empty row, as the branch parameters'
+    ' list clicks 7 there (3 would open the include dialog again, without end).
+    Public Const crTBNovo As Short = 7
     Public Const crBotConsulta As Short = 7
 
     ' Registration selector (CRMATR) settings: Cadastro 0 all / 1 employees, Pessoa 0 all / 1
