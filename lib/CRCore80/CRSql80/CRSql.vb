@@ -6,6 +6,7 @@ Namespace CRSql80
     ''' Translates the SQL markers of the programs into the dialect of the open database
     ''' (modSisAppManager.CR_ClasseBD):
     '''   $[text]  text literal up to the first "]"        -> 'text' (apostrophes doubled once)
+    '''   $text    text literal up to the value's end        -> 'text'
     '''   %n       integer                                 -> n      ("%" alone -> NULL)
     '''   #n       decimal with a decimal comma ("1,5")    -> 1.5    ("#" alone -> NULL)
     '''   @date    date dd/mm/yyyy[ hh:mm:ss]              -> the class's date literal ("@" alone -> NULL)
@@ -80,6 +81,14 @@ Namespace CRSql80
                             End If
                             sb.Append("'"c).Append(DobraApostrofos(s.Substring(i + 2, j - i - 2))).Append("'"c)
                             i = j + 1
+                        ElseIf Not FimDeValor(s, i + 1) Then
+                            ' $text without brackets (as in "CodEmpresa = $" & code): the text up to the value's end
+                            Dim j As Integer = i + 1
+                            Do Until FimDeValor(s, j)
+                                j += 1
+                            Loop
+                            sb.Append("'"c).Append(DobraApostrofos(s.Substring(i + 1, j - i - 1))).Append("'"c)
+                            i = j
                         Else
                             sb.Append(c)
                             i += 1
