@@ -23,4 +23,12 @@ Friend Module CR77LibRelats
         pRpt.WindowShowPrintSetupBtn = True 'Show or Hide Printer Setup Button
     End Sub
 
+    ''' <summary>The preview window's place and size: the ReportPreview values the start read (RP_i*).</summary>
+    Public Sub cCR_RPrevSetPageInfo(ByRef pRpt As CRRelMgr80.CRGerenciadorRelatorios)
+        pRpt.WindowTop = CR77Lib.RP_iTop
+        pRpt.WindowLeft = CR77Lib.RP_iLeft
+        pRpt.WindowWidth = CR77Lib.RP_iWidth
+        pRpt.WindowHeight = CR77Lib.RP_iHeight
+    End Sub
+
 End Module

@@ -47,4 +47,9 @@ Friend Module CR77Lib_Definicoes
         indHana = 4
     End Enum
 
+    ''' <summary>Kind of external file that CR_f76MontaNomeExterno names (its third argument).</summary>
+    Public Enum ReportFileNameConstants
+        ReportFileName = 0
+    End Enum
+
 End Module

@@ -32,6 +32,8 @@ Namespace CrystalRenderer
         Public Property ArquivoSaida As String = ""
         ''' <summary>Export as comma-separated values instead of plain lines.</summary>
         Public Property SeparadoPorVirgulas As Boolean
+        ''' <summary>Place and size of the preview window; empty for the default.</summary>
+        Public Property Janela As Rectangle
     End Class
 
     Public NotInheritable Class Renderizador
@@ -69,16 +71,20 @@ Namespace CrystalRenderer
             End If
             File.WriteAllText(arquivo, texto.ToString(), Encoding.UTF8)
 
-            If pTrabalho.Destino = DestinoRelatorio.Tela Then sMostra(pTrabalho.Titulo, texto.ToString())
+            If pTrabalho.Destino = DestinoRelatorio.Tela Then sMostra(pTrabalho.Titulo, texto.ToString(), pTrabalho.Janela)
             Return arquivo
         End Function
 
         ' A plain window with the text, left open like a report preview.
-        Private Shared Sub sMostra(ByVal pTitulo As String, ByVal pTexto As String)
+        Private Shared Sub sMostra(ByVal pTitulo As String, ByVal pTexto As String, ByVal pJanela As Rectangle)
             Dim janela As New Form()
             janela.Text = If(pTitulo <> "", pTitulo, "Imagem do Relatório")
             janela.Size = New Size(640, 480)
             janela.StartPosition = FormStartPosition.CenterScreen
+            If Not pJanela.IsEmpty Then
+                janela.StartPosition = FormStartPosition.Manual
+                janela.Bounds = pJanela
+            End If
             Dim caixa As New TextBox()
             caixa.Multiline = True
             caixa.ReadOnly = True

@@ -1,6 +1,6 @@
 Namespace CREmpMgr80
 
-    ''' <summary>Reads a company (EMPRESA row of CR_CodEmpresa) for the eSocial screens: its type (empTipoEmpresa).</summary>
+    ''' <summary>Reads a company (EMPRESA row of CR_CodEmpresa) for the eSocial screens: its type (empTipoEmpresa) and name (empRazaoSocial).</summary>
     Public Class CRGerenciadorEmpresas
 
         Public Property CR_BDClasse As Short
@@ -12,15 +12,18 @@ Namespace CREmpMgr80
 
         Public ReadOnly Property CR_Retorno As CRErros = CRErros.croNaoEncontrado
         Public ReadOnly Property CR_TipoEmpresa As String = ""
+        Public ReadOnly Property CR_RazaoSocial As String = ""
 
         Public Sub CR_BuscaEmpresas()
             _CR_TipoEmpresa = ""
+            _CR_RazaoSocial = ""
             Try
                 Dim oCnx As ADODB.Connection = If(CR_BDConexao, CRLibFAD80.modAcessoDados.Conexao())
-                Dim oRs As ADODB.Recordset = CRLibFAD80.modAcessoDados.Consulta(oCnx, "SELECT empTipoEmpresa FROM EMPRESA WHERE empCodEmpresa = ?", "" & CR_CodEmpresa)
+                Dim oRs As ADODB.Recordset = CRLibFAD80.modAcessoDados.Consulta(oCnx, "SELECT empTipoEmpresa, empRazaoSocial FROM EMPRESA WHERE empCodEmpresa = ?", "" & CR_CodEmpresa)
                 _CR_Retorno = CRErros.croNaoEncontrado
                 Do While Not oRs.EOF
                     _CR_TipoEmpresa = "" & oRs.Fields("empTipoEmpresa").Value
+                    _CR_RazaoSocial = "" & oRs.Fields("empRazaoSocial").Value
                     _CR_Retorno = CRErros.croOK
                     oRs.MoveNext()
                 Loop

@@ -30,6 +30,10 @@ Namespace CRRelMgr80
         Public Property PrintFormatType As crExpFormatType
         Public Property WindowShowGroupTree As Boolean
         Public Property WindowShowPrintSetupBtn As Boolean
+        Public Property WindowTop As Integer
+        Public Property WindowLeft As Integer
+        Public Property WindowWidth As Integer
+        Public Property WindowHeight As Integer
 
         ''' <summary>
         ''' The preview window's title. "###" followed by the database class digit, the method digit
@@ -136,6 +140,7 @@ Namespace CRRelMgr80
             t.Usuario = mUsuario
             t.Destino = pDestino
             t.ArquivoSaida = pArquivo
+            t.Janela = New System.Drawing.Rectangle(WindowLeft, WindowTop, WindowWidth, WindowHeight)
             t.SeparadoPorVirgulas = (pArquivo <> "" AndAlso PrintFormatType = crExpFormatType.crExpFormatTypeComSeparadorDeVirgulas)
             Try
                 Renderizador.Renderiza(t)
