@@ -68,6 +68,8 @@ Friend Module CR77Lib
     Public I_ProcGeracaoAtivo As Short
     'Data devolvida pelo calendário da barra de ferramentas
     Public I_dArgRet As String = ""
+    'Endereço achado pelo CEP (CR_f77BuscaLogradouro)
+    Public I_LogrCep As TD_LogrCep
 
     'Retornos e modos de gravação das classes de dados
     Public Const CR_RET_OK As Short = 0
@@ -843,6 +845,40 @@ TrataErro:
 TrataErro:
         Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Exporta para Excel", 0)
     End Sub
+
+    ''' <summary>
+    ''' Address of a postal code among the addresses already registered (PESSOA_PESS): street
+    ''' type, street, district, city, state and IBGE town code go into pLogrCep. Without a postal
+    ''' code the street name pRua is looked for. False when nothing is found.
+    ''' </summary>
+    Public Function CR_f77BuscaLogradouro(ByVal pRua As String, ByVal pCep As String, ByRef pLogrCep As TD_LogrCep) As Boolean
+        On Error GoTo TrataErro
+        Dim oRs As ADODB.Recordset
+        Const sCampos As String = "SELECT PESESEndTpLogradouro, pesEndRua, pesEndBairro, pesEndCidade, pesEndEstado, PESESEndCodMunicipio FROM PESSOA_PESS"
+
+        CR_f77BuscaLogradouro = False
+        pCep = Trim(pCep & "")
+        If pCep <> "" Then
+            oRs = fConsulta(sCampos & " WHERE pesEndCEP = ? AND pesEndRua IS NOT NULL ORDER BY PESESEndCodMunicipio DESC", pCep)
+        ElseIf Trim(pRua & "") <> "" Then
+            oRs = fConsulta(sCampos & " WHERE UPPER(pesEndRua) = ? AND pesEndCEP IS NOT NULL ORDER BY PESESEndCodMunicipio DESC", UCase(Trim(pRua)))
+        Else
+            Exit Function
+        End If
+        If Not oRs.EOF Then
+            pLogrCep.TpLogr = Trim("" & oRs.Fields("PESESEndTpLogradouro").Value)
+            pLogrCep.NoLogr = Trim("" & oRs.Fields("pesEndRua").Value)
+            pLogrCep.Bairro = Trim("" & oRs.Fields("pesEndBairro").Value)
+            pLogrCep.Cidade = Trim("" & oRs.Fields("pesEndCidade").Value)
+            pLogrCep.UnidFed = Trim("" & oRs.Fields("pesEndEstado").Value)
+            pLogrCep.CodMun = Trim("" & oRs.Fields("PESESEndCodMunicipio").Value)
+            CR_f77BuscaLogradouro = True
+        End If
+        oRs.Close()
+        Exit Function
+TrataErro:
+        CR_f77BuscaLogradouro = False
+    End Function
 
     ''' <summary>
     ''' Function (elcCodFuncao) registered for lotação pCodLotacao and cargo pCodCargo of company
