@@ -69,12 +69,15 @@ Namespace VBLibrary
             Return a
         End Function
 
-        ' Strings start empty and fixed-length strings get their object, as in VB6.
+        ' Fixed-length strings get their object, and so does each element of a record type (a class with a
+        ' constructor without arguments that is no component): a VB6 record array's elements always exist.
         Private Sub InitElements(ByVal a As Array, ByVal elementType As Type)
             If a.Rank <> 1 Then Return
-            If elementType Is GetType(VisualBasic6_Support.VB6FixedString_1) Then
+            If elementType.IsClass AndAlso Not elementType.IsAbstract AndAlso elementType IsNot GetType(String) AndAlso elementType IsNot GetType(Object) AndAlso
+               Not GetType(System.ComponentModel.Component).IsAssignableFrom(elementType) AndAlso
+               elementType.GetConstructor(Type.EmptyTypes) IsNot Nothing Then
                 For i As Integer = 0 To a.Length - 1
-                    a.SetValue(New VisualBasic6_Support.VB6FixedString_1(), i)
+                    a.SetValue(Activator.CreateInstance(elementType), i)
                 Next
             End If
         End Sub
