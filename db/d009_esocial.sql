@@ -2995,3 +2995,233 @@ ALTER TABLE ESO_TEMP_RETORNO_5000 ADD COLUMN IF NOT EXISTS NroEstacao INTEGER,
     ADD COLUMN IF NOT EXISTS perApuracao VARCHAR(7), ADD COLUMN IF NOT EXISTS tpInscricao VARCHAR(20),
     ADD COLUMN IF NOT EXISTS nrInscricao VARCHAR(14);
 
+
+-- ---------------------------------------------------------------------------------------------
+-- Seed rows
+-- ---------------------------------------------------------------------------------------------
+-- eSocial parameters of company 01 (seed.sql gives company parameter 1, the employer's branch, = 1,
+-- and branch parameter 630, the environment, = 2): 4 and 5 the folders of the XML files and of the
+-- batches (ending in "\"; the programs turn "\" into "/"), 6 = N batches sent by hand (S builds them
+-- on the main window's timer), 7 = N. Company 02 (etiquetas.sql) gets the same so that the main
+-- window's timer finds its folders after the company is changed.
+INSERT INTO PARAMETRO_ESOCIAL_EMPRESA (parEmpCodEmpresa, parEmpNroSequencial, parEmpNomeParametro, parEmpConteudoParam)
+SELECT e.cod, p.seq, p.nome, replace(p.valor, '<emp>', e.cod)
+FROM (VALUES ('01'), ('02')) AS e(cod),
+     (VALUES (4, 'Caminho de geracao dos XML', '\tmp\suite-sistema\eSocial\<emp>\XML\'),
+             (5, 'Caminho dos lotes', '\tmp\suite-sistema\eSocial\<emp>\'),
+             (6, 'Geracao automatica de lotes', 'N'),
+             (7, 'Valida CPF de dependentes', 'N')) AS p(seq, nome, valor)
+ON CONFLICT DO NOTHING;
+INSERT INTO PARAMETRO_ESOCIAL_EMPRESA (parEmpCodEmpresa, parEmpNroSequencial, parEmpNomeParametro, parEmpConteudoParam)
+VALUES ('02', 1, 'Filial do empregador', '1') ON CONFLICT DO NOTHING;
+
+-- Branch parameters of company 01, branches 1 and 2 (S-1000 and the transmitter of the batches):
+-- 1 start of validity (yyyy-mm), 10 tax classification, 20 legal nature, 40 cooperative, 50 builder,
+-- 210-260 contact (name, CPF, phones, e-mail), 540 payroll relief, 550 electronic time records,
+-- 650 = 1 items from the payroll sheets (2 = from RATEIO_LOTAC), 660/670 the transmitter's
+-- inscription (type 1 = CNPJ, number), 680 educational entity, 690 temporary-work company,
+-- 730 EFR, 900 the A1 certificate file (.pfx) that signs the events. Branch 1 of company 02: 630.
+INSERT INTO PARAMETRO_ESOCIAL_FILIAL (parFilCodEmpresa, parFilNroFilial, parFilNroSequencial, parFilNomeParametro,
+                                      parFilConteudoParam)
+SELECT '01', f.nro, p.seq, p.nome, p.valor
+FROM (VALUES (1), (2)) AS f(nro),
+     (VALUES (1, 'Inicio da validade', '2024-01'), (10, 'Classificacao tributaria', '99'),
+             (20, 'Natureza juridica', '2062'), (40, 'Cooperativa', '0'), (50, 'Construtora', '0'),
+             (210, 'Nome do contato', 'Maria Contato'), (220, 'CPF do contato', '52998224725'),
+             (230, 'Telefone fixo do contato', '4133330000'), (240, 'Celular do contato', '41999990000'),
+             (260, 'E-mail do contato', 'rh@empresamodelo.com.br'), (540, 'Desoneracao da folha', '0'),
+             (550, 'Registro eletronico de empregados', '1'), (650, 'Utiliza rateio por lotacao', '1'),
+             (660, 'Tipo de inscricao do transmissor', '1'), (670, 'Inscricao do transmissor', '11222333000181'),
+             (680, 'Entidade educativa', 'N'), (690, 'Empresa de trabalho temporario', 'N'),
+             (730, 'Ente federativo responsavel', 'N'),
+             (900, 'Certificado digital (arquivo)', '\tmp\suite-sistema\Certificados\esocial-teste.pfx')) AS p(seq, nome, valor)
+ON CONFLICT DO NOTHING;
+INSERT INTO PARAMETRO_ESOCIAL_FILIAL (parFilCodEmpresa, parFilNroFilial, parFilNroSequencial, parFilNomeParametro,
+                                      parFilConteudoParam)
+VALUES ('02', 1, 630, 'Tipo de ambiente', '2') ON CONFLICT DO NOTHING;
+
+-- Kinds of person, dependant and leave (with their eSocial codes).
+INSERT INTO TIPO_PESSOA (tppCodTipoPessoa, tppDenominacao, tppTipoFisJur, tppPesFisCadastro)
+VALUES ('01', 'Empregado', 1, 1) ON CONFLICT DO NOTHING;
+INSERT INTO TIPO_DEPEND (tdpTipoDepend, tdpDescTpDepend, tdpESTpDepESocial, tdpIdadeLimiteIRRF, tdpIdadeLimiteSF,
+                         tdpValidoIRRF, tdpValidoSalFam)
+SELECT v.* FROM (VALUES ('1', 'Conjuge', '01', 0, 0, 1, 0), ('3', 'Filho(a)', '03', 21, 14, 1, 1)) AS v
+WHERE NOT EXISTS (SELECT 1 FROM TIPO_DEPEND);
+INSERT INTO TIPO_AFASTAMENTO (tafTipoAfastamento, tafDenominacao, tafESCodESocial, tafESIntegraESocial, tafESContemplaCAT)
+VALUES ('10', 'Doença', '03', 1, 0), ('15', 'Acidente de trabalho', '01', 1, 1) ON CONFLICT DO NOTHING;
+
+-- The workers of company 01 that etiquetas.sql seeds (MATRICULA_EXTERNA, PESSOA_FUNC): their person,
+-- address, documents and contract data, with the eSocial matrícula (pffESMatrESocial, which the main
+-- window looks for) and category (zz_d009_esocial.sql, loaded after etiquetas.sql). 1001 Ana and
+-- 1003 Carla analysts in lotação ADM, 1002 Bruno (dismissed on 30/04/2026, without cause) and
+-- 1004 Diego machine operators in PRD.
+INSERT INTO PESSOA_PESS (pesCodPessoa, pesTipoPessoa, pesNomeExtenso, pesNroFilial, pesMatrExterna, pesESEndTpLogradouro,
+                         pesEndRua, pesEndNumero, pesEndComplem, pesEndBairro, pesEndCidade, pesEndEstado, pesEndCEP,
+                         pesESEndCodMunicipio, pesESResidExterior, pesTelefone, pesEmail) VALUES
+    (1001, '01', 'Ana Souza', 1, 101, 'R', 'das Acacias', '12', '', 'Centro', 'Curitiba', 'PR', '80010010', '4106902',
+     'N', '4132220001', 'ana.souza@empresamodelo.com.br'),
+    (1002, '01', 'Bruno Lima', 1, 102, 'AV', 'Parana', '455', 'Casa 2', 'Boa Vista', 'Curitiba', 'PR', '82510000',
+     '4106902', 'N', '4132220002', ''),
+    (1003, '01', 'Carla Dias', 2, 201, 'R', 'Mateus Leme', '1020', 'Ap 31', 'Sao Francisco', 'Curitiba', 'PR', '80530010',
+     '4106902', 'N', '4132220003', 'carla.dias@empresamodelo.com.br'),
+    (1004, '01', 'Diego Reis', 2, 202, 'R', 'Joao Bettega', '3000', '', 'Portao', 'Curitiba', 'PR', '81070000',
+     '4106902', 'N', '4132220004', '')
+ON CONFLICT DO NOTHING;
+
+INSERT INTO PESSOA_FISICA (pfiCodPessoa, pfiCPFNumeroDigito, pfiPISNumeroDigito, pfiSexo, pfiDataNascim, pfiEstadoCivil,
+                           pfiGrauInstrucao, pfiNacionalidade, pfiRacaCor, pfiNomeMae, pfiNomePai, pfiLocalNascim,
+                           pfiEstadoNascim, pfiESNascCodMunicipio, pfiESNascCodPaisNascto, pfiCTPSNumero, pfiCTPSSerie,
+                           pfiCTPSEstado, pfiDeficFisico) VALUES
+    (1001, '12345678909', '12045678905', 1, '1988-04-12', '2', '09', '10', '1', 'Marta Souza', 'Jose Souza', 'Curitiba',
+     'PR', '4106902', '105', '1122334', '00101', 'PR', 0),
+    (1002, '23456789173', '12056789010', 0, '1979-09-03', '1', '07', '10', '3', 'Rita Lima', 'Paulo Lima', 'Londrina',
+     'PR', '4113700', '105', '2233445', '00102', 'PR', 0),
+    (1003, '34567891228', '12067890125', 1, '1995-12-20', '1', '09', '10', '1', 'Clara Dias', '', 'Curitiba', 'PR',
+     '4106902', '105', '3344556', '00201', 'PR', 0),
+    (1004, '45678912364', '12078901239', 0, '1990-06-30', '2', '07', '10', '2', 'Vera Reis', 'Caio Reis', 'Ponta Grossa',
+     'PR', '4119905', '105', '4455667', '00202', 'PR', 0)
+ON CONFLICT DO NOTHING;
+
+INSERT INTO PESSOA_FIS_FUNC (pffCodPessoa, pffNroRegistro, pffCodCargo, pffValorSalario, pffRacaCor, pffESMatrESocial,
+                             pffESMatrESocialTx, pffESTpRegimeTrab, pffESTpRegimePrev, pffESTpRegimeJor, pffESNatAtividade,
+                             pffESIndAdmissao, pffESTpAdmissao, pffESIndPrimeiroEmprego, pffFGTSDataOpcao, pffCAGEDTpAdmissao,
+                             pffCagedSegDesemprego, pffDtRescisao, pffCausaResc, pffCodMotivoSaida, pffAvisoIndenizado,
+                             pffDtAvisoPrevio) VALUES
+    (1001, 101, '001', 4800.00, '1', 101, '101', '1', '1', 1, '1', 1, '1', 0, '2020-02-03', '20', 0, NULL, NULL, NULL, 0,
+     NULL),
+    (1002, 102, '002', 2900.00, '3', 102, '102', '1', '1', 1, '1', 1, '1', 0, '2021-05-10', '20', 1, '2026-04-30', '02',
+     '02', 1, '2026-03-31'),
+    (1003, 201, '001', 4200.00, '1', 201, '201', '1', '1', 1, '1', 1, '1', 1, '2026-03-02', '10', 0, NULL, NULL, NULL, 0,
+     NULL),
+    (1004, 202, '002', 3100.00, '2', 202, '202', '1', '1', 1, '1', 1, '1', 0, '2023-08-14', '20', 0, NULL, NULL, NULL, 0,
+     NULL)
+ON CONFLICT DO NOTHING;
+
+-- Ana's dependants (S-2200 dependants, S-1210 IRRF deductions).
+INSERT INTO DEPENDENTE (depCodPessoa, depNroDepend, depNomeDepend, depDataNascDep, depTipoDepend, depCPFNumeroDigito,
+                        depESTpDepESocial, depESDepPrevid, depESIncapFisicaMental, depESPlanPrivSaude)
+SELECT v.* FROM (VALUES (1001, 1, 'Pedro Souza', DATE '2015-08-21', 3, '56789123482', '03', 'S', 0, 1)) AS v
+WHERE NOT EXISTS (SELECT 1 FROM DEPENDENTE WHERE depCodPessoa = 1001);
+
+-- Leaves: Diego off sick from 02/11/2026 to 20/11/2026 (S-2230); Carla's work accident on 10/10/2026
+-- with three days off (S-2210, S-2230).
+INSERT INTO HIST_AFASTAMENTO (hafCodPessoa, hafCodEmpresa, hafNroFilial, hafTipoAfastamento, hafDataInicioAfast,
+                              hafDataRetorno, hafESIntegraESocial, hafObservacao)
+SELECT v.* FROM (VALUES (1004, '01', 2, '10', DATE '2026-11-02', DATE '2026-11-21', 'S', 'Atestado medico'),
+                        (1003, '01', 2, '15', DATE '2026-10-10', DATE '2026-10-13', 'S', 'Acidente no setor')) AS v
+WHERE NOT EXISTS (SELECT 1 FROM HIST_AFASTAMENTO WHERE hafCodPessoa IN (1003, 1004));
+INSERT INTO HIST_ACIDTRAB_DOENCA_OCUP (hacCodPessoa, hacTipoAfastamento, hacDataInicioAfast, hacAcidDoenca, hacTipoCAT,
+                                       hacHoraAcidente, hacNroHorasTrab, hacESIniciativaCAT, hacESTpRegistrador,
+                                       hacESCodSitGeradora, hacCodLocalAcid, hacESDescLogradouro, hacESNrLogradouro,
+                                       hacCodMunicipio, hacEstadoAcid, hacLocalAtingido, hacAgCauAcid, hacRegPolicial,
+                                       hacDtObito)
+SELECT v.* FROM (VALUES (1003, '15', DATE '2026-10-10', 1, 1, '10:30', '03:30', 1, 1, '200004300', '1', 'Rua das Flores',
+                         '100', '4106902', 'PR', '753030000', '302010600', 0, NULL::DATE)) AS v
+WHERE NOT EXISTS (SELECT 1 FROM HIST_ACIDTRAB_DOENCA_OCUP WHERE hacCodPessoa = 1003);
+
+-- Occupational health: exams of company 01 and Carla's admission exam (S-2220).
+INSERT INTO EXAME_MEDICO (exmCodEmpresa, exmCodExameMedico, exmDenominacao, exmTipoExame, exmPeriodicidade, exmHabilitado)
+SELECT v.* FROM (VALUES ('01', 'CLIN', 'Exame clinico', 1, 12, 1), ('01', 'AUDI', 'Audiometria', 2, 12, 1)) AS v
+WHERE NOT EXISTS (SELECT 1 FROM EXAME_MEDICO WHERE exmCodEmpresa = '01');
+INSERT INTO EXAME_MEDICO_PESSOA (expCodEmpresa, expCodPessoa, expCodExameMedico, expDataExame, expDataVecto, expNroFilial,
+                                 expNroMatrExterno, expCodLotacao, expTipoExameOcup, expParecer, expESProcRealizado)
+SELECT v.* FROM (VALUES ('01', 1003, 'CLIN', DATE '2026-02-25', DATE '2027-02-25', 2, 201, 'ADM', 0, '1', '0295'),
+                        ('01', 1004, 'AUDI', DATE '2026-08-10', DATE '2027-08-10', 2, 202, 'PRD', 1, '1', '0281')) AS v
+WHERE NOT EXISTS (SELECT 1 FROM EXAME_MEDICO_PESSOA WHERE expCodPessoa IN (1003, 1004));
+INSERT INTO SAU_MEDICO (smdCodempresa, smdCodMedico, smdNomeMedico, smdNroCRM, smdUFCRM, smdCPFNumeroDigito)
+SELECT v.* FROM (VALUES ('01', 1, 'Dr. Paulo Medico', 12345, 'PR', '67891234500')) AS v
+WHERE NOT EXISTS (SELECT 1 FROM SAU_MEDICO WHERE smdCodempresa = '01');
+
+-- Risk noise in lotação PRD, position 002 (S-2240), from 01/01/2024.
+INSERT INTO SAU_CAD_RISCO (srsCodEmpresa, srsCodGrupoRisco, srsCodRisco, srsDenominacao, srsCodAgente, srsTipoAgente,
+                           srsHabilitado, srsIdRuido, srsTpAval, srsUnMed)
+SELECT v.* FROM (VALUES ('01', 1, 1, 'Ruido continuo', '01.01.001', 1, 'S', 1, 1, 14)) AS v
+WHERE NOT EXISTS (SELECT 1 FROM SAU_CAD_RISCO WHERE srsCodEmpresa = '01');
+INSERT INTO SAU_LOT_CARGO_RISCO (slrCodEmpresa, slrNroFilial, slrCodLotacao, slrCodCargo, slrCodGrupoRisco, slrCodRisco,
+                                 slrDataRegistro)
+SELECT v.* FROM (VALUES ('01', 2, 'PRD', '002', 1, 1, DATE '2024-01-01')) AS v
+WHERE NOT EXISTS (SELECT 1 FROM SAU_LOT_CARGO_RISCO WHERE slrCodEmpresa = '01');
+
+-- Payroll of company 01 read by S-1010, S-1200, S-1210 and S-2299: pay codes 101 salary, 201 INSS,
+-- 301 net pay; sheet 01.02 (monthly) of 2026/11 for Ana, Carla and Diego, sheet 03.02 (dismissal)
+-- of 2026/04 for Bruno; GPS 1 of the company (made only when no other file made it).
+INSERT INTO RUBRICA (rubCodEmpresa, rubCodigoRubrica, rubDenominacao, rubTipo, rubVinculacao, rubHabilitada, rubESNatRub,
+                     rubESINSS, rubESIRRF, rubESFGTS, rubESContrSind, rubESCompEvento)
+SELECT v.* FROM (VALUES ('01', 101, 'Salario base', 'P', 'Salario', '1', '1000', '11', 11, '11', '00', 1),
+                        ('01', 201, 'INSS', 'D', 'INSS', '1', '9201', '31', 0, '00', '00', 1),
+                        ('01', 301, 'Liquido', 'L', 'Liquido', '1', NULL, NULL, NULL, NULL, NULL, 0)) AS v
+WHERE NOT EXISTS (SELECT 1 FROM RUBRICA WHERE rubCodEmpresa = '01' AND rubCodigoRubrica IN (101, 201, 301));
+
+INSERT INTO TIPOFOLHA (tflCodEmpresa, tflCodFolha, tflDenominFolha, tflTipoFolha, tflHabilitado, tflFolhaConsolidadora,
+                       tflESTpFolhaESocial)
+SELECT v.* FROM (VALUES ('01', '0102', 'Folha mensal (eSocial)', 0, 1, 1, 1),
+                        ('01', '0302', 'Rescisao (eSocial)', 0, 1, 0, 1)) AS v
+WHERE NOT EXISTS (SELECT 1 FROM TIPOFOLHA WHERE tflCodFolha IN ('0102', '0302'));
+INSERT INTO PARAMCALC (pclCodEmpresa, pclCodFolha, pclDataCompetencia, pclDtInicVigencia, pclDtFimVigencia, pclCaracFolha,
+                       pclValidFolha, pclDataPagto)
+SELECT v.* FROM (VALUES ('01', '0102', 202611, DATE '2026-11-01', DATE '2026-11-30', 0, 0, DATE '2026-12-05'),
+                        ('01', '0302', 202604, DATE '2026-04-01', DATE '2026-04-30', 0, 0, DATE '2026-05-08')) AS v
+WHERE NOT EXISTS (SELECT 1 FROM PARAMCALC WHERE pclCodFolha IN ('0102', '0302'));
+
+INSERT INTO GPRS (grpCodEmpresa, grpCodGRPS, grpDenominacao, grpTipoRecolhimento, grpCodRecolhimento, grpCodFPAS,
+                  grpCodTerceiros, grpAliqSAT, grpAliqRATAjustada, grpAliqFAPOPP, grpCodPgGPS, grpNroFilial, grpHabilitado)
+SELECT '01', 1, 'GPS Empresa', 1, '115', '515', '0115', 2.00, 2.00, 1.0000, '2100', 1, 1
+WHERE NOT EXISTS (SELECT 1 FROM GPRS WHERE grpCodEmpresa = '01' AND grpCodGRPS = 1);
+
+INSERT INTO FICHAFINANC_HEADER (fihCodEmpresa, fihCodPessoa, fihDataCompet, fihTipoFolha, fihTipoFolhaSecund,
+                                fihDtInicVigencia, fihDtFimVigencia, fihCaracFolha, fihNroFilial, fihCodLotacao, fihCodGRPS,
+                                fihTipoPessoa, fihDataPagto, fihESCodCateg, fihNroRegistro, fihNroMatrExterno,
+                                fihNomeExtenso, fihESIndMV)
+SELECT v.* FROM (VALUES
+    ('01', 1001, 202611, '01', '0102', DATE '2026-11-01', DATE '2026-11-30', 0, 1, 'ADM', 1, '01', DATE '2026-12-05', '101',
+     101, 101, 'Ana Souza', 0),
+    ('01', 1003, 202611, '01', '0102', DATE '2026-11-01', DATE '2026-11-30', 0, 2, 'ADM', 1, '01', DATE '2026-12-05', '101',
+     201, 201, 'Carla Dias', 0),
+    ('01', 1004, 202611, '01', '0102', DATE '2026-11-01', DATE '2026-11-30', 0, 2, 'PRD', 1, '01', DATE '2026-12-05', '101',
+     202, 202, 'Diego Reis', 0),
+    ('01', 1002, 202604, '03', '0302', DATE '2026-04-01', DATE '2026-04-30', 0, 1, 'PRD', 1, '01', DATE '2026-05-08', '101',
+     102, 102, 'Bruno Lima', 0)) AS v
+WHERE NOT EXISTS (SELECT 1 FROM FICHAFINANC_HEADER WHERE fihCodPessoa IN (1001, 1002, 1003, 1004));
+INSERT INTO FICHAFINANC_DETALHE (finCodPessoa, finDataCompet, finCodigoRubrica, finTipoFolha, finTipoFolhaSecund,
+                                 finDtInicVigencia, finDtFimVigencia, finCaracFolha, finValorReferencia, finValorMonetario)
+SELECT h.fihCodPessoa, h.fihDataCompet, r.cod, h.fihTipoFolha, h.fihTipoFolhaSecund, h.fihDtInicVigencia,
+       h.fihDtFimVigencia, 0, r.ref, round(s.sal * r.fator, 2)
+FROM FICHAFINANC_HEADER h
+JOIN (VALUES (1001, 4800.00), (1002, 2900.00), (1003, 4200.00), (1004, 3100.00)) AS s(cod, sal) ON s.cod = h.fihCodPessoa
+CROSS JOIN (VALUES (101, 30, 1.0), (201, 0, 0.09), (301, 0, 0.91)) AS r(cod, ref, fator)
+WHERE h.fihCodPessoa IN (1001, 1002, 1003, 1004)
+  AND NOT EXISTS (SELECT 1 FROM FICHAFINANC_DETALHE WHERE finCodPessoa IN (1001, 1002, 1003, 1004));
+
+-- Bruno's dismissal as the rescission selection keeps it (S-2299): without cause (eSocial reason 02),
+-- indemnified notice.
+INSERT INTO SELECAO_RESCISAO (rscCodPessoa, rscCompetRescisao, rscIdSelecao, rscCausaRescisao, rscCausaRscFGTS,
+                              rscCausaRscCAGED, rscESCausaRscESocial, rscDataAdmissao, rscDataRescisao, rscDataPagamento,
+                              rscAvisoIndenizado, rscNroDiasAviso, rscComplementar, rscIdRecMesAnt)
+SELECT 1002, 202604, 'R202604', '02', 'I1', '31', '02', DATE '2021-05-10', DATE '2026-04-30', DATE '2026-05-08', 1, 33, 0, 0
+WHERE NOT EXISTS (SELECT 1 FROM SELECAO_RESCISAO WHERE rscCodPessoa = 1002);
+
+-- Batches of company 01 for the communication panel: an S-1000 batch processed with its receipt
+-- (status 9), an S-2200 batch sent and waiting for its return (2), a batch that failed (3).
+INSERT INTO ESO_PROT_CONT (CodProtControle, codProtLote, DataRecepcao, HoraRecepcao, DataConsulta, HoraConsulta, StatusLote,
+                           versaoAplicrec)
+SELECT v.* FROM (VALUES
+    ('HP01120261110093000' || '00000', '1.1.202611.0000000000000000101', DATE '2026-11-10', '09:31:05', DATE '2026-11-10',
+     '10:00:00', 9, '1.0.0'),
+    ('HP01220261201080000' || '00000', '1.2.202612.0000000000000000202', DATE '2026-12-01', '08:01:10', NULL::DATE, NULL, 2,
+     '1.0.0'),
+    ('HP01220261202140000' || '00000', NULL, NULL::DATE, NULL, DATE '2026-12-02', '14:00:00', 3, NULL)) AS v
+WHERE NOT EXISTS (SELECT 1 FROM ESO_PROT_CONT WHERE CodProtControle LIKE 'HP01%');
+INSERT INTO ESO_PROT_CONT_EVT (CodProtControle, codProtLote, Evento, IdEvento, nrRecibo)
+SELECT v.* FROM (VALUES
+    ('HP0112026111009300000000', '1.1.202611.0000000000000000101', 'S-1000', 'ID1112223330001812026111009300000001',
+     '1.1.0000000000000000101'),
+    ('HP0122026120108000000000', '1.2.202612.0000000000000000202', 'S-2200', 'ID1112223330001812026120108000000001', NULL),
+    ('HP0122026120214000000000', NULL, 'S-2200', 'ID1112223330001812026120214000000001', NULL)) AS v
+WHERE NOT EXISTS (SELECT 1 FROM ESO_PROT_CONT_EVT WHERE CodProtControle LIKE 'HP01%');
+INSERT INTO ESO_EVENTO_CONTROLE (IdEvento, TpInscr, NrInscr, DtEvento, HrEvento, NrSeql, Evento, GrupoEvento, IdChave, nroRecibo)
+SELECT v.* FROM (VALUES
+    ('ID', 1, '11222333', '10/11/2026', '09:30:00', 1, 'S-1000', 1, 'ID1112223330001812026111009300000001',
+     '1.1.0000000000000000101'),
+    ('ID', 1, '11222333', '01/12/2026', '08:00:00', 1, 'S-2200', 2, 'ID1112223330001812026120108000000001', NULL),
+    ('ID', 1, '11222333', '02/12/2026', '14:00:00', 1, 'S-2200', 2, 'ID1112223330001812026120214000000001', NULL)) AS v
+WHERE NOT EXISTS (SELECT 1 FROM ESO_EVENTO_CONTROLE WHERE NrInscr = '11222333');

@@ -1,0 +1,7 @@
+-- 009_DraneRio, eSocial seed that completes rows another part's file makes: the contract data of the
+-- workers of company 01 that etiquetas.sql seeds (PESSOA_FUNC 1001-1004), with the eSocial category
+-- (101 employee), the SEFIP category, the GPS and the kind of salary that the eSocial events read.
+-- Named so that db/start.sh loads it after every part's file (those rows exist by then) and before
+-- seed.sql; d009_esocial.sql holds the tables and the other rows.
+UPDATE PESSOA_FUNC SET pfuESCodCateg = '101', pfuCategTrab = '01', pfuCodGRPS = 1, pfuTipoSalario = '1'
+WHERE pfuCodPessoa IN (1001, 1002, 1003, 1004) AND pfuESCodCateg IS NULL;
