@@ -87,7 +87,8 @@ CREATE TABLE DCN_IMPORTACAO (
     CONSTRAINT PK_DCN_IMPORTACAO PRIMARY KEY (impFamiliaDados, impTabela)
 );
 
--- The dictionary: five current tables and one obsolete one. Volumes (tabOcorrencias x tabFatorIndividual x
+-- The dictionary: six current tables (LOTACAO importable from its text file LOTACAO.TXT: company 3,
+-- lotação 10, name 40 and in-use flag 1 characters a line) and one obsolete one. Volumes (tabOcorrencias x tabFatorIndividual x
 -- tabTamRegistro over the current tables): general registers 5x1x120 + 2x1x220 + 20x1x100 + 40x1x90 = 6640
 -- bytes; individual storage 1000x12x20 = 240000 bytes.
 INSERT INTO DCN_TABELA (tabNome, tabDescricao, tabObserv, tabClasse, tabOcorrencias, tabTamRegistro, tabNomeExterno,
@@ -98,6 +99,7 @@ INSERT INTO DCN_TABELA (tabNome, tabDescricao, tabObserv, tabClasse, tabOcorrenc
     ('SIS_USUARIO', 'Usuários do sistema', NULL, 5, 20, 100, NULL, 0, NULL, 1, 0, 0, 0, 0, 0, 0),
     ('DCN_RELATORIO', 'Lista de relatórios', NULL, 5, 40, 90, NULL, 0, NULL, 1, 0, 0, 0, 0, 0, 0),
     ('FICHAFINANC_HEADER', 'Ficha financeira (cabeçalho)', NULL, 3, 1000, 20, NULL, 0, NULL, 12, 0, 0, 7, 0, 0, 0),
+    ('LOTACAO', 'Lotações', NULL, 1, 0, 71, 'LOTACAO.TXT', 0, NULL, 1, 0, 1, 0, 3, 0, 0),
     ('TABELA_ANTIGA', 'Tabela obsoleta', NULL, 1, 10, 50, NULL, 1, NULL, 1, 0, 0, 0, 0, 0, 0);
 
 INSERT INTO DCN_CAMPO (cmpTabNome, cmpNroCampo, cmpNome, cmpDescricao, cmpTipo, cmpTamanho, cmpTamLayOut,
@@ -120,6 +122,10 @@ INSERT INTO DCN_CAMPO (cmpTabNome, cmpNroCampo, cmpNome, cmpDescricao, cmpTipo, 
     ('FICHAFINANC_HEADER', 1, 'ffhCodPessoa', 'Código da pessoa', 4, 4, 8, 0, NULL, NULL, 1, 1, NULL, 0),
     ('FICHAFINANC_HEADER', 2, 'ffhCompetencia', 'Competência', 4, 4, 6, 0, NULL, NULL, 1, 1, NULL, 0),
     ('FICHAFINANC_HEADER', 3, 'ffhValorLiquido', 'Valor líquido', 7, 8, 14, 0, NULL, NULL, 0, 0, NULL, 0),
+    ('LOTACAO', 1, 'lotCodEmpresa', 'Código da empresa', 10, 10, 3, 0, NULL, NULL, 1, 1, NULL, 0),
+    ('LOTACAO', 2, 'lotCodlotacao', 'Código da lotação', 10, 20, 10, 0, NULL, NULL, 1, 1, NULL, 0),
+    ('LOTACAO', 3, 'lotDenominacao', 'Denominação', 10, 60, 40, 0, NULL, NULL, 0, 1, NULL, 0),
+    ('LOTACAO', 4, 'lotHabilitado', 'Habilitada (0 = em uso)', 3, 2, 1, 0, NULL, NULL, 0, 0, NULL, 0),
     ('TABELA_ANTIGA', 1, 'antCodigo', 'Código', 3, 2, 0, 0, NULL, NULL, 1, 1, NULL, 0);
 
 INSERT INTO DCN_INDICE (idxTabNome, idxNome, idxUnico, idxPrimario, idxObserv, idxNomeSegmento) VALUES
@@ -129,6 +135,7 @@ INSERT INTO DCN_INDICE (idxTabNome, idxNome, idxUnico, idxPrimario, idxObserv, i
     ('SIS_USUARIO', 'UsuarioPK', 1, 1, NULL, NULL),
     ('DCN_RELATORIO', 'RelatorioPK', 1, 1, NULL, NULL),
     ('FICHAFINANC_HEADER', 'FichaFinPK', 1, 1, NULL, NULL),
+    ('LOTACAO', 'LotacaoPK', 1, 1, NULL, NULL),
     ('TABELA_ANTIGA', 'AntigaPK', 1, 1, NULL, NULL);
 
 INSERT INTO DCN_CMPINDICE (cixTabNome, cixIdxNome, cixPosicao, cixNomeCampo, cixOrdClassif) VALUES
@@ -140,6 +147,8 @@ INSERT INTO DCN_CMPINDICE (cixTabNome, cixIdxNome, cixPosicao, cixNomeCampo, cix
     ('DCN_RELATORIO', 'RelatorioPK', 1, 'relCodigo', 0),
     ('FICHAFINANC_HEADER', 'FichaFinPK', 1, 'ffhCodPessoa', 0),
     ('FICHAFINANC_HEADER', 'FichaFinPK', 2, 'ffhCompetencia', 0),
+    ('LOTACAO', 'LotacaoPK', 1, 'lotCodEmpresa', 0),
+    ('LOTACAO', 'LotacaoPK', 2, 'lotCodlotacao', 0),
     ('TABELA_ANTIGA', 'AntigaPK', 1, 'antCodigo', 0);
 
 -- ODBC type names per database kind (0 Access, 1 Oracle, 2 SQL Server, 3 PostgreSQL) and DAO type code.
@@ -156,7 +165,8 @@ INSERT INTO DCN_RELATORIO (relCodigo, relTipo, relDescricao) VALUES
     ('RDLAYT', 'G', 'Layout de importação');
 
 -- ---------------------------------------------------------------------------------------------
--- People read by the Exclusor (EXC_PessAcesso, EXC_Exclusao) and the rows it deletes. These tables are
+-- People read by the Exclusor (EXC_PessAcesso, EXC_Exclusao) and the rows it deletes (its test brings its
+-- own person, so that the other parts' lists of people stay as their seeds make them). These tables are
 -- shared with the other parts, so each is made when missing (with the columns the other parts' files give it)
 -- and given the columns 011 reads.
 -- ---------------------------------------------------------------------------------------------
@@ -214,19 +224,29 @@ ALTER TABLE SITUACAO_PESSOA ADD COLUMN IF NOT EXISTS sitCodSituacao VARCHAR,
 CREATE TABLE IF NOT EXISTS SITUACAO (cadCodDetAssunto VARCHAR);
 ALTER TABLE SITUACAO ADD COLUMN IF NOT EXISTS cadDenominacao VARCHAR;
 
--- One apprentice of company 01, branch 1 (matrícula 501, numbered across branches: key branch 0, as
--- PARAMETRO_INSTALACAO 14 = '1' says), for the Exclusor.
-INSERT INTO TIPO_PESSOA (tppCodTipoPessoa, tppDenominacao, tppTipoFisJur, tppPesFisCadastro, tppCodAgrupMatr, tppCodRetencao)
-    VALUES ('AP', 'Aprendiz', 1, 1, 'AP', NULL) ON CONFLICT DO NOTHING;
-INSERT INTO CES_CARGO (CodEmpresa, CodCargo, Denominacao) VALUES ('01', 'APR', 'Aprendiz administrativo') ON CONFLICT DO NOTHING;
-INSERT INTO SITUACAO (cadCodDetAssunto, cadDenominacao) VALUES ('01', 'Ativo') ON CONFLICT DO NOTHING;
-INSERT INTO MATRICULA_EXTERNA (mteCodPessoa, mteCodEmpresa, mteNroFilialChave, mteCodAgrupMatr, mteCandidato,
-                               mteNroMatrExterno, mteNomeExtenso, mteNroFilial, mteUltSituacao)
-    VALUES (9101, '01', 0, 'AP', 0, 501, 'JOAO DA SILVA APRENDIZ', 1, '01');
-INSERT INTO PESSOA_PESS (pesCodPessoa, pesNomeExtenso, pesMatrExterna, pesTipoPessoa)
-    VALUES (9101, 'JOAO DA SILVA APRENDIZ', 501, 'AP');
-INSERT INTO PESSOA_FISICA (pfiCodPessoa, pfiNomeMae, pfiNomePai, pfiDataNascim, pfiLocalNascim, pfiEstadoNascim)
-    VALUES (9101, 'MARIA DA SILVA', 'JOSE DA SILVA', '2006-04-10', 'Curitiba', 'PR');
-INSERT INTO PESSOA_FUNC (pfuCodPessoa, pfuDtInicioContrato, pfuCodLotacao) VALUES (9101, '2024-02-01', 'ADM');
-INSERT INTO PESSOA_FIS_FUNC (pffCodPessoa, pffCodCargo) VALUES (9101, 'APR');
-INSERT INTO SITUACAO_PESSOA (sitCodPessoa, sitDataInicio, sitCodSituacao, sitDataFim) VALUES (9101, '2024-02-01', '01', NULL);
+
+-- The audit trail that CRAudit80 writes (every job of 011 records its use), and the e-mail notice control
+-- that EXC_Exclusao posts to when module option 9/18 names the user to be told of deletions.
+CREATE TABLE IF NOT EXISTS SIS_TRILHA_AUDITORIA (
+    DataHora TIMESTAMP,
+    CodUsuario VARCHAR(20),
+    CodEmpresa VARCHAR(10),
+    NroModulo INTEGER,
+    NroEstacao INTEGER,
+    Estacao VARCHAR(60),
+    Descricao VARCHAR(255)
+);
+
+CREATE TABLE IF NOT EXISTS EML_CONTROLE_AVISO (
+    ecaTipoAviso INTEGER,
+    ecaDataAviso DATE,
+    ecaHoraAviso VARCHAR(8),
+    ecaCodUsuario VARCHAR(20),
+    ecaCodIsolam INTEGER,
+    ecaCodPessoa INTEGER,
+    ecaCodUsuarioNovo VARCHAR(20),
+    ecaTextoMens VARCHAR(255),
+    ecaSituacao INTEGER                     -- 0: open (not yet sent)
+);
+
+INSERT INTO SIS_OPCAO_MODULO (NroModulo, NroOpcao, Conteudo) VALUES (9, 18, 'SUPERVISOR');
