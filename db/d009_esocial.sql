@@ -7,11 +7,13 @@
 -- S-3000, periodic S-1200 ... S-1300, batches and protocols.
 -- Loaded by db/start.sh after schema.sql and before seed.sql. Columns and types come from the code's
 -- SQL (codes compared in quotes are VARCHAR, numbers INTEGER or NUMERIC, dates DATE, times 'hh:mm:ss'
--- text). Every table is made only when missing, with no key, and gets its columns when missing, so
--- the other parts' files may make the shared ones too (a column another file declares keeps its type).
--- Seed rows at the end: eSocial parameters of company 01 and its branches, and the eSocial data of
--- the workers of company 01 that etiquetas.sql seeds (1001-1004; their MATRICULA_EXTERNA, PESSOA_FUNC,
--- lotações and positions come from that file, which loads after this one).
+-- text). Every table is made only when missing and gets its columns when missing, so the other parts'
+-- files may make the shared ones too: a column another file declares keeps that file's type, and a
+-- shared table keeps the key that file gives it (none otherwise).
+-- Seed rows at the end: eSocial parameters of companies 01 and 02, and the eSocial data of the workers
+-- of company 01 that etiquetas.sql seeds (1001-1004; their MATRICULA_EXTERNA, PESSOA_FUNC, lotações
+-- and positions come from that file, which loads after this one; zz_d009_esocial.sql completes their
+-- contracts). Rows go in only when missing, so this file and the others never clash.
 
 SET client_min_messages = warning;  -- the tables other parts made already are no news
 
@@ -3144,7 +3146,7 @@ WHERE NOT EXISTS (SELECT 1 FROM SAU_LOT_CARGO_RISCO WHERE slrCodEmpresa = '01');
 
 -- Payroll of company 01 read by S-1010, S-1200, S-1210 and S-2299: pay codes 101 salary, 201 INSS,
 -- 301 net pay; sheet 01.02 (monthly) of 2026/11 for Ana, Carla and Diego, sheet 03.02 (dismissal)
--- of 2026/04 for Bruno; GPS 1 of the company (made only when no other file made it).
+-- of 2026/04 for Bruno (GPS 1 of the company: zz_d009_esocial.sql).
 INSERT INTO RUBRICA (rubCodEmpresa, rubCodigoRubrica, rubDenominacao, rubTipo, rubVinculacao, rubHabilitada, rubESNatRub,
                      rubESINSS, rubESIRRF, rubESFGTS, rubESContrSind, rubESCompEvento)
 SELECT v.* FROM (VALUES ('01', 101, 'Salario base', 'P', 'Salario', '1', '1000', '11', 11, '11', '00', 1),
@@ -3162,11 +3164,6 @@ INSERT INTO PARAMCALC (pclCodEmpresa, pclCodFolha, pclDataCompetencia, pclDtInic
 SELECT v.* FROM (VALUES ('01', '0102', 202611, DATE '2026-11-01', DATE '2026-11-30', 0, 0, DATE '2026-12-05'),
                         ('01', '0302', 202604, DATE '2026-04-01', DATE '2026-04-30', 0, 0, DATE '2026-05-08')) AS v
 WHERE NOT EXISTS (SELECT 1 FROM PARAMCALC WHERE pclCodFolha IN ('0102', '0302'));
-
-INSERT INTO GPRS (grpCodEmpresa, grpCodGRPS, grpDenominacao, grpTipoRecolhimento, grpCodRecolhimento, grpCodFPAS,
-                  grpCodTerceiros, grpAliqSAT, grpAliqRATAjustada, grpAliqFAPOPP, grpCodPgGPS, grpNroFilial, grpHabilitado)
-SELECT '01', 1, 'GPS Empresa', 1, '115', '515', '0115', 2.00, 2.00, 1.0000, '2100', 1, 1
-WHERE NOT EXISTS (SELECT 1 FROM GPRS WHERE grpCodEmpresa = '01' AND grpCodGRPS = 1);
 
 INSERT INTO FICHAFINANC_HEADER (fihCodEmpresa, fihCodPessoa, fihDataCompet, fihTipoFolha, fihTipoFolhaSecund,
                                 fihDtInicVigencia, fihDtFimVigencia, fihCaracFolha, fihNroFilial, fihCodLotacao, fihCodGRPS,
