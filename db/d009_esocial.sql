@@ -3222,3 +3222,15 @@ SELECT v.* FROM (VALUES
     ('ID', 1, '11222333', '01/12/2026', '08:00:00', 1, 'S-2200', 2, 'ID1112223330001812026120108000000001', NULL),
     ('ID', 1, '11222333', '02/12/2026', '14:00:00', 1, 'S-2200', 2, 'ID1112223330001812026120214000000001', NULL)) AS v
 WHERE NOT EXISTS (SELECT 1 FROM ESO_EVENTO_CONTROLE WHERE NrInscr = '11222333');
+
+-- Generation control of company 01 (Controle de Geração de Eventos): S-1000 generated on 10/11/2026
+-- (situation 1), S-1005 waiting to be generated (0), with the log row of the generation.
+INSERT INTO ESO_CONTRL_GER_EVENTOS (CodEmpresa, CodEvento, MesCompet, DtEvento, HrEvento, NrSeq, Situacao, DtExecucao,
+                                    HrExecucao, NrSeqExecucao, CodUsuario)
+SELECT v.* FROM (VALUES ('01', 'S-1000', 0, DATE '2026-11-10', '09:00:00', 1, 1, DATE '2026-11-10', '09:30:00', 1, 'SUPERVISOR'),
+                        ('01', 'S-1005', 0, DATE '2026-11-10', '09:00:00', 1, 0, NULL::DATE, NULL, 0, 'SUPERVISOR')) AS v
+WHERE NOT EXISTS (SELECT 1 FROM ESO_CONTRL_GER_EVENTOS WHERE CodEmpresa = '01');
+INSERT INTO ESO_CONTRL_GER_EVENTOS_LOG (CodEmpresa, CodEvento, MesCompet, DtEvento, HrEvento, NrSeq, Situacao, DtExecucao,
+                                        HrExecucao, NrSeqLog, CodUsuario)
+SELECT '01', 'S-1000', 0, DATE '2026-11-10', '09:00:00', 1, 1, DATE '2026-11-10', '09:30:00', 1, 'SUPERVISOR'
+WHERE NOT EXISTS (SELECT 1 FROM ESO_CONTRL_GER_EVENTOS_LOG WHERE CodEmpresa = '01');
