@@ -3234,3 +3234,25 @@ INSERT INTO ESO_CONTRL_GER_EVENTOS_LOG (CodEmpresa, CodEvento, MesCompet, DtEven
                                         HrExecucao, NrSeqLog, CodUsuario)
 SELECT '01', 'S-1000', 0, DATE '2026-11-10', '09:00:00', 1, 1, DATE '2026-11-10', '09:30:00', 1, 'SUPERVISOR'
 WHERE NOT EXISTS (SELECT 1 FROM ESO_CONTRL_GER_EVENTOS_LOG WHERE CodEmpresa = '01');
+
+-- Days of schedule H01 of company 01 (d009_operacao.sql's 'Comercial', S-1050): Monday to Friday
+-- 08:00-12:00 and 13:00-17:48 (times hhmm, as the event writes them), one-hour fixed break; weekend off.
+INSERT INTO RGL_HORARIO_DIA (CodEmpresa, CodHorario, DiaSemana, Descanso, HoraInicioTurno1, HoraFimTurno1,
+                             HoraInicioTurno2, HoraFimTurno2, HorasDia, ESdurJornada, ESdurInterv1, EStipoIntervalo1,
+                             EStpIntervFx1Ini, EStpIntervFx1Fim)
+SELECT '01', 'H01', d, CASE WHEN d IN (1, 7) THEN 1 ELSE 0 END,
+       CASE WHEN d IN (1, 7) THEN NULL ELSE '0800' END, CASE WHEN d IN (1, 7) THEN NULL ELSE '1200' END,
+       CASE WHEN d IN (1, 7) THEN NULL ELSE '1300' END, CASE WHEN d IN (1, 7) THEN NULL ELSE '1748' END,
+       CASE WHEN d IN (1, 7) THEN 0 ELSE 8.8 END, CASE WHEN d IN (1, 7) THEN 0 ELSE 528 END,
+       CASE WHEN d IN (1, 7) THEN 0 ELSE 60 END, CASE WHEN d IN (1, 7) THEN NULL ELSE 1 END,
+       CASE WHEN d IN (1, 7) THEN NULL ELSE '1200' END, CASE WHEN d IN (1, 7) THEN NULL ELSE '1300' END
+FROM generate_series(1, 7) AS d
+WHERE NOT EXISTS (SELECT 1 FROM RGL_HORARIO_DIA WHERE CodEmpresa = '01' AND CodHorario = 'H01');
+
+-- A preliminary registration (S-2190) of company 01, branch 1: Fernanda, to be admitted on 04/01/2027,
+-- not yet sent.
+INSERT INTO ESO_REG_PRELIMINAR (Codigo, CodEmpresa, NroFilial, NomeExtenso, NroCPF, DtNascimento, DtAdmissao, Admitido,
+                                Gerado, Desabilitado)
+SELECT COALESCE(MAX(Codigo), 0) + 1, '01', 1, 'Fernanda Alves', '78912345664', DATE '1999-03-15', DATE '2027-01-04', 0, 0, 0
+FROM ESO_REG_PRELIMINAR
+HAVING NOT EXISTS (SELECT 1 FROM ESO_REG_PRELIMINAR WHERE NroCPF = '78912345664');
