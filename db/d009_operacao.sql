@@ -943,10 +943,10 @@ INSERT INTO PESSOA_FUNC (pfuCodPessoa, pfuDtInicioContrato, pfuTipoSalario, pfuC
 INSERT INTO PESSOA_FIS_FUNC (pffCodPessoa, pffNroRegistro, pffCodCargo, pffCodHorario, pffValorSalario, pffRacaCor,
                              pffCAGEDTpAdmissao, pffCAGEDCausaResc, pffDtRescisao, pffFGTSDtOpcao, pffFGTSCausaResc,
                              pffCausaResc, pffAvisoIndenizado, pffDtAvisoPrevio, pffFGTSContaVinc, PFFESTpRegimeJor,
-                             pffCagedSegDesemprego) VALUES
-    (9001, '901', 'ANL', 'H01', 3500.00, '1', '20', NULL, NULL, '2015-03-02', NULL, NULL, 0, NULL, NULL, 1, 0),
-    (9002, '902', 'OPR', 'H01', 2800.00, '4', '20', '31', '2024-03-15', '2018-08-01', 'I1', '02', 1, '2024-03-15', NULL, 1, 1),
-    (9003, '903', 'OPR', 'H01', 1800.00, '2', '10', NULL, NULL, '2024-03-04', NULL, NULL, 0, NULL, NULL, 1, 0);
+                             pffCagedSegDesemprego, pffCodSindicato, pffPerAquisitivo) VALUES
+    (9001, '901', 'ANL', 'H01', 3500.00, '1', '20', NULL, NULL, '2015-03-02', NULL, NULL, 0, NULL, NULL, 1, 0, '001', '2024-03-02'),
+    (9002, '902', 'OPR', 'H01', 2800.00, '4', '20', '31', '2024-03-15', '2018-08-01', 'I1', '02', 1, '2024-03-15', NULL, 1, 1, '001', '2023-08-01'),
+    (9003, '903', 'OPR', 'H01', 1800.00, '2', '10', NULL, NULL, '2024-03-04', NULL, NULL, 0, NULL, NULL, 1, 0, '001', '2024-03-04');
 
 INSERT INTO MATRICULA_EXTERNA (mteCodPessoa, mteCodEmpresa, mteNroFilial, mteNroFilialChave, mteNroMatrExterno, mteCodAgrupMatr,
                                mteNomeExtenso, mteUltSituacao, mteCandidato) VALUES
@@ -957,8 +957,11 @@ INSERT INTO MATRICULA_EXTERNA (mteCodPessoa, mteCodEmpresa, mteNroFilial, mteNro
 -- The dismissal of Bruno (GRRF, HomologNet).
 INSERT INTO SELECAO_RESCISAO (rscCodPessoa, rscCompetRescisao, rscIdSelecao, rscCausaRescisao, rscCausaRscFGTS,
                               rscCausaRscCAGED, rscCausaRscHomologNet, rscCodigoSaque, rscAvisoIndenizado, rscNroDiasAviso,
-                              rscReposVaga, rscComplementar, rscIdRecMesAnt) VALUES
-    (9002, 202403, 'R202403', '02', 'I1', '31', 'SJ2', '01', 1, 30, 0, 0, 0);
+                              rscReposVaga, rscComplementar, rscIdRecMesAnt, rscDataAdmissao, rscDataRescisao,
+                              rscInicAvisoPrevio, rscFimAvisoPrevio, rscDataPagamento, rscTipoContrTRCT, rscTipoTrabUrbanoRural,
+                              rscContrTempoParcial, rscDispCumprAvPrevio, rscComprovNovoEmpr) VALUES
+    (9002, 202403, 'R202403', '02', 'I1', '31', 'SJ2', '01', 1, 30, 0, 0, 0, '2018-08-01', '2024-03-15',
+     '2024-03-15', '2024-04-13', '2024-03-25', 1, 1, 0, 0, 0);
 
 -- Payroll 01.01 of 2024/03 and its sheets.
 INSERT INTO TIPOFOLHA (tflCodEmpresa, tflCodFolha, tflDenominFolha, tflTipoFolha, tflHabilitado) VALUES
@@ -1045,3 +1048,27 @@ ON CONFLICT DO NOTHING;
 
 -- Module options: 6/8 SEFIP allocation by lotação; 6/26 HomologNet pay-code group 12.
 INSERT INTO SIS_OPCAO_MODULO (NroModulo, NroOpcao, Conteudo) VALUES (6, 8, '1'), (6, 26, '12') ON CONFLICT DO NOTHING;
+
+-- Bruno's rescission payroll 03.01 of 2024/03 (HomologNet lists only rescission payrolls).
+INSERT INTO TIPOFOLHA (tflCodEmpresa, tflCodFolha, tflDenominFolha, tflTipoFolha, tflHabilitado) VALUES
+    ('01', '0301', 'Rescisão', 2, 1);
+INSERT INTO PARAMCALC (pclCodEmpresa, pclCodFolha, pclDataCompetencia, pclDtInicVigencia, pclDtFimVigencia, pclCaracFolha,
+                       pclValidFolha, pclDataPagto, pclReserva) VALUES
+    ('01', '0301', 202403, '2024-03-15', '2024-03-15', 0, 0, '2024-03-25', '1');
+INSERT INTO FICHAFINANC_HEADER (fihCodEmpresa, fihCodPessoa, fihDataCompet, fihTipoFolha, fihTipoFolhaSecund, fihDtInicVigencia,
+                                fihDtFimVigencia, fihCaracFolha, fihNroFilial, fihCodLotacao, fihCodGrps, fihDataPagto,
+                                fihDepIRRF, fihDepSalFamilia) VALUES
+    ('01', 9002, 202403, '03', '0301', '2024-03-15', '2024-03-15', 0, 1, 'PRD', 1, '2024-03-25', 0, 0);
+
+-- The employees' union (HomologNet's header reads its CNPJ, union code and collective agreement date).
+CREATE TABLE IF NOT EXISTS SINDICATO (sinCodSindicato VARCHAR PRIMARY KEY, sinDenominacao VARCHAR, sinCGCCompleto VARCHAR,
+                                      sinCodigoSindical VARCHAR, sinDataDissidio DATE);
+INSERT INTO SINDICATO (sinCodSindicato, sinDenominacao, sinCGCCompleto, sinCodigoSindical, sinDataDissidio) VALUES
+    ('001', 'Sindicato dos Comerciários de Curitiba', '33444555000166', '000123456', '2024-05-01');
+
+-- Vacation periods already granted (HomologNet's vacation lines): none in the seed.
+CREATE TABLE IF NOT EXISTS HIST_FERIAS_AQS (hfaCodPessoa INTEGER, hfaInicPerAquisitivo DATE, hfaFimPerAquisitivo DATE,
+                                            hfaQtdeDiasDireito INTEGER, hfaQtdeFaltas INTEGER, hfaQtdeDiasPerdidos INTEGER,
+                                            hfaDiasSaldo NUMERIC, hfaDiasAntecipacao NUMERIC, hfaCodEmpresa VARCHAR,
+                                            hfaNroFilial INTEGER, hfaNroMatrExterno INTEGER, hfaNroRegistro VARCHAR,
+                                            PRIMARY KEY (hfaCodPessoa, hfaInicPerAquisitivo));

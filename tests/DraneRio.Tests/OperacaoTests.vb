@@ -1,5 +1,6 @@
 Imports System.IO
 Imports System.Reflection
+Imports System.Xml.Linq
 Imports DraneRio
 Imports Xunit
 
@@ -14,10 +15,14 @@ Public Class OperacaoTests
 
     Private Shared ReadOnly Pasta As String = Path.Combine(Path.GetTempPath(), "d009_operacao")
 
-    ' The save dialog the generation opens gets pNome (in Pasta, made anew) as the file name.
-    Private Shared Sub Salva(ByVal d As Sessao, ByVal pDialogo As VBLibrary.VB6CommonDialog, ByVal pNome As String)
+    Private Shared Sub NovaPasta()
         If Directory.Exists(Pasta) Then Directory.Delete(Pasta, True)
         Directory.CreateDirectory(Pasta)
+    End Sub
+
+    ' The save dialog the generation opens gets pNome (in Pasta, made anew) as the file name.
+    Private Shared Sub Salva(ByVal d As Sessao, ByVal pDialogo As VBLibrary.VB6CommonDialog, ByVal pNome As String)
+        NovaPasta()
         d.Dialogo = Sub(f)
                         If pDialogo.SaveFileDialog Is Nothing Then Return
                         Dim bf As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
@@ -216,7 +221,7 @@ Public Class OperacaoTests
     End Sub
 
     <Fact>
-    Public Sub HomologNet_SemCompetenciaESemFolhaDeRescisaoRecusa()
+    Public Sub HomologNet_SemCompetenciaESemFolhaRecusa_GeraOXmlDeBrunoNaPastaEscolhida()
         Using d As New Sessao("SUPERVISOR", "super123")
             Dim mdi As MDIObteLorial = d.Mdi()
             Sessao.Menu(mdi, "mnuRescOpc", 2)
@@ -224,12 +229,37 @@ Public Class OperacaoTests
             d.Mensagens.Clear()
             f.cmdGeraGrrf.PerformClick()
             Competencia(f.txeCompet, "202403")
-            ' only rescission payrolls are listed: March has none
+            ' only rescission payrolls are listed: Bruno's
             f.cmdBuscaFolhas.PerformClick()
-            Assert.Equal("", f.grCot.get_TextMatrix(1, 0))
             f.cmdGeraGrrf.PerformClick()
             Assert.Equal({"Competência não informada.", "Nenhum item selecionado."}, d.Mensagens)
             Assert.Equal(1, f.SSTab1.Tab)
+
+            Marca(f.grCot, 1, 2)
+            f.lstEmpresa.Selected(0) = True
+            f.SSTab1.Tab = 10
+            MarcaTodos(f.lstColab)
+            NovaPasta()
+            ' the folder window: the user goes to the folder and closes it
+            d.Dialogo = Sub(w)
+                            Dim sel As f77SelDiretorio = TryCast(w, f77SelDiretorio)
+                            If sel Is Nothing Then Return
+                            sel.Dir1.Path = Pasta
+                            sel.Close()
+                        End Sub
+            f.cmdGeraGrrf.PerformClick()
+            Assert.DoesNotContain(d.Mensagens, Function(m) m.StartsWith("Erro"))
+            ' one file for the grouping key (company, branch 1), Bruno's contract in it
+            Dim xml As String = Assert.Single(Directory.GetFiles(Pasta, "E_*.xml"))
+            Assert.StartsWith("E_001_F0001_", Path.GetFileName(xml))
+            Dim doc As XDocument = XDocument.Load(xml)
+            Dim ns As XNamespace = doc.Root.Name.Namespace
+            Assert.Equal("11222333000181", doc.Root.Element(ns + "NRCnpjCei").Value)
+            Dim emp As XElement = Assert.Single(doc.Root.Elements(ns + "Empregado"))
+            Assert.Equal({"10987654321", "11144477735", "Bruno Lima Costa"},
+                         {emp.Element(ns + "NRPisPasep").Value, emp.Element(ns + "NRCpf").Value, emp.Element(ns + "NOEmpregado").Value})
+            Dim contr As XElement = emp.Descendants(ns + "Contrato").Single()
+            Assert.Equal({"SJ2", "33444555000166"}, {contr.Element(ns + "TPCausaAfastamento").Value, contr.Element(ns + "NRCnpjEslCees").Value})
         End Using
     End Sub
 
