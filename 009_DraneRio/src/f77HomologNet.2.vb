@@ -37,9 +37,10 @@ Partial Friend Class f77HomologNet
     Dim datai As String
     ''' <summary>
     ''' fConsistPrinc declares its own local dd, which hides this field inside that function.
+    ''' dd and mm hold the two-digit text the AAAAMMDD dates are built from (as Short they lost the zero).
     ''' </summary>
-    Dim dd As Short
-    Dim mm As Short
+    Dim dd As String
+    Dim mm As String
     Dim IdInicio As Short
 
     ''' <summary>

@@ -78,7 +78,7 @@ Partial Friend Class f77HomologNet
                         dd = VBLibrary.VB6Methods.Format6(Day(dsetgro!pfiDataNascim.Value), "0#", 0, 0)
                         mm = VBLibrary.VB6Methods.Format6(Month(dsetgro!pfiDataNascim.Value), "0#", 0, 0)
                         aa = Year(dsetgro!pfiDataNascim.Value)
-                        .Informacao = CInt(aa) & CInt(mm) & CInt(dd)
+                        .Informacao = CInt(aa) & mm & dd
 
                         If GravaRegDetalhe() = False Then
                             Exit Function
@@ -230,7 +230,7 @@ Partial Friend Class f77HomologNet
                         mm = VBLibrary.VB6Methods.Format6(Month(dsetgro!pfuDtInicioContrato.Value), "0#", 0, 0)
                         aa = Year(dsetgro!pfuDtInicioContrato.Value)
 
-                        .Informacao = CInt(aa) & CInt(mm) & CInt(dd)
+                        .Informacao = CInt(aa) & mm & dd
 
                         If GravaRegDetalhe() = False Then
                             Exit Function
@@ -253,7 +253,7 @@ Partial Friend Class f77HomologNet
                                 dd = VBLibrary.VB6Methods.Format6(Day(dsetgro!pffDtAvisoPrevio.Value), "0#", 0, 0)
                                 mm = VBLibrary.VB6Methods.Format6(Month(dsetgro!pffDtAvisoPrevio.Value), "0#", 0, 0)
                                 aa = Year(dsetgro!pffDtAvisoPrevio.Value)
-                                .Informacao = CInt(aa) & CInt(mm) & CInt(dd)
+                                .Informacao = CInt(aa) & mm & dd
                                 If GravaRegDetalhe() = False Then
                                     Exit Function
                                 End If
@@ -263,7 +263,7 @@ Partial Friend Class f77HomologNet
                         dd = VBLibrary.VB6Methods.Format6(Day(dsetgro!pffDtRescisao.Value), "0#", 0, 0)
                         mm = VBLibrary.VB6Methods.Format6(Month(dsetgro!pffDtRescisao.Value), "0#", 0, 0)
                         aa = Year(dsetgro!pffDtRescisao.Value)
-                        .Informacao = CInt(aa) & CInt(mm) & CInt(dd)
+                        .Informacao = CInt(aa) & mm & dd
 
                         If GravaRegDetalhe() = False Then
                             Exit Function
@@ -432,7 +432,7 @@ Partial Friend Class f77HomologNet
                                 dd = VBLibrary.VB6Methods.Format6(Day(dataterm), "0#", 0, 0)
                                 mm = VBLibrary.VB6Methods.Format6(Month(dataterm), "0#", 0, 0)
                                 aa = Year(dataterm)
-                                .Informacao = CInt(aa) & CInt(mm) & CInt(dd)
+                                .Informacao = CInt(aa) & mm & dd
                                 If GravaRegDetalhe() = False Then
                                     Exit Function
                                 End If
@@ -467,7 +467,7 @@ Partial Friend Class f77HomologNet
                         mm = VBLibrary.VB6Methods.Format6(Month(dsetgro!rscDataPagamento.Value), "0#", 0, 0)
                         aa = Year(dsetgro!rscDataPagamento.Value)
 
-                        .Informacao = CInt(aa) & CInt(mm) & CInt(dd)
+                        .Informacao = CInt(aa) & mm & dd
 
                         If GravaRegDetalhe() = False Then
                             Exit Function

@@ -259,7 +259,10 @@ Public Class OperacaoTests
             Assert.Equal({"10987654321", "11144477735", "Bruno Lima Costa"},
                          {emp.Element(ns + "NRPisPasep").Value, emp.Element(ns + "NRCpf").Value, emp.Element(ns + "NOEmpregado").Value})
             Dim contr As XElement = emp.Descendants(ns + "Contrato").Single()
-            Assert.Equal({"SJ2", "33444555000166"}, {contr.Element(ns + "TPCausaAfastamento").Value, contr.Element(ns + "NRCnpjEslCees").Value})
+            Assert.Equal({"SJ2", "33444555000166", "20180801", "20240315"},
+                         {contr.Element(ns + "TPCausaAfastamento").Value, contr.Element(ns + "NRCnpjEslCees").Value,
+                          contr.Element(ns + "DTAdmissao").Value, contr.Element(ns + "DTAfastamento").Value})
+            Assert.Equal("20230801", contr.Descendants(ns + "DTInicio").First().Value)
         End Using
     End Sub
 
