@@ -39,6 +39,11 @@ Namespace VBLibrary
                     Me.Owner = DirectCast(owner, Form)
                 End If
                 MyBase.Show()
+                If mCloseAfterLoad Then
+                    mCloseAfterLoad = False
+                    Me.Close()
+                    Return
+                End If
                 Me.BringToFront()
                 RunWhileFormsLoaded(Me)
             End If

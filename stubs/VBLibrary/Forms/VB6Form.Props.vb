@@ -115,6 +115,7 @@ Namespace VBLibrary
             Const WM_SYSCOMMAND As Integer = &H112
             Const SC_MOVE As Integer = &HF010
             If Not mMoveable AndAlso m.Msg = WM_SYSCOMMAND AndAlso (m.WParam.ToInt32() And &HFFF0) = SC_MOVE Then Return
+            If m.Msg = &H10 AndAlso mInLoad AndAlso Not Me.Modal Then mCloseAfterLoad = True : Return ' WM_CLOSE in Load
             MyBase.WndProc(m)
         End Sub
 

@@ -66,12 +66,20 @@ Namespace VBLibrary
             WireControlArrays()
             If Not LoadedForms.Contains(Me) Then LoadedForms.Add(Me)
             LoadDepth += 1
+            mInLoad = True
             Try
                 MyBase.OnLoad(e)
             Finally
                 LoadDepth -= 1
+                mInLoad = False
             End Try
         End Sub
+
+        ' A form that unloads itself in its Load (Unload Me / Me.Close) while Show makes its window: Mono
+        ' can't close a form half made (its MDI manager then fails and the application exits), so the
+        ' close waits until Show has made it.
+        Private mInLoad As Boolean
+        Private mCloseAfterLoad As Boolean
 
         ' How many Load events are running now (a Show inside Form_Load is not the program's top level).
         Private Shared LoadDepth As Integer
