@@ -527,11 +527,6 @@ TrataErro:
         CR_f77GetIDEstacao = 0
     End Function
 
-    ''' <summary>What CR_f76MontaNomeExterno is asked for (pOpcao): 0, the report file's full name.</summary>
-    Public Enum ReportFileNameConstants
-        ReportFileName = 0
-    End Enum
-
     ''' <summary>Full path of a report file in the system folder; pComExtensao False adds ".rpt".</summary>
     Public Function CR_f76MontaNomeExterno(ByVal pNome As String, ByVal pComExtensao As Boolean, ByVal pOpcao As Short) As String
         If Not pComExtensao Then pNome = pNome & ".rpt"
