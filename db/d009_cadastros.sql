@@ -561,6 +561,18 @@ ALTER TABLE ESO_CAD_TRABALHADOR_DEP ADD COLUMN IF NOT EXISTS chvIdentificacao VA
     ADD COLUMN IF NOT EXISTS tpDep VARCHAR;
 
 
+-- Event ids handed out by CR_f77GetIdEvento (the S-2190 send, as every eSocial event).
+CREATE TABLE IF NOT EXISTS ESO_EVENTO_CONTROLE (IdEvento VARCHAR);
+ALTER TABLE ESO_EVENTO_CONTROLE ADD COLUMN IF NOT EXISTS TpInscr INTEGER,
+    ADD COLUMN IF NOT EXISTS NrInscr VARCHAR,
+    ADD COLUMN IF NOT EXISTS DtEvento VARCHAR,
+    ADD COLUMN IF NOT EXISTS HrEvento VARCHAR,
+    ADD COLUMN IF NOT EXISTS NrSeql INTEGER,
+    ADD COLUMN IF NOT EXISTS Evento VARCHAR,
+    ADD COLUMN IF NOT EXISTS GrupoEvento INTEGER,
+    ADD COLUMN IF NOT EXISTS IdChave VARCHAR,
+    ADD COLUMN IF NOT EXISTS nroRecibo VARCHAR;
+
 -- ---------------------------------------------------------------------------------------------
 -- GFIP code history (f76HistoricoCodGfip, o76HistoricoCodGfip) and the GPS print's report list
 -- ---------------------------------------------------------------------------------------------
