@@ -68,8 +68,6 @@ Friend Module CR77Lib
     Public I_ProcGeracaoAtivo As Short
     'Data devolvida pelo calendário da barra de ferramentas
     Public I_dArgRet As String = ""
-    'Endereço achado pelo CEP (CR_f77BuscaLogradouro)
-    Public I_LogrCep As TD_LogrCep
 
     'Retornos e modos de gravação das classes de dados
     Public Const CR_RET_OK As Short = 0
@@ -847,40 +845,6 @@ TrataErro:
     End Sub
 
     ''' <summary>
-    ''' Address of a postal code among the addresses already registered (PESSOA_PESS): street
-    ''' type, street, district, city, state and IBGE town code go into pLogrCep. Without a postal
-    ''' code the street name pRua is looked for. False when nothing is found.
-    ''' </summary>
-    Public Function CR_f77BuscaLogradouro(ByVal pRua As String, ByVal pCep As String, ByRef pLogrCep As TD_LogrCep) As Boolean
-        On Error GoTo TrataErro
-        Dim oRs As ADODB.Recordset
-        Const sCampos As String = "SELECT PESESEndTpLogradouro, pesEndRua, pesEndBairro, pesEndCidade, pesEndEstado, PESESEndCodMunicipio FROM PESSOA_PESS"
-
-        CR_f77BuscaLogradouro = False
-        pCep = Trim(pCep & "")
-        If pCep <> "" Then
-            oRs = fConsulta(sCampos & " WHERE pesEndCEP = ? AND pesEndRua IS NOT NULL ORDER BY PESESEndCodMunicipio DESC", pCep)
-        ElseIf Trim(pRua & "") <> "" Then
-            oRs = fConsulta(sCampos & " WHERE UPPER(pesEndRua) = ? AND pesEndCEP IS NOT NULL ORDER BY PESESEndCodMunicipio DESC", UCase(Trim(pRua)))
-        Else
-            Exit Function
-        End If
-        If Not oRs.EOF Then
-            pLogrCep.TpLogr = Trim("" & oRs.Fields("PESESEndTpLogradouro").Value)
-            pLogrCep.NoLogr = Trim("" & oRs.Fields("pesEndRua").Value)
-            pLogrCep.Bairro = Trim("" & oRs.Fields("pesEndBairro").Value)
-            pLogrCep.Cidade = Trim("" & oRs.Fields("pesEndCidade").Value)
-            pLogrCep.UnidFed = Trim("" & oRs.Fields("pesEndEstado").Value)
-            pLogrCep.CodMun = Trim("" & oRs.Fields("PESESEndCodMunicipio").Value)
-            CR_f77BuscaLogradouro = True
-        End If
-        oRs.Close()
-        Exit Function
-TrataErro:
-        CR_f77BuscaLogradouro = False
-    End Function
-
-    ''' <summary>
     ''' Function (elcCodFuncao) registered for lotação pCodLotacao and cargo pCodCargo of company
     ''' pCodEmpresa (lotação of pCodEmpLot) in ESO_ATIV_LOTACAO_CARGO, the latest first; for one
     ''' person when pCodPessoa is not 0. pCodFuncao gets the code (0 = none), pFuncao its text.
@@ -948,22 +912,9 @@ TrataErro:
         CR_GetSqlRelRestricao = ""
     End Function
 
-    ''' <summary>Version of the database and its last update service: "770 (SP754)".</summary>
+    ''' <summary>Version of the database ("7.7.10(SP03) - dd/mm/yyyy"), as the module object reads it.</summary>
     Public Function CR_f76GetDBVersao() As String
-        On Error GoTo TrataErro
-        Dim oRs As ADODB.Recordset
-        Dim sVersao As String = ""
-
-        CR_f76GetDBVersao = ""
-        oRs = fConsulta("SELECT MAX(dbvVersao) AS V FROM DB_VERSAO")
-        If Not oRs.EOF Then sVersao = Trim("" & oRs.Fields("V").Value)
-        oRs.Close()
-        oRs = fConsulta("SELECT MAX(NroServico) AS S FROM SIS_CONTROLE_SERVICO WHERE Versao = ?", sVersao)
-        CR_f76GetDBVersao = sVersao & " (SP" & If(oRs.EOF, "0", Val("" & oRs.Fields("S").Value)) & ")"
-        oRs.Close()
-        Exit Function
-TrataErro:
-        CR_f76GetDBVersao = ""
+        CR_f76GetDBVersao = oModObj.CR_f76GetDBVersao()
     End Function
 
     '--------------------------------------------------------------------------------------------
@@ -978,7 +929,7 @@ TrataErro:
     Public Function CR_f77CarregaCustomizacoes() As Short
         On Error GoTo TrataErro
         Dim sSecao As String = "Customizacoes\Modulo" & HSIS.NroModulo
-        Dim sChave As String
+        Dim vChaves As New List(Of String)
         Dim i As Short
 
         CR_f77CarregaCustomizacoes = 0
@@ -987,19 +938,20 @@ TrataErro:
             .CR_PermanentKey = "SOFTWARE"
             .CR_SubKey = "Mitadex\" & HSIS.VERSAO
             If Not .CR_ListaChaves(sSecao) Then Exit Function
-            sChave = .CR_GetChave(0)
-            Do While sChave <> ""
-                With CR77LibView.FMDI.mnuCustomOpc(i)
-                    .Caption = oRegistry.CR_LeValor(sSecao & "\" & sChave, "Titulo")
-                    If .Caption = "" Then .Caption = sChave
-                    .Tag = sChave
-                    .Visible = True
-                End With
-                i = i + 1
-                sChave = .CR_GetChave(i)
+            Do While .CR_GetChave(vChaves.Count) <> ""
+                vChaves.Add(.CR_GetChave(vChaves.Count))
             Loop
         End With
-        CR_f77CarregaCustomizacoes = i
+        vChaves.Sort(StringComparer.OrdinalIgnoreCase)
+        For i = 0 To vChaves.Count - 1
+            With CR77LibView.FMDI.mnuCustomOpc(i)
+                .Caption = oRegistry.CR_LeValor(sSecao & "\" & vChaves(i), "Titulo")
+                If .Caption = "" Then .Caption = vChaves(i)
+                .Tag = vChaves(i)
+                .Visible = True
+            End With
+        Next
+        CR_f77CarregaCustomizacoes = vChaves.Count
         Exit Function
 TrataErro:
         Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Customizações", 0)

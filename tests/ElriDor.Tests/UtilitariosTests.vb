@@ -1,17 +1,9 @@
 Imports System.IO
-Imports Microsoft.Win32
 Imports System.Reflection
 Imports ElriDor
 Imports Xunit
 
 Public Class UtilitariosTests
-
-    ''' <summary>Types pCaminho into the file dialog shown in pForm and presses its Open/Save button.</summary>
-    Private Shared Sub EscolheArquivo(pDialogo As FileDialog, pCaminho As String)
-        Dim bf As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
-        DirectCast(GetType(FileDialog).GetField("fileNameComboBox", bf).GetValue(pDialogo), Control).Text = pCaminho
-        DirectCast(GetType(FileDialog).GetField("openSaveButton", bf).GetValue(pDialogo), Button).PerformClick()
-    End Sub
 
     <Fact>
     Public Sub GeracaoDoEsquema_EscreveOScriptDoDicionario()
@@ -26,9 +18,9 @@ Public Class UtilitariosTests
             Dim oEsq As DIC_EsquemaBD = Nothing
             s.Acoes("DialogForm") = Sub(f)
                                         If f.Text = "Abre BD MS Access" Then
-                                            EscolheArquivo(oEsq.CMDialog1.OpenFileDialog, Path.Combine(sDir, "HumDBIni77.mdb"))
+                                            Sessao.EscolheArquivo(oEsq.CMDialog1.OpenFileDialog, Path.Combine(sDir, "HumDBIni77.mdb"))
                                         Else
-                                            EscolheArquivo(oEsq.CMDialog1.SaveFileDialog, Path.Combine(sDir, "esquema.sql"))
+                                            Sessao.EscolheArquivo(oEsq.CMDialog1.SaveFileDialog, Path.Combine(sDir, "esquema.sql"))
                                         End If
                                     End Sub
             s.Entra()
@@ -37,7 +29,7 @@ Public Class UtilitariosTests
             oEsq.cmdConectaBDConv.PerformClick()
             Assert.Equal("Conectado: suite (POSTGRESQL)", oEsq.lblConvStatus.Caption)
             oEsq.cmdBuscaBDEstrutura.PerformClick()
-            Assert.Equal({"DCN_RELATORIO", "EMPRESA", "FICHAFINANC_HEADER", "FILIAL", "SIS_USUARIO"}, oEsq.List1.Items.Cast(Of Object).Select(Function(x) x.ToString()))
+            Assert.Equal({"DCN_RELATORIO", "EMPRESA", "FICHAFINANC_HEADER", "FILIAL", "LOTACAO", "SIS_USUARIO"}, oEsq.List1.Items.Cast(Of Object).Select(Function(x) x.ToString()))
             For i As Integer = 0 To oEsq.List1.ListCount - 1
                 oEsq.List1.set_Selected(i, oEsq.List1.get_List(i) = "EMPRESA" Or oEsq.List1.get_List(i) = "FILIAL")
             Next
@@ -75,68 +67,79 @@ Public Class UtilitariosTests
         End Try
     End Sub
 
+    Private Shared Sub ApagaAprendiz()
+        For Each sComando As String In {"DELETE FROM MATRICULA_EXTERNA WHERE mteCodPessoa = 9101", "DELETE FROM PESSOA_PESS WHERE pesCodPessoa = 9101",
+                "DELETE FROM PESSOA_FISICA WHERE pfiCodPessoa = 9101", "DELETE FROM PESSOA_FUNC WHERE pfuCodPessoa = 9101",
+                "DELETE FROM PESSOA_FIS_FUNC WHERE pffCodPessoa = 9101", "DELETE FROM SITUACAO_PESSOA WHERE sitCodPessoa = 9101",
+                "DELETE FROM TIPO_PESSOA WHERE tppCodTipoPessoa = 'AP'", "DELETE FROM EML_CONTROLE_AVISO WHERE ecaCodPessoa = 9101"}
+            Sessao.Executa(sComando)
+        Next
+    End Sub
+
     <Fact>
     Public Sub Exclusor_ApagaAsLinhasDaPessoaEscolhida()
         Dim sContagem As String = "SELECT (SELECT COUNT(*) FROM MATRICULA_EXTERNA WHERE mteCodPessoa = 9101) + (SELECT COUNT(*) FROM PESSOA_PESS WHERE pesCodPessoa = 9101)" &
             " + (SELECT COUNT(*) FROM PESSOA_FISICA WHERE pfiCodPessoa = 9101) + (SELECT COUNT(*) FROM PESSOA_FUNC WHERE pfuCodPessoa = 9101)" &
             " + (SELECT COUNT(*) FROM PESSOA_FIS_FUNC WHERE pffCodPessoa = 9101) + (SELECT COUNT(*) FROM SITUACAO_PESSOA WHERE sitCodPessoa = 9101)"
-        If CLng(Sessao.Valor(sContagem)) = 0 Then
-            ' an earlier run deleted the seeded apprentice (db/elridor.sql): the same rows again
-            For Each sComando As String In {
-                    "INSERT INTO MATRICULA_EXTERNA (mteCodPessoa, mteCodEmpresa, mteNroFilialChave, mteCodAgrupMatr, mteCandidato, mteNroMatrExterno, mteNomeExtenso, mteNroFilial, mteUltSituacao) VALUES (9101, '01', 0, 'AP', 0, 501, 'JOAO DA SILVA APRENDIZ', 1, '01')",
-                    "INSERT INTO PESSOA_PESS (pesCodPessoa, pesNomeExtenso, pesMatrExterna, pesTipoPessoa) VALUES (9101, 'JOAO DA SILVA APRENDIZ', 501, 'AP')",
-                    "INSERT INTO PESSOA_FISICA (pfiCodPessoa, pfiNomeMae, pfiNomePai, pfiDataNascim, pfiLocalNascim, pfiEstadoNascim) VALUES (9101, 'MARIA DA SILVA', 'JOSE DA SILVA', '2006-04-10', 'Curitiba', 'PR')",
-                    "INSERT INTO PESSOA_FUNC (pfuCodPessoa, pfuDtInicioContrato, pfuCodLotacao) VALUES (9101, '2024-02-01', 'ADM')",
-                    "INSERT INTO PESSOA_FIS_FUNC (pffCodPessoa, pffCodCargo) VALUES (9101, 'APR')",
-                    "INSERT INTO SITUACAO_PESSOA (sitCodPessoa, sitDataInicio, sitCodSituacao, sitDataFim) VALUES (9101, '2024-02-01', '01', NULL)"}
-                Sessao.Executa(sComando)
-            Next
-        End If
-        Assert.Equal(6L, CLng(Sessao.Valor(sContagem)))
-        Using s As New Sessao()
-            Dim sNome As String = ""
-            s.Acoes("EXC_SelEmpresa") = Sub(f)
-                                            Dim oSel As EXC_SelEmpresa = DirectCast(f, EXC_SelEmpresa)
-                                            oSel.CREMP1.CR_CodEmpresa = "01"
-                                            oSel.cmdOK.PerformClick()
-                                        End Sub
-            s.Acoes("EXC_Exclusao") = Sub(f)
-                                          Dim oExc As EXC_Exclusao = DirectCast(f, EXC_Exclusao)
-                                          sNome = oExc.lblNome.Caption
-                                          Sessao.Botao(oExc.CRTBAR1, "EXCLUI")
-                                          Sessao.Botao(oExc.CRTBAR1, "SAI")
-                                      End Sub
-            s.Entra()
-            s.MDI.mnuToolOpc_006.PerformClick()
-            Assert.Equal("01", Exclusor.I_sCodEmp)
-            Dim oPes As EXC_PessAcesso = Global.ElriDor.My.MyProject.Forms.EXC_PessAcesso
-            oPes.cbTpPess.ListIndex = Enumerable.Range(0, oPes.cbTpPess.ListCount).First(Function(i) oPes.cbTpPess.get_List(i).StartsWith("AP-"))
-            Dim oNo As VBLibrary.VB6Node = oPes.LWMatr.Nodes.Item("P501")
-            Assert.Equal("501 - JOAO DA SILVA APRENDIZ", oNo.Text)
-            GetType(TreeView).GetMethod("OnAfterSelect", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(oPes.LWMatr, {New TreeViewEventArgs(DirectCast(oPes.LWMatr, TreeView).Nodes.Find("P501", True).Single(), TreeViewAction.ByKeyboard)})
+        ' an apprentice of company 01, branch 1, matrícula 501 (numbered across branches: key branch 0,
+        ' as PARAMETRO_INSTALACAO 14 = '1' says)
+        ApagaAprendiz()
+        For Each sComando As String In {
+                "INSERT INTO TIPO_PESSOA (tppCodTipoPessoa, tppDenominacao, tppTipoFisJur, tppPesFisCadastro, tppCodAgrupMatr) VALUES ('AP', 'Aprendiz', 1, 1, 'AP')",
+                "INSERT INTO MATRICULA_EXTERNA (mteCodPessoa, mteCodEmpresa, mteNroFilialChave, mteCodAgrupMatr, mteCandidato, mteNroMatrExterno, mteNomeExtenso, mteNroFilial, mteUltSituacao) VALUES (9101, '01', 0, 'AP', 0, 501, 'JOAO DA SILVA APRENDIZ', 1, '01')",
+                "INSERT INTO PESSOA_PESS (pesCodPessoa, pesNomeExtenso, pesMatrExterna, pesTipoPessoa) VALUES (9101, 'JOAO DA SILVA APRENDIZ', 501, 'AP')",
+                "INSERT INTO PESSOA_FISICA (pfiCodPessoa, pfiNomeMae, pfiNomePai, pfiDataNascim, pfiLocalNascim, pfiEstadoNascim) VALUES (9101, 'MARIA DA SILVA', 'JOSE DA SILVA', '2006-04-10', 'Curitiba', 'PR')",
+                "INSERT INTO PESSOA_FUNC (pfuCodPessoa, pfuDtInicioContrato, pfuCodLotacao) VALUES (9101, '2024-02-01', 'ADM')",
+                "INSERT INTO PESSOA_FIS_FUNC (pffCodPessoa, pffCodCargo) VALUES (9101, 'APR')",
+                "INSERT INTO SITUACAO_PESSOA (sitCodPessoa, sitDataInicio, sitCodSituacao, sitDataFim) VALUES (9101, '2024-02-01', '01', NULL)"}
+            Sessao.Executa(sComando)
+        Next
+        Try
+            Assert.Equal(6L, CLng(Sessao.Valor(sContagem)))
+            Using s As New Sessao()
+                Dim sNome As String = ""
+                s.Acoes("EXC_SelEmpresa") = Sub(f)
+                                                Dim oSel As EXC_SelEmpresa = DirectCast(f, EXC_SelEmpresa)
+                                                oSel.CREMP1.CR_CodEmpresa = "01"
+                                                oSel.cmdOK.PerformClick()
+                                            End Sub
+                s.Acoes("EXC_Exclusao") = Sub(f)
+                                              Dim oExc As EXC_Exclusao = DirectCast(f, EXC_Exclusao)
+                                              sNome = oExc.lblNome.Caption
+                                              Sessao.Botao(oExc.CRTBAR1, "EXCLUI")
+                                              Sessao.Botao(oExc.CRTBAR1, "SAI")
+                                          End Sub
+                s.Entra()
+                s.MDI.mnuToolOpc_006.PerformClick()
+                Assert.Equal("01", Exclusor.I_sCodEmp)
+                Dim oPes As EXC_PessAcesso = Global.ElriDor.My.MyProject.Forms.EXC_PessAcesso
+                oPes.cbTpPess.ListIndex = Enumerable.Range(0, oPes.cbTpPess.ListCount).First(Function(i) oPes.cbTpPess.get_List(i).StartsWith("AP-"))
+                Dim oNo As VBLibrary.VB6Node = oPes.LWMatr.Nodes.Item("P501")
+                Assert.Equal("501 - JOAO DA SILVA APRENDIZ", oNo.Text)
+                GetType(TreeView).GetMethod("OnAfterSelect", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(oPes.LWMatr, {New TreeViewEventArgs(DirectCast(oPes.LWMatr, TreeView).Nodes.Find("P501", True).Single(), TreeViewAction.ByKeyboard)})
 
-            Assert.Equal("JOAO DA SILVA APRENDIZ", sNome)
-            Assert.Equal({"Confirma a Exclusão?"}, s.Mensagens)
-            Assert.True(Exclusor.E_fHouveExclusao)
-        End Using
-        Assert.Equal(0L, CLng(Sessao.Valor(sContagem)))
+                ' (the list of person types opens on the first one; another part's seed may leave its
+                ' columns empty, which the type reader reports before the apprentice type is chosen)
+                Assert.Equal("Confirma a Exclusão?", s.Mensagens.Last())
+                Assert.Equal("JOAO DA SILVA APRENDIZ", sNome)
+                Assert.True(Exclusor.E_fHouveExclusao)
+            End Using
+            Assert.Equal(0L, CLng(Sessao.Valor(sContagem)))
+            ' audited, and the user of option 9/18 gets an open notice
+            Assert.Equal("Dicionário - Exclusão Física -  Empresa: 01 Colaborador Tipo Pessoa: AP-Aprendiz Matr.: 501 Nome:  JOAO DA SILVA APRENDIZ",
+                         Sessao.Valor("SELECT Descricao FROM SIS_TRILHA_AUDITORIA WHERE Descricao LIKE 'Dicionário - Exclusão Física%' ORDER BY DataHora DESC"))
+            Assert.Equal("Exclusão de Colaborador Empresa: 01-Empresa Modelo Ltda Matrícula: 501-JOAO DA SILVA APRENDIZ(AP)",
+                         Sessao.Valor("SELECT ecaTextoMens FROM EML_CONTROLE_AVISO WHERE ecaCodPessoa = 9101 AND ecaTipoAviso = 3 AND ecaSituacao = 0 ORDER BY ecaDataAviso DESC, ecaHoraAviso DESC"))
+        Finally
+            ApagaAprendiz()
+        End Try
     End Sub
 
     <Fact>
     Public Sub ImportacaoDeOutroBD_CopiaAsTabelasMarcadas()
         ' The origin is a second database of the local server, reached through its ODBC data source
         ' "origem" (HKLM\SOFTWARE\ODBC\ODBC.INI), which the ADO stand-in maps by DB_DSN_ORIGEM.
-        Dim oPrincipal As New Npgsql.NpgsqlConnectionStringBuilder(Sessao.CadeiaPostgres())
-        Dim sOrigem As String = oPrincipal.Database & "_origem"
-        Using oSu As New Npgsql.NpgsqlConnection(New Npgsql.NpgsqlConnectionStringBuilder(oPrincipal.ConnectionString) With {.Username = "postgres", .Database = "postgres", .Password = ""}.ConnectionString)
-            oSu.Open()
-            For Each sComando As String In {"DROP DATABASE IF EXISTS " & sOrigem & " WITH (FORCE)", "CREATE DATABASE " & sOrigem & " OWNER " & oPrincipal.Username}
-                Using oCmd As New Npgsql.NpgsqlCommand(sComando, oSu)
-                    oCmd.ExecuteNonQuery()
-                End Using
-            Next
-        End Using
-        Environment.SetEnvironmentVariable("DB_DSN_ORIGEM", sOrigem)
+        Sessao.CriaBaseLocal("origem")
         Dim oOrig As New ADODB.Connection
         oOrig.Open("DSN=ORIGEM")
         For Each sComando As String In {
@@ -149,18 +152,10 @@ Public Class UtilitariosTests
             oOrig.Execute(sComando)
         Next
         oOrig.Close()
-        Registry.LocalMachine.CreateSubKey("SOFTWARE\ODBC\ODBC.INI\origem").Dispose()
 
         Try
             Using s As New Sessao()
-                s.Acoes("DIC_ConexaoIndep") = Sub(f)
-                                                  Dim oCnx As DIC_ConexaoIndep = DirectCast(f, DIC_ConexaoIndep)
-                                                  oCnx.cbBanco.ListIndex = 3
-                                                  oCnx.cbDSN.ListIndex = Enumerable.Range(0, oCnx.cbDSN.ListCount).First(Function(i) oCnx.cbDSN.get_List(i) = "origem")
-                                                  oCnx.txUserID.Text = oPrincipal.Username
-                                                  oCnx.txUserPWD.Text = oPrincipal.Password
-                                                  oCnx.cmdAbreBD.PerformClick()
-                                              End Sub
+                s.Acoes("DIC_ConexaoIndep") = Sub(f) Sessao.ConectaDSN(f, "origem")
                 s.Entra()
                 File.Delete(CRLibCnx.I_sSisPath.Replace("\", "/") & "DbExp70.ini")
                 s.MDI.mnuToolOpc_003.PerformClick()
@@ -182,6 +177,124 @@ Public Class UtilitariosTests
             Sessao.Executa("DELETE FROM DCN_RELATORIO")
             Sessao.Executa("INSERT INTO DCN_RELATORIO (relCodigo, relTipo, relDescricao) VALUES ('RDTBGR', 'G', 'Tabelas do dicionário'), ('RDESTR', 'G', 'Estrutura das tabelas'), ('RDINDC', 'G', 'Índices das tabelas'), ('RDLAYT', 'G', 'Layout de importação')")
             Environment.SetEnvironmentVariable("DB_DSN_ORIGEM", Nothing)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ConverteBD_AplicaOServicePackECopiaODicionario()
+        ' A database without version (no DB_VERSAO) as the target; the structure database is read,
+        ' through the ADO stand-in, from the configured database, which has no reference tables: the
+        ' conversion stops at the first of them (CARACTERISTICA_HEADER), which only HumDBIni77.mdb has.
+        Sessao.CriaBaseLocal("destino")
+        Dim sDir As String = Path.Combine(Path.GetTempPath(), "elridor_conversao")
+        Directory.CreateDirectory(sDir)
+        File.WriteAllBytes(Path.Combine(sDir, "HumDBIni77.mdb"), {})
+        Try
+            Using s As New Sessao()
+                Dim oConv As DIC_ConvBD = Nothing
+                s.Acoes("DIC_ConexaoIndep") = Sub(f) Sessao.ConectaDSN(f, "destino")
+                s.Acoes("DialogForm") = Sub(f) Sessao.EscolheArquivo(oConv.CMDialog1.OpenFileDialog, Path.Combine(sDir, "HumDBIni77.mdb"))
+                DCMAIN.MAIN()
+                s.MDI.mnuArqOpc_005.PerformClick()
+                oConv = Global.ElriDor.My.MyProject.Forms.DIC_ConvBD
+                oConv.optBDConvCnx(1).Value = True
+                oConv.cmdConectaBDConv.PerformClick()
+                Assert.Equal("Conectado: destino (POSTGRESQL)", oConv.lblConvStatus.Caption)
+                Assert.Equal("", oConv.lblBDVersao.Caption)
+                oConv.cmdBuscaBDEstrutura.PerformClick()
+                oConv.cmdConverte.PerformClick()
+                Assert.Equal("Interrompido por erro!", oConv.stBar.Panels(1).Text)
+                Assert.Contains("caracteristica_header", Assert.Single(s.Mensagens))
+            End Using
+            Dim oDest As New ADODB.Connection
+            oDest.Open("DSN=destino")
+            Assert.Equal("770", oDest.Execute("SELECT MAX(dbvVersao) FROM DB_VERSAO").Fields(0).Value)
+            Assert.Equal(7L, CLng(oDest.Execute("SELECT COUNT(*) FROM DCN_TABELA").Fields(0).Value))
+            Assert.Equal(22L, CLng(oDest.Execute("SELECT COUNT(*) FROM DCN_CAMPO").Fields(0).Value))
+            oDest.Close()
+        Finally
+            Environment.SetEnvironmentVariable("DB_DSN_DESTINO", Nothing)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ImportacaoUniversal_GravaAsLinhasDoArquivoDaTabela()
+        ' The menu item is hidden in the main window; the form is the program's own.
+        Dim sDir As String = Path.Combine(Path.GetTempPath(), "elridor_importacao")
+        Directory.CreateDirectory(sDir)
+        File.WriteAllLines(Path.Combine(sDir, "LOTACAO.TXT"), {
+            "01 FIN       Financeiro                              0",
+            "01 JUR       Juridico                                1",
+            "01 FIN       Financeiro (repetida)                   0"})
+        Sessao.Executa("DELETE FROM LOTACAO WHERE lotCodlotacao IN ('FIN', 'JUR')")
+        Try
+            Using s As New Sessao()
+                Dim sLog As String = ""
+                s.Acoes("EXP_LogProcesso") = Sub(f)
+                                                 sLog = DirectCast(f, EXP_LogProcesso).txMsg.Text
+                                                 VBLibrary.VB6Methods.Unload6(f)
+                                             End Sub
+                s.Entra()
+                Dim oImp As IMP_ImportColetiva = Global.ElriDor.My.MyProject.Forms.IMP_ImportColetiva
+                oImp.Show()
+                oImp.cbEmpresa.ListIndex = 0
+                oImp.cbFamilia.ListIndex = 0
+                Assert.Equal({"EMPRESA", "FILIAL", "LOTACAO"}, oImp.List1.Items.Cast(Of Object).Select(Function(x) x.ToString()).OrderBy(Function(x) x))
+                For i As Integer = 0 To oImp.List1.ListCount - 1
+                    oImp.List1.Selected(i) = (oImp.List1.get_List(i) = "LOTACAO")
+                Next
+                oImp.txDiretorio.Text = sDir
+                ' "Atualiza dados Pré-Existentes" (checked): the repeated key updates the row
+                oImp.cmdImporta.PerformClick()
+                Assert.Equal({"Importação concluída."}, s.Mensagens)
+                Assert.Equal("3", oImp.lblRegGravados.Caption)
+                Assert.Equal("Financeiro (repetida)", Sessao.Valor("SELECT lotDenominacao FROM LOTACAO WHERE lotCodEmpresa = '01' AND lotCodlotacao = 'FIN'"))
+                Assert.Equal(1, CInt(Sessao.Valor("SELECT lotHabilitado FROM LOTACAO WHERE lotCodEmpresa = '01' AND lotCodlotacao = 'JUR'")))
+
+                ' unchecked: existing keys are refused, and the log says which lines
+                oImp.chkAtu.Value = VBLibrary.VBRUN.CheckBoxConstants.vbUnchecked
+                oImp.cmdImporta.PerformClick()
+                Assert.Equal("0", oImp.lblRegGravados.Caption)
+                Assert.Equal({"1 - Registro já Existente", "2 - Registro já Existente", "3 - Registro já Existente", "LOTACAO - Lidos: 3  Gravados: 0"},
+                             sLog.Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries))
+            End Using
+        Finally
+            Sessao.Executa("DELETE FROM LOTACAO WHERE lotCodlotacao IN ('FIN', 'JUR')")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub GeraEsquemaInicial_CriaAsTabelasNumBancoVazio()
+        Sessao.CriaBaseLocal("inicial")
+        Dim sDir As String = Path.Combine(Path.GetTempPath(), "elridor_inicial")
+        Directory.CreateDirectory(sDir)
+        File.WriteAllBytes(Path.Combine(sDir, "HumDBIni77.mdb"), {})
+        Try
+            Using s As New Sessao()
+                Dim oEsq As DIC_EsquemaBD = Nothing
+                s.Acoes("DIC_ConexaoIndep") = Sub(f) Sessao.ConectaDSN(f, "inicial")
+                s.Acoes("DialogForm") = Sub(f) Sessao.EscolheArquivo(oEsq.CMDialog1.OpenFileDialog, Path.Combine(sDir, "HumDBIni77.mdb"))
+                DCMAIN.MAIN()
+                s.MDI.mnuArqOpc_006.PerformClick()
+                oEsq = Global.ElriDor.My.MyProject.Forms.DIC_EsquemaBD
+                oEsq.optBDConvCnx(1).Value = True
+                oEsq.cmdConectaBDConv.PerformClick()
+                oEsq.cmdBuscaBDEstrutura.PerformClick()
+                oEsq.cmdMarca.PerformClick()
+                ' "Direto no BD" is the default: the DDL runs on the empty target
+                oEsq.cmdGera.PerformClick()
+                Assert.Empty(s.Mensagens)
+            End Using
+            Dim oDest As New ADODB.Connection
+            oDest.Open("DSN=inicial")
+            Assert.Equal("dcn_relatorio,empresa,fichafinanc_header,filial,lotacao,sis_usuario",
+                         oDest.Execute("SELECT string_agg(table_name, ',' ORDER BY table_name) FROM information_schema.tables WHERE table_schema = 'public'").Fields(0).Value)
+            ' key columns are NOT NULL; LONGO is INTEGER and DOUBLE NUMERIC(18,6) on PostgreSQL
+            Assert.Equal("ffhcodpessoa integer NO,ffhcompetencia integer NO,ffhvalorliquido numeric YES",
+                         oDest.Execute("SELECT string_agg(column_name || ' ' || data_type || ' ' || is_nullable, ',' ORDER BY ordinal_position) FROM information_schema.columns WHERE table_name = 'fichafinanc_header'").Fields(0).Value)
+            oDest.Close()
+        Finally
+            Environment.SetEnvironmentVariable("DB_DSN_INICIAL", Nothing)
         End Try
     End Sub
 
