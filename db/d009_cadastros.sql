@@ -663,20 +663,3 @@ INSERT INTO TPCEBNPR (cadCodDetAssunto, cadDenominacao) VALUES
 INSERT INTO RELDOC_DETAL (rldCodIdent, rldCodDetal, rldDenominacao, rldNomeExt, rldNroTabelas) VALUES
     ('GRPS', 'GPS', 'Guia da Previdência Social - GPS', 'rrgps.rpt', 1),
     ('GRPS', 'GPSR', 'Relação de valores da GPS por guia', 'rrgpsr.rpt', 1);
-
--- Postal codes the GPS register's CEP boxes look up (CR_f77BuscaLogradouro); an empty street is a
--- CEP that covers a whole town.
-CREATE TABLE IF NOT EXISTS CEP_LOGRADOURO (
-    cepCodigo VARCHAR(8) PRIMARY KEY,
-    cepTpLogradouro VARCHAR,
-    cepLogradouro VARCHAR,
-    cepBairro VARCHAR,
-    cepCidade VARCHAR,
-    cepUF VARCHAR(2),
-    cepCodMunIBGE VARCHAR(7)
-);
-INSERT INTO CEP_LOGRADOURO (cepCodigo, cepTpLogradouro, cepLogradouro, cepBairro, cepCidade, cepUF, cepCodMunIBGE) VALUES
-    ('80020310', 'R', 'Quinze de Novembro', 'Centro', 'Curitiba', 'PR', '4106902'),
-    ('01310100', 'AV', 'Paulista', 'Bela Vista', 'São Paulo', 'SP', '3550308'),
-    ('88330000', '', '', '', 'Balneário Camboriú', 'SC', '4202008')
-ON CONFLICT DO NOTHING;
