@@ -1,0 +1,162 @@
+Imports DraneRio
+Imports Xunit
+
+''' <summary>
+''' Cadastros jobs of the main window, opened from its menus as the user opens them: the GPS
+''' register, the global eSocial parameters and the S-2190 preliminary registration.
+''' </summary>
+<Collection("DraneRio")>
+Public Class CadastrosTests
+
+    Private Shared Function Valor(ByVal pSql As String) As String
+        Dim rs As ADODB.Recordset = CR77LibLogin.HSIS.BDConexao.Execute(pSql)
+        If rs.EOF Then Return Nothing
+        Return CStr(rs.Fields(0).Value & "")
+    End Function
+
+    ' Closed while the session still answers its dialogs (an edit left open asks on closing).
+    Private Shared Sub Fecha(ByVal pForm As Form)
+        pForm.Close()
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Sub Clica(ByVal pBarra As CRToolBar80.CRTBAR, ByVal pBotao As CRToolBar80.crEnumTBBotoes)
+        pBarra.CR_ClicaBotao(pBotao)
+        Application.DoEvents()
+    End Sub
+
+    <Fact>
+    Public Sub GRPS_IncluiSalvaAGuiaEAlteraNaTela()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim mdi As MDIObteLorial = d.Mdi()
+            CR77LibLogin.HSIS.BDConexao.Execute("DELETE FROM GPRS WHERE grpCodEmpresa = '01' AND grpCodGRPS = 77")
+            Sessao.Menu(mdi, "mnuCadOpc", 0)
+            Dim f As f77GRPSCadastro = Global.DraneRio.My.MyProject.Forms.f77GRPSCadastro
+
+            Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crINCLUI)
+            f.txCodGRPS.Text = "77"
+            f.txGrpDenom.Text = "GPS Obra Centro"
+            f.txCodRec.Text = "155"
+            f.opTpRecolh(1).Value = True
+            f.txeCei.Text = "123456789012"
+            f.txAliqSAT.Text = "2,5000"
+            Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crSALVA)
+
+            Assert.Equal("GPS Obra Centro", Valor("SELECT grpDenominacao FROM GPRS WHERE grpCodEmpresa = '01' AND grpCodGRPS = 77"))
+            Assert.Equal("2|123456789012|2.5", Valor("SELECT grpTipoRecolhimento || '|' || grpCodCEIRecolhCEI || '|' || TRIM(TRAILING '.' FROM TRIM(TRAILING '0' FROM grpAliqSAT::text)) FROM GPRS WHERE grpCodEmpresa = '01' AND grpCodGRPS = 77"))
+            Assert.False(f.txCodGRPS.Enabled)
+
+            ' a guide on the screen is edited in place: a change opens Salvar, which updates it
+            f.txGrpDenom.Text = "GPS Obra Centro II"
+            Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crSALVA)
+            Assert.Equal("GPS Obra Centro II", Valor("SELECT grpDenominacao FROM GPRS WHERE grpCodEmpresa = '01' AND grpCodGRPS = 77"))
+            Fecha(f)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub GRPS_SemCodigoNaoSalva()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim mdi As MDIObteLorial = d.Mdi()
+            Sessao.Menu(mdi, "mnuCadOpc", 0)
+            Dim f As f77GRPSCadastro = Global.DraneRio.My.MyProject.Forms.f77GRPSCadastro
+            Dim sAntes As String = Valor("SELECT COUNT(*) FROM GPRS")
+
+            Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crINCLUI)
+            f.txGrpDenom.Text = "Sem código"
+            Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crSALVA)
+
+            Assert.Contains("Informe o código da guia (1 a 32767)!", d.Mensagens)
+            Assert.Equal(sAntes, Valor("SELECT COUNT(*) FROM GPRS"))
+            Assert.True(f.CRTBAR1.CR_BotaoAtivo(CRToolBar80.crEnumTBBotoes.crSALVA))
+            Fecha(f)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ParametrosGlobais_IncluiPeloDialogoEVoltaALista()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim mdi As MDIObteLorial = d.Mdi()
+            CR77LibLogin.HSIS.BDConexao.Execute("DELETE FROM PARAMETRO_ESOCIAL_GLOBAL WHERE parGloNroSequencial = 4")
+            Sessao.Menu(mdi, "mnuCadOpcParam", 0)
+            Dim f As f77ParametroGlobalESocial = Global.DraneRio.My.MyProject.Forms.f77ParametroGlobalESocial
+            Dim iDialogos As Integer = 0
+            d.Dialogo = Sub(dlg As Form)
+                            Dim e As f77ParametroGlobalESocialEdita = TryCast(dlg, f77ParametroGlobalESocialEdita)
+                            If e Is Nothing OrElse Not e.Visible Then Exit Sub
+                            iDialogos += 1
+                            e.txNroParam.Text = "4"
+                            e.txDenom.Text = "Lote com ID já enviado"
+                            e.txContParam.Text = "N"
+                            e.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crSALVA)
+                        End Sub
+
+            Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crINCLUI)
+
+            Assert.Equal("N", Valor("SELECT parGloConteudoParam FROM PARAMETRO_ESOCIAL_GLOBAL WHERE parGloNroSequencial = 4"))
+            ' after the save the list is shown again; the include dialog does not come back
+            Assert.Equal(1, iDialogos)
+            Fecha(f)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub S2190_RegistraEEnviaGerandoOXML()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim mdi As MDIObteLorial = d.Mdi()
+            Dim sPasta As String = IO.Path.Combine(IO.Path.GetTempPath(), "d009_s2190_" & Guid.NewGuid().ToString("N")) & "/"
+            IO.Directory.CreateDirectory(sPasta)
+            CR77LibLogin.HSIS.BDConexao.Execute("DELETE FROM ESO_REG_PRELIMINAR")
+            CR77LibWS_eSocial.gCaminhoGeraXMLeSocial = sPasta
+            Sessao.Menu(mdi, "mnuCadOpc", 11)
+            Dim f As f77ESORegPrelimS2190 = Global.DraneRio.My.MyProject.Forms.f77ESORegPrelimS2190
+
+            Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crINCLUI)
+            f.txNome.Text = "Diego Ramos"
+            f.cbFilial.ListIndex = 0
+            f.txCPF.Text = "11144477735"
+            f.txDtNascimento.Text = "10051990"
+            f.txDtAdmissao.Text = Format(Today, "ddMMyyyy")
+            Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crSALVA)
+            Assert.Equal("Diego Ramos", Valor("SELECT NomeExtenso FROM ESO_REG_PRELIMINAR WHERE NroCPF = '11144477735'"))
+            Assert.Equal("Diego Ramos", f.grRegPrelim.get_TextMatrix(1, 2))
+
+            ' mark the row (a click on it) and send: the summary dialog is closed, the XML written
+            d.Dialogo = Sub(dlg As Form) dlg.Close()
+            f.grRegPrelim.Row = 1
+            f.grRegPrelim.Col = 0
+            f.GetType().GetMethod("grRegPrelim_Click", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, Nothing)
+            f.cmdEnviaEvento.PerformClick()
+            Application.DoEvents()
+
+            Dim sId As String = Valor("SELECT idEvento FROM ESO_CAD_TRABALHADOR WHERE Evento = 'S-2190' AND cpfTrab = '11144477735' ORDER BY DataGeracao DESC, HoraGeracao DESC")
+            Assert.False(String.IsNullOrEmpty(sId), String.Join(" | ", d.Mensagens))
+            Assert.True(IO.File.Exists(sPasta & "S2190_" & sId & ".xml"), String.Join(" | ", d.Mensagens))
+            Assert.Equal("1", Valor("SELECT Gerado FROM ESO_REG_PRELIMINAR WHERE NroCPF = '11144477735'"))
+            Fecha(f)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub S2190_CPFInvalidoNaoSalva()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim mdi As MDIObteLorial = d.Mdi()
+            CR77LibLogin.HSIS.BDConexao.Execute("DELETE FROM ESO_REG_PRELIMINAR")
+            Sessao.Menu(mdi, "mnuCadOpc", 11)
+            Dim f As f77ESORegPrelimS2190 = Global.DraneRio.My.MyProject.Forms.f77ESORegPrelimS2190
+
+            Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crINCLUI)
+            f.txNome.Text = "Diego Ramos"
+            f.cbFilial.ListIndex = 0
+            f.txCPF.Text = "11144477700"
+            f.txDtNascimento.Text = "10051990"
+            f.txDtAdmissao.Text = Format(Today, "ddMMyyyy")
+            Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crSALVA)
+
+            Assert.Contains("CPF inválido: dígito verificador não confere.", d.Mensagens)
+            Assert.Equal("0", Valor("SELECT COUNT(*) FROM ESO_REG_PRELIMINAR"))
+            Fecha(f)
+        End Using
+    End Sub
+
+End Class
