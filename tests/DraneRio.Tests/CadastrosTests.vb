@@ -159,4 +159,51 @@ Public Class CadastrosTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Processos_IncluiPeloDialogoEListaOProcesso()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim mdi As MDIObteLorial = d.Mdi()
+            CR77LibLogin.HSIS.BDConexao.Execute("DELETE FROM ESO_PROCESSO_ESOCIAL")
+            Sessao.Menu(mdi, "mnuCadOpc", 1)
+            Dim f As f77ProcessoCadastro = Global.DraneRio.My.MyProject.Forms.f77ProcessoCadastro
+            d.Dialogo = Sub(dlg As Form)
+                            Dim e As f77ProcessoCadastroEdita = TryCast(dlg, f77ProcessoCadastroEdita)
+                            If e Is Nothing OrElse Not e.Visible OrElse e.txNrProcesso.Text <> "" Then Exit Sub
+                            e.txNrProcesso.Text = "5001234-12.2024.4.04.7000"
+                            e.opTpProcesso(1).Value = True
+                            e.txeDtInicio.Text = "01022024"
+                            e.cbIndDecisao.ListIndex = 0
+                            e.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crSALVA)
+                            e.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crSAI)
+                        End Sub
+
+            Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crINCLUI)
+
+            Assert.Equal("2|01/02/2024", Valor("SELECT eprTpProcesso || '|' || TO_CHAR(eprDtInicio, 'DD/MM/YYYY') FROM ESO_PROCESSO_ESOCIAL WHERE eprNrProcesso = '5001234-12.2024.4.04.7000'"))
+            Assert.Equal("5001234-12.2024.4.04.7000", f.grProgPC.get_TextMatrix(1, 0))
+            Fecha(f)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ParametrosFilial_TransportaOsDeOutraFilial()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim mdi As MDIObteLorial = d.Mdi()
+            Dim cn As ADODB.Connection = CR77LibLogin.HSIS.BDConexao
+            cn.Execute("DELETE FROM PARAMETRO_ESOCIAL_FILIAL WHERE parFilNroSequencial = 20")
+            cn.Execute("INSERT INTO PARAMETRO_ESOCIAL_FILIAL VALUES ('01', 2, 20, 'Natureza juridica', '2062')")
+            Sessao.Menu(mdi, "mnuCadOpcParam", 2)
+            Dim f As f77ParametroFilialESocial = Global.DraneRio.My.MyProject.Forms.f77ParametroFilialESocial
+
+            f.txEmpresaOrigem.Text = "01"
+            f.txFilialOrigem.Text = "2"
+            f.cmdTransporte.PerformClick()
+            Application.DoEvents()
+
+            ' the combo holds the responsible branch (company parameter 1), where the copy goes
+            Assert.Equal("2062", Valor("SELECT parFilConteudoParam FROM PARAMETRO_ESOCIAL_FILIAL WHERE parFilCodEmpresa = '01' AND parFilNroFilial = 1 AND parFilNroSequencial = 20"))
+            Fecha(f)
+        End Using
+    End Sub
+
 End Class
