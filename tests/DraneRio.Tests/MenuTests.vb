@@ -4,10 +4,7 @@ Imports Xunit
 <Collection("DraneRio")>
 Public Class MenuTests
 
-    ''' <summary>
-    ''' Each menu item of the main window, through its control array, and the form its handler opens
-    ''' (f77GeracaoMatricula, on company 01 whose branch has no eSocial start, closes itself in its Load with its message).
-    ''' </summary>
+    ''' <summary>Each menu item of the main window, through its control array, and the form its handler opens.</summary>
     Private Shared ReadOnly Itens As String(,) = {
         {"mnuCadOpc", "0", "f77GRPSCadastro"}, {"mnuCadOpc", "1", "f77ProcessoCadastro"}, {"mnuCadOpc", "4", "f77CadBenefPrevid"},
         {"mnuCadOpc", "5", "f77EsoContrSindPatronal"}, {"mnuCadOpc", "6", "f77EsoCadTrabAvulsoNP"}, {"mnuCadOpc", "8", "f77ESOSaneamentoInfo"},
@@ -35,7 +32,7 @@ Public Class MenuTests
         {"mnueSocMensal", "6", "f77ESOS1270CadTrabAvulNP"}, {"mnueSocMensal", "7", "f77ESOS1280InfoComplPeriod"},
         {"mnueSocMensal", "9", "F77ESOS1295SolTotPagCont"}, {"mnueSocMensal", "11", "f77ESOS1298ReabEventosPeriodicos"},
         {"mnueSocMensal", "13", "f77ESOS1299FechaEventosPeriodicos"}, {"mnueSocMensal", "15", "f77ESOS1300CSindPatr"},
-        {"mnueSocialTipoEventos", "4", "f77EsoS2400BenefPrevid"}, {"mnueSocialTipoEventos", "6", "Verifique os parâmetros de filial na rotina de Saneamento!"},
+        {"mnueSocialTipoEventos", "4", "f77EsoS2400BenefPrevid"}, {"mnueSocialTipoEventos", "6", "f77GeracaoMatricula"},
         {"mnueSocialTipoEventos", "9", "f77EsoExclusaoEventos"}, {"mnueSocialTipoEventos", "11", "f77ESOPainelComunicacaoeSocial"},
         {"mnueSocialTipoEventosCadINI", "1", "f77ESOS2100CadInicialVinc"}, {"mnueSocialTipoEventosCadINI", "2", "f77ESOS2100CadInicialVinc"},
         {"mnuHistOpc", "0", "f76HistoricoCodGfip"}, {"mnuRelatOpc", "0", "f77GrpsImprime"}, {"mnuAjuOpc", "2", "f77InfoSessao"}}
@@ -51,7 +48,7 @@ Public Class MenuTests
                 d.Mensagens.Clear()
                 Sessao.Menu(mdi, Itens(i, 0), CShort(Itens(i, 1)))
                 Dim vAbertos As List(Of Form) = Application.OpenForms.Cast(Of Form).Where(Function(f) f IsNot mdi).ToList()
-                Dim vNomes As IEnumerable(Of String) = vAbertos.Select(Function(f) f.GetType().Name).Concat(d.Dialogos).Concat(d.Mensagens)
+                Dim vNomes As IEnumerable(Of String) = vAbertos.Select(Function(f) f.GetType().Name).Concat(d.Dialogos)
                 If Not vNomes.Contains(Itens(i, 2), StringComparer.OrdinalIgnoreCase) Then
                     vFalhas.Add(Itens(i, 0) & "(" & Itens(i, 1) & "): " & String.Join(",", vNomes) & " | " & String.Join(" | ", d.Mensagens))
                 End If
