@@ -35,7 +35,7 @@ for dll in $(find tests -path '*/bin/*' -name '*.Tests.dll' | sort); do
         *) files=$(cd db && ls 2>/dev/null | grep -ix "${part%80}.sql") ;;
     esac
     export DB_NAME=test_${part,,} DB_FILES="$files"
-    bash db/start.sh >/dev/null || { echo "db/start.sh failed for $part"; failed=$((failed + 1)); continue; }
+    bash db/start.sh --reset >/dev/null || { echo "db/start.sh failed for $part"; failed=$((failed + 1)); continue; }
     out=$(cd "$(dirname "$dll")" && "${xvfb[@]}" mono "$runner" "$(basename "$dll")" -noshadow 2>&1)
     echo "$out"
     summary=$(echo "$out" | grep -oE 'Total: [0-9]+, Errors: [0-9]+, Failed: [0-9]+, Skipped: [0-9]+' | tail -1)
