@@ -39,9 +39,9 @@ Partial Friend Class f77ESOS1020TabLotacoes
             Else
                 iAno = CShort(Left(txeCompet.ClipText, 4))
                 iMes = CShort(Right(txeCompet.ClipText, 2))
-                dDataIni = Format("01/" & Format(iMes, "0#") & "/" & iAno, "dd/mm/yyyy")
+                dDataIni = VB6Methods.Format6("01/" & Format(iMes, "0#") & "/" & iAno, "dd/mm/yyyy")
                 iDia = oLib.CR_fUltimoDiaMes(iMes, iAno)
-                dDataFim = Format("" & iDia & "/" & Format(iMes, "0#") & "/" & iAno, "dd/mm/yyyy")
+                dDataFim = VB6Methods.Format6("" & iDia & "/" & Format(iMes, "0#") & "/" & iAno, "dd/mm/yyyy")
             End If
         Else
             Exit Sub

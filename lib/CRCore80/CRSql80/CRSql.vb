@@ -10,7 +10,7 @@ Namespace CRSql80
     '''   %n       integer                                 -> n      ("%" alone -> NULL)
     '''   #n       decimal with a decimal comma ("1,5")    -> 1.5    ("#" alone -> NULL)
     '''   @date    date dd/mm/yyyy[ hh:mm:ss]              -> the class's date literal ("@" alone -> NULL)
-    '''   col@ and "col NULL="                             -> outer-join marks, dropped (the joins are ANSI)
+    '''   col@, "col NULL=", "t.col NULL"                       -> outer-join marks, dropped (the joins are ANSI)
     '''   SUBSTRING(                                       -> SUBSTR( for Oracle/PostgreSQL, MID( for Access
     ''' Text between apostrophes is left as written.
     ''' </summary>
@@ -155,9 +155,9 @@ Namespace CRSql80
                                 j += 1
                             Loop
                             Dim sPal As String = s.Substring(i, j - i)
-                            If String.Equals(sPal, "NULL", StringComparison.OrdinalIgnoreCase) AndAlso j < n AndAlso s(j) = "="c _
-                               AndAlso sb.Length > 0 AndAlso Char.IsWhiteSpace(sb(sb.Length - 1)) Then
-                                ' outer-join mark "col NULL=": drop it with the blank before it
+                            If String.Equals(sPal, "NULL", StringComparison.OrdinalIgnoreCase) AndAlso sb.Length > 0 AndAlso Char.IsWhiteSpace(sb(sb.Length - 1)) _
+                               AndAlso ((j < n AndAlso s(j) = "="c) OrElse System.Text.RegularExpressions.Regex.IsMatch(sb.ToString(), "\w\.\w+\s+$")) Then
+                                ' outer-join mark "col NULL=", or after a table's column ("P.col NULL"): drop it with the blank before it
                                 Do While sb.Length > 0 AndAlso Char.IsWhiteSpace(sb(sb.Length - 1))
                                     sb.Length -= 1
                                 Loop

@@ -82,7 +82,7 @@ Namespace HGeraXML.NS_evtTabEstab
     End Class
 
     Public Class TDadosEstabAliqGilrat
-        Public Property aliqRat As Decimal?
+        Public Property aliqRat As Integer?
         Public Property fap As Decimal
         <XmlIgnore> Public Property fapSpecified As Boolean
         Public Property aliqRatAjust As Decimal

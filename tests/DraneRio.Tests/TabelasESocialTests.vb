@@ -1,0 +1,151 @@
+Imports System.Diagnostics
+Imports System.IO
+Imports System.Security.Cryptography.Xml
+Imports System.Xml
+Imports DraneRio
+Imports Xunit
+
+''' <summary>
+''' The eSocial table events (menu Eventos eSocial › Tabelas): each form's update writes a
+''' generation of staging rows from the HR tables, and its export writes the signed XML files.
+''' </summary>
+<Collection("DraneRio")>
+Public Class TabelasESocialTests
+
+    Private Const PASTA_XML As String = "/tmp/suite-sistema/eSocial/01/XML/"
+    Private Const CERTIFICADO As String = "/tmp/suite-sistema/Certificados/esocial-teste.pfx"
+
+    Public Sub New()
+        CriaCertificado()
+    End Sub
+
+    ' The company's A1 test certificate (branch parameter 900), made by OpenSSL as Mono reads it.
+    Private Shared Sub CriaCertificado()
+        If File.Exists(CERTIFICADO) Then Exit Sub
+        Directory.CreateDirectory(Path.GetDirectoryName(CERTIFICADO))
+        Dim sPasta As String = Path.Combine(Path.GetTempPath(), "esocial-cert")
+        Directory.CreateDirectory(sPasta)
+        Dim sCmd As String = "cd '" & sPasta & "' && openssl req -x509 -newkey rsa:2048 -nodes -keyout k.pem -out c.pem -days 30 " &
+            "-subj '/CN=EMPRESA MODELO:11222333000181' -set_serial 0x" & New String("7"c, 32) & " 2>/dev/null && " &
+            "openssl pkcs12 -export -inkey k.pem -in c.pem -out '" & CERTIFICADO & "' -passout pass: " &
+            "-keypbe PBE-SHA1-3DES -certpbe PBE-SHA1-3DES -macalg sha1"
+        Using p = Process.Start(New ProcessStartInfo("bash", "-c """ & sCmd & """") With {.UseShellExecute = False})
+            p.WaitForExit()
+        End Using
+        Assert.True(File.Exists(CERTIFICADO))
+    End Sub
+
+    ''' <summary>Opens item pItem of Eventos eSocial › Tabelas, updates from the seed and exports; returns the signed file.</summary>
+    Private Shared Function GeraEvento(d As Sessao, pItem As Short, pForm As String, pEvento As String, Optional pSql As String = "") As List(Of XmlDocument)
+        Directory.CreateDirectory(PASTA_XML)
+        For Each s As String In Directory.GetFiles(PASTA_XML, pEvento & "_*.xml")
+            File.Delete(s)
+        Next
+        Dim sResumos As New List(Of String)
+        ' the summary of the update (a modal window of text) is noted and closed
+        d.Dialogo = Sub(x As Form)
+                        sResumos.Add(String.Join("", x.Controls.OfType(Of TextBox)().Select(Function(t) t.Text)))
+                        x.Close()
+                    End Sub
+        Dim mdi As MDIObteLorial = d.Mdi()
+        If pSql <> "" Then CR77LibLogin.HSIS.BDConexao.Execute(pSql)
+        Sessao.Menu(mdi, "mnueSocTabelas", pItem)
+        Dim f As Form = Application.OpenForms.Cast(Of Form).First(Function(x) x.GetType().Name = pForm)
+        Clica(f, "cmdAtualizacao")
+        Dim lst As VBLibrary.VB6ListBox = CType(f.Controls.Find("lstLista", True)(0), VBLibrary.VB6ListBox)
+        Assert.True(lst.ListCount > 0, String.Join(" | ", d.Mensagens.Concat(sResumos)))
+        lst.ListIndex = 0
+        Application.DoEvents()
+        Clica(f, "cmdExportacao")
+        Assert.True(d.Mensagens.Any(Function(m) m.StartsWith("Arquivos XML gerados com sucesso")), String.Join(" | ", d.Mensagens))
+        Dim oDocs As New List(Of XmlDocument)
+        For Each sArq As String In Directory.GetFiles(PASTA_XML, pEvento & "_*.xml")
+            Dim oDoc As New XmlDocument With {.PreserveWhitespace = True}
+            oDoc.Load(sArq)
+            Dim oAss As New SignedXml(oDoc)
+            oAss.LoadXml(CType(oDoc.GetElementsByTagName("Signature", SignedXml.XmlDsigNamespaceUrl)(0), XmlElement))
+            Assert.True(oAss.CheckSignature(), sArq)
+            oDocs.Add(oDoc)
+        Next
+        Assert.NotEmpty(oDocs)
+        Return oDocs
+    End Function
+
+    Private Shared Sub Clica(f As Form, pBotao As String)
+        ' the click as the user's (the button may sit on a tab page not shown)
+        Dim b As Control = f.Controls.Find(pBotao, True)(0)
+        b.GetType().GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(b, {EventArgs.Empty})
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Text of the first element at path pCaminho ("pai/filho", local names) anywhere in the file.</summary>
+    Private Shared Function Valor(pDoc As XmlDocument, pCaminho As String) As String
+        Return pDoc.SelectSingleNode("//" & String.Join("/", pCaminho.Split("/"c).Select(Function(n) "*[local-name()='" & n & "']")))?.InnerText
+    End Function
+
+    <Fact>
+    Public Sub S1000_GeraAssinaInformacoesDoEmpregador()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim oDoc As XmlDocument = GeraEvento(d, 0, "f77ESOS1000TabInfEmpregador", "S1000").Single()
+            Assert.Equal("99", Valor(oDoc, "classTrib"))
+            Assert.Equal("2062", Valor(oDoc, "natJurid"))
+            Assert.Equal("Maria Contato", Valor(oDoc, "contato/nmCtt"))
+            Assert.Equal("S", CR77LibLogin.HSIS.BDConexao.Execute("SELECT Exportado FROM ESO_S1000_TAB_EMPREGADOR WHERE idEvento = '" &
+                                                                  oDoc.DocumentElement.FirstChild.Attributes("Id").Value & "'").Fields(0).Value)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub S1005_GeraAssinaEstabelecimentos()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim oDoc As XmlDocument = GeraEvento(d, 1, "f77ESOS1005TabEstabelecimentos", "S1005").Single()
+            Assert.Equal("11222333000181", Valor(oDoc, "ideEstab/nrInsc"))
+            Assert.Equal("4711302", Valor(oDoc, "cnaePrep"))
+            Assert.Equal("2", Valor(oDoc, "aliqGilrat/aliqRat"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub S1010_GeraAssinaRubricas()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim oDocs As List(Of XmlDocument) = GeraEvento(d, 2, "f77ESOS1010TabRubricas", "S1010")
+            Dim oDoc As XmlDocument = oDocs.Single(Function(x) Valor(x, "ideRubrica/codRubr") = "101")
+            Assert.Equal("Salario base", Valor(oDoc, "dscRubr"))
+            Assert.Equal("1000", Valor(oDoc, "natRubr"))
+            Assert.Equal("11", Valor(oDoc, "codIncCP"))
+            Assert.Equal("31", Valor(oDocs.Single(Function(x) Valor(x, "ideRubrica/codRubr") = "201"), "codIncCP"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub S1020_GeraAssinaLotacoesDosGPSDaFilial()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            ' global parameter 2 = 2: the lotações are the branches' GPS (1, the default, takes them from the workers)
+            Try
+                Dim oDoc As XmlDocument = GeraEvento(d, 3, "f77ESOS1020TabLotacoes", "S1020",
+                    "INSERT INTO PARAMETRO_ESOCIAL_GLOBAL (parGloNroSequencial, parGloNomeParametro, parGloConteudoParam) VALUES (2, 'Origem da lotacao', '2')").Single()
+                Assert.Equal("3", Valor(oDoc, "ideLotacao/codLotacao"))
+                Assert.Equal("01", Valor(oDoc, "tpLotacao"))
+                Assert.Equal("515", Valor(oDoc, "fpasLotacao/fpas"))
+            Finally
+                CR77LibLogin.HSIS.BDConexao.Execute("DELETE FROM PARAMETRO_ESOCIAL_GLOBAL WHERE parGloNroSequencial = 2")
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Exportacao_SemCertificado_NaoAssinaEAvisa()
+        File.Move(CERTIFICADO, CERTIFICADO & ".fora")
+        Try
+            Using d As New Sessao("SUPERVISOR", "super123")
+                Dim ex = Record.Exception(Sub() GeraEvento(d, 0, "f77ESOS1000TabInfEmpregador", "S1000"))
+                Assert.NotNull(ex)
+                ' the file is written, not signed; the message names the event and the signer's error 2 (no certificate)
+                Assert.Contains(d.Mensagens, Function(m) m.StartsWith("ATENÇÃO - Não houve geração de arquivos XML!") AndAlso m.EndsWith(" - HASSINA 2"))
+            End Using
+        Finally
+            File.Move(CERTIFICADO & ".fora", CERTIFICADO)
+        End Try
+    End Sub
+
+End Class
