@@ -98,8 +98,8 @@ Public Class TabelasESocialTests
     <Fact>
     Public Sub S1005_GeraAssinaEstabelecimentos()
         Using d As New Sessao("SUPERVISOR", "super123")
-            Dim oDoc As XmlDocument = GeraEvento(d, 1, "f77ESOS1005TabEstabelecimentos", "S1005").Single()
-            Assert.Equal("11222333000181", Valor(oDoc, "ideEstab/nrInsc"))
+            ' branch 1 (CNPJ 11222333000181) by its GPS 3
+            Dim oDoc As XmlDocument = GeraEvento(d, 1, "f77ESOS1005TabEstabelecimentos", "S1005").Single(Function(x) Valor(x, "ideEstab/nrInsc") = "11222333000181")
             Assert.Equal("4711302", Valor(oDoc, "cnaePrep"))
             Assert.Equal("2", Valor(oDoc, "aliqGilrat/aliqRat"))
         End Using
@@ -123,13 +123,62 @@ Public Class TabelasESocialTests
             ' global parameter 2 = 2: the lotações are the branches' GPS (1, the default, takes them from the workers)
             Try
                 Dim oDoc As XmlDocument = GeraEvento(d, 3, "f77ESOS1020TabLotacoes", "S1020",
-                    "INSERT INTO PARAMETRO_ESOCIAL_GLOBAL (parGloNroSequencial, parGloNomeParametro, parGloConteudoParam) VALUES (2, 'Origem da lotacao', '2')").Single()
-                Assert.Equal("3", Valor(oDoc, "ideLotacao/codLotacao"))
+                    "INSERT INTO PARAMETRO_ESOCIAL_GLOBAL (parGloNroSequencial, parGloNomeParametro, parGloConteudoParam) VALUES (2, 'Origem da lotacao', '2')").Single(Function(x) Valor(x, "ideLotacao/codLotacao") = "3")
                 Assert.Equal("01", Valor(oDoc, "tpLotacao"))
                 Assert.Equal("515", Valor(oDoc, "fpasLotacao/fpas"))
             Finally
                 CR77LibLogin.HSIS.BDConexao.Execute("DELETE FROM PARAMETRO_ESOCIAL_GLOBAL WHERE parGloNroSequencial = 2")
             End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub S1030_GeraAssinaCargos()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim oDoc As XmlDocument = GeraEvento(d, 4, "f77ESOS1030TabCargos", "S1030").Single(Function(x) Valor(x, "ideCargo/codCargo") = "ANL")
+            Assert.Equal("Analista", Valor(oDoc, "nmCargo"))
+            Assert.Equal("252105", Valor(oDoc, "codCBO"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub S1035_GeraAssinaCarreirasPublicas()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            ' only the public career (CES_CARGO.ESCargoPublico = 1)
+            Dim oDoc As XmlDocument = GeraEvento(d, 5, "f77ESOS1035CarrPub", "S1035").Single()
+            Assert.Equal("PRF", Valor(oDoc, "ideCarreira/codCarreira"))
+            Assert.Equal("1234/2020", Valor(oDoc, "leiCarr"))
+            Assert.Equal("2020-03-01", Valor(oDoc, "dtLeiCarr"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub S1040_GeraAssinaFuncoes()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            ' the gratifications marked as eSocial functions (GRATIF_VALOR.gvlIdFuncaoConfESocial = 1)
+            Dim oDoc As XmlDocument = GeraEvento(d, 6, "f77ESOS1040TabFuncaoCC", "S1040").Single()
+            Assert.Equal("G01", Valor(oDoc, "ideFuncao/codFuncao"))
+            Assert.Equal("Chefe de Setor", Valor(oDoc, "dscFuncao"))
+            Assert.Equal("142105", Valor(oDoc, "codCBO"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub S1050_GeraAssinaHorarios()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            ' schedule H01 and its days (d009_esocial.sql)
+            Dim oDoc As XmlDocument = GeraEvento(d, 7, "f77ESOS1050TabHorarios", "S1050").Single()
+            Assert.StartsWith("H01", Valor(oDoc, "ideHorContratual/codHorContrat"))
+            Assert.Equal("0800", Valor(oDoc, "hrEntr"))
+            Assert.Equal("N", Valor(oDoc, "perHorFlexivel"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub S1060_GeraAssinaAmbientesDeTrabalho()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim oDoc As XmlDocument = GeraEvento(d, 8, "f77ESOS1060AmbTrabalho", "S1060").First(Function(x) Valor(x, "ideAmbiente/codAmb") = "0002PRD")
+            Assert.Equal("01.01.001", Valor(oDoc, "fatorRisco/codFatRis"))
         End Using
     End Sub
 
