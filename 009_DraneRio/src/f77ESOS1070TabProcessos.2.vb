@@ -392,7 +392,7 @@ Termina:
 
                             'Data da Decisão
                             .dtDecisao = oProcESoc.dtDecisao
-                            If .dtDecisao <> HdtDecisao Then
+                            If .dtDecisao & "" <> HdtDecisao & "" Then
                                 bMascaraHist = True
                                 iHistorico(22) = 1
                             End If

@@ -183,6 +183,26 @@ Public Class TabelasESocialTests
     End Sub
 
     <Fact>
+    Public Sub S1070_GeraAssinaProcessos()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim oDoc As XmlDocument = GeraEvento(d, 9, "f77ESOS1070TabProcessos", "S1070").Single()
+            Assert.Equal("12345678901234567", Valor(oDoc, "ideProcesso/nrProc"))
+            Assert.Equal("2024-02-01", Valor(oDoc, "infoSusp/dtDecisao"))
+            Assert.Equal("ideProcesso", oDoc.SelectSingleNode("//*[local-name()='inclusao']").FirstChild.LocalName)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub S1080_GeraAssinaOperadoresPortuarios()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            ' GPS 4 of branch 2, eSocial kind of collection 8
+            Dim oDoc As XmlDocument = GeraEvento(d, 10, "f77ESOS1080TabOperPortuarios", "S1080").Single()
+            Assert.Equal("33444555000172", Valor(oDoc, "cnpjOpPortuario"))
+            Assert.Equal("3", Valor(oDoc, "aliqRat"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Exportacao_SemCertificado_NaoAssinaEAvisa()
         File.Move(CERTIFICADO, CERTIFICADO & ".fora")
         Try

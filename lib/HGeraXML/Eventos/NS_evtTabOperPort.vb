@@ -54,7 +54,7 @@ Namespace HGeraXML.NS_evtTabOperPort
     End Class
 
     Public Class EvtTabOperPortInfoOperPortuarioInclusaoDadosOperPortuario
-        Public Property aliqRat As Decimal?
+        Public Property aliqRat As Integer?
         Public Property fap As Decimal?
         Public Property aliqRatAjust As Decimal?
     End Class
@@ -66,7 +66,7 @@ Namespace HGeraXML.NS_evtTabOperPort
     End Class
 
     Public Class EvtTabOperPortInfoOperPortuarioAlteracaoDadosOperPortuario
-        Public Property aliqRat As Decimal?
+        Public Property aliqRat As Integer?
         Public Property fap As Decimal?
         Public Property aliqRatAjust As Decimal?
     End Class

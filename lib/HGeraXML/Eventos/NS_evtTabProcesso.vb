@@ -33,13 +33,13 @@ Namespace HGeraXML.NS_evtTabProcesso
     End Class
 
     Public Class EvtTabProcessoInfoProcessoInclusao
-        Public Property dadosProc As New TDadosProc
         Public Property ideProcesso As New EvtTabProcessoInfoProcessoInclusaoIdeProcesso
+        Public Property dadosProc As New TDadosProc
     End Class
 
     Public Class EvtTabProcessoInfoProcessoAlteracao
-        Public Property dadosProc As New TDadosProc
         Public Property ideProcesso As New EvtTabProcessoInfoProcessoAlteracaoIdeProcesso
+        Public Property dadosProc As New TDadosProc
         Public Property novaValidade As New EvtTabProcessoInfoProcessoAlteracaoNovaValidade
     End Class
 
