@@ -41,6 +41,25 @@ Public Class TabelasESocialTests
         For Each s As String In Directory.GetFiles(PASTA_XML, pEvento & "_*.xml")
             File.Delete(s)
         Next
+        Dim f As Form = Atualiza(d, pItem, pForm, pSql)
+        Clica(f, "cmdExportacao")
+        Assert.DoesNotContain(d.Mensagens, Function(m) m.StartsWith("Erro "))
+        Assert.True(d.Mensagens.Any(Function(m) m.StartsWith("Arquivos XML gerados com sucesso")), String.Join(" | ", d.Mensagens))
+        Dim oDocs As New List(Of XmlDocument)
+        For Each sArq As String In Directory.GetFiles(PASTA_XML, pEvento & "_*.xml")
+            Dim oDoc As New XmlDocument With {.PreserveWhitespace = True}
+            oDoc.Load(sArq)
+            Dim oAss As New SignedXml(oDoc)
+            oAss.LoadXml(CType(oDoc.GetElementsByTagName("Signature", SignedXml.XmlDsigNamespaceUrl)(0), XmlElement))
+            Assert.True(oAss.CheckSignature(), sArq)
+            oDocs.Add(oDoc)
+        Next
+        Assert.NotEmpty(oDocs)
+        Return oDocs
+    End Function
+
+    ''' <summary>Opens item pItem of Eventos eSocial › Tabelas and updates from the seed; the newest generation is selected.</summary>
+    Private Shared Function Atualiza(d As Sessao, pItem As Short, pForm As String, Optional pSql As String = "") As Form
         Dim sResumos As New List(Of String)
         ' the summary of the update (a modal window of text) is noted and closed
         d.Dialogo = Sub(x As Form)
@@ -56,19 +75,7 @@ Public Class TabelasESocialTests
         Assert.True(lst.ListCount > 0, String.Join(" | ", d.Mensagens.Concat(sResumos)))
         lst.ListIndex = 0
         Application.DoEvents()
-        Clica(f, "cmdExportacao")
-        Assert.True(d.Mensagens.Any(Function(m) m.StartsWith("Arquivos XML gerados com sucesso")), String.Join(" | ", d.Mensagens))
-        Dim oDocs As New List(Of XmlDocument)
-        For Each sArq As String In Directory.GetFiles(PASTA_XML, pEvento & "_*.xml")
-            Dim oDoc As New XmlDocument With {.PreserveWhitespace = True}
-            oDoc.Load(sArq)
-            Dim oAss As New SignedXml(oDoc)
-            oAss.LoadXml(CType(oDoc.GetElementsByTagName("Signature", SignedXml.XmlDsigNamespaceUrl)(0), XmlElement))
-            Assert.True(oAss.CheckSignature(), sArq)
-            oDocs.Add(oDoc)
-        Next
-        Assert.NotEmpty(oDocs)
-        Return oDocs
+        Return f
     End Function
 
     Private Shared Sub Clica(f As Form, pBotao As String)
@@ -199,6 +206,19 @@ Public Class TabelasESocialTests
             Dim oDoc As XmlDocument = GeraEvento(d, 10, "f77ESOS1080TabOperPortuarios", "S1080").Single()
             Assert.Equal("33444555000172", Valor(oDoc, "cnpjOpPortuario"))
             Assert.Equal("3", Valor(oDoc, "aliqRat"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub S1000_BarraExcluiAGeracao()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim f As Form = Atualiza(d, 0, "f77ESOS1000TabInfEmpregador")
+            Dim sGeracao As String = CType(f.Controls.Find("lstLista", True)(0), VBLibrary.VB6ListBox).Text
+            d.Resposta = DialogResult.Yes
+            CType(f.Controls.Find("CRTBAR1", True)(0), CRToolBar80.CRTBAR).CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crEXCLUI)
+            Application.DoEvents()
+            Assert.DoesNotContain(sGeracao, CType(f.Controls.Find("lstLista", True)(0), VBLibrary.VB6ListBox).Items.Cast(Of Object).Select(Function(x) x.ToString()))
+            Assert.Equal(0, CInt(CR77LibLogin.HSIS.BDConexao.Execute("SELECT COUNT(*) FROM ESO_S1000_TAB_EMPREGADOR WHERE HoraGeracao = '" & Mid(sGeracao, 14, 8) & "'").Fields(0).Value))
         End Using
     End Sub
 
