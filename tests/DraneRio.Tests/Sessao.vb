@@ -116,17 +116,15 @@ Friend Class Sessao
         Return f
     End Function
 
-    ''' <summary>Clicks item pIndex of the MDI's menu array pArray (as the user does) and lets the window work.</summary>
+    ''' <summary>Clicks item pIndex of the MDI's menu array pArray, as the user does.</summary>
     Public Shared Sub Menu(ByVal pMdi As MDIObteLorial, ByVal pArray As String, ByVal pIndex As Short)
         Dim oArray As Object = pMdi.GetType().GetField(pArray).GetValue(pMdi)
         CType(oArray(pIndex), ToolStripMenuItem).PerformClick()
-        Application.DoEvents()
     End Sub
 
     ''' <summary>Clicks the MDI's toolbar button of key pKey.</summary>
     Public Shared Sub Botao(ByVal pMdi As MDIObteLorial, ByVal pKey As String)
         pMdi.Toolbar.ToolStrip.Items.Cast(Of ToolStripItem)().First(Function(it) New VBLibrary.VB6Button(it, 0).Key = pKey).PerformClick()
-        Application.DoEvents()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
