@@ -23,8 +23,7 @@ WHERE rubCodEmpresa = '01';
 -- S-1035 public careers: the eSocial columns of the positions and one public career (Professor).
 ALTER TABLE CES_CARGO ADD COLUMN IF NOT EXISTS ESCargoPublico INTEGER, ADD COLUMN IF NOT EXISTS ESacumCargo INTEGER,
     ADD COLUMN IF NOT EXISTS EScontagemEsp INTEGER, ADD COLUMN IF NOT EXISTS ESdedicExcl VARCHAR(1),
-    ADD COLUMN IF NOT EXISTS ESnrLei VARCHAR(12), ADD COLUMN IF NOT EXISTS ESdtLei DATE, ADD COLUMN IF NOT EXISTS ESsitCargo INTEGER,
-    ADD COLUMN IF NOT EXISTS Habilitado INTEGER;
+    ADD COLUMN IF NOT EXISTS ESnrLei VARCHAR(12), ADD COLUMN IF NOT EXISTS ESdtLei DATE, ADD COLUMN IF NOT EXISTS ESsitCargo INTEGER;
 INSERT INTO CES_CARGO (CodEmpresa, CodCargo, Denominacao, CodCBO, ESCargoPublico, ESacumCargo, EScontagemEsp, ESdedicExcl,
                        ESnrLei, ESdtLei, ESsitCargo)
 VALUES ('01', 'PRF', 'Professor', '231205', 1, 2, 1, 'N', '1234/2020', '2020-03-01', 1) ON CONFLICT DO NOTHING;
