@@ -192,8 +192,12 @@ Public Class TabelasESocialTests
     <Fact>
     Public Sub S1070_GeraAssinaProcessos()
         Using d As New Sessao("SUPERVISOR", "super123")
-            Dim oDoc As XmlDocument = GeraEvento(d, 9, "f77ESOS1070TabProcessos", "S1070").Single()
-            Assert.Equal("12345678901234567", Valor(oDoc, "ideProcesso/nrProc"))
+            ' d009_tabelas.sql's process, again: saving the process cadastre (CadastrosTests) replaces a branch's processes
+            Dim oDocs As List(Of XmlDocument) = GeraEvento(d, 9, "f77ESOS1070TabProcessos", "S1070",
+                "INSERT INTO ESO_PROCESSO_ESOCIAL (eprCodEmpresa, eprNroFilial, eprNrProcesso, eprTpProcesso, eprDtInicio, eprIndAutoriaProcJud, " &
+                "eprIndMatProc, eprCodSusp, eprIndDecisao, eprDtDecisao, eprIndDeposito) VALUES ('01', 1, '12345678901234567', 1, DATE '2024-01-01', " &
+                "1, 1, '1', 1, DATE '2024-02-01', 0) ON CONFLICT DO NOTHING")
+            Dim oDoc As XmlDocument = oDocs.Single(Function(x) Valor(x, "ideProcesso/nrProc") = "12345678901234567")
             Assert.Equal("2024-02-01", Valor(oDoc, "infoSusp/dtDecisao"))
             Assert.Equal("ideProcesso", oDoc.SelectSingleNode("//*[local-name()='inclusao']").FirstChild.LocalName)
         End Using
