@@ -25,6 +25,40 @@ Friend Module CagedTexto
     End Function
 
     ''' <summary>
+    ''' Writes the CAGED file open as pArq from the CAGED_APOIO rows of pCagApoio (all companies' in a
+    ''' global run, else the company's): the header A first, then each establishment B with its
+    ''' movements C. 0 done, -1 failed (the error was shown).
+    ''' </summary>
+    Public Function fGravaTxCAGEDArquivo(ByVal pCagApoio As oCagedApoio, ByVal pArq As Short, ByVal pGlobal As Boolean) As Short
+        Dim iSeq As Integer
+        Dim iPassada As Short
+
+        On Error GoTo fGravaTxCAGED_error
+        fGravaTxCAGEDArquivo = 0
+        For iPassada = 1 To 2
+            With pCagApoio
+                .CodEmpresa = CR77LibLogin.HSIS.CodEmpresa
+                .MontaSet(If(pGlobal, 1, 0))
+                If .Retorno = 2 Then GoTo fGravaTxCAGED_falha
+                Do While .Retorno = 0
+                    ' Pass 1 writes the header, pass 2 the rest in establishment order.
+                    If (iPassada = 1) = (.TipoReg = "A") Then
+                        iSeq = iSeq + 1
+                        VBLibrary.VB6FileMethods.FilePrintLine6(pArq, fLinhaCAGED(.TipoReg, .Parte1, .Parte2, iSeq))
+                    End If
+                    .LeProximo()
+                Loop
+            End With
+        Next iPassada
+        Exit Function
+
+fGravaTxCAGED_error:
+        CR77Lib.oErr.CR_TrataErros(Err.Number, ErrorToString(), 0, "Geração CAGED-Arquivo")
+fGravaTxCAGED_falha:
+        fGravaTxCAGEDArquivo = -1
+    End Function
+
+    ''' <summary>
     ''' The header A of a file holding one establishment: its totals (columns 139-143 B lines,
     ''' 144-148 C lines, i.e. 118 and 123 of the stored part) become that file's.
     ''' </summary>
