@@ -225,19 +225,37 @@ Namespace VBLibrary
             Dim c As Color = If(Color = -1, Me.ForeColor, ColorTranslator.FromOle(Color))
             Dim p1 As New Point(VB6Twips.ToPixels(X1), VB6Twips.ToPixels(Y1))
             Dim p2 As New Point(VB6Twips.ToPixels(X2), VB6Twips.ToPixels(Y2))
+            ' Drawn from the form's Paint event (as VB6 does without AutoRedraw): on this paint only, so
+            ' that the drawing does not ask for another paint.
+            Dim vLinhas As List(Of Tuple(Of Point, Point, Color)) = If(mPintura Is Nothing, mLines, New List(Of Tuple(Of Point, Point, Color)))
             If Options = VBRUN.GraphicsOptions.None Then
-                mLines.Add(Tuple.Create(p1, p2, c))
+                vLinhas.Add(Tuple.Create(p1, p2, c))
             Else
-                mLines.Add(Tuple.Create(p1, New Point(p2.X, p1.Y), c))
-                mLines.Add(Tuple.Create(New Point(p2.X, p1.Y), p2, c))
-                mLines.Add(Tuple.Create(p2, New Point(p1.X, p2.Y), c))
-                mLines.Add(Tuple.Create(New Point(p1.X, p2.Y), p1, c))
+                vLinhas.Add(Tuple.Create(p1, New Point(p2.X, p1.Y), c))
+                vLinhas.Add(Tuple.Create(New Point(p2.X, p1.Y), p2, c))
+                vLinhas.Add(Tuple.Create(p2, New Point(p1.X, p2.Y), c))
+                vLinhas.Add(Tuple.Create(New Point(p1.X, p2.Y), p1, c))
             End If
-            Me.Invalidate()
+            If mPintura Is Nothing Then
+                Me.Invalidate()
+            Else
+                For Each l As Tuple(Of Point, Point, Color) In vLinhas
+                    Using pen As New Pen(l.Item3)
+                        mPintura.Graphics.DrawLine(pen, l.Item1, l.Item2)
+                    End Using
+                Next
+            End If
         End Sub
 
+        Private mPintura As PaintEventArgs
+
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
-            MyBase.OnPaint(e)
+            mPintura = e
+            Try
+                MyBase.OnPaint(e)
+            Finally
+                mPintura = Nothing
+            End Try
             For Each l As Tuple(Of Point, Point, Color) In mLines
                 Using pen As New Pen(l.Item3)
                     e.Graphics.DrawLine(pen, l.Item1, l.Item2)
