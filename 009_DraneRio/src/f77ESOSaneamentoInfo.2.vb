@@ -806,7 +806,7 @@ Partial Class f77ESOSaneamentoInfo
                             sMsgDetDep = ""
 
                             ' Tipo Vinculo
-                            If rsCols.Fields("tppESTipoVinculo").Value = 1 Then
+                            If Val(rsCols.Fields("tppESTipoVinculo").Value & "") = 1 Then
 
                                 'Matrícula no e-Social
                                 If CR77Lib.I_TpMatrESocial = 1 Then
@@ -921,7 +921,7 @@ Partial Class f77ESOSaneamentoInfo
 
 
                             ' Residencia no Exterior
-                            If rsCols.Fields("PESESResidExterior").Value = 1 Then
+                            If Val(rsCols.Fields("PESESResidExterior").Value & "") = 1 Then
                                 ' Cod. País Exterior
                                 If VB6VariantMethods.IsNull6(rsCols.Fields("PESESExtPaisResidencia").Value) = True OrElse _
                                 rsCols.Fields("PESESExtPaisResidencia").Value = "" Then
@@ -1282,7 +1282,7 @@ Partial Class f77ESOSaneamentoInfo
                             End If
 
                             ' Se for Estágio
-                            If rsCols.Fields("tppESTipoCategoria").Value = 8 Then
+                            If Val(rsCols.Fields("tppESTipoCategoria").Value & "") = 8 Then
                                 ' Natureza do Estágio
                                 If VB6VariantMethods.IsNull6(rsCols.Fields("PFFESESNatEstagio").Value) = True OrElse _
                                  rsCols.Fields("PFFESESNatEstagio").Value = 0 Then
@@ -1379,7 +1379,7 @@ Partial Class f77ESOSaneamentoInfo
 
 
                             ' Tipo de Regime de Jornada do Trabalhador
-                            If rsCols.Fields("PFFESTpRegimeJor").Value = 1 Then ' Sim
+                            If Val(rsCols.Fields("PFFESTpRegimeJor").Value & "") = 1 Then ' Sim
                                 ' With PFFESTpRegimeJor = 1, the person's pffCodHorario must exist
                                 ' under CR77Lib.P_EmpHorar. Prefixing "" turns a Null code into an
                                 ' empty string before the assignment.

@@ -338,7 +338,7 @@ Partial Friend Class f77ESOSaneamentoInfo
                 ' filled with Ok. Otherwise the five foreign columns get Ok and the eight domestic
                 ' ones are checked. Either way the row gets 13 fields, which keeps the columns
                 ' aligned.
-                If rs.Fields("PESESResidExterior").Value = 1 Then
+                If Val(rs.Fields("PESESResidExterior").Value & "") = 1 Then
 
                     If IsNull6(rs.Fields("PESESExtPaisResidencia").Value) _
                     OrElse rs.Fields("PESESExtPaisResidencia").Value = "" Then
@@ -665,7 +665,7 @@ Partial Friend Class f77ESOSaneamentoInfo
                 ' The nine internship columns are checked only when the person type's category is
                 ' 8. For every other category they are filled with nine Ok fields, which keeps the
                 ' row width fixed.
-                If rs.Fields("tppESTipoCategoria").Value = 8 Then
+                If Val(rs.Fields("tppESTipoCategoria").Value & "") = 8 Then
 
                     If IsNull6(rs.Fields("PFFESESNatEstagio").Value) = True _
                     OrElse rs.Fields("PFFESESNatEstagio").Value = 0 Then
@@ -746,7 +746,7 @@ Partial Friend Class f77ESOSaneamentoInfo
                 ' A work schedule is required only when PFFESTpRegimeJor is 1. A nonzero Retorno
                 ' from the lookup means no schedule matched this code for P_EmpHorar, and that is
                 ' reported.
-                If rs.Fields("PFFESTpRegimeJor").Value = 1 Then
+                If Val(rs.Fields("PFFESTpRegimeJor").Value & "") = 1 Then
                     oHorar.CodEmpresa = P_EmpHorar
                     ' Prefixing "" turns a null database value into an empty string before it is
                     ' assigned.

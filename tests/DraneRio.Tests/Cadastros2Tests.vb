@@ -249,8 +249,10 @@ Public Class Cadastros2Tests
                 Assert.True(sResumo IsNot Nothing, String.Join(" | ", d.Mensagens))
                 Assert.Contains("PARÂMETROS eSOCIAL", sResumo)
                 Assert.Equal(sResumo, File.ReadAllText(Path.Combine(sTemp, "Log_Info_Saneamento.txt")))
+                ' the people with something to check, one column each (birth place missing)
+                Assert.Contains("901 - Ana Paula Souza", sResumo)
                 Dim sCsv() As String = File.ReadAllLines(Path.Combine(sTemp, "Log_Info_RegPes.CSV"))
-                Assert.True(sCsv.Length > 1, String.Join(vbLf, sCsv))
+                Assert.Contains(sCsv, Function(l) l.StartsWith("1;901;Ana Paula Souza;Verificar;"))
                 Fecha(f)
             Finally
                 Executa("UPDATE TIPO_PESSOA SET tppESParticipaESocial = NULL WHERE tppCodTipoPessoa = '01'")
