@@ -63,7 +63,7 @@ Public Class Cadastros2Tests
     End Sub
 
     <Fact>
-    Public Sub Beneficios_IncluiMostraEExclui()
+    Public Sub Beneficios_IncluiAlteraEExclui()
         Using d As New Sessao("SUPERVISOR", "super123")
             Dim mdi As MDIObteLorial = d.Mdi()
             Executa("DELETE FROM CAD_BENEF_PREVIDENCIA")
@@ -86,6 +86,9 @@ Public Class Cadastros2Tests
             Assert.Contains("Pensão por morte", oNo.Text)
             f.GetType().GetMethod("LWMatr_NodeClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, {oNo})
             Assert.Equal("1234567890", f.txNroBenef.Text)
+            f.txVlrBenef.Text = "1.650,00"
+            Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crSALVA)
+            Assert.Equal("1650.00", Valor("SELECT cbpVlrBenef::text FROM CAD_BENEF_PREVIDENCIA WHERE cbpCodPessoa = 9001 AND cbpNroSeqlBenef = 1"))
             d.Resposta = DialogResult.Yes
             Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crEXCLUI)
             Assert.Equal("0", Valor("SELECT COUNT(*) FROM CAD_BENEF_PREVIDENCIA"))
@@ -441,6 +444,8 @@ Public Class Cadastros2Tests
 
                 Assert.Contains("Certificado Digital inválido!", d.Mensagens)
                 Assert.Equal("", f.txtCNPJ.Text)
+                ' the branch parameters close only after the certificate window
+                Fecha(f)
                 Fecha(Global.DraneRio.My.MyProject.Forms.f77ParametroFilialESocial)
             Finally
                 Executa("UPDATE PARAMETRO_ESOCIAL_FILIAL SET parFilConteudoParam = REPLACE(parFilConteudoParam, 'ausente.pfx', 'esocial-teste.pfx')" & PARAM_900)
