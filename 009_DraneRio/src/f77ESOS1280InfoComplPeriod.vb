@@ -313,8 +313,8 @@ Partial Friend Class f77ESOS1280InfoComplPeriod
             If Not rsDados.EOF Then
                 ' Only the first active GRPS row is checked. It needs an operator CNPJ and
                 ' recolhimento type 8.
-                If Not VB6VariantMethods.IsNull6(rsDados!grpcodcgctomador.Value) And rsDados!grpcodcgctomador.Value <> "" Then
-                    If Not VB6VariantMethods.IsNull6(rsDados!grpESTipoRecolhimento.Value) And rsDados!grpESTipoRecolhimento.Value = 8 Then
+                If Not VB6VariantMethods.IsNull6(rsDados!grpcodcgctomador.Value) AndAlso rsDados!grpcodcgctomador.Value <> "" Then
+                    If Not VB6VariantMethods.IsNull6(rsDados!grpESTipoRecolhimento.Value) AndAlso rsDados!grpESTipoRecolhimento.Value = 8 Then
                         iTipoRecolhimento = True
                     End If
                 End If
