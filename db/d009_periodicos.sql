@@ -28,7 +28,7 @@ WHERE NOT EXISTS (SELECT 1 FROM ESO_CAD_TRABALHADOR WHERE cpfTrab = v.cpf AND Ex
 
 -- Rubric groups are numbered (the program compares grpCodGrupo with numbers); group 35 holds the
 -- alimony rubrics that S-1210 reports (option 34 of the payroll module).
-ALTER TABLE GRUPO ALTER COLUMN grpCodGrupo TYPE INTEGER USING grpCodGrupo::INTEGER;
+ALTER TABLE GRUPO ALTER COLUMN grpCodGrupo TYPE INTEGER USING grpCodGrupo::TEXT::INTEGER;
 INSERT INTO GRUPO (grpCodEmpresa, grpCodGrupo, grpDenominacao) SELECT '01', 35, 'Pensao alimenticia'
 WHERE NOT EXISTS (SELECT 1 FROM GRUPO WHERE grpCodEmpresa = '01' AND grpCodGrupo = 35);
 INSERT INTO SIS_OPCAO_MODULO (NroModulo, NroOpcao, Conteudo) VALUES (6, 34, '35') ON CONFLICT DO NOTHING;
@@ -54,3 +54,25 @@ INSERT INTO ESO_CAD_TRABALHADOR_AVULSO_NP (CodEmpresa, NroFilial, Competencia, N
                                            vrBcCp00, vrBcCp15, vrBcCp20, vrBcCp25, vrBcCp13, vrBcFgts, vrDescCP)
 SELECT '01', 1, 202611, 1, 1, '55666777000144', 'ADM', 3500.00, 0, 0, 0, 0, 3500.00, 315.00
 WHERE NOT EXISTS (SELECT 1 FROM ESO_CAD_TRABALHADOR_AVULSO_NP WHERE CodEmpresa = '01' AND Competencia = 202611);
+
+-- The program compares pay-code natures with numbers (rubESNatRub <> 0, = 9950).
+ALTER TABLE RUBRICA ALTER COLUMN rubESNatRub TYPE INTEGER USING NULLIF(rubESNatRub::TEXT, '')::INTEGER;
+
+-- Kind of person 01: employees with a link (eSocial vínculo 1), general regime (RGPS), category 101.
+UPDATE TIPO_PESSOA SET tppCodAgrupMatr = '01', tppESTipoVinculo = 1, tppESTipoCategoria = 101, tppESTpRegimePrev = 1
+WHERE tppCodTipoPessoa = '01' AND tppCodAgrupMatr IS NULL;
+
+-- How the payroll's references of company 01's pay codes go to eSocial (S-1200 items): plain
+-- quantities, not divided by the daily hours, not a factor nor a unit value.
+UPDATE RUBRICA SET rubESRefDivCHDia = '0', rubESAlimFator = 0, rubESAlimVlUnit = '0'
+WHERE rubCodEmpresa = '01' AND rubCodigoRubrica IN (101, 201, 301) AND rubESRefDivCHDia IS NULL;
+
+-- Branch 1's payroll contribution is replaced in part by one on gross revenue (S-1280): branch
+-- parameters 470 (indSubstPatr 2, partly) and 480 (reduction of 40%).
+INSERT INTO PARAMETRO_ESOCIAL_FILIAL (parFilCodEmpresa, parFilNroFilial, parFilNroSequencial, parFilNomeParametro,
+                                      parFilConteudoParam)
+VALUES ('01', 1, 470, 'Substituicao da contribuicao patronal', '2'), ('01', 1, 480, 'Percentual de reducao', '40')
+ON CONFLICT DO NOTHING;
+
+-- The workers live in Brazil: the program reads pesESResidExterior as a number (0 no, 1 yes).
+UPDATE PESSOA_PESS SET pesESResidExterior = '0' WHERE pesCodPessoa IN (1001, 1002, 1003, 1004) AND pesESResidExterior = 'N';

@@ -150,7 +150,7 @@ Partial Friend Class f77ESOS1200RemunRGPS
 				uEvEventoTrabalhador.evtRemun.ideEvento.indRetif = If(IsNull6(rsTrab.Fields("indRetificacao").Value), 0, rsTrab.Fields("indRetificacao").Value)
 				' The receipt number is sent only for a rectification (indRetif = 2). An
 				' original event gets Empty6 in its place.
-				If Not IsNull6(rsTrab.Fields("indRetificacao").Value) And rsTrab.Fields("indRetificacao").Value = 2 Then
+				If Not IsNull6(rsTrab.Fields("indRetificacao").Value) AndAlso rsTrab.Fields("indRetificacao").Value = 2 Then
 					uEvEventoTrabalhador.evtRemun.ideEvento.nrRecibo = If(IsNull6(rsTrab.Fields("nrRecibo").Value), "", rsTrab.Fields("nrRecibo").Value)
 				Else
 					uEvEventoTrabalhador.evtRemun.ideEvento.nrRecibo = Empty6
@@ -174,14 +174,14 @@ Partial Friend Class f77ESOS1200RemunRGPS
 
 				' infoInterm is kept only when the intermittent day count is non-zero.
 				' Otherwise the group is cleared so no empty block is emitted.
-				If Not IsNull6(rsTrab.Fields("infQtdDiasTrabInterm").Value) And rsTrab.Fields("infQtdDiasTrabInterm").Value <> 0 Then
+				If Not IsNull6(rsTrab.Fields("infQtdDiasTrabInterm").Value) AndAlso rsTrab.Fields("infQtdDiasTrabInterm").Value <> 0 Then
 					uEvEventoTrabalhador.evtRemun.ideTrabalhador.infoInterm.qtdDiasInterm = rsTrab.Fields("infQtdDiasTrabInterm").Value
 				Else
 					uEvEventoTrabalhador.evtRemun.ideTrabalhador.infoInterm = Nothing
 				End If
 
 				'Monta Outras Remunerações de MV
-				If Not IsNull6(rsTrab.Fields("indMV").Value) And rsTrab.Fields("indMV").Value <> 0 Then
+				If Not IsNull6(rsTrab.Fields("indMV").Value) AndAlso rsTrab.Fields("indMV").Value <> 0 Then
 					uEvEventoTrabalhador.evtRemun.ideTrabalhador.infoMV.indMV = If(IsNull6(rsTrab.Fields("indMV").Value), 0, rsTrab.Fields("indMV").Value)
 					'Monta Cabeçalho do S1200_OutrRem_Rem_MV
 					ADOSQL = ""
@@ -219,11 +219,11 @@ Partial Friend Class f77ESOS1200RemunRGPS
 				End If
 
 				'Monta InfoComplem
-				If Not IsNull6(rsTrab.Fields("infComplNmTrab").Value) And rsTrab.Fields("infComplNmTrab").Value <> "" Then
+				If Not IsNull6(rsTrab.Fields("infComplNmTrab").Value) AndAlso rsTrab.Fields("infComplNmTrab").Value <> "" Then
 					uEvEventoTrabalhador.evtRemun.ideTrabalhador.infoComplem.nmTrab = If(IsNull6(rsTrab.Fields("infComplNmTrab").Value), "", rsTrab.Fields("infComplNmTrab").Value)
 					uEvEventoTrabalhador.evtRemun.ideTrabalhador.infocomplem.dtNascto = If(IsNull6(rsTrab.Fields("infComplDtNascto").Value), Empty6, CR77Lib.ESO_Valida_Data(CStr(rsTrab.Fields("infComplDtNascto").Value)))
 					'Monta sucessaoVinc
-					If Not IsNull6(rsTrab.Fields("cnpjEmpregAnt").Value) And rsTrab.Fields("cnpjEmpregAnt").Value <> "" Then
+					If Not IsNull6(rsTrab.Fields("cnpjEmpregAnt").Value) AndAlso rsTrab.Fields("cnpjEmpregAnt").Value <> "" Then
 						uEvEventoTrabalhador.evtRemun.ideTrabalhador.infocomplem.sucessaoVinc.cnpjEmpregAnt = If(IsNull6(rsTrab.Fields("cnpjEmpregAnt").Value), "", rsTrab.Fields("cnpjEmpregAnt").Value)
 						' Null and empty previous registration number both become Empty6. The
 						' same holds for the note on the next lines.
@@ -303,7 +303,7 @@ Partial Friend Class f77ESOS1200RemunRGPS
 						aDmDev(UBound6(aDmDev, 1)).codCateg = If(IsNull6(rsTrabRem.Fields("CodCateg").Value), 0, rsTrabRem.Fields("CodCateg").Value)
 						' infoComplCont is sent only when a CBO code is present. A zero nature
 						' of activity or a zero day count becomes Empty6.
-						If Not IsNull6(rsTrabRem.Fields("infComplCodCBO").Value) And rsTrabRem.Fields("infComplCodCBO").Value <> "" Then
+						If Not IsNull6(rsTrabRem.Fields("infComplCodCBO").Value) AndAlso rsTrabRem.Fields("infComplCodCBO").Value <> "" Then
 							aDmDev(UBound6(aDmDev, 1)).infoComplCont.codCBO = If(IsNull6(rsTrabRem.Fields("infComplCodCBO").Value), "", rsTrabRem.Fields("infComplCodCBO").Value)
 							aDmDev(UBound6(aDmDev, 1)).infoComplCont.natAtividade = If(IsNull6(rsTrabRem.Fields("infComplNatAtividade").Value), Empty6, If(rsTrabRem.Fields("infComplNatAtividade").Value = 0, Empty6, rsTrabRem.Fields("infComplNatAtividade").Value))
 							aDmDev(UBound6(aDmDev, 1)).infoComplCont.qtdDiasTrab = If(IsNull6(rsTrabRem.Fields("infComplQtdDiasTrab").Value), Empty6, If(rsTrabRem.Fields("infComplQtdDiasTrab").Value = 0, Empty6, rsTrabRem.Fields("infComplQtdDiasTrab").Value))
@@ -340,7 +340,7 @@ Partial Friend Class f77ESOS1200RemunRGPS
 								RedimPreserve6(aIdeEstabLot, 0, UBound6(aIdeEstabLot, 1) + 1)
 
 								' A null or zero qtdDiasAv counts as absent.
-								If Not IsNull6(rsTrabRemItens.Fields("qtdDiasAv").Value) And rsTrabRemItens.Fields("qtdDiasAv").Value <> 0 Then
+								If Not IsNull6(rsTrabRemItens.Fields("qtdDiasAv").Value) AndAlso rsTrabRemItens.Fields("qtdDiasAv").Value <> 0 Then
 									aIdeEstabLot(UBound6(aIdeEstabLot, 1)).qtdDiasAvSpecified = True
 								Else
 									aIdeEstabLot(UBound6(aIdeEstabLot, 1)).qtdDiasAvSpecified = False
@@ -384,8 +384,8 @@ Partial Friend Class f77ESOS1200RemunRGPS
 									' The harmful-agent grade is taken from the first detail
 									' row only. It is ignored for categories whose code starts
 									' with "4".
-									If Not IsNull6(rsTrabRemItensDet.Fields("grauExp").Value) And rsTrabRemItensDet.Fields("grauExp").Value <> 0 Then
-										If Not IsNull6(rsTrabRem.Fields("codCateg").Value) And VB.Left(rsTrabRem.Fields("codCateg").Value, 1) <> "4" Then
+									If Not IsNull6(rsTrabRemItensDet.Fields("grauExp").Value) AndAlso rsTrabRemItensDet.Fields("grauExp").Value <> 0 Then
+										If Not IsNull6(rsTrabRem.Fields("codCateg").Value) AndAlso VB.Left(rsTrabRem.Fields("codCateg").Value, 1) <> "4" Then
 											infoAgNocivo.grauExp = If(IsNull6(rsTrabRemItensDet.Fields("grauExp").Value), 0, rsTrabRemItensDet.Fields("grauExp").Value)
 											fInfoAgNocivo = True
 										Else
@@ -397,12 +397,12 @@ Partial Friend Class f77ESOS1200RemunRGPS
 									' For categories starting with "4", matricula is always
 									' Empty6. For the others, null, "" and "0" registrations
 									' are all sent as Empty6.
-									If Not IsNull6(rsTrabRem.Fields("codCateg").Value) And VB.Left(rsTrabRem.Fields("codCateg").Value, 1) <> "4" Then
+									If Not IsNull6(rsTrabRem.Fields("codCateg").Value) AndAlso VB.Left(rsTrabRem.Fields("codCateg").Value, 1) <> "4" Then
 										RedimPreserve6(aRemunPerApur, 0, UBound6(aRemunPerApur, 1) + 1)
 										aRemunPerApur(UBound6(aRemunPerApur, 1)).matricula = If(IsNull6(rsTrabRem.Fields("MatrESocial").Value), Empty6, If(rsTrabRem.Fields("MatrESocial").Value = "0", Empty6, If(rsTrabRem.Fields("MatrESocial").Value = "", Empty6, rsTrabRem.Fields("MatrESocial").Value)))
 										' indSimples comes from the first detail row. Zero or
 										' null leaves it unspecified.
-										If Not IsNull6(rsTrabRemItensDet.Fields("indSimples").Value) And rsTrabRemItensDet.Fields("indSimples").Value <> 0 Then
+										If Not IsNull6(rsTrabRemItensDet.Fields("indSimples").Value) AndAlso rsTrabRemItensDet.Fields("indSimples").Value <> 0 Then
 											aRemunPerApur(UBound6(aRemunPerApur, 1)).indSimplesSpecified = True
 											aRemunPerApur(UBound6(aRemunPerApur, 1)).indSimples = If(IsNull6(rsTrabRemItensDet.Fields("indSimples").Value), Empty6, If(rsTrabRemItensDet.Fields("indSimples").Value = 0, Empty6, rsTrabRemItensDet.Fields("indSimples").Value))
 										Else
@@ -412,7 +412,7 @@ Partial Friend Class f77ESOS1200RemunRGPS
 										RedimPreserve6(aRemunPerApur, 0, UBound6(aRemunPerApur, 1) + 1)
 										aRemunPerApur(UBound6(aRemunPerApur, 1)).matricula = Empty6
 
-										If Not IsNull6(rsTrabRemItensDet.Fields("indSimples").Value) And rsTrabRemItensDet.Fields("indSimples").Value <> 0 Then
+										If Not IsNull6(rsTrabRemItensDet.Fields("indSimples").Value) AndAlso rsTrabRemItensDet.Fields("indSimples").Value <> 0 Then
 											aRemunPerApur(UBound6(aRemunPerApur, 1)).indSimplesSpecified = True
 											aRemunPerApur(UBound6(aRemunPerApur, 1)).indSimples = If(IsNull6(rsTrabRemItensDet.Fields("indSimples").Value), Empty6, If(rsTrabRemItensDet.Fields("indSimples").Value = 0, Empty6, rsTrabRemItensDet.Fields("indSimples").Value))
 										Else
@@ -424,43 +424,43 @@ Partial Friend Class f77ESOS1200RemunRGPS
 									' read from the first detail row. Each non-empty one is
 									' appended in that order, so gaps between the columns are
 									' closed up.
-									If Not IsNull6(rsTrabRemItensDet.Fields("codConv0").Value) And rsTrabRemItensDet.Fields("codConv0").Value <> "" Then
+									If Not IsNull6(rsTrabRemItensDet.Fields("codConv0").Value) AndAlso rsTrabRemItensDet.Fields("codConv0").Value <> "" Then
 										RedimPreserve6(aInfoTrabInterm, 0, UBound6(aInfoTrabInterm, 1) + 1)
 										aInfoTrabInterm(UBound6(aInfoTrabInterm, 1)).codConv = If(IsNull6(rsTrabRemItensDet.Fields("codConv0").Value), "", rsTrabRemItensDet.Fields("codConv0").Value)
 									End If
-									If Not IsNull6(rsTrabRemItensDet.Fields("codConv1").Value) And rsTrabRemItensDet.Fields("codConv1").Value <> "" Then
+									If Not IsNull6(rsTrabRemItensDet.Fields("codConv1").Value) AndAlso rsTrabRemItensDet.Fields("codConv1").Value <> "" Then
 										RedimPreserve6(aInfoTrabInterm, 0, UBound6(aInfoTrabInterm, 1) + 1)
 										aInfoTrabInterm(UBound6(aInfoTrabInterm, 1)).codConv = If(IsNull6(rsTrabRemItensDet.Fields("codConv1").Value), "", rsTrabRemItensDet.Fields("codConv1").Value)
 									End If
-									If Not IsNull6(rsTrabRemItensDet.Fields("codConv2").Value) And rsTrabRemItensDet.Fields("codConv2").Value <> "" Then
+									If Not IsNull6(rsTrabRemItensDet.Fields("codConv2").Value) AndAlso rsTrabRemItensDet.Fields("codConv2").Value <> "" Then
 										RedimPreserve6(aInfoTrabInterm, 0, UBound6(aInfoTrabInterm, 1) + 1)
 										aInfoTrabInterm(UBound6(aInfoTrabInterm, 1)).codConv = If(IsNull6(rsTrabRemItensDet.Fields("codConv2").Value), "", rsTrabRemItensDet.Fields("codConv2").Value)
 									End If
-									If Not IsNull6(rsTrabRemItensDet.Fields("codConv3").Value) And rsTrabRemItensDet.Fields("codConv3").Value <> "" Then
+									If Not IsNull6(rsTrabRemItensDet.Fields("codConv3").Value) AndAlso rsTrabRemItensDet.Fields("codConv3").Value <> "" Then
 										RedimPreserve6(aInfoTrabInterm, 0, UBound6(aInfoTrabInterm, 1) + 1)
 										aInfoTrabInterm(UBound6(aInfoTrabInterm, 1)).codConv = If(IsNull6(rsTrabRemItensDet.Fields("codConv3").Value), "", rsTrabRemItensDet.Fields("codConv3").Value)
 									End If
-									If Not IsNull6(rsTrabRemItensDet.Fields("codConv4").Value) And rsTrabRemItensDet.Fields("codConv4").Value <> "" Then
+									If Not IsNull6(rsTrabRemItensDet.Fields("codConv4").Value) AndAlso rsTrabRemItensDet.Fields("codConv4").Value <> "" Then
 										RedimPreserve6(aInfoTrabInterm, 0, UBound6(aInfoTrabInterm, 1) + 1)
 										aInfoTrabInterm(UBound6(aInfoTrabInterm, 1)).codConv = If(IsNull6(rsTrabRemItensDet.Fields("codConv4").Value), "", rsTrabRemItensDet.Fields("codConv4").Value)
 									End If
-									If Not IsNull6(rsTrabRemItensDet.Fields("codConv5").Value) And rsTrabRemItensDet.Fields("codConv5").Value <> "" Then
+									If Not IsNull6(rsTrabRemItensDet.Fields("codConv5").Value) AndAlso rsTrabRemItensDet.Fields("codConv5").Value <> "" Then
 										RedimPreserve6(aInfoTrabInterm, 0, UBound6(aInfoTrabInterm, 1) + 1)
 										aInfoTrabInterm(UBound6(aInfoTrabInterm, 1)).codConv = If(IsNull6(rsTrabRemItensDet.Fields("codConv5").Value), "", rsTrabRemItensDet.Fields("codConv5").Value)
 									End If
-									If Not IsNull6(rsTrabRemItensDet.Fields("codConv6").Value) And rsTrabRemItensDet.Fields("codConv6").Value <> "" Then
+									If Not IsNull6(rsTrabRemItensDet.Fields("codConv6").Value) AndAlso rsTrabRemItensDet.Fields("codConv6").Value <> "" Then
 										RedimPreserve6(aInfoTrabInterm, 0, UBound6(aInfoTrabInterm, 1) + 1)
 										aInfoTrabInterm(UBound6(aInfoTrabInterm, 1)).codConv = If(IsNull6(rsTrabRemItensDet.Fields("codConv6").Value), "", rsTrabRemItensDet.Fields("codConv6").Value)
 									End If
-									If Not IsNull6(rsTrabRemItensDet.Fields("codConv7").Value) And rsTrabRemItensDet.Fields("codConv7").Value <> "" Then
+									If Not IsNull6(rsTrabRemItensDet.Fields("codConv7").Value) AndAlso rsTrabRemItensDet.Fields("codConv7").Value <> "" Then
 										RedimPreserve6(aInfoTrabInterm, 0, UBound6(aInfoTrabInterm, 1) + 1)
 										aInfoTrabInterm(UBound6(aInfoTrabInterm, 1)).codConv = If(IsNull6(rsTrabRemItensDet.Fields("codConv7").Value), "", rsTrabRemItensDet.Fields("codConv7").Value)
 									End If
-									If Not IsNull6(rsTrabRemItensDet.Fields("codConv8").Value) And rsTrabRemItensDet.Fields("codConv8").Value <> "" Then
+									If Not IsNull6(rsTrabRemItensDet.Fields("codConv8").Value) AndAlso rsTrabRemItensDet.Fields("codConv8").Value <> "" Then
 										RedimPreserve6(aInfoTrabInterm, 0, UBound6(aInfoTrabInterm, 1) + 1)
 										aInfoTrabInterm(UBound6(aInfoTrabInterm, 1)).codConv = If(IsNull6(rsTrabRemItensDet.Fields("codConv8").Value), "", rsTrabRemItensDet.Fields("codConv8").Value)
 									End If
-									If Not IsNull6(rsTrabRemItensDet.Fields("codConv9").Value) And rsTrabRemItensDet.Fields("codConv9").Value <> "" Then
+									If Not IsNull6(rsTrabRemItensDet.Fields("codConv9").Value) AndAlso rsTrabRemItensDet.Fields("codConv9").Value <> "" Then
 										RedimPreserve6(aInfoTrabInterm, 0, UBound6(aInfoTrabInterm, 1) + 1)
 										aInfoTrabInterm(UBound6(aInfoTrabInterm, 1)).codConv = If(IsNull6(rsTrabRemItensDet.Fields("codConv9").Value), "", rsTrabRemItensDet.Fields("codConv9").Value)
 									End If
@@ -471,19 +471,19 @@ Partial Friend Class f77ESOS1200RemunRGPS
 									Do While Not rsTrabRemItensDet.EOF
 										RedimPreserve6(aItensRemun, 0, UBound6(aItensRemun, 1) + 1)
 
-										If Not IsNull6(rsTrabRemItensDet.Fields("qtdRubr").Value) And rsTrabRemItensDet.Fields("qtdRubr").Value <> 0 Then
+										If Not IsNull6(rsTrabRemItensDet.Fields("qtdRubr").Value) AndAlso rsTrabRemItensDet.Fields("qtdRubr").Value <> 0 Then
 											aItensRemun(UBound6(aItensRemun, 1)).qtdRubrSpecified = True
 										Else
 											aItensRemun(UBound6(aItensRemun, 1)).qtdRubrSpecified = False
 										End If
 
-										If Not IsNull6(rsTrabRemItensDet.Fields("fatorRubr").Value) And rsTrabRemItensDet.Fields("fatorRubr").Value <> 0 Then
+										If Not IsNull6(rsTrabRemItensDet.Fields("fatorRubr").Value) AndAlso rsTrabRemItensDet.Fields("fatorRubr").Value <> 0 Then
 											aItensRemun(UBound6(aItensRemun, 1)).fatorRubrSpecified = True
 										Else
 											aItensRemun(UBound6(aItensRemun, 1)).fatorRubrSpecified = False
 										End If
 
-										If Not IsNull6(rsTrabRemItensDet.Fields("vrUnit").Value) And rsTrabRemItensDet.Fields("vrUnit").Value <> 0 Then
+										If Not IsNull6(rsTrabRemItensDet.Fields("vrUnit").Value) AndAlso rsTrabRemItensDet.Fields("vrUnit").Value <> 0 Then
 											aItensRemun(UBound6(aItensRemun, 1)).vrUnitSpecified = True
 										Else
 											aItensRemun(UBound6(aItensRemun, 1)).vrUnitSpecified = False
@@ -631,7 +631,7 @@ Partial Friend Class f77ESOS1200RemunRGPS
 								aIdeADC(UBound6(aIdeADC, 1)).compAcConv = If(IsNull6(rsTrabRemPerAnt.Fields("compAcConv").Value), "", rsTrabRemPerAnt.Fields("compAcConv").Value)
 								' An agreement of type "F" never gets an effective date, even
 								' when one is stored.
-								If Not IsNull6(rsTrabRemPerAnt.Fields("tpAcConv").Value) And rsTrabRemPerAnt.Fields("tpAcConv").Value <> "F" Then
+								If Not IsNull6(rsTrabRemPerAnt.Fields("tpAcConv").Value) AndAlso rsTrabRemPerAnt.Fields("tpAcConv").Value <> "F" Then
 									If IsDate6(rsTrabRemPerAnt.Fields("DtEfAcConv").Value) Then
 										aIdeADC(UBound6(aIdeADC, 1)).dtEfAcConvSpecified = True
 										aIdeADC(UBound6(aIdeADC, 1)).dtEfAcConv = DoubleToDate6(If(IsNull6(rsTrabRemPerAnt.Fields("DtEfAcConv").Value), Empty6, CR77Lib.ESO_Valida_Data(CStr(rsTrabRemPerAnt.Fields("DtEfAcConv").Value))))
@@ -707,10 +707,10 @@ Partial Friend Class f77ESOS1200RemunRGPS
 												' The category "4" rule repeats for earlier periods.
 												' Here matricula and indSimples are taken from the
 												' REC_PA row, not from the item rows.
-												If Not IsNull6(rsTrabRemPerAnt.Fields("codCateg").Value) And VB.Left(rsTrabRemPerAnt.Fields("codCateg").Value, 1) <> "4" Then
+												If Not IsNull6(rsTrabRemPerAnt.Fields("codCateg").Value) AndAlso VB.Left(rsTrabRemPerAnt.Fields("codCateg").Value, 1) <> "4" Then
 													RedimPreserve6(aRemunPerAnt, 0, UBound6(aRemunPerAnt, 1) + 1)
 													aRemunPerAnt(UBound6(aRemunPerAnt, 1)).matricula = If(IsNull6(rsTrabRemPerAnt.Fields("MatrESocial").Value), Empty6, If(rsTrabRemPerAnt.Fields("MatrESocial").Value = "", Empty6, If(rsTrabRemPerAnt.Fields("MatrESocial").Value = "0", Empty6, rsTrabRemPerAnt.Fields("MatrESocial").Value)))
-													If Not IsNull6(rsTrabRemPerAnt.Fields("indSimples").Value) And rsTrabRemPerAnt.Fields("indSimples").Value <> 0 Then
+													If Not IsNull6(rsTrabRemPerAnt.Fields("indSimples").Value) AndAlso rsTrabRemPerAnt.Fields("indSimples").Value <> 0 Then
 														aRemunPerAnt(UBound6(aRemunPerAnt, 1)).indSimplesSpecified = True
 														aRemunPerAnt(UBound6(aRemunPerAnt, 1)).indSimples = If(IsNull6(rsTrabRemPerAnt.Fields("indSimples").Value), Empty6, If(rsTrabRemPerAnt.Fields("indSimples").Value = 0, Empty6, rsTrabRemPerAnt.Fields("indSimples").Value))
 													Else
@@ -719,7 +719,7 @@ Partial Friend Class f77ESOS1200RemunRGPS
 												Else
 													RedimPreserve6(aRemunPerAnt, 0, UBound6(aRemunPerAnt, 1) + 1)
 													aRemunPerAnt(UBound6(aRemunPerAnt, 1)).matricula = Empty6
-													If Not IsNull6(rsTrabRemPerAnt.Fields("indSimples").Value) And rsTrabRemPerAnt.Fields("indSimples").Value <> 0 Then
+													If Not IsNull6(rsTrabRemPerAnt.Fields("indSimples").Value) AndAlso rsTrabRemPerAnt.Fields("indSimples").Value <> 0 Then
 														aRemunPerAnt(UBound6(aRemunPerAnt, 1)).indSimplesSpecified = True
 														aRemunPerAnt(UBound6(aRemunPerAnt, 1)).indSimples = If(IsNull6(rsTrabRemPerAnt.Fields("indSimples").Value), Empty6, If(rsTrabRemPerAnt.Fields("indSimples").Value = 0, Empty6, rsTrabRemPerAnt.Fields("indSimples").Value))
 													Else
@@ -759,19 +759,19 @@ Partial Friend Class f77ESOS1200RemunRGPS
 
 														RedimPreserve6(aItensRemun, 0, UBound6(aItensRemun, 1) + 1)
 
-														If Not IsNull6(rsTrabRemItensPerAntDet.Fields("qtdRubr").Value) And rsTrabRemItensPerAntDet.Fields("qtdRubr").Value <> 0 Then
+														If Not IsNull6(rsTrabRemItensPerAntDet.Fields("qtdRubr").Value) AndAlso rsTrabRemItensPerAntDet.Fields("qtdRubr").Value <> 0 Then
 															aItensRemun(UBound6(aItensRemun, 1)).qtdRubrSpecified = True
 														Else
 															aItensRemun(UBound6(aItensRemun, 1)).qtdRubrSpecified = False
 														End If
 
-														If Not IsNull6(rsTrabRemItensPerAntDet.Fields("fatorRubr").Value) And rsTrabRemItensPerAntDet.Fields("fatorRubr").Value <> 0 Then
+														If Not IsNull6(rsTrabRemItensPerAntDet.Fields("fatorRubr").Value) AndAlso rsTrabRemItensPerAntDet.Fields("fatorRubr").Value <> 0 Then
 															aItensRemun(UBound6(aItensRemun, 1)).fatorRubrSpecified = True
 														Else
 															aItensRemun(UBound6(aItensRemun, 1)).fatorRubrSpecified = False
 														End If
 
-														If Not IsNull6(rsTrabRemItensPerAntDet.Fields("vrUnit").Value) And rsTrabRemItensPerAntDet.Fields("vrUnit").Value <> 0 Then
+														If Not IsNull6(rsTrabRemItensPerAntDet.Fields("vrUnit").Value) AndAlso rsTrabRemItensPerAntDet.Fields("vrUnit").Value <> 0 Then
 															aItensRemun(UBound6(aItensRemun, 1)).vrUnitSpecified = True
 														Else
 															aItensRemun(UBound6(aItensRemun, 1)).vrUnitSpecified = False
@@ -784,8 +784,8 @@ Partial Friend Class f77ESOS1200RemunRGPS
 														aItensRemun(UBound6(aItensRemun, 1)).fatorRubr = If(IsNull6(rsTrabRemItensPerAntDet.Fields("fatorRubr").Value), Empty6, If(rsTrabRemItensPerAntDet.Fields("fatorRubr").Value = 0, Empty6, CR77Lib.ESO_Valida_Valor(rsTrabRemItensPerAntDet.Fields("fatorRubr").Value, 2)))
 														aItensRemun(UBound6(aItensRemun, 1)).vrUnit = If(IsNull6(rsTrabRemItensPerAntDet.Fields("vrUnit").Value), Empty6, If(rsTrabRemItensPerAntDet.Fields("vrUnit").Value = 0, Empty6, CR77Lib.ESO_Valida_Valor(rsTrabRemItensPerAntDet.Fields("vrUnit").Value, 2)))
 														aItensRemun(UBound6(aItensRemun, 1)).vrRubr = If(IsNull6(rsTrabRemItensPerAntDet.Fields("vrRubr").Value), 0, CR77Lib.ESO_Valida_Valor(rsTrabRemItensPerAntDet.Fields("vrRubr").Value, 2))
-														If Not IsNull6(rsTrabRemItensPerAntDet.Fields("grauExp").Value) And rsTrabRemItensPerAntDet.Fields("grauExp").Value <> 0 Then
-															If Not IsNull6(rsTrabRemPerAnt.Fields("codCateg").Value) And VB.Left(rsTrabRemPerAnt.Fields("codCateg").Value, 1) <> "4" Then
+														If Not IsNull6(rsTrabRemItensPerAntDet.Fields("grauExp").Value) AndAlso rsTrabRemItensPerAntDet.Fields("grauExp").Value <> 0 Then
+															If Not IsNull6(rsTrabRemPerAnt.Fields("codCateg").Value) AndAlso VB.Left(rsTrabRemPerAnt.Fields("codCateg").Value, 1) <> "4" Then
 																aRemunPerAnt(UBound6(aRemunPerAnt, 1)).infoAgNocivo.grauExp = If(IsNull6(rsTrabRemItensPerAntDet.Fields("grauExp").Value), 0, rsTrabRemItensPerAntDet.Fields("grauExp").Value)
 															Else
 																aRemunPerAnt(UBound6(aRemunPerAnt, 1)).infoAgNocivo = Nothing
@@ -836,7 +836,7 @@ Partial Friend Class f77ESOS1200RemunRGPS
 					' id and ".xml". The path therefore has to end with a separator; without
 					' one, the name is glued onto the folder name and signing looks for a file
 					' that is not in the folder.
-					lRetAsn = oAssinaXML.AssinarArquivo(CR77LibWS_eSocial.gCaminhoGeraXMLeSocial & "S1200_" & If(IsNull6(rsTrab.Fields("idEvento").Value), "", rsTrab.Fields("idEvento").Value) & ".xml", CR77LibWS_eSocial.vSerialCertificado)
+					lRetAsn = oAssinaXML.AssinarArquivo(CR77LibWS_eSocial.gCaminhoGeraXMLeSocial & "S1200_" & If(IsNull6(rsTrab.Fields("idEvento").Value), "", rsTrab.Fields("idEvento").Value) & ".xml", CR77LibWS_eSocial.vSerialCertificado, CR77LibWS_eSocial.vCaminhoCertificado)
 				End If
 				CR77Lib.oProgresso.CR_iTituloProcesso = "Processando... "
 				CR77Lib.oProgresso.CR_iTituloJanela = "Gerando Dados para Emissão do XML"

@@ -252,7 +252,7 @@ Partial Friend Class f77ESOS1207BenPrev
 
                     ' This name has to match the file GerarArquivo wrote. The folder is joined
                     ' without a separator, so gCaminhoGeraXMLeSocial must end with one.
-                    iRetAssinatura = oAssinar.AssinarArquivo(gCaminhoGeraXMLeSocial & "S1207_" & (If(IsNull6(rsTab.Fields("idEvento").Value), "", rsTab.Fields("idEvento").Value)) & ".xml", vSerialCertificado)
+                    iRetAssinatura = oAssinar.AssinarArquivo(gCaminhoGeraXMLeSocial & "S1207_" & (If(IsNull6(rsTab.Fields("idEvento").Value), "", rsTab.Fields("idEvento").Value)) & ".xml", vSerialCertificado, vCaminhoCertificado)
 
                 End If
 

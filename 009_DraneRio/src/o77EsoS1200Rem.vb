@@ -1497,6 +1497,9 @@ TrataErro:
             mobservacaoEmprAnterior = CStr(mDset.Fields("obsInfoCompl").Value)
         End If
 
+        ' The receipt of eSocial's return (column 41 of the screen, which the S-5001 button reads).
+        mnrReciboRetorno = "" & mDset.Fields("nrReciboRetorno").Value
+
         If VB6VariantMethods.IsNull6(mDset.Fields("infQtdDiasTrabInterm").Value) Then
             mqtdDiasInterm = 0
         Else

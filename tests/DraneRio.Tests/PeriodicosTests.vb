@@ -1,0 +1,206 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Security.Cryptography.Xml
+Imports System.Xml
+Imports DraneRio
+Imports Xunit
+
+''' <summary>
+''' The periodic eSocial events (menu Eventos eSocial › Periódicos), on the payroll of competence
+''' 2026/11 (db/d009_esocial.sql, d009_periodicos.sql): each form's update writes a generation of
+''' staging rows from the payroll, and its export writes the signed XML files.
+''' </summary>
+<Collection("DraneRio")>
+Public Class PeriodicosTests
+
+    Private Const PASTA_XML As String = "/tmp/suite-sistema/eSocial/01/XML/"
+
+    Public Sub New()
+        TabelasESocialTests.CriaCertificado()
+    End Sub
+
+    ' What a user's entering or leaving a field raises.
+    Private Shared Sub Evento(ByVal c As Control, ByVal pEvento As String)
+        GetType(Control).GetMethod("On" & pEvento, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(c, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>Opens item pItem of Eventos eSocial › Periódicos and types competence pCompet into field pCampo.</summary>
+    Private Shared Function Abre(Of T As Form)(d As Sessao, pItem As Short, Optional pCampo As String = "txeCompet", Optional pCompet As String = "202611") As T
+        Sessao.Menu(d.Mdi(), "mnueSocMensal", pItem)
+        Dim f As T = Application.OpenForms.OfType(Of T)().Last()
+        Dim tx As Control = f.Controls.Find(pCampo, True)(0)
+        Evento(tx, "GotFocus")
+        tx.Text = pCompet
+        Evento(tx, "LostFocus")
+        Application.DoEvents()
+        Return f
+    End Function
+
+    ''' <summary>Updates (the summary window closed), selects the newest generation and exports; returns the signed files of pEvento.</summary>
+    Private Shared Function Gera(d As Sessao, f As Form, pEvento As String) As List(Of XmlDocument)
+        Directory.CreateDirectory(PASTA_XML)
+        For Each s As String In Directory.GetFiles(PASTA_XML, pEvento & "_*.xml")
+            File.Delete(s)
+        Next
+        d.Dialogo = Sub(x As Form) x.Close()
+        TabelasESocialTests.Clica(f, "cmdAtualizacao")
+        Dim lst As VBLibrary.VB6ListBox = CType(f.Controls.Find("lstLista", True)(0), VBLibrary.VB6ListBox)
+        Assert.True(lst.ListCount > 0, String.Join(" | ", d.Mensagens))
+        lst.ListIndex = 0
+        Application.DoEvents()
+        TabelasESocialTests.Clica(f, "cmdExportacao")
+        Assert.True(d.Mensagens.Any(Function(m) m.StartsWith("Arquivos XML gerados com sucesso")), String.Join(" | ", d.Mensagens))
+        Dim oDocs As New List(Of XmlDocument)
+        For Each sArq As String In Directory.GetFiles(PASTA_XML, pEvento & "_*.xml")
+            Dim oDoc As New XmlDocument With {.PreserveWhitespace = True}
+            oDoc.Load(sArq)
+            Dim oAss As New SignedXml(oDoc)
+            oAss.LoadXml(CType(oDoc.GetElementsByTagName("Signature", SignedXml.XmlDsigNamespaceUrl)(0), XmlElement))
+            Assert.True(oAss.CheckSignature(), sArq)
+            oDocs.Add(oDoc)
+        Next
+        Assert.NotEmpty(oDocs)
+        Return oDocs
+    End Function
+
+    Private Shared Function Valor(pDoc As XmlDocument, pCaminho As String) As String
+        Return TabelasESocialTests.Valor(pDoc, pCaminho)
+    End Function
+
+    Private Shared Function Consulta(pSql As String) As Object
+        Return CR77LibLogin.HSIS.BDConexao.Execute(pSql).Fields(0).Value
+    End Function
+
+    ' S-1200 of 2026/11 (monthly, sheet 01.02 marked), updated and exported.
+    Private Shared Function GeraS1200(d As Sessao) As List(Of XmlDocument)
+        Dim f = Abre(Of f77ESOS1200RemunRGPS)(d, 0, "txeCompetFiltro")
+        f.opTpApur(0).Value = True
+        TabelasESocialTests.Clica(f, "CmdSelTodasFolhas")
+        Return Gera(d, f, "S1200")
+    End Function
+
+    <Fact>
+    Public Sub S1200_GeraAssinaRemuneracoesEMostraRetornoS5001()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim oDocs As List(Of XmlDocument) = GeraS1200(d)
+            Assert.Equal(3, oDocs.Count)
+            Dim oAna As XmlDocument = oDocs.Single(Function(x) Valor(x, "ideTrabalhador/cpfTrab") = "12345678909")
+            Assert.Equal("2026-11", Valor(oAna, "ideEvento/perApur"))
+            Assert.Equal("101", Valor(oAna, "dmDev/codCateg"))
+            Assert.Equal("ADM", Valor(oAna, "ideEstabLot/codLotacao"))
+            Assert.Equal("11222333000181", Valor(oAna, "ideEstabLot/nrInsc"))
+            Assert.Equal("4800", oAna.SelectSingleNode("//*[local-name()='itensRemun'][*[local-name()='codRubr']='101']/*[local-name()='vrRubr']").InnerText)
+            Dim sId As String = oAna.DocumentElement.FirstChild.Attributes("Id").Value
+            Assert.Equal("S", Consulta("SELECT Exportado FROM ESO_S1200_REMUN WHERE idEvento = '" & sId & "'"))
+
+            ' eSocial's return (S-5001) of Ana's event arrives; the listed events with a receipt go to the return report
+            CR77LibLogin.HSIS.BDConexao.Execute("UPDATE ESO_S1200_REMUN SET nrReciboRetorno = '1.1.0000000000000005001' WHERE idEvento = '" & sId & "'")
+            Dim f = Application.OpenForms.OfType(Of f77ESOS1200RemunRGPS)().Last()
+            ' the user lists branch 2's generation, then branch 1's again (Ana's, now with the receipt)
+            For Each sFilial As String In {"- 0002", "- 0001"}
+                f.lstLista.ListIndex = Enumerable.Range(0, f.lstLista.ListCount).First(Function(i) f.lstLista.List(i).EndsWith(sFilial))
+                Application.DoEvents()
+            Next
+            TabelasESocialTests.Clica(f, "cmd5001")
+            Assert.Equal("12345678909", Consulta("SELECT cpfTrab FROM ESO_TEMP_RETORNO_5000 WHERE EventoRetorno = 'S-5001' AND nrRecibo = '1.1.0000000000000005001'"))
+            Assert.DoesNotContain(d.Mensagens, Function(m) m.StartsWith("Erro "))
+            Assert.Contains("{ESO_TEMP_RETORNO_5000.EventoRetorno} = 'S-5001'", File.ReadAllText(Path.Combine(Path.GetTempPath(), "eso_5001.txt")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub S1200_SemFolhaMarcada_NaoGera()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim f = Abre(Of f77ESOS1200RemunRGPS)(d, 0, "txeCompetFiltro")
+            f.opTpApur(0).Value = True
+            Dim iAntes As Integer = CInt(Consulta("SELECT COUNT(*) FROM ESO_S1200_REMUN"))
+            TabelasESocialTests.Clica(f, "cmdAtualizacao")
+            ' sheet 01.02 of the competence left unmarked
+            Assert.Equal("Nenhum item selecionado.", d.Mensagens.Last())
+            Assert.Equal(iAntes, CInt(Consulta("SELECT COUNT(*) FROM ESO_S1200_REMUN")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub S1210_GeraAssinaPagamentosDasRemuneracoesRetornadas()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            ' the S-1200 events of 2026/11 sent and returned by eSocial; their pay date is 05/12/2026
+            GeraS1200(d)
+            CR77LibLogin.HSIS.BDConexao.Execute("UPDATE ESO_S1200_REMUN SET nrReciboRetorno = '1.1.000000000000000' || substr(cpfTrab, 1, 4) WHERE Competencia = 202611 AND Exportado = 'S'")
+            Dim f = Abre(Of f77ESOS1210PagtoRendTrab)(d, 3, "txeCompetFiltro", "202612")
+            Dim oAna As XmlDocument = Gera(d, f, "S1210").Single(Function(x) Valor(x, "ideBenef/cpfBenef") = "12345678909")
+            Assert.Equal("2026-12-05", Valor(oAna, "infoPgto/dtPgto"))
+            Assert.Equal("2026-11", Valor(oAna, "detPgtoFl/perRef"))
+            Assert.Equal("4368", Valor(oAna, "detPgtoFl/vrLiq"))
+
+            ' eSocial's return (S-5002) of Ana's payment: the screen opened again lists it with the receipt
+            CR77LibLogin.HSIS.BDConexao.Execute("UPDATE ESO_S1210_PAGTO_REND_TRAB SET nrReciboRetorno = '1.1.0000000000000005002' WHERE idEvento = '" &
+                                                oAna.DocumentElement.FirstChild.Attributes("Id").Value & "'")
+            f.Close()
+            f = Abre(Of f77ESOS1210PagtoRendTrab)(d, 3, "txeCompetFiltro", "202612")
+            f.lstLista.ListIndex = 0
+            Application.DoEvents()
+            TabelasESocialTests.Clica(f, "cmd5002")
+            Assert.Equal("12345678909", Consulta("SELECT cpfTrab FROM ESO_TEMP_RETORNO_5000 WHERE EventoRetorno = 'S-5002' AND nrRecibo = '1.1.0000000000000005002'"))
+            Assert.Contains("{ESO_TEMP_RETORNO_5000.EventoRetorno} = 'S-5002'", File.ReadAllText(Path.Combine(Path.GetTempPath(), "eso_5002.txt")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub S1250_GeraAssinaAquisicaoDeProducaoRural()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim oDoc As XmlDocument = Gera(d, Abre(Of f77ESOS1250MensalAqsProducao)(d, 4), "S1250").Single()
+            Assert.Equal("11222333000181", Valor(oDoc, "ideEstabAdquir/nrInscAdq"))
+            Assert.Equal("52998224725", Valor(oDoc, "ideProdutor/nrInscProd"))
+            Assert.Equal("10000", Valor(oDoc, "ideProdutor/vlrBruto"))
+            Assert.Equal("120", Valor(oDoc, "ideProdutor/vrCPDescPR"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub S1260_GeraAssinaComercializacaoDeProducaoRural()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim oDoc As XmlDocument = Gera(d, Abre(Of f77ESOS1260MensalComProducao)(d, 5), "S1260").Single()
+            Assert.Equal("3", Valor(oDoc, "tpComerc/indComerc"))
+            Assert.Equal("44555666000199", Valor(oDoc, "ideAdquir/nrInsc"))
+            Assert.Equal("25000", Valor(oDoc, "tpComerc/vrTotCom"))
+            Assert.Equal("5678", Valor(oDoc, "nfs/nrDocto"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub S1270_GeraAssinaAvulsosNaoPortuarios()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim oDoc As XmlDocument = Gera(d, Abre(Of f77ESOS1270CadTrabAvulNP)(d, 6), "S1270").Single()
+            Assert.Equal("55666777000144", Valor(oDoc, "remunAvNP/nrInsc"))
+            Assert.Equal("3500.00", Valor(oDoc, "remunAvNP/vrBcCp00"))
+            Assert.Equal("315.00", Valor(oDoc, "remunAvNP/vrDescCP"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub S1280_GeraAssinaInformacoesComplementares()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim oDoc As XmlDocument = Gera(d, Abre(Of f77ESOS1280InfoComplPeriod)(d, 7), "S1280").Single()
+            Assert.Equal("2", Valor(oDoc, "infoSubstPatr/indSubstPatr"))
+            Assert.Equal("40", Valor(oDoc, "infoSubstPatr/percRedContrib"))
+        End Using
+    End Sub
+
+    <Theory>
+    <InlineData(4S, "f77ESOS1250MensalAqsProducao")>
+    <InlineData(5S, "f77ESOS1260MensalComProducao")>
+    <InlineData(6S, "f77ESOS1270CadTrabAvulNP")>
+    <InlineData(7S, "f77ESOS1280InfoComplPeriod")>
+    Public Sub CompetenciaInvalida_NaoGera(pItem As Short, pForm As String)
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim f As Form = Abre(Of Form)(d, pItem, pCompet:="202614")
+            Assert.Equal(pForm, f.GetType().Name)
+            d.Mensagens.Clear()
+            TabelasESocialTests.Clica(f, "cmdAtualizacao")
+            Assert.Contains("Competência inválida.", d.Mensagens)
+            Assert.Equal(0, CType(f.Controls.Find("lstLista", True)(0), VBLibrary.VB6ListBox).ListCount)
+        End Using
+    End Sub
+
+End Class
