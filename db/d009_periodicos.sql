@@ -76,3 +76,68 @@ ON CONFLICT DO NOTHING;
 
 -- The workers live in Brazil: the program reads pesESResidExterior as a number (0 no, 1 yes).
 UPDATE PESSOA_PESS SET pesESResidExterior = '0' WHERE pesCodPessoa IN (1001, 1002, 1003, 1004) AND pesESResidExterior = 'N';
+
+-- The public-regime payroll of 2026/11 (S-1202, S-1207): Elisa Prates, a statutory servant of the
+-- own regime (RPPS, kind of person 02, category 301), paid on sheet 04.02; Fabio Moreira, a retired
+-- servant (kind 03), whose benefit (type 0101) is paid on sheet 05.02. Both closed, both admitted at
+-- eSocial.
+INSERT INTO TIPO_PESSOA (tppCodTipoPessoa, tppDenominacao, tppTipoFisJur, tppPesFisCadastro, tppCodAgrupMatr,
+                         tppESTipoVinculo, tppESTipoCategoria, tppESTpRegimePrev)
+VALUES ('02', 'Servidor estatutario', 1, 1, '01', 1, 301, 2), ('03', 'Aposentado RPPS', 1, 1, '01', 1, 301, 2)
+ON CONFLICT DO NOTHING;
+INSERT INTO PESSOA_PESS (pesCodPessoa, pesTipoPessoa, pesNomeExtenso, pesNroFilial, pesMatrExterna, pesESEndTpLogradouro,
+                         pesEndRua, pesEndNumero, pesEndBairro, pesEndCidade, pesEndEstado, pesEndCEP, pesESEndCodMunicipio,
+                         pesESResidExterior) VALUES
+    (1005, '02', 'Elisa Prates', 1, 103, 'R', 'XV de Novembro', '700', 'Centro', 'Curitiba', 'PR', '80020310', '4106902', '0'),
+    (1006, '03', 'Fabio Moreira', 1, 104, 'R', 'Marechal Deodoro', '80', 'Centro', 'Curitiba', 'PR', '80010010', '4106902', '0')
+ON CONFLICT DO NOTHING;
+INSERT INTO PESSOA_FISICA (pfiCodPessoa, pfiCPFNumeroDigito, pfiPISNumeroDigito, pfiSexo, pfiDataNascim, pfiEstadoCivil,
+                           pfiGrauInstrucao, pfiNacionalidade, pfiRacaCor, pfiNomeMae, pfiDeficFisico) VALUES
+    (1005, '78912345079', '12089012341', 1, '1985-07-01', '1', '09', '10', '1', 'Lucia Prates', 0),
+    (1006, '89123456051', '12090123453', 0, '1958-02-11', '2', '07', '10', '1', 'Olga Moreira', 0)
+ON CONFLICT DO NOTHING;
+INSERT INTO PESSOA_FIS_FUNC (pffCodPessoa, pffNroRegistro, pffCodCargo, pffValorSalario, pffESMatrESocial, pffESMatrESocialTx,
+                             pffESTpRegimeTrab, pffESTpRegimePrev) VALUES
+    (1005, 103, '001', 6000.00, 103, '103', '2', '2'), (1006, 104, '001', 3500.00, 104, '104', '2', '2')
+ON CONFLICT DO NOTHING;
+INSERT INTO MATRICULA_EXTERNA (mteCodPessoa, mteCodEmpresa, mteNroFilial, mteNroFilialChave, mteNroMatrExterno,
+                               mteNomeExtenso, mteUltSituacao, mteCandidato, mteCodAgrupMatr) VALUES
+    (1005, '01', 1, 1, 103, 'Elisa Prates', '1', 0, '01'), (1006, '01', 1, 1, 104, 'Fabio Moreira', '1', 0, '01')
+ON CONFLICT DO NOTHING;
+INSERT INTO PESSOA_FUNC (pfuCodPessoa, pfuCodLotacao, pfuDtInicioContrato, pfuTipoContrato, pfuESCodCateg, pfuCategTrab,
+                         pfuCodGRPS, pfuTipoSalario) VALUES
+    (1005, 'ADM', '2012-03-01', '1', '301', '01', 1, '1'), (1006, 'ADM', '1990-05-02', '1', '301', '01', 1, '1')
+ON CONFLICT DO NOTHING;
+INSERT INTO ESO_CAD_TRABALHADOR (CodEmpresa, Evento, cpfTrab, nomeTrab, Exportado, DataGeracao, HoraGeracao)
+SELECT '01', 'S-2200', v.cpf, v.nome, 'S', DATE '2026-01-05', '08:00:00'
+FROM (VALUES ('78912345079', 'Elisa Prates'), ('89123456051', 'Fabio Moreira')) AS v(cpf, nome)
+WHERE NOT EXISTS (SELECT 1 FROM ESO_CAD_TRABALHADOR WHERE cpfTrab = v.cpf AND Exportado = 'S');
+
+INSERT INTO TIPOFOLHA (tflCodEmpresa, tflCodFolha, tflDenominFolha, tflTipoFolha, tflHabilitado, tflFolhaConsolidadora,
+                       tflESTpFolhaESocial, tflRegPrev, tflTipoBenPrev)
+SELECT v.* FROM (VALUES ('01', '0402', 'Folha RPPS (eSocial)', 0, 1, 1, 1, 2, NULL),
+                        ('01', '0502', 'Beneficios RPPS (eSocial)', 0, 1, 1, 1, 3, '0101')) AS v
+WHERE NOT EXISTS (SELECT 1 FROM TIPOFOLHA WHERE tflCodFolha IN ('0402', '0502'));
+INSERT INTO PARAMCALC (pclCodEmpresa, pclCodFolha, pclDataCompetencia, pclDtInicVigencia, pclDtFimVigencia, pclCaracFolha,
+                       pclValidFolha, pclDataPagto, pclReserva)
+SELECT v.* FROM (VALUES ('01', '0402', 202611, DATE '2026-11-01', DATE '2026-11-30', 0, 0, DATE '2026-12-05', '1'),
+                        ('01', '0502', 202611, DATE '2026-11-01', DATE '2026-11-30', 0, 0, DATE '2026-12-05', '1')) AS v
+WHERE NOT EXISTS (SELECT 1 FROM PARAMCALC WHERE pclCodFolha IN ('0402', '0502'));
+INSERT INTO FICHAFINANC_HEADER (fihCodEmpresa, fihCodPessoa, fihDataCompet, fihTipoFolha, fihTipoFolhaSecund,
+                                fihDtInicVigencia, fihDtFimVigencia, fihCaracFolha, fihNroFilial, fihCodLotacao, fihCodGRPS,
+                                fihTipoPessoa, fihDataPagto, fihESCodCateg, fihNroRegistro, fihNroMatrExterno,
+                                fihNomeExtenso, fihESIndMV)
+SELECT v.* FROM (VALUES
+    ('01', 1005, 202611, '04', '0402', DATE '2026-11-01', DATE '2026-11-30', 0, 1, 'ADM', 1, '02', DATE '2026-12-05', '301',
+     103, 103, 'Elisa Prates', 0),
+    ('01', 1006, 202611, '05', '0502', DATE '2026-11-01', DATE '2026-11-30', 0, 1, 'ADM', 1, '03', DATE '2026-12-05', '301',
+     104, 104, 'Fabio Moreira', 0)) AS v
+WHERE NOT EXISTS (SELECT 1 FROM FICHAFINANC_HEADER WHERE fihCodPessoa IN (1005, 1006));
+INSERT INTO FICHAFINANC_DETALHE (finCodPessoa, finDataCompet, finCodigoRubrica, finTipoFolha, finTipoFolhaSecund,
+                                 finDtInicVigencia, finDtFimVigencia, finCaracFolha, finValorReferencia, finValorMonetario)
+SELECT h.fihCodPessoa, h.fihDataCompet, r.cod, h.fihTipoFolha, h.fihTipoFolhaSecund, h.fihDtInicVigencia,
+       h.fihDtFimVigencia, 0, r.ref, round(s.sal * r.fator, 2)
+FROM FICHAFINANC_HEADER h
+JOIN (VALUES (1005, 6000.00), (1006, 3500.00)) AS s(cod, sal) ON s.cod = h.fihCodPessoa
+CROSS JOIN (VALUES (101, 30, 1.0), (301, 0, 0.89)) AS r(cod, ref, fator)
+WHERE NOT EXISTS (SELECT 1 FROM FICHAFINANC_DETALHE WHERE finCodPessoa IN (1005, 1006));

@@ -242,7 +242,7 @@ Partial Friend Class f77ESOS1202RemunRPPS
                             ' procJudTrab is assigned only when the query returned at least one
                             ' row.
                             If Not IsDBNull(rsT2.Fields("ProcJudTpTrib").Value) And rsT2.Fields("ProcJudTpTrib").Value <> 0 Then
-                                ReDim Preserve ProcJudTrab(UBound(ProcJudTrab) + 1)
+                                VB6ArrayMethods.RedimPreserve6(ProcJudTrab, 0, UBound(ProcJudTrab) + 1)
 
                                 ProcJudTrab(UBound(ProcJudTrab)).tpTrib = If(IsDBNull(rsT2.Fields("ProcJudTpTrib").Value), 0, rsT2.Fields("ProcJudTpTrib").Value)
 
@@ -282,7 +282,7 @@ Partial Friend Class f77ESOS1202RemunRPPS
                     If Not rsT1.EOF Then
 
                         Do While Not rsT1.EOF
-                            ReDim Preserve evtRmnRPPSDmDev(UBound(evtRmnRPPSDmDev) + 1)
+                            VB6ArrayMethods.RedimPreserve6(evtRmnRPPSDmDev, 0, UBound(evtRmnRPPSDmDev) + 1)
 
                             evtRmnRPPSDmDev(UBound(evtRmnRPPSDmDev)).ideDmDev = If(IsDBNull(rsT1.Fields("ideRecPgto").Value), "", rsT1.Fields("ideRecPgto").Value)
 
@@ -290,11 +290,11 @@ Partial Friend Class f77ESOS1202RemunRPPS
                             ' left empty. Both branches append exactly one remunPerApur entry per
                             ' receipt.
                             If Not IsDBNull(rsT1.Fields("codCateg").Value) And VB.Left((rsT1.Fields("codCateg").Value), 1) <> "4" Then
-                                ReDim Preserve evtRmnRPPSDmDevIdeEstabRemunPerApur(UBound(evtRmnRPPSDmDevIdeEstabRemunPerApur) + 1)
+                                VB6ArrayMethods.RedimPreserve6(evtRmnRPPSDmDevIdeEstabRemunPerApur, 0, UBound(evtRmnRPPSDmDevIdeEstabRemunPerApur) + 1)
                                 evtRmnRPPSDmDevIdeEstabRemunPerApur(UBound(evtRmnRPPSDmDevIdeEstabRemunPerApur)).matricula = If(IsDBNull(rsT1.Fields("matricula").Value), VB6VariantMethods.Empty6, If(rsT1.Fields("matricula").Value = "", VB6VariantMethods.Empty6, rsT1.Fields("matricula").Value))
                                 evtRmnRPPSDmDevIdeEstabRemunPerApur(UBound(evtRmnRPPSDmDevIdeEstabRemunPerApur)).codCateg = If(IsDBNull(rsT1.Fields("codCateg").Value), 0, rsT1.Fields("codCateg").Value)
                             Else
-                                ReDim Preserve evtRmnRPPSDmDevIdeEstabRemunPerApur(UBound(evtRmnRPPSDmDevIdeEstabRemunPerApur) + 1)
+                                VB6ArrayMethods.RedimPreserve6(evtRmnRPPSDmDevIdeEstabRemunPerApur, 0, UBound(evtRmnRPPSDmDevIdeEstabRemunPerApur) + 1)
                                 evtRmnRPPSDmDevIdeEstabRemunPerApur(UBound(evtRmnRPPSDmDevIdeEstabRemunPerApur)).matricula = VB6VariantMethods.Empty6
                                 evtRmnRPPSDmDevIdeEstabRemunPerApur(UBound(evtRmnRPPSDmDevIdeEstabRemunPerApur)).codCateg = If(IsDBNull(rsT1.Fields("codCateg").Value), 0, rsT1.Fields("codCateg").Value)
 
@@ -329,7 +329,7 @@ Partial Friend Class f77ESOS1202RemunRPPS
 
                                 Do While Not rsT2.EOF
 
-                                    ReDim Preserve evtRmnRPPSDmDevIdeEstab(UBound(evtRmnRPPSDmDevIdeEstab) + 1)
+                                    VB6ArrayMethods.RedimPreserve6(evtRmnRPPSDmDevIdeEstab, 0, UBound(evtRmnRPPSDmDevIdeEstab) + 1)
                                     evtRmnRPPSDmDevIdeEstab(UBound(evtRmnRPPSDmDevIdeEstab)).tpInsc = If(IsDBNull(rsT2.Fields("ideEstabLotTpInsc").Value), 0, rsT2.Fields("ideEstabLotTpInsc").Value)
                                     evtRmnRPPSDmDevIdeEstab(UBound(evtRmnRPPSDmDevIdeEstab)).nrInsc = If(IsDBNull(rsT2.Fields("ideEstabLotNrInsc").Value), "", rsT2.Fields("ideEstabLotNrInsc").Value)
 
@@ -356,7 +356,7 @@ Partial Friend Class f77ESOS1202RemunRPPS
 
                                     If Not rsT3.EOF Then
                                         Do While Not rsT3.EOF
-                                            ReDim Preserve itensRemun(UBound(itensRemun) + 1)
+                                            VB6ArrayMethods.RedimPreserve6(itensRemun, 0, UBound(itensRemun) + 1)
 
                                             ' Each ...Specified flag is true only when the value
                                             ' is non-null and nonzero. This matches the Empty6
@@ -431,7 +431,7 @@ Partial Friend Class f77ESOS1202RemunRPPS
 
                                     If Not rsT4.EOF Then
                                         Do While Not rsT4.EOF
-                                            ReDim Preserve detPlanoTit(UBound(detPlanoTit) + 1)
+                                            VB6ArrayMethods.RedimPreserve6(detPlanoTit, 0, UBound(detPlanoTit) + 1)
                                             detPlanoTit(UBound(detPlanoTit)) = New HGeraXML.NS_evtRmnRPPS.TSaudeColDetOper
 
                                             detPlanoTit(UBound(detPlanoTit)).cnpjOper = If(IsDBNull(rsT4.Fields("cnpjOper").Value), "", rsT4.Fields("cnpjOper").Value)
@@ -472,7 +472,7 @@ Partial Friend Class f77ESOS1202RemunRPPS
                                             If Not rsT5.EOF Then
 
                                                 Do While Not rsT5.EOF
-                                                    ReDim Preserve detPlanoDep(UBound(detPlanoDep) + 1)
+                                                    VB6ArrayMethods.RedimPreserve6(detPlanoDep, 0, UBound(detPlanoDep) + 1)
                                                     detPlanoDep(UBound(detPlanoDep)) = New HGeraXML.NS_evtRmnRPPS.TSaudeColDetOperDetPlano
                                                     detPlanoDep(UBound(detPlanoDep)).tpDep = If(IsDBNull(rsT5.Fields("tpDep").Value), "", If(rsT5.Fields("tpDep").Value = "", "", rsT5.Fields("tpDep").Value))
                                                     detPlanoDep(UBound(detPlanoDep)).cpfDep = If(IsDBNull(rsT5.Fields("cpfDep").Value), VB6VariantMethods.Empty6, If(rsT5.Fields("cpfDep").Value = "", VB6VariantMethods.Empty6, rsT5.Fields("cpfDep").Value))
@@ -540,7 +540,7 @@ Partial Friend Class f77ESOS1202RemunRPPS
 
 
                         Do While Not rsT1.EOF
-                            ReDim Preserve evtRmnRPPSDmDevIdeADC(UBound(evtRmnRPPSDmDevIdeADC) + 1)
+                            VB6ArrayMethods.RedimPreserve6(evtRmnRPPSDmDevIdeADC, 0, UBound(evtRmnRPPSDmDevIdeADC) + 1)
                             ' A null date becomes Empty6 before the conversion. A non-null date
                             ' passes through ESO_Valida_Data first.
                             evtRmnRPPSDmDevIdeADC(UBound(evtRmnRPPSDmDevIdeADC)).dtLei = VB6Support.DoubleToDate6(If(IsDBNull(rsT1.Fields("dtLei").Value), VB6VariantMethods.Empty6, ESO_Valida_Data(rsT1.Fields("dtLei").Value)))
@@ -551,11 +551,11 @@ Partial Friend Class f77ESOS1202RemunRPPS
                             ' The same category rule applies as in the current period: codes
                             ' starting with "4" send no matricula.
                             If Not IsDBNull(rsT1.Fields("codCateg").Value) And VB.Left((rsT1.Fields("codCateg").Value), 1) <> "4" Then
-                                ReDim Preserve evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt(UBound(evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt) + 1)
+                                VB6ArrayMethods.RedimPreserve6(evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt, 0, UBound(evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt) + 1)
                                 evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt(UBound(evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt)).matricula = If(IsDBNull(rsT1.Fields("matricula").Value), VB6VariantMethods.Empty6, If(rsT1.Fields("matricula").Value = "", VB6VariantMethods.Empty6, rsT1.Fields("matricula").Value))
                                 evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt(UBound(evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt)).codCateg = If(IsDBNull(rsT1.Fields("codCateg").Value), 0, rsT1.Fields("codCateg").Value)
                             Else
-                                ReDim Preserve evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt(UBound(evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt) + 1)
+                                VB6ArrayMethods.RedimPreserve6(evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt, 0, UBound(evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt) + 1)
                                 evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt(UBound(evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt)).matricula = VB6VariantMethods.Empty6
                                 evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt(UBound(evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt)).codCateg = If(IsDBNull(rsT1.Fields("codCateg").Value), 0, rsT1.Fields("codCateg").Value)
 
@@ -588,7 +588,7 @@ Partial Friend Class f77ESOS1202RemunRPPS
                             If Not rsT2.EOF Then
 
                                 Do While Not rsT2.EOF
-                                    ReDim Preserve evtRmnRPPSDmDevIdeADCIdePeriodo(UBound(evtRmnRPPSDmDevIdeADCIdePeriodo) + 1)
+                                    VB6ArrayMethods.RedimPreserve6(evtRmnRPPSDmDevIdeADCIdePeriodo, 0, UBound(evtRmnRPPSDmDevIdeADCIdePeriodo) + 1)
                                     evtRmnRPPSDmDevIdeADCIdePeriodo(UBound(evtRmnRPPSDmDevIdeADCIdePeriodo)).perRef = If(IsDBNull(rsT2.Fields("perRef").Value), "", rsT2.Fields("perRef").Value)
 
 
@@ -617,7 +617,7 @@ Partial Friend Class f77ESOS1202RemunRPPS
 
                                     If Not rsT3.EOF Then
                                         Do While Not rsT3.EOF
-                                            ReDim Preserve evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstab(UBound(evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstab) + 1)
+                                            VB6ArrayMethods.RedimPreserve6(evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstab, 0, UBound(evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstab) + 1)
                                             evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstab(UBound(evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstab)).tpInsc = If(IsDBNull(rsT3.Fields("ideEstabLotTpInsc").Value), 0, rsT3.Fields("ideEstabLotTpInsc").Value)
                                             evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstab(UBound(evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstab)).nrInsc = If(IsDBNull(rsT3.Fields("ideEstabLotNrInsc").Value), "", rsT3.Fields("ideEstabLotNrInsc").Value)
 
@@ -648,7 +648,7 @@ Partial Friend Class f77ESOS1202RemunRPPS
 
                                             If Not rsT4.EOF Then
                                                 Do While Not rsT4.EOF
-                                                    ReDim Preserve itensRemun(UBound(itensRemun) + 1)
+                                                    VB6ArrayMethods.RedimPreserve6(itensRemun, 0, UBound(itensRemun) + 1)
 
                                                     If Not IsDBNull(rsT4.Fields("qtdRubr").Value) And rsT4.Fields("qtdRubr").Value <> 0 Then
                                                         itensRemun(UBound(itensRemun)).qtdRubrSpecified = True

@@ -103,11 +103,11 @@ Friend Class o77EsoS1202RemRec
 		End Set
 	End Property
 	
-	Public Property ideRecPgto() As Integer
+	Public Property ideRecPgto() As String
 		Get
 			ideRecPgto = mideRecPgto
 		End Get
-		Set(ByVal Value As Integer)
+		Set(ByVal Value As String)
 			mideRecPgto = Value
 		End Set
 	End Property

@@ -71,6 +71,26 @@ Public Class PeriodicosTests
         Return CR77LibLogin.HSIS.BDConexao.Execute(pSql).Fields(0).Value
     End Function
 
+    Private Shared Sub Barra(f As Form, pBotao As CRToolBar80.crEnumTBBotoes)
+        CType(f.Controls.Find("CRTBAR1", True)(0), CRToolBar80.CRTBAR).CR_ClicaBotao(pBotao)
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>IMPRIME of event form f opens its print screen pForm; competence pCompet and option 0 (exported with a receipt) printed; the report request.</summary>
+    Private Shared Function Imprime(f As Form, pForm As String, pRelatorio As String, Optional pCompet As String = "202611") As String
+        Barra(f, CRToolBar80.crEnumTBBotoes.crIMPRIME)
+        Dim fImp As Form = Application.OpenForms.Cast(Of Form).Last(Function(x) x.GetType().Name = pForm)
+        Dim tx As Control = fImp.Controls.Find("txeCompet", True)(0)
+        Evento(tx, "GotFocus")
+        tx.Text = pCompet
+        Evento(tx, "LostFocus")
+        CType(fImp.Controls.Find("optOpc_000", True)(0), VBLibrary.VB6OptionButton).Value = True
+        Dim sArq As String = Path.Combine(Path.GetTempPath(), pRelatorio & ".txt")
+        If File.Exists(sArq) Then File.Delete(sArq)
+        Barra(fImp, CRToolBar80.crEnumTBBotoes.crIMPRIME)
+        Return File.ReadAllText(sArq)
+    End Function
+
     ' S-1200 of 2026/11 (monthly, sheet 01.02 marked), updated and exported.
     Private Shared Function GeraS1200(d As Sessao) As List(Of XmlDocument)
         Dim f = Abre(Of f77ESOS1200RemunRGPS)(d, 0, "txeCompetFiltro")
@@ -105,19 +125,26 @@ Public Class PeriodicosTests
             Assert.Equal("12345678909", Consulta("SELECT cpfTrab FROM ESO_TEMP_RETORNO_5000 WHERE EventoRetorno = 'S-5001' AND nrRecibo = '1.1.0000000000000005001'"))
             Assert.DoesNotContain(d.Mensagens, Function(m) m.StartsWith("Erro "))
             Assert.Contains("{ESO_TEMP_RETORNO_5000.EventoRetorno} = 'S-5001'", File.ReadAllText(Path.Combine(Path.GetTempPath(), "eso_5001.txt")))
+
+            ' the report of the competence's events exported with success: Ana's, the one with a receipt, is marked for it
+            Assert.Contains("{ESO_S1200_REMUN.UltEvtCompet} = 2", Imprime(f, "f77ESOS1200Impressao", "rr1200"))
+            Assert.Equal(2, CInt(Consulta("SELECT UltEvtCompet FROM ESO_S1200_REMUN WHERE idEvento = '" & sId & "'")))
         End Using
     End Sub
 
-    <Fact>
-    Public Sub S1200_SemFolhaMarcada_NaoGera()
+    <Theory>
+    <InlineData(0S, "ESO_S1200_REMUN")>
+    <InlineData(1S, "ESO_S1202_RMRPPS")>
+    <InlineData(2S, "ESO_S1207_BEN_PREV")>
+    Public Sub SemFolhaMarcada_NaoGera(pItem As Short, pTabela As String)
         Using d As New Sessao("SUPERVISOR", "super123")
-            Dim f = Abre(Of f77ESOS1200RemunRGPS)(d, 0, "txeCompetFiltro")
-            f.opTpApur(0).Value = True
-            Dim iAntes As Integer = CInt(Consulta("SELECT COUNT(*) FROM ESO_S1200_REMUN"))
+            ' the payroll sheets of the competence are listed, none marked
+            Dim f As Form = Abre(Of Form)(d, pItem, "txeCompetFiltro")
+            CType(f.Controls.Find("opTpApur_000", True)(0), VBLibrary.VB6OptionButton).Value = True
+            Dim iAntes As Integer = CInt(Consulta("SELECT COUNT(*) FROM " & pTabela))
             TabelasESocialTests.Clica(f, "cmdAtualizacao")
-            ' sheet 01.02 of the competence left unmarked
             Assert.Equal("Nenhum item selecionado.", d.Mensagens.Last())
-            Assert.Equal(iAntes, CInt(Consulta("SELECT COUNT(*) FROM ESO_S1200_REMUN")))
+            Assert.Equal(iAntes, CInt(Consulta("SELECT COUNT(*) FROM " & pTabela)))
         End Using
     End Sub
 
@@ -143,6 +170,52 @@ Public Class PeriodicosTests
             TabelasESocialTests.Clica(f, "cmd5002")
             Assert.Equal("12345678909", Consulta("SELECT cpfTrab FROM ESO_TEMP_RETORNO_5000 WHERE EventoRetorno = 'S-5002' AND nrRecibo = '1.1.0000000000000005002'"))
             Assert.Contains("{ESO_TEMP_RETORNO_5000.EventoRetorno} = 'S-5002'", File.ReadAllText(Path.Combine(Path.GetTempPath(), "eso_5002.txt")))
+            Assert.Contains("{ESO_S1210_PAGTO_REND_TRAB.UltEvtCompet} = 2", Imprime(f, "f77ESOS1210Impressao", "rr1210", "202612"))
+            Assert.Equal(2, CInt(Consulta("SELECT UltEvtCompet FROM ESO_S1210_PAGTO_REND_TRAB WHERE nrReciboRetorno = '1.1.0000000000000005002'")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub S1210_SemGrupoDePensoes_NaoGera()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim f = Abre(Of f77ESOS1210PagtoRendTrab)(d, 3, "txeCompetFiltro", "202612")
+            ' option 34 of the payroll module (the rubric group of alimony) not set
+            CR77LibLogin.HSIS.BDConexao.Execute("DELETE FROM SIS_OPCAO_MODULO WHERE NroModulo = 6 AND NroOpcao = 34")
+            Try
+                TabelasESocialTests.Clica(f, "cmdAtualizacao")
+                Assert.StartsWith("Grupo de rubricas para informação das pensões alimentícias não informado", d.Mensagens.Last())
+                Assert.True(f.cmdAtualizacao.Enabled)
+            Finally
+                CR77LibLogin.HSIS.BDConexao.Execute("INSERT INTO SIS_OPCAO_MODULO (NroModulo, NroOpcao, Conteudo) VALUES (6, 34, '35')")
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub S1202_GeraAssinaRemuneracaoDoRegimeProprio()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim f = Abre(Of f77ESOS1202RemunRPPS)(d, 1, "txeCompetFiltro")
+            f.opTpApur(0).Value = True
+            TabelasESocialTests.Clica(f, "CmdSelTodasFolhas")
+            Dim oDoc As XmlDocument = Gera(d, f, "S1202").Single()
+            ' Elisa, servant of the own regime, on sheet 04.02
+            Assert.Equal("78912345079", Valor(oDoc, "ideTrabalhador/cpfTrab"))
+            Assert.Equal("301", Valor(oDoc, "remunPerApur/codCateg"))
+            Assert.Equal("6000", Valor(oDoc, "itensRemun/vrRubr"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub S1207_GeraAssinaBeneficiosDoRegimeProprio()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim f = Abre(Of f77ESOS1207BenPrev)(d, 2, "txeCompetFiltro")
+            f.opTpApur(0).Value = True
+            TabelasESocialTests.Clica(f, "CmdSelTodasFolhas")
+            ' Fabio's retirement (benefit type 0101) of sheet 05.02
+            Dim oDoc As XmlDocument = Gera(d, f, "S1207").Single()
+            Assert.Equal("89123456051", Valor(oDoc, "ideBenef/cpfBenef"))
+            Assert.Equal("101", Valor(oDoc, "dmDev/tpBenef"))
+            Assert.Equal("3500", Valor(oDoc, "dmDev/itens/vrRubr"))
         End Using
     End Sub
 
