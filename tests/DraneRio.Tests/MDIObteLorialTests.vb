@@ -39,7 +39,7 @@ Public Class MDIObteLorialTests
             Assert.Equal("<lista vazia>", mdi.mnuCustomOpc(0).Caption)
             ' the empty list's item runs nothing
             Sessao.Menu(mdi, "mnuCustomOpc", 0)
-            Assert.Equal(1, d.Mensagens.Count)
+            Assert.Empty(d.Mensagens)
             Assert.Equal(1, Application.OpenForms.Count)
             Assert.Equal(30000, mdi.tmrMsgXML.Interval)
             Assert.Equal(0, mdi.Timer1.Interval)

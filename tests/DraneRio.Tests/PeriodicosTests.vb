@@ -76,15 +76,15 @@ Public Class PeriodicosTests
         Application.DoEvents()
     End Sub
 
-    ''' <summary>IMPRIME of event form f opens its print screen pForm; competence pCompet and option 0 (exported with a receipt) printed; the report request.</summary>
-    Private Shared Function Imprime(f As Form, pForm As String, pRelatorio As String, Optional pCompet As String = "202611") As String
+    ''' <summary>IMPRIME of event form f opens its print screen pForm; competence pCompet and option pOpcao (0 exported with a receipt, 1 without) printed; the report request.</summary>
+    Private Shared Function Imprime(f As Form, pForm As String, pRelatorio As String, Optional pCompet As String = "202611", Optional pOpcao As Integer = 0) As String
         Barra(f, CRToolBar80.crEnumTBBotoes.crIMPRIME)
         Dim fImp As Form = Application.OpenForms.Cast(Of Form).Last(Function(x) x.GetType().Name = pForm)
         Dim tx As Control = fImp.Controls.Find("txeCompet", True)(0)
         Evento(tx, "GotFocus")
         tx.Text = pCompet
         Evento(tx, "LostFocus")
-        CType(fImp.Controls.Find("optOpc_000", True)(0), VBLibrary.VB6OptionButton).Value = True
+        CType(fImp.Controls.Find("optOpc_00" & pOpcao, True)(0), VBLibrary.VB6OptionButton).Value = True
         Dim sArq As String = Path.Combine(Path.GetTempPath(), pRelatorio & ".txt")
         If File.Exists(sArq) Then File.Delete(sArq)
         Barra(fImp, CRToolBar80.crEnumTBBotoes.crIMPRIME)
@@ -121,6 +121,17 @@ Public Class PeriodicosTests
                 f.lstLista.ListIndex = Enumerable.Range(0, f.lstLista.ListCount).First(Function(i) f.lstLista.List(i).EndsWith(sFilial))
                 Application.DoEvents()
             Next
+            ' her receipt of the period (Remuneração Período Apuração, a modal window of her row)
+            Dim sRecibo As String = ""
+            d.Dialogo = Sub(x As Form)
+                            Dim g As VBLibrary.VB6MSFlexGrid = CType(x.Controls.Find("grCot", True)(0), VBLibrary.VB6MSFlexGrid)
+                            sRecibo = g.TextMatrix(1, 0) & "|" & g.TextMatrix(1, 7)
+                            x.Close()
+                        End Sub
+            f.GridHeader.Row = 1
+            TabelasESocialTests.Clica(f, "cmdRemPerApur")
+            Assert.Equal("0102_2026/11_01/11/2026_0|101", sRecibo)
+
             TabelasESocialTests.Clica(f, "cmd5001")
             Assert.Equal("12345678909", Consulta("SELECT cpfTrab FROM ESO_TEMP_RETORNO_5000 WHERE EventoRetorno = 'S-5001' AND nrRecibo = '1.1.0000000000000005001'"))
             Assert.DoesNotContain(d.Mensagens, Function(m) m.StartsWith("Erro "))
@@ -202,6 +213,9 @@ Public Class PeriodicosTests
             Assert.Equal("78912345079", Valor(oDoc, "ideTrabalhador/cpfTrab"))
             Assert.Equal("301", Valor(oDoc, "remunPerApur/codCateg"))
             Assert.Equal("6000", Valor(oDoc, "itensRemun/vrRubr"))
+            ' the report of the events sent still without a receipt: hers
+            Assert.Contains("{ESO_S1202_RMRPPS.UltEvtCompet} = 1", Imprime(f, "f77ESOS1202Impressao", "rr1202", pOpcao:=1))
+            Assert.Equal(1, CInt(Consulta("SELECT UltEvtCompet FROM ESO_S1202_RMRPPS WHERE cpfTrab = '78912345079' AND Exportado = 'S'")))
         End Using
     End Sub
 
