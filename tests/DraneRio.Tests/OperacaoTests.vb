@@ -21,7 +21,7 @@ Public Class OperacaoTests
     End Sub
 
     ' The save dialog the generation opens gets pNome (in Pasta, made anew) as the file name.
-    Private Shared Sub Salva(ByVal d As Sessao, ByVal pDialogo As VBLibrary.VB6CommonDialog, ByVal pNome As String)
+    Friend Shared Sub Salva(ByVal d As Sessao, ByVal pDialogo As VBLibrary.VB6CommonDialog, ByVal pNome As String)
         NovaPasta()
         d.Dialogo = Sub(f)
                         If pDialogo.SaveFileDialog Is Nothing Then Return
@@ -37,7 +37,7 @@ Public Class OperacaoTests
     End Sub
 
     ' The competence typed into its field ("202403"), entering and leaving it.
-    Private Shared Sub Competencia(ByVal tx As VBLibrary.VB6MaskEdBox, ByVal pCompet As String)
+    Friend Shared Sub Competencia(ByVal tx As VBLibrary.VB6MaskEdBox, ByVal pCompet As String)
         Evento(tx, "GotFocus")
         tx.Text = pCompet
         Evento(tx, "LostFocus")
@@ -66,7 +66,7 @@ Public Class OperacaoTests
         Return String.Join("|", l.Substring(17, 15).Trim(), l.Substring(32, 11), l.Substring(53, 70).Trim(), l.Substring(167, 15))
     End Function
 
-    Private Shared Function Aberta(Of T As Form)() As T
+    Friend Shared Function Aberta(Of T As Form)() As T
         Return Application.OpenForms.OfType(Of T)().Last()
     End Function
 
