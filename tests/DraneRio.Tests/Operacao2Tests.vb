@@ -154,6 +154,8 @@ Public Class Operacao2Tests
                     Assert.Equal(2, d.Mensagens.Count)
                     Assert.StartsWith("Tem Certeza ? Esta operação provocará a inicialização da Tabela de Históricos(SEFIP)", d.Mensagens(0))
                     cn.Execute("INSERT INTO REMAG_LOG SELECT * FROM remag_log_teste")
+                    ' the two SEFIP screens shut each other's menu item while open
+                    f.Close()
                 Next
             Finally
                 cn.Execute("DROP TABLE remag_log_teste")
