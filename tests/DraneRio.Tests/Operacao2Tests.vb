@@ -48,9 +48,7 @@ Public Class Operacao2Tests
             Assert.Equal("04/03/2024", f.grCot.get_TextMatrix(1, 0))
 
             ' the row clicked, then Editar: the exam number changed and saved
-            f.grCot.Row = 1
-            f.grCot.Col = 0
-            f.GetType().GetMethod("grCot_Click", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, Nothing)
+            OperacaoTests.Marca(f.grCot, 1, 0)
             Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crEDITA)
             Assert.Equal("EX-77", f.txNumeroExame.Text)
             f.txNumeroExame.Text = "EX-78"
@@ -73,7 +71,7 @@ Public Class Operacao2Tests
 
             ' Excluir, answered Yes
             d.Resposta = DialogResult.Yes
-            f.GetType().GetMethod("grCot_Click", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, Nothing)
+            OperacaoTests.Marca(f.grCot, 1, 0)
             Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crEXCLUI)
             Assert.Equal("0", Valor("SELECT COUNT(*) FROM RGL_HIST_EXM_CAGED"))
             Assert.Equal("", f.grCot.get_TextMatrix(1, 0))

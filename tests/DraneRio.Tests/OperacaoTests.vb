@@ -44,7 +44,7 @@ Public Class OperacaoTests
     End Sub
 
     ' A click on the cell (pLin, pCol) of a payroll grid.
-    Private Shared Sub Marca(ByVal g As VBLibrary.VB6MSFlexGrid, ByVal pLin As Integer, ByVal pCol As Integer)
+    Friend Shared Sub Marca(ByVal g As VBLibrary.VB6MSFlexGrid, ByVal pLin As Integer, ByVal pCol As Integer)
         g.Row = pLin
         g.Col = pCol
         Evento(g, "Click")
