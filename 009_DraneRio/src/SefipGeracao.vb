@@ -306,6 +306,7 @@ TrataErro:
 		Dim iMarca As Short
 		Dim sCodFolha As String
 		Dim sIni As String
+		Dim sFim As String
 		Dim iTpFol As Short
 		Dim vtNomes() As String = {"vtCodFolha", "vtCompetFolha", "vtDtInicVigencia", "vtDtFimVigencia", "vtTpFol", "vtCaracFolha"}
 		Dim vtSufixos() As String = {"", "13", "Cp13"}
@@ -323,17 +324,17 @@ TrataErro:
 						.Col = 5
 						sIni = .Text
 						.Col = 6
-						iTpFol = CR77Lib.oModObj.CR_fGetTipoFolha(CR77Lib.P_EmpTpFolha, sCodFolha)
-						vtLidas.Add(New Object() {sCodFolha, Year(CDate(sIni)) * 100 + Month(CDate(sIni)), sIni, .Text, iTpFol, Nothing})
+						sFim = .Text
 						.Col = 7
-						vtLidas(vtLidas.Count - 1)(5) = CR77Lib.CR_fCaracFolhaNum(.Text, iTpFol)
+						iTpFol = CR77Lib.oModObj.CR_fGetTipoFolha(CR77Lib.P_EmpTpFolha, sCodFolha)
+						vtLidas.Add(New Object() {sCodFolha, Year(CDate(sIni)) * 100 + Month(CDate(sIni)), sIni, sFim, iTpFol, CR77Lib.CR_fCaracFolhaNum(.Text, iTpFol)})
 					End If
 				Next iLin
 				For i As Integer = 0 To 5
 					Dim c As FieldInfo = fCampo(vtNomes(i) & vtSufixos(iMarca - 2))
 					Dim vt As Array = Array.CreateInstance(c.FieldType.GetElementType(), vtLidas.Count + 1)
 					For j As Integer = 0 To vtLidas.Count - 1
-						vt.SetValue(CTypeDynamic(vtLidas(j)(i), vt.GetType().GetElementType()), j + 1)
+						vt.SetValue(CTypeDynamic(vtLidas(j)(i), c.FieldType.GetElementType()), j + 1)
 					Next j
 					c.SetValue(mTela, vt)
 				Next i
@@ -386,7 +387,7 @@ TrataErro:
 		Return oCmd.Execute(, pValores)
 	End Function
 
-	' Member pNome of the screen (builders and state).
+	' State field pNome of the screen.
 	Private Function fCampo(ByVal pNome As String) As FieldInfo
 		Return mTela.GetType().GetField(pNome, ctMembro)
 	End Function
