@@ -8,7 +8,7 @@ Imports Xunit
 <Collection("DraneRio")>
 Public Class CadastrosTests
 
-    Private Shared Function Valor(ByVal pSql As String) As String
+    Friend Shared Function Valor(ByVal pSql As String) As String
         Dim rs As ADODB.Recordset = CR77LibLogin.HSIS.BDConexao.Execute(pSql)
         If rs.EOF Then Return Nothing
         Return CStr(rs.Fields(0).Value & "")
@@ -20,7 +20,7 @@ Public Class CadastrosTests
         Application.DoEvents()
     End Sub
 
-    Private Shared Sub Clica(ByVal pBarra As CRToolBar80.CRTBAR, ByVal pBotao As CRToolBar80.crEnumTBBotoes)
+    Friend Shared Sub Clica(ByVal pBarra As CRToolBar80.CRTBAR, ByVal pBotao As CRToolBar80.crEnumTBBotoes)
         pBarra.CR_ClicaBotao(pBotao)
         Application.DoEvents()
     End Sub

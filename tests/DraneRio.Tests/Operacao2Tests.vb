@@ -10,17 +10,6 @@ Imports Xunit
 <Collection("DraneRio")>
 Public Class Operacao2Tests
 
-    Private Shared Function Valor(ByVal pSql As String) As String
-        Dim rs As ADODB.Recordset = CR77LibLogin.HSIS.BDConexao.Execute(pSql)
-        If rs.EOF Then Return Nothing
-        Return CStr(rs.Fields(0).Value & "")
-    End Function
-
-    Private Shared Sub Clica(ByVal pBarra As CRToolBar80.CRTBAR, ByVal pBotao As CRToolBar80.crEnumTBBotoes)
-        pBarra.CR_ClicaBotao(pBotao)
-        Application.DoEvents()
-    End Sub
-
     ' The report request the renderer stand-in wrote for report pNome ("rahscg").
     Private Shared Function Relatorio(ByVal pNome As String) As String()
         Return File.ReadAllLines(Path.Combine(Path.GetTempPath(), pNome & ".txt"))
@@ -35,33 +24,33 @@ Public Class Operacao2Tests
             f.CRMATR1.CR_SetPessoa(9003)
             d.Mensagens.Clear()
 
-            Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crINCLUI)
+            CadastrosTests.Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crINCLUI)
             f.txeDataOcorrencia.Text = "04032024"
             f.txNumeroExame.Text = "EX-77"
             f.txeDataExame.Text = "01032024"
             f.txCNPJLaboratorio.Text = "12345678000195"
             f.txUFCRM.Text = "sp"
             f.txCRM.Text = "55123"
-            Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crSALVA)
+            CadastrosTests.Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crSALVA)
             Assert.Empty(d.Mensagens)
-            Assert.Equal("AD|EX-77|2024-03-01|12345678000195|SP|55123", Valor("SELECT rheOcorrencia || '|' || rheNroExame || '|' || rheDataExame || '|' || rheCNPJLab || '|' || rheUFCRM || '|' || rheCRM FROM RGL_HIST_EXM_CAGED WHERE rheCodPessoa = 9003 AND rheDataOcorrencia = '2024-03-04'"))
+            Assert.Equal("AD|EX-77|2024-03-01|12345678000195|SP|55123", CadastrosTests.Valor("SELECT rheOcorrencia || '|' || rheNroExame || '|' || rheDataExame || '|' || rheCNPJLab || '|' || rheUFCRM || '|' || rheCRM FROM RGL_HIST_EXM_CAGED WHERE rheCodPessoa = 9003 AND rheDataOcorrencia = '2024-03-04'"))
             Assert.Equal("04/03/2024", f.grCot.get_TextMatrix(1, 0))
 
             ' the row clicked, then Editar: the exam number changed and saved
             OperacaoTests.Marca(f.grCot, 1, 0)
-            Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crEDITA)
+            CadastrosTests.Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crEDITA)
             Assert.Equal("EX-77", f.txNumeroExame.Text)
             f.txNumeroExame.Text = "EX-78"
-            Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crSALVA)
-            Assert.Equal("EX-78", Valor("SELECT rheNroExame FROM RGL_HIST_EXM_CAGED WHERE rheCodPessoa = 9003"))
+            CadastrosTests.Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crSALVA)
+            Assert.Equal("EX-78", CadastrosTests.Valor("SELECT rheNroExame FROM RGL_HIST_EXM_CAGED WHERE rheCodPessoa = 9003"))
 
             ' print: the report of the person's history
-            Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crIMPRIME)
+            CadastrosTests.Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crIMPRIME)
             Dim imp As F77HistExameCAGEDImp = Global.DraneRio.My.MyProject.Forms.F77HistExameCAGEDImp
             imp.optOpc(2).Value = True
             imp.txeDataInicio.Text = "01032024"
             imp.txeDataFinal.Text = "31032024"
-            Clica(imp.CRTBAR1, CRToolBar80.crEnumTBBotoes.crIMPRIME)
+            CadastrosTests.Clica(imp.CRTBAR1, CRToolBar80.crEnumTBBotoes.crIMPRIME)
             ' Carla alone (branch 2, registration 903), events of March
             Assert.Contains("Relatorio: " & CR77LibLogin.HSIS.DiretorioRoot & "rahscg.rpt", Relatorio("rahscg"))
             Assert.Contains("Selecao: {MATRICULA_EXTERNA.mteCodEmpresa} = '01' AND {MATRICULA_EXTERNA.mteNroFilial} = 2 and {MATRICULA_EXTERNA.mteCodAgrupMatr} = '01' and {MATRICULA_EXTERNA.mteCandidato} = 0  and {MATRICULA_EXTERNA.mteNroMatrExterno} = 903" &
@@ -72,8 +61,8 @@ Public Class Operacao2Tests
             ' Excluir, answered Yes
             d.Resposta = DialogResult.Yes
             OperacaoTests.Marca(f.grCot, 1, 0)
-            Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crEXCLUI)
-            Assert.Equal("0", Valor("SELECT COUNT(*) FROM RGL_HIST_EXM_CAGED"))
+            CadastrosTests.Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crEXCLUI)
+            Assert.Equal("0", CadastrosTests.Valor("SELECT COUNT(*) FROM RGL_HIST_EXM_CAGED"))
             Assert.Equal("", f.grCot.get_TextMatrix(1, 0))
         End Using
     End Sub
@@ -86,19 +75,19 @@ Public Class Operacao2Tests
             Dim f As F77HistExameCAGED = Global.DraneRio.My.MyProject.Forms.F77HistExameCAGED
             f.CRMATR1.CR_SetPessoa(9001)
             d.Mensagens.Clear()
-            Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crINCLUI)
+            CadastrosTests.Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crINCLUI)
             f.txeDataOcorrencia.Text = "01032024"
             f.txNumeroExame.Text = "EX-1"
-            Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crSALVA)
-            Assert.Equal("0", Valor("SELECT COUNT(*) FROM RGL_HIST_EXM_CAGED WHERE rheCodPessoa = 9001"))
+            CadastrosTests.Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crSALVA)
+            Assert.Equal("0", CadastrosTests.Valor("SELECT COUNT(*) FROM RGL_HIST_EXM_CAGED WHERE rheCodPessoa = 9001"))
             Assert.True(f.frEdicao.Visible)
-            Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crCANCELA)
+            CadastrosTests.Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crCANCELA)
 
-            Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crIMPRIME)
+            CadastrosTests.Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crIMPRIME)
             Dim imp As F77HistExameCAGEDImp = Global.DraneRio.My.MyProject.Forms.F77HistExameCAGEDImp
             imp.txeDataInicio.Text = "01032024"
             File.Delete(Path.Combine(Path.GetTempPath(), "rahscg.txt"))
-            Clica(imp.CRTBAR1, CRToolBar80.crEnumTBBotoes.crIMPRIME)
+            CadastrosTests.Clica(imp.CRTBAR1, CRToolBar80.crEnumTBBotoes.crIMPRIME)
             Assert.False(File.Exists(Path.Combine(Path.GetTempPath(), "rahscg.txt")))
             Assert.Equal({"Data inválida.", "Data inválida."}, d.Mensagens)
         End Using
@@ -125,7 +114,7 @@ Public Class Operacao2Tests
                 Assert.Equal({"Relatorio: " & CR77LibLogin.HSIS.DiretorioRoot & "rrescg.rpt", "Selecao: {CAGED_ESPELHO.cgeCodEmpresa} = '01'", "Formula: Compet= '202403'"},
                              {r(0), r(7), r(9)})
                 ' what the report reads: one mirror row (type 3) a movement, Bruno's dismissal and Carla's admission
-                Assert.Equal("1|9002|31,2|9003|10", Valor("SELECT string_agg(cgeNroFilial || '|' || cgeCodPessoa || '|' || cgeTpMovto, ',' ORDER BY cgeNroFilial) FROM CAGED_ESPELHO WHERE cgeCodEmpresa = '01' AND cgeDataCompet = '202403' AND cgeTipoRegistro = 3"))
+                Assert.Equal("1|9002|31,2|9003|10", CadastrosTests.Valor("SELECT string_agg(cgeNroFilial || '|' || cgeCodPessoa || '|' || cgeTpMovto, ',' ORDER BY cgeNroFilial) FROM CAGED_ESPELHO WHERE cgeCodEmpresa = '01' AND cgeDataCompet = '202403' AND cgeTipoRegistro = 3"))
                 Assert.Empty(d.Mensagens)
             Next
         End Using
@@ -145,10 +134,10 @@ Public Class Operacao2Tests
                     d.Mensagens.Clear()
                     d.Resposta = DialogResult.Cancel
                     f.cmdInicTabHist.PerformClick()
-                    Assert.NotEqual("0", Valor("SELECT COUNT(*) FROM REMAG_LOG"))
+                    Assert.NotEqual("0", CadastrosTests.Valor("SELECT COUNT(*) FROM REMAG_LOG"))
                     d.Resposta = DialogResult.OK
                     f.cmdInicTabHist.PerformClick()
-                    Assert.Equal("0", Valor("SELECT COUNT(*) FROM REMAG_LOG"))
+                    Assert.Equal("0", CadastrosTests.Valor("SELECT COUNT(*) FROM REMAG_LOG"))
                     Assert.Equal(2, d.Mensagens.Count)
                     Assert.StartsWith("Tem Certeza ? Esta operação provocará a inicialização da Tabela de Históricos(SEFIP)", d.Mensagens(0))
                     cn.Execute("INSERT INTO REMAG_LOG SELECT * FROM remag_log_teste")
