@@ -217,8 +217,8 @@ Friend Class f77ESOS1300CSindPatr
         Do While Timer <= lDblTempo + 1
         Loop
 
-        ldtDataGer = CDate(VB.Format(Today, "dd/mm/yyyy"))
-        lhorGer = VB.Format$(TimeOfDay, "hh:mm:ss")
+        ldtDataGer = CDate(VB6Methods.Format6(Today, "dd/mm/yyyy"))
+        lhorGer = VB6Methods.Format6(TimeOfDay, "hh:mm:ss")
         liTotReg = 0
 
         With oProgresso
@@ -812,6 +812,7 @@ ErrorHandler:
             Do While Not lrSql.EOF
                 liCont = liCont + 1
                 ReDim Preserve lisAmb12(UBound(lisAmb12) + 1)
+                lisAmb12(UBound(lisAmb12)) = New HGeraXML.NS_evtContrSindPatr.EvtContrSindPatrContribSind
                 lisAmb12(UBound(lisAmb12)).cnpjSindic = (If(IsNull(lrSql!cnpjSindic), "", lrSql!cnpjSindic))
                 lisAmb12(UBound(lisAmb12)).tpContribSind = (If(IsNull(lrSql!tpContribSind), 0, lrSql!tpContribSind))
                 lisAmb12(UBound(lisAmb12)).vlrContribSind = (If(IsNull(lrSql!vlrContribSind), 0, ESO_Valida_Valor(lrSql!vlrContribSind, 2)))
@@ -894,8 +895,8 @@ TrataErro:
         Do While Timer <= lDblTempo + 1
         Loop
 
-        ldtDataGer = CDate(VB.Format(Today, "dd/mm/yyyy"))
-        lhorGer = VB.Format$(TimeOfDay, "hh:mm:ss")
+        ldtDataGer = CDate(VB6Methods.Format6(Today, "dd/mm/yyyy"))
+        lhorGer = VB6Methods.Format6(TimeOfDay, "hh:mm:ss")
         liCodEmp = 0
         liBusca = False
 
@@ -1361,9 +1362,9 @@ TrataErro:
             liAno = CShort(VB.Left(txeCompet.ClipText, 4))
             liMes = CShort(VB.Right(txeCompet.ClipText, 2))
             ' First day of the competence month. The list scan uses it as its cut-off.
-            ldtProcAux = VB.Format("01/" & VB.Format(liMes, "0#") & "/" & liAno, "dd/mm/yyyy")
+            ldtProcAux = VB6Methods.Format6("01/" & VB6Methods.Format6(liMes, "0#") & "/" & liAno, "dd/mm/yyyy")
             liUltDia = oLib.CR_fUltimoDiaMes(liMes, liAno)
-            ldtDtAux = VB.Format(liUltDia & "/" & VB.Format(liMes, "0#") & "/" & liAno, "dd/mm/yyyy")
+            ldtDtAux = VB6Methods.Format6(liUltDia & "/" & VB6Methods.Format6(liMes, "0#") & "/" & liAno, "dd/mm/yyyy")
         End If
         '-----------------------------------------------------------------
 
@@ -1388,7 +1389,7 @@ TrataErro:
         If Not lrAux.EOF Then
             llCont = 0
             Do While Not lrAux.EOF
-                lstLista.AddItem(lrAux!DataGeracao & " - " & lrAux!HoraGeracao & " - " & VB.Format(lrAux!NroFilial, "000#"))
+                lstLista.AddItem(lrAux!DataGeracao & " - " & lrAux!HoraGeracao & " - " & VB6Methods.Format6(lrAux!NroFilial, "000#"))
                 ' Stops after adding the first generation dated before the competence's first day.
                 ' Older generations are not listed.
                 If DateDiff("d", lrAux!DataGeracao, ldtProcAux) > 0 Then

@@ -55,6 +55,12 @@ Public Class PainelTests
             Dim oDoc As XmlDocument = TabelasESocialTests.GeraEvento(d, 11, "f77ESOS1298ReabEventosPeriodicos", "S1298", pMenu:="mnueSocMensal").Single()
             Assert.Equal(Periodo, TabelasESocialTests.Valor(oDoc, "ideEvento/perApur"))
             Assert.Equal("11222333", TabelasESocialTests.Valor(oDoc, "ideEmpregador/nrInsc"))
+            ' its row's double-click asks for the summary of a transmission that has not happened
+            Dim f As Form = Application.OpenForms.Cast(Of Form).First(Function(x) x.GetType().Name = "f77ESOS1298ReabEventosPeriodicos")
+            Dim grd As VBLibrary.VB6MSFlexGrid = Ctl(Of VBLibrary.VB6MSFlexGrid)(f, "GridHeader")
+            grd.Row = 1
+            Evento(grd, "OnDoubleClick")
+            Assert.Contains("Não Existe Transmissão ao Ambiente do eSocial para o " & oDoc.DocumentElement.FirstChild.Attributes("Id").Value & " Selecionado!", d.Mensagens)
         End Using
     End Sub
 
@@ -68,11 +74,12 @@ Public Class PainelTests
             CR77LibLogin.HSIS.BDConexao.Execute("UPDATE ESO_S1299_FECHAMENTO_EVENTO SET nrReciboRetorno = '1.9.0000000000000000099' WHERE idEvento = '" &
                                                 oDoc.DocumentElement.FirstChild.Attributes("Id").Value & "'")
             Dim f As Form = Application.OpenForms.Cast(Of Form).First(Function(x) x.GetType().Name = "f77ESOS1299FechaEventosPeriodicos")
-            Evento(Ctl(Of Control)(f, "lstLista"), "OnClick")
+            TabelasESocialTests.Clica(f, "CmdBusca")
             For Each sRet As String In {"5011", "5012"}
                 Dim sArq As String = Path.Combine(Path.GetTempPath(), "eso_" & sRet & ".txt")
                 File.Delete(sArq)
                 TabelasESocialTests.Clica(f, "cmd" & sRet)
+                Assert.True(File.Exists(sArq), String.Join(" | ", d.Mensagens))
                 Assert.Contains("EventoRetorno} = 'S-" & sRet & "'", File.ReadAllText(sArq))
             Next
             Assert.Equal("1.9.0000000000000000099", Sql("SELECT nrRecibo FROM ESO_TEMP_RETORNO_5000 WHERE EventoRetorno = 'S-5012'"))
@@ -150,6 +157,7 @@ Public Class PainelTests
                 Sessao.Botao(d.Mdi(), "PAINEL")
                 Dim f As Form = Application.OpenForms.Cast(Of Form).First(Function(x) x.GetType().Name = "f77ESOPainelComunicacaoeSocial")
                 Assert.Equal("Licença de avaliação expirada!", Ctl(Of Control)(f, "lblPainel").Text)
+                Assert.DoesNotContain(d.Mensagens, Function(m) m.StartsWith("Erro "))
                 ' the counter of XML files waiting fills on the panel's timer
                 Dim tx As Control = Ctl(Of Control)(f, "txCampo_001")
                 Dim t0 As Date = Now
@@ -196,7 +204,18 @@ Public Class PainelTests
             d.Resposta = DialogResult.Yes
             grd.Row = 2
             Evento(grd, "OnDoubleClick")
-            Assert.Contains(Application.OpenForms.Cast(Of Form), Function(x) x.GetType().Name = "f77ESOS1000TabInfEmpregador")
+            Dim f1000 As Form = Application.OpenForms.Cast(Of Form).First(Function(x) x.GetType().Name = "f77ESOS1000TabInfEmpregador")
+            ' the event's id there opens the summary of its transmission, which prints
+            Evento(Ctl(Of Control)(f1000, "txcampo_010"), "OnDoubleClick")
+            Dim fRes As Form = Application.OpenForms.Cast(Of Form).First(Function(x) x.GetType().Name = "f77ESOPainelComunicacaoResumo")
+            Application.DoEvents()
+            Assert.Equal({"1.1.202611.0000000000000000101", "OK", "1.1.0000000000000000101"},
+                         {Ctl(Of Control)(fRes, "txCampo_000").Text, Ctl(Of Control)(fRes, "txCampo_003").Text, Ctl(Of Control)(fRes, "txCampo_004").Text})
+            Dim sArq As String = Path.Combine(Path.GetTempPath(), "eso_painel_resumo.txt")
+            File.Delete(sArq)
+            Ctl(Of CRToolBar80.CRTBAR)(fRes, "CRTBAR1").CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crIMPRIME)
+            Application.DoEvents()
+            Assert.Contains("recibo= '1.1.0000000000000000101'", File.ReadAllText(sArq))
         End Using
     End Sub
 
@@ -212,8 +231,9 @@ Public Class PainelTests
             Using d As New Sessao("SUPERVISOR", "super123")
                 Dim f As Form = Abre(d, "mnueSocialTipoEventos", 13, "F77CtrlEvento")
                 Dim grd As VBLibrary.VB6MSFlexGrid = Ctl(Of VBLibrary.VB6MSFlexGrid)(f, "grGrid")
-                Assert.Equal({"S-1000", "S-1005"}, {grd.TextMatrix(1, 0), grd.TextMatrix(2, 0)})
-                Assert.Equal("Sim", grd.TextMatrix(2, 5))
+                ' S-1005 waits to be generated, S-1000 was generated
+                Dim iPend As Integer = If(grd.TextMatrix(1, 0) = "S-1005", 1, 2)
+                Assert.Equal({"S-1005", "Sim", "S-1000", "Não"}, {grd.TextMatrix(iPend, 0), grd.TextMatrix(iPend, 5), grd.TextMatrix(3 - iPend, 0), grd.TextMatrix(3 - iPend, 5)})
                 Assert.Equal("S-1000", Ctl(Of VBLibrary.VB6MSFlexGrid)(f, "grGrid2").TextMatrix(1, 0))
                 ' a competence that is not a number: refused
                 Ctl(Of Control)(f, "txCompRet").Text = "abc"
