@@ -1362,9 +1362,9 @@ TrataErro:
             liAno = CShort(VB.Left(txeCompet.ClipText, 4))
             liMes = CShort(VB.Right(txeCompet.ClipText, 2))
             ' First day of the competence month. The list scan uses it as its cut-off.
-            ldtProcAux = VB6Methods.Format6("01/" & VB6Methods.Format6(liMes, "0#") & "/" & liAno, "dd/mm/yyyy")
+            ldtProcAux = VB6Methods.Format6("01/" & VB.Format(liMes, "0#") & "/" & liAno, "dd/mm/yyyy")
             liUltDia = oLib.CR_fUltimoDiaMes(liMes, liAno)
-            ldtDtAux = VB6Methods.Format6(liUltDia & "/" & VB6Methods.Format6(liMes, "0#") & "/" & liAno, "dd/mm/yyyy")
+            ldtDtAux = VB6Methods.Format6(liUltDia & "/" & VB.Format(liMes, "0#") & "/" & liAno, "dd/mm/yyyy")
         End If
         '-----------------------------------------------------------------
 

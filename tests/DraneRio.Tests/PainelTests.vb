@@ -226,14 +226,19 @@ Public Class PainelTests
             Sessao.Menu(d.Mdi(), "mnueSocialTipoEventos", 13)
             Assert.Contains("Essa funcionalidade está disponível apenas no ambiente de produção!", d.Mensagens)
             CR77LibLogin.HSIS.BDConexao.Execute("UPDATE PARAMETRO_ESOCIAL_FILIAL SET parFilConteudoParam = '1' WHERE parFilCodEmpresa = '01' AND parFilNroSequencial = 630")
+            ' S-1000 generated, S-1005 waiting (as seeded; the other tests' generations change it)
+            CR77LibLogin.HSIS.BDConexao.Execute("UPDATE ESO_CONTRL_GER_EVENTOS SET Situacao = CASE CodEvento WHEN 'S-1000' THEN 1 ELSE 0 END WHERE CodEmpresa = '01' AND CodEvento IN ('S-1000', 'S-1005')")
         End Using
         Try
             Using d As New Sessao("SUPERVISOR", "super123")
                 Dim f As Form = Abre(d, "mnueSocialTipoEventos", 13, "F77CtrlEvento")
                 Dim grd As VBLibrary.VB6MSFlexGrid = Ctl(Of VBLibrary.VB6MSFlexGrid)(f, "grGrid")
-                ' S-1005 waits to be generated, S-1000 was generated
-                Dim iPend As Integer = If(grd.TextMatrix(1, 0) = "S-1005", 1, 2)
-                Assert.Equal({"S-1005", "Sim", "S-1000", "Não"}, {grd.TextMatrix(iPend, 0), grd.TextMatrix(iPend, 5), grd.TextMatrix(3 - iPend, 0), grd.TextMatrix(3 - iPend, 5)})
+                Dim vLinhas As List(Of String) = Enumerable.Range(1, grd.Rows - 1).Select(Function(i) grd.TextMatrix(i, 0) & "=" & grd.TextMatrix(i, 5)).ToList()
+                Assert.Contains("S-1005=Sim", vLinhas)
+                Assert.Contains("S-1000=Não", vLinhas)
+                ' S-1000's row shows its log
+                grd.Row = vLinhas.IndexOf("S-1000=Não") + 1
+                Evento(grd, "OnClick")
                 Assert.Equal("S-1000", Ctl(Of VBLibrary.VB6MSFlexGrid)(f, "grGrid2").TextMatrix(1, 0))
                 ' a competence that is not a number: refused
                 Ctl(Of Control)(f, "txCompRet").Text = "abc"
