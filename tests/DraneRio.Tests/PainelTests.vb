@@ -131,7 +131,9 @@ Public Class PainelTests
                 TabelasESocialTests.Clica(f, "CmdGerar")
                 Assert.Contains("Selecione ao menos um tipo de Pessoa!", d.Mensagens)
                 Assert.NotNull(Sql(sSemMatr))
-                ' the employees without a matrícula get the next numbers of the company, in order
+                ' the employees without a matrícula get the next numbers of the company, in order (the user confirms
+                ' when the company has matrículas already)
+                d.Resposta = DialogResult.Yes
                 TabelasESocialTests.Clica(f, "CmdSelTodos_003")
                 TabelasESocialTests.Clica(f, "CmdGerar")
                 Assert.Contains("Processo concluído!", d.Mensagens)
