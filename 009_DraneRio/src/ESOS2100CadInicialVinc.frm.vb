@@ -133,7 +133,7 @@ Partial Friend Class f77ESOS2100CadInicialVinc
                 If nStatus = 0 Then
                     ' The folder and file name are joined with no separator, so the configured
                     ' path must already end with one.
-                    liRetAssXML = vObjXMLAssin.AssinarArquivo(CR77LibWS_eSocial.gCaminhoGeraXMLeSocial & "S2190_" & If(IsNull6(rs77.Fields("idEvento").Value), "", rs77.Fields("idEvento").Value) & ".xml", CR77LibWS_eSocial.vSerialCertificado)
+                    liRetAssXML = vObjXMLAssin.AssinarArquivo(CR77LibWS_eSocial.gCaminhoGeraXMLeSocial & "S2190_" & If(IsNull6(rs77.Fields("idEvento").Value), "", rs77.Fields("idEvento").Value) & ".xml", CR77LibWS_eSocial.vSerialCertificado, CR77LibWS_eSocial.vCaminhoCertificado)
                 End If
 
                 'barra de informações

@@ -94,7 +94,7 @@ Partial Friend Class f77ESOS2100CadInicialVinc
 
                 If nStatus = 0 Then
                     sArquivo = Replace(pEvento, "-", "") & "_" & If(IsNull6(rs77.Fields("idEvento").Value), "", rs77.Fields("idEvento").Value) & ".xml"
-                    liRetAssXML = vObjXMLAssin.AssinarArquivo(CR77LibWS_eSocial.gCaminhoGeraXMLeSocial & sArquivo, CR77LibWS_eSocial.vSerialCertificado)
+                    liRetAssXML = vObjXMLAssin.AssinarArquivo(CR77LibWS_eSocial.gCaminhoGeraXMLeSocial & sArquivo, CR77LibWS_eSocial.vSerialCertificado, CR77LibWS_eSocial.vCaminhoCertificado)
                 End If
 
                 'barra de informações

@@ -99,7 +99,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
 
 				If vRetorno = 0 Then
 					vRetAssina = alvoHAssinaXML.AssinarArquivo(gCaminhoGeraXMLeSocial & Replace(pEvento, "-", "") & "_" & If(IsNull6(rdoQ.Fields("idEvento").Value), "",
-										rdoQ.Fields("idEvento").Value) & ".xml", vSerialCertificado)
+										rdoQ.Fields("idEvento").Value) & ".xml", vSerialCertificado, vCaminhoCertificado)
 				End If
 
 				'Barra de progresso...

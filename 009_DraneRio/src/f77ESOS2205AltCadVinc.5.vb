@@ -694,7 +694,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
 					' has to end with a folder separator for the signer to find the file that was
 					' just written.
 					vRetAssina = alvoHAssinaXML.AssinarArquivo(gCaminhoGeraXMLeSocial & "S2206_" & If(IsNull6(rdoQ.Fields("idEvento").Value), "",
-										rdoQ.Fields("idEvento").Value) & ".xml", vSerialCertificado)
+										rdoQ.Fields("idEvento").Value) & ".xml", vSerialCertificado, vCaminhoCertificado)
 				End If
 
 				'Barra de progresso...

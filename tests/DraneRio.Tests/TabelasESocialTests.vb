@@ -20,7 +20,7 @@ Public Class TabelasESocialTests
     End Sub
 
     ' The company's A1 test certificate (branch parameter 900), made by OpenSSL as Mono reads it.
-    Private Shared Sub CriaCertificado()
+    Friend Shared Sub CriaCertificado()
         If File.Exists(CERTIFICADO) Then Exit Sub
         Directory.CreateDirectory(Path.GetDirectoryName(CERTIFICADO))
         Dim sPasta As String = Path.Combine(Path.GetTempPath(), "esocial-cert")
@@ -78,7 +78,7 @@ Public Class TabelasESocialTests
         Return f
     End Function
 
-    Private Shared Sub Clica(f As Form, pBotao As String)
+    Friend Shared Sub Clica(f As Form, pBotao As String)
         ' the click as the user's (the button may sit on a tab page not shown)
         Dim b As Control = f.Controls.Find(pBotao, True)(0)
         b.GetType().GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(b, {EventArgs.Empty})
@@ -86,7 +86,7 @@ Public Class TabelasESocialTests
     End Sub
 
     ''' <summary>Text of the first element at path pCaminho ("pai/filho", local names) anywhere in the file.</summary>
-    Private Shared Function Valor(pDoc As XmlDocument, pCaminho As String) As String
+    Friend Shared Function Valor(pDoc As XmlDocument, pCaminho As String) As String
         Return pDoc.SelectSingleNode("//" & String.Join("/", pCaminho.Split("/"c).Select(Function(n) "*[local-name()='" & n & "']")))?.InnerText
     End Function
 

@@ -5,7 +5,7 @@ Namespace CRSql80
     ''' <summary>
     ''' Translates the SQL markers of the programs into the dialect of the open database
     ''' (modSisAppManager.CR_ClasseBD):
-    '''   $[text]  text literal up to the first "]"        -> 'text' (apostrophes doubled once)
+    '''   $[text]  text literal up to the first "]"        -> 'text' (apostrophes doubled once; $[@@] -> '')
     '''   $text    text literal up to the value's end        -> 'text'
     '''   %n       integer                                 -> n      ("%" alone -> NULL)
     '''   #n       decimal with a decimal comma ("1,5")    -> 1.5    ("#" alone -> NULL)
@@ -79,7 +79,8 @@ Namespace CRSql80
                                 mSQLGerado = sb.ToString() & s.Substring(i)
                                 Return False
                             End If
-                            sb.Append("'"c).Append(DobraApostrofos(s.Substring(i + 2, j - i - 2))).Append("'"c)
+                            ' $[@@] is the empty text (the receipt filters "nrRecibo <> $[@@]" of every kind but 1 drop the blank receipts)
+                            sb.Append("'"c).Append(If(s.Substring(i + 2, j - i - 2) = "@@", "", DobraApostrofos(s.Substring(i + 2, j - i - 2)))).Append("'"c)
                             i = j + 1
                         ElseIf Not FimDeValor(s, i + 1) Then
                             ' $text without brackets (as in "CodEmpresa = $" & code): the text up to the value's end

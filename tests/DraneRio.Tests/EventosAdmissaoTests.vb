@@ -1,0 +1,135 @@
+Imports System.IO
+Imports System.Security.Cryptography.Xml
+Imports System.Xml
+Imports DraneRio
+Imports Xunit
+
+''' <summary>
+''' The eSocial worker events (Eventos eSocial › Eventos Trabalhistas S-2190, S-2200, S-2300, the
+''' alterations S-2205/S-2206/S-2306, and Cadastramento Inicial): the update writes a generation of
+''' ESO_CAD_TRABALHADOR rows from the HR seed (d009_esocial_adm.sql: 7201 Eduardo, employee admitted
+''' on 09/03/2026 with a son; 7202 Helena, director without link since 16/03/2026), the export the
+''' signed XML files.
+''' </summary>
+<Collection("DraneRio")>
+Public Class EventosAdmissaoTests
+
+    Private Const PASTA_XML As String = "/tmp/suite-sistema/eSocial/01/XML/"
+
+    Public Sub New()
+        TabelasESocialTests.CriaCertificado()
+    End Sub
+
+    ''' <summary>Opens item pItem of the menu array pMenu and types the dates of the form's fields.</summary>
+    Private Shared Function Abre(d As Sessao, pMenu As String, pItem As Short, pForm As String, ParamArray pDatas() As String) As Form
+        d.Dialogo = Sub(x As Form)
+                        d.Mensagens.Add(String.Join("", x.Controls.OfType(Of TextBox)().Select(Function(t) t.Text)))
+                        x.Close()   ' the update's summary
+                    End Sub
+        Sessao.Menu(d.Mdi(), pMenu, pItem)
+        Dim f As Form = Application.OpenForms.Cast(Of Form).First(Function(x) x.GetType().Name = pForm)
+        For i As Integer = 0 To pDatas.Length - 1 Step 2
+            CType(f.Controls.Find(pDatas(i), True)(0), VBLibrary.VB6MaskEdBox).Text = pDatas(i + 1)
+        Next
+        Return f
+    End Function
+
+    ''' <summary>Updates from the seed, selects the new generation and exports it; returns the signed files of pEvento.</summary>
+    Private Shared Function Gera(d As Sessao, f As Form, pEvento As String) As List(Of XmlDocument)
+        TabelasESocialTests.Clica(f, "cmdAtualizacao")
+        Dim lst As VBLibrary.VB6ListBox = CType(f.Controls.Find("lstLista", True)(0), VBLibrary.VB6ListBox)
+        Assert.True(lst.ListCount > 0, String.Join(" | ", d.Mensagens))
+        lst.ListIndex = 0
+        Application.DoEvents()
+        For Each s As String In Directory.GetFiles(PASTA_XML, pEvento & "_*.xml")
+            File.Delete(s)
+        Next
+        TabelasESocialTests.Clica(f, "cmdExportacao")
+        Assert.True(d.Mensagens.Any(Function(m) m.StartsWith("Arquivos XML gerados com sucesso")), String.Join(" | ", d.Mensagens))
+        Dim oDocs As New List(Of XmlDocument)
+        For Each sArq As String In Directory.GetFiles(PASTA_XML, pEvento & "_*.xml")
+            Dim oDoc As New XmlDocument With {.PreserveWhitespace = True}
+            oDoc.Load(sArq)
+            Dim oAss As New SignedXml(oDoc)
+            oAss.LoadXml(CType(oDoc.GetElementsByTagName("Signature", SignedXml.XmlDsigNamespaceUrl)(0), XmlElement))
+            Assert.True(oAss.CheckSignature(), sArq)
+            oDocs.Add(oDoc)
+        Next
+        Console.WriteLine(pEvento & " MSGS: " & String.Join(" | ", d.Mensagens))
+        Assert.NotEmpty(oDocs)
+        Return oDocs
+    End Function
+
+    Private Shared Function Valor(pDoc As XmlDocument, pCaminho As String) As String
+        Return TabelasESocialTests.Valor(pDoc, pCaminho)
+    End Function
+
+    <Fact>
+    Public Sub S2200_AdmissoesDoMesGeraAssina()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim f As Form = Abre(d, "mnueSocEventos", 1, "f77ESOS2100CadInicialVinc", "txeDataInicial", "01032026", "txeDataFinal", "31032026")
+            Dim oDoc As XmlDocument = Gera(d, f, "S2200").Single()
+            Assert.Equal("72015036008", Valor(oDoc, "trabalhador/cpfTrab"))
+            Assert.Equal("Eduardo Martins", Valor(oDoc, "trabalhador/nmTrab"))
+            Assert.Equal("Lucas Martins", Valor(oDoc, "dependente/nmDep"))
+            Assert.Equal("721", Valor(oDoc, "vinculo/matricula"))
+            Assert.Equal("2026-03-09", Valor(oDoc, "infoCeletista/dtAdm"))
+            Assert.Equal("N", Valor(oDoc, "vinculo/cadIni"))
+            Assert.Equal("3900", Valor(oDoc, "remuneracao/vrSalFx"))
+            Assert.Equal("S", CR77LibLogin.HSIS.BDConexao.Execute("SELECT Exportado FROM ESO_CAD_TRABALHADOR WHERE idEvento = '" &
+                                                                  oDoc.DocumentElement.FirstChild.Attributes("Id").Value & "'").Fields(0).Value)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub S2300_TrabalhadorSemVinculoGeraAssina()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim f As Form = Abre(d, "mnueSocEventos", 2, "f77ESOS2100CadInicialVinc", "txeDataInicial", "01032026", "txeDataFinal", "31032026")
+            Dim oDoc As XmlDocument = Gera(d, f, "S2300").Single()
+            Assert.Equal("72025047150", Valor(oDoc, "trabalhador/cpfTrab"))
+            Assert.Equal("721", Valor(oDoc, "infoTSVInicio/codCateg"))
+            Assert.Equal("2026-03-16", Valor(oDoc, "infoTSVInicio/dtInicio"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub S2190_RegistroPreliminarGeraAssina()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim f As Form = Abre(d, "mnueSocEventos", 0, "f77ESOS2100CadInicialVinc", "txeDataInicial", "01032026", "txeDataFinal", "31032026")
+            Dim oDoc As XmlDocument = Gera(d, f, "S2190").Single()
+            Assert.Equal("72015036008", Valor(oDoc, "infoRegPrelim/cpfTrab"))
+            Assert.Equal("1992-07-18", Valor(oDoc, "infoRegPrelim/dtNascto"))
+            Assert.Equal("2026-03-09", Valor(oDoc, "infoRegPrelim/dtAdm"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CadastroInicial_ComVinculoGeraAssinaS2200()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim f As Form = Abre(d, "mnueSocialTipoEventosCadINI", 1, "f77ESOS2100CadInicialVinc", "txeDataReferencia", "31032026")
+            Dim oDoc As XmlDocument = Gera(d, f, "S2200").Single(Function(x) Valor(x, "trabalhador/cpfTrab") = "72015036008")
+            Assert.Equal("S", Valor(oDoc, "vinculo/cadIni"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CadastroInicial_SemVinculoGeraAssinaS2300()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim f As Form = Abre(d, "mnueSocialTipoEventosCadINI", 2, "f77ESOS2100CadInicialVinc", "txeDataReferencia", "31032026")
+            Dim oDoc As XmlDocument = Gera(d, f, "S2300").Single()
+            Assert.Equal("72025047150", Valor(oDoc, "trabalhador/cpfTrab"))
+            Assert.Equal("S", Valor(oDoc, "infoTSVInicio/cadIni"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub S2200_IntervaloEmDoisMeses_Recusado()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim f As Form = Abre(d, "mnueSocEventos", 1, "f77ESOS2100CadInicialVinc", "txeDataInicial", "01032026", "txeDataFinal", "10042026")
+            TabelasESocialTests.Clica(f, "cmdAtualizacao")
+            Assert.Contains(d.Mensagens, Function(m) m.Contains("devem pertencer à mesma competência"))
+            Assert.Equal(0, CType(f.Controls.Find("lstLista", True)(0), VBLibrary.VB6ListBox).ListCount)
+        End Using
+    End Sub
+
+End Class
