@@ -107,7 +107,7 @@ Partial Friend Class f77ESOS2100CadInicialVinc
                     .CR_GravaTexto(" ")
                 End With
             End If
-        ElseIf mTipoEvento = 3 Then
+        ElseIf mTipoEvento = 3 Or mTipoEvento = 8 Then
             If oModObj.CR_f77CtrGerEventoPrevio("S-2300") Then
                 GoTo Saida
             Else

@@ -107,12 +107,13 @@ Partial Friend Class f77ESOS2205AltCadVinc
             Next iLin
         Else
             ' With no person type selected, every item in the list is taken. The pesTipoPessoa IN
-            ' clause is therefore always built.
+            ' clause is therefore always built. No item is current then (Text is empty), so each
+            ' item's own dash is used.
             iTotLsDadosItem1 = 0
             For iLin = 0 To Me.lstDados.Item(2).ListCount - 1
                 iTotLsDadosItem1 = iTotLsDadosItem1 + 1
                 ReDim Preserve mCodTipoPess(iTotLsDadosItem1)
-                mCodTipoPess(iTotLsDadosItem1) = Trim(VB.Left(lstDados.Item(2).List(iLin), VB.InStr(lstDados.Item(2).Text, "-") - 1))
+                mCodTipoPess(iTotLsDadosItem1) = Trim(VB.Left(lstDados.Item(2).List(iLin), VB.InStr(lstDados.Item(2).List(iLin), "-") - 1))
             Next iLin
         End If
 
@@ -155,6 +156,8 @@ Partial Friend Class f77ESOS2205AltCadVinc
         dDataOrig = VB6Methods.Format6(VB6Methods.Format6(iDiaTmp, "0#") & "/" & VB6Methods.Format6(iMesTmp, "0#") & "/" & CStr(iAnoTmp), "dd/mm/yyyy")
 
         Dim ParamFilial As Object = Nothing
+        ' The employer's branch (eSocial company parameter 1) whose parameter 1 is read below.
+        iFilialResp = Val(CR77Lib.oModObj.CR_f77GetParamEmpESocial(HSIS.CodEmpresa, 1))
         With oParFil
 
             .FilCodEmpresa = HSIS.CodEmpresa
@@ -164,8 +167,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
             If .Retorno = 0 Then
                 ParamFilial = .FilConteudoParam
                 ' Branch parameter 1 is read as year in its first 4 characters and month in its
-                ' last 2. For example, "202401" becomes "01/01/2024". This read uses iFilialResp
-                ' as it stands before it is reloaded from eSocial parameter 1 further down.
+                ' last 2. For example, "202401" becomes "01/01/2024".
                 iAnoTmp = VB.Left(CStr(ParamFilial), 4)
                 iMesTmp = VB.Right(CStr(ParamFilial), 2)
                 iDiaTmp = "01"

@@ -232,7 +232,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
 				' Only justprorr1 decides whether trabTemp is kept. The "" & prefix lets a null
 				' justprorr2 to justprorr4 read as empty text, so the four parts are joined in
 				' order.
-				If Not IsNull6(rdoQ.Fields("justprorr1").Value) And rdoQ.Fields("justprorr1").Value <> "" Then
+				If Not IsNull6(rdoQ.Fields("justprorr1").Value) AndAlso rdoQ.Fields("justprorr1").Value <> "" Then
 
 					vVersaoeSocial.EvtAltContratual.altContratual.infoRegimeTrab.infoCeletista.trabTemp.justProrr =
 																				"" & rdoQ.Fields("justprorr1").Value & _

@@ -34,9 +34,15 @@ Public Class EventosAdmissaoTests
         Return f
     End Function
 
-    ''' <summary>Updates from the seed, selects the new generation and exports it; returns the signed files of pEvento.</summary>
+    ''' <summary>Updates from the seed and exports the new generation; returns the signed files of pEvento.</summary>
     Private Shared Function Gera(d As Sessao, f As Form, pEvento As String) As List(Of XmlDocument)
         TabelasESocialTests.Clica(f, "cmdAtualizacao")
+        Return Exporta(d, f, -1, pEvento)
+    End Function
+
+    ''' <summary>Chooses option pOpcao of the kind of alteration (-1: none), selects the newest generation and exports it.</summary>
+    Private Shared Function Exporta(d As Sessao, f As Form, pOpcao As Integer, pEvento As String) As List(Of XmlDocument)
+        If pOpcao >= 0 Then CType(f.Controls.Find("opAlter_00" & pOpcao, True)(0), VBLibrary.VB6OptionButton).Checked = True
         Dim lst As VBLibrary.VB6ListBox = CType(f.Controls.Find("lstLista", True)(0), VBLibrary.VB6ListBox)
         Assert.True(lst.ListCount > 0, String.Join(" | ", d.Mensagens))
         lst.ListIndex = 0
@@ -55,7 +61,6 @@ Public Class EventosAdmissaoTests
             Assert.True(oAss.CheckSignature(), sArq)
             oDocs.Add(oDoc)
         Next
-        Console.WriteLine(pEvento & " MSGS: " & String.Join(" | ", d.Mensagens))
         Assert.NotEmpty(oDocs)
         Return oDocs
     End Function
@@ -129,6 +134,42 @@ Public Class EventosAdmissaoTests
             TabelasESocialTests.Clica(f, "cmdAtualizacao")
             Assert.Contains(d.Mensagens, Function(m) m.Contains("devem pertencer à mesma competência"))
             Assert.Equal(0, CType(f.Controls.Find("lstLista", True)(0), VBLibrary.VB6ListBox).ListCount)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub S2205_S2206_S2306_AlteracoesGeraAssina()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            ' generation without an earlier receipted event (no return of the government here): the unconditional box
+            Dim f As Form = Abre(d, "mnueSocEventos", 4, "f77ESOS2205AltCadVinc", "txeDataReferencia", "31032026")
+            CType(f.Controls.Find("chkGerIncond", True)(0), VBLibrary.VB6CheckBox).Checked = True
+            ' the summary counts each event's rows: S-2205 for both workers, S-2206 for Eduardo, S-2306 for Helena
+            TabelasESocialTests.Clica(f, "cmdAtualizacao")
+            Assert.Contains(d.Mensagens, Function(m) m.Contains("Total Geral de Registros Processados...........: 4"))
+            Dim oDocs As List(Of XmlDocument) = Exporta(d, f, 0, "S2205")
+            Dim oDoc As XmlDocument = oDocs.Single(Function(x) Valor(x, "ideTrabalhador/cpfTrab") = "72015036008")
+            Assert.Equal("2026-03-31", Valor(oDoc, "alteracao/dtAlteracao"))
+            Assert.Equal("Marechal Deodoro", Valor(oDoc, "brasil/dscLograd"))
+            Assert.Equal(2, oDocs.Count)
+            oDoc = Exporta(d, f, 1, "S2206").Single()
+            Assert.Equal("721", Valor(oDoc, "ideVinculo/matricula"))
+            Assert.Equal("3900", Valor(oDoc, "remuneracao/vrSalFx"))
+            oDoc = Exporta(d, f, 2, "S2306").Single()
+            Assert.Equal("72025047150", Valor(oDoc, "ideTrabSemVinculo/cpfTrab"))
+            Assert.Equal("721", Valor(oDoc, "ideTrabSemVinculo/codCateg"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub S2205_ReferenciaAntesDoInicioDaFilial_Recusada()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            ' branch parameter 1: eSocial from 2024/01
+            Dim f As Form = Abre(d, "mnueSocEventos", 4, "f77ESOS2205AltCadVinc", "txeDataReferencia", "15122023")
+            Dim sConta As String = "SELECT COUNT(*) FROM ESO_CAD_TRABALHADOR"
+            Dim nAntes As Integer = CInt(CR77LibLogin.HSIS.BDConexao.Execute(sConta).Fields(0).Value)
+            TabelasESocialTests.Clica(f, "cmdAtualizacao")
+            Assert.Contains("ATENÇÃO - Eventos de Alteração não podem ser gerados com data inferior a 01/01/2024!", d.Mensagens)
+            Assert.Equal(nAntes, CInt(CR77LibLogin.HSIS.BDConexao.Execute(sConta).Fields(0).Value))
         End Using
     End Sub
 
