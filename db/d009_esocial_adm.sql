@@ -2,7 +2,8 @@
 -- and Cadastramento Inicial): workers of their own kinds of person, so the other jobs' lists stay as
 -- they are. Kind 72 (employees, eSocial link 1) and 73 (workers without link, 2), both taking part
 -- in eSocial. 7201 Eduardo, employee of branch 1 admitted on 09/03/2026 (GPS 3, schedule H01, a son);
--- 7202 Helena, director without link (category 721) of branch 1 since 16/03/2026.
+-- 7202 Helena, director without link (category 721) of branch 1 since 16/03/2026. Eduardo's eSocial
+-- matrícula (pffESMatrESocial) is left to the tests: while no worker has one the main window warns.
 -- Loaded after d009_esocial.sql (which makes the tables) and before seed.sql.
 INSERT INTO TIPO_PESSOA (tppCodTipoPessoa, tppDenominacao, tppTipoFisJur, tppPesFisCadastro, tppESParticipaESocial,
                          tppESTipoVinculo, tppESTipoCategoria)
@@ -39,7 +40,7 @@ INSERT INTO PESSOA_FIS_FUNC (pffCodPessoa, pffNroRegistro, pffCodCargo, pffCodHo
                              pffESMatrESocial, pffESMatrESocialTx, pffESTpRegimeTrab, pffESTpRegimePrev, pffESTpRegimeJor,
                              pffESNatAtividade, pffESIndAdmissao, pffESTpAdmissao, pffESIndPrimeiroEmprego, pffFGTSDataOpcao,
                              pffFGTSDtOpcao, pffCodSindicato) VALUES
-    (7201, 721, 'ANL', 'H01', 3900.00, '1', 721, '721', '1', '1', 1, '1', 1, '1', 0, '2026-03-09', '2026-03-09', '001'),
+    (7201, 721, 'ANL', 'H01', 3900.00, '1', NULL, '721', '1', '1', 1, '1', 1, '1', 0, '2026-03-09', '2026-03-09', '001'),
     (7202, 722, 'ANL', NULL, 9000.00, '1', NULL, NULL, NULL, NULL, NULL, '1', NULL, NULL, 0, NULL, NULL, NULL);
 
 INSERT INTO DEPENDENTE (depCodPessoa, depNroDepend, depNomeDepend, depDataNascDep, depTipoDepend, depCPFNumeroDigito,

@@ -65,6 +65,11 @@ Public Class EventosAdmissaoTests
         Return oDocs
     End Function
 
+    ''' <summary>Eduardo's eSocial matrícula (as the generation of matrículas gives it); Nothing takes it back.</summary>
+    Private Shared Sub Matricula(pMatricula As String)
+        CR77LibLogin.HSIS.BDConexao.Execute("UPDATE PESSOA_FIS_FUNC SET pffESMatrESocial = " & If(pMatricula, "NULL") & " WHERE pffCodPessoa = 7201")
+    End Sub
+
     Private Shared Function Valor(pDoc As XmlDocument, pCaminho As String) As String
         Return TabelasESocialTests.Valor(pDoc, pCaminho)
     End Function
@@ -72,17 +77,22 @@ Public Class EventosAdmissaoTests
     <Fact>
     Public Sub S2200_AdmissoesDoMesGeraAssina()
         Using d As New Sessao("SUPERVISOR", "super123")
-            Dim f As Form = Abre(d, "mnueSocEventos", 1, "f77ESOS2100CadInicialVinc", "txeDataInicial", "01032026", "txeDataFinal", "31032026")
-            Dim oDoc As XmlDocument = Gera(d, f, "S2200").Single()
-            Assert.Equal("72015036008", Valor(oDoc, "trabalhador/cpfTrab"))
-            Assert.Equal("Eduardo Martins", Valor(oDoc, "trabalhador/nmTrab"))
-            Assert.Equal("Lucas Martins", Valor(oDoc, "dependente/nmDep"))
-            Assert.Equal("721", Valor(oDoc, "vinculo/matricula"))
-            Assert.Equal("2026-03-09", Valor(oDoc, "infoCeletista/dtAdm"))
-            Assert.Equal("N", Valor(oDoc, "vinculo/cadIni"))
-            Assert.Equal("3900", Valor(oDoc, "remuneracao/vrSalFx"))
-            Assert.Equal("S", CR77LibLogin.HSIS.BDConexao.Execute("SELECT Exportado FROM ESO_CAD_TRABALHADOR WHERE idEvento = '" &
-                                                                  oDoc.DocumentElement.FirstChild.Attributes("Id").Value & "'").Fields(0).Value)
+            Try
+                Dim f As Form = Abre(d, "mnueSocEventos", 1, "f77ESOS2100CadInicialVinc", "txeDataInicial", "01032026", "txeDataFinal", "31032026")
+                Matricula("721")
+                Dim oDoc As XmlDocument = Gera(d, f, "S2200").Single()
+                Assert.Equal("72015036008", Valor(oDoc, "trabalhador/cpfTrab"))
+                Assert.Equal("Eduardo Martins", Valor(oDoc, "trabalhador/nmTrab"))
+                Assert.Equal("Lucas Martins", Valor(oDoc, "dependente/nmDep"))
+                Assert.Equal("721", Valor(oDoc, "vinculo/matricula"))
+                Assert.Equal("2026-03-09", Valor(oDoc, "infoCeletista/dtAdm"))
+                Assert.Equal("N", Valor(oDoc, "vinculo/cadIni"))
+                Assert.Equal("3900", Valor(oDoc, "remuneracao/vrSalFx"))
+                Assert.Equal("S", CR77LibLogin.HSIS.BDConexao.Execute("SELECT Exportado FROM ESO_CAD_TRABALHADOR WHERE idEvento = '" &
+                                                                      oDoc.DocumentElement.FirstChild.Attributes("Id").Value & "'").Fields(0).Value)
+            Finally
+                Matricula(Nothing)
+            End Try
         End Using
     End Sub
 
@@ -111,9 +121,14 @@ Public Class EventosAdmissaoTests
     <Fact>
     Public Sub CadastroInicial_ComVinculoGeraAssinaS2200()
         Using d As New Sessao("SUPERVISOR", "super123")
-            Dim f As Form = Abre(d, "mnueSocialTipoEventosCadINI", 1, "f77ESOS2100CadInicialVinc", "txeDataReferencia", "31032026")
-            Dim oDoc As XmlDocument = Gera(d, f, "S2200").Single(Function(x) Valor(x, "trabalhador/cpfTrab") = "72015036008")
-            Assert.Equal("S", Valor(oDoc, "vinculo/cadIni"))
+            Try
+                Dim f As Form = Abre(d, "mnueSocialTipoEventosCadINI", 1, "f77ESOS2100CadInicialVinc", "txeDataReferencia", "31032026")
+                Matricula("721")
+                Dim oDoc As XmlDocument = Gera(d, f, "S2200").Single(Function(x) Valor(x, "trabalhador/cpfTrab") = "72015036008")
+                Assert.Equal("S", Valor(oDoc, "vinculo/cadIni"))
+            Finally
+                Matricula(Nothing)
+            End Try
         End Using
     End Sub
 
@@ -140,23 +155,28 @@ Public Class EventosAdmissaoTests
     <Fact>
     Public Sub S2205_S2206_S2306_AlteracoesGeraAssina()
         Using d As New Sessao("SUPERVISOR", "super123")
-            ' generation without an earlier receipted event (no return of the government here): the unconditional box
-            Dim f As Form = Abre(d, "mnueSocEventos", 4, "f77ESOS2205AltCadVinc", "txeDataReferencia", "31032026")
-            CType(f.Controls.Find("chkGerIncond", True)(0), VBLibrary.VB6CheckBox).Checked = True
-            ' the summary counts each event's rows: S-2205 for both workers, S-2206 for Eduardo, S-2306 for Helena
-            TabelasESocialTests.Clica(f, "cmdAtualizacao")
-            Assert.Contains(d.Mensagens, Function(m) m.Contains("Total Geral de Registros Processados...........: 4"))
-            Dim oDocs As List(Of XmlDocument) = Exporta(d, f, 0, "S2205")
-            Dim oDoc As XmlDocument = oDocs.Single(Function(x) Valor(x, "ideTrabalhador/cpfTrab") = "72015036008")
-            Assert.Equal("2026-03-31", Valor(oDoc, "alteracao/dtAlteracao"))
-            Assert.Equal("Marechal Deodoro", Valor(oDoc, "brasil/dscLograd"))
-            Assert.Equal(2, oDocs.Count)
-            oDoc = Exporta(d, f, 1, "S2206").Single()
-            Assert.Equal("721", Valor(oDoc, "ideVinculo/matricula"))
-            Assert.Equal("3900", Valor(oDoc, "remuneracao/vrSalFx"))
-            oDoc = Exporta(d, f, 2, "S2306").Single()
-            Assert.Equal("72025047150", Valor(oDoc, "ideTrabSemVinculo/cpfTrab"))
-            Assert.Equal("721", Valor(oDoc, "ideTrabSemVinculo/codCateg"))
+            Try
+                ' generation without an earlier receipted event (no return of the government here): the unconditional box
+                Dim f As Form = Abre(d, "mnueSocEventos", 4, "f77ESOS2205AltCadVinc", "txeDataReferencia", "31032026")
+                Matricula("721")
+                CType(f.Controls.Find("chkGerIncond", True)(0), VBLibrary.VB6CheckBox).Checked = True
+                ' the summary counts each event's rows: S-2205 for both workers, S-2206 for Eduardo, S-2306 for Helena
+                TabelasESocialTests.Clica(f, "cmdAtualizacao")
+                Assert.Contains(d.Mensagens, Function(m) m.Contains("Total Geral de Registros Processados...........: 4"))
+                Dim oDocs As List(Of XmlDocument) = Exporta(d, f, 0, "S2205")
+                Dim oDoc As XmlDocument = oDocs.Single(Function(x) Valor(x, "ideTrabalhador/cpfTrab") = "72015036008")
+                Assert.Equal("2026-03-31", Valor(oDoc, "alteracao/dtAlteracao"))
+                Assert.Equal("Marechal Deodoro", Valor(oDoc, "brasil/dscLograd"))
+                Assert.Equal(2, oDocs.Count)
+                oDoc = Exporta(d, f, 1, "S2206").Single()
+                Assert.Equal("721", Valor(oDoc, "ideVinculo/matricula"))
+                Assert.Equal("3900", Valor(oDoc, "remuneracao/vrSalFx"))
+                oDoc = Exporta(d, f, 2, "S2306").Single()
+                Assert.Equal("72025047150", Valor(oDoc, "ideTrabSemVinculo/cpfTrab"))
+                Assert.Equal("721", Valor(oDoc, "ideTrabSemVinculo/codCateg"))
+            Finally
+                Matricula(Nothing)
+            End Try
         End Using
     End Sub
 
