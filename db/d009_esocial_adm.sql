@@ -51,3 +51,17 @@ VALUES (7201, 1, 'Lucas Martins', DATE '2019-05-02', 3, '39182746591', '03', '0'
 CREATE TABLE IF NOT EXISTS SAU_MEDICO_RESP (smrCodEmpresa VARCHAR, smrNroFilial INTEGER, smrCodMedico INTEGER,
                                             PRIMARY KEY (smrCodEmpresa, smrNroFilial));
 INSERT INTO SAU_MEDICO_RESP (smrCodEmpresa, smrNroFilial, smrCodMedico) VALUES ('01', 1, 1) ON CONFLICT DO NOTHING;
+
+-- The code tables the worker events translate the person's codes with (eSocial/RAIS code of each):
+-- race 1 white, education 09 higher education and 11 doctorate, civil state 1 single and 2 married,
+-- nationality 10 Brazilian (country 105).
+INSERT INTO RACACOR (cadCodDetAssunto, cadDenominacao, cadCodRais)
+SELECT '1', 'Branca', '1' WHERE NOT EXISTS (SELECT 1 FROM RACACOR WHERE cadCodDetAssunto = '1');
+INSERT INTO GRAUINST (cadCodDetAssunto, cadDenominacao, cadCodRais, cadGrauInstESocial)
+SELECT v.* FROM (VALUES ('09', 'Superior completo', '09', '09'), ('11', 'Doutorado', '11', '11')) AS v
+WHERE NOT EXISTS (SELECT 1 FROM GRAUINST WHERE cadCodDetAssunto IN ('09', '11'));
+INSERT INTO ESTCIVIL (cadCodDetAssunto, cadDenominacao, cadCodRais)
+SELECT v.* FROM (VALUES ('1', 'Solteiro', '1'), ('2', 'Casado', '2')) AS v
+WHERE NOT EXISTS (SELECT 1 FROM ESTCIVIL WHERE cadCodDetAssunto IN ('1', '2'));
+INSERT INTO NACIONAL (cadCodDetAssunto, cadDenominacao, cadCodRais)
+SELECT '10', 'Brasileira', '105' WHERE NOT EXISTS (SELECT 1 FROM NACIONAL WHERE cadCodDetAssunto = '10');

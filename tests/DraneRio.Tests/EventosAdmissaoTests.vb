@@ -83,6 +83,8 @@ Public Class EventosAdmissaoTests
                 Dim oDoc As XmlDocument = Gera(d, f, "S2200").Single()
                 Assert.Equal("72015036008", Valor(oDoc, "trabalhador/cpfTrab"))
                 Assert.Equal("Eduardo Martins", Valor(oDoc, "trabalhador/nmTrab"))
+                Assert.Equal("1", Valor(oDoc, "trabalhador/racaCor"))
+                Assert.Equal("09", Valor(oDoc, "trabalhador/grauInstr"))
                 Assert.Equal("Lucas Martins", Valor(oDoc, "dependente/nmDep"))
                 Assert.Equal("721", Valor(oDoc, "vinculo/matricula"))
                 Assert.Equal("2026-03-09", Valor(oDoc, "infoCeletista/dtAdm"))
