@@ -92,6 +92,16 @@ Public Class EventosAdmissaoTests
                 Assert.Equal("3900", Valor(oDoc, "remuneracao/vrSalFx"))
                 Assert.Equal("S", CR77LibLogin.HSIS.BDConexao.Execute("SELECT Exportado FROM ESO_CAD_TRABALHADOR WHERE idEvento = '" &
                                                                       oDoc.DocumentElement.FirstChild.Attributes("Id").Value & "'").Fields(0).Value)
+                ' the worker's dependants (the grid's first row): his son, IRRF and family-allowance dependant
+                Dim sDep As String = ""
+                d.Dialogo = Sub(x As Form)
+                                Dim g As VBLibrary.VB6MSFlexGrid = CType(x.Controls.Find("grCot", True)(0), VBLibrary.VB6MSFlexGrid)
+                                sDep = g.TextMatrix(1, 2) & "|" & g.TextMatrix(1, 5) & "|" & g.TextMatrix(1, 6)
+                                x.Close()
+                            End Sub
+                CType(f.Controls.Find("GridHeader", True)(0), VBLibrary.VB6MSFlexGrid).Row = 1   ' the worker's row chosen
+                TabelasESocialTests.Clica(f, "cmdDependentes")
+                Assert.Equal("Lucas Martins|S|S", sDep)
             Finally
                 Matricula(Nothing)
             End Try
