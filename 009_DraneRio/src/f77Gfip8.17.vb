@@ -9,24 +9,59 @@ Partial Friend Class f77Gfip8
 	Inherits VBLibrary.VB6Form
 
 	''' <summary>
-	''' Generates the SEFIP file of the competence (SefipGeracao). Phase 1 puts the chosen employees
-	''' (also by the GPS groups marked) in REMAG_TRAB with the GPS group of their payroll
-	''' (fBuscaGpsOrig); phase 2 reads them back per branch and tomador.
+	''' Generates the SEFIP file of the competence. Phase 1 puts the chosen employees (branches,
+	''' lotações, GPS groups and employees marked on the tabs; none marked means all) in REMAG_TRAB
+	''' with the GPS group of their payroll (fBuscaGpsOrig). Phase 2 reads them back per branch and
+	''' tomador and drives the builders: 10/12 per company, 20/21 per tomador, 13/14/30/32 per
+	''' employee, between the header (00) and the trailer (90), all saved in SEFIP. The file
+	''' (SEFIP.RE) is then written from SEFIP in the layout order, 360 columns a line.
 	''' </summary>
 	Private Sub cmdGeraSefip_Click() Handles cmdGeraSefip.Click
-		Dim oGera As New SefipGeracao(Me, "REMAG_TRAB", "Geração Sefip", "SEFIP")
-		oGera.Seleciona = AddressOf sSelGrpsSefip
-		oGera.Prepara = AddressOf fPreparaSefip
-		oGera.Fase1 = Function(rs As Recordset)
-						  dsetmte = rs
-						  Return fGravaRemagTrab()
-					  End Function
-		oGera.sGera()
-	End Sub
-
-	''' <summary>The GPS groups marked on their tab (vtGRPS, from index 1).</summary>
-	Private Sub sSelGrpsSefip()
+		Dim iRet As Short
 		Dim i As Short
+		Dim sNomeArq As String = ""
+		Dim iArqAberto As Short
+		Dim iFilAnt As Short
+		Dim sTomAnt As String = ""
+		Dim sTom As String
+		Dim iAno As Integer
+		Dim iMes As Integer
+		Dim sSql As String = ""
+
+		On Error GoTo TrataErro
+
+		'Conferência da competência e do código de recolhimento
+		If Trim(txeCompet.ClipText) = "" Then
+			iRet = oErr.CR_Msg(130, 16, "Crítica")
+			SSTab1.Tab = 0
+			txeCompet.SetFocus()
+			Exit Sub
+		End If
+		llCompetencia = CInt(txeCompet.ClipText)
+		If oLib.CR_fValidaCompetencia(txeCompet.ClipText) <> CRLib80.crEnumValCompetencia.crValCompOK Then
+			iRet = oErr.CR_Msg(535, 16, "Crítica")
+			SSTab1.Tab = 0
+			txeCompet.SetFocus()
+			Exit Sub
+		End If
+		If Trim(txCodRec.Text) = "" Then
+			iRet = oErr.CR_Msg(24, 16, "Crítica")
+			SSTab1.Tab = 1
+			Exit Sub
+		End If
+
+		'Folhas da competência marcadas na lista (coluna 2; 3 e 4 para o 13º salário)
+		If Not fFolhasCarregadas Then sBuscaFolhas()
+		sSelFolhas()
+		If VB6ArrayMethods.UBound6(vtCodFolha, 1) < 1 Then
+			iRet = oErr.CR_Msg(267, 16, "Crítica")
+			SSTab1.Tab = 2
+			Exit Sub
+		End If
+
+		'Seleção: filiais, lotações, GPS e colaboradores
+		fSelFilial()
+		fSelLotacao()
 		ReDim vtGRPS(0)
 		For i = 0 To LstGRPS.ListCount - 1
 			If LstGRPS.Selected(i) Then
@@ -34,23 +69,278 @@ Partial Friend Class f77Gfip8
 				vtGRPS(VB6ArrayMethods.UBound6(vtGRPS, 1)) = CInt(Val(VB.Left(LstGRPS.List(i), 17)))
 			End If
 		Next i
+		ReDim vtColab(0)
+		For i = 0 To lstColab.ListCount - 1
+			If lstColab.Selected(i) Then
+				ReDim Preserve vtColab(VB6ArrayMethods.UBound6(vtColab, 1) + 1)
+				vtColab(VB6ArrayMethods.UBound6(vtColab, 1)) = CInt(Val(VB.Right(lstColab.List(i), 10)))
+			End If
+		Next i
+		If VB6ArrayMethods.UBound6(vFilial, 1) < 1 Then
+			iRet = oErr.CR_Msg(267, 16, "Crítica")
+			SSTab1.Tab = 6
+			Exit Sub
+		End If
+
+LoopdlgFile:
+		iArqAberto = 0
+		CMDialog1.DialogTitle = "Salva arquivo SEFIP como"
+		CMDialog1.Filter = "SEFIP.RE"
+		CMDialog1.FileName = "SEFIP.RE"
+		CMDialog1.InitDir = ""
+		CMDialog1.CancelError = True
+		CMDialog1.Action = 2
+		VB6Methods.DoEvents6()
+		Me.Refresh()
+		sNomeArq = CMDialog1.FileName
+		If sNomeArq = "" Then Exit Sub
+
+		Me.MousePointer = VBRUN.MousePointerConstants.vbHourglass
+		lgOcorr = 0
+		contSens = 0
+		sCodEmp = HSIS.CodEmpresa
+		iAno = CInt(VB.Left(txeCompet.ClipText, 4))
+		iMes = CInt(VB.Right(txeCompet.ClipText, 2)) - 1
+		If iMes < 1 Then
+			iMes = 12
+			iAno = iAno - 1
+		End If
+		compet_ant = iAno * 100 + iMes
+
+		If chkProcUnif.Value = VBRUN.CheckBoxConstants.vbChecked Then
+			If fMontaProcUnif() = -1 Then GoTo Saida
+		End If
+
+		'Tabelas de trabalho da empresa
+		With oSefip
+			.CodEmpresa = sCodEmp
+			.Exclui(0)
+		End With
+		With oRmgOcor
+			.CodEmpresa = sCodEmp
+			.Exclui(0)
+		End With
+		fExecutaSql("DELETE FROM REMAG_TRAB WHERE rmtCodEmpresa = ?", sCodEmp)
+
+		'Parâmetros da empresa, filial responsável e registro 00
+		If fPesqPrRmgEmp() = -1 Then GoTo Saida
+		If fPesqFil(1, CShort(Val(filial_resp))) = -1 Then GoTo Saida
+		If fGeraReg00() = -1 Then GoTo Saida
+
+		'Fase 1: os trabalhadores da seleção, com o grupo GPS da folha
+		vrFaseProc = 1
+		sSql = "SELECT mteCodPessoa, mteNroFilial, pesCodPessoa, pesTipoPessoa, pesMatrExterna, pesNroFilial,"
+		sSql = sSql & " pfuDtInicioContrato, pfiPISNumeroDigito, pffDtRescisao"
+		sSql = sSql & " FROM MATRICULA_EXTERNA, TIPO_PESSOA, PESSOA_PESS, PESSOA_FUNC, PESSOA_FIS_FUNC, PESSOA_FISICA"
+		sSql = sSql & " WHERE mteCodEmpresa = ? AND mteCandidato = 0"
+		sSql = sSql & " AND pesCodPessoa = mteCodPessoa AND pfuCodPessoa = mteCodPessoa"
+		sSql = sSql & " AND pffCodPessoa = mteCodPessoa AND pfiCodPessoa = mteCodPessoa"
+		sSql = sSql & " AND tppCodTipoPessoa = pesTipoPessoa AND tppTipoFisJur = 1"
+		sSql = sSql & " ORDER BY mteNroFilial, mteNroMatrExterno"
+		dsetmte = fAbreSql(sSql, sCodEmp)
+		Do While Not dsetmte.EOF
+			If fGravaRemagTrab() = -1 Then GoTo Saida
+			dsetmte.MoveNext()
+			VB6Methods.DoEvents6()
+		Loop
+
+		'Fase 2: registros por empresa (10/12), tomador (20/21) e trabalhador (13/14/30/32)
+		vrFaseProc = 2
+		sSql = "SELECT * FROM REMAG_TRAB, GPRS, PESSOA_PESS, PESSOA_FUNC, PESSOA_FISICA"
+		sSql = sSql & " WHERE rmtCodEmpresa = ?"
+		sSql = sSql & " AND grpCodEmpresa = rmtCodEmpresa AND grpCodGRPS = rmtCodGrps"
+		sSql = sSql & " AND pesCodPessoa = rmtCodPessoa AND pfuCodPessoa = rmtCodPessoa AND pfiCodPessoa = rmtCodPessoa"
+		sSql = sSql & " ORDER BY rmtNroFilial, rmtTpInscrTom, rmtInscrTom, pfiPISNumeroDigito"
+		dsetrmo = fAbreSql(sSql, sCodEmp)
+
+		iFilAnt = -1
+		TtSalFam = 0
+		TtSalMat = 0
+		TtSalMat13 = 0
+		VlrCompensado = 0
+		Do While Not dsetrmo.EOF
+			sTom = dsetrmo.Fields("rmtTpInscrTom").Value & "-" & dsetrmo.Fields("rmtInscrTom").Value
+			If dsetrmo.Fields("rmtNroFilial").Value <> iFilAnt Then
+				If iFilAnt <> -1 Then
+					If fFechaTomadorSefip() = -1 Then GoTo Saida
+					If fGeraReg10T() = -1 Then GoTo Saida
+					If fGeraReg12T() = -1 Then GoTo Saida
+				End If
+				iFilAnt = dsetrmo.Fields("rmtNroFilial").Value
+				sTomAnt = ""
+				If fPesqFil(2, iFilAnt) = -1 Then GoTo Saida
+				If fPesqPrRmgFil(iFilAnt) = -1 Then GoTo Saida
+				If fGeraReg10I() = -1 Then GoTo Saida
+				If fGeraReg12I() = -1 Then GoTo Saida
+				GrTp1012 = False
+				TtSalFam = 0
+				TtSalMat = 0
+				TtSalMat13 = 0
+				VlrCompensado = 0
+			End If
+			If sTom <> sTomAnt Then
+				If sTomAnt <> "" Then
+					If fFechaTomadorSefip() = -1 Then GoTo Saida
+				End If
+				sTomAnt = sTom
+				' Collections for a tomador (types 2 and 3) get their own 20/21 records.
+				RecTomador = (dsetrmo.Fields("grpTipoRecolhimento").Value = 2 Or dsetrmo.Fields("grpTipoRecolhimento").Value = 3)
+				If RecTomador Then
+					If fGeraReg20I() = -1 Then GoTo Saida
+					If fGeraReg21I() = -1 Then GoTo Saida
+				End If
+				GrTp2021 = False
+			End If
+
+			'Dados do trabalhador: contrato, e o último retrato gravado (REMAG_LOG)
+			dsetpff = fAbreSql("SELECT * FROM PESSOA_FIS_FUNC WHERE pffCodPessoa = ?", dsetrmo.Fields("rmtCodPessoa").Value)
+			sSql = "SELECT * FROM REMAG_LOG WHERE rmlCodPessoa = ? AND rmlDataCompet < ?"
+			sSql = sSql & " ORDER BY rmlDataCompet DESC"
+			dsetrml = fAbreSql(sSql, dsetrmo.Fields("rmtCodPessoa").Value, llCompetencia)
+
+			CategTrab = VB.Right("00" & Trim("" & dsetrmo.Fields("pfuCategTrab").Value), 2)
+			If CategTrab = "00" Then CategTrab = "01"
+			IdMovDef = False
+
+			If fGetVlrGfipFicha() = -1 Then GoTo Saida
+			' Without a snapshot the history is set aside (vrDespr_hre 1): the builders take the
+			' current data, no change (13) is compared and the snapshot is taken.
+			If dsetrml.EOF Then vrDespr_hre = 1 Else vrDespr_hre = 0
+
+			If fGeraReg13I() = -1 Then GoTo Saida
+			If fGeraReg14() = -1 Then GoTo Saida
+			If fGeraReg30() = -1 Then GoTo Saida
+			If fGeraReg32I() = -1 Then GoTo Saida
+
+			dsetrmo.MoveNext()
+			VB6Methods.DoEvents6()
+		Loop
+		If iFilAnt <> -1 Then
+			If fFechaTomadorSefip() = -1 Then GoTo Saida
+			If fGeraReg10T() = -1 Then GoTo Saida
+			If fGeraReg12T() = -1 Then GoTo Saida
+		End If
+
+		If fGeraReg90() = -1 Then GoTo Saida
+
+		'Grava o arquivo na ordem dos registros do leiaute
+		ArqSefip = VB6FileMethods.FreeFile6(0)
+		VB6FileMethods.FileOpen6(ArqSefip, sNomeArq, OpenMode.Output, OpenAccess.Default, OpenShare.Default, 360)
+		iArqAberto = -1
+		With oSefip
+			.CodEmpresa = sCodEmp
+			.MontaSet(0)
+			Do While .Retorno = 0
+				VB6FileMethods.FilePrintLine6(ArqSefip, VB.Left(.Parte1 & Space(250), 250) & VB.Left(.Parte2 & Space(110), 110))
+				.LeProximo()
+			Loop
+		End With
+
+Saida:
+		If iArqAberto = -1 Then
+			VB6FileMethods.FileClose6(ArqSefip)
+		End If
+		Me.MousePointer = VBRUN.MousePointerConstants.vbDefault
+		oAudit.CR_Registra("Geração Sefip")
+		Exit Sub
+
+TrataErro:
+		' 32755 is the cancel of the save dialog: nothing was generated.
+		If Err.Number = 32755 Then
+			Me.MousePointer = VBRUN.MousePointerConstants.vbDefault
+			Exit Sub
+		End If
+		If Err.Number = 76 Then
+			VB6Methods.MsgBox6("Caminho inexistente!", MsgBoxStyle.Critical, "SEFIP")
+			Resume LoopdlgFile
+		End If
+		iRet = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Geração Sefip", 0)
+		Select Case iRet
+			Case 4
+				Resume
+			Case 5
+				Resume Next
+		End Select
+		Resume Saida
 	End Sub
 
-	''' <summary>The unified processing when asked, and REMAG_TRAB emptied for the company.</summary>
-	Private Function fPreparaSefip() As Short
-		If chkProcUnif.Value = VBRUN.CheckBoxConstants.vbChecked Then
-			If fMontaProcUnif() = -1 Then Return -1
+	''' <summary>
+	''' Reads the payrolls marked on the Folhas tab (grCot: code "01.01", marks in columns 2, 3 and 4,
+	''' validity in 5 and 6, characteristic in 7) into the arrays the builders filter by: column 2
+	''' gives the competence's payrolls (vtCodFolha...), 3 the 13th salary (vtCodFolha13...) and 4 the
+	''' complementary 13th (vtCodFolhaCp13...). Each set starts at index 1; index 0 stays empty.
+	''' </summary>
+	Private Sub sSelFolhas()
+		Dim iLin As Short
+		Dim iMarca As Short
+		Dim iQtd As Short
+		Dim sCodFolha As String
+		Dim sIni As String
+		Dim sFim As String
+		Dim iTpFol As Short
+		Dim iCarac As Short
+
+		For iMarca = 2 To 4
+			iQtd = 0
+			Select Case iMarca
+				Case 2
+					ReDim vtCodFolha(0) : ReDim vtCompetFolha(0) : ReDim vtDtInicVigencia(0) : ReDim vtDtFimVigencia(0) : ReDim vtTpFol(0) : ReDim vtCaracFolha(0)
+				Case 3
+					ReDim vtCodFolha13(0) : ReDim vtCompetFolha13(0) : ReDim vtDtInicVigencia13(0) : ReDim vtDtFimVigencia13(0) : ReDim vtTpFol13(0) : ReDim vtCaracFolha13(0)
+				Case 4
+					ReDim vtCodFolhaCp13(0) : ReDim vtCompetFolhaCp13(0) : ReDim vtDtInicVigenciaCp13(0) : ReDim vtDtFimVigenciaCp13(0) : ReDim vtTpFolCp13(0) : ReDim vtCaracFolhaCp13(0)
+			End Select
+			For iLin = 1 To grCot.Rows - 1
+				grCot.Row = iLin
+				grCot.Col = iMarca
+				If Trim(grCot.Text) = "X" Then
+					iQtd = iQtd + 1
+					grCot.Col = 0
+					sCodFolha = VB.Left(grCot.Text, InStr(grCot.Text, ".") - 1) & VB.Right(grCot.Text, 2)
+					grCot.Col = 5
+					sIni = grCot.Text
+					grCot.Col = 6
+					sFim = grCot.Text
+					grCot.Col = 7
+					iTpFol = CR77Lib.oModObj.CR_fGetTipoFolha(CR77Lib.P_EmpTpFolha, sCodFolha)
+					iCarac = CR77Lib.CR_fCaracFolhaNum(grCot.Text, iTpFol)
+					Select Case iMarca
+						Case 2
+							ReDim Preserve vtCodFolha(iQtd) : ReDim Preserve vtCompetFolha(iQtd) : ReDim Preserve vtDtInicVigencia(iQtd)
+							ReDim Preserve vtDtFimVigencia(iQtd) : ReDim Preserve vtTpFol(iQtd) : ReDim Preserve vtCaracFolha(iQtd)
+							vtCodFolha(iQtd) = sCodFolha : vtDtInicVigencia(iQtd) = sIni : vtDtFimVigencia(iQtd) = sFim
+							vtCompetFolha(iQtd) = Year(CDate(sIni)) * 100 + Month(CDate(sIni)) : vtTpFol(iQtd) = iTpFol : vtCaracFolha(iQtd) = iCarac
+						Case 3
+							ReDim Preserve vtCodFolha13(iQtd) : ReDim Preserve vtCompetFolha13(iQtd) : ReDim Preserve vtDtInicVigencia13(iQtd)
+							ReDim Preserve vtDtFimVigencia13(iQtd) : ReDim Preserve vtTpFol13(iQtd) : ReDim Preserve vtCaracFolha13(iQtd)
+							vtCodFolha13(iQtd) = sCodFolha : vtDtInicVigencia13(iQtd) = sIni : vtDtFimVigencia13(iQtd) = sFim
+							vtCompetFolha13(iQtd) = Year(CDate(sIni)) * 100 + Month(CDate(sIni)) : vtTpFol13(iQtd) = iTpFol : vtCaracFolha13(iQtd) = iCarac
+						Case 4
+							ReDim Preserve vtCodFolhaCp13(iQtd) : ReDim Preserve vtCompetFolhaCp13(iQtd) : ReDim Preserve vtDtInicVigenciaCp13(iQtd)
+							ReDim Preserve vtDtFimVigenciaCp13(iQtd) : ReDim Preserve vtTpFolCp13(iQtd) : ReDim Preserve vtCaracFolhaCp13(iQtd)
+							vtCodFolhaCp13(iQtd) = sCodFolha : vtDtInicVigenciaCp13(iQtd) = sIni : vtDtFimVigenciaCp13(iQtd) = sFim
+							vtCompetFolhaCp13(iQtd) = Year(CDate(sIni)) * 100 + Month(CDate(sIni)) : vtTpFolCp13(iQtd) = iTpFol : vtCaracFolhaCp13(iQtd) = iCarac
+					End Select
+				End If
+			Next iLin
+		Next iMarca
+	End Sub
+
+	''' <summary>Saves the 20/21 records of the tomador just finished (only when it is one).</summary>
+	Private Function fFechaTomadorSefip() As Short
+		fFechaTomadorSefip = 0
+		If RecTomador Then
+			If fGeraReg20T() = -1 Then Return -1
+			If fGeraReg21T() = -1 Then Return -1
 		End If
-		fExecutaSql("DELETE FROM REMAG_TRAB WHERE rmtCodEmpresa = ?", sCodEmp)
-		Return 0
 	End Function
 
 	''' <summary>
-	''' Phase 1 for the employee on the current dsetmte row (one of the selection, not dismissed
-	''' before the competence): keeps it when it had started by the competence and its branch,
-	''' lotação and GPS group are in the selection (an empty list takes all), then adds the
-	''' REMAG_TRAB row with the GPS group and the tomador of its payroll. Without payroll in the
-	''' competence it is left out. Returns 0, or -1 on failure.
+	''' Phase 1 for the employee on the current dsetmte row: keeps it when its branch, lotação, GPS
+	''' group and the employee itself are in the selection (an empty list takes all) and it was not
+	''' dismissed before the competence, then adds the REMAG_TRAB row with the GPS group and the
+	''' tomador of its payroll. Without payroll in the competence it is left out. Returns 0, or -1
+	''' on failure.
 	''' </summary>
 	Private Function fGravaRemagTrab() As Short
 		Dim i As Short
@@ -60,6 +350,16 @@ Partial Friend Class f77Gfip8
 		Dim sSql As String
 
 		fGravaRemagTrab = 0
+		If VB6ArrayMethods.UBound6(vtColab, 1) > 0 Then
+			bAchou = False
+			For i = 1 To VB6ArrayMethods.UBound6(vtColab, 1)
+				If vtColab(i) = dsetmte.Fields("mteCodPessoa").Value Then bAchou = True
+			Next i
+			If Not bAchou Then Exit Function
+		End If
+		If Not VB6VariantMethods.IsNull6(dsetmte.Fields("pffDtRescisao").Value) Then
+			If Year(dsetmte.Fields("pffDtRescisao").Value) * 100 + Month(dsetmte.Fields("pffDtRescisao").Value) < llCompetencia Then Exit Function
+		End If
 		If Year(dsetmte.Fields("pfuDtInicioContrato").Value) * 100 + Month(dsetmte.Fields("pfuDtInicioContrato").Value) > llCompetencia Then Exit Function
 
 		Select Case fBuscaGpsOrig(dsetmte.Fields("mteCodPessoa").Value)
@@ -109,9 +409,17 @@ Partial Friend Class f77Gfip8
 			inscr_empr_resp, iTpTom, sInscrTom, "" & dsetmte.Fields("pfiPISNumeroDigito").Value, dsetmte.Fields("pfuDtInicioContrato").Value)
 	End Function
 
+	''' <summary>Runs a query whose "?" markers take pValores in order.</summary>
+	Private Function fAbreSql(ByVal pSql As String, ByVal ParamArray pValores() As Object) As Recordset
+		Dim oCmd As New ADODB.Command
+		oCmd.ActiveConnection = HSIS.BDConexao
+		oCmd.CommandText = pSql
+		Return oCmd.Execute(, pValores)
+	End Function
+
 	''' <summary>Runs a statement whose "?" markers take pValores in order.</summary>
 	Private Sub fExecutaSql(ByVal pSql As String, ByVal ParamArray pValores() As Object)
-		SefipGeracao.fAbreSql(pSql, pValores)
+		fAbreSql(pSql, pValores)
 	End Sub
 
 End Class
