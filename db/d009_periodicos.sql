@@ -1,18 +1,21 @@
 -- 009_DraneRio, Eventos eSocial › Periódicos (S-1200 ... S-1280): seed rows of the periodic events,
 -- on the payroll of d009_esocial.sql (sheet 01.02 of 2026/11: Ana, Carla and Diego).
 
--- The workers' register rows that etiquetas.sql and zz_d009_esocial.sql give when every part's file is
--- loaded (DraneRio's tests load only d009_*.sql): Ana, Bruno, Carla and Diego as employees (category 101).
+-- The register rows of the workers of the payroll of 2026/11 that etiquetas.sql and zz_d009_esocial.sql
+-- give when every part's file is loaded (DraneRio's tests load only d009_*.sql): Ana, Carla and Diego as
+-- employees (category 101). Their eSocial matrículas are taken back (as d009_esocial_adm.sql's
+-- workers', the matrículas are left to the tests: while no worker has one the main window warns).
 INSERT INTO MATRICULA_EXTERNA (mteCodPessoa, mteCodEmpresa, mteNroFilial, mteNroFilialChave, mteNroMatrExterno,
                                mteNomeExtenso, mteUltSituacao, mteCandidato, mteCodAgrupMatr) VALUES
-    (1001, '01', 1, 1, 101, 'Ana Souza', '1', 0, '01'), (1002, '01', 1, 1, 102, 'Bruno Lima', '3', 0, '01'),
-    (1003, '01', 2, 2, 201, 'Carla Dias', '1', 0, '01'), (1004, '01', 2, 2, 202, 'Diego Reis', '1', 0, '01')
+    (1001, '01', 1, 1, 101, 'Ana Souza', '1', 0, '01'), (1003, '01', 2, 2, 201, 'Carla Dias', '1', 0, '01'),
+    (1004, '01', 2, 2, 202, 'Diego Reis', '1', 0, '01')
 ON CONFLICT DO NOTHING;
 INSERT INTO PESSOA_FUNC (pfuCodPessoa, pfuCodLotacao, pfuDtInicioContrato, pfuDtTerminoContrato, pfuTipoContrato,
                          pfuESCodCateg, pfuCategTrab, pfuCodGRPS, pfuTipoSalario) VALUES
-    (1001, 'ADM', '2020-02-03', NULL, '1', '101', '01', 1, '1'), (1002, 'PRD', '2021-05-10', '2026-04-30', '1', '101', '01', 1, '1'),
-    (1003, 'ADM', '2026-03-02', NULL, '1', '101', '01', 1, '1'), (1004, 'PRD', '2023-08-14', NULL, '1', '101', '01', 1, '1')
+    (1001, 'ADM', '2020-02-03', NULL, '1', '101', '01', 1, '1'), (1003, 'ADM', '2026-03-02', NULL, '1', '101', '01', 1, '1'),
+    (1004, 'PRD', '2023-08-14', NULL, '1', '101', '01', 1, '1')
 ON CONFLICT DO NOTHING;
+UPDATE PESSOA_FIS_FUNC SET pffESMatrESocial = NULL WHERE pffCodPessoa IN (1001, 1003, 1004);
 
 -- Sheet 01.02 counts for the social-security register (tflRegPrev, which the periodic screens list)
 -- and is closed (pclReserva starting with 1).
@@ -98,7 +101,7 @@ INSERT INTO PESSOA_FISICA (pfiCodPessoa, pfiCPFNumeroDigito, pfiPISNumeroDigito,
 ON CONFLICT DO NOTHING;
 INSERT INTO PESSOA_FIS_FUNC (pffCodPessoa, pffNroRegistro, pffCodCargo, pffValorSalario, pffESMatrESocial, pffESMatrESocialTx,
                              pffESTpRegimeTrab, pffESTpRegimePrev) VALUES
-    (1005, 103, '001', 6000.00, 103, '103', '2', '2'), (1006, 104, '001', 3500.00, 104, '104', '2', '2')
+    (1005, 103, '001', 6000.00, NULL, '103', '2', '2'), (1006, 104, '001', 3500.00, NULL, '104', '2', '2')
 ON CONFLICT DO NOTHING;
 INSERT INTO MATRICULA_EXTERNA (mteCodPessoa, mteCodEmpresa, mteNroFilial, mteNroFilialChave, mteNroMatrExterno,
                                mteNomeExtenso, mteUltSituacao, mteCandidato, mteCodAgrupMatr) VALUES
