@@ -340,7 +340,9 @@ Partial Friend Class f77ESOSAfastLegais
 
         '======================================================================================
         '======================================================================================
-        For iVDaysEv = VB6Methods.CDate6(txeDataInicial.FormattedText) To VB6Methods.CDate6(txeDataFinal.FormattedText)
+        ' (a day loop over dates, which .NET's For does not take: by the day's serial number)
+        For dVDaysEv As Double = VB6Methods.CDate6(txeDataInicial.FormattedText).ToOADate() To VB6Methods.CDate6(txeDataFinal.FormattedText).ToOADate()
+            iVDaysEv = Date.FromOADate(dVDaysEv)
             'Loop de competencia
             iEvIni = 1
             For k = iEvIni To 4

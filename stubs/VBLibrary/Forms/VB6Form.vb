@@ -41,7 +41,8 @@ Namespace VBLibrary
             While t IsNot Nothing AndAlso t IsNot GetType(VB6Form)
                 For Each f As FieldInfo In t.GetFields(BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.DeclaredOnly)
                     Dim arr As IVB6ControlArray = TryCast(f.GetValue(Me), IVB6ControlArray)
-                    If arr IsNot Nothing Then arr.Wire(Me, f.Name)
+                    ' (a WithEvents array is the field _<name> behind its property)
+                    If arr IsNot Nothing Then arr.Wire(Me, If(f.Name.StartsWith("_"), f.Name.Substring(1), f.Name))
                 Next
                 t = t.BaseType
             End While
