@@ -271,7 +271,7 @@ ALTER TABLE HIST_AFASTAMENTO ADD COLUMN IF NOT EXISTS hafCodAfastREMAG VARCHAR,
     ADD COLUMN IF NOT EXISTS hafCodAfastRetREMAG VARCHAR, ADD COLUMN IF NOT EXISTS hafCodPessoa INTEGER,
     ADD COLUMN IF NOT EXISTS hafDataFimEstabil DATE, ADD COLUMN IF NOT EXISTS hafDataInicioAfast DATE,
     ADD COLUMN IF NOT EXISTS hafDataRetorno DATE, ADD COLUMN IF NOT EXISTS hafESDtAltMotivo VARCHAR,
-    ADD COLUMN IF NOT EXISTS hafESEstIndEstabilidade VARCHAR, ADD COLUMN IF NOT EXISTS hafESIntegraESocial VARCHAR,
+    ADD COLUMN IF NOT EXISTS hafESEstIndEstabilidade VARCHAR, ADD COLUMN IF NOT EXISTS hafESIntegraESocial INTEGER,
     ADD COLUMN IF NOT EXISTS HAFHORASAFAST VARCHAR, ADD COLUMN IF NOT EXISTS HAFMINUTOSAFAST VARCHAR,
     ADD COLUMN IF NOT EXISTS hafNroFilial INTEGER, ADD COLUMN IF NOT EXISTS hafReserva VARCHAR,
     ADD COLUMN IF NOT EXISTS hafTipoAfastamento VARCHAR,
@@ -3109,8 +3109,8 @@ WHERE NOT EXISTS (SELECT 1 FROM DEPENDENTE WHERE depCodPessoa = 1001);
 -- with three days off (S-2210, S-2230).
 INSERT INTO HIST_AFASTAMENTO (hafCodPessoa, hafCodEmpresa, hafNroFilial, hafTipoAfastamento, hafDataInicioAfast,
                               hafDataRetorno, hafESIntegraESocial, hafObservacao)
-SELECT v.* FROM (VALUES (1004, '01', 2, '10', DATE '2026-11-02', DATE '2026-11-21', 'S', 'Atestado medico'),
-                        (1003, '01', 2, '15', DATE '2026-10-10', DATE '2026-10-13', 'S', 'Acidente no setor')) AS v
+SELECT v.* FROM (VALUES (1004, '01', 2, '10', DATE '2026-11-02', DATE '2026-11-21', 1, 'Atestado medico'),
+                        (1003, '01', 2, '15', DATE '2026-10-10', DATE '2026-10-13', 1, 'Acidente no setor')) AS v
 WHERE NOT EXISTS (SELECT 1 FROM HIST_AFASTAMENTO WHERE hafCodPessoa IN (1003, 1004));
 INSERT INTO HIST_ACIDTRAB_DOENCA_OCUP (hacCodPessoa, hacTipoAfastamento, hacDataInicioAfast, hacAcidDoenca, hacTipoCAT,
                                        hacHoraAcidente, hacNroHorasTrab, hacESIniciativaCAT, hacESTpRegistrador,

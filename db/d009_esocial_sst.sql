@@ -5,7 +5,7 @@
 -- S-2210 / S-2230: Carla's work accident on 07/12/2026 at 09:15, off until 10/12/2026.
 INSERT INTO HIST_AFASTAMENTO (hafCodPessoa, hafCodEmpresa, hafNroFilial, hafTipoAfastamento, hafDataInicioAfast,
                               hafDataRetorno, hafESIntegraESocial, hafObservacao)
-SELECT 9003, '01', 2, '15', DATE '2026-12-07', DATE '2026-12-10', 'S', 'Corte na mao'
+SELECT 9003, '01', 2, '15', DATE '2026-12-07', DATE '2026-12-10', 1, 'Corte na mao'
 WHERE NOT EXISTS (SELECT 1 FROM HIST_AFASTAMENTO WHERE hafCodPessoa = 9003);
 INSERT INTO HIST_ACIDTRAB_DOENCA_OCUP (hacCodPessoa, hacTipoAfastamento, hacDataInicioAfast, hacAcidDoenca, hacTipoCAT,
                                        hacHoraAcidente, hacNroHorasTrab, hacESIniciativaCAT, hacESTpRegistrador,

@@ -129,7 +129,7 @@ Partial Friend Class f77EsoAvisoPrevio
 
                 ' A prior-notice date takes precedence. The cancellation branch is used only when
                 ' that date is null or empty.
-                If Not IsNull6(rs.Fields("dtAvisoPrevio").Value) And rs.Fields("dtAvisoPrevio").Value <> "" Then
+                If Not IsNull6(rs.Fields("dtAvisoPrevio").Value) And rs.Fields("dtAvisoPrevio").Value & "" <> "" Then
 
                     op2250Inclusao.dtAvPrv = DoubleToDate6(If(IsNull6(rs.Fields("dtAvisoPrevio").Value), Empty6, CR77Lib.ESO_Valida_Data(rs.Fields("dtAvisoPrevio").Value)))
                     op2250Inclusao.dtPrevDeslig = DoubleToDate6(If(IsNull6(rs.Fields("dtProjAfastamento").Value), Empty6, CR77Lib.ESO_Valida_Data(rs.Fields("dtProjAfastamento").Value)))
@@ -138,7 +138,7 @@ Partial Friend Class f77EsoAvisoPrevio
 
                     Ret.EvtAvPrevio.infoAvPrevio.Item = op2250Inclusao
 
-                ElseIf Not IsNull6(rs.Fields("dtCancAvisoPrevio").Value) And rs.Fields("dtCancAvisoPrevio").Value <> "" Then
+                ElseIf Not IsNull6(rs.Fields("dtCancAvisoPrevio").Value) And rs.Fields("dtCancAvisoPrevio").Value & "" <> "" Then
 
                     op2250Cancelamento.dtCancAvPrv = DoubleToDate6(If(IsNull6(rs.Fields("dtCancAvisoPrevio").Value), Empty6, CR77Lib.ESO_Valida_Data(rs.Fields("dtCancAvisoPrevio").Value)))
                     op2250Cancelamento.observacao = If(IsNull6(rs.Fields("Observacao").Value), Empty6, If(rs.Fields("Observacao").Value = "", Empty6, rs.Fields("Observacao").Value))

@@ -13,6 +13,11 @@ Public Class EventosSstTests
         Dim lst = CType(f.Controls.Find("lstDados_002", True)(0), VBLibrary.VB6CheckedListBox)
         lst.Selected(0) = True
         lst.ListIndex = 0
+        If f.Name = "f77ESOCondAmbFatRisco" Then
+            lst = CType(f.Controls.Find("lstDados_000", True)(0), VBLibrary.VB6CheckedListBox)
+            lst.Selected(1) = True
+            lst.ListIndex = 1
+        End If
     End Sub
 
     <Theory>
