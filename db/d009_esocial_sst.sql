@@ -77,3 +77,12 @@ INSERT INTO SAU_MEDICO_RESP (smrCodEmpresa, smrNroFilial, smrCodMedico)
 SELECT '01', f, 1 FROM generate_series(1, 2) AS f WHERE NOT EXISTS (SELECT 1 FROM SAU_MEDICO_RESP WHERE smrCodEmpresa = '01');
 INSERT INTO HIST_LOTACAO (hltCodPessoa, hltCodEmpresa, hltNroFilial, hltCodLotacao, hltDataEntrada)
 SELECT 9003, '01', 2, 'PRD', DATE '2024-03-04' WHERE NOT EXISTS (SELECT 1 FROM HIST_LOTACAO WHERE hltCodPessoa = 9003);
+
+-- S-2240: the workers' own risks (none here) beside those of their lotação and position; global
+-- parameters 11 = 3 (the activities described without the position's description) and 12 = 2
+-- (without the function's).
+CREATE TABLE IF NOT EXISTS SAU_LOT_CARGO_RISCO_PESS (LIKE SAU_LOT_CARGO_RISCO);
+ALTER TABLE SAU_LOT_CARGO_RISCO_PESS ADD COLUMN IF NOT EXISTS slrCodPessoa INTEGER;
+INSERT INTO PARAMETRO_GLOBAL (parGloNroSequencial, parGloConteudoParam)
+SELECT v.* FROM (VALUES (11, '3'), (12, '2')) AS v(seq, valor)
+WHERE NOT EXISTS (SELECT 1 FROM PARAMETRO_GLOBAL WHERE parGloNroSequencial = v.seq);

@@ -234,7 +234,7 @@ Partial Friend Class f77ESOSAfastLegais
                 End If
 
                 ' Informações do atestado médico
-                If Not IsNull6(lRst0.Fields("dtAtendimento").Value) And lRst0.Fields("dtAtendimento").Value <> "" Then
+                If Not IsNull6(lRst0.Fields("dtAtendimento").Value) AndAlso lRst0.Fields("dtAtendimento").Value & "" <> "" Then
                     lX.evtCAT.cat.Atestado.codCNES = If(IsNull6(lRst0.Fields("codCNES").Value), Empty6, If(lRst0.Fields("codCNES").Value = "", Empty6, lRst0.Fields("codCNES").Value))
                     lX.evtCAT.cat.Atestado.dtAtendimento = If(IsNull6(lRst0.Fields("dtAtendimento").Value), Empty6, ESO_Valida_Data(lRst0.Fields("dtAtendimento").Value))
                     lX.evtCAT.cat.Atestado.hrAtendimento = If(IsNull6(lRst0.Fields("hrAtendimento").Value), "", lRst0.Fields("hrAtendimento").Value)
@@ -242,21 +242,21 @@ Partial Friend Class f77ESOSAfastLegais
                     lX.evtCAT.cat.Atestado.durTrat = If(IsNull6(lRst0.Fields("durTratamento").Value), 0, lRst0.Fields("durTratamento").Value)
                     lX.evtCAT.cat.Atestado.indAfast = If(lRst0.Fields("indAfastamento").Value = "S", "S", "N")
                     lX.evtCAT.cat.Atestado.dscLesao = If(IsNull6(lRst0.Fields("dscLesao").Value), Empty6, If(lRst0.Fields("dscLesao").Value = "", Empty6, lRst0.Fields("dscLesao").Value))
-                    If Not IsNull6(lRst0.Fields("descLesao1").Value) And lRst0.Fields("descLesao1").Value <> "" Then
+                    If Not IsNull6(lRst0.Fields("descLesao1").Value) AndAlso lRst0.Fields("descLesao1").Value & "" <> "" Then
                         ' The four lesion description fields are joined and cut to 200 characters.
                         ' This only happens when the first one is filled.
                         lX.evtCAT.cat.Atestado.dscCompLesao = Microsoft.VisualBasic.Left("" & lRst0.Fields("descLesao1").Value & "" & lRst0.Fields("descLesao2").Value & "" & lRst0.Fields("descLesao3").Value & "" & lRst0.Fields("descLesao4").Value, 200)
                     Else
                         lX.evtCAT.cat.Atestado.dscCompLesao = Empty6
                     End If
-                    If Not IsNull6(lRst0.Fields("diagProvavel1").Value) And lRst0.Fields("diagProvavel1").Value <> "" Then
+                    If Not IsNull6(lRst0.Fields("diagProvavel1").Value) AndAlso lRst0.Fields("diagProvavel1").Value & "" <> "" Then
                         ' The four diagnosis fields are joined and cut to 100 characters.
                         lX.evtCAT.cat.Atestado.diagProvavel = Microsoft.VisualBasic.Left("" & lRst0.Fields("diagProvavel1").Value & "" & lRst0.Fields("diagProvavel2").Value & "" & lRst0.Fields("diagProvavel3").Value & "" & lRst0.Fields("diagProvavel4").Value, 100)
                     Else
                         lX.evtCAT.cat.Atestado.diagProvavel = Empty6
                     End If
                     lX.evtCAT.cat.Atestado.codCID = If(IsNull6(lRst0.Fields("codCID").Value), "", lRst0.Fields("codCID").Value)
-                    If Not IsNull6(lRst0.Fields("Observacao1").Value) And lRst0.Fields("Observacao1").Value <> "" Then
+                    If Not IsNull6(lRst0.Fields("Observacao1").Value) AndAlso lRst0.Fields("Observacao1").Value & "" <> "" Then
                         ' The four observation fields are joined and cut to 255 characters.
                         lX.evtCAT.cat.Atestado.Observacao = Microsoft.VisualBasic.Left("" & lRst0.Fields("Observacao1").Value & "" & lRst0.Fields("Observacao2").Value & "" & lRst0.Fields("Observacao3").Value & "" & lRst0.Fields("Observacao4").Value, 255)
                     Else
@@ -265,7 +265,7 @@ Partial Friend Class f77ESOSAfastLegais
                     lX.evtCAT.cat.Atestado.emitente.nmEmit = If(IsNull6(lRst0.Fields("nomeMedico").Value), "", lRst0.Fields("nomeMedico").Value)
                     lX.evtCAT.cat.Atestado.emitente.ideOC = If(IsNull6(lRst0.Fields("ideOC").Value), 0, lRst0.Fields("ideOC").Value)
                     lX.evtCAT.cat.Atestado.emitente.nrOC = If(IsNull6(lRst0.Fields("nrCRM").Value), "", lRst0.Fields("nrCRM").Value)
-                    If Not IsNull6(lRst0.Fields("ufCRM").Value) And lRst0.Fields("ufCRM").Value <> "" Then
+                    If Not IsNull6(lRst0.Fields("ufCRM").Value) AndAlso lRst0.Fields("ufCRM").Value & "" <> "" Then
                         lX.evtCAT.cat.Atestado.emitente.ufOCspecified = True
                         lX.evtCAT.cat.Atestado.emitente.ufOC = If(IsNull6(lRst0.Fields("ufCRM").Value), Empty6, If(lRst0.Fields("ufCRM").Value = "", Empty6, CR_f77GetUFeSocial("" & lRst0.Fields("ufCRM").Value)))
                     Else
@@ -276,7 +276,7 @@ Partial Friend Class f77ESOSAfastLegais
                 End If
 
                 ' Informações da CAT de Origem
-                If Not IsNull6(lRst0.Fields("dtCatOrigem").Value) And lRst0.Fields("dtCatOrigem").Value <> "" Then
+                If Not IsNull6(lRst0.Fields("dtCatOrigem").Value) AndAlso lRst0.Fields("dtCatOrigem").Value & "" <> "" Then
                     lX.evtCAT.cat.catOrigem.dtCatOrig = If(IsNull6(lRst0.Fields("dtCatOrigem").Value), Empty6, ESO_Valida_Data(lRst0.Fields("dtCatOrigem").Value))
                     lX.evtCAT.cat.catOrigem.nrCatOrig = If(IsNull6(lRst0.Fields("nrCatOrigem").Value), Empty6, If(lRst0.Fields("nrCatOrigem").Value = "", Empty6, lRst0.Fields("nrCatOrigem").Value))
                 Else

@@ -186,7 +186,7 @@ Partial Friend Class f77ESOSAfastLegais
                             objEsocial.EvtAfastTemp.infoAfastamento.iniAfastamento.tpAcidTransito = VB6VariantMethods.Empty6
                         End If
 
-                        If Not VB6VariantMethods.IsNull6(rsRetorno.Fields("observacaoAf1").Value) And rsRetorno.Fields("observacaoAf1").Value <> "" Then
+                        If Not VB6VariantMethods.IsNull6(rsRetorno.Fields("observacaoAf1").Value) AndAlso rsRetorno.Fields("observacaoAf1").Value & "" <> "" Then
                             ' The four observation parts are joined and cut to 255 characters. For
                             ' example, four parts of 100 characters give 400, of which the first
                             ' 255 are kept. Nothing is sent unless part 1 has text.
@@ -201,7 +201,7 @@ Partial Friend Class f77ESOSAfastLegais
 
                         ' Certificate data is sent only when a doctor name exists and the reason
                         ' code is 01, 03 or 35.
-                        If Not VB6VariantMethods.IsNull6(rsRetorno.Fields("nomeMedico").Value) And rsRetorno.Fields("nomeMedico").Value <> "" And (Not VB6VariantMethods.IsNull6(rsRetorno.Fields("codMotAfastamento").Value) And (rsRetorno.Fields("codMotAfastamento").Value = "01" Or rsRetorno.Fields("codMotAfastamento").Value = "03" Or rsRetorno.Fields("codMotAfastamento").Value = "35")) Then
+                        If Not VB6VariantMethods.IsNull6(rsRetorno.Fields("nomeMedico").Value) AndAlso rsRetorno.Fields("nomeMedico").Value & "" <> "" AndAlso (Not VB6VariantMethods.IsNull6(rsRetorno.Fields("codMotAfastamento").Value) AndAlso (rsRetorno.Fields("codMotAfastamento").Value = "01" Or rsRetorno.Fields("codMotAfastamento").Value = "03" Or rsRetorno.Fields("codMotAfastamento").Value = "35")) Then
 
                             xmlInfoAtestado(0).codCID = If(VB6VariantMethods.IsNull6(rsRetorno.Fields("codCID").Value), VB6VariantMethods.Empty6, If(rsRetorno.Fields("codCID").Value = "", VB6VariantMethods.Empty6, rsRetorno.Fields("codCID").Value))
                             ' A day count of zero is treated like Null and becomes Empty6.
@@ -212,7 +212,7 @@ Partial Friend Class f77ESOSAfastLegais
 
                             ' The specified flag follows the presence of ufCRM. The value itself
                             ' goes through CR_f77GetUFeSocial.
-                            If Not VB6VariantMethods.IsNull6(rsRetorno.Fields("ufCRM").Value) And rsRetorno.Fields("ufCRM").Value <> "" Then
+                            If Not VB6VariantMethods.IsNull6(rsRetorno.Fields("ufCRM").Value) AndAlso rsRetorno.Fields("ufCRM").Value & "" <> "" Then
                                 xmlInfoAtestado(0).emitente.ufOCSpecified = True
                             Else
                                 xmlInfoAtestado(0).emitente.ufOCSpecified = False

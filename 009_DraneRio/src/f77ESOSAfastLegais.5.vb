@@ -1199,7 +1199,7 @@ Partial Friend Class f77ESOSAfastLegais
                                             If "" & tb_aux.Fields("tafESCodESocial").Value = "01" Then
                                                 .codMotAfastamento = "01"
 
-                                                If Not VB6VariantMethods.IsNull6(tb_aux.Fields("hafESEstIndEstabilidade").Value) And tb_aux.Fields("hafESEstIndEstabilidade").Value = 1 Then
+                                                If Not VB6VariantMethods.IsNull6(tb_aux.Fields("hafESEstIndEstabilidade").Value) AndAlso tb_aux.Fields("hafESEstIndEstabilidade").Value = 1 Then
                                                     .infoMesmoMtv = "S"
                                                 Else
                                                     .infoMesmoMtv = "N"
@@ -1207,7 +1207,7 @@ Partial Friend Class f77ESOSAfastLegais
                                             ElseIf "" & tb_aux.Fields("tafESCodESocial").Value = "03" Then
                                                 .codMotAfastamento = "03"
 
-                                                If Not VB6VariantMethods.IsNull6(tb_aux.Fields("hafESEstIndEstabilidade").Value) And tb_aux.Fields("hafESEstIndEstabilidade").Value = 1 Then
+                                                If Not VB6VariantMethods.IsNull6(tb_aux.Fields("hafESEstIndEstabilidade").Value) AndAlso tb_aux.Fields("hafESEstIndEstabilidade").Value = 1 Then
                                                     .infoMesmoMtv = "S"
                                                 Else
                                                     .infoMesmoMtv = "N"
@@ -1313,7 +1313,7 @@ Partial Friend Class f77ESOSAfastLegais
                                         If "" & tb_aux.Fields("tafESCodESocial").Value = "01" Then
                                             .codMotAfastamento = "01"
 
-                                            If Not VB6VariantMethods.IsNull6(tb_aux.Fields("hafESEstIndEstabilidade").Value) And tb_aux.Fields("hafESEstIndEstabilidade").Value = 1 Then
+                                            If Not VB6VariantMethods.IsNull6(tb_aux.Fields("hafESEstIndEstabilidade").Value) AndAlso tb_aux.Fields("hafESEstIndEstabilidade").Value = 1 Then
                                                 .infoMesmoMtv = "S"
                                             Else
                                                 .infoMesmoMtv = "N"
@@ -1321,7 +1321,7 @@ Partial Friend Class f77ESOSAfastLegais
                                         ElseIf "" & tb_aux.Fields("tafESCodESocial").Value = "03" Then
                                             .codMotAfastamento = "03"
 
-                                            If Not VB6VariantMethods.IsNull6(tb_aux.Fields("hafESEstIndEstabilidade").Value) And tb_aux.Fields("hafESEstIndEstabilidade").Value = 1 Then
+                                            If Not VB6VariantMethods.IsNull6(tb_aux.Fields("hafESEstIndEstabilidade").Value) AndAlso tb_aux.Fields("hafESEstIndEstabilidade").Value = 1 Then
                                                 .infoMesmoMtv = "S"
                                             Else
                                                 .infoMesmoMtv = "N"
