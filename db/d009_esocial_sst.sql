@@ -22,11 +22,14 @@ INSERT INTO EXAME_MEDICO_PESSOA (expCodEmpresa, expCodPessoa, expCodExameMedico,
 SELECT '01', 9003, 'CLIN', DATE '2026-12-03', DATE '2027-12-03', 2, 903, 'PRD', 1, '1', '0295'
 WHERE NOT EXISTS (SELECT 1 FROM EXAME_MEDICO_PESSOA WHERE expCodPessoa = 9003);
 
--- S-2240: the noise of lotação PRD for the operators (position OPR) of branch 2.
+-- S-2240: the noise of lotação PRD for the operators (position OPR) of branch 2, 85 dB(A) measured by
+-- dosimetry (also on d009_esocial.sql's row of position 002, which makes the same environment).
 INSERT INTO SAU_LOT_CARGO_RISCO (slrCodEmpresa, slrNroFilial, slrCodLotacao, slrCodCargo, slrCodGrupoRisco, slrCodRisco,
                                  slrDataRegistro)
 SELECT '01', 2, 'PRD', 'OPR', 1, 1, DATE '2024-01-01'
 WHERE NOT EXISTS (SELECT 1 FROM SAU_LOT_CARGO_RISCO WHERE slrCodCargo = 'OPR');
+UPDATE SAU_LOT_CARGO_RISCO SET slrGerIntensConcentracao = '85', slrGerTecnicaUtilizada = 'Dosimetria'
+WHERE slrCodEmpresa = '01' AND slrGerIntensConcentracao IS NULL;
 
 -- S-2250: Ana Paula gets notice on 01/12/2026, worked (not indemnified), dismissal on 30/12/2026.
 INSERT INTO SELECAO_RESCISAO (rscCodPessoa, rscCompetRescisao, rscIdSelecao, rscCausaRescisao, rscESCausaRscESocial,

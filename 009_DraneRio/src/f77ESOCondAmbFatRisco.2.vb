@@ -227,7 +227,7 @@ Partial Friend Class f77ESOCondAmbFatRisco
           Do While Not rssF.EOF
             Call VBLibrary.VB6ArrayMethods.RedimPreserve6(fXML_S2240_AmbienteFR, 0, UBound6(fXML_S2240_AmbienteFR, 1) + 1)
             fXML_S2240_AmbienteFR(UBound6(fXML_S2240_AmbienteFR, 1)).codFatRis = If(IsNull6(rssF.Fields("CodRisco").Value), "", rssF.Fields("CodRisco").Value)
-            fXML_S2240_AmbienteFR(UBound6(fXML_S2240_AmbienteFR, 1)).intConc = If(IsNull6(rssF.Fields("intensidConcentracao").Value), Empty6, If(rssF.Fields("intensidConcentracao").Value = "", Empty6, rssF.Fields("intensidConcentracao").Value))
+            fXML_S2240_AmbienteFR(UBound6(fXML_S2240_AmbienteFR, 1)).intConc = If(IsNull6(rssF.Fields("intensidConcentracao").Value), Empty6, If(rssF.Fields("intensidConcentracao").Value & "" = "", Empty6, rssF.Fields("intensidConcentracao").Value))
             fXML_S2240_AmbienteFR(UBound6(fXML_S2240_AmbienteFR, 1)).tecMedicao = If(IsNull6(rssF.Fields("tecMedicao").Value), Empty6, If(rssF.Fields("tecMedicao").Value = "", Empty6, rssF.Fields("tecMedicao").Value))
 
             'epcEpi - Indicação de Fornecimento de EPC e EPI

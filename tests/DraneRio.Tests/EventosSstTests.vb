@@ -6,6 +6,10 @@ Imports Xunit
 <Collection("DraneRio")>
 Public Class EventosSstTests
 
+    Public Sub New()
+        TabelasESocialTests.CriaCertificado()
+    End Sub
+
     Private Shared Sub Periodo(f As Form)
         CType(f.Controls.Find("txeDataInicial", True)(0), VBLibrary.VB6MaskEdBox).Text = "01122026"
         CType(f.Controls.Find("txeDataFinal", True)(0), VBLibrary.VB6MaskEdBox).Text = "31122026"

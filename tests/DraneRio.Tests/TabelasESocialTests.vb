@@ -20,7 +20,7 @@ Public Class TabelasESocialTests
     End Sub
 
     ' The company's A1 test certificate (branch parameter 900), made by OpenSSL as Mono reads it.
-    Private Shared Sub CriaCertificado()
+    Friend Shared Sub CriaCertificado()
         If File.Exists(CERTIFICADO) Then Exit Sub
         Directory.CreateDirectory(Path.GetDirectoryName(CERTIFICADO))
         Dim sPasta As String = Path.Combine(Path.GetTempPath(), "esocial-cert")
