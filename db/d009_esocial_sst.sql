@@ -13,7 +13,7 @@ INSERT INTO HIST_ACIDTRAB_DOENCA_OCUP (hacCodPessoa, hacTipoAfastamento, hacData
                                        hacCodMunicipio, hacEstadoAcid, hacLocalAtingido, hacAgCauAcid, hacRegPolicial,
                                        hacDtObito)
 SELECT 9003, '15', DATE '2026-12-07', 1, 1, '09:15', '01:15', 1, 1, '200004300', '1', 'XV de Novembro', '300', '4106902',
-       'PR', '755010000', '302010600', 0, NULL::DATE
+       'PR', '755010000(Lado:D)-Mao&', '302010600-Faca&', 0, NULL::DATE
 WHERE NOT EXISTS (SELECT 1 FROM HIST_ACIDTRAB_DOENCA_OCUP WHERE hacCodPessoa = 9003);
 
 -- S-2220: Carla's periodic clinical exam on 03/12/2026.

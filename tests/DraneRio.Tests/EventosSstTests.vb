@@ -76,6 +76,9 @@ Public Class EventosSstTests
             Assert.Equal("09:15", Valor(oCat, "cat/hrAcid"))
             Assert.Equal("200004300", Valor(oCat, "cat/codSitGeradora"))
             Assert.Equal("XV de Novembro", Valor(oCat, "localAcidente/dscLograd"))
+            Assert.Equal("755010000", Valor(oCat, "parteAtingida/codParteAting"))
+            Assert.Equal("2", Valor(oCat, "parteAtingida/lateralidade"))
+            Assert.Equal("302010600", Valor(oCat, "agenteCausador/codAgntCausador"))
 
             ' the leave of the same generation: option S-2230, its generation, export
             Dim fAf As Form = Application.OpenForms.Cast(Of Form).First(Function(x) x.GetType().Name = "f77ESOSAfastLegais")
