@@ -52,6 +52,26 @@ Public Class EventosSstTests
             End Sub)
     End Function
 
+    ''' <summary>Row 1 of the form's grid chosen, button pBotao opens its detail window; returns the
+    ''' texts of the detail's grid (grCot), row by row, and closes it.</summary>
+    Private Shared Function Detalhe(d As Sessao, f As Form, pBotao As String) As String
+        Dim sTexto As String = ""
+        Dim gr = CType(f.Controls.Find("GridHeader", True)(0), VBLibrary.VB6MSFlexGrid)
+        gr.Row = 1
+        gr.RowSel = 1
+        d.Dialogo = Sub(x As Form)
+                        Dim g = CType(x.Controls.Find("grCot", True)(0), VBLibrary.VB6MSFlexGrid)
+                        For r As Integer = 1 To g.Rows - 1
+                            For c As Integer = 0 To g.Cols - 1
+                                sTexto &= g.TextMatrix(r, c) & "|"
+                            Next
+                        Next
+                        x.Close()
+                    End Sub
+        TabelasESocialTests.Clica(f, pBotao)
+        Return sTexto
+    End Function
+
     Private Shared Function Valor(pDoc As XmlDocument, pCaminho As String) As String
         Return TabelasESocialTests.Valor(pDoc, pCaminho)
     End Function
@@ -79,9 +99,12 @@ Public Class EventosSstTests
             Assert.Equal("755010000", Valor(oCat, "parteAtingida/codParteAting"))
             Assert.Equal("2", Valor(oCat, "parteAtingida/lateralidade"))
             Assert.Equal("302010600", Valor(oCat, "agenteCausador/codAgntCausador"))
+            ' the same, in the detail windows of the generation's row
+            Dim fAf As Form = Application.OpenForms.Cast(Of Form).First(Function(x) x.GetType().Name = "f77ESOSAfastLegais")
+            Assert.StartsWith("755010000|2-Direita|", Detalhe(d, fAf, "cmdParteAtingida"))
+            Assert.StartsWith("302010600|", Detalhe(d, fAf, "cmdAgenteCausador"))
 
             ' the leave of the same generation: option S-2230, its generation, export
-            Dim fAf As Form = Application.OpenForms.Cast(Of Form).First(Function(x) x.GetType().Name = "f77ESOSAfastLegais")
             CType(fAf.Controls.Find("opTipoEvento_001", True)(0), VBLibrary.VB6OptionButton).Value = True
             Dim lst = CType(fAf.Controls.Find("lstLista", True)(0), VBLibrary.VB6ListBox)
             Assert.True(lst.ListCount > 0)
@@ -114,6 +137,8 @@ Public Class EventosSstTests
             Assert.Equal("2026-12-03", Valor(oDoc, "aso/dtASO"))
             Assert.Equal("0281", Valor(oDoc, "exame/procRealizado"))
             Assert.Equal("12345", Valor(oDoc, "medico/crm/nrCRM"))
+            Dim fMo As Form = Application.OpenForms.Cast(Of Form).First(Function(x) x.GetType().Name = "f77ESOMonitSauTrab")
+            Assert.Contains("AUDI|", Detalhe(d, fMo, "cmdExames"))
         End Using
     End Sub
 
