@@ -154,6 +154,23 @@ Public Class EventosSstTests
             Assert.Equal("0002PRD", Valor(oDoc, "infoAmb/codAmb"))
             Assert.Equal("Dosimetria", Valor(oDoc, "fatRisco/tecMedicao"))
             Assert.Equal("2024-03-04", Valor(oDoc, "iniExpRisco/dtIniCondicao"))
+            Dim fCa As Form = Application.OpenForms.Cast(Of Form).First(Function(x) x.GetType().Name = "f77ESOCondAmbFatRisco")
+            Assert.Contains("Dosimetria", Detalhe(d, fCa, "cmdFatRisco"))
+            ' S-2241 of the same generation (option 2): insalubrity, hazard and special retirement
+            CType(fCa.Controls.Find("opTipoEvento_001", True)(0), VBLibrary.VB6OptionButton).Value = True
+            Dim lst = CType(fCa.Controls.Find("lstLista", True)(0), VBLibrary.VB6ListBox)
+            Assert.True(lst.ListCount > 0)
+            lst.ListIndex = 0
+            Application.DoEvents()
+            For Each sArq As String In Directory.GetFiles(PASTA_XML, "S2241_*.xml")
+                File.Delete(sArq)
+            Next
+            TabelasESocialTests.Clica(fCa, "cmdExportacao")
+            Assert.DoesNotContain(d.Mensagens, Function(m) m.StartsWith("Erro "))
+            Dim oIns As New XmlDocument
+            oIns.Load(Directory.GetFiles(PASTA_XML, "S2241_*.xml").Single())
+            Assert.Equal("0002PRD", Valor(oIns, "iniInsalPeric/infoAmb/codAmb"))
+            Assert.Equal("2024-03-04", Valor(oIns, "iniAposentEsp/dtIniCondicao"))
         End Using
     End Sub
 
