@@ -46,7 +46,7 @@ WHERE NOT EXISTS (SELECT 1 FROM RGL_HIST_CONV_INTERM WHERE hciCodPessoa = 9003);
 
 -- The kind of person of the workers takes part in eSocial as employees (the events' filter lists).
 UPDATE TIPO_PESSOA SET tppESParticipaESocial = 1, tppESTipoVinculo = 1, tppESTipoCategoria = 1
-WHERE tppCodTipoPessoa = '01' AND tppESParticipaESocial IS NULL;
+WHERE tppCodTipoPessoa = '01' AND tppESTipoCategoria IS NULL;
 
 -- Their admissions (S-2200) were sent in January 2024: the test environment (branch parameter 630 = 2)
 -- takes events only of workers eSocial knows.
@@ -77,7 +77,8 @@ ALTER TABLE HIST_LOTACAO ADD COLUMN IF NOT EXISTS hltCodEmpresa VARCHAR, ADD COL
 
 -- Dr. Paulo (d009_esocial.sql) answers for the PCMSO of both branches; Carla is in PRD since her admission.
 INSERT INTO SAU_MEDICO_RESP (smrCodEmpresa, smrNroFilial, smrCodMedico)
-SELECT '01', f, 1 FROM generate_series(1, 2) AS f WHERE NOT EXISTS (SELECT 1 FROM SAU_MEDICO_RESP WHERE smrCodEmpresa = '01');
+SELECT '01', f, 1 FROM generate_series(1, 2) AS f
+WHERE NOT EXISTS (SELECT 1 FROM SAU_MEDICO_RESP WHERE smrCodEmpresa = '01' AND smrNroFilial = f);
 INSERT INTO HIST_LOTACAO (hltCodPessoa, hltCodEmpresa, hltNroFilial, hltCodLotacao, hltDataEntrada)
 SELECT 9003, '01', 2, 'PRD', DATE '2024-03-04' WHERE NOT EXISTS (SELECT 1 FROM HIST_LOTACAO WHERE hltCodPessoa = 9003);
 
