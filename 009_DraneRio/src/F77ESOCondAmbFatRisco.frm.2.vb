@@ -199,7 +199,7 @@ Partial Friend Class f77ESOCondAmbFatRisco
             For i = 0 To lstDados(2).ListCount - 1
                 Registro = Registro + 1
                 ReDim Preserve Cargo(Registro)
-                Cargo(Registro) = Trim(Strings.Left(lstDados(2).List(i), InStr(lstDados(2).Text, "-") - 1))
+                Cargo(Registro) = Trim(Strings.Left(lstDados(2).List(i), InStr(lstDados(2).List(i), "-") - 1))
             Next i
         End If
 

@@ -183,7 +183,7 @@ Partial Friend Class f77ESOSAfastLegais
             For j = 0 To lstDados(2).ListCount - 1
                 iTotCol = iTotCol + 1
                 ReDim Preserve ListaTipoPessoa(iTotCol)
-                ListaTipoPessoa(iTotCol) = Trim(Strings.Left(lstDados(2).List(j), InStr(lstDados(2).Text, "-") - 1))
+                ListaTipoPessoa(iTotCol) = Trim(Strings.Left(lstDados(2).List(j), InStr(lstDados(2).List(j), "-") - 1))
             Next
         End If
 

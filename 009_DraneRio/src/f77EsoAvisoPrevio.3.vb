@@ -153,7 +153,7 @@ Partial Class f77EsoAvisoPrevio
                 'Copiando todos
                 iCont1 = iCont1 + 1
                 ReDim Preserve sTipoPessoa(iCont1)
-                sTipoPessoa(iCont1) = Trim(Strings.Left(lstDados(2).List(iCont2), InStr(lstDados(2).Text, "-") - 1))
+                sTipoPessoa(iCont1) = Trim(Strings.Left(lstDados(2).List(iCont2), InStr(lstDados(2).List(iCont2), "-") - 1))
             Next iCont2
         End If
 

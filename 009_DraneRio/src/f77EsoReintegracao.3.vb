@@ -116,7 +116,7 @@ Partial Friend Class f77EsoReintegracao
             For iCont = 0 To lstDados.Item(2).ListCount - 1
                 b = b + 1
                 ReDim Preserve aVetCateg(b)
-                aVetCateg(b) = Trim(Strings.Left(lstDados.Item(2).List(iCont), InStr(DirectCast(lstDados.Item(2), System.Windows.Forms.ListBox).Text, "-") - 1))
+                aVetCateg(b) = Trim(Strings.Left(lstDados.Item(2).List(iCont), InStr(lstDados.Item(2).List(iCont), "-") - 1))
             Next
         End If
         ReDim Preserve aVetPart(0)

@@ -22,11 +22,10 @@ Public Class EventosSstTests
         Return CType(f.Controls.Find(pNome, True)(0), VBLibrary.VB6CheckedListBox)
     End Function
 
-    ''' <summary>The interval (ddmmyyyy) and the kind of person "01 - Empregado" ticked, as the user does.</summary>
+    ''' <summary>The interval (ddmmyyyy); no filter ticked (all branches, lotações, kinds of person, workers).</summary>
     Private Shared Sub Periodo(f As Form, Optional pIni As String = "01122026", Optional pFim As String = "31122026")
         CType(f.Controls.Find("txeDataInicial", True)(0), VBLibrary.VB6MaskEdBox).Text = pIni
         CType(f.Controls.Find("txeDataFinal", True)(0), VBLibrary.VB6MaskEdBox).Text = pFim
-        Marca(Lista(f, "lstDados_002"), 0, True)
     End Sub
 
     Private Shared Sub Marca(pLista As VBLibrary.VB6CheckedListBox, pItem As Short, pValor As Boolean)
@@ -145,9 +144,9 @@ Public Class EventosSstTests
     <Fact>
     Public Sub S2240_GeraAssinaCondicoesAmbientais()
         Using d As New Sessao("SUPERVISOR", "super123")
-            ' the whole company stops at Ana Paula, whose lotação has no risk map; branch 2 only
+            ' the whole company stops at branch 1, whose lotação ADM has no risk map; branch 2 only
             Dim oDoc As XmlDocument = Gera(d, 10, "f77ESOCondAmbFatRisco", "S2240",
-                Function(f) "Colaborador sem ambiente criado no mapa de riscos! 901-Ana Paula Souza",
+                Function(f) "Colaborador sem ambiente criado no mapa de riscos!",
                 Sub(f) Marca(Lista(f, "lstDados_000"), 1, True)).Single()
             ' Carla in PRD since her admission, with its noise
             Assert.Equal("39053344705", Valor(oDoc, "ideVinculo/cpfTrab"))
