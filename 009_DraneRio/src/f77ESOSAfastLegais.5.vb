@@ -183,7 +183,7 @@ Partial Friend Class f77ESOSAfastLegais
             For j = 0 To lstDados(2).ListCount - 1
                 iTotCol = iTotCol + 1
                 ReDim Preserve ListaTipoPessoa(iTotCol)
-                ListaTipoPessoa(iTotCol) = Trim(Strings.Left(lstDados(2).List(j), InStr(lstDados(2).Text, "-") - 1))
+                ListaTipoPessoa(iTotCol) = Trim(Strings.Left(lstDados(2).List(j), InStr(lstDados(2).List(j), "-") - 1))
             Next
         End If
 
@@ -340,7 +340,9 @@ Partial Friend Class f77ESOSAfastLegais
 
         '======================================================================================
         '======================================================================================
-        For iVDaysEv = VB6Methods.CDate6(txeDataInicial.FormattedText) To VB6Methods.CDate6(txeDataFinal.FormattedText)
+        ' (a day loop over dates, which .NET's For does not take: by the day's serial number)
+        For dVDaysEv As Double = VB6Methods.CDate6(txeDataInicial.FormattedText).ToOADate() To VB6Methods.CDate6(txeDataFinal.FormattedText).ToOADate()
+            iVDaysEv = Date.FromOADate(dVDaysEv)
             'Loop de competencia
             iEvIni = 1
             For k = iEvIni To 4
@@ -1197,7 +1199,7 @@ Partial Friend Class f77ESOSAfastLegais
                                             If "" & tb_aux.Fields("tafESCodESocial").Value = "01" Then
                                                 .codMotAfastamento = "01"
 
-                                                If Not VB6VariantMethods.IsNull6(tb_aux.Fields("hafESEstIndEstabilidade").Value) And tb_aux.Fields("hafESEstIndEstabilidade").Value = 1 Then
+                                                If Not VB6VariantMethods.IsNull6(tb_aux.Fields("hafESEstIndEstabilidade").Value) AndAlso tb_aux.Fields("hafESEstIndEstabilidade").Value = 1 Then
                                                     .infoMesmoMtv = "S"
                                                 Else
                                                     .infoMesmoMtv = "N"
@@ -1205,7 +1207,7 @@ Partial Friend Class f77ESOSAfastLegais
                                             ElseIf "" & tb_aux.Fields("tafESCodESocial").Value = "03" Then
                                                 .codMotAfastamento = "03"
 
-                                                If Not VB6VariantMethods.IsNull6(tb_aux.Fields("hafESEstIndEstabilidade").Value) And tb_aux.Fields("hafESEstIndEstabilidade").Value = 1 Then
+                                                If Not VB6VariantMethods.IsNull6(tb_aux.Fields("hafESEstIndEstabilidade").Value) AndAlso tb_aux.Fields("hafESEstIndEstabilidade").Value = 1 Then
                                                     .infoMesmoMtv = "S"
                                                 Else
                                                     .infoMesmoMtv = "N"
@@ -1311,7 +1313,7 @@ Partial Friend Class f77ESOSAfastLegais
                                         If "" & tb_aux.Fields("tafESCodESocial").Value = "01" Then
                                             .codMotAfastamento = "01"
 
-                                            If Not VB6VariantMethods.IsNull6(tb_aux.Fields("hafESEstIndEstabilidade").Value) And tb_aux.Fields("hafESEstIndEstabilidade").Value = 1 Then
+                                            If Not VB6VariantMethods.IsNull6(tb_aux.Fields("hafESEstIndEstabilidade").Value) AndAlso tb_aux.Fields("hafESEstIndEstabilidade").Value = 1 Then
                                                 .infoMesmoMtv = "S"
                                             Else
                                                 .infoMesmoMtv = "N"
@@ -1319,7 +1321,7 @@ Partial Friend Class f77ESOSAfastLegais
                                         ElseIf "" & tb_aux.Fields("tafESCodESocial").Value = "03" Then
                                             .codMotAfastamento = "03"
 
-                                            If Not VB6VariantMethods.IsNull6(tb_aux.Fields("hafESEstIndEstabilidade").Value) And tb_aux.Fields("hafESEstIndEstabilidade").Value = 1 Then
+                                            If Not VB6VariantMethods.IsNull6(tb_aux.Fields("hafESEstIndEstabilidade").Value) AndAlso tb_aux.Fields("hafESEstIndEstabilidade").Value = 1 Then
                                                 .infoMesmoMtv = "S"
                                             Else
                                                 .infoMesmoMtv = "N"
