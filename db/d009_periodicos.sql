@@ -1,19 +1,15 @@
 -- 009_DraneRio, Eventos eSocial › Periódicos (S-1200 ... S-1280): seed rows of the periodic events,
 -- on the payroll of d009_esocial.sql (sheet 01.02 of 2026/11: Ana, Carla and Diego).
 
--- The register rows of the workers of the payroll of 2026/11 that etiquetas.sql and zz_d009_esocial.sql
--- give when every part's file is loaded (DraneRio's tests load only d009_*.sql): Ana, Carla and Diego as
--- employees (category 101). Their eSocial matrículas are taken back (as d009_esocial_adm.sql's
+-- The register rows (MATRICULA_EXTERNA) of the workers of the payroll of 2026/11 that etiquetas.sql gives
+-- when every part's file is loaded (DraneRio's tests load only d009_*.sql): Ana, Carla and Diego; without
+-- their contract rows (PESSOA_FUNC), which the payroll events don't read, so that the other events'
+-- lists of workers stay as they are. Their eSocial matrículas are taken back (as d009_esocial_adm.sql's
 -- workers', the matrículas are left to the tests: while no worker has one the main window warns).
 INSERT INTO MATRICULA_EXTERNA (mteCodPessoa, mteCodEmpresa, mteNroFilial, mteNroFilialChave, mteNroMatrExterno,
                                mteNomeExtenso, mteUltSituacao, mteCandidato, mteCodAgrupMatr) VALUES
     (1001, '01', 1, 1, 101, 'Ana Souza', '1', 0, '01'), (1003, '01', 2, 2, 201, 'Carla Dias', '1', 0, '01'),
     (1004, '01', 2, 2, 202, 'Diego Reis', '1', 0, '01')
-ON CONFLICT DO NOTHING;
-INSERT INTO PESSOA_FUNC (pfuCodPessoa, pfuCodLotacao, pfuDtInicioContrato, pfuDtTerminoContrato, pfuTipoContrato,
-                         pfuESCodCateg, pfuCategTrab, pfuCodGRPS, pfuTipoSalario) VALUES
-    (1001, 'ADM', '2020-02-03', NULL, '1', '101', '01', 1, '1'), (1003, 'ADM', '2026-03-02', NULL, '1', '101', '01', 1, '1'),
-    (1004, 'PRD', '2023-08-14', NULL, '1', '101', '01', 1, '1')
 ON CONFLICT DO NOTHING;
 UPDATE PESSOA_FIS_FUNC SET pffESMatrESocial = NULL WHERE pffCodPessoa IN (1001, 1003, 1004);
 
@@ -106,10 +102,6 @@ ON CONFLICT DO NOTHING;
 INSERT INTO MATRICULA_EXTERNA (mteCodPessoa, mteCodEmpresa, mteNroFilial, mteNroFilialChave, mteNroMatrExterno,
                                mteNomeExtenso, mteUltSituacao, mteCandidato, mteCodAgrupMatr) VALUES
     (1005, '01', 1, 1, 103, 'Elisa Prates', '1', 0, '01'), (1006, '01', 1, 1, 104, 'Fabio Moreira', '1', 0, '01')
-ON CONFLICT DO NOTHING;
-INSERT INTO PESSOA_FUNC (pfuCodPessoa, pfuCodLotacao, pfuDtInicioContrato, pfuTipoContrato, pfuESCodCateg, pfuCategTrab,
-                         pfuCodGRPS, pfuTipoSalario) VALUES
-    (1005, 'ADM', '2012-03-01', '1', '301', '01', 1, '1'), (1006, 'ADM', '1990-05-02', '1', '301', '01', 1, '1')
 ON CONFLICT DO NOTHING;
 INSERT INTO ESO_CAD_TRABALHADOR (CodEmpresa, Evento, cpfTrab, nomeTrab, Exportado, DataGeracao, HoraGeracao)
 SELECT '01', 'S-2200', v.cpf, v.nome, 'S', DATE '2026-01-05', '08:00:00'
