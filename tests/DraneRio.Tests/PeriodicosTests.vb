@@ -1,6 +1,5 @@
 Imports System.IO
 Imports System.Reflection
-Imports System.Security.Cryptography.Xml
 Imports System.Xml
 Imports DraneRio
 Imports Xunit
@@ -13,8 +12,6 @@ Imports Xunit
 <Collection("DraneRio")>
 Public Class PeriodicosTests
 
-    Private Const PASTA_XML As String = "/tmp/suite-sistema/eSocial/01/XML/"
-
     Public Sub New()
         TabelasESocialTests.CriaCertificado()
     End Sub
@@ -24,43 +21,37 @@ Public Class PeriodicosTests
         GetType(Control).GetMethod("On" & pEvento, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(c, {EventArgs.Empty})
     End Sub
 
-    ''' <summary>Opens item pItem of Eventos eSocial › Periódicos and types competence pCompet into field pCampo.</summary>
-    Private Shared Function Abre(Of T As Form)(d As Sessao, pItem As Short, Optional pCampo As String = "txeCompet", Optional pCompet As String = "202611") As T
-        Sessao.Menu(d.Mdi(), "mnueSocMensal", pItem)
-        Dim f As T = Application.OpenForms.OfType(Of T)().Last()
+    ' The competence pCompet typed into field pCampo of form f, as a user types it.
+    Private Shared Sub Competencia(f As Form, pCampo As String, pCompet As String)
         Dim tx As Control = f.Controls.Find(pCampo, True)(0)
         Evento(tx, "GotFocus")
         tx.Text = pCompet
         Evento(tx, "LostFocus")
         Application.DoEvents()
+    End Sub
+
+    ''' <summary>Opens item pItem of Eventos eSocial › Periódicos and types competence pCompet into field pCampo.</summary>
+    Private Shared Function Abre(Of T As Form)(d As Sessao, pItem As Short, Optional pCampo As String = "txeCompet", Optional pCompet As String = "202611") As T
+        Sessao.Menu(d.Mdi(), "mnueSocMensal", pItem)
+        Dim f As T = Application.OpenForms.OfType(Of T)().Last()
+        Competencia(f, pCampo, pCompet)
         Return f
     End Function
 
-    ''' <summary>Updates (the summary window closed), selects the newest generation and exports; returns the signed files of pEvento.</summary>
-    Private Shared Function Gera(d As Sessao, f As Form, pEvento As String) As List(Of XmlDocument)
-        Directory.CreateDirectory(PASTA_XML)
-        For Each s As String In Directory.GetFiles(PASTA_XML, pEvento & "_*.xml")
-            File.Delete(s)
-        Next
-        d.Dialogo = Sub(x As Form) x.Close()
-        TabelasESocialTests.Clica(f, "cmdAtualizacao")
-        Dim lst As VBLibrary.VB6ListBox = CType(f.Controls.Find("lstLista", True)(0), VBLibrary.VB6ListBox)
-        Assert.True(lst.ListCount > 0, String.Join(" | ", d.Mensagens))
-        lst.ListIndex = 0
-        Application.DoEvents()
-        TabelasESocialTests.Clica(f, "cmdExportacao")
-        Assert.True(d.Mensagens.Any(Function(m) m.StartsWith("Arquivos XML gerados com sucesso")), String.Join(" | ", d.Mensagens))
-        Dim oDocs As New List(Of XmlDocument)
-        For Each sArq As String In Directory.GetFiles(PASTA_XML, pEvento & "_*.xml")
-            Dim oDoc As New XmlDocument With {.PreserveWhitespace = True}
-            oDoc.Load(sArq)
-            Dim oAss As New SignedXml(oDoc)
-            oAss.LoadXml(CType(oDoc.GetElementsByTagName("Signature", SignedXml.XmlDsigNamespaceUrl)(0), XmlElement))
-            Assert.True(oAss.CheckSignature(), sArq)
-            oDocs.Add(oDoc)
-        Next
-        Assert.NotEmpty(oDocs)
-        Return oDocs
+    ''' <summary>
+    ''' Item pItem of Eventos eSocial › Periódicos (form pForm), competence pCompet in field pCampo; a payroll
+    ''' event (pFolhas) monthly with every sheet of the competence marked; updated and exported: the signed files.
+    ''' </summary>
+    Private Shared Function Gera(d As Sessao, pItem As Short, pForm As String, pEvento As String, Optional pCampo As String = "txeCompet",
+                                 Optional pCompet As String = "202611", Optional pFolhas As Boolean = False) As List(Of XmlDocument)
+        Return TabelasESocialTests.GeraEvento(d, pItem, pForm, pEvento, pMenu:="mnueSocMensal",
+            pPrepara:=Sub(f)
+                          Competencia(f, pCampo, pCompet)
+                          If pFolhas Then
+                              CType(f.Controls.Find("opTpApur_000", True)(0), VBLibrary.VB6OptionButton).Value = True
+                              TabelasESocialTests.Clica(f, "CmdSelTodasFolhas")
+                          End If
+                      End Sub)
     End Function
 
     Private Shared Function Valor(pDoc As XmlDocument, pCaminho As String) As String
@@ -93,10 +84,7 @@ Public Class PeriodicosTests
 
     ' S-1200 of 2026/11 (monthly, sheet 01.02 marked), updated and exported.
     Private Shared Function GeraS1200(d As Sessao) As List(Of XmlDocument)
-        Dim f = Abre(Of f77ESOS1200RemunRGPS)(d, 0, "txeCompetFiltro")
-        f.opTpApur(0).Value = True
-        TabelasESocialTests.Clica(f, "CmdSelTodasFolhas")
-        Return Gera(d, f, "S1200")
+        Return Gera(d, 0, "f77ESOS1200RemunRGPS", "S1200", "txeCompetFiltro", pFolhas:=True)
     End Function
 
     <Fact>
@@ -165,8 +153,7 @@ Public Class PeriodicosTests
             ' the S-1200 events of 2026/11 sent and returned by eSocial; their pay date is 05/12/2026
             GeraS1200(d)
             CR77LibLogin.HSIS.BDConexao.Execute("UPDATE ESO_S1200_REMUN SET nrReciboRetorno = '1.1.000000000000000' || substr(cpfTrab, 1, 4) WHERE Competencia = 202611 AND Exportado = 'S'")
-            Dim f = Abre(Of f77ESOS1210PagtoRendTrab)(d, 3, "txeCompetFiltro", "202612")
-            Dim oAna As XmlDocument = Gera(d, f, "S1210").Single(Function(x) Valor(x, "ideBenef/cpfBenef") = "12345678909")
+            Dim oAna As XmlDocument = Gera(d, 3, "f77ESOS1210PagtoRendTrab", "S1210", "txeCompetFiltro", "202612").Single(Function(x) Valor(x, "ideBenef/cpfBenef") = "12345678909")
             Assert.Equal("2026-12-05", Valor(oAna, "infoPgto/dtPgto"))
             Assert.Equal("2026-11", Valor(oAna, "detPgtoFl/perRef"))
             Assert.Equal("4368", Valor(oAna, "detPgtoFl/vrLiq"))
@@ -174,8 +161,8 @@ Public Class PeriodicosTests
             ' eSocial's return (S-5002) of Ana's payment: the screen opened again lists it with the receipt
             CR77LibLogin.HSIS.BDConexao.Execute("UPDATE ESO_S1210_PAGTO_REND_TRAB SET nrReciboRetorno = '1.1.0000000000000005002' WHERE idEvento = '" &
                                                 oAna.DocumentElement.FirstChild.Attributes("Id").Value & "'")
-            f.Close()
-            f = Abre(Of f77ESOS1210PagtoRendTrab)(d, 3, "txeCompetFiltro", "202612")
+            Application.OpenForms.OfType(Of f77ESOS1210PagtoRendTrab)().Last().Close()
+            Dim f = Abre(Of f77ESOS1210PagtoRendTrab)(d, 3, "txeCompetFiltro", "202612")
             f.lstLista.ListIndex = 0
             Application.DoEvents()
             TabelasESocialTests.Clica(f, "cmd5002")
@@ -205,16 +192,13 @@ Public Class PeriodicosTests
     <Fact>
     Public Sub S1202_GeraAssinaRemuneracaoDoRegimeProprio()
         Using d As New Sessao("SUPERVISOR", "super123")
-            Dim f = Abre(Of f77ESOS1202RemunRPPS)(d, 1, "txeCompetFiltro")
-            f.opTpApur(0).Value = True
-            TabelasESocialTests.Clica(f, "CmdSelTodasFolhas")
-            Dim oDoc As XmlDocument = Gera(d, f, "S1202").Single()
+            Dim oDoc As XmlDocument = Gera(d, 1, "f77ESOS1202RemunRPPS", "S1202", "txeCompetFiltro", pFolhas:=True).Single()
             ' Elisa, servant of the own regime, on sheet 04.02
             Assert.Equal("78912345079", Valor(oDoc, "ideTrabalhador/cpfTrab"))
             Assert.Equal("301", Valor(oDoc, "remunPerApur/codCateg"))
             Assert.Equal("6000", Valor(oDoc, "itensRemun/vrRubr"))
             ' the report of the events sent still without a receipt: hers
-            Assert.Contains("{ESO_S1202_RMRPPS.UltEvtCompet} = 1", Imprime(f, "f77ESOS1202Impressao", "rr1202", pOpcao:=1))
+            Assert.Contains("{ESO_S1202_RMRPPS.UltEvtCompet} = 1", Imprime(Application.OpenForms.OfType(Of f77ESOS1202RemunRPPS)().Last(), "f77ESOS1202Impressao", "rr1202", pOpcao:=1))
             Assert.Equal(1, CInt(Consulta("SELECT UltEvtCompet FROM ESO_S1202_RMRPPS WHERE cpfTrab = '78912345079' AND Exportado = 'S'")))
         End Using
     End Sub
@@ -222,11 +206,8 @@ Public Class PeriodicosTests
     <Fact>
     Public Sub S1207_GeraAssinaBeneficiosDoRegimeProprio()
         Using d As New Sessao("SUPERVISOR", "super123")
-            Dim f = Abre(Of f77ESOS1207BenPrev)(d, 2, "txeCompetFiltro")
-            f.opTpApur(0).Value = True
-            TabelasESocialTests.Clica(f, "CmdSelTodasFolhas")
             ' Fabio's retirement (benefit type 0101) of sheet 05.02
-            Dim oDoc As XmlDocument = Gera(d, f, "S1207").Single()
+            Dim oDoc As XmlDocument = Gera(d, 2, "f77ESOS1207BenPrev", "S1207", "txeCompetFiltro", pFolhas:=True).Single()
             Assert.Equal("89123456051", Valor(oDoc, "ideBenef/cpfBenef"))
             Assert.Equal("101", Valor(oDoc, "dmDev/tpBenef"))
             Assert.Equal("3500", Valor(oDoc, "dmDev/itens/vrRubr"))
@@ -236,7 +217,7 @@ Public Class PeriodicosTests
     <Fact>
     Public Sub S1250_GeraAssinaAquisicaoDeProducaoRural()
         Using d As New Sessao("SUPERVISOR", "super123")
-            Dim oDoc As XmlDocument = Gera(d, Abre(Of f77ESOS1250MensalAqsProducao)(d, 4), "S1250").Single()
+            Dim oDoc As XmlDocument = Gera(d, 4, "f77ESOS1250MensalAqsProducao", "S1250").Single()
             Assert.Equal("11222333000181", Valor(oDoc, "ideEstabAdquir/nrInscAdq"))
             Assert.Equal("52998224725", Valor(oDoc, "ideProdutor/nrInscProd"))
             Assert.Equal("10000", Valor(oDoc, "ideProdutor/vlrBruto"))
@@ -247,7 +228,7 @@ Public Class PeriodicosTests
     <Fact>
     Public Sub S1260_GeraAssinaComercializacaoDeProducaoRural()
         Using d As New Sessao("SUPERVISOR", "super123")
-            Dim oDoc As XmlDocument = Gera(d, Abre(Of f77ESOS1260MensalComProducao)(d, 5), "S1260").Single()
+            Dim oDoc As XmlDocument = Gera(d, 5, "f77ESOS1260MensalComProducao", "S1260").Single()
             Assert.Equal("3", Valor(oDoc, "tpComerc/indComerc"))
             Assert.Equal("44555666000199", Valor(oDoc, "ideAdquir/nrInsc"))
             Assert.Equal("25000", Valor(oDoc, "tpComerc/vrTotCom"))
@@ -258,7 +239,7 @@ Public Class PeriodicosTests
     <Fact>
     Public Sub S1270_GeraAssinaAvulsosNaoPortuarios()
         Using d As New Sessao("SUPERVISOR", "super123")
-            Dim oDoc As XmlDocument = Gera(d, Abre(Of f77ESOS1270CadTrabAvulNP)(d, 6), "S1270").Single()
+            Dim oDoc As XmlDocument = Gera(d, 6, "f77ESOS1270CadTrabAvulNP", "S1270").Single()
             Assert.Equal("55666777000144", Valor(oDoc, "remunAvNP/nrInsc"))
             Assert.Equal("3500.00", Valor(oDoc, "remunAvNP/vrBcCp00"))
             Assert.Equal("315.00", Valor(oDoc, "remunAvNP/vrDescCP"))
@@ -268,7 +249,7 @@ Public Class PeriodicosTests
     <Fact>
     Public Sub S1280_GeraAssinaInformacoesComplementares()
         Using d As New Sessao("SUPERVISOR", "super123")
-            Dim oDoc As XmlDocument = Gera(d, Abre(Of f77ESOS1280InfoComplPeriod)(d, 7), "S1280").Single()
+            Dim oDoc As XmlDocument = Gera(d, 7, "f77ESOS1280InfoComplPeriod", "S1280").Single()
             Assert.Equal("2", Valor(oDoc, "infoSubstPatr/indSubstPatr"))
             Assert.Equal("40", Valor(oDoc, "infoSubstPatr/percRedContrib"))
         End Using
