@@ -71,10 +71,7 @@ Public Class PeriodicosTests
     Private Shared Function Imprime(f As Form, pForm As String, pRelatorio As String, Optional pCompet As String = "202611", Optional pOpcao As Integer = 0) As String
         Barra(f, CRToolBar80.crEnumTBBotoes.crIMPRIME)
         Dim fImp As Form = Application.OpenForms.Cast(Of Form).Last(Function(x) x.GetType().Name = pForm)
-        Dim tx As Control = fImp.Controls.Find("txeCompet", True)(0)
-        Evento(tx, "GotFocus")
-        tx.Text = pCompet
-        Evento(tx, "LostFocus")
+        Competencia(fImp, "txeCompet", pCompet)
         CType(fImp.Controls.Find("optOpc_00" & pOpcao, True)(0), VBLibrary.VB6OptionButton).Value = True
         Dim sArq As String = Path.Combine(Path.GetTempPath(), pRelatorio & ".txt")
         If File.Exists(sArq) Then File.Delete(sArq)
