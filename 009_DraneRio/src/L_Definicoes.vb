@@ -124,8 +124,9 @@ Friend Module L_Definicoes
     Public Const crTUSINTodos As Short = 0
     Public Const crAPENASATIVOS As Short = 1
 
-    ' Pick list kind (0 a table) and summary file name (0 without date and time).
-    Public Const crePickList As Short = 0
+    ' Pick list kind (1 the records of Campo1/Campo2 in Sql, as the GPS map's lists use it) and
+    ' summary file name (0 without date and time).
+    Public Const crePickList As Short = 1
     Public Const crRESTexto As Short = 0
     Public Const crRESApenasNome As Short = 0
     Public Const sreqINT As Short = 0

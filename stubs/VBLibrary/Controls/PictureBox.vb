@@ -9,9 +9,11 @@ Namespace VBLibrary
 
         Private mAlign As VBRUN.AlignConstants
 
+        ' The migrated designers put the VB6 Picture of a picture box into BackgroundImage (a grid's
+        ' tick is compared with picOk.Picture), so that is the picture when none was set in code.
         Public Property Picture() As Image
             Get
-                Return Me.Image
+                Return If(Me.Image, Me.BackgroundImage)
             End Get
             Set(ByVal value As Image)
                 Me.Image = value
