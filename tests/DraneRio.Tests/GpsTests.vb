@@ -115,6 +115,7 @@ Public Class GpsTests
             Dim f As f77GRPSCadastro = Cadastro(d)
             Dim iCompet As Integer = Today.Year * 100 + Today.Month
             L_LIB.F_Opcoes.RetencaoGpsCompet = True
+            Dim sGrade As String = ""
             CR77LibLogin.HSIS.BDConexao.Execute("DELETE FROM GPS_VALORES")
             CR77LibLogin.HSIS.BDConexao.Execute("INSERT INTO GPS_VALORES (gpsCodEmpresa, gpsCodGPS, gpsCompet, gpsValorRet, gpsVlrPgCoop, gpsVlrFatTom) VALUES ('01', 1, " & iCompet & ", 5, 0, 0)")
             d.Dialogo = Responde(New Dictionary(Of String, Action(Of Form)) From {
@@ -122,6 +123,7 @@ Public Class GpsTests
                                                     Dim v As f77GRPSCompetValoresRetidos = dlg
                                                     ClicaLinha(v, v.grCot, 1, "grCot_Click")
                                                     v.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crEDITA)
+                                                    sGrade = v.grCot.get_TextMatrix(1, 2)
                                                     v.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crSAI)
                                                 End Sub},
                 {"f77GRPSCompetRetencoes", Sub(dlg)
@@ -137,6 +139,8 @@ Public Class GpsTests
             L_LIB.F_Opcoes.RetencaoGpsCompet = False
 
             Assert.Equal("320.50|1000.00", Valor("SELECT gpsValorRet || '|' || gpsVlrFatTom FROM GPS_VALORES WHERE gpsCodEmpresa = '01' AND gpsCodGPS = 1 AND gpsCompet = " & iCompet))
+            ' the list is read again when the editing screen closes
+            Assert.Equal("320,50", sGrade)
             f.Close()
         End Using
     End Sub
