@@ -63,16 +63,35 @@ Public Class GpsTests
         Return Global.DraneRio.My.MyProject.Forms.f77GRPSCadastro
     End Function
 
-    ' The register showing guide 3, of eSocial type 1 (its production buttons enabled), picked
-    ' from the guides' list.
-    Private Shared Function CadastroGuia3(ByVal d As Sessao) As f77GRPSCadastro
+    ' The register showing a guide picked from the guides' list (guide 3, of eSocial type 1, has
+    ' its production buttons enabled).
+    Private Shared Function CadastroGuia(ByVal d As Sessao, Optional ByVal pGuia As String = "3") As f77GRPSCadastro
         Dim f As f77GRPSCadastro = Cadastro(d)
-        d.Dialogo = Responde(New Dictionary(Of String, Action(Of Form)) From {{"Grps", Sub(dlg) Escolhe(dlg, "3")}})
+        d.Dialogo = Responde(New Dictionary(Of String, Action(Of Form)) From {{"Grps", Sub(dlg) Escolhe(dlg, pGuia)}})
         f.SSTab1.SelectedIndex = 0
         f.cmdPList(0).PerformClick()
         f.SSTab1.SelectedIndex = 1
         Return f
     End Function
+
+    ' The complementary-information button swaps the frames of its own guide (it once ran the
+    ' production sale screen's handler): guide 2 collects for a CEI.
+    <Fact>
+    Public Sub InfCplBco_AlternaOsQuadrosDaGuiaCEI()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim f As f77GRPSCadastro = CadastroGuia(d, "2")
+            f.SSTab1.SelectedIndex = 0
+
+            f.CmdInfCplBco.PerformClick()
+            Assert.True(f.frRecolhCEI.Visible AndAlso f.frCEI.Visible AndAlso Not f.frInfCompl.Visible)
+            Assert.Equal("Recolhimento CEI", f.frRecolhCEI.Caption)
+            f.CmdInfCplBco.PerformClick()
+            Assert.True(f.frInfCompl.Visible AndAlso Not f.frRecolhCEI.Visible)
+            Assert.Equal("Informações Recolhimento CEI", f.CmdInfCplBco.Caption)
+            Assert.DoesNotContain("f77EsoGpsComProducao", d.Dialogos)
+            f.Close()
+        End Using
+    End Sub
 
     <Fact>
     Public Sub ValoresRetidos_EditaARetencaoDaGuiaERecusaValorInvalido()
@@ -193,7 +212,7 @@ Public Class GpsTests
     <Fact>
     Public Sub AquisicaoProducao_IncluiPelaEdicaoERecusaSemNome()
         Using d As New Sessao("SUPERVISOR", "super123")
-            Dim f As f77GRPSCadastro = CadastroGuia3(d)
+            Dim f As f77GRPSCadastro = CadastroGuia(d)
             CR77LibLogin.HSIS.BDConexao.Execute("DELETE FROM ESO_GPS_AQS_PRODUCAO")
             Dim sGrade As String = ""
             d.Dialogo = Responde(New Dictionary(Of String, Action(Of Form)) From {
@@ -228,7 +247,7 @@ Public Class GpsTests
     <Fact>
     Public Sub ComercializacaoProducao_IncluiPelaEdicaoERecusaSemSerie()
         Using d As New Sessao("SUPERVISOR", "super123")
-            Dim f As f77GRPSCadastro = CadastroGuia3(d)
+            Dim f As f77GRPSCadastro = CadastroGuia(d)
             CR77LibLogin.HSIS.BDConexao.Execute("DELETE FROM ESO_GPS_COM_PRODUCAO")
             Dim sGrade As String = ""
             d.Dialogo = Responde(New Dictionary(Of String, Action(Of Form)) From {
@@ -267,7 +286,7 @@ Public Class GpsTests
     Private Shared Sub Importa(ByVal pTela As String, ByVal pImporta As String, ByVal pLayout As String, ByVal pArquivo As String,
                                ByVal pLinhaRuim As String, ByVal pLinhaBoa As String, ByVal pConsulta As String, ByVal pEsperado As String)
         Using d As New Sessao("SUPERVISOR", "super123")
-            Dim f As f77GRPSCadastro = CadastroGuia3(d)
+            Dim f As f77GRPSCadastro = CadastroGuia(d)
             Dim cn As ADODB.Connection = CR77LibLogin.HSIS.BDConexao
             Dim sPasta As String = Path.Combine(Path.GetTempPath(), "d009_gps_" & pArquivo) & "/"
             Directory.CreateDirectory(sPasta)
