@@ -203,6 +203,10 @@ Public Class GpsTests
             Clica(p.CRTBAR1, CRToolBar80.crEnumTBBotoes.crIMPRIME)
             Dim sRel As String = File.ReadAllText(Path.Combine(Path.GetTempPath(), "rpmgps.txt"))
             Assert.Contains("Selecao: {GPS_MAPA.CodEmpresa} = '01'", sRel)
+            ' the other choice: guides without staff allocation
+            p.optOpc(1).Value = True
+            Clica(p.CRTBAR1, CRToolBar80.crEnumTBBotoes.crIMPRIME)
+            Assert.Contains("{MATRICULA_EXTERNA.MTECODEMPRESA} = '01'", File.ReadAllText(Path.Combine(Path.GetTempPath(), "rpmsgp.txt")))
             p.Close()
             m.Close()
             f.Close()
