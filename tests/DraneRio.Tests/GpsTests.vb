@@ -98,7 +98,6 @@ Public Class GpsTests
         Using d As New Sessao("SUPERVISOR", "super123")
             Dim f As f77GRPSCadastro = Cadastro(d)
             L_LIB.F_Opcoes.RetencaoGpsCompet = False
-            CR77LibLogin.HSIS.BDConexao.Execute("UPDATE GPRS SET grpValorRet = 0 WHERE grpCodEmpresa = '01' AND grpCodGRPS = 1")
             Dim sGrade As String = ""
             d.Dialogo = Responde(New Dictionary(Of String, Action(Of Form)) From {
                 {"f77GRPSValoresRetidos", Sub(dlg)
@@ -119,12 +118,17 @@ Public Class GpsTests
                                      End Sub}})
 
             f.SSTab1.SelectedIndex = 0
-            f.cmdRetComp.PerformClick()
+            Try
+                f.cmdRetComp.PerformClick()
 
-            Assert.Contains("Código inválido ou não informado.", d.Mensagens)
-            Assert.Equal("150.25|10.00", Valor("SELECT grpValorRet || '|' || grpVlrPgCoop FROM GPRS WHERE grpCodEmpresa = '01' AND grpCodGRPS = 1"))
-            Assert.Equal("150,25", sGrade)
-            f.Close()
+                Assert.Contains("Código inválido ou não informado.", d.Mensagens)
+                Assert.Equal("150.25|10.00", Valor("SELECT grpValorRet || '|' || grpVlrPgCoop FROM GPRS WHERE grpCodEmpresa = '01' AND grpCodGRPS = 1"))
+                Assert.Equal("150,25", sGrade)
+            Finally
+                ' the guide's values back as the other jobs (SEFIP) read them
+                CR77LibLogin.HSIS.BDConexao.Execute("UPDATE GPRS SET grpValorRet = 0, grpVlrPgCoop = 0 WHERE grpCodEmpresa = '01' AND grpCodGRPS = 1")
+                f.Close()
+            End Try
         End Using
     End Sub
 
@@ -135,7 +139,7 @@ Public Class GpsTests
             Dim iCompet As Integer = Today.Year * 100 + Today.Month
             L_LIB.F_Opcoes.RetencaoGpsCompet = True
             Dim sGrade As String = ""
-            CR77LibLogin.HSIS.BDConexao.Execute("DELETE FROM GPS_VALORES")
+            CR77LibLogin.HSIS.BDConexao.Execute("DELETE FROM GPS_VALORES WHERE gpsCodEmpresa = '01' AND gpsCompet = " & iCompet)
             CR77LibLogin.HSIS.BDConexao.Execute("INSERT INTO GPS_VALORES (gpsCodEmpresa, gpsCodGPS, gpsCompet, gpsValorRet, gpsVlrPgCoop, gpsVlrFatTom) VALUES ('01', 1, " & iCompet & ", 5, 0, 0)")
             d.Dialogo = Responde(New Dictionary(Of String, Action(Of Form)) From {
                 {"f77GRPSCompetValoresRetidos", Sub(dlg)
@@ -217,7 +221,7 @@ Public Class GpsTests
     Public Sub AquisicaoProducao_IncluiPelaEdicaoERecusaSemNome()
         Using d As New Sessao("SUPERVISOR", "super123")
             Dim f As f77GRPSCadastro = CadastroGuia(d)
-            CR77LibLogin.HSIS.BDConexao.Execute("DELETE FROM ESO_GPS_AQS_PRODUCAO")
+            CR77LibLogin.HSIS.BDConexao.Execute("DELETE FROM ESO_GPS_AQS_PRODUCAO WHERE espNrInscricao = '11222333000181'")
             Dim sGrade As String = ""
             d.Dialogo = Responde(New Dictionary(Of String, Action(Of Form)) From {
                 {"f77EsoGpsAqsProducao", Sub(dlg)
@@ -252,7 +256,7 @@ Public Class GpsTests
     Public Sub ComercializacaoProducao_IncluiPelaEdicaoERecusaSemSerie()
         Using d As New Sessao("SUPERVISOR", "super123")
             Dim f As f77GRPSCadastro = CadastroGuia(d)
-            CR77LibLogin.HSIS.BDConexao.Execute("DELETE FROM ESO_GPS_COM_PRODUCAO")
+            CR77LibLogin.HSIS.BDConexao.Execute("DELETE FROM ESO_GPS_COM_PRODUCAO WHERE espNrInscricao = '44555666000199'")
             Dim sGrade As String = ""
             d.Dialogo = Responde(New Dictionary(Of String, Action(Of Form)) From {
                 {"f77EsoGpsComProducao", Sub(dlg)
@@ -278,7 +282,7 @@ Public Class GpsTests
             f.cmdComProducao.PerformClick()
 
             Assert.Contains("Código inválido ou não informado.", d.Mensagens)
-            Assert.Equal("3|44555666000199|B|77|2|2000.00|30.00", Valor("SELECT espCodGPS || '|' || espNrInscricao || '|' || espSerie || '|' || espNumDocto || '|' || espIndComercializacao || '|' || espVlrBruto || '|' || espvrCPSusp FROM ESO_GPS_COM_PRODUCAO"))
+            Assert.Equal("3|44555666000199|B|77|2|2000.00|30.00", Valor("SELECT espCodGPS || '|' || espNrInscricao || '|' || espSerie || '|' || espNumDocto || '|' || espIndComercializacao || '|' || espVlrBruto || '|' || espvrCPSusp FROM ESO_GPS_COM_PRODUCAO WHERE espNrInscricao = '44555666000199'"))
             Assert.Equal("Laticínios Serra", sGrade)
             f.Close()
         End Using
@@ -331,6 +335,7 @@ Public Class GpsTests
             Finally
                 cn.Execute("DELETE FROM EMPRESA WHERE empCodEmpresa = '001'")
                 cn.Execute("DELETE FROM GPRS WHERE grpCodEmpresa = '001'")
+                cn.Execute("DELETE FROM " & If(pImporta = "Aquis", "ESO_GPS_AQS_PRODUCAO", "ESO_GPS_COM_PRODUCAO") & " WHERE espCodEmpresa = '001'")
                 f.Close()
             End Try
         End Using
