@@ -20,11 +20,10 @@ Namespace CRResMgr80
         Private Function Arquivo() As String
             Dim sNome As String = If(Trim(CR_NomeArquivo) = "", "Resumo", Trim(CR_NomeArquivo))
             If Path.GetExtension(sNome) = "" Then sNome &= ".txt"
-            If CR_Formato = crEnumRESNomeArquivo.cresSufNroEstacao Then
-                sNome = Path.GetFileNameWithoutExtension(sNome) & Format(CR_NroEstacao, "000") & Path.GetExtension(sNome)
-            End If
-            Dim sDir As String = If(Trim(CR_DirTemp) = "", Path.GetTempPath(), Trim(CR_DirTemp)).Replace("\"c, Path.DirectorySeparatorChar)
-            Return Path.Combine(sDir, sNome)
+            ' the callers name the file as CR_NomeArquivo & the station in four digits (Log_S2250_0001.txt)
+            sNome = Path.GetFileNameWithoutExtension(sNome) & Format(CR_NroEstacao, "0000") & Path.GetExtension(sNome)
+            Dim sDir As String = If(Trim(CR_DirTemp) = "", Path.GetTempPath(), Trim(CR_DirTemp))
+            Return VBLibrary.VB6FileMethods.NativePath(Path.Combine(sDir, sNome))
         End Function
 
         ''' <summary>Appends a line; the first line of a summary starts a new file.</summary>

@@ -1,9 +1,8 @@
 Namespace CRResMgr80
 
     ''' <summary>
-    ''' Name of the summary file: 0 = CR_NomeArquivo as given (.txt), 1 = CR_NomeArquivo followed by
-    ''' the station number (so that stations do not overwrite each other). The callers use many
-    ''' names for the two forms.
+    ''' Form of the summary file's name. The callers use many names for these values, and each
+    ''' of them names its file as CR_NomeArquivo followed by the station in four digits.
     ''' </summary>
     Public Enum crEnumRESNomeArquivo
         crRESTexto = 0

@@ -25,10 +25,23 @@ Namespace VBLibrary
         End Property
 
         ' A path written Windows-style works on this system too.
-        Friend Function NativePath(ByVal path As String) As String
+        ' Windows ignores the case of names (the code upper-cases folders it shows): a name that
+        ' is not found as written is taken in the case that the folder holds it.
+        Public Function NativePath(ByVal path As String) As String
             If path Is Nothing Then Return Nothing
-            If IO.Path.DirectorySeparatorChar = "/"c Then Return path.Replace("\"c, "/"c)
-            Return path
+            If IO.Path.DirectorySeparatorChar <> "/"c Then Return path
+            path = path.Replace("\"c, "/"c)
+            If path = "" OrElse File.Exists(path) OrElse Directory.Exists(path) Then Return path
+            Dim sParte As String() = path.Split("/"c)
+            Dim sFeito As String = If(sParte(0) = "", "/", sParte(0))
+            For i As Integer = 1 To sParte.Length - 1
+                Dim sNome As String = sParte(i)
+                If sNome <> "" AndAlso Directory.Exists(sFeito) AndAlso Not File.Exists(IO.Path.Combine(sFeito, sNome)) AndAlso Not Directory.Exists(IO.Path.Combine(sFeito, sNome)) Then
+                    sNome = If(Directory.EnumerateFileSystemEntries(sFeito).Select(Function(e) IO.Path.GetFileName(e)).FirstOrDefault(Function(e) String.Equals(e, sNome, StringComparison.OrdinalIgnoreCase)), sNome)
+                End If
+                sFeito = IO.Path.Combine(sFeito, sNome)
+            Next
+            Return If(path.EndsWith("/"), sFeito & "/", sFeito)
         End Function
 
         Public Function FreeFile6(Optional ByVal RangeNumber As Integer = 0) As Integer
