@@ -9,11 +9,13 @@ Namespace VBLibrary
 
         Private mAlign As VBRUN.AlignConstants
 
+        ' The migrated designers put the VB6 Picture of a picture box into BackgroundImage (a grid's
+        ' tick is compared with picOk.Picture), so that is the picture when none was set in code.
         Public Property Picture() As Image
             Get
-                ' As VB6's, never Nothing: an empty picture when none was loaded (grids compare cells with it by reference)
-                If Me.Image Is Nothing Then Me.Image = New Bitmap(1, 1)
-                Return Me.Image
+                ' with neither, an empty picture, as VB6 gives one (never Nothing) when the designer has none
+                If Me.Image Is Nothing AndAlso Me.BackgroundImage Is Nothing Then Me.Image = New Bitmap(1, 1)
+                Return If(Me.Image, Me.BackgroundImage)
             End Get
             Set(ByVal value As Image)
                 Me.Image = value
