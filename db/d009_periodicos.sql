@@ -44,7 +44,7 @@ INSERT INTO ESO_GPS_COM_PRODUCAO (espCodEmpresa, espCodGPS, espCompet, espTpInsc
                                   espSerie, espNumDocto, espDtEmissaoNF, espIndComercializacao, espVlrBruto,
                                   espVlrContribDescPR, espVlrGilratDescPR, espVlrSenarDescPR, espVrCPSusp, espVrRatSusp,
                                   espVrSenarSusp)
-SELECT '01', 3, 202611, 1, '44555666000199', 'Cerealista Sul Ltda', 'B', '5678', DATE '2026-11-20', 3, 25000.00, 300.00,
+SELECT '01', 3, 202611, 1, '66777888000181', 'Cerealista Sul Ltda', 'B', '5678', DATE '2026-11-20', 3, 25000.00, 300.00,
        25.00, 50.00, 0, 0, 0
 WHERE NOT EXISTS (SELECT 1 FROM ESO_GPS_COM_PRODUCAO WHERE espCodEmpresa = '01' AND espCompet = 202611);
 

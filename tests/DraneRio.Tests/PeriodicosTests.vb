@@ -227,7 +227,7 @@ Public Class PeriodicosTests
         Using d As New Sessao("SUPERVISOR", "super123")
             Dim oDoc As XmlDocument = Gera(d, 5, "f77ESOS1260MensalComProducao", "S1260").Single()
             Assert.Equal("3", Valor(oDoc, "tpComerc/indComerc"))
-            Assert.Equal("44555666000199", Valor(oDoc, "ideAdquir/nrInsc"))
+            Assert.Equal("66777888000181", Valor(oDoc, "ideAdquir/nrInsc"))
             Assert.Equal("25000", Valor(oDoc, "tpComerc/vrTotCom"))
             Assert.Equal("5678", Valor(oDoc, "nfs/nrDocto"))
         End Using
