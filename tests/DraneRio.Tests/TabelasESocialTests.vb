@@ -36,12 +36,13 @@ Public Class TabelasESocialTests
     End Sub
 
     ''' <summary>Opens item pItem of Eventos eSocial › Tabelas, updates from the seed and exports; returns the signed file.</summary>
-    Private Shared Function GeraEvento(d As Sessao, pItem As Short, pForm As String, pEvento As String, Optional pSql As String = "") As List(Of XmlDocument)
+    Friend Shared Function GeraEvento(d As Sessao, pItem As Short, pForm As String, pEvento As String, Optional pSql As String = "",
+                                      Optional pMenu As String = "mnueSocTabelas", Optional pPrepara As Action(Of Form) = Nothing) As List(Of XmlDocument)
         Directory.CreateDirectory(PASTA_XML)
         For Each s As String In Directory.GetFiles(PASTA_XML, pEvento & "_*.xml")
             File.Delete(s)
         Next
-        Dim f As Form = Atualiza(d, pItem, pForm, pSql)
+        Dim f As Form = Atualiza(d, pItem, pForm, pSql, pMenu, pPrepara)
         Clica(f, "cmdExportacao")
         Assert.DoesNotContain(d.Mensagens, Function(m) m.StartsWith("Erro "))
         Assert.True(d.Mensagens.Any(Function(m) m.StartsWith("Arquivos XML gerados com sucesso")), String.Join(" | ", d.Mensagens))
@@ -59,7 +60,8 @@ Public Class TabelasESocialTests
     End Function
 
     ''' <summary>Opens item pItem of Eventos eSocial › Tabelas and updates from the seed; the newest generation is selected.</summary>
-    Private Shared Function Atualiza(d As Sessao, pItem As Short, pForm As String, Optional pSql As String = "") As Form
+    Friend Shared Function Atualiza(d As Sessao, pItem As Short, pForm As String, Optional pSql As String = "",
+                                    Optional pMenu As String = "mnueSocTabelas", Optional pPrepara As Action(Of Form) = Nothing) As Form
         Dim sResumos As New List(Of String)
         ' the summary of the update (a modal window of text) is noted and closed
         d.Dialogo = Sub(x As Form)
@@ -68,8 +70,9 @@ Public Class TabelasESocialTests
                     End Sub
         Dim mdi As MDIObteLorial = d.Mdi()
         If pSql <> "" Then CR77LibLogin.HSIS.BDConexao.Execute(pSql)
-        Sessao.Menu(mdi, "mnueSocTabelas", pItem)
+        Sessao.Menu(mdi, pMenu, pItem)
         Dim f As Form = Application.OpenForms.Cast(Of Form).First(Function(x) x.GetType().Name = pForm)
+        pPrepara?.Invoke(f)
         Clica(f, "cmdAtualizacao")
         Dim lst As VBLibrary.VB6ListBox = CType(f.Controls.Find("lstLista", True)(0), VBLibrary.VB6ListBox)
         Assert.True(lst.ListCount > 0, String.Join(" | ", d.Mensagens.Concat(sResumos)))
@@ -78,7 +81,7 @@ Public Class TabelasESocialTests
         Return f
     End Function
 
-    Private Shared Sub Clica(f As Form, pBotao As String)
+    Friend Shared Sub Clica(f As Form, pBotao As String)
         ' the click as the user's (the button may sit on a tab page not shown)
         Dim b As Control = f.Controls.Find(pBotao, True)(0)
         b.GetType().GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(b, {EventArgs.Empty})
@@ -86,7 +89,7 @@ Public Class TabelasESocialTests
     End Sub
 
     ''' <summary>Text of the first element at path pCaminho ("pai/filho", local names) anywhere in the file.</summary>
-    Private Shared Function Valor(pDoc As XmlDocument, pCaminho As String) As String
+    Friend Shared Function Valor(pDoc As XmlDocument, pCaminho As String) As String
         Return pDoc.SelectSingleNode("//" & String.Join("/", pCaminho.Split("/"c).Select(Function(n) "*[local-name()='" & n & "']")))?.InnerText
     End Function
 

@@ -193,7 +193,7 @@ Namespace HGeraXML.NS_evtDeslig
         <XmlIgnore> Public Property fatorRubrSpecified As Boolean
         Public Property vrUnit As Decimal
         <XmlIgnore> Public Property vrUnitSpecified As Boolean
-        Public Property vrRubr As Decimal?
+        Public Property vrRubr As Double? ' the form gives it a Double or Empty
     End Class
 
     Public Class EvtDesligInfoDesligVerbasRescDmDevIdeEstabLotInfoSaudeColet
@@ -240,7 +240,7 @@ Namespace HGeraXML.NS_evtDeslig
         <XmlIgnore> Public Property fatorRubrSpecified As Boolean
         Public Property vrUnit As Decimal
         <XmlIgnore> Public Property vrUnitSpecified As Boolean
-        Public Property vrRubr As Decimal?
+        Public Property vrRubr As Double?
     End Class
 
     Public Class EvtDesligInfoDesligVerbasRescDmDevIdeADCIdePeriodoIdeEstabLotInfoAgNocivo

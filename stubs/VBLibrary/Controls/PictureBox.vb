@@ -11,6 +11,8 @@ Namespace VBLibrary
 
         Public Property Picture() As Image
             Get
+                ' As VB6's, never Nothing: an empty picture when none was loaded (grids compare cells with it by reference)
+                If Me.Image Is Nothing Then Me.Image = New Bitmap(1, 1)
                 Return Me.Image
             End Get
             Set(ByVal value As Image)

@@ -1,0 +1,68 @@
+-- 009_DraneRio, seed of the dismissal events (S-2299, S-2399), benefits (S-2400) and exclusions (S-3000)
+-- of company 01. Loaded after d009_esocial.sql (its tables and its payroll rows) and before seed.sql.
+-- Person codes of its own (1051, 1052), so that no other part's file meets them.
+-- 1051 Elias Prates, employee of branch 1 (lotação PRD) since 12/01/2022, dismissed without cause on
+-- 30/04/2026 (eSocial reason 02, indemnified notice), paid in the dismissal sheet 03.02 of 2026/04.
+-- The sheets the S-2299 screen lists are the dismissal kind (stored 2, as 03.01): sheet 03.02 is one; the
+-- employee kind of person 01 takes part in eSocial (link 1 = employee, general regime).
+-- The pay codes' eSocial nature is a number to the code (rubESNatRub <> 0, = 9950).
+ALTER TABLE RUBRICA ALTER COLUMN rubESNatRub TYPE INTEGER USING rubESNatRub::INTEGER;
+-- Their reference goes to the quantity (no factor, no unit value, not per hour).
+UPDATE RUBRICA SET rubESRefDivCHDia = 0, rubESAlimFator = 0, rubESAlimVlUnit = 0, rubESFator = 0, rubESVlUnit = 0
+WHERE rubCodEmpresa = '01' AND rubCodigoRubrica IN (101, 201, 301) AND rubESRefDivCHDia IS NULL;
+UPDATE TIPOFOLHA SET tflTipoFolha = 2, tflDenominRotina = 'Rescisao' WHERE tflCodEmpresa = '01' AND tflCodFolha = '0302';
+UPDATE TIPO_PESSOA SET tppESParticipaESocial = 1, tppESTipoVinculo = 1, tppESTpRegimePrev = 1, tppESTipoCategoria = 1
+WHERE tppCodTipoPessoa = '01';
+
+INSERT INTO PESSOA_PESS (pesCodPessoa, pesTipoPessoa, pesNomeExtenso, pesNroFilial, pesMatrExterna, pesESEndTpLogradouro,
+                         pesEndRua, pesEndNumero, pesEndComplem, pesEndBairro, pesEndCidade, pesEndEstado, pesEndCEP,
+                         pesESEndCodMunicipio, pesESResidExterior)
+SELECT 1051, '01', 'Elias Prates', 1, 151, 'R', 'XV de Novembro', '700', '', 'Centro', 'Curitiba', 'PR', '80020310',
+       '4106902', 'N'
+WHERE NOT EXISTS (SELECT 1 FROM PESSOA_PESS WHERE pesCodPessoa = 1051);
+INSERT INTO PESSOA_FISICA (pfiCodPessoa, pfiCPFNumeroDigito, pfiPISNumeroDigito, pfiSexo, pfiDataNascim, pfiEstadoCivil,
+                           pfiGrauInstrucao, pfiNacionalidade, pfiRacaCor, pfiNomeMae)
+SELECT 1051, '32165498791', '12098765438', 0, DATE '1987-02-14', '1', '07', '10', '1', 'Lucia Prates'
+WHERE NOT EXISTS (SELECT 1 FROM PESSOA_FISICA WHERE pfiCodPessoa = 1051);
+INSERT INTO PESSOA_FIS_FUNC (pffCodPessoa, pffNroRegistro, pffCodCargo, pffValorSalario, pffESMatrESocial, pffESMatrESocialTx,
+                             pffESTpRegimeTrab, pffESTpRegimePrev, pffDtRescisao, pffCausaResc, pffCodMotivoSaida,
+                             pffAvisoIndenizado, pffDtAvisoPrevio)
+SELECT 1051, 151, '002', 3000.00, 151, '151', '1', '1', DATE '2026-04-30', '02', '02', 1, DATE '2026-03-31'
+WHERE NOT EXISTS (SELECT 1 FROM PESSOA_FIS_FUNC WHERE pffCodPessoa = 1051);
+INSERT INTO PESSOA_FUNC (pfuCodPessoa, pfuCodLotacao, pfuDtInicioContrato, pfuDtTerminoContrato, pfuTipoContrato,
+                         pfuESCodCateg, pfuCategTrab, pfuCodGRPS, pfuTipoSalario)
+VALUES (1051, 'PRD', DATE '2022-01-12', DATE '2026-04-30', '1', '101', '01', 1, '1') ON CONFLICT DO NOTHING;
+INSERT INTO MATRICULA_EXTERNA (mteCodPessoa, mteCodEmpresa, mteNroFilial, mteNroFilialChave, mteNroMatrExterno,
+                               mteNomeExtenso, mteUltSituacao, mteCandidato, mteCodAgrupMatr)
+VALUES (1051, '01', 1, 1, 151, 'Elias Prates', '3', 0, '01') ON CONFLICT DO NOTHING;
+
+INSERT INTO FICHAFINANC_HEADER (fihCodEmpresa, fihCodPessoa, fihDataCompet, fihTipoFolha, fihTipoFolhaSecund,
+                                fihDtInicVigencia, fihDtFimVigencia, fihCaracFolha, fihNroFilial, fihCodLotacao, fihCodGRPS,
+                                fihTipoPessoa, fihDataPagto, fihESCodCateg, fihNroRegistro, fihNroMatrExterno,
+                                fihNomeExtenso, fihESIndMV, fihESIndSimples, fihESGrauExp, fihHorasDia)
+SELECT '01', 1051, 202604, '03', '0302', DATE '2026-04-01', DATE '2026-04-30', 0, 1, 'PRD', 3, '01', DATE '2026-05-08',
+       '101', 151, 151, 'Elias Prates', 0, 0, 1, 8
+WHERE NOT EXISTS (SELECT 1 FROM FICHAFINANC_HEADER WHERE fihCodPessoa = 1051);
+INSERT INTO FICHAFINANC_DETALHE (finCodPessoa, finDataCompet, finCodigoRubrica, finTipoFolha, finTipoFolhaSecund,
+                                 finDtInicVigencia, finDtFimVigencia, finCaracFolha, finValorReferencia, finValorMonetario)
+SELECT 1051, 202604, r.cod, '03', '0302', DATE '2026-04-01', DATE '2026-04-30', 0, r.ref, r.valor
+FROM (VALUES (101, 30, 3000.00), (201, 0, 270.00), (301, 0, 2730.00)) AS r(cod, ref, valor)
+WHERE NOT EXISTS (SELECT 1 FROM FICHAFINANC_DETALHE WHERE finCodPessoa = 1051);
+INSERT INTO SELECAO_RESCISAO (rscCodPessoa, rscCompetRescisao, rscIdSelecao, rscCausaRescisao, rscCausaRscFGTS,
+                              rscCausaRscCAGED, rscESCausaRscESocial, rscDataAdmissao, rscDataRescisao, rscDataPagamento,
+                              rscAvisoIndenizado, rscNroDiasAviso, rscInicAvisoPrevio, rscComplementar, rscIdRecMesAnt)
+SELECT 1051, 202604, 'R202604', '02', 'I1', '31', '02', DATE '2022-01-12', DATE '2026-04-30', DATE '2026-05-08', 1, 33,
+       DATE '2026-03-31', 0, 0
+WHERE NOT EXISTS (SELECT 1 FROM SELECAO_RESCISAO WHERE rscCodPessoa = 1051);
+
+-- Branch parameter 2 of company 01 (start of the periodic events, yyyy-mm), which the dismissal exports
+-- read, and the eSocial dismissal reasons (table 19) that the S-2299 screen shows.
+INSERT INTO PARAMETRO_ESOCIAL_FILIAL (parFilCodEmpresa, parFilNroFilial, parFilNroSequencial, parFilNomeParametro,
+                                      parFilConteudoParam)
+SELECT '01', f.nro, 2, 'Inicio dos eventos periodicos', '2024-05' FROM (VALUES (1), (2)) AS f(nro)
+ON CONFLICT DO NOTHING;
+CREATE TABLE IF NOT EXISTS TPRSESOC (cadCodDetAssunto VARCHAR, cadDenominacao VARCHAR, cadCausaRescMitadex VARCHAR);
+INSERT INTO TPRSESOC (cadCodDetAssunto, cadDenominacao, cadCausaRescMitadex)
+SELECT v.* FROM (VALUES ('01', 'Rescisao com justa causa, por iniciativa do empregador', '01'),
+                        ('02', 'Rescisao sem justa causa, por iniciativa do empregador', '02')) AS v
+WHERE NOT EXISTS (SELECT 1 FROM TPRSESOC);
