@@ -66,3 +66,51 @@ INSERT INTO TPRSESOC (cadCodDetAssunto, cadDenominacao, cadCausaRescMitadex)
 SELECT v.* FROM (VALUES ('01', 'Rescisao com justa causa, por iniciativa do empregador', '01'),
                         ('02', 'Rescisao sem justa causa, por iniciativa do empregador', '02')) AS v
 WHERE NOT EXISTS (SELECT 1 FROM TPRSESOC);
+
+-- 1052 Fabio Nunes, a director who is no employee (person kind 07, link 2 = without employment bond,
+-- category 721) of branch 1 (lotação ADM) since 01/03/2023, whose term ended on 30/04/2026 (eSocial
+-- reason 01), paid in sheet 03.02 of 2026/04 (S-2399).
+INSERT INTO TIPO_PESSOA (tppCodTipoPessoa, tppDenominacao, tppTipoFisJur, tppPesFisCadastro, tppESParticipaESocial,
+                         tppESTipoVinculo, tppESTpRegimePrev, tppESTipoCategoria)
+VALUES ('07', 'Diretor nao empregado', 1, 1, 1, 2, 1, 7) ON CONFLICT DO NOTHING;
+INSERT INTO PESSOA_PESS (pesCodPessoa, pesTipoPessoa, pesNomeExtenso, pesNroFilial, pesMatrExterna, pesESEndTpLogradouro,
+                         pesEndRua, pesEndNumero, pesEndComplem, pesEndBairro, pesEndCidade, pesEndEstado, pesEndCEP,
+                         pesESEndCodMunicipio, pesESResidExterior)
+SELECT 1052, '07', 'Fabio Nunes', 1, 152, 'AV', 'Batel', '1500', '', 'Batel', 'Curitiba', 'PR', '80420090', '4106902', 'N'
+WHERE NOT EXISTS (SELECT 1 FROM PESSOA_PESS WHERE pesCodPessoa = 1052);
+INSERT INTO PESSOA_FISICA (pfiCodPessoa, pfiCPFNumeroDigito, pfiPISNumeroDigito, pfiSexo, pfiDataNascim, pfiEstadoCivil,
+                           pfiGrauInstrucao, pfiNacionalidade, pfiRacaCor, pfiNomeMae)
+SELECT 1052, '65432198746', '12087654320', 0, DATE '1975-08-09', '2', '12', '10', '1', 'Sonia Nunes'
+WHERE NOT EXISTS (SELECT 1 FROM PESSOA_FISICA WHERE pfiCodPessoa = 1052);
+INSERT INTO PESSOA_FIS_FUNC (pffCodPessoa, pffNroRegistro, pffCodCargo, pffValorSalario, pffESMatrESocial, pffESMatrESocialTx,
+                             pffESTpRegimeTrab, pffESTpRegimePrev, pffDtRescisao, pffCausaResc, pffCodMotivoSaida,
+                             pffAvisoIndenizado)
+SELECT 1052, 152, '001', 9000.00, 152, '152', '1', '1', DATE '2026-04-30', '01', '01', 0
+WHERE NOT EXISTS (SELECT 1 FROM PESSOA_FIS_FUNC WHERE pffCodPessoa = 1052);
+INSERT INTO PESSOA_FUNC (pfuCodPessoa, pfuCodLotacao, pfuDtInicioContrato, pfuDtTerminoContrato, pfuTipoContrato,
+                         pfuESCodCateg, pfuCategTrab, pfuCodGRPS, pfuTipoSalario)
+VALUES (1052, 'ADM', DATE '2023-03-01', DATE '2026-04-30', '1', '721', '11', 3, '1') ON CONFLICT DO NOTHING;
+INSERT INTO MATRICULA_EXTERNA (mteCodPessoa, mteCodEmpresa, mteNroFilial, mteNroFilialChave, mteNroMatrExterno,
+                               mteNomeExtenso, mteUltSituacao, mteCandidato, mteCodAgrupMatr)
+VALUES (1052, '01', 1, 1, 152, 'Fabio Nunes', '3', 0, '01') ON CONFLICT DO NOTHING;
+INSERT INTO FICHAFINANC_HEADER (fihCodEmpresa, fihCodPessoa, fihDataCompet, fihTipoFolha, fihTipoFolhaSecund,
+                                fihDtInicVigencia, fihDtFimVigencia, fihCaracFolha, fihNroFilial, fihCodLotacao, fihCodGRPS,
+                                fihTipoPessoa, fihDataPagto, fihESCodCateg, fihNroRegistro, fihNroMatrExterno,
+                                fihNomeExtenso, fihESIndMV, fihESIndSimples, fihESGrauExp, fihHorasDia)
+SELECT '01', 1052, 202604, '03', '0302', DATE '2026-04-01', DATE '2026-04-30', 0, 1, 'ADM', 3, '07', DATE '2026-05-08',
+       '721', 152, 152, 'Fabio Nunes', 0, 0, 1, 8
+WHERE NOT EXISTS (SELECT 1 FROM FICHAFINANC_HEADER WHERE fihCodPessoa = 1052);
+INSERT INTO FICHAFINANC_DETALHE (finCodPessoa, finDataCompet, finCodigoRubrica, finTipoFolha, finTipoFolhaSecund,
+                                 finDtInicVigencia, finDtFimVigencia, finCaracFolha, finValorReferencia, finValorMonetario)
+SELECT 1052, 202604, r.cod, '03', '0302', DATE '2026-04-01', DATE '2026-04-30', 0, r.ref, r.valor
+FROM (VALUES (101, 30, 9000.00), (201, 0, 810.00), (301, 0, 8190.00)) AS r(cod, ref, valor)
+WHERE NOT EXISTS (SELECT 1 FROM FICHAFINANC_DETALHE WHERE finCodPessoa = 1052);
+INSERT INTO SELECAO_RESCISAO (rscCodPessoa, rscCompetRescisao, rscIdSelecao, rscCausaRescisao, rscESDiretorNaoEmpregado,
+                              rscDataAdmissao, rscDataRescisao, rscDataPagamento, rscAvisoIndenizado, rscComplementar,
+                              rscIdRecMesAnt)
+SELECT 1052, 202604, 'R202604', '01', '01', DATE '2023-03-01', DATE '2026-04-30', DATE '2026-05-08', 0, 0, 0
+WHERE NOT EXISTS (SELECT 1 FROM SELECAO_RESCISAO WHERE rscCodPessoa = 1052);
+-- His start (S-2300) was sent: the production-restricted environment takes only workers already sent.
+INSERT INTO ESO_CAD_TRABALHADOR (CodEmpresa, NroFilial, cpfTrab, nisTrab, nomeTrab, Evento, Exportado, IndExportacao)
+SELECT '01', 1, '65432198746', '12087654320', 'Fabio Nunes', 'S-2300', 'S', 'S'
+WHERE NOT EXISTS (SELECT 1 FROM ESO_CAD_TRABALHADOR WHERE cpfTrab = '65432198746');

@@ -173,7 +173,7 @@ Partial Friend Class f77ESOS2399Deslig
                 sArqGerado.evtTSVTermino.ideTrabSemVinculo.cpfTrab = If(VB6VariantMethods.IsNull6(Qry.Fields("cpfTrab").Value), "", Qry.Fields("cpfTrab").Value)
                 ' For category 901 nisTrab is left empty; for other categories a null or blank
                 ' NIS is also left empty.
-                If Not VB6VariantMethods.IsNull6(Qry.Fields("codCateg").Value) And (Qry.Fields("codCateg").Value = "901" Or Qry.Fields("codCateg").Value = "901" Or Qry.Fields("codCateg").Value = "901") Then
+                If Not VB6VariantMethods.IsNull6(Qry.Fields("codCateg").Value) AndAlso (Qry.Fields("codCateg").Value = "901" Or Qry.Fields("codCateg").Value = "901" Or Qry.Fields("codCateg").Value = "901") Then
                     sArqGerado.EvtTSVTermino.ideTrabSemVinculo.nisTrab = VB6VariantMethods.Empty6
                 Else
                     sArqGerado.evtTSVTermino.ideTrabSemVinculo.nisTrab = If(VB6VariantMethods.IsNull6(Qry.Fields("nisTrab").Value), VB6VariantMethods.Empty6, If(Qry.Fields("nisTrab").Value = "", VB6VariantMethods.Empty6, Qry.Fields("nisTrab").Value))
@@ -186,7 +186,7 @@ Partial Friend Class f77ESOS2399Deslig
 
                 sArqGerado.evtTSVTermino.infoTSVTermino.dtTerm = If(VB6VariantMethods.IsNull6(Qry.Fields("dtDeslig").Value), VB6VariantMethods.Empty6, CR77Lib.ESO_Valida_Data(Qry.Fields("dtDeslig").Value))
                 ' mtvDesligTSV is sent only for category 721.
-                If Not VB6VariantMethods.IsNull6(Qry.Fields("codCateg").Value) And Qry.Fields("codCateg").Value = "721" Then
+                If Not VB6VariantMethods.IsNull6(Qry.Fields("codCateg").Value) AndAlso Qry.Fields("codCateg").Value = "721" Then
                     sArqGerado.evtTSVTermino.infoTSVTermino.mtvDesligTSV = If(VB6VariantMethods.IsNull6(Qry.Fields("mtvDeslig").Value), VB6VariantMethods.Empty6, If(Qry.Fields("mtvDeslig").Value = "", VB6VariantMethods.Empty6, Qry.Fields("mtvDeslig").Value))
                 Else
                     sArqGerado.evtTSVTermino.infoTSVTermino.mtvDesligTSV = VB6VariantMethods.Empty6
@@ -279,17 +279,17 @@ Partial Friend Class f77ESOS2399Deslig
                                         ' value is therefore omitted rather than written as 0.
                                         ' The values assigned below match this, with null or 0
                                         ' becoming Empty6.
-                                        If Not VB6VariantMethods.IsNull6(QryDet.Fields("qtdRubr").Value) And QryDet.Fields("qtdRubr").Value <> 0 Then
+                                        If Not VB6VariantMethods.IsNull6(QryDet.Fields("qtdRubr").Value) AndAlso QryDet.Fields("qtdRubr").Value <> 0 Then
                                             vetDetVerbas(VB6ArrayMethods.UBound6(vetDetVerbas, 1)).qtdRubrSpecified = True
                                         Else
                                             vetDetVerbas(VB6ArrayMethods.UBound6(vetDetVerbas, 1)).qtdRubrSpecified = False
                                         End If
-                                        If Not VB6VariantMethods.IsNull6(QryDet.Fields("fatorRubr").Value) And QryDet.Fields("fatorRubr").Value <> 0 Then
+                                        If Not VB6VariantMethods.IsNull6(QryDet.Fields("fatorRubr").Value) AndAlso QryDet.Fields("fatorRubr").Value <> 0 Then
                                             vetDetVerbas(VB6ArrayMethods.UBound6(vetDetVerbas, 1)).fatorRubrSpecified = True
                                         Else
                                             vetDetVerbas(VB6ArrayMethods.UBound6(vetDetVerbas, 1)).fatorRubrSpecified = False
                                         End If
-                                        If Not VB6VariantMethods.IsNull6(QryDet.Fields("vrUnit").Value) And QryDet.Fields("vrUnit").Value <> 0 Then
+                                        If Not VB6VariantMethods.IsNull6(QryDet.Fields("vrUnit").Value) AndAlso QryDet.Fields("vrUnit").Value <> 0 Then
                                             vetDetVerbas(VB6ArrayMethods.UBound6(vetDetVerbas, 1)).vrUnitSpecified = True
                                         Else
                                             vetDetVerbas(VB6ArrayMethods.UBound6(vetDetVerbas, 1)).vrUnitSpecified = False
@@ -320,7 +320,7 @@ Partial Friend Class f77ESOS2399Deslig
                             ' Nothing. It is applied to the last establishment built for this
                             ' receipt. A null category leaves it as it was.
                             If Qry.Fields("codCateg").Value = "201" Or Qry.Fields("codCateg").Value = "202" Or Qry.Fields("codCateg").Value = "731" Or Qry.Fields("codCateg").Value = "734" Or Qry.Fields("codCateg").Value = "738" Then
-                                If Not VB6VariantMethods.IsNull6(QryRecPgto.Fields("grauExp").Value) And QryRecPgto.Fields("grauExp").Value <> 0 Then
+                                If Not VB6VariantMethods.IsNull6(QryRecPgto.Fields("grauExp").Value) AndAlso QryRecPgto.Fields("grauExp").Value <> 0 Then
                                     vetEstabLot(VB6ArrayMethods.UBound6(vetEstabLot, 1)).infoAgNocivo.grauExp = If(VB6VariantMethods.IsNull6(QryRecPgto.Fields("grauExp").Value), 0, QryRecPgto.Fields("grauExp").Value)
                                 Else
                                     vetEstabLot(VB6ArrayMethods.UBound6(vetEstabLot, 1)).infoAgNocivo = Nothing
@@ -332,7 +332,7 @@ Partial Friend Class f77ESOS2399Deslig
 
                         ' infoSimples is kept only when indSimples is nonzero, and otherwise
                         ' removed from the last establishment of this receipt.
-                        If Not VB6VariantMethods.IsNull6(QryRecPgto.Fields("indSimples").Value) And QryRecPgto.Fields("indSimples").Value <> 0 Then
+                        If Not VB6VariantMethods.IsNull6(QryRecPgto.Fields("indSimples").Value) AndAlso QryRecPgto.Fields("indSimples").Value <> 0 Then
                             vetEstabLot(VB6ArrayMethods.UBound6(vetEstabLot, 1)).infoSimples.indSimples = If(VB6VariantMethods.IsNull6(QryRecPgto.Fields("indSimples").Value), 0, QryRecPgto.Fields("indSimples").Value)
                         Else
                             vetEstabLot(VB6ArrayMethods.UBound6(vetEstabLot, 1)).infoSimples = Nothing
@@ -444,7 +444,7 @@ Partial Friend Class f77ESOS2399Deslig
                         End If
 
                         '----
-                        If Not VB6VariantMethods.IsNull6(Qry.Fields("indMV").Value) And Qry.Fields("indMV").Value <> 0 Then
+                        If Not VB6VariantMethods.IsNull6(Qry.Fields("indMV").Value) AndAlso Qry.Fields("indMV").Value <> 0 Then
                             sArqGerado.evtTSVTermino.infoTSVTermino.verbasResc.infoMV.indMV = If(VB6VariantMethods.IsNull6(Qry.Fields("indMV").Value), VB6VariantMethods.Empty6, If(Qry.Fields("indMV").Value = 0, VB6VariantMethods.Empty6, Qry.Fields("indMV").Value))
                             '----
                             sSQL = ""
@@ -499,7 +499,7 @@ Partial Friend Class f77ESOS2399Deslig
                 End If
 
                 'Bloco dos campos do objeto Quarentena, para os dados exclusivos de Quarentena
-                If Not VB6VariantMethods.IsNull6(Qry.Fields("dtFimQuar").Value) And Qry.Fields("dtFimQuar").Value <> "" Then
+                If Not VB6VariantMethods.IsNull6(Qry.Fields("dtFimQuar").Value) AndAlso Qry.Fields("dtFimQuar").Value <> "" Then
                     sArqGerado.evtTSVTermino.infoTSVTermino.quarentena.dtFimQuar = If(VB6VariantMethods.IsNull6(Qry.Fields("dtFimQuar").Value), VB6VariantMethods.Empty6, If(Qry.Fields("dtFimQuar").Value = "", VB6VariantMethods.Empty6, CR77Lib.ESO_Valida_Data(Qry.Fields("dtFimQuar").Value)))
                 Else
                     sArqGerado.evtTSVTermino.infoTSVTermino.quarentena = Nothing

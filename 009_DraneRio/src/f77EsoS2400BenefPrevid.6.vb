@@ -150,7 +150,7 @@ Partial Friend Class f77EsoS2400BenefPrevid
 
                 ' A receipt number is sent only for a rectification. Otherwise the field is left
                 ' Empty6.
-                If Not IsNull6(rrArqS2400.Fields("indRetificacao").Value) And rrArqS2400.Fields("indRetificacao").Value = ESO_INDRETIF_RETIFICACAO Then
+                If Not IsNull6(rrArqS2400.Fields("indRetificacao").Value) AndAlso rrArqS2400.Fields("indRetificacao").Value = ESO_INDRETIF_RETIFICACAO Then
                     Evt2400.evtCdBenPrRP.ideEvento.nrRecibo = If(IsNull6(rrArqS2400.Fields("nrRecibo").Value), "", rrArqS2400.Fields("nrRecibo").Value)
                 Else
                     Evt2400.evtCdBenPrRP.ideEvento.nrRecibo = Empty6
@@ -185,7 +185,7 @@ Partial Friend Class f77EsoS2400BenefPrevid
                 ' Brazilian address fields are used. oEndL and oEndB are created once before the
                 ' loop and refilled for every record. Every property is reassigned in its branch,
                 ' so no values carry over from the previous record.
-                If Not IsNull6(rrArqS2400.Fields("paisResidenciaEndExt").Value) And rrArqS2400.Fields("paisResidenciaEndExt").Value <> "" Then
+                If Not IsNull6(rrArqS2400.Fields("paisResidenciaEndExt").Value) AndAlso rrArqS2400.Fields("paisResidenciaEndExt").Value <> "" Then
                     oEndL.paisResid = If(IsNull6(rrArqS2400.Fields("paisResidenciaEndExt").Value), "", rrArqS2400.Fields("paisResidenciaEndExt").Value)
                     oEndL.dscLograd = If(IsNull6(rrArqS2400.Fields("descLogradouroEndExt").Value), "", rrArqS2400.Fields("descLogradouroEndExt").Value)
                     oEndL.nrLograd = If(IsNull6(rrArqS2400.Fields("nrLogradouroEndExt").Value), "", rrArqS2400.Fields("nrLogradouroEndExt").Value)
@@ -214,7 +214,7 @@ Partial Friend Class f77EsoS2400BenefPrevid
                 ' The alteration block is used only when nrBenefAlt is filled. If nrBenefFim is
                 ' also filled, the block below runs later and its Specified flags win.
                 ' iniBeneficioSpecified is never set to True here.
-                If Not IsNull6(rrArqS2400.Fields("nrBenefAlt").Value) And rrArqS2400.Fields("nrBenefAlt").Value <> "" Then
+                If Not IsNull6(rrArqS2400.Fields("nrBenefAlt").Value) AndAlso rrArqS2400.Fields("nrBenefAlt").Value <> "" Then
                     ' altBeneficio 
                     Evt2400.evtCdBenPrRP.infoBeneficio.iniBeneficioSpecified = False
                     Evt2400.evtCdBenPrRP.infoBeneficio.altBeneficioSpecified = True
@@ -227,7 +227,7 @@ Partial Friend Class f77EsoS2400BenefPrevid
 
                     ' Without a quota id, infoPenMorte is set to Nothing, so that group is left
                     ' out.
-                    If Not IsNull6(rrArqS2400.Fields("idQuotaAlt").Value) And rrArqS2400.Fields("idQuotaAlt").Value <> "" Then
+                    If Not IsNull6(rrArqS2400.Fields("idQuotaAlt").Value) AndAlso rrArqS2400.Fields("idQuotaAlt").Value <> "" Then
                         Evt2400.evtCdBenPrRP.infoBeneficio.altBeneficio.infoPenMorte.idQuota = If(IsNull6(rrArqS2400.Fields("idQuotaAlt").Value), "", rrArqS2400.Fields("idQuotaAlt").Value)
                         Evt2400.evtCdBenPrRP.infoBeneficio.altBeneficio.infoPenMorte.cpfInst = If(IsNull6(rrArqS2400.Fields("cpfInstAlt").Value), "", rrArqS2400.Fields("cpfInstAlt").Value)
                     Else
@@ -236,7 +236,7 @@ Partial Friend Class f77EsoS2400BenefPrevid
 
                 End If
 
-                If Not IsNull6(rrArqS2400.Fields("nrBenefFim").Value) And rrArqS2400.Fields("nrBenefFim").Value <> "" Then
+                If Not IsNull6(rrArqS2400.Fields("nrBenefFim").Value) AndAlso rrArqS2400.Fields("nrBenefFim").Value <> "" Then
                     ' fimBeneficio 
                     Evt2400.evtCdBenPrRP.infoBeneficio.iniBeneficioSpecified = False
                     Evt2400.evtCdBenPrRP.infoBeneficio.altBeneficioSpecified = False

@@ -21,16 +21,28 @@ Public Class EventosDesligamentoTests
         f.chkVerifTransfEmpresa.Checked = False
         f.lstDados(2).ListIndex = 0
         f.lstDados(2).Selected(0) = True
-        Dim dbg As String = "L2=" & f.lstDados(2).ListCount & " text=" & f.lstDados(2).Text & vbLf
-        For i As Integer = 0 To f.grCot.Rows - 1
-            f.grCot.Row = i
-            For c As Integer = 0 To 6
-                f.grCot.Col = c
-                dbg &= f.grCot.Text & "|"
-            Next
-            dbg &= vbLf
-        Next
-        File.WriteAllText("/tmp/esodesl/dbg.txt", dbg)
+    End Sub
+
+    ''' <summary>The same period on the S-2399 screen, the directors' kind (07) ticked.</summary>
+    Private Shared Sub PeriodoAbrilTSV(x As Form)
+        Dim f As f77ESOS2399Deslig = CType(x, f77ESOS2399Deslig)
+        f.txeCompetFiltro.Text = "202604"
+        f.txeDataInicial.Text = "01042026"
+        f.txeDataFinal.Text = "30042026"
+        TabelasESocialTests.Clica(f, "CmdSelTodasFolhas")
+        f.lstDados(2).ListIndex = 0
+        f.lstDados(2).Selected(0) = True
+    End Sub
+
+    <Fact>
+    Public Sub S2399_GeraAssinaTerminoTSV()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim oDoc As XmlDocument = TabelasESocialTests.GeraEvento(d, 20, "f77ESOS2399Deslig", "S2399", , "mnueSocEventos",
+                                                                      AddressOf PeriodoAbrilTSV).Single()
+            Assert.Equal("65432198746", TabelasESocialTests.Valor(oDoc, "ideTrabSemVinculo/cpfTrab"))
+            Assert.Equal("721", TabelasESocialTests.Valor(oDoc, "ideTrabSemVinculo/codCateg"))
+            Assert.Equal("2026-04-30", TabelasESocialTests.Valor(oDoc, "infoTSVTermino/dtTerm"))
+        End Using
     End Sub
 
     <Fact>
