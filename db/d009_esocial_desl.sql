@@ -18,7 +18,7 @@ INSERT INTO PESSOA_PESS (pesCodPessoa, pesTipoPessoa, pesNomeExtenso, pesNroFili
                          pesEndRua, pesEndNumero, pesEndComplem, pesEndBairro, pesEndCidade, pesEndEstado, pesEndCEP,
                          pesESEndCodMunicipio, pesESResidExterior)
 SELECT 1051, '01', 'Elias Prates', 1, 151, 'R', 'XV de Novembro', '700', '', 'Centro', 'Curitiba', 'PR', '80020310',
-       '4106902', 'N'
+       '4106902', '0'
 WHERE NOT EXISTS (SELECT 1 FROM PESSOA_PESS WHERE pesCodPessoa = 1051);
 INSERT INTO PESSOA_FISICA (pfiCodPessoa, pfiCPFNumeroDigito, pfiPISNumeroDigito, pfiSexo, pfiDataNascim, pfiEstadoCivil,
                            pfiGrauInstrucao, pfiNacionalidade, pfiRacaCor, pfiNomeMae)
@@ -76,7 +76,7 @@ VALUES ('07', 'Diretor nao empregado', 1, 1, 1, 2, 1, 7) ON CONFLICT DO NOTHING;
 INSERT INTO PESSOA_PESS (pesCodPessoa, pesTipoPessoa, pesNomeExtenso, pesNroFilial, pesMatrExterna, pesESEndTpLogradouro,
                          pesEndRua, pesEndNumero, pesEndComplem, pesEndBairro, pesEndCidade, pesEndEstado, pesEndCEP,
                          pesESEndCodMunicipio, pesESResidExterior)
-SELECT 1052, '07', 'Fabio Nunes', 1, 152, 'AV', 'Batel', '1500', '', 'Batel', 'Curitiba', 'PR', '80420090', '4106902', 'N'
+SELECT 1052, '07', 'Fabio Nunes', 1, 152, 'AV', 'Batel', '1500', '', 'Batel', 'Curitiba', 'PR', '80420090', '4106902', '0'
 WHERE NOT EXISTS (SELECT 1 FROM PESSOA_PESS WHERE pesCodPessoa = 1052);
 INSERT INTO PESSOA_FISICA (pfiCodPessoa, pfiCPFNumeroDigito, pfiPISNumeroDigito, pfiSexo, pfiDataNascim, pfiEstadoCivil,
                            pfiGrauInstrucao, pfiNacionalidade, pfiRacaCor, pfiNomeMae)
@@ -114,3 +114,30 @@ WHERE NOT EXISTS (SELECT 1 FROM SELECAO_RESCISAO WHERE rscCodPessoa = 1052);
 INSERT INTO ESO_CAD_TRABALHADOR (CodEmpresa, NroFilial, cpfTrab, nisTrab, nomeTrab, Evento, Exportado, IndExportacao)
 SELECT '01', 1, '65432198746', '12087654320', 'Fabio Nunes', 'S-2300', 'S', 'S'
 WHERE NOT EXISTS (SELECT 1 FROM ESO_CAD_TRABALHADOR WHERE cpfTrab = '65432198746');
+
+-- 1053 Gilda Moraes, of the beneficiaries' kind (09) of branch 1, whose retirement (benefit type 01,
+-- number 1234567890, since 01/01/2025) was changed to 2500.00 on 10/04/2026 (S-2400).
+INSERT INTO TIPO_PESSOA (tppCodTipoPessoa, tppDenominacao, tppTipoFisJur, tppPesFisCadastro, tppESParticipaESocial,
+                         tppESTipoVinculo, tppESTpRegimePrev, tppESTipoCategoria)
+VALUES ('09', 'Beneficiario', 1, 1, 1, 9, 2, 10) ON CONFLICT DO NOTHING;
+INSERT INTO PESSOA_PESS (pesCodPessoa, pesTipoPessoa, pesNomeExtenso, pesNroFilial, pesMatrExterna, pesESEndTpLogradouro,
+                         pesEndRua, pesEndNumero, pesEndComplem, pesEndBairro, pesEndCidade, pesEndEstado, pesEndCEP,
+                         pesESEndCodMunicipio, pesESResidExterior)
+SELECT 1053, '09', 'Gilda Moraes', 1, 153, 'R', 'Carlos de Carvalho', '88', '', 'Centro', 'Curitiba', 'PR', '80410180',
+       '4106902', '0'
+WHERE NOT EXISTS (SELECT 1 FROM PESSOA_PESS WHERE pesCodPessoa = 1053);
+INSERT INTO PESSOA_FISICA (pfiCodPessoa, pfiCPFNumeroDigito, pfiSexo, pfiDataNascim, pfiEstadoCivil, pfiGrauInstrucao,
+                           pfiNacionalidade, pfiRacaCor, pfiNomeMae, pfiEstadoNascim, pfiESNascCodMunicipio,
+                           pfiESNascCodPaisNascto)
+SELECT 1053, '74185296355', 1, DATE '1960-01-20', '4', '07', '10', '1', 'Olga Moraes', 'PR', '4106902', '105'
+WHERE NOT EXISTS (SELECT 1 FROM PESSOA_FISICA WHERE pfiCodPessoa = 1053);
+INSERT INTO PESSOA_FIS_FUNC (pffCodPessoa, pffNroRegistro, pffESMatrESocial, pffESMatrESocialTx)
+SELECT 1053, 153, 153, '153' WHERE NOT EXISTS (SELECT 1 FROM PESSOA_FIS_FUNC WHERE pffCodPessoa = 1053);
+INSERT INTO PESSOA_FUNC (pfuCodPessoa, pfuCodLotacao, pfuDtInicioContrato, pfuTipoContrato)
+VALUES (1053, 'ADM', DATE '2026-04-01', '1') ON CONFLICT DO NOTHING;
+INSERT INTO MATRICULA_EXTERNA (mteCodPessoa, mteCodEmpresa, mteNroFilial, mteNroFilialChave, mteNroMatrExterno,
+                               mteNomeExtenso, mteUltSituacao, mteCandidato, mteCodAgrupMatr)
+VALUES (1053, '01', 1, 1, 153, 'Gilda Moraes', '1', 0, '01') ON CONFLICT DO NOTHING;
+INSERT INTO CAD_BENEF_PREVIDENCIA (cbpCodPessoa, cbpNroSeqlBenef, cbpTipoBenef, cbpNroBenef, cbpDataInicio,
+                                   cbpDataAlteracao, cbpVlrBenef, cbpPenMorteIdQuota, cbpPenMorteCpfInst, cbpMotivoFim)
+VALUES (1053, 1, '01', '1234567890', DATE '2025-01-01', DATE '2026-04-10', 2500.00, '', '', '') ON CONFLICT DO NOTHING;

@@ -46,6 +46,23 @@ Public Class EventosDesligamentoTests
     End Sub
 
     <Fact>
+    Public Sub S2400_GeraAssinaBeneficio()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            ' the beneficiaries' kind (09) ticked, competence 04/2026 (Gilda's retirement changed in it)
+            Dim oDoc As XmlDocument = TabelasESocialTests.GeraEvento(d, 4, "f77EsoS2400BenefPrevid", "S2400", , "mnueSocialTipoEventos",
+                Sub(x As Form)
+                    Dim f As f77EsoS2400BenefPrevid = CType(x, f77EsoS2400BenefPrevid)
+                    f.txeCompetFiltro.Text = "202604"
+                    f.lstDados(2).ListIndex = 2
+                    f.lstDados(2).Selected(2) = True
+                End Sub).Single()
+            Assert.Equal("74185296355", TabelasESocialTests.Valor(oDoc, "cpfBenef"))
+            Assert.Equal("1234567890", TabelasESocialTests.Valor(oDoc, "altBeneficio/nrBenefic"))
+            Assert.Equal("2500", TabelasESocialTests.Valor(oDoc, "altBeneficio/vrBenef"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub S2299_GeraAssinaDesligamento()
         Using d As New Sessao("SUPERVISOR", "super123")
             Dim oDoc As XmlDocument = TabelasESocialTests.GeraEvento(d, 18, "f77ESOS2299Deslig", "S2299", , "mnueSocEventos",
