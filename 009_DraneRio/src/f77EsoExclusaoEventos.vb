@@ -88,9 +88,9 @@ Friend Class f77EsoExclusaoEventos
             Else
                 iAno = VB.Left(txeCompet.ClipText, 4)
                 iMes = VB.Right(txeCompet.ClipText, 2)
-                sdInicio = Format("01/" & Format(iMes, "0#") & "/" & iAno, "dd/mm/yyyy")
+                sdInicio = VBLibrary.VB6Methods.Format6("01/" & Format(iMes, "0#") & "/" & iAno, "dd/mm/yyyy")
                 iDiaUltimo = oLib.CR_fUltimoDiaMes(iMes, iAno)
-                sdFim = Format(iDiaUltimo & "/" & Format(iMes, "0#") & "/" & iAno, "dd/mm/yyyy")
+                sdFim = VBLibrary.VB6Methods.Format6(iDiaUltimo & "/" & Format(iMes, "0#") & "/" & iAno, "dd/mm/yyyy")
 
                 Call sMontaGrid()
                 lstLista.Clear()
@@ -288,8 +288,8 @@ TrataErro:
         iTempoMili = Timer
         Do
         Loop Until Timer > iTempoMili + 1
-        DataChave = Format(Today, "dd/mm/yyyy")
-        HoraChave = Format(TimeOfDay, "hh:mm:ss")
+        DataChave = VBLibrary.VB6Methods.Format6(Today, "dd/mm/yyyy")
+        HoraChave = VBLibrary.VB6Methods.Format6(TimeOfDay, "hh:mm:ss")
         With oEmp
             .CR_CodEmpresa = HSIS.CodEmpresa
             .CR_TotalSet = False

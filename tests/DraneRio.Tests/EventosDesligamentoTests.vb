@@ -5,56 +5,112 @@ Imports Xunit
 
 ''' <summary>
 ''' The dismissal events (Eventos eSocial › Eventos Trabalhistas S-2299, S-2399), the benefits
-''' S-2400 and the exclusions S-3000: each form's update writes staging rows from the seed, its
-''' export writes the signed XML, and IMPRIME asks for its report.
+''' S-2400 and the exclusions S-3000: each form's update writes staging rows from the seed
+''' (db/d009_esocial_desl.sql), its export writes the signed XML; S-2299 also prints its report and
+''' asks for the exclusion of the event sent.
 ''' </summary>
 <Collection("DraneRio")>
 Public Class EventosDesligamentoTests
 
-    ''' <summary>The period of Elias's dismissal (04/2026) typed in, its sheets marked, the employees' kind ticked; no transfer.</summary>
-    Private Shared Sub PeriodoAbril(x As Form)
-        Dim f As f77ESOS2299Deslig = CType(x, f77ESOS2299Deslig)
+    Private Shared Function Valor(pSql As String) As Object
+        Return CR77LibLogin.HSIS.BDConexao.Execute(pSql).Fields(0).Value
+    End Function
+
+    ''' <summary>Amount of pay code pRubrica among the event's detVerbas.</summary>
+    Private Shared Function Verba(pDoc As XmlDocument, pRubrica As String) As String
+        Return pDoc.SelectSingleNode("//*[local-name()='detVerbas'][*[local-name()='codRubr']='" & pRubrica & "']/*[local-name()='vrRubr']")?.InnerText
+    End Function
+
+    ''' <summary>Types the period of April 2026 on a dismissal screen and ticks person kind pItem (transfers off).</summary>
+    Private Shared Sub Periodo(f As Object, pItem As Short)
         f.txeCompetFiltro.Text = "202604"
         f.txeDataInicial.Text = "01042026"
         f.txeDataFinal.Text = "30042026"
-        TabelasESocialTests.Clica(f, "CmdSelTodasFolhas")
-        f.chkVerifTransfEmpresa.Checked = False
-        f.lstDados(2).ListIndex = 0
-        f.lstDados(2).Selected(0) = True
+        f.lstDados(2).ListIndex = pItem
+        f.lstDados(2).Selected(pItem) = True
     End Sub
 
-    ''' <summary>The same period on the S-2399 screen, the directors' kind (07) ticked.</summary>
-    Private Shared Sub PeriodoAbrilTSV(x As Form)
-        Dim f As f77ESOS2399Deslig = CType(x, f77ESOS2399Deslig)
-        f.txeCompetFiltro.Text = "202604"
-        f.txeDataInicial.Text = "01042026"
-        f.txeDataFinal.Text = "30042026"
-        TabelasESocialTests.Clica(f, "CmdSelTodasFolhas")
-        f.lstDados(2).ListIndex = 0
-        f.lstDados(2).Selected(0) = True
+    <Fact>
+    Public Sub S2299_GeraAssinaImprimeEPedeExclusao()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            ' Elias dismissed on 30/04/2026, paid in sheet 03.02; no sheet marked is refused first
+            Dim oDoc As XmlDocument = TabelasESocialTests.GeraEvento(d, 18, "f77ESOS2299Deslig", "S2299", , "mnueSocEventos",
+                Sub(x As Form)
+                    Dim f As f77ESOS2299Deslig = CType(x, f77ESOS2299Deslig)
+                    Periodo(f, 0)
+                    f.chkVerifTransfEmpresa.Checked = False
+                    TabelasESocialTests.Clica(f, "cmdAtualizacao")
+                    Assert.Contains("Nenhum item selecionado.", d.Mensagens)
+                    TabelasESocialTests.Clica(f, "CmdSelTodasFolhas")
+                End Sub).Single()
+            Assert.Equal("32165498791", TabelasESocialTests.Valor(oDoc, "ideVinculo/cpfTrab"))
+            Assert.Equal("151", TabelasESocialTests.Valor(oDoc, "ideVinculo/matricula"))
+            Assert.Equal("02", TabelasESocialTests.Valor(oDoc, "infoDeslig/mtvDeslig"))
+            Assert.Equal("2026-04-30", TabelasESocialTests.Valor(oDoc, "infoDeslig/dtDeslig"))
+            Assert.Equal("3000", Verba(oDoc, "101"))
+
+            ' the government's receipt, as the communication panel records it; the report of the events with receipt
+            CR77LibLogin.HSIS.BDConexao.Execute("UPDATE ESO_S2299_REMUN SET nrReciboRetorno = '1.2.0000000000000000321' WHERE cpfTrab = '32165498791'")
+            Dim f2299 As f77ESOS2299Deslig = Application.OpenForms.OfType(Of f77ESOS2299Deslig)().Single()
+            f2299.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crIMPRIME)
+            Dim fImp As f77ESOS2299Impressao = Application.OpenForms.OfType(Of f77ESOS2299Impressao)().Single()
+            fImp.txeCompet.Text = "202604"
+            fImp.optOpc(0).Value = True
+            fImp.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crIMPRIME)
+            Dim sRel As String = File.ReadAllText(Path.Combine(Path.GetTempPath(), "rr2299.txt"))
+            Assert.Contains("{ESO_S2299_REMUN.Competencia} = 202604 AND {ESO_S2299_REMUN.UltEvtCompet} = 2", sRel)
+            Assert.Equal(2, CInt(Valor("SELECT UltEvtCompet FROM ESO_S2299_REMUN WHERE cpfTrab = '32165498791'")))
+
+            ' the exclusion (S-3000) of the event sent: none marked is refused, then all sent are marked
+            TabelasESocialTests.Clica(f2299, "CmdBusca")
+            TabelasESocialTests.Clica(f2299, "cmdExcluiEvento")
+            TabelasESocialTests.Clica(f2299, "cmdGeraExclEvento")
+            Assert.Contains("Não há nenhum evento selecionado para a exclusão!", d.Mensagens)
+            TabelasESocialTests.Clica(f2299, "cmdSelecionaTodos")
+            TabelasESocialTests.Clica(f2299, "cmdGeraExclEvento")
+            Assert.Contains(d.Mensagens, Function(m) m.StartsWith("Foi gerado o evento de exclusão"))
+            Assert.Equal("S-2299|1.2.0000000000000000321|32165498791",
+                         Valor("SELECT Evento || '|' || nrReciboEvento || '|' || cpfTrab FROM ESO_EXCLUSAO_EVENTOS"))
+            Assert.Equal("E", Valor("SELECT Exportado FROM ESO_S2299_REMUN WHERE cpfTrab = '32165498791'"))
+        End Using
     End Sub
 
     <Fact>
     Public Sub S2399_GeraAssinaTerminoTSV()
         Using d As New Sessao("SUPERVISOR", "super123")
+            ' Fabio's term as director ended on 30/04/2026; a final date before the initial one is refused first
             Dim oDoc As XmlDocument = TabelasESocialTests.GeraEvento(d, 20, "f77ESOS2399Deslig", "S2399", , "mnueSocEventos",
-                                                                      AddressOf PeriodoAbrilTSV).Single()
+                Sub(x As Form)
+                    Dim f As f77ESOS2399Deslig = CType(x, f77ESOS2399Deslig)
+                    Periodo(f, 0)
+                    f.txeDataInicial.Text = "30042026"
+                    f.txeDataFinal.Text = "01042026"
+                    TabelasESocialTests.Clica(f, "cmdAtualizacao")
+                    Assert.Contains("A data final é anterior à data inicial.", d.Mensagens)
+                    f.txeDataInicial.Text = "01042026"
+                    f.txeDataFinal.Text = "30042026"
+                    TabelasESocialTests.Clica(f, "CmdSelTodasFolhas")
+                End Sub).Single()
             Assert.Equal("65432198746", TabelasESocialTests.Valor(oDoc, "ideTrabSemVinculo/cpfTrab"))
             Assert.Equal("721", TabelasESocialTests.Valor(oDoc, "ideTrabSemVinculo/codCateg"))
             Assert.Equal("2026-04-30", TabelasESocialTests.Valor(oDoc, "infoTSVTermino/dtTerm"))
+            Assert.Equal("9000", Verba(oDoc, "101"))
         End Using
     End Sub
 
     <Fact>
-    Public Sub S2400_GeraAssinaBeneficio()
+    Public Sub S2400_GeraAssinaAlteracaoDeBeneficio()
         Using d As New Sessao("SUPERVISOR", "super123")
-            ' the beneficiaries' kind (09) ticked, competence 04/2026 (Gilda's retirement changed in it)
+            ' Gilda's retirement changed in 04/2026; a competence without any change is refused first
             Dim oDoc As XmlDocument = TabelasESocialTests.GeraEvento(d, 4, "f77EsoS2400BenefPrevid", "S2400", , "mnueSocialTipoEventos",
                 Sub(x As Form)
                     Dim f As f77EsoS2400BenefPrevid = CType(x, f77EsoS2400BenefPrevid)
-                    f.txeCompetFiltro.Text = "202604"
                     f.lstDados(2).ListIndex = 2
                     f.lstDados(2).Selected(2) = True
+                    f.txeCompetFiltro.Text = "202605"
+                    TabelasESocialTests.Clica(f, "cmdAtualizacao")
+                    Assert.Contains("Não houve movimentação cadastral de benefícios previdenciários para esta competência!", d.Mensagens)
+                    f.txeCompetFiltro.Text = "202604"
                 End Sub).Single()
             Assert.Equal("74185296355", TabelasESocialTests.Valor(oDoc, "cpfBenef"))
             Assert.Equal("1234567890", TabelasESocialTests.Valor(oDoc, "altBeneficio/nrBenefic"))
@@ -63,14 +119,21 @@ Public Class EventosDesligamentoTests
     End Sub
 
     <Fact>
-    Public Sub S2299_GeraAssinaDesligamento()
+    Public Sub S3000_GeraAssinaExclusao()
         Using d As New Sessao("SUPERVISOR", "super123")
-            Dim oDoc As XmlDocument = TabelasESocialTests.GeraEvento(d, 18, "f77ESOS2299Deslig", "S2299", , "mnueSocEventos",
-                                                                      AddressOf PeriodoAbril).Single()
-            Assert.Equal("32165498791", TabelasESocialTests.Valor(oDoc, "ideVinculo/cpfTrab"))
-            Assert.Equal("151", TabelasESocialTests.Valor(oDoc, "ideVinculo/matricula"))
-            Assert.Equal("02", TabelasESocialTests.Valor(oDoc, "infoDeslig/mtvDeslig"))
-            Assert.Equal("2026-04-30", TabelasESocialTests.Valor(oDoc, "infoDeslig/dtDeslig"))
+            ' the exclusion of an S-2299 sent: without its receipt number it is refused first
+            Dim oDoc As XmlDocument = TabelasESocialTests.GeraEvento(d, 9, "f77EsoExclusaoEventos", "S3000", , "mnueSocialTipoEventos",
+                Sub(x As Form)
+                    Dim f As f77EsoExclusaoEventos = CType(x, f77EsoExclusaoEventos)
+                    f.cbTpEvento.ListIndex = f.cbTpEvento.FindString("S-2299")
+                    f.txeCpfTrab.Text = "32165498791"
+                    TabelasESocialTests.Clica(f, "cmdAtualizacao")
+                    Assert.Contains("Informe o número do recibo!", d.Mensagens)
+                    f.txNrReciboEvento.Text = "1.2.0000000000000000321"
+                End Sub).Single()
+            Assert.Equal("S-2299", TabelasESocialTests.Valor(oDoc, "infoExclusao/tpEvento"))
+            Assert.Equal("1.2.0000000000000000321", TabelasESocialTests.Valor(oDoc, "infoExclusao/nrRecEvt"))
+            Assert.Equal("32165498791", TabelasESocialTests.Valor(oDoc, "ideTrabalhador/cpfTrab"))
         End Using
     End Sub
 

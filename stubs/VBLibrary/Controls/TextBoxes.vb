@@ -274,6 +274,18 @@ Namespace VBLibrary
 
         Public Property ClipMode() As Integer
 
+        ' VB6 raises Change on every assignment of Text, also of the text it holds (code reloads lists so).
+        Public Overrides Property Text() As String
+            Get
+                Return MyBase.Text
+            End Get
+            Set(ByVal value As String)
+                Dim antes As String = MyBase.Text
+                MyBase.Text = value
+                If MyBase.Text = antes AndAlso VB6ControlSupport.RaisesEvents(Me) Then RaiseEvent Change(Me, EventArgs.Empty)
+            End Set
+        End Property
+
         ' With AutoTab the focus goes on to the next control once the mask is full.
         Public Property AutoTab() As Boolean
 
