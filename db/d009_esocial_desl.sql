@@ -1,6 +1,6 @@
 -- 009_DraneRio, seed of the dismissal events (S-2299, S-2399), benefits (S-2400) and exclusions (S-3000)
 -- of company 01. Loaded after d009_esocial.sql (its tables and its payroll rows) and before seed.sql.
--- Person codes of its own (1051, 1052), so that no other part's file meets them.
+-- Person codes of its own (1051-1053), so that no other part's file meets them.
 -- 1051 Elias Prates, employee of branch 1 (lotação PRD) since 12/01/2022, dismissed without cause on
 -- 30/04/2026 (eSocial reason 02, indemnified notice), paid in the dismissal sheet 03.02 of 2026/04.
 -- The sheets the S-2299 screen lists are the dismissal kind (stored 2, as 03.01): sheet 03.02 is one; the

@@ -6,8 +6,8 @@ Imports Xunit
 ''' <summary>
 ''' The dismissal events (Eventos eSocial › Eventos Trabalhistas S-2299, S-2399), the benefits
 ''' S-2400 and the exclusions S-3000: each form's update writes staging rows from the seed
-''' (db/d009_esocial_desl.sql), its export writes the signed XML; S-2299 also prints its report and
-''' asks for the exclusion of the event sent.
+''' (db/d009_esocial_desl.sql), its export writes the signed XML; the dismissals print their reports,
+''' and S-2299 shows its details and asks for the exclusion of the event sent.
 ''' </summary>
 <Collection("DraneRio")>
 Public Class EventosDesligamentoTests
@@ -19,6 +19,12 @@ Public Class EventosDesligamentoTests
     ''' <summary>Amount of pay code pRubrica among the event's detVerbas.</summary>
     Private Shared Function Verba(pDoc As XmlDocument, pRubrica As String) As String
         Return pDoc.SelectSingleNode("//*[local-name()='detVerbas'][*[local-name()='codRubr']='" & pRubrica & "']/*[local-name()='vrRubr']")?.InnerText
+    End Function
+
+    ''' <summary>All cells of the grids of a screen, one line per row.</summary>
+    Private Shared Function Grades(f As Form) As String
+        Return String.Join(vbLf, f.Controls.Find("grCot", True).OfType(Of VBLibrary.VB6MSFlexGrid)().SelectMany(
+            Function(g) Enumerable.Range(0, g.Rows).Select(Function(r) String.Join("|", Enumerable.Range(0, g.Cols).Select(Function(c) g.TextMatrix(r, c))))))
     End Function
 
     ''' <summary>Types the period of April 2026 on a dismissal screen and ticks person kind pItem (transfers off).</summary>
@@ -42,8 +48,7 @@ Public Class EventosDesligamentoTests
                     TabelasESocialTests.Clica(f, "cmdAtualizacao")
                     Assert.Contains("Nenhum item selecionado.", d.Mensagens)
                     TabelasESocialTests.Clica(f, "CmdSelTodasFolhas")
-                End Sub).Single()
-            Assert.Equal("32165498791", TabelasESocialTests.Valor(oDoc, "ideVinculo/cpfTrab"))
+                End Sub).Single(Function(x) TabelasESocialTests.Valor(x, "ideVinculo/cpfTrab") = "32165498791")
             Assert.Equal("151", TabelasESocialTests.Valor(oDoc, "ideVinculo/matricula"))
             Assert.Equal("02", TabelasESocialTests.Valor(oDoc, "infoDeslig/mtvDeslig"))
             Assert.Equal("2026-04-30", TabelasESocialTests.Valor(oDoc, "infoDeslig/dtDeslig"))
@@ -61,8 +66,25 @@ Public Class EventosDesligamentoTests
             Assert.Contains("{ESO_S2299_REMUN.Competencia} = 202604 AND {ESO_S2299_REMUN.UltEvtCompet} = 2", sRel)
             Assert.Equal(2, CInt(Valor("SELECT UltEvtCompet FROM ESO_S2299_REMUN WHERE cpfTrab = '32165498791'")))
 
-            ' the exclusion (S-3000) of the event sent: none marked is refused, then all sent are marked
+            ' the detail screens of the event: its receipts (net pay) and, from them, the pay items
             TabelasESocialTests.Clica(f2299, "CmdBusca")
+            f2299.GridHeader.Row = Enumerable.Range(1, f2299.GridHeader.Rows - 1).First(Function(r) f2299.GridHeader.TextMatrix(r, 7) = "32165498791")
+            Dim sTelas As New Dictionary(Of String, String)
+            d.Dialogo = Sub(x As Form)
+                            If sTelas.ContainsKey(x.GetType().Name) Then Return
+                            sTelas(x.GetType().Name) = ""
+                            ' (read once the screen has shown its rows; the items open from the receipts' screen)
+                            x.BeginInvoke(New Action(Sub()
+                                                         sTelas(x.GetType().Name) = Grades(x)
+                                                         If TypeOf x Is f77ESOS2299RemRec Then TabelasESocialTests.Clica(x, "cmdItensRemun")
+                                                         x.Close()
+                                                     End Sub))
+                        End Sub
+            TabelasESocialTests.Clica(f2299, "cmdRemPerApur")
+            Assert.Contains("0302_2026/04_01/04/2026_0_01|2.730,00|", sTelas("f77ESOS2299RemRec"))
+            Assert.Contains("PRD|101||30,00|0,00|3.000,00", sTelas("f77ESOS2299RemRecItens"))
+
+            ' the exclusion (S-3000) of the event sent: none marked is refused, then all sent are marked
             TabelasESocialTests.Clica(f2299, "cmdExcluiEvento")
             TabelasESocialTests.Clica(f2299, "cmdGeraExclEvento")
             Assert.Contains("Não há nenhum evento selecionado para a exclusão!", d.Mensagens)
@@ -70,7 +92,7 @@ Public Class EventosDesligamentoTests
             TabelasESocialTests.Clica(f2299, "cmdGeraExclEvento")
             Assert.Contains(d.Mensagens, Function(m) m.StartsWith("Foi gerado o evento de exclusão"))
             Assert.Equal("S-2299|1.2.0000000000000000321|32165498791",
-                         Valor("SELECT Evento || '|' || nrReciboEvento || '|' || cpfTrab FROM ESO_EXCLUSAO_EVENTOS"))
+                         Valor("SELECT Evento || '|' || nrReciboEvento || '|' || cpfTrab FROM ESO_EXCLUSAO_EVENTOS WHERE cpfTrab = '32165498791'"))
             Assert.Equal("E", Valor("SELECT Exportado FROM ESO_S2299_REMUN WHERE cpfTrab = '32165498791'"))
         End Using
     End Sub
@@ -95,6 +117,15 @@ Public Class EventosDesligamentoTests
             Assert.Equal("721", TabelasESocialTests.Valor(oDoc, "ideTrabSemVinculo/codCateg"))
             Assert.Equal("2026-04-30", TabelasESocialTests.Valor(oDoc, "infoTSVTermino/dtTerm"))
             Assert.Equal("9000", Verba(oDoc, "101"))
+            ' the report of the events sent without receipt
+            Dim f2399 As f77ESOS2399Deslig = Application.OpenForms.OfType(Of f77ESOS2399Deslig)().Single()
+            f2399.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crIMPRIME)
+            Dim fImp As f77ESOS2399Impressao = Application.OpenForms.OfType(Of f77ESOS2399Impressao)().Single()
+            fImp.txeCompet.Text = "202604"
+            fImp.optOpc(1).Value = True
+            fImp.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crIMPRIME)
+            Assert.Contains("{ESO_S2399_REMUN.Competencia} = 202604 AND {ESO_S2399_REMUN.UltEvtCompet} = 1",
+                            File.ReadAllText(Path.Combine(Path.GetTempPath(), "rr2399.txt")))
         End Using
     End Sub
 

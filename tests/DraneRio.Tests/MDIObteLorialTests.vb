@@ -23,9 +23,9 @@ Public Class MDIObteLorialTests
             Dim mdi As MDIObteLorial = d.Mdi()
             Assert.Equal({"01 - Empresa Modelo Ltda", "09 - Comercial Segunda S.A."}, mdi.cbEmpresa.Items.Cast(Of Object).Select(Function(x) x.ToString()))
             Assert.Equal("01", CR77LibLogin.HSIS.CodEmpresa)
-            ' global parameter 1 = 4: the eSocial menu is on; type-1 registrations without any generated: the warning
+            ' global parameter 1 = 4: the eSocial menu is on; type-1 registrations generated (the workers' pffESMatrESocial): no warning
             Assert.True(mdi.mnueSocial.Enabled)
-            Assert.Equal({"ATENÇÃO - Execute a rotina de geração de matrículas do eSocial! Após, reinicie o módulo!"}, d.Mensagens)
+            Assert.Empty(d.Mensagens)
             Assert.True(mdi.mnuCadastros.Enabled)
             Assert.True(mdi.mnuArqOpc(2).Enabled)
             Assert.True(mdi.Toolbar.Buttons("EMPRESA").Enabled)
