@@ -176,7 +176,7 @@ Partial Friend Class f77ESOS2299Deslig
             For iAux = 0 To lstDados(2).ListCount - 1 Step 1
                 iNroElem = iNroElem + 1
                 ReDim Preserve VtTipoPessoa(iNroElem)
-                VtTipoPessoa(iNroElem) = Trim(Strings.Left(lstDados(2).List(iAux), InStr(lstDados(2).Text, "-") - 1))
+                VtTipoPessoa(iNroElem) = Trim(Strings.Left(lstDados(2).List(iAux), InStr(lstDados(2).List(iAux), "-") - 1))
             Next
         End If
 

@@ -120,7 +120,7 @@ Partial Class f77EsoS2400BenefPrevid
             For iFim = 0 To lstDados(2).ListCount - 1
                 iRepet = iRepet + 1
                 ReDim Preserve sTpPess(iRepet)
-                sTpPess(iRepet) = Trim(Strings.Left(lstDados(2).List(iFim), InStr(lstDados(2).Text, "-") - 1))
+                sTpPess(iRepet) = Trim(Strings.Left(lstDados(2).List(iFim), InStr(lstDados(2).List(iFim), "-") - 1))
             Next
         End If
 

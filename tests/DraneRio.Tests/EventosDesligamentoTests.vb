@@ -27,13 +27,11 @@ Public Class EventosDesligamentoTests
             Function(g) Enumerable.Range(0, g.Rows).Select(Function(r) String.Join("|", Enumerable.Range(0, g.Cols).Select(Function(c) g.TextMatrix(r, c))))))
     End Function
 
-    ''' <summary>Types the period of April 2026 on a dismissal screen and ticks person kind pItem (transfers off).</summary>
-    Private Shared Sub Periodo(f As Object, pItem As Short)
+    ''' <summary>Types the period of April 2026 on a dismissal screen (no filter ticked: every kind of person).</summary>
+    Private Shared Sub Periodo(f As Object)
         f.txeCompetFiltro.Text = "202604"
         f.txeDataInicial.Text = "01042026"
         f.txeDataFinal.Text = "30042026"
-        f.lstDados(2).ListIndex = pItem
-        f.lstDados(2).Selected(pItem) = True
     End Sub
 
     <Fact>
@@ -43,7 +41,7 @@ Public Class EventosDesligamentoTests
             Dim oDoc As XmlDocument = TabelasESocialTests.GeraEvento(d, 18, "f77ESOS2299Deslig", "S2299", , "mnueSocEventos",
                 Sub(x As Form)
                     Dim f As f77ESOS2299Deslig = CType(x, f77ESOS2299Deslig)
-                    Periodo(f, 0)
+                    Periodo(f)
                     f.chkVerifTransfEmpresa.Checked = False
                     TabelasESocialTests.Clica(f, "cmdAtualizacao")
                     Assert.Contains("Nenhum item selecionado.", d.Mensagens)
@@ -104,7 +102,7 @@ Public Class EventosDesligamentoTests
             Dim oDoc As XmlDocument = TabelasESocialTests.GeraEvento(d, 20, "f77ESOS2399Deslig", "S2399", , "mnueSocEventos",
                 Sub(x As Form)
                     Dim f As f77ESOS2399Deslig = CType(x, f77ESOS2399Deslig)
-                    Periodo(f, 0)
+                    Periodo(f)
                     f.txeDataInicial.Text = "30042026"
                     f.txeDataFinal.Text = "01042026"
                     TabelasESocialTests.Clica(f, "cmdAtualizacao")
@@ -132,12 +130,10 @@ Public Class EventosDesligamentoTests
     <Fact>
     Public Sub S2400_GeraAssinaAlteracaoDeBeneficio()
         Using d As New Sessao("SUPERVISOR", "super123")
-            ' Gilda's retirement changed in 04/2026; a competence without any change is refused first
+            ' Gilda's retirement changed in 04/2026 (no filter ticked); a competence without any change is refused first
             Dim oDoc As XmlDocument = TabelasESocialTests.GeraEvento(d, 4, "f77EsoS2400BenefPrevid", "S2400", , "mnueSocialTipoEventos",
                 Sub(x As Form)
                     Dim f As f77EsoS2400BenefPrevid = CType(x, f77EsoS2400BenefPrevid)
-                    f.lstDados(2).ListIndex = 2
-                    f.lstDados(2).Selected(2) = True
                     f.txeCompetFiltro.Text = "202605"
                     TabelasESocialTests.Clica(f, "cmdAtualizacao")
                     Assert.Contains("Não houve movimentação cadastral de benefícios previdenciários para esta competência!", d.Mensagens)
