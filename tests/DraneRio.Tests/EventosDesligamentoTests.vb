@@ -37,12 +37,14 @@ Public Class EventosDesligamentoTests
     <Fact>
     Public Sub S2299_GeraAssinaImprimeEPedeExclusao()
         Using d As New Sessao("SUPERVISOR", "super123")
-            ' Elias dismissed on 30/04/2026, paid in sheet 03.02; no sheet marked is refused first
+            ' Elias dismissed on 30/04/2026, paid in sheet 03.02; with its sheets unmarked again it is refused first
             Dim oDoc As XmlDocument = TabelasESocialTests.GeraEvento(d, 18, "f77ESOS2299Deslig", "S2299", , "mnueSocEventos",
                 Sub(x As Form)
                     Dim f As f77ESOS2299Deslig = CType(x, f77ESOS2299Deslig)
                     Periodo(f)
                     f.chkVerifTransfEmpresa.Checked = False
+                    TabelasESocialTests.Clica(f, "CmdSelTodasFolhas")
+                    TabelasESocialTests.Clica(f, "CmdDesTodasFolhas")
                     TabelasESocialTests.Clica(f, "cmdAtualizacao")
                     Assert.Contains("Nenhum item selecionado.", d.Mensagens)
                     TabelasESocialTests.Clica(f, "CmdSelTodasFolhas")
@@ -81,9 +83,15 @@ Public Class EventosDesligamentoTests
             TabelasESocialTests.Clica(f2299, "cmdRemPerApur")
             Assert.Contains("0302_2026/04_01/04/2026_0_01|2.730,00|", sTelas("f77ESOS2299RemRec"))
             Assert.Contains("PRD|101||30,00|0,00|3.000,00", sTelas("f77ESOS2299RemRecItens"))
+            ' the totalizer's return (S-5001) of the events listed with receipt
+            TabelasESocialTests.Clica(f2299, "cmd5001")
+            Assert.Equal("1.2.0000000000000000321", Valor("SELECT nrRecibo FROM ESO_TEMP_RETORNO_5000 WHERE Evento = 'S-2299'"))
+            Assert.Contains("{ESO_TEMP_RETORNO_5000.EventoRetorno} = 'S-5001'", File.ReadAllText(Path.Combine(Path.GetTempPath(), "eso_5001.txt")))
 
-            ' the exclusion (S-3000) of the event sent: none marked is refused, then all sent are marked
+            ' the exclusion (S-3000) of the event sent: marked and unmarked again it is refused, then all sent are marked
             TabelasESocialTests.Clica(f2299, "cmdExcluiEvento")
+            TabelasESocialTests.Clica(f2299, "cmdSelecionaTodos")
+            TabelasESocialTests.Clica(f2299, "cmdDesmarcaTodos")
             TabelasESocialTests.Clica(f2299, "cmdGeraExclEvento")
             Assert.Contains("Não há nenhum evento selecionado para a exclusão!", d.Mensagens)
             TabelasESocialTests.Clica(f2299, "cmdSelecionaTodos")
