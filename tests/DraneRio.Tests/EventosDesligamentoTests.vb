@@ -66,7 +66,7 @@ Public Class EventosDesligamentoTests
             Assert.Contains("{ESO_S2299_REMUN.Competencia} = 202604 AND {ESO_S2299_REMUN.UltEvtCompet} = 2", sRel)
             Assert.Equal(2, CInt(Valor("SELECT UltEvtCompet FROM ESO_S2299_REMUN WHERE cpfTrab = '32165498791'")))
 
-            ' the detail screens of the event: its receipts (net pay) and, from them, the pay items
+            ' the detail screens of the event: its receipts (net pay) and, from them, the pay items and health plans
             TabelasESocialTests.Clica(f2299, "CmdBusca")
             f2299.GridHeader.Row = Enumerable.Range(1, f2299.GridHeader.Rows - 1).First(Function(r) f2299.GridHeader.TextMatrix(r, 7) = "32165498791")
             Dim sTelas As New Dictionary(Of String, String)
@@ -76,11 +76,19 @@ Public Class EventosDesligamentoTests
                             ' (read once the screen has shown its rows; the items open from the receipts' screen)
                             x.BeginInvoke(New Action(Sub()
                                                          sTelas(x.GetType().Name) = Grades(x)
-                                                         If TypeOf x Is f77ESOS2299RemRec Then TabelasESocialTests.Clica(x, "cmdItensRemun")
+                                                         If TypeOf x Is f77ESOS2299RemRec Then
+                                                             TabelasESocialTests.Clica(x, "cmdItensRemun")
+                                                             TabelasESocialTests.Clica(x, "cmdPlanoSaude")
+                                                         End If
                                                          x.Close()
                                                      End Sub))
                         End Sub
-            TabelasESocialTests.Clica(f2299, "cmdRemPerApur")
+            For Each sBotao As String In {"cmdRemPerApur", "cmdRemPerAnt", "cmdOutrosVinc", "cmdProcJud"}
+                TabelasESocialTests.Clica(f2299, sBotao)
+            Next
+            ' (no earlier periods, other employments, processes nor health plans in the seed: their screens open empty)
+            Assert.Equal(6, sTelas.Count)
+            Assert.DoesNotContain(d.Mensagens, Function(m) m.StartsWith("Erro "))
             Assert.Contains("0302_2026/04_01/04/2026_0_01|2.730,00|", sTelas("f77ESOS2299RemRec"))
             Assert.Contains("PRD|101||30,00|0,00|3.000,00", sTelas("f77ESOS2299RemRecItens"))
             ' the totalizer's return (S-5001) of the events listed with receipt
