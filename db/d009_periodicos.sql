@@ -54,17 +54,8 @@ INSERT INTO ESO_CAD_TRABALHADOR_AVULSO_NP (CodEmpresa, NroFilial, Competencia, N
 SELECT '01', 1, 202611, 1, 1, '55666777000144', 'ADM', 3500.00, 0, 0, 0, 0, 3500.00, 315.00
 WHERE NOT EXISTS (SELECT 1 FROM ESO_CAD_TRABALHADOR_AVULSO_NP WHERE CodEmpresa = '01' AND Competencia = 202611);
 
--- The program compares pay-code natures with numbers (rubESNatRub <> 0, = 9950).
-ALTER TABLE RUBRICA ALTER COLUMN rubESNatRub TYPE INTEGER USING NULLIF(rubESNatRub::TEXT, '')::INTEGER;
-
--- Kind of person 01: employees with a link (eSocial vínculo 1), general regime (RGPS), category 101.
-UPDATE TIPO_PESSOA SET tppCodAgrupMatr = '01', tppESTipoVinculo = 1, tppESTipoCategoria = 101, tppESTpRegimePrev = 1
-WHERE tppCodTipoPessoa = '01' AND tppCodAgrupMatr IS NULL;
-
--- How the payroll's references of company 01's pay codes go to eSocial (S-1200 items): plain
--- quantities, not divided by the daily hours, not a factor nor a unit value.
-UPDATE RUBRICA SET rubESRefDivCHDia = '0', rubESAlimFator = 0, rubESAlimVlUnit = '0'
-WHERE rubCodEmpresa = '01' AND rubCodigoRubrica IN (101, 201, 301) AND rubESRefDivCHDia IS NULL;
+-- Kind of person 01 (d009_esocial_desl.sql gives its eSocial link): its group of registrations.
+UPDATE TIPO_PESSOA SET tppCodAgrupMatr = '01' WHERE tppCodTipoPessoa = '01' AND tppCodAgrupMatr IS NULL;
 
 -- Branch 1's payroll contribution is replaced in part by one on gross revenue (S-1280): branch
 -- parameters 470 (indSubstPatr 2, partly) and 480 (reduction of 40%).

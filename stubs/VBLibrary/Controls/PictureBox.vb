@@ -13,7 +13,7 @@ Namespace VBLibrary
         ' tick is compared with picOk.Picture), so that is the picture when none was set in code.
         Public Property Picture() As Image
             Get
-                ' with neither, an empty picture, as VB6 gives one (never Nothing) when the designer has none
+                ' never Nothing, as VB6's: an empty picture when there is none (f77ESOS2299Deslig's picOk)
                 If Me.Image Is Nothing AndAlso Me.BackgroundImage Is Nothing Then Me.Image = New Bitmap(1, 1)
                 Return If(Me.Image, Me.BackgroundImage)
             End Get
