@@ -139,7 +139,8 @@ INSERT INTO MATRICULA_EXTERNA (mteCodPessoa, mteCodEmpresa, mteNroFilial, mteNro
     (1002, '01', 1, 1, 102, 'Bruno Lima', '3', 0),
     (1003, '01', 2, 2, 201, 'Carla Dias', '1', 0),
     (1004, '01', 2, 2, 202, 'Diego Reis', '1', 0),
-    (2001, '02', 1, 1, 301, 'Elisa Prado', '1', 0);
+    (2001, '02', 1, 1, 301, 'Elisa Prado', '1', 0)
+ON CONFLICT DO NOTHING;
 
 INSERT INTO PESSOA_FUNC (pfuCodPessoa, pfuCodLotacao, pfuDtInicioContrato, pfuDtTerminoContrato, pfuTipoContrato) VALUES
     (1001, 'ADM', '2020-02-03', NULL, '1'),
