@@ -1,0 +1,183 @@
+Imports System.IO
+Imports System.Xml
+Imports DraneRio
+Imports Xunit
+
+''' <summary>
+''' The dismissal events (Eventos eSocial › Eventos Trabalhistas S-2299, S-2399), the benefits
+''' S-2400 and the exclusions S-3000: each form's update writes staging rows from the seed
+''' (db/d009_esocial_desl.sql), its export writes the signed XML; the dismissals print their reports,
+''' and S-2299 shows its details and asks for the exclusion of the event sent.
+''' </summary>
+<Collection("DraneRio")>
+Public Class EventosDesligamentoTests
+
+    Private Shared Function Valor(pSql As String) As Object
+        Return CR77LibLogin.HSIS.BDConexao.Execute(pSql).Fields(0).Value
+    End Function
+
+    ''' <summary>Amount of pay code pRubrica among the event's detVerbas.</summary>
+    Private Shared Function Verba(pDoc As XmlDocument, pRubrica As String) As String
+        Return pDoc.SelectSingleNode("//*[local-name()='detVerbas'][*[local-name()='codRubr']='" & pRubrica & "']/*[local-name()='vrRubr']")?.InnerText
+    End Function
+
+    ''' <summary>All cells of the grids of a screen, one line per row.</summary>
+    Private Shared Function Grades(f As Form) As String
+        Return String.Join(vbLf, f.Controls.Find("grCot", True).OfType(Of VBLibrary.VB6MSFlexGrid)().SelectMany(
+            Function(g) Enumerable.Range(0, g.Rows).Select(Function(r) String.Join("|", Enumerable.Range(0, g.Cols).Select(Function(c) g.TextMatrix(r, c))))))
+    End Function
+
+    ''' <summary>Types the period of April 2026 on a dismissal screen (no filter ticked: every kind of person).</summary>
+    Private Shared Sub Periodo(f As Object)
+        f.txeCompetFiltro.Text = "202604"
+        f.txeDataInicial.Text = "01042026"
+        f.txeDataFinal.Text = "30042026"
+    End Sub
+
+    <Fact>
+    Public Sub S2299_GeraAssinaImprimeEPedeExclusao()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            ' Elias dismissed on 30/04/2026, paid in sheet 03.02; with its sheets unmarked again it is refused first
+            Dim oDoc As XmlDocument = TabelasESocialTests.GeraEvento(d, 18, "f77ESOS2299Deslig", "S2299", , "mnueSocEventos",
+                Sub(x As Form)
+                    Dim f As f77ESOS2299Deslig = CType(x, f77ESOS2299Deslig)
+                    Periodo(f)
+                    f.chkVerifTransfEmpresa.Checked = False
+                    TabelasESocialTests.Clica(f, "CmdSelTodasFolhas")
+                    TabelasESocialTests.Clica(f, "CmdDesTodasFolhas")
+                    TabelasESocialTests.Clica(f, "cmdAtualizacao")
+                    Assert.Contains("Nenhum item selecionado.", d.Mensagens)
+                    TabelasESocialTests.Clica(f, "CmdSelTodasFolhas")
+                End Sub).Single(Function(x) TabelasESocialTests.Valor(x, "ideVinculo/cpfTrab") = "32165498791")
+            Assert.Equal("151", TabelasESocialTests.Valor(oDoc, "ideVinculo/matricula"))
+            Assert.Equal("02", TabelasESocialTests.Valor(oDoc, "infoDeslig/mtvDeslig"))
+            Assert.Equal("2026-04-30", TabelasESocialTests.Valor(oDoc, "infoDeslig/dtDeslig"))
+            Assert.Equal("3000", Verba(oDoc, "101"))
+
+            ' the government's receipt, as the communication panel records it; the report of the events with receipt
+            CR77LibLogin.HSIS.BDConexao.Execute("UPDATE ESO_S2299_REMUN SET nrReciboRetorno = '1.2.0000000000000000321' WHERE cpfTrab = '32165498791'")
+            Dim f2299 As f77ESOS2299Deslig = Application.OpenForms.OfType(Of f77ESOS2299Deslig)().Single()
+            f2299.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crIMPRIME)
+            Dim fImp As f77ESOS2299Impressao = Application.OpenForms.OfType(Of f77ESOS2299Impressao)().Single()
+            fImp.txeCompet.Text = "202604"
+            fImp.optOpc(0).Value = True
+            fImp.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crIMPRIME)
+            Dim sRel As String = File.ReadAllText(Path.Combine(Path.GetTempPath(), "rr2299.txt"))
+            Assert.Contains("{ESO_S2299_REMUN.Competencia} = 202604 AND {ESO_S2299_REMUN.UltEvtCompet} = 2", sRel)
+            Assert.Equal(2, CInt(Valor("SELECT UltEvtCompet FROM ESO_S2299_REMUN WHERE cpfTrab = '32165498791'")))
+
+            ' the detail screens of the event: its receipts (net pay) and, from them, the pay items and health plans
+            TabelasESocialTests.Clica(f2299, "CmdBusca")
+            f2299.GridHeader.Row = Enumerable.Range(1, f2299.GridHeader.Rows - 1).First(Function(r) f2299.GridHeader.TextMatrix(r, 7) = "32165498791")
+            Dim sTelas As New Dictionary(Of String, String)
+            d.Dialogo = Sub(x As Form)
+                            If sTelas.ContainsKey(x.GetType().Name) Then Return
+                            sTelas(x.GetType().Name) = ""
+                            ' (read once the screen has shown its rows; the items open from the receipts' screen)
+                            x.BeginInvoke(New Action(Sub()
+                                                         sTelas(x.GetType().Name) = Grades(x)
+                                                         If TypeOf x Is f77ESOS2299RemRec Then
+                                                             TabelasESocialTests.Clica(x, "cmdItensRemun")
+                                                             TabelasESocialTests.Clica(x, "cmdPlanoSaude")
+                                                         End If
+                                                         x.Close()
+                                                     End Sub))
+                        End Sub
+            For Each sBotao As String In {"cmdRemPerApur", "cmdRemPerAnt", "cmdOutrosVinc", "cmdProcJud"}
+                TabelasESocialTests.Clica(f2299, sBotao)
+            Next
+            ' (no earlier periods, other employments, processes nor health plans in the seed: their screens open empty)
+            Assert.Equal(6, sTelas.Count)
+            Assert.DoesNotContain(d.Mensagens, Function(m) m.StartsWith("Erro "))
+            Assert.Contains("0302_2026/04_01/04/2026_0_01|2.730,00|", sTelas("f77ESOS2299RemRec"))
+            Assert.Contains("PRD|101||30,00|0,00|3.000,00", sTelas("f77ESOS2299RemRecItens"))
+            ' the totalizer's return (S-5001) of the events listed with receipt
+            TabelasESocialTests.Clica(f2299, "cmd5001")
+            Assert.Equal("1.2.0000000000000000321", Valor("SELECT nrRecibo FROM ESO_TEMP_RETORNO_5000 WHERE Evento = 'S-2299'"))
+            Assert.Contains("{ESO_TEMP_RETORNO_5000.EventoRetorno} = 'S-5001'", File.ReadAllText(Path.Combine(Path.GetTempPath(), "eso_5001.txt")))
+
+            ' the exclusion (S-3000) of the event sent: marked and unmarked again it is refused, then all sent are marked
+            TabelasESocialTests.Clica(f2299, "cmdExcluiEvento")
+            TabelasESocialTests.Clica(f2299, "cmdSelecionaTodos")
+            TabelasESocialTests.Clica(f2299, "cmdDesmarcaTodos")
+            TabelasESocialTests.Clica(f2299, "cmdGeraExclEvento")
+            Assert.Contains("Não há nenhum evento selecionado para a exclusão!", d.Mensagens)
+            TabelasESocialTests.Clica(f2299, "cmdSelecionaTodos")
+            TabelasESocialTests.Clica(f2299, "cmdGeraExclEvento")
+            Assert.Contains(d.Mensagens, Function(m) m.StartsWith("Foi gerado o evento de exclusão"))
+            Assert.Equal("S-2299|1.2.0000000000000000321|32165498791",
+                         Valor("SELECT Evento || '|' || nrReciboEvento || '|' || cpfTrab FROM ESO_EXCLUSAO_EVENTOS WHERE cpfTrab = '32165498791'"))
+            Assert.Equal("E", Valor("SELECT Exportado FROM ESO_S2299_REMUN WHERE cpfTrab = '32165498791'"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub S2399_GeraAssinaTerminoTSV()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            ' Fabio's term as director ended on 30/04/2026; a final date before the initial one is refused first
+            Dim oDoc As XmlDocument = TabelasESocialTests.GeraEvento(d, 20, "f77ESOS2399Deslig", "S2399", , "mnueSocEventos",
+                Sub(x As Form)
+                    Dim f As f77ESOS2399Deslig = CType(x, f77ESOS2399Deslig)
+                    Periodo(f)
+                    f.txeDataInicial.Text = "30042026"
+                    f.txeDataFinal.Text = "01042026"
+                    TabelasESocialTests.Clica(f, "cmdAtualizacao")
+                    Assert.Contains("A data final é anterior à data inicial.", d.Mensagens)
+                    f.txeDataInicial.Text = "01042026"
+                    f.txeDataFinal.Text = "30042026"
+                    TabelasESocialTests.Clica(f, "CmdSelTodasFolhas")
+                End Sub).Single()
+            Assert.Equal("65432198746", TabelasESocialTests.Valor(oDoc, "ideTrabSemVinculo/cpfTrab"))
+            Assert.Equal("721", TabelasESocialTests.Valor(oDoc, "ideTrabSemVinculo/codCateg"))
+            Assert.Equal("2026-04-30", TabelasESocialTests.Valor(oDoc, "infoTSVTermino/dtTerm"))
+            Assert.Equal("9000", Verba(oDoc, "101"))
+            ' the report of the events sent without receipt
+            Dim f2399 As f77ESOS2399Deslig = Application.OpenForms.OfType(Of f77ESOS2399Deslig)().Single()
+            f2399.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crIMPRIME)
+            Dim fImp As f77ESOS2399Impressao = Application.OpenForms.OfType(Of f77ESOS2399Impressao)().Single()
+            fImp.txeCompet.Text = "202604"
+            fImp.optOpc(1).Value = True
+            fImp.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crIMPRIME)
+            Assert.Contains("{ESO_S2399_REMUN.Competencia} = 202604 AND {ESO_S2399_REMUN.UltEvtCompet} = 1",
+                            File.ReadAllText(Path.Combine(Path.GetTempPath(), "rr2399.txt")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub S2400_GeraAssinaAlteracaoDeBeneficio()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            ' Gilda's retirement changed in 04/2026 (no filter ticked); a competence without any change is refused first
+            Dim oDoc As XmlDocument = TabelasESocialTests.GeraEvento(d, 4, "f77EsoS2400BenefPrevid", "S2400", , "mnueSocialTipoEventos",
+                Sub(x As Form)
+                    Dim f As f77EsoS2400BenefPrevid = CType(x, f77EsoS2400BenefPrevid)
+                    f.txeCompetFiltro.Text = "202605"
+                    TabelasESocialTests.Clica(f, "cmdAtualizacao")
+                    Assert.Contains("Não houve movimentação cadastral de benefícios previdenciários para esta competência!", d.Mensagens)
+                    f.txeCompetFiltro.Text = "202604"
+                End Sub).Single()
+            Assert.Equal("74185296355", TabelasESocialTests.Valor(oDoc, "cpfBenef"))
+            Assert.Equal("1234567890", TabelasESocialTests.Valor(oDoc, "altBeneficio/nrBenefic"))
+            Assert.Equal("2500", TabelasESocialTests.Valor(oDoc, "altBeneficio/vrBenef"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub S3000_GeraAssinaExclusao()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            ' the exclusion of an S-2299 sent: without its receipt number it is refused first
+            Dim oDoc As XmlDocument = TabelasESocialTests.GeraEvento(d, 9, "f77EsoExclusaoEventos", "S3000", , "mnueSocialTipoEventos",
+                Sub(x As Form)
+                    Dim f As f77EsoExclusaoEventos = CType(x, f77EsoExclusaoEventos)
+                    f.cbTpEvento.ListIndex = f.cbTpEvento.FindString("S-2299")
+                    f.txeCpfTrab.Text = "32165498791"
+                    TabelasESocialTests.Clica(f, "cmdAtualizacao")
+                    Assert.Contains("Informe o número do recibo!", d.Mensagens)
+                    f.txNrReciboEvento.Text = "1.2.0000000000000000321"
+                End Sub).Single()
+            Assert.Equal("S-2299", TabelasESocialTests.Valor(oDoc, "infoExclusao/tpEvento"))
+            Assert.Equal("1.2.0000000000000000321", TabelasESocialTests.Valor(oDoc, "infoExclusao/nrRecEvt"))
+            Assert.Equal("32165498791", TabelasESocialTests.Valor(oDoc, "ideTrabalhador/cpfTrab"))
+        End Using
+    End Sub
+
+End Class
