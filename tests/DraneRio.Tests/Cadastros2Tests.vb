@@ -66,7 +66,7 @@ Public Class Cadastros2Tests
     Public Sub Beneficios_IncluiAlteraEExclui()
         Using d As New Sessao("SUPERVISOR", "super123")
             Dim mdi As MDIObteLorial = d.Mdi()
-            Executa("DELETE FROM CAD_BENEF_PREVIDENCIA")
+            Executa("DELETE FROM CAD_BENEF_PREVIDENCIA WHERE cbpCodPessoa = 9001")
             Sessao.Menu(mdi, "mnuCadOpc", 4)
             Dim f As f77CadBenefPrevid = Global.DraneRio.My.MyProject.Forms.f77CadBenefPrevid
 
@@ -81,7 +81,7 @@ Public Class Cadastros2Tests
             Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crSALVA)
 
             Assert.Equal("0601|1234567890|1500.00|01/03/2024|11144477735", Valor("SELECT cbpTipoBenef || '|' || cbpNroBenef || '|' || cbpVlrBenef || '|' || TO_CHAR(cbpDataInicio, 'DD/MM/YYYY') || '|' || cbpPenMorteCpfInst FROM CAD_BENEF_PREVIDENCIA WHERE cbpCodPessoa = 9001 AND cbpNroSeqlBenef = 1"))
-            ' the benefit is listed under its person; a click on it shows it, then it is deleted
+            ' the benefit is listed under its person; a click on it shows it to be changed, then deleted
             Dim oNo As VBLibrary.VB6Node = f.LWMatr.Nodes("P9001@1")
             Assert.Contains("Pensão por morte", oNo.Text)
             f.GetType().GetMethod("LWMatr_NodeClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, {oNo})
@@ -91,7 +91,7 @@ Public Class Cadastros2Tests
             Assert.Equal("1650.00", Valor("SELECT cbpVlrBenef::text FROM CAD_BENEF_PREVIDENCIA WHERE cbpCodPessoa = 9001 AND cbpNroSeqlBenef = 1"))
             d.Resposta = DialogResult.Yes
             Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crEXCLUI)
-            Assert.Equal("0", Valor("SELECT COUNT(*) FROM CAD_BENEF_PREVIDENCIA"))
+            Assert.Equal("0", Valor("SELECT COUNT(*) FROM CAD_BENEF_PREVIDENCIA WHERE cbpCodPessoa = 9001"))
             Fecha(f)
         End Using
     End Sub
@@ -118,9 +118,12 @@ Public Class Cadastros2Tests
     Public Sub ContribuicaoSindical_IncluiPeloDialogoEExclui()
         Using d As New Sessao("SUPERVISOR", "super123")
             Dim mdi As MDIObteLorial = d.Mdi()
-            Executa("DELETE FROM ESO_CONTR_SIND_PATRONAL")
             Sessao.Menu(mdi, "mnuCadOpc", 5)
             Dim f As f77EsoContrSindPatronal = Global.DraneRio.My.MyProject.Forms.f77EsoContrSindPatronal
+            ' the next competence (after 12 comes 13, the 13th salary's)
+            f.cmdSP1Dir.PerformClick()
+            Dim sCompet As String = f.txeCompet.Text.Replace("/", "")
+            Executa("DELETE FROM ESO_CONTR_SIND_PATRONAL WHERE Competencia = " & sCompet)
             Dim sData As String = Format(Today, "ddMMyyyy")
             Responde(Of f77EsoContrSindPatronalEdita)(d, Sub(e)
                                                              e.txedtRecolhCS.Text = sData
@@ -135,7 +138,6 @@ Public Class Cadastros2Tests
 
             Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crINCLUI)
 
-            Dim sCompet As String = Format(Today, "yyyyMM")
             Assert.Equal("1|11222333000181|2|250.00|0.00", Valor("SELECT NroSeq || '|' || CnpjSindic || '|' || TpContribSind || '|' || VlrContribSind || '|' || VlrEncContrSind FROM ESO_CONTR_SIND_PATRONAL WHERE CodEmpresa = '01' AND NroFilial = 1 AND Competencia = " & sCompet))
             Assert.Equal("Sindicato do Comércio", f.grCot.get_TextMatrix(1, 3))
 
@@ -143,7 +145,7 @@ Public Class Cadastros2Tests
             Linha(f.grCot, 1)
             d.Resposta = DialogResult.Yes
             Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crEXCLUI)
-            Assert.Equal("0", Valor("SELECT COUNT(*) FROM ESO_CONTR_SIND_PATRONAL"))
+            Assert.Equal("0", Valor("SELECT COUNT(*) FROM ESO_CONTR_SIND_PATRONAL WHERE Competencia = " & sCompet))
             Fecha(f)
         End Using
     End Sub
@@ -174,9 +176,11 @@ Public Class Cadastros2Tests
     Public Sub TrabalhadorAvulso_IncluiPeloDialogoEEdita()
         Using d As New Sessao("SUPERVISOR", "super123")
             Dim mdi As MDIObteLorial = d.Mdi()
-            Executa("DELETE FROM ESO_CAD_TRABALHADOR_AVULSO_NP")
             Sessao.Menu(mdi, "mnuCadOpc", 6)
             Dim f As f77EsoCadTrabAvulsoNP = Global.DraneRio.My.MyProject.Forms.f77EsoCadTrabAvulsoNP
+            f.cmdSP1Dir.PerformClick()
+            Dim sCompet As String = f.txeCompet.Text.Replace("/", "")
+            Executa("DELETE FROM ESO_CAD_TRABALHADOR_AVULSO_NP WHERE Competencia = " & sCompet)
             Responde(Of f77EsoCadTrabAvulsoNPEdita)(d, Sub(e)
                                                            e.optESTpInsc(0).Value = True
                                                            e.MskNrInsc.Text = "11222333000181"
@@ -189,7 +193,6 @@ Public Class Cadastros2Tests
 
             Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crINCLUI)
 
-            Dim sCompet As String = Format(Today, "yyyyMM")
             Assert.Equal("1|1|11222333000181|3|1000.00|1000.00", Valor("SELECT NroSeq || '|' || tpInsc || '|' || nrInsc || '|' || codLotacao || '|' || vrBcCp00 || '|' || vrBcFgts FROM ESO_CAD_TRABALHADOR_AVULSO_NP WHERE CodEmpresa = '01' AND Competencia = " & sCompet))
             Assert.Equal("1", f.grCot.get_TextMatrix(1, 0))
 
@@ -201,7 +204,7 @@ Public Class Cadastros2Tests
                                                        End Sub)
             Linha(f.grCot, 1)
             Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crEDITA)
-            Assert.Equal("80.00|11222333000181", Valor("SELECT vrDescCP || '|' || nrInsc FROM ESO_CAD_TRABALHADOR_AVULSO_NP WHERE CodEmpresa = '01' AND NroSeq = 1"))
+            Assert.Equal("80.00|11222333000181", Valor("SELECT vrDescCP || '|' || nrInsc FROM ESO_CAD_TRABALHADOR_AVULSO_NP WHERE Competencia = " & sCompet))
             Fecha(f)
         End Using
     End Sub
@@ -238,42 +241,39 @@ Public Class Cadastros2Tests
                         End Sub
             Dim sTemp As String = CR77LibLogin.HSIS.DiretorioTemp.Replace("\"c, "/"c)
             File.Delete(Path.Combine(sTemp, "Log_Info_RegPes.CSV"))
-            ' the employees' kind of person takes part in eSocial
-            Executa("UPDATE TIPO_PESSOA SET tppESParticipaESocial = 1 WHERE tppCodTipoPessoa = '01'")
-            Try
-                Sessao.Menu(mdi, "mnuCadOpc", 8)
-                Dim f As f77ESOSaneamentoInfo = Global.DraneRio.My.MyProject.Forms.f77ESOSaneamentoInfo
+            Sessao.Menu(mdi, "mnuCadOpc", 8)
+            Dim f As f77ESOSaneamentoInfo = Global.DraneRio.My.MyProject.Forms.f77ESOSaneamentoInfo
 
-                f.chkTipo(8).Value = VBLibrary.VBRUN.CheckBoxConstants.vbChecked
-                f.chkTipo(7).Value = VBLibrary.VBRUN.CheckBoxConstants.vbChecked
-                f.cmdAtualizacao.PerformClick()
-                Application.DoEvents()
+            f.chkTipo(8).Value = VBLibrary.VBRUN.CheckBoxConstants.vbChecked
+            f.chkTipo(7).Value = VBLibrary.VBRUN.CheckBoxConstants.vbChecked
+            f.cmdAtualizacao.PerformClick()
+            Application.DoEvents()
 
-                Assert.True(sResumo IsNot Nothing, String.Join(" | ", d.Mensagens))
-                Assert.Contains("PARÂMETROS eSOCIAL", sResumo)
-                Assert.Equal(sResumo, File.ReadAllText(Path.Combine(sTemp, "Log_Info_Saneamento.txt")))
-                ' the people with something to check, one column each (birth place missing)
-                Assert.Contains("901 - Ana Paula Souza", sResumo)
-                Dim sCsv() As String = File.ReadAllLines(Path.Combine(sTemp, "Log_Info_RegPes.CSV"))
-                Assert.Contains(sCsv, Function(l) l.StartsWith("1;901;Ana Paula Souza;Verificar;"))
-                Fecha(f)
-            Finally
-                Executa("UPDATE TIPO_PESSOA SET tppESParticipaESocial = NULL WHERE tppCodTipoPessoa = '01'")
-            End Try
+            Assert.True(sResumo IsNot Nothing, String.Join(" | ", d.Mensagens))
+            Assert.Contains("PARÂMETROS eSOCIAL", sResumo)
+            Assert.Equal(sResumo, File.ReadAllText(Directory.GetFiles(sTemp, "Log_Info_Saneamento*.txt").OrderBy(Function(a) File.GetLastWriteTime(a)).Last()))
+            ' the people with something to check, one column each (birth place missing)
+            Assert.Contains("901 - Ana Paula Souza", sResumo)
+            Dim sCsv() As String = File.ReadAllLines(Path.Combine(sTemp, "Log_Info_RegPes.CSV"))
+            Assert.Contains(sCsv, Function(l) l.StartsWith("1;901;Ana Paula Souza;Verificar;"))
+            Fecha(f)
         End Using
     End Sub
 
     <Fact>
-    Public Sub Saneamento_SemTipoDePessoaNoESocialNaoVerificaRegistros()
+    Public Sub Saneamento_RubricasSemGrupoNaoVerifica()
         Using d As New Sessao("SUPERVISOR", "super123")
             Dim mdi As MDIObteLorial = d.Mdi()
             Sessao.Menu(mdi, "mnuCadOpc", 8)
             Dim f As f77ESOSaneamentoInfo = Global.DraneRio.My.MyProject.Forms.f77ESOSaneamentoInfo
 
-            f.chkTipo(7).Value = VBLibrary.VBRUN.CheckBoxConstants.vbChecked
+            f.chkTipo(0).Value = VBLibrary.VBRUN.CheckBoxConstants.vbChecked
+            f.cmdAtualizacao.PerformClick()
+            Application.DoEvents()
 
-            Assert.Contains("Nenhum Tipo de Pessoa participa do eSocial... Verifique o cadastro de Tipo de Pessoa.", d.Mensagens)
-            Assert.Equal(VBLibrary.VBRUN.CheckBoxConstants.vbUnchecked, CType(f.chkTipo(7).Value, VBLibrary.VBRUN.CheckBoxConstants))
+            Assert.Contains("Para Verificar Inconsistências informe o Grupo de Rubricas de Incidências Legais!", d.Mensagens)
+            Assert.Empty(d.Dialogos)
+            Assert.True(f.frmFiltros.Enabled)
             Fecha(f)
         End Using
     End Sub
@@ -424,6 +424,8 @@ Public Class Cadastros2Tests
                          Valor("SELECT Razao || '|' || CNPJ || '|' || ChaveCript || '|' || TO_CHAR(Validade, 'DD/MM/YYYY') FROM ESO_CERTIFICADO_DIGITAL WHERE CodEmpresa = '01' AND NroFilial = 1"))
             Assert.Equal(New String("7"c, 32), CR77LibWS_eSocial.vSerialCertificado)
             Fecha(fp)
+            ' the main window of the next tests does not warn of its expiry
+            Executa("DELETE FROM ESO_CERTIFICADO_DIGITAL WHERE CodEmpresa = '01'")
         End Using
     End Sub
 
