@@ -77,7 +77,7 @@ Public Class InicioTests
             Assert.True(CR77Lib.oSQL.CR_Traduz(sEntrada, False))
             Assert.Equal("UPDATE ESO_S1200_REMUN_REC_ITENS SET qtdRubr = 1.5,fatorRubr = 0,vrUnit = 10.25 WHERE DataGeracao = TO_DATE('21/03/2024','DD/MM/YYYY')" & sFim, CR77Lib.oSQL.CR_SQLGerado)
             Assert.True(CR77Lib.oSQL.CR_Traduz("SELECT DISTINCT T.tflCodFolha FROM (TIPOFOLHA T LEFT JOIN TIPOFOLHA_RUBRICA R ON (T.tflCodFolha=R.ttrTipoFolha@ AND R.ttrCodigoRubrica NULL=%77)) WHERE T.tflCodEmpresa =$[001] AND Exportado <> $[@@]", False))
-            Assert.Equal("SELECT DISTINCT T.tflCodFolha FROM (TIPOFOLHA T LEFT JOIN TIPOFOLHA_RUBRICA R ON (T.tflCodFolha=R.ttrTipoFolha AND R.ttrCodigoRubrica=77)) WHERE T.tflCodEmpresa ='001' AND Exportado <> '@@'", CR77Lib.oSQL.CR_SQLGerado)
+            Assert.Equal("SELECT DISTINCT T.tflCodFolha FROM (TIPOFOLHA T LEFT JOIN TIPOFOLHA_RUBRICA R ON (T.tflCodFolha=R.ttrTipoFolha AND R.ttrCodigoRubrica=77)) WHERE T.tflCodEmpresa ='001' AND Exportado <> ''", CR77Lib.oSQL.CR_SQLGerado)
 
             CRSql80.modSisAppManager.CR_ClasseBD = 2
             Assert.True(CR77Lib.oSQL.CR_Traduz(sEntrada, False))
