@@ -231,17 +231,14 @@ Public Class TabelasESocialTests
 
     <Fact>
     Public Sub Exportacao_SemCertificado_NaoAssinaEAvisa()
-        File.Move(CERTIFICADO, CERTIFICADO & ".fora")
-        Try
-            Using d As New Sessao("SUPERVISOR", "super123")
-                Dim ex = Record.Exception(Sub() GeraEvento(d, 0, "f77ESOS1000TabInfEmpregador", "S1000"))
-                Assert.NotNull(ex)
-                ' the file is written, not signed; the message names the event and the signer's error 2 (no certificate)
-                Assert.Contains(d.Mensagens, Function(m) m.StartsWith("ATENÇÃO - Não houve geração de arquivos XML!") AndAlso m.EndsWith(" - HASSINA 2"))
-            End Using
-        Finally
-            File.Move(CERTIFICADO & ".fora", CERTIFICADO)
-        End Try
+        Using d As New Sessao("SUPERVISOR", "super123")
+            ' the certificate file that the main window took from branch parameter 900 is not there
+            Dim ex = Record.Exception(Sub() GeraEvento(d, 0, "f77ESOS1000TabInfEmpregador", "S1000",
+                                                       pPrepara:=Sub(f) CR77LibWS_eSocial.vCaminhoCertificado &= ".fora"))
+            Assert.NotNull(ex)
+            ' the file is written, not signed; the message names the event and the signer's error 2 (no certificate)
+            Assert.Contains(d.Mensagens, Function(m) m.StartsWith("ATENÇÃO - Não houve geração de arquivos XML!") AndAlso m.EndsWith(" - HASSINA 2"))
+        End Using
     End Sub
 
 End Class
