@@ -403,7 +403,7 @@ Public Class Cadastros2Tests
     <Fact>
     Public Sub Certificado_LeDoArquivoESalva()
         ' the company's test certificate, made as the table events' tests make it
-        Dim oTabelas As New TabelasESocialTests()
+        TabelasESocialTests.CriaCertificado()
         Dim dValidade As Date = New Security.Cryptography.X509Certificates.X509Certificate2("/tmp/suite-sistema/Certificados/esocial-teste.pfx", "").NotAfter
         Using d As New Sessao("SUPERVISOR", "super123")
             Dim mdi As MDIObteLorial = d.Mdi()
