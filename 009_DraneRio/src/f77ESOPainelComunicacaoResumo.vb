@@ -151,7 +151,7 @@ Trata_Erro:
             Else
                 ' Shows the event's own batch protocol when it has one; otherwise falls back to
                 ' the control record's CodProtControle.
-                If IsNull6(rs.Fields("codProtLote1").Value) Or rs.Fields("codProtLote1").Value = "" Then
+                If IsNull6(rs.Fields("codProtLote1").Value) OrElse rs.Fields("codProtLote1").Value = "" Then
                     txCampo(0).Text = If(IsNull6(rs.Fields("CodProtControle").Value) = True, "", rs.Fields("CodProtControle").Value)
                 Else
                     txCampo(0).Text = If(IsNull6(rs.Fields("codProtLote1").Value) = True, "", rs.Fields("codProtLote1").Value)

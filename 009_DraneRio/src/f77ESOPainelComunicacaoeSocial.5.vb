@@ -116,7 +116,7 @@ Partial Friend Class f77ESOPainelComunicacaoeSocial
                 'Numero do fechamento ou Cod. Protocolo do Lote
                 '==================================
 
-                If IsNull6(vRs.Fields("codProtLote").Value) Or vRs.Fields("codProtLote").Value = "" Then
+                If IsNull6(vRs.Fields("codProtLote").Value) OrElse vRs.Fields("codProtLote").Value = "" Then
 
                     ' When there is no lot protocol, the control code is shown as the identifier.
                     vIdentificador = vRs.Fields("CodProtControle").Value
