@@ -22,6 +22,15 @@ Public Class Painel2Tests
         Return CType(f.Controls.Find(pNome, True)(0), T)
     End Function
 
+    Private Shared Sub Executa(pSql As String)
+        CR77LibLogin.HSIS.BDConexao.Execute(pSql)
+    End Sub
+
+    Private Shared Sub Barra(f As Form, pBotao As CRToolBar80.crEnumTBBotoes)
+        Ctl(Of CRToolBar80.CRTBAR)(f, "CRTBAR1").CR_ClicaBotao(pBotao)
+        Application.DoEvents()
+    End Sub
+
     Private Shared Function Tela(pForm As String) As Form
         Return Application.OpenForms.Cast(Of Form).Last(Function(x) x.GetType().Name = pForm)
     End Function
@@ -30,7 +39,7 @@ Public Class Painel2Tests
     Private Shared Sub Clique(f As Form, pGrid As String, pLinha As Integer, Optional pDuplo As Boolean = False)
         Dim g As VBLibrary.VB6MSFlexGrid = Ctl(Of VBLibrary.VB6MSFlexGrid)(f, pGrid)
         Dim bf As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
-        Dim Pos = Function(m As String, i As Integer) CType(g.GetType().GetMethod(m, bf).Invoke(g, Nothing), List(Of KeyValuePair(Of Integer, Integer))).First(Function(kv) kv.Key = i OrElse i < 0).Value
+        Dim Pos = Function(m As String, i As Integer) CType(g.GetType().GetMethod(m, bf).Invoke(g, Nothing), List(Of KeyValuePair(Of Integer, Integer))).First(Function(kv) kv.Key = i OrElse (i < 0 AndAlso kv.Key >= g.FixedCols)).Value
         Dim e As New MouseEventArgs(MouseButtons.Left, 1, Pos("ShownCols", -1) + 2, Pos("ShownRows", pLinha) + 2, 0)
         For Each m As String In {"OnMouseDown", "OnMouseUp", "OnClick", If(pDuplo, "OnDoubleClick", "")}
             If m <> "" Then g.GetType().GetMethod(m, bf).Invoke(g, {If(m.StartsWith("OnMouse"), e, EventArgs.Empty)})
@@ -99,6 +108,77 @@ Public Class Painel2Tests
                 CR77LibLogin.HSIS.BDConexao.Execute("DELETE FROM ESO_S1000_TAB_EMPREGADOR WHERE idEvento = '" & sId & "'")
                 CR77LibLogin.HSIS.BDConexao.Execute("DELETE FROM ESO_EVENTO_CONTROLE WHERE IdChave = '" & sId & "'")
             End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub S1200_DetalhesEdicaoExclusaoDeLinhaESolicitacaoS3000()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            ' branch 2's generation of 2026/11, exported: Carla's and Diego's events
+            Dim oDocs As List(Of Xml.XmlDocument) = PeriodicosTests.GeraS1200(d)
+            Dim Id = Function(pCpf As String) oDocs.Single(Function(x) TabelasESocialTests.Valor(x, "ideTrabalhador/cpfTrab") = pCpf).DocumentElement.FirstChild.Attributes("Id").Value
+            Dim sCarla As String = " FROM ESO_S1200_REMUN WHERE idEvento = '" & Id("34567891228") & "'"
+            Dim sDiego As String = " FROM ESO_S1200_REMUN WHERE idEvento = '" & Id("45678912364") & "'"
+            ' eSocial's receipt of Carla's event; her remuneration of another employer, judicial process and agreement of an earlier period
+            Executa("UPDATE ESO_S1200_REMUN SET nrReciboRetorno = '1.1.0000000000000001200' WHERE idEvento = '" & Id("34567891228") & "'")
+            Dim sGeracao As String = "SELECT CodEmpresa, DataGeracao, HoraGeracao, Competencia, cpfTrab, "
+            Executa("INSERT INTO ESO_S1200_REMUN_OUTR_REM_MV (CodEmpresa, DataGeracao, HoraGeracao, Competencia, CpfTrab, OutrRemTpInsc, OutrRemNrInsc, OutrRemVlrRemunOE, CodCateg) " &
+                    sGeracao & "1, '77888999000155', 1500, '101'" & sCarla)
+            Executa("INSERT INTO ESO_S1200_REMUN_PROC_JUDICIAL (CodEmpresa, DataGeracao, HoraGeracao, Competencia, CpfTrab, ProcJudTpTrib, ProcJudNrProcJud, ProcJudCodSusp) " &
+                    sGeracao & "2, '00012345620264010000', '01'" & sCarla)
+            Executa("INSERT INTO ESO_S1200_REMUN_REC_PA (CodEmpresa, DataGeracao, HoraGeracao, Competencia, CpfTrab, dtAcConv, tpAcConv, ideRecPgto, CodPessoa, compAcConv) " &
+                    sGeracao & "DATE '2026-10-01', 'A', '1', 1003, '2026-10'" & sCarla)
+            Dim f = Application.OpenForms.OfType(Of f77ESOS1200RemunRGPS)().Last()
+            Dim sHora As String = CStr(Sql("SELECT HoraGeracao" & sCarla))
+            ' the user lists the generation and finds the worker's row
+            Dim Linha = Function(pCpf As String)
+                            If Not Enumerable.Range(1, f.GridHeader.Rows - 1).Any(Function(i) f.GridHeader.TextMatrix(i, 7) = pCpf) Then
+                                f.lstLista.ListIndex = Enumerable.Range(0, f.lstLista.ListCount).First(Function(i) f.lstLista.List(i).Contains(sHora & " - 0002"))
+                                Application.DoEvents()
+                            End If
+                            Return Enumerable.Range(1, f.GridHeader.Rows - 1).First(Function(i) f.GridHeader.TextMatrix(i, 7) = pCpf)
+                        End Function
+
+            ' Carla's row: her details, each a modal window of its rows
+            Clique(f, "GridHeader", Linha("34567891228"))
+            Dim vDet As New List(Of String)
+            d.Dialogo = Sub(x)
+                            vDet.Add(Ctl(Of VBLibrary.VB6MSFlexGrid)(x, "grCot").TextMatrix(1, 1))
+                            x.Close()
+                        End Sub
+            For Each sBotao As String In {"cmdOutrosVinc", "cmdProcJud", "cmdRemPerAnt"}
+                TabelasESocialTests.Clica(f, sBotao)
+            Next
+            Assert.Equal({"77888999000155", "00012345620264010000", "A-Acordo Coletivo"}, vDet)
+
+            ' exclusion (S-3000): Diego's event, without a receipt, cannot be marked; Carla's is requested
+            TabelasESocialTests.Clica(f, "cmdExcluiEvento")
+            Clique(f, "GridHeader", Linha("45678912364"))
+            Assert.Contains("Somente registros com Recibo de Retorno do ambiente do eSocial podem ser selecionados!", d.Mensagens)
+            Clique(f, "GridHeader", Linha("34567891228"))
+            TabelasESocialTests.Clica(f, "cmdGeraExclEvento")
+            Assert.Contains("Foi gerado o evento de exclusão, o procedimento de envio deve ser executado na tela do evento S-3000!", d.Mensagens)
+            Assert.Equal("E", Sql("SELECT Exportado" & sCarla))
+            Assert.Equal("S-1200", Sql("SELECT Evento FROM ESO_EXCLUSAO_EVENTOS WHERE nrReciboEvento = '1.1.0000000000000001200' AND cpfTrab = '34567891228'"))
+            TabelasESocialTests.Clica(f, "cmdExcluiEvento")
+
+            ' the generation listed, its delete leaves its exported events
+            d.Resposta = DialogResult.Yes
+            Barra(f, CRToolBar80.crEnumTBBotoes.crEXCLUI)
+            Assert.StartsWith(" Você confirma a exclusão de toda geração", d.Mensagens.Last())
+            Assert.Equal("S", Sql("SELECT Exportado" & sDiego))
+            ' Diego's row edited back to not exported (with a receipt of its own) and saved; then deleted alone
+            Clique(f, "GridHeader", Linha("45678912364"))
+            Barra(f, CRToolBar80.crEnumTBBotoes.crEDITA)
+            Ctl(Of Control)(f, "txCampo_001").Text = "N"
+            Ctl(Of Control)(f, "txCampo_009").Text = "1.1.0000000000000000999"
+            Barra(f, CRToolBar80.crEnumTBBotoes.crSALVA)
+            Assert.Equal("N|1.1.0000000000000000999", Sql("SELECT Exportado || '|' || nrRecibo" & sDiego))
+            Clique(f, "GridHeader", Linha("45678912364"))
+            Barra(f, CRToolBar80.crEnumTBBotoes.crEXCLUI)
+            Assert.Null(Sql("SELECT cpfTrab" & sDiego))
+            Assert.NotNull(Sql("SELECT cpfTrab" & sCarla))
+            Assert.DoesNotContain(d.Mensagens, Function(m) m.StartsWith("Erro "))
         End Using
     End Sub
 

@@ -80,7 +80,7 @@ Public Class PeriodicosTests
     End Function
 
     ' S-1200 of 2026/11 (monthly, sheet 01.02 marked), updated and exported.
-    Private Shared Function GeraS1200(d As Sessao) As List(Of XmlDocument)
+    Friend Shared Function GeraS1200(d As Sessao) As List(Of XmlDocument)
         Return Gera(d, 0, "f77ESOS1200RemunRGPS", "S1200", "txeCompetFiltro", pFolhas:=True)
     End Function
 
