@@ -35,7 +35,7 @@ Public Class Painel2Tests
         Return Application.OpenForms.Cast(Of Form).Last(Function(x) x.GetType().Name = pForm)
     End Function
 
-    ' The user's click (or double-click) on row pLinha of grid pGrid, first column shown, where the grid shows it.
+    ' The user's click (or double-click) on row pLinha of grid pGrid, in its first data column shown, at the point the grid's layout gives.
     Private Shared Sub Clique(f As Form, pGrid As String, pLinha As Integer, Optional pDuplo As Boolean = False)
         Dim g As VBLibrary.VB6MSFlexGrid = Ctl(Of VBLibrary.VB6MSFlexGrid)(f, pGrid)
         Dim bf As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
@@ -53,9 +53,9 @@ Public Class Painel2Tests
         Const sId As String = "ID1112223330001812026121409000000001"
         Using d As New Sessao("SUPERVISOR", "super123")
             Dim mdi As MDIObteLorial = d.Mdi()
-            CR77LibLogin.HSIS.BDConexao.Execute("INSERT INTO ESO_S1000_TAB_EMPREGADOR (CodEmpresa, NroFilial, DataGeracao, HoraGeracao, Evento, Exportado, idEvento, nrInscricao, nomeRazao, tpAmb) " &
-                                                "VALUES ('01', 1, DATE '2026-12-14', '09:00:00', 'S-1000', 'N', '" & sId & "', '11222333', 'EMPRESA MODELO', 2)")
-            CR77LibLogin.HSIS.BDConexao.Execute("INSERT INTO ESO_EVENTO_CONTROLE (IdEvento, Evento, IdChave) VALUES ('ID', 'S-1000', '" & sId & "')")
+            Executa("INSERT INTO ESO_S1000_TAB_EMPREGADOR (CodEmpresa, NroFilial, DataGeracao, HoraGeracao, Evento, Exportado, idEvento, nrInscricao, nomeRazao, tpAmb) " &
+                    "VALUES ('01', 1, DATE '2026-12-14', '09:00:00', 'S-1000', 'N', '" & sId & "', '11222333', 'EMPRESA MODELO', 2)")
+            Executa("INSERT INTO ESO_EVENTO_CONTROLE (IdEvento, Evento, IdChave) VALUES ('ID', 'S-1000', '" & sId & "')")
             Try
                 Sessao.Botao(mdi, "PAINEL")
                 Dim f As Form = Tela("f77ESOPainelComunicacaoeSocial")
@@ -105,8 +105,8 @@ Public Class Painel2Tests
                              {gProc.TextMatrix(1, 0), gProc.TextMatrix(1, 1), gProc.TextMatrix(1, 2)})
                 Assert.DoesNotContain(d.Mensagens, Function(m) m.StartsWith("Erro "))
             Finally
-                CR77LibLogin.HSIS.BDConexao.Execute("DELETE FROM ESO_S1000_TAB_EMPREGADOR WHERE idEvento = '" & sId & "'")
-                CR77LibLogin.HSIS.BDConexao.Execute("DELETE FROM ESO_EVENTO_CONTROLE WHERE IdChave = '" & sId & "'")
+                Executa("DELETE FROM ESO_S1000_TAB_EMPREGADOR WHERE idEvento = '" & sId & "'")
+                Executa("DELETE FROM ESO_EVENTO_CONTROLE WHERE IdChave = '" & sId & "'")
             End Try
         End Using
     End Sub
@@ -178,6 +178,7 @@ Public Class Painel2Tests
             Barra(f, CRToolBar80.crEnumTBBotoes.crEXCLUI)
             Assert.Null(Sql("SELECT cpfTrab" & sDiego))
             Assert.NotNull(Sql("SELECT cpfTrab" & sCarla))
+            Executa("DELETE FROM ESO_EXCLUSAO_EVENTOS WHERE nrReciboEvento = '1.1.0000000000000001200'")
             Assert.DoesNotContain(d.Mensagens, Function(m) m.StartsWith("Erro "))
         End Using
     End Sub
