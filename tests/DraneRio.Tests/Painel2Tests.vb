@@ -91,7 +91,7 @@ Public Class Painel2Tests
                 Do While Ctl(Of Control)(fRes, "txCampo_000").Text = "" AndAlso (Now - t0).TotalSeconds < 3
                     Application.DoEvents()
                 Loop
-                Assert.Equal({"HP0122026120214000000000", "Falha"}, {Ctl(Of Control)(fRes, "txCampo_000").Text, Ctl(Of Control)(fRes, "txCampo_003").Text})
+                Assert.Equal({"HP0122026120214000000000", "Falha", "201"}, {Ctl(Of Control)(fRes, "txCampo_000").Text, Ctl(Of Control)(fRes, "txCampo_003").Text, Ctl(Of Control)(fRes, "txCampo_006").Text})
                 fRes.Close()
 
                 ' processed, received in November: the S-1000 batch and its event with the receipt
