@@ -217,6 +217,7 @@ Trata_Erro:
             .CodEmpresa = mCodEmpresa
             .NroFilial = mNroFilial
             .chvIdentificacao = mchvIdentificacao
+            .CodAmbiente = mCodAmbiente
             .codAgente = mcodAgente
             .TotalSet = True
             .MontaSet()

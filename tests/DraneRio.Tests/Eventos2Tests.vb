@@ -99,6 +99,14 @@ Public Class Eventos2Tests
                 "slrCodGrupoRisco, slrCodRisco, slrDataRegistro, slrCodPessoa, slrInsalubridade, slrAposEspecial) " &
                 "SELECT slrCodEmpresa, slrNroFilial, slrCodLotacao, slrCodCargo, slrCodGrupoRisco, slrCodRisco, slrDataRegistro, 9003, 1, 1 " &
                 "FROM SAU_LOT_CARGO_RISCO WHERE slrNroFilial = 2 AND slrCodLotacao = 'PRD'")
+            ' and her ear protector (an EPI, kind of equipment 1), effective
+            CR77LibLogin.HSIS.BDConexao.Execute("INSERT INTO TPEQUIP (cadCodDetAssunto, cadDenominacao, cadCodRAIS) VALUES ('P', 'Protetor', '1')")
+            CR77LibLogin.HSIS.BDConexao.Execute("INSERT INTO EQUIPAMENTO (eqiCodEmpresa, eqiCodEquipamento, eqiDenominacao, eqiTipoEquipamento) " &
+                "VALUES ('01', 'PAU', 'Protetor auricular', 'P')")
+            CR77LibLogin.HSIS.BDConexao.Execute("INSERT INTO SAU_LOT_CARGO_RISCO_EQUIP_PESS (sreCodEmpresa, sreNroFilial, sreCodLotacao, sreCodCargo, " &
+                "sreCodGrupoRisco, sreCodRisco, sreDataRegistro, sreCodPessoa, sreCodEquipamento, sreNroCaEpi, sreESEficaciaEpiEpc) " &
+                "SELECT slrCodEmpresa, slrNroFilial, slrCodLotacao, slrCodCargo, slrCodGrupoRisco, slrCodRisco, slrDataRegistro, 9003, 'PAU', '5745', 1 " &
+                "FROM SAU_LOT_CARGO_RISCO WHERE slrNroFilial = 2 AND slrCodLotacao = 'PRD'")
             Dim f As Form = Atualiza(d, 10, "f77ESOCondAmbFatRisco",
                 Sub(x)
                     Dim l = CType(x.Controls.Find("lstDados_000", True)(0), VBLibrary.VB6CheckedListBox)
@@ -126,6 +134,7 @@ Public Class Eventos2Tests
             Next
             Assert.Equal(5, sTelas.Count)
             Assert.Contains("|10987654321|CREA4321|", sTelas("f77ESOCondAmbFatRiscoReg"))
+            Assert.StartsWith("PAU|Protetor auricular|EPI|5745|S|", sTelas("f77ESOCondAmbFatRiscoEpi"))
             Assert.Contains("01.01.001", sTelas("f77ESOCondAposEspRiscos"))
             Assert.Contains("01.01.001", sTelas("f77ESOCondInsPerRiscos"))
         End Using
