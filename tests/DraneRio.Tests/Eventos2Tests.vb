@@ -40,17 +40,22 @@ Public Class Eventos2Tests
         Using d As New Sessao("SUPERVISOR", "super123")
             Dim f As f77EsoAvisoPrevio = CType(Atualiza(d, 12, "f77EsoAvisoPrevio"), f77EsoAvisoPrevio)
             Dim sLinha As String = "FROM ESO_AVISO_PREVIO WHERE cpfTrab = '52998224725' AND Exportado <> 'S'"
-            TabelasESocialTests.Clica(f, "GridHeader")
-            f.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crEDITA)
-            ' a rectification indicator that is no number is refused: nothing saved
-            Campo(f, 8).Text = "x"
-            Campo(f, 9).Text = "1.1.0000000000000000250"
-            f.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crSALVA)
+            Dim Edita = Sub(pInd As String)
+                            Linha(f)
+                            TabelasESocialTests.Clica(f, "GridHeader")
+                            f.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crEDITA)
+                            Campo(f, 8).Text = pInd
+                            Campo(f, 9).Text = "1.1.0000000000000000250"
+                            f.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crSALVA)
+                        End Sub
+            ' a rectification indicator that is no number is refused: nothing saved; given up, the fields are cleared
+            Edita("x")
             Assert.Contains(d.Mensagens, Function(m) m.StartsWith("Erro 13"))
             Assert.Equal(0, CInt(Valor("SELECT COUNT(*) " & sLinha & " AND nrRecibo = '1.1.0000000000000000250'")))
+            f.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crCANCELA)
+            Assert.Equal("", Campo(f, 9).Text)
             ' put right, the row keeps the receipt of the event it rectifies
-            Campo(f, 8).Text = "2"
-            f.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crSALVA)
+            Edita("2")
             Assert.Equal("2|1.1.0000000000000000250", Valor("SELECT indRetificacao || '|' || nrRecibo " & sLinha))
             ' the row deleted (single row: chosen, edited, deleted with the question answered Yes)
             Linha(f)
@@ -134,7 +139,7 @@ Public Class Eventos2Tests
             Next
             Assert.Equal(5, sTelas.Count)
             Assert.Contains("|10987654321|CREA4321|", sTelas("f77ESOCondAmbFatRiscoReg"))
-            Assert.StartsWith("PAU|Protetor auricular|EPI|5745|S|", sTelas("f77ESOCondAmbFatRiscoEpi"))
+            Assert.StartsWith("PAU|Protetor auricular|EPI|||5745|S|", sTelas("f77ESOCondAmbFatRiscoEpi"))
             Assert.Contains("01.01.001", sTelas("f77ESOCondAposEspRiscos"))
             Assert.Contains("01.01.001", sTelas("f77ESOCondInsPerRiscos"))
         End Using
