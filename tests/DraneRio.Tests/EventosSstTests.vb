@@ -43,9 +43,11 @@ Public Class EventosSstTests
                 Dim sMsg As String = pErro(f)
                 If sMsg <> "" Then
                     Dim n As Integer = d.Mensagens.Count
+                    Dim lst = CType(f.Controls.Find("lstLista", True)(0), VBLibrary.VB6ListBox)
+                    Dim nGeracoes As Integer = lst.ListCount
                     TabelasESocialTests.Clica(f, "cmdAtualizacao")
                     Assert.Contains(d.Mensagens.Skip(n), Function(m) m.StartsWith(sMsg))
-                    Assert.Equal(0, CType(f.Controls.Find("lstLista", True)(0), VBLibrary.VB6ListBox).ListCount)
+                    Assert.Equal(nGeracoes, lst.ListCount)
                 End If
                 pAcerta?.Invoke(f)
             End Sub)
