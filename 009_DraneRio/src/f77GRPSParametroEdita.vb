@@ -567,7 +567,6 @@ L3:
             txDenom.Enabled = True
             ' The Else branch restores free entry for every other number, including the empty text
             ' left after 90 or 110 is cleared.
-            txNroParam.Enabled = True
         End If
 
 

@@ -23,19 +23,19 @@ Public Class GpsTests
     End Sub
 
     ' A handler of the form the user reaches by a click the test cannot make (a grid row, a key).
-    Private Shared Sub Chama(ByVal pForm As Form, ByVal pMetodo As String, ByVal ParamArray pArgs() As Object)
+    Friend Shared Sub Chama(ByVal pForm As Form, ByVal pMetodo As String, ByVal ParamArray pArgs() As Object)
         pForm.GetType().GetMethod(pMetodo, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(pForm, pArgs)
     End Sub
 
     ' Clicks row pLinha of a grid of the form (its Click handler).
-    Private Shared Sub ClicaLinha(ByVal pForm As Form, ByVal pGrid As Object, ByVal pLinha As Integer, ByVal pHandler As String)
+    Friend Shared Sub ClicaLinha(ByVal pForm As Form, ByVal pGrid As Object, ByVal pLinha As Integer, ByVal pHandler As String)
         pGrid.Row = pLinha
         pGrid.Col = 0
         Chama(pForm, pHandler)
     End Sub
 
     ' In a pick list window: takes the row whose first column is pCodigo.
-    Private Shared Sub Escolhe(ByVal pLista As Form, ByVal pCodigo As String)
+    Friend Shared Sub Escolhe(ByVal pLista As Form, ByVal pCodigo As String)
         Dim lv As ListView = pLista.Controls.OfType(Of ListView)().First()
         For Each it As ListViewItem In lv.Items
             it.Selected = (it.Text = pCodigo)
@@ -46,7 +46,7 @@ Public Class GpsTests
     ' Answers each modal screen once it shows, by its class name; pick lists by their title. The
     ' answer runs from the screen's own message loop, so that the screens and messages it opens are
     ' answered in turn.
-    Private Shared Function Responde(ByVal pRespostas As Dictionary(Of String, Action(Of Form))) As Action(Of Form)
+    Friend Shared Function Responde(ByVal pRespostas As Dictionary(Of String, Action(Of Form))) As Action(Of Form)
         Dim vistos As New HashSet(Of Form)
         Return Sub(dlg As Form)
                    If Not dlg.Visible OrElse vistos.Contains(dlg) Then Exit Sub

@@ -1,0 +1,227 @@
+Imports System.IO
+Imports DraneRio
+Imports Xunit
+
+''' <summary>
+''' The parameter screens of the Cadastros menu (company, branch, software house, GPS guide) and
+''' the GPS register's print, each run from the main window as the user runs it; each edit
+''' dialog is first saved with a mistake it refuses.
+''' </summary>
+<Collection("DraneRio")>
+Public Class ParametrosTests
+
+    Private Shared Function Valor(ByVal pSql As String) As String
+        Return CadastrosTests.Valor(pSql)
+    End Function
+
+    Private Shared Sub Clica(ByVal pBarra As CRToolBar80.CRTBAR, ByVal pBotao As CRToolBar80.crEnumTBBotoes)
+        CadastrosTests.Clica(pBarra, pBotao)
+    End Sub
+
+    ' The next edit dialog of type T gets pAcao, then is saved.
+    Private Shared Sub Edita(Of T As Form)(ByVal d As Sessao, ByVal pAcao As Action(Of Object))
+        d.Dialogo = GpsTests.Responde(New Dictionary(Of String, Action(Of Form)) From {
+            {GetType(T).Name, Sub(dlg)
+                                  pAcao(dlg)
+                                  CallByName(dlg, "CRTBAR1", CallType.Get).CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crSALVA)
+                              End Sub}})
+    End Sub
+
+    ' Clicks the grid row whose first column is pCodigo.
+    Private Shared Sub Linha(ByVal pForm As Form, ByVal pGrid As Object, ByVal pCodigo As String)
+        For i As Integer = 1 To pGrid.Rows - 1
+            If pGrid.get_TextMatrix(i, 0) = pCodigo Then
+                GpsTests.ClicaLinha(pForm, pGrid, i, "grCot_Click")
+                Exit Sub
+            End If
+        Next
+        Assert.Fail("linha " & pCodigo & " ausente")
+    End Sub
+
+    <Fact>
+    Public Sub ParametrosEmpresa_IncluiEditaEExclui()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim mdi As MDIObteLorial = d.Mdi()
+            Const sSql As String = "SELECT parEmpConteudoParam FROM PARAMETRO_ESOCIAL_EMPRESA WHERE parEmpCodEmpresa = '01' AND parEmpNroSequencial = 7"
+            CR77LibLogin.HSIS.BDConexao.Execute("DELETE FROM PARAMETRO_ESOCIAL_EMPRESA WHERE parEmpCodEmpresa = '01' AND parEmpNroSequencial = 7")
+            Sessao.Menu(mdi, "mnuCadOpcParam", 1)
+            Dim f As f77ParametroEmpresaESocial = Global.DraneRio.My.MyProject.Forms.f77ParametroEmpresaESocial
+
+            ' saved first without content: refused
+            Edita(Of f77ParametroEmpresaESocialEdita)(d, Sub(e)
+                                                              e.txNroParam.Text = "7"
+                                                              e.txDenom.Text = "Busca observação da tela dos Dados Funcionais"
+                                                              e.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crSALVA)
+                                                              e.txContParam.Text = "S"
+                                                          End Sub)
+            Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crINCLUI)
+            Assert.Contains("Código inválido ou não informado.", d.Mensagens)
+            Assert.Equal("S", Valor(sSql))
+
+            Linha(f, f.grCot, "7")
+            Edita(Of f77ParametroEmpresaESocialEdita)(d, Sub(e) e.txContParam.Text = "N")
+            Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crEDITA)
+            Assert.Equal("N", Valor(sSql))
+
+            Linha(f, f.grCot, "7")
+            d.Resposta = DialogResult.Yes
+            Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crEXCLUI)
+            Assert.Null(Valor(sSql))
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ParametrosFilial_IncluiEditaExcluiEImprime()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim mdi As MDIObteLorial = d.Mdi()
+            Const sSql As String = "SELECT parFilNomeParametro || '|' || parFilConteudoParam FROM PARAMETRO_ESOCIAL_FILIAL WHERE parFilCodEmpresa = '01' AND parFilNroFilial = 1 AND parFilNroSequencial = 140"
+            CR77LibLogin.HSIS.BDConexao.Execute("DELETE FROM PARAMETRO_ESOCIAL_FILIAL WHERE parFilCodEmpresa = '01' AND parFilNroSequencial = 140")
+            Sessao.Menu(mdi, "mnuCadOpcParam", 2)
+            Dim f As f77ParametroFilialESocial = Global.DraneRio.My.MyProject.Forms.f77ParametroFilialESocial
+
+            ' saved first without a denomination: refused
+            Edita(Of f77ParametroFilialESocialEdita)(d, Sub(e)
+                                                            e.txNroParam.Text = "140"
+                                                            e.txDenom.Text = ""
+                                                            e.txContParam.Text = "1234"
+                                                            e.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crSALVA)
+                                                            e.txDenom.Text = "Código de terceiros"
+                                                        End Sub)
+            Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crINCLUI)
+            Assert.Contains("Denominação não informada.", d.Mensagens)
+            Assert.Equal("Código de terceiros|1234", Valor(sSql))
+
+            Linha(f, f.grCot, "140")
+            Edita(Of f77ParametroFilialESocialEdita)(d, Sub(e) e.txContParam.Text = "0079")
+            Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crEDITA)
+            Assert.Equal("Código de terceiros|0079", Valor(sSql))
+
+            Linha(f, f.grCot, "140")
+            d.Resposta = DialogResult.Yes
+            Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crEXCLUI)
+            Assert.Null(Valor(sSql))
+
+            ' the report of the company's parameters, then of the branch shown
+            Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crIMPRIME)
+            Dim p As f77ParametroFilialESocialImprime = Global.DraneRio.My.MyProject.Forms.f77ParametroFilialESocialImprime
+            Dim sRel As String = Path.Combine(Path.GetTempPath(), "rpprfe.txt")
+            Clica(p.CRTBAR1, CRToolBar80.crEnumTBBotoes.crIMPRIME)
+            Assert.Contains("{PARAMETRO_ESOCIAL_FILIAL.parFilCodEmpresa} = '01'", File.ReadAllText(sRel))
+            p.optOpc(1).Value = True
+            Clica(p.CRTBAR1, CRToolBar80.crEnumTBBotoes.crIMPRIME)
+            Assert.Contains("{PARAMETRO_ESOCIAL_FILIAL.parFilNroFilial} = 1", File.ReadAllText(sRel))
+            p.Close()
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SoftwareHouse_IncluiEditaEExclui()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim mdi As MDIObteLorial = d.Mdi()
+            Const sSql As String = "SELECT string_agg(parFilConteudoParam, '|' ORDER BY ParFilNroSequencial) FROM PARAMETRO_ESOCIAL_FIL_SHOUSE WHERE parFilCodEmpresa = '01' AND parFilNroFilial = 1"
+            CR77LibLogin.HSIS.BDConexao.Execute("DELETE FROM PARAMETRO_ESOCIAL_FIL_SHOUSE WHERE parFilCodEmpresa = '01'")
+            Sessao.Menu(mdi, "mnuCadOpcParam", 2)
+            Dim f As f77ParametroFilialESocial = Global.DraneRio.My.MyProject.Forms.f77ParametroFilialESocial
+            f.cmdSHouse.PerformClick()
+            Dim s As f77ParametroFilESocialSHouse = Global.DraneRio.My.MyProject.Forms.f77ParametroFilESocialSHouse
+
+            Clica(s.CRTBAR1, CRToolBar80.crEnumTBBotoes.crINCLUI)
+            s.txtRazao.Text = "Sistemas Sul Ltda"
+            s.txtCNPJ.Text = "11222333000181"
+            s.txtContato.Text = "Ana"
+            s.txtTelefone.Text = "5133334444"
+            Clica(s.CRTBAR1, CRToolBar80.crEnumTBBotoes.crSALVA)
+            Assert.Contains("O E-Mail não foi informado!", d.Mensagens)
+            s.txtEmail.Text = "ana@sul.com"
+            Clica(s.CRTBAR1, CRToolBar80.crEnumTBBotoes.crSALVA)
+            Assert.Equal("11222333000181|Sistemas Sul Ltda|Ana|5133334444|ana@sul.com", Valor(sSql))
+            Assert.Equal("Sistemas Sul Ltda", s.grCot.get_TextMatrix(1, 0))
+
+            ' the row picked shows its data, which is edited in place
+            GpsTests.ClicaLinha(s, s.grCot, 1, "grCot_Click")
+            Assert.Equal("ana@sul.com", s.txtEmail.Text)
+            Clica(s.CRTBAR1, CRToolBar80.crEnumTBBotoes.crEDITA)
+            s.txtTelefone.Text = "5199990000"
+            Clica(s.CRTBAR1, CRToolBar80.crEnumTBBotoes.crSALVA)
+            Assert.Equal("11222333000181|Sistemas Sul Ltda|Ana|5199990000|ana@sul.com", Valor(sSql))
+
+            GpsTests.ClicaLinha(s, s.grCot, 1, "grCot_Click")
+            d.Resposta = DialogResult.Yes
+            Clica(s.CRTBAR1, CRToolBar80.crEnumTBBotoes.crEXCLUI)
+            Assert.Equal("", Valor(sSql))
+            s.Close()
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ParametrosGps_IncluiEditaEExcluiDaGuia()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim mdi As MDIObteLorial = d.Mdi()
+            Const sSql As String = "SELECT parGrpConteudoParametro FROM PARAMETRO_GRPS WHERE parGrpCodEmpresa = '01' AND parGrpCodGrps = 1 AND parGrpNroSequencial = 520"
+            CR77LibLogin.HSIS.BDConexao.Execute("DELETE FROM PARAMETRO_GRPS WHERE parGrpCodEmpresa = '01' AND parGrpNroSequencial = 520")
+            Sessao.Menu(mdi, "mnuCadOpc", 0)
+            Dim c As f77GRPSCadastro = Global.DraneRio.My.MyProject.Forms.f77GRPSCadastro
+            Dim sInclui As String = Nothing, sEdita As String = Nothing, sExclui As String = Nothing
+            Dim p As f77GRPSParametros = Nothing
+            d.Dialogo = GpsTests.Responde(New Dictionary(Of String, Action(Of Form)) From {
+                {"f77GRPSParametros", Sub(dlg)
+                                          p = dlg
+                                          p.cmdPList(0).PerformClick()
+                                          p.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crINCLUI)
+                                          sInclui = Valor(sSql)
+                                          Linha(p, p.grCot, "520")
+                                          p.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crEDITA)
+                                          sEdita = Valor(sSql)
+                                          Linha(p, p.grCot, "520")
+                                          d.Resposta = DialogResult.Yes
+                                          p.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crEXCLUI)
+                                          sExclui = Valor(sSql)
+                                          p.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crSAI)
+                                      End Sub},
+                {"Gps", Sub(dlg) GpsTests.Escolhe(dlg, "1")},
+                {"f77GRPSParametroEdita", Sub(dlg)
+                                              Dim e As f77GRPSParametroEdita = dlg
+                                              ' the number, the key, is locked when editing
+                                              If e.txNroParam.Enabled Then
+                                                  ' a new one, first with a content not S or N: refused
+                                                  e.txNroParam.Text = "520"
+                                                  e.txDenom.Text = "Contribuição substituída"
+                                                  e.txContParam.Text = "X"
+                                                  e.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crSALVA)
+                                                  e.txContParam.Text = "S"
+                                              Else
+                                                  e.txContParam.Text = "N"
+                                              End If
+                                              e.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crSALVA)
+                                          End Sub}})
+
+            c.SSTab1.SelectedIndex = 0
+            c.cmdParametros.PerformClick()
+
+            Assert.Contains("Parâmetro inválido!", d.Mensagens)
+            Assert.Equal("S|N|", sInclui & "|" & sEdita & "|" & sExclui)
+            c.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CadastroGps_ImprimeAGuiaMostrada()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim mdi As MDIObteLorial = d.Mdi()
+            Sessao.Menu(mdi, "mnuCadOpc", 0)
+            Dim c As f77GRPSCadastro = Global.DraneRio.My.MyProject.Forms.f77GRPSCadastro
+            d.Dialogo = GpsTests.Responde(New Dictionary(Of String, Action(Of Form)) From {{"Grps", Sub(dlg) GpsTests.Escolhe(dlg, "3")}})
+            c.cmdPList(0).PerformClick()
+            Application.DoEvents()
+
+            Clica(c.CRTBAR1, CRToolBar80.crEnumTBBotoes.crIMPRIME)
+            Dim sRel As String = File.ReadAllText(Path.Combine(Path.GetTempPath(), "rpgrps.txt"))
+            Assert.Contains("{GPRS.grpCodEmpresa} = '01' AND {GPRS.grpCodGRPS} = 3", sRel)
+            c.Close()
+        End Using
+    End Sub
+
+End Class
