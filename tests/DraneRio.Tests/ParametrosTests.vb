@@ -47,16 +47,19 @@ Public Class ParametrosTests
             Sessao.Menu(mdi, "mnuCadOpcParam", 1)
             Dim f As f77ParametroEmpresaESocial = Global.DraneRio.My.MyProject.Forms.f77ParametroEmpresaESocial
 
-            ' saved first without content: refused
-            Edita(Of f77ParametroEmpresaESocialEdita)(d, Sub(e)
-                                                              e.txNroParam.Text = "7"
-                                                              e.txDenom.Text = "Busca observação da tela dos Dados Funcionais"
-                                                              e.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crSALVA)
-                                                              e.txContParam.Text = "S"
-                                                          End Sub)
+            ' the number picked from the parameters' list names it; saved first without content: refused
+            d.Dialogo = GpsTests.Responde(New Dictionary(Of String, Action(Of Form)) From {
+                {"f77ParametroEmpresaESocialLista", Sub(dlg) Linha(dlg, CallByName(dlg, "grCot", CallType.Get), "7")},
+                {"f77ParametroEmpresaESocialEdita", Sub(dlg)
+                                                        Dim e As f77ParametroEmpresaESocialEdita = dlg
+                                                        e.cmdPList.PerformClick()
+                                                        e.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crSALVA)
+                                                        e.txContParam.Text = "S"
+                                                        e.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crSALVA)
+                                                    End Sub}})
             Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crINCLUI)
             Assert.Contains("Código inválido ou não informado.", d.Mensagens)
-            Assert.Equal("S", Valor(sSql))
+            Assert.Equal("Busca observação da tela dos Dados Funcionais|S", Valor(sSql.Replace("SELECT ", "SELECT parEmpNomeParametro || '|' || ")))
 
             Linha(f, f.grCot, "7")
             Edita(Of f77ParametroEmpresaESocialEdita)(d, Sub(e) e.txContParam.Text = "N")
@@ -80,22 +83,24 @@ Public Class ParametrosTests
             Sessao.Menu(mdi, "mnuCadOpcParam", 2)
             Dim f As f77ParametroFilialESocial = Global.DraneRio.My.MyProject.Forms.f77ParametroFilialESocial
 
-            ' saved first without a denomination: refused
-            Edita(Of f77ParametroFilialESocialEdita)(d, Sub(e)
-                                                            e.txNroParam.Text = "140"
-                                                            e.txDenom.Text = ""
-                                                            e.txContParam.Text = "1234"
-                                                            e.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crSALVA)
-                                                            e.txDenom.Text = "Código de terceiros"
-                                                        End Sub)
+            ' saved first without a number: refused; then the number picked from the list
+            d.Dialogo = GpsTests.Responde(New Dictionary(Of String, Action(Of Form)) From {
+                {"f77ParametroFilialESocialLista", Sub(dlg) Linha(dlg, CallByName(dlg, "grCot", CallType.Get), "140")},
+                {"f77ParametroFilialESocialEdita", Sub(dlg)
+                                                       Dim e As f77ParametroFilialESocialEdita = dlg
+                                                       e.txContParam.Text = "1234"
+                                                       e.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crSALVA)
+                                                       e.cmdPList(0).PerformClick()
+                                                       e.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crSALVA)
+                                                   End Sub}})
             Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crINCLUI)
-            Assert.Contains("Denominação não informada.", d.Mensagens)
-            Assert.Equal("Código de terceiros|1234", Valor(sSql))
+            Assert.Contains("Número não informado.", d.Mensagens)
+            Assert.Equal("Isenção - Número do Certificado|1234", Valor(sSql))
 
             Linha(f, f.grCot, "140")
             Edita(Of f77ParametroFilialESocialEdita)(d, Sub(e) e.txContParam.Text = "0079")
             Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crEDITA)
-            Assert.Equal("Código de terceiros|0079", Valor(sSql))
+            Assert.Equal("Isenção - Número do Certificado|0079", Valor(sSql))
 
             Linha(f, f.grCot, "140")
             d.Resposta = DialogResult.Yes
@@ -182,13 +187,13 @@ Public Class ParametrosTests
                                           p.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crSAI)
                                       End Sub},
                 {"Gps", Sub(dlg) GpsTests.Escolhe(dlg, "1")},
+                {"f77GRPSParametroLista", Sub(dlg) Linha(dlg, CallByName(dlg, "grCot", CallType.Get), "520")},
                 {"f77GRPSParametroEdita", Sub(dlg)
                                               Dim e As f77GRPSParametroEdita = dlg
                                               ' the number, the key, is locked when editing
                                               If e.txNroParam.Enabled Then
-                                                  ' a new one, first with a content not S or N: refused
-                                                  e.txNroParam.Text = "520"
-                                                  e.txDenom.Text = "Contribuição substituída"
+                                                  ' a new one picked from the list, first with a content not S or N: refused
+                                                  e.cmdPList(0).PerformClick()
                                                   e.txContParam.Text = "X"
                                                   e.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crSALVA)
                                                   e.txContParam.Text = "S"
