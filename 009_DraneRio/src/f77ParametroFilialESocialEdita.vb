@@ -819,7 +819,6 @@ Erro_bar1_Click:
             txContParam.Width = 8670
             txContParam.Enabled = True
             txDenom.Enabled = True
-            txNroParam.Enabled = True
         End If
     End Sub
 

@@ -97,10 +97,16 @@ Public Class ParametrosTests
             Assert.Contains("Número não informado.", d.Mensagens)
             Assert.Equal("Isenção - Número do Certificado|1234", Valor(sSql))
 
+            ' the number, the key, stays locked while the row is edited
+            Dim bTravado As Boolean
             Linha(f, f.grCot, "140")
-            Edita(Of f77ParametroFilialESocialEdita)(d, Sub(e) e.txContParam.Text = "0079")
+            Edita(Of f77ParametroFilialESocialEdita)(d, Sub(e)
+                                                            bTravado = Not e.txNroParam.Enabled
+                                                            e.txContParam.Text = "0079"
+                                                        End Sub)
             Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crEDITA)
             Assert.Equal("Isenção - Número do Certificado|0079", Valor(sSql))
+            Assert.True(bTravado)
 
             Linha(f, f.grCot, "140")
             d.Resposta = DialogResult.Yes
