@@ -3,26 +3,8 @@ Option Explicit On
 
 ''' <summary>
 ''' The workers of a GRRF file (table GRRF_TRAB). The GRRF screen gives it its connection and
-''' database kind when it loads.
+''' database kind when it loads, as the SEFIP screen gives them to oRemagTrab.
 ''' </summary>
 Friend Class oGrrfTrab
-
-    Private mCnx As ADODB.Connection
-    Private mTipoBanco As Short = -1
-
-    Public Property BD() As ADODB.Connection
-        Get
-            BD = mCnx
-        End Get
-        Set(ByVal Value As ADODB.Connection)
-            mCnx = Value
-        End Set
-    End Property
-
-    Public WriteOnly Property TipoBanco() As Short
-        Set(ByVal Value As Short)
-            mTipoBanco = Value
-        End Set
-    End Property
-
+    Inherits oRemagTrab
 End Class
