@@ -1045,23 +1045,12 @@ TrataErro:
         If pCol >= 0 And pCol < pGrid.Cols Then fCelula = Trim(pGrid.TextMatrix(pLin, pCol) & "")
     End Function
 
-    ''' <summary>Runs pSQL on the program's connection with "?" parameters.</summary>
-    Private Function fConsulta(ByVal pSQL As String, ByVal ParamArray pValores() As Object) As ADODB.Recordset
+    ''' <summary>Runs pSQL on the program's connection, its "?" markers taking pValores in order.</summary>
+    Friend Function fConsulta(ByVal pSQL As String, ByVal ParamArray pValores() As Object) As ADODB.Recordset
         Dim oCmd As New ADODB.Command
-        Dim v As Object
         oCmd.ActiveConnection = HSIS.BDConexao
         oCmd.CommandText = pSQL
-        oCmd.CommandType = ADODB.CommandTypeEnum.adCmdText
-        For Each v In pValores
-            If TypeOf v Is Integer Or TypeOf v Is Short Then
-                oCmd.Parameters.Append(oCmd.CreateParameter("", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 0, v))
-            ElseIf TypeOf v Is Date Or v Is Nothing Then
-                oCmd.Parameters.Append(oCmd.CreateParameter("", ADODB.DataTypeEnum.adDBTimeStamp, ADODB.ParameterDirectionEnum.adParamInput, 0, v))
-            Else
-                oCmd.Parameters.Append(oCmd.CreateParameter("", ADODB.DataTypeEnum.adVarChar, ADODB.ParameterDirectionEnum.adParamInput, Math.Max(1, Len(v & "")), v & ""))
-            End If
-        Next
-        fConsulta = oCmd.Execute()
+        Return oCmd.Execute(, pValores)
     End Function
 
     ''' <summary>

@@ -60,7 +60,7 @@ Partial Friend Class F77ESOS1295SolTotPagCont
         Dim rs As ADODB.Recordset
         Dim i As Integer
 
-        rs = f77ESOS2100CadInicialVinc.fExecutaSQL("SELECT * FROM ESO_S1295_SOL_TOT_PAG WHERE IdEvento = ?", midEvento)
+        rs = fConsulta("SELECT * FROM ESO_S1295_SOL_TOT_PAG WHERE IdEvento = ?", midEvento)
         If Not rs.EOF Then
             txeCompet.Text = rs.Fields("Competencia").Value
             For i = 0 To lstLista.ListCount - 1
@@ -160,7 +160,7 @@ Partial Friend Class F77ESOS1295SolTotPagCont
         sNatJuridica = fParamFilial(20)
 
         ' Requests of the competence not yet exported give way to the new one.
-        f77ESOS2100CadInicialVinc.fExecutaSQL("DELETE FROM ESO_S1295_SOL_TOT_PAG WHERE (Exportado IS NULL OR (Exportado <> 'S' AND Exportado <> 'E')) AND CodEmpresa = ? AND Competencia = ?",
+        fConsulta("DELETE FROM ESO_S1295_SOL_TOT_PAG WHERE (Exportado IS NULL OR (Exportado <> 'S' AND Exportado <> 'E')) AND CodEmpresa = ? AND Competencia = ?",
                                               HSIS.CodEmpresa, CInt(sPerApuracao))
 
         With oEsoS1295
@@ -345,7 +345,7 @@ Erro:
         If sProcessoEmi = "1" Then
             sSQL = sSQL & " AND (Exportado Is Null OR Exportado <> 'S') "
         End If
-        rs = f77ESOS2100CadInicialVinc.fExecutaSQL(sSQL, dGeracao, Mid(lstLista.Text, 14, 8), HSIS.CodEmpresa)
+        rs = fConsulta(sSQL, dGeracao, Mid(lstLista.Text, 14, 8), HSIS.CodEmpresa)
 
         If Not rs.EOF Then
             bSalvoOK = True
@@ -353,7 +353,7 @@ Erro:
 
         Do While Not rs.EOF
 
-            f77ESOS2100CadInicialVinc.fExecutaSQL("UPDATE ESO_S1295_SOL_TOT_PAG SET Exportado = 'S' WHERE DataGeracao = ? AND HoraGeracao = ? AND CodEmpresa = ? AND Evento = 'S-1295' AND idEvento = ?",
+            fConsulta("UPDATE ESO_S1295_SOL_TOT_PAG SET Exportado = 'S' WHERE DataGeracao = ? AND HoraGeracao = ? AND CodEmpresa = ? AND Evento = 'S-1295' AND idEvento = ?",
                                                   dGeracao, Mid(lstLista.Text, 14, 8), HSIS.CodEmpresa, rs.Fields("idEvento").Value)
 
             xmlEnvioESocial = New HGeraXML.NS_evtTotConting.eSocial
@@ -628,7 +628,7 @@ Erro:
             Exit Sub
         End If
 
-        rs = f77ESOS2100CadInicialVinc.fExecutaSQL("SELECT DISTINCT DataGeracao, HoraGeracao, NroFilial FROM ESO_S1295_SOL_TOT_PAG WHERE CodEmpresa = ? AND Competencia = ? AND tpAmb = ? ORDER BY DataGeracao DESC, HoraGeracao DESC",
+        rs = fConsulta("SELECT DISTINCT DataGeracao, HoraGeracao, NroFilial FROM ESO_S1295_SOL_TOT_PAG WHERE CodEmpresa = ? AND Competencia = ? AND tpAmb = ? ORDER BY DataGeracao DESC, HoraGeracao DESC",
                                                    HSIS.CodEmpresa, CInt(txeCompet.ClipText), Val(gTipoAmbAtualeSocial))
         Do While Not rs.EOF
             lstLista.AddItem(VB6Methods.Format6(rs.Fields("DataGeracao").Value, "dd/mm/yyyy") & " - " _

@@ -6,7 +6,7 @@ Imports VBLibrary
 ''' <summary>
 ''' What the legal-obligation screens (eSocial events S-1060, S-2200, S-2220, S-2240 ...) share:
 ''' the person register (oCadPes, made and connected when the main window loads) and the eSocial
-''' risk map that S-1060 and S-2240/S-2241 read.
+''' risk map that S-1060 and S-2240/S-2241 read, and the writing of the SEFIP and GRRF files.
 ''' </summary>
 Module F_LEGAIS
 
@@ -198,7 +198,7 @@ Erro_Mapa:
                 End Select
                 ' Type 1 is an EPI (certificate number and EPI efficacy); type 2 an EPC
                 ' (description and EPC efficacy).
-                sExecuta("INSERT INTO ESO_SAU_LOT_CARGO_RISCO_EPI (emeCodEmpresa, emeCodAmbiente, emeCodGrupoRisco, emeCodRisco, emeCodEquipamento, emeCodAgente," &
+                fConsulta("INSERT INTO ESO_SAU_LOT_CARGO_RISCO_EPI (emeCodEmpresa, emeCodAmbiente, emeCodGrupoRisco, emeCodRisco, emeCodEquipamento, emeCodAgente," &
                          " emeEStpEpiEpc, emeESdscEpc, emeESeficaciaEpc, emeNroCA, emeESeficaciaEpi, emeESReqEPIMedProtecao, emeESReqEPICodFuncionamento," &
                          " emeESReqEPIPrazoValidade, emeESReqEPIPeriodoTroca, emeESReqEPIHigienizacao) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)",
                          HSIS.CodEmpresa, pAmbiente, CInt(oMapa.CodGrupoRisco), CInt(oMapa.CodRisco), sEquip, oMapa.codAgente,
@@ -233,18 +233,24 @@ Erro_Mapa:
         End Select
     End Function
 
-    Private Function fConsulta(ByVal pSQL As String, ByVal ParamArray pValores() As Object) As ADODB.Recordset
-        Dim oCmd As New ADODB.Command
-        oCmd.ActiveConnection = HSIS.BDConexao
-        oCmd.CommandText = pSQL
-        Return oCmd.Execute(, pValores)
-    End Function
-
-    Private Sub sExecuta(ByVal pSQL As String, ByVal ParamArray pValores() As Object)
-        Dim oCmd As New ADODB.Command
-        oCmd.ActiveConnection = HSIS.BDConexao
-        oCmd.CommandText = pSQL
-        oCmd.Execute(, pValores)
+    ''' <summary>
+    ''' Writes the file pNomeArq of a SEFIP or GRRF from the records of company pCodEmp that
+    ''' pRegistros (oSefip or oGrrf) reads, in the layout order, 360 columns a line (Parte1 in 250,
+    ''' Parte2 in 110).
+    ''' </summary>
+    Friend Sub sGravaArquivoLeiaute(ByVal pRegistros As Object, ByVal pCodEmp As String, ByVal pNomeArq As String)
+        Dim iArq As Short = VB6FileMethods.FreeFile6(0)
+        VB6FileMethods.FileOpen6(iArq, pNomeArq, OpenMode.Output, OpenAccess.Default, OpenShare.Default, 360)
+        Try
+            pRegistros.CodEmpresa = pCodEmp
+            pRegistros.MontaSet(0)
+            Do While pRegistros.Retorno = 0
+                VB6FileMethods.FilePrintLine6(iArq, Strings.Left(pRegistros.Parte1 & Space(250), 250) & Strings.Left(pRegistros.Parte2 & Space(110), 110))
+                pRegistros.LeProximo()
+            Loop
+        Finally
+            VB6FileMethods.FileClose6(iArq)
+        End Try
     End Sub
 
 End Module

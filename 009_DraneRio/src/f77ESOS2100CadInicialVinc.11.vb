@@ -62,14 +62,14 @@ Partial Friend Class f77ESOS2100CadInicialVinc
         If lsUnicFilial = "1" Then
             sSql = sSql & " AND (Exportado Is Null OR Exportado <> 'S') "
         End If
-        rs77 = fExecutaSQL(sSql, dGeracao, Mid(lstLista.Text, 14, 8), CR77LibLogin.HSIS.CodEmpresa, pEvento)
+        rs77 = fConsulta(sSql, dGeracao, Mid(lstLista.Text, 14, 8), CR77LibLogin.HSIS.CodEmpresa, pEvento)
 
         If Not rs77.EOF Then
             IsOk = True
             nCont = 0
             While Not rs77.EOF
 
-                fExecutaSQL("UPDATE ESO_CAD_TRABALHADOR SET Exportado = 'S' WHERE DataGeracao = ? AND HoraGeracao = ? AND CodEmpresa = ? AND Evento = ? AND idEvento = ?",
+                fConsulta("UPDATE ESO_CAD_TRABALHADOR SET Exportado = 'S' WHERE DataGeracao = ? AND HoraGeracao = ? AND CodEmpresa = ? AND Evento = ? AND idEvento = ?",
                             dGeracao, Mid(lstLista.Text, 14, 8), CR77LibLogin.HSIS.CodEmpresa, pEvento, rs77.Fields("idEvento").Value)
 
                 nCont = nCont + 1
@@ -512,7 +512,7 @@ vError:
 
     ' The dependants cmdAtualizacao wrote beside the worker's row (same generation and key).
     Friend Shared Function fBuscaDependentes(ByVal rs As ADODB.Recordset) As ADODB.Recordset
-        Return fExecutaSQL("SELECT * FROM ESO_CAD_TRABALHADOR_DEP WHERE DataGeracao = ? AND HoraGeracao = ? AND CodEmpresa = ? AND NroFilial = ? AND chvIdentificacao = ? ORDER BY NroDependente",
+        Return fConsulta("SELECT * FROM ESO_CAD_TRABALHADOR_DEP WHERE DataGeracao = ? AND HoraGeracao = ? AND CodEmpresa = ? AND NroFilial = ? AND chvIdentificacao = ? ORDER BY NroDependente",
                            rs.Fields("DataGeracao").Value, rs.Fields("HoraGeracao").Value, rs.Fields("CodEmpresa").Value, rs.Fields("NroFilial").Value, rs.Fields("chvIdentificacao").Value)
     End Function
 
@@ -534,15 +534,6 @@ vError:
         sValor = Trim(CStr(rs.Fields(pCampo).Value))
         If pZeroVazio And Val(sValor) = 0 Then Return ""
         Return sValor
-    End Function
-
-    ' Runs a statement of the exports with its values as "?" parameters.
-    Friend Shared Function fExecutaSQL(ByVal pSQL As String, ByVal ParamArray pValores() As Object) As ADODB.Recordset
-        Dim oCmd As New ADODB.Command
-        oCmd.ActiveConnection = CR77LibLogin.HSIS.BDConexao
-        oCmd.CommandText = pSQL
-        oCmd.CommandType = ADODB.CommandTypeEnum.adCmdText
-        Return oCmd.Execute(, pValores)
     End Function
 
     ' The generation date of a list item ("dd/mm/yyyy - hh:mm:ss ...").

@@ -62,7 +62,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
 		If vFilial = "1" Then
 			steSocQ = steSocQ & " AND (Exportado Is Null OR Exportado <> 'S') "
 		End If
-		rdoQ = f77ESOS2100CadInicialVinc.fExecutaSQL(steSocQ, dGeracao, Mid(lstLista.Text, 14, 8), HSIS.CodEmpresa, pEvento)
+		rdoQ = fConsulta(steSocQ, dGeracao, Mid(lstLista.Text, 14, 8), HSIS.CodEmpresa, pEvento)
 
 		If Not rdoQ.EOF Then
 
@@ -72,7 +72,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
 			Do While Not rdoQ.EOF
 
 				'MARCA COMO EXPORTADO
-				f77ESOS2100CadInicialVinc.fExecutaSQL("UPDATE ESO_CAD_TRABALHADOR SET Exportado = 'S' WHERE DataGeracao = ? AND HoraGeracao = ? AND CodEmpresa = ? AND Evento = ? AND idEvento = ?",
+				fConsulta("UPDATE ESO_CAD_TRABALHADOR SET Exportado = 'S' WHERE DataGeracao = ? AND HoraGeracao = ? AND CodEmpresa = ? AND Evento = ? AND idEvento = ?",
 													   dGeracao, Mid(lstLista.Text, 14, 8), HSIS.CodEmpresa, pEvento, rdoQ.Fields("idEvento").Value)
 
 				nCnt = nCnt + 1

@@ -20,7 +20,6 @@ Partial Friend Class f77Gfip8
 		Dim iRet As Short
 		Dim i As Short
 		Dim sNomeArq As String = ""
-		Dim iArqAberto As Short
 		Dim iFilAnt As Short
 		Dim sTomAnt As String = ""
 		Dim sTom As String
@@ -83,7 +82,6 @@ Partial Friend Class f77Gfip8
 		End If
 
 LoopdlgFile:
-		iArqAberto = 0
 		CMDialog1.DialogTitle = "Salva arquivo SEFIP como"
 		CMDialog1.Filter = "SEFIP.RE"
 		CMDialog1.FileName = "SEFIP.RE"
@@ -120,7 +118,7 @@ LoopdlgFile:
 			.CodEmpresa = sCodEmp
 			.Exclui(0)
 		End With
-		fExecutaSql("DELETE FROM REMAG_TRAB WHERE rmtCodEmpresa = ?", sCodEmp)
+		fConsulta("DELETE FROM REMAG_TRAB WHERE rmtCodEmpresa = ?", sCodEmp)
 
 		'Parâmetros da empresa, filial responsável e registro 00
 		If fPesqPrRmgEmp() = -1 Then GoTo Saida
@@ -137,7 +135,7 @@ LoopdlgFile:
 		sSql = sSql & " AND pffCodPessoa = mteCodPessoa AND pfiCodPessoa = mteCodPessoa"
 		sSql = sSql & " AND tppCodTipoPessoa = pesTipoPessoa AND tppTipoFisJur = 1"
 		sSql = sSql & " ORDER BY mteNroFilial, mteNroMatrExterno"
-		dsetmte = fAbreSql(sSql, sCodEmp)
+		dsetmte = fConsulta(sSql, sCodEmp)
 		Do While Not dsetmte.EOF
 			If fGravaRemagTrab() = -1 Then GoTo Saida
 			dsetmte.MoveNext()
@@ -151,7 +149,7 @@ LoopdlgFile:
 		sSql = sSql & " AND grpCodEmpresa = rmtCodEmpresa AND grpCodGRPS = rmtCodGrps"
 		sSql = sSql & " AND pesCodPessoa = rmtCodPessoa AND pfuCodPessoa = rmtCodPessoa AND pfiCodPessoa = rmtCodPessoa"
 		sSql = sSql & " ORDER BY rmtNroFilial, rmtTpInscrTom, rmtInscrTom, pfiPISNumeroDigito"
-		dsetrmo = fAbreSql(sSql, sCodEmp)
+		dsetrmo = fConsulta(sSql, sCodEmp)
 
 		iFilAnt = -1
 		TtSalFam = 0
@@ -193,10 +191,10 @@ LoopdlgFile:
 			End If
 
 			'Dados do trabalhador: contrato, e o último retrato gravado (REMAG_LOG)
-			dsetpff = fAbreSql("SELECT * FROM PESSOA_FIS_FUNC WHERE pffCodPessoa = ?", dsetrmo.Fields("rmtCodPessoa").Value)
+			dsetpff = fConsulta("SELECT * FROM PESSOA_FIS_FUNC WHERE pffCodPessoa = ?", dsetrmo.Fields("rmtCodPessoa").Value)
 			sSql = "SELECT * FROM REMAG_LOG WHERE rmlCodPessoa = ? AND rmlDataCompet < ?"
 			sSql = sSql & " ORDER BY rmlDataCompet DESC"
-			dsetrml = fAbreSql(sSql, dsetrmo.Fields("rmtCodPessoa").Value, llCompetencia)
+			dsetrml = fConsulta(sSql, dsetrmo.Fields("rmtCodPessoa").Value, llCompetencia)
 
 			CategTrab = VB.Right("00" & Trim("" & dsetrmo.Fields("pfuCategTrab").Value), 2)
 			If CategTrab = "00" Then CategTrab = "01"
@@ -224,22 +222,9 @@ LoopdlgFile:
 		If fGeraReg90() = -1 Then GoTo Saida
 
 		'Grava o arquivo na ordem dos registros do leiaute
-		ArqSefip = VB6FileMethods.FreeFile6(0)
-		VB6FileMethods.FileOpen6(ArqSefip, sNomeArq, OpenMode.Output, OpenAccess.Default, OpenShare.Default, 360)
-		iArqAberto = -1
-		With oSefip
-			.CodEmpresa = sCodEmp
-			.MontaSet(0)
-			Do While .Retorno = 0
-				VB6FileMethods.FilePrintLine6(ArqSefip, VB.Left(.Parte1 & Space(250), 250) & VB.Left(.Parte2 & Space(110), 110))
-				.LeProximo()
-			Loop
-		End With
+		Call sGravaArquivoLeiaute(oSefip, sCodEmp, sNomeArq)
 
 Saida:
-		If iArqAberto = -1 Then
-			VB6FileMethods.FileClose6(ArqSefip)
-		End If
 		Me.MousePointer = VBRUN.MousePointerConstants.vbDefault
 		oAudit.CR_Registra("Geração Sefip")
 		Exit Sub
@@ -405,21 +390,8 @@ TrataErro:
 		sSql = "INSERT INTO REMAG_TRAB (rmtCodEmpresa, rmtCodPessoa, rmtNroFilial, rmtCodGrps, rmtTpInscrEmpr,"
 		sSql = sSql & " rmtInscrEmpr, rmtTpInscrTom, rmtInscrTom, rmtInscrColab, rmtDtAdmissao)"
 		sSql = sSql & " VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?)"
-		fExecutaSql(sSql, sCodEmp, dsetmte.Fields("mteCodPessoa").Value, gpaNroFilial, gpaCodGrps, CShort(Val(tipo_inscr)), _
+		fConsulta(sSql, sCodEmp, dsetmte.Fields("mteCodPessoa").Value, gpaNroFilial, gpaCodGrps, CShort(Val(tipo_inscr)), _
 			inscr_empr_resp, iTpTom, sInscrTom, "" & dsetmte.Fields("pfiPISNumeroDigito").Value, dsetmte.Fields("pfuDtInicioContrato").Value)
 	End Function
-
-	''' <summary>Runs a query whose "?" markers take pValores in order.</summary>
-	Private Function fAbreSql(ByVal pSql As String, ByVal ParamArray pValores() As Object) As Recordset
-		Dim oCmd As New ADODB.Command
-		oCmd.ActiveConnection = HSIS.BDConexao
-		oCmd.CommandText = pSql
-		Return oCmd.Execute(, pValores)
-	End Function
-
-	''' <summary>Runs a statement whose "?" markers take pValores in order.</summary>
-	Private Sub fExecutaSql(ByVal pSql As String, ByVal ParamArray pValores() As Object)
-		fAbreSql(pSql, pValores)
-	End Sub
 
 End Class

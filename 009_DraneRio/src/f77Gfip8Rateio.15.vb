@@ -21,7 +21,6 @@ Partial Friend Class f77Gfip8Rateio
 		Dim iRet As Short
 		Dim i As Short
 		Dim sNomeArq As String = ""
-		Dim iArqAberto As Short
 		Dim iFilAnt As Short
 		Dim sTomAnt As String = ""
 		Dim sTom As String
@@ -81,7 +80,6 @@ Partial Friend Class f77Gfip8Rateio
 		End If
 
 LoopdlgFile:
-		iArqAberto = 0
 		CMDialog1.DialogTitle = "Salva arquivo SEFIP como"
 		CMDialog1.Filter = "SEFIP.RE"
 		CMDialog1.FileName = "SEFIP.RE"
@@ -134,7 +132,7 @@ LoopdlgFile:
 		sSql = sSql & " AND pffCodPessoa = mteCodPessoa AND pfiCodPessoa = mteCodPessoa"
 		sSql = sSql & " AND tppCodTipoPessoa = pesTipoPessoa AND tppTipoFisJur = 1"
 		sSql = sSql & " ORDER BY mteNroFilial, mteNroMatrExterno"
-		dsetmteI = fAbreSql(sSql, sCodEmp)
+		dsetmteI = fConsulta(sSql, sCodEmp)
 		Do While Not dsetmteI.EOF
 			If fGravaRemagTrabRateio() = -1 Then GoTo Saida
 			dsetmteI.MoveNext()
@@ -148,7 +146,7 @@ LoopdlgFile:
 		sSql = sSql & " AND grpCodEmpresa = rmtCodEmpresa AND grpCodGRPS = rmtCodGrps"
 		sSql = sSql & " AND pesCodPessoa = rmtCodPessoa AND pfuCodPessoa = rmtCodPessoa AND pfiCodPessoa = rmtCodPessoa"
 		sSql = sSql & " ORDER BY rmtNroFilial, rmtTpInscrTom, rmtInscrTom, pfiPISNumeroDigito"
-		dsetrmo = fAbreSql(sSql, sCodEmp)
+		dsetrmo = fConsulta(sSql, sCodEmp)
 
 		iFilAnt = -1
 		TtSalFam = 0
@@ -190,10 +188,10 @@ LoopdlgFile:
 			End If
 
 			'Dados do trabalhador: contrato, e o último retrato gravado (REMAG_LOG)
-			dsetpff = fAbreSql("SELECT * FROM PESSOA_FIS_FUNC WHERE pffCodPessoa = ?", dsetrmo.Fields("rmtCodPessoa").Value)
+			dsetpff = fConsulta("SELECT * FROM PESSOA_FIS_FUNC WHERE pffCodPessoa = ?", dsetrmo.Fields("rmtCodPessoa").Value)
 			sSql = "SELECT * FROM REMAG_LOG WHERE rmlCodPessoa = ? AND rmlDataCompet < ?"
 			sSql = sSql & " ORDER BY rmlDataCompet DESC"
-			dsetrml = fAbreSql(sSql, dsetrmo.Fields("rmtCodPessoa").Value, llCompetencia)
+			dsetrml = fConsulta(sSql, dsetrmo.Fields("rmtCodPessoa").Value, llCompetencia)
 
 			CategTrab = VB.Right("00" & Trim("" & dsetrmo.Fields("pfuCategTrab").Value), 2)
 			If CategTrab = "00" Then CategTrab = "01"
@@ -221,22 +219,9 @@ LoopdlgFile:
 		If fGeraReg90() = -1 Then GoTo Saida
 
 		'Grava o arquivo na ordem dos registros do leiaute
-		ArqSefip = VB6FileMethods.FreeFile6(0)
-		VB6FileMethods.FileOpen6(ArqSefip, sNomeArq, OpenMode.Output, OpenAccess.Default, OpenShare.Default, 360)
-		iArqAberto = -1
-		With oSefip
-			.CodEmpresa = sCodEmp
-			.MontaSet(0)
-			Do While .Retorno = 0
-				VB6FileMethods.FilePrintLine6(ArqSefip, VB.Left(.Parte1 & Space(250), 250) & VB.Left(.Parte2 & Space(110), 110))
-				.LeProximo()
-			Loop
-		End With
+		Call sGravaArquivoLeiaute(oSefip, sCodEmp, sNomeArq)
 
 Saida:
-		If iArqAberto = -1 Then
-			VB6FileMethods.FileClose6(ArqSefip)
-		End If
 		Me.MousePointer = VBRUN.MousePointerConstants.vbDefault
 		CR77Lib.oAudit.CR_Registra("Geração Sefip Rateio")
 		Exit Sub
@@ -363,7 +348,7 @@ TrataErro:
 		sSql = "SELECT DISTINCT rtlNroFilial, rtlCodLotacao FROM RATEIO_LOTAC"
 		sSql = sSql & " WHERE rtlCodEmpresa = ? AND rtlCodPessoa = ? AND rtlDataCompet = ?"
 		sSql = sSql & " ORDER BY rtlNroFilial, rtlCodLotacao"
-		rsLot = fAbreSql(sSql, sCodEmp, dsetmteI.Fields("mteCodPessoa").Value, llCompetencia)
+		rsLot = fConsulta(sSql, sCodEmp, dsetmteI.Fields("mteCodPessoa").Value, llCompetencia)
 		Do While Not rsLot.EOF
 			bAchou = False
 			For i = 1 To VB6ArrayMethods.UBound6(vFilial, 1)
@@ -382,9 +367,9 @@ TrataErro:
 				If iMetodoRateio = 1 Then
 					sSql = "SELECT GPRS.* FROM GPRS, GPS_MAPA WHERE GPS_MAPA.CodEmpresa = ? AND GPS_MAPA.NroFilial = ?"
 					sSql = sSql & " AND GPS_MAPA.CodLotacao = ? AND grpCodEmpresa = GPS_MAPA.CodEmpresa AND grpCodGRPS = GPS_MAPA.CodGps"
-					dsetmteG = fAbreSql(sSql, sCodEmp, rsLot.Fields("rtlNroFilial").Value, rsLot.Fields("rtlCodLotacao").Value)
+					dsetmteG = fConsulta(sSql, sCodEmp, rsLot.Fields("rtlNroFilial").Value, rsLot.Fields("rtlCodLotacao").Value)
 				Else
-					dsetmteG = fAbreSql("SELECT * FROM GPRS WHERE grpCodEmpresa = ? AND grpCodGRPS = ?", sCodEmp, CInt(Val(rsLot.Fields("rtlCodLotacao").Value)))
+					dsetmteG = fConsulta("SELECT * FROM GPRS WHERE grpCodEmpresa = ? AND grpCodGRPS = ?", sCodEmp, CInt(Val(rsLot.Fields("rtlCodLotacao").Value)))
 				End If
 				If dsetmteG.EOF Then
 					vrOcorrencia = "Mapa de GPS inexistente p/ lotação " & rsLot.Fields("rtlCodLotacao").Value
@@ -415,7 +400,7 @@ TrataErro:
 					End With
 					sSql = "SELECT * FROM REMAG_TRAB_LOTAC WHERE rtlCodEmpresa = ? AND rtlCodPessoa = ?"
 					sSql = sSql & " AND rtlNroFilial = ? AND rtlCodLotacao = ?"
-					dsetext = fAbreSql(sSql, sCodEmp, dsetmteI.Fields("mteCodPessoa").Value, rsLot.Fields("rtlNroFilial").Value, rsLot.Fields("rtlCodLotacao").Value)
+					dsetext = fConsulta(sSql, sCodEmp, dsetmteI.Fields("mteCodPessoa").Value, rsLot.Fields("rtlNroFilial").Value, rsLot.Fields("rtlCodLotacao").Value)
 					If fBuscaGpsOrig(dsetmteI.Fields("mteCodPessoa").Value) = -1 Then Return -1
 
 					With oRmgTrab
@@ -438,14 +423,6 @@ TrataErro:
 			End If
 			rsLot.MoveNext()
 		Loop
-	End Function
-
-	''' <summary>Runs a query whose "?" markers take pValores in order.</summary>
-	Private Function fAbreSql(ByVal pSql As String, ByVal ParamArray pValores() As Object) As Recordset
-		Dim oCmd As New ADODB.Command
-		oCmd.ActiveConnection = CR77LibLogin.HSIS.BDConexao
-		oCmd.CommandText = pSql
-		Return oCmd.Execute(, pValores)
 	End Function
 
 End Class

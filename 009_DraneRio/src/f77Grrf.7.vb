@@ -19,7 +19,6 @@ Partial Friend Class f77Grrf
 		Dim iRet As Short
 		Dim i As Short
 		Dim sNomeArq As String = ""
-		Dim iArqAberto As Short
 		Dim lstPessoas As New List(Of Integer)
 		Dim iFilAnt As Short
 		Dim iAno As Integer
@@ -81,7 +80,6 @@ Partial Friend Class f77Grrf
 		End If
 
 LoopdlgFile:
-		iArqAberto = 0
 		CMDialog1.DialogTitle = "Salva arquivo GRRF como"
 		CMDialog1.Filter = "GRRF.RE"
 		CMDialog1.FileName = "GRRF.RE"
@@ -113,7 +111,7 @@ LoopdlgFile:
 			.CodEmpresa = sCodEmp
 			.Exclui(0)
 		End With
-		fExecutaSql("DELETE FROM GRRF_TRAB WHERE grtCodEmpresa = ?", sCodEmp)
+		fConsulta("DELETE FROM GRRF_TRAB WHERE grtCodEmpresa = ?", sCodEmp)
 
 		'Parâmetros da empresa, filial responsável e registro 00
 		If fPesqPrRmgEmp() = -1 Then GoTo Saida
@@ -147,7 +145,7 @@ LoopdlgFile:
 		sSql = sSql & " AND H.CodHorario = pffCodHorario AND H.CodEmpresa = ?"
 		sSql = sSql & " AND GH.CodEmpresa = H.CodEmpresa AND GH.CodGrupo = H.CodGrupo"
 		sSql = sSql & " ORDER BY grtNroFilial, pesNomeExtenso"
-		dsetgro = fAbreSql(sSql, sCodEmp, llCompetencia, P_EmpHorar)
+		dsetgro = fConsulta(sSql, sCodEmp, llCompetencia, P_EmpHorar)
 
 		iFilAnt = -1
 		Do While Not dsetgro.EOF
@@ -183,22 +181,9 @@ LoopdlgFile:
 		If fGeraReg90() = -1 Then GoTo Saida
 
 		'Grava o arquivo na ordem dos registros do leiaute
-		Arqgrrf = VB6FileMethods.FreeFile6(0)
-		VB6FileMethods.FileOpen6(Arqgrrf, sNomeArq, OpenMode.Output, OpenAccess.Default, OpenShare.Default, 360)
-		iArqAberto = -1
-		With oGrrf
-			.CodEmpresa = sCodEmp
-			.MontaSet(0)
-			Do While .Retorno = 0
-				VB6FileMethods.FilePrintLine6(Arqgrrf, VB.Left(.Parte1 & Space(250), 250) & VB.Left(.Parte2 & Space(110), 110))
-				.LeProximo()
-			Loop
-		End With
+		Call sGravaArquivoLeiaute(oGrrf, sCodEmp, sNomeArq)
 
 Saida:
-		If iArqAberto = -1 Then
-			VB6FileMethods.FileClose6(Arqgrrf)
-		End If
 		Me.MousePointer = VBRUN.MousePointerConstants.vbDefault
 		oAudit.CR_Registra("Geração GRRF")
 		Exit Sub
@@ -242,7 +227,7 @@ TrataErro:
 		sSql = sSql & " FROM MATRICULA_EXTERNA, PESSOA_PESS, PESSOA_FUNC, PESSOA_FISICA"
 		sSql = sSql & " WHERE mteCodEmpresa = ? AND mteCodPessoa = ? AND mteCandidato = 0"
 		sSql = sSql & " AND pesCodPessoa = mteCodPessoa AND pfuCodPessoa = mteCodPessoa AND pfiCodPessoa = mteCodPessoa"
-		dsetmte = fAbreSql(sSql, sCodEmp, pCodPessoa)
+		dsetmte = fConsulta(sSql, sCodEmp, pCodPessoa)
 		If dsetmte.EOF Then Return 0
 
 		For i = 1 To VB6ArrayMethods.UBound6(vtFilial, 1)
@@ -256,14 +241,14 @@ TrataErro:
 		sSql = "SELECT fihCodGrps FROM FICHAFINANC_HEADER"
 		sSql = sSql & " WHERE fihCodEmpresa = ? AND fihCodPessoa = ? AND fihDataCompet = ?"
 		sSql = sSql & " ORDER BY fihDtInicVigencia DESC"
-		rsGps = fAbreSql(sSql, sCodEmp, pCodPessoa, llCompetencia)
+		rsGps = fConsulta(sSql, sCodEmp, pCodPessoa, llCompetencia)
 		If rsGps.EOF Then
 			vrOcorrencia = "Sem ficha financeira na competência"
 			Return fGravaOccor()
 		End If
 		i = CShort(Val("" & rsGps.Fields("fihCodGrps").Value))
 
-		rsGps = fAbreSql("SELECT * FROM GPRS WHERE grpCodEmpresa = ? AND grpCodGRPS = ?", sCodEmp, i)
+		rsGps = fConsulta("SELECT * FROM GPRS WHERE grpCodEmpresa = ? AND grpCodGRPS = ?", sCodEmp, i)
 		If rsGps.EOF Then
 			vrOcorrencia = "GPS inexistente: " & i
 			Return fGravaOccor()
@@ -284,22 +269,9 @@ TrataErro:
 		sSql = "INSERT INTO GRRF_TRAB (grtCodEmpresa, grtCodPessoa, grtNroFilial, grtCodGrps, grtTpInscrEmpr,"
 		sSql = sSql & " grtInscrEmpr, grtTpInscrTom, grtInscrTom, grtInscrColab, grtDtAdmissao)"
 		sSql = sSql & " VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?)"
-		fExecutaSql(sSql, sCodEmp, pCodPessoa, dsetmte.Fields("mteNroFilial").Value, i, CShort(Val(tipo_inscr)), _
+		fConsulta(sSql, sCodEmp, pCodPessoa, dsetmte.Fields("mteNroFilial").Value, i, CShort(Val(tipo_inscr)), _
 			inscr_empr_resp, iTpTom, sInscrTom, "" & dsetmte.Fields("pfiPISNumeroDigito").Value, dsetmte.Fields("pfuDtInicioContrato").Value)
 		Return 0
 	End Function
-
-	''' <summary>Runs a query whose "?" markers take pValores in order.</summary>
-	Private Function fAbreSql(ByVal pSql As String, ByVal ParamArray pValores() As Object) As Recordset
-		Dim oCmd As New ADODB.Command
-		oCmd.ActiveConnection = HSIS.BDConexao
-		oCmd.CommandText = pSql
-		Return oCmd.Execute(, pValores)
-	End Function
-
-	''' <summary>Runs a statement whose "?" markers take pValores in order.</summary>
-	Private Sub fExecutaSql(ByVal pSql As String, ByVal ParamArray pValores() As Object)
-		fAbreSql(pSql, pValores)
-	End Sub
 
 End Class

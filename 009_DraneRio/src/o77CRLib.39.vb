@@ -10,7 +10,7 @@ Partial Friend Class o77CRLib
     Public Function CR_f76GetCodCBO(ByVal pEmp As String, ByVal pCodCargo As String, ByVal pPadrao As String) As String
         CR_f76GetCodCBO = pPadrao
         On Error GoTo Erro_CBO
-        Dim rs As ADODB.Recordset = fConsultaPar("SELECT CodCBO FROM CES_CARGO, EMPRESA_DESCRITOR WHERE dcrCodEmpresa = ? AND CodEmpresa = dcrCodEmpCargo AND CodCargo = ?",
+        Dim rs As ADODB.Recordset = fConsulta("SELECT CodCBO FROM CES_CARGO, EMPRESA_DESCRITOR WHERE dcrCodEmpresa = ? AND CodEmpresa = dcrCodEmpCargo AND CodCargo = ?",
                                                  "" & pEmp, "" & pCodCargo)
         If Not rs.EOF Then
             If Trim("" & rs.Fields("CodCBO").Value) <> "" Then CR_f76GetCodCBO = Trim("" & rs.Fields("CodCBO").Value)
@@ -25,7 +25,7 @@ Erro_CBO:
     Public Function CR_f76GetCodGrupoHorario(ByVal pEmp As String, ByVal pCodHorario As String) As String
         CR_f76GetCodGrupoHorario = ""
         On Error GoTo Erro_Grupo
-        Dim rs As ADODB.Recordset = fConsultaPar("SELECT CodGrupo FROM RGL_HORARIO WHERE CodEmpresa = ? AND CodHorario = ?", "" & pEmp, "" & pCodHorario)
+        Dim rs As ADODB.Recordset = fConsulta("SELECT CodGrupo FROM RGL_HORARIO WHERE CodEmpresa = ? AND CodHorario = ?", "" & pEmp, "" & pCodHorario)
         If Not rs.EOF Then CR_f76GetCodGrupoHorario = Trim("" & rs.Fields("CodGrupo").Value)
         rs.Close()
         Exit Function
@@ -37,19 +37,12 @@ Erro_Grupo:
     Public Function CR_f76GetCodHorario(ByVal pCodPessoa As Integer) As String
         CR_f76GetCodHorario = ""
         On Error GoTo Erro_Horario
-        Dim rs As ADODB.Recordset = fConsultaPar("SELECT pffCodHorario FROM PESSOA_FIS_FUNC WHERE pffCodPessoa = ?", pCodPessoa)
+        Dim rs As ADODB.Recordset = fConsulta("SELECT pffCodHorario FROM PESSOA_FIS_FUNC WHERE pffCodPessoa = ?", pCodPessoa)
         If Not rs.EOF Then CR_f76GetCodHorario = Trim("" & rs.Fields("pffCodHorario").Value)
         rs.Close()
         Exit Function
 Erro_Horario:
         Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Busca Horário da Pessoa", 0)
-    End Function
-
-    Private Function fConsultaPar(ByVal pSQL As String, ByVal ParamArray pValores() As Object) As ADODB.Recordset
-        Dim oCmd As New ADODB.Command
-        oCmd.ActiveConnection = CR77LibLogin.HSIS.BDConexao
-        oCmd.CommandText = pSQL
-        Return oCmd.Execute(, pValores)
     End Function
 
 End Class
