@@ -41,6 +41,14 @@ Public Class ServidorApi
         End SyncLock
     End Sub
 
+    ''' <summary>The payment reports of a JSON file in the shape of the API's answer, each with its CNPJ:
+    ''' {"informe":[{"cnpj":"...","id":"...","cpf":"...","competencia":202612,"valor":150.25}]}</summary>
+    Public Sub LerInformes(Arquivo As String)
+        SyncLock Informes
+            Informes.AddRange(JObject.Parse(File.ReadAllText(Arquivo))("informe").Cast(Of JObject)())
+        End SyncLock
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         _ouvinte.Close()
     End Sub

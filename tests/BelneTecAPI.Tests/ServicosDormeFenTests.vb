@@ -87,9 +87,13 @@ Public Class ServicosDormeFenTests
 
     <Fact>
     Public Sub InformePagamento_SalvaCadaInformeDoCNPJ()
-        A.Servidor.AdicionarInforme("11222333000181", "T-INF-1", "12345678909", 202612, 150.25D)
-        A.Servidor.AdicionarInforme("11222333000181", "T-INF-2", "98765432100", 202612, 80D)
-        A.Servidor.AdicionarInforme("99888777000166", "T-INF-3", "11111111111", 202612, 10D)
+        ' the reports file that the stand-in's command line names (its third argument)
+        Dim arquivo = IO.Path.GetTempFileName()
+        IO.File.WriteAllText(arquivo, "{""informe"":[
+            {""cnpj"":""11222333000181"",""id"":""T-INF-1"",""cpf"":""12345678909"",""competencia"":202612,""valor"":150.25},
+            {""cnpj"":""11222333000181"",""id"":""T-INF-2"",""cpf"":""98765432100"",""competencia"":202612,""valor"":80},
+            {""cnpj"":""99888777000166"",""id"":""T-INF-3"",""cpf"":""11111111111"",""competencia"":202612,""valor"":10}]}")
+        A.Servidor.LerInformes(arquivo)
         Using s = Servico()
             Dim r = s.InformePagamentoConsulta("11222333000181").Result
             Assert.True(r.Sucesso, r.Mensagem)
