@@ -10,8 +10,9 @@ Partial Friend Class EXC_Exclusao
 	Private SqlG As String = ""   'Sql que vai ser passado como parâmetro
 
 	''' <summary>
-	''' Cancel flag. sBusca clears it, the CANCELA button sets it, and sExclui reads it after each
-	''' DELETE.
+	''' Cancel flag. sExclui clears it when a confirmed run starts, the CANCELA button sets it (so
+	''' does the clear click after every run, which lands on CANCELA), and sExclui reads it after
+	''' each DELETE.
 	''' </summary>
 	Private Pare As Boolean
 
@@ -171,6 +172,7 @@ Trata_erro:
         If VB6.MsgBox6("Confirma a Exclusão?", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "Exclusão") <> MsgBoxResult.Yes Then
             Exit Sub
         End If
+        Pare = False
 
         Me.Height = 6120
 
@@ -1565,7 +1567,8 @@ Executa:
                 Call sExclui()
                 Me.MousePointer = VBRUN.MousePointerConstants.vbDefault
                 ' Clicks the clear button in code once sExclui returns, whether it committed, was
-                ' cancelled or was answered No.
+                ' cancelled or was answered No. It is CANCELA on this bar and sets Pare, which
+                ' sExclui clears when the next run is confirmed.
                 CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.tbrBotaoLimpar)
 
             Case "CANCELA"

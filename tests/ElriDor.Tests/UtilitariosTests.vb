@@ -76,13 +76,15 @@ Public Class UtilitariosTests
         Next
     End Sub
 
-    <Fact>
-    Public Sub Exclusor_ApagaAsLinhasDaPessoaEscolhida()
-        Dim sContagem As String = "SELECT (SELECT COUNT(*) FROM MATRICULA_EXTERNA WHERE mteCodPessoa = 9101) + (SELECT COUNT(*) FROM PESSOA_PESS WHERE pesCodPessoa = 9101)" &
-            " + (SELECT COUNT(*) FROM PESSOA_FISICA WHERE pfiCodPessoa = 9101) + (SELECT COUNT(*) FROM PESSOA_FUNC WHERE pfuCodPessoa = 9101)" &
-            " + (SELECT COUNT(*) FROM PESSOA_FIS_FUNC WHERE pffCodPessoa = 9101) + (SELECT COUNT(*) FROM SITUACAO_PESSOA WHERE sitCodPessoa = 9101)"
-        ' an apprentice of company 01, branch 1, matrícula 501 (numbered across branches: key branch 0,
-        ' as PARAMETRO_INSTALACAO 14 = '1' says)
+    Private Const Contagem As String = "SELECT (SELECT COUNT(*) FROM MATRICULA_EXTERNA WHERE mteCodPessoa = 9101) + (SELECT COUNT(*) FROM PESSOA_PESS WHERE pesCodPessoa = 9101)" &
+        " + (SELECT COUNT(*) FROM PESSOA_FISICA WHERE pfiCodPessoa = 9101) + (SELECT COUNT(*) FROM PESSOA_FUNC WHERE pfuCodPessoa = 9101)" &
+        " + (SELECT COUNT(*) FROM PESSOA_FIS_FUNC WHERE pffCodPessoa = 9101) + (SELECT COUNT(*) FROM SITUACAO_PESSOA WHERE sitCodPessoa = 9101)"
+
+    ''' <summary>
+    ''' An apprentice of company 01, branch 1, matrícula 501 (numbered across branches: key branch 0,
+    ''' as PARAMETRO_INSTALACAO 14 = '1' says), with six rows that hang on person 9101.
+    ''' </summary>
+    Private Shared Sub CriaAprendiz()
         ApagaAprendiz()
         For Each sComando As String In {
                 "INSERT INTO TIPO_PESSOA (tppCodTipoPessoa, tppDenominacao, tppTipoFisJur, tppPesFisCadastro, tppCodAgrupMatr) VALUES ('AP', 'Aprendiz', 1, 1, 'AP')",
@@ -94,29 +96,39 @@ Public Class UtilitariosTests
                 "INSERT INTO SITUACAO_PESSOA (sitCodPessoa, sitDataInicio, sitCodSituacao, sitDataFim) VALUES (9101, '2024-02-01', '01', NULL)"}
             Sessao.Executa(sComando)
         Next
+        Assert.Equal(6L, CLng(Sessao.Valor(Contagem)))
+    End Sub
+
+    ''' <summary>Login, Utilitários ▸ Exclusor on company 01, and the apprentice chosen in its list (which opens EXC_Exclusao).</summary>
+    Private Shared Sub EscolheAprendiz(s As Sessao)
+        s.Acoes("EXC_SelEmpresa") = Sub(f)
+                                        Dim oSel As EXC_SelEmpresa = DirectCast(f, EXC_SelEmpresa)
+                                        oSel.CREMP1.CR_CodEmpresa = "01"
+                                        oSel.cmdOK.PerformClick()
+                                    End Sub
+        s.Entra()
+        s.MDI.mnuToolOpc_006.PerformClick()
+        Assert.Equal("01", Exclusor.I_sCodEmp)
+        Dim oPes As EXC_PessAcesso = Global.ElriDor.My.MyProject.Forms.EXC_PessAcesso
+        oPes.cbTpPess.ListIndex = Enumerable.Range(0, oPes.cbTpPess.ListCount).First(Function(i) oPes.cbTpPess.get_List(i).StartsWith("AP-"))
+        Dim oNo As VBLibrary.VB6Node = oPes.LWMatr.Nodes.Item("P501")
+        Assert.Equal("501 - JOAO DA SILVA APRENDIZ", oNo.Text)
+        GetType(TreeView).GetMethod("OnAfterSelect", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(oPes.LWMatr, {New TreeViewEventArgs(DirectCast(oPes.LWMatr, TreeView).Nodes.Find("P501", True).Single(), TreeViewAction.ByKeyboard)})
+    End Sub
+
+    <Fact>
+    Public Sub Exclusor_ApagaAsLinhasDaPessoaEscolhida()
+        CriaAprendiz()
         Try
-            Assert.Equal(6L, CLng(Sessao.Valor(sContagem)))
             Using s As New Sessao()
                 Dim sNome As String = ""
-                s.Acoes("EXC_SelEmpresa") = Sub(f)
-                                                Dim oSel As EXC_SelEmpresa = DirectCast(f, EXC_SelEmpresa)
-                                                oSel.CREMP1.CR_CodEmpresa = "01"
-                                                oSel.cmdOK.PerformClick()
-                                            End Sub
                 s.Acoes("EXC_Exclusao") = Sub(f)
                                               Dim oExc As EXC_Exclusao = DirectCast(f, EXC_Exclusao)
                                               sNome = oExc.lblNome.Caption
                                               Sessao.Botao(oExc.CRTBAR1, "EXCLUI")
                                               Sessao.Botao(oExc.CRTBAR1, "SAI")
                                           End Sub
-                s.Entra()
-                s.MDI.mnuToolOpc_006.PerformClick()
-                Assert.Equal("01", Exclusor.I_sCodEmp)
-                Dim oPes As EXC_PessAcesso = Global.ElriDor.My.MyProject.Forms.EXC_PessAcesso
-                oPes.cbTpPess.ListIndex = Enumerable.Range(0, oPes.cbTpPess.ListCount).First(Function(i) oPes.cbTpPess.get_List(i).StartsWith("AP-"))
-                Dim oNo As VBLibrary.VB6Node = oPes.LWMatr.Nodes.Item("P501")
-                Assert.Equal("501 - JOAO DA SILVA APRENDIZ", oNo.Text)
-                GetType(TreeView).GetMethod("OnAfterSelect", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(oPes.LWMatr, {New TreeViewEventArgs(DirectCast(oPes.LWMatr, TreeView).Nodes.Find("P501", True).Single(), TreeViewAction.ByKeyboard)})
+                EscolheAprendiz(s)
 
                 ' (the list of person types opens on the first one; another part's seed may leave its
                 ' columns empty, which the type reader reports before the apprentice type is chosen)
@@ -124,12 +136,36 @@ Public Class UtilitariosTests
                 Assert.Equal("JOAO DA SILVA APRENDIZ", sNome)
                 Assert.True(Exclusor.E_fHouveExclusao)
             End Using
-            Assert.Equal(0L, CLng(Sessao.Valor(sContagem)))
+            Assert.Equal(0L, CLng(Sessao.Valor(Contagem)))
             ' audited, and the user of option 9/18 gets an open notice
             Assert.Equal("Dicionário - Exclusão Física -  Empresa: 01 Colaborador Tipo Pessoa: AP-Aprendiz Matr.: 501 Nome:  JOAO DA SILVA APRENDIZ",
                          Sessao.Valor("SELECT Descricao FROM SIS_TRILHA_AUDITORIA WHERE Descricao LIKE 'Dicionário - Exclusão Física%' ORDER BY DataHora DESC"))
             Assert.Equal("Exclusão de Colaborador Empresa: 01-Empresa Modelo Ltda Matrícula: 501-JOAO DA SILVA APRENDIZ(AP)",
                          Sessao.Valor("SELECT ecaTextoMens FROM EML_CONTROLE_AVISO WHERE ecaCodPessoa = 9101 AND ecaTipoAviso = 3 AND ecaSituacao = 0 ORDER BY ecaDataAviso DESC, ecaHoraAviso DESC"))
+        Finally
+            ApagaAprendiz()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Exclusor_NaoEDepoisSimNaMesmaJanelaApagaAPessoa()
+        CriaAprendiz()
+        Try
+            Using s As New Sessao()
+                s.Acoes("EXC_Exclusao") = Sub(f)
+                                              Dim oExc As EXC_Exclusao = DirectCast(f, EXC_Exclusao)
+                                              s.Resposta = DialogResult.No
+                                              Sessao.Botao(oExc.CRTBAR1, "EXCLUI")
+                                              s.Resposta = DialogResult.Yes
+                                              Sessao.Botao(oExc.CRTBAR1, "EXCLUI")
+                                              Sessao.Botao(oExc.CRTBAR1, "SAI")
+                                          End Sub
+                EscolheAprendiz(s)
+                ' the second run goes through, without "Interrompido pelo usuário!"
+                Assert.Equal({"Confirma a Exclusão?", "Confirma a Exclusão?"}, s.Mensagens.Skip(s.Mensagens.Count - 2))
+                Assert.True(Exclusor.E_fHouveExclusao)
+            End Using
+            Assert.Equal(0L, CLng(Sessao.Valor(Contagem)))
         Finally
             ApagaAprendiz()
         End Try
