@@ -250,3 +250,17 @@ CREATE TABLE IF NOT EXISTS EML_CONTROLE_AVISO (
 );
 
 INSERT INTO SIS_OPCAO_MODULO (NroModulo, NroOpcao, Conteudo) VALUES (9, 18, 'SUPERVISOR');
+
+-- The resources (menu items) a profile may use in a module, with their privilege string (execute, include,
+-- delete, print), which CRSegMgr80.RecursoSistema reads for the user's profiles (009 and 006 read it too).
+-- A resource without a row keeps the user's level; a user without any row of the module gets its menus
+-- closed by 011, so the supervisor's profile has one row of module 21 that grants all.
+CREATE TABLE IF NOT EXISTS SIS_PERFIL_RECURSO (
+    CodPerfil VARCHAR(20),
+    NroModulo INTEGER,
+    ItemID VARCHAR(20),
+    Privilegio VARCHAR(10),
+    PRIMARY KEY (CodPerfil, NroModulo, ItemID)
+);
+
+INSERT INTO SIS_PERFIL_RECURSO (CodPerfil, NroModulo, ItemID, Privilegio) VALUES ('SUPERVISOR', 21, 'DICIONARIO', '1111');

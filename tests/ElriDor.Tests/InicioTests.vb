@@ -13,6 +13,7 @@ Public Class InicioTests
             Assert.Equal(0, CRLibCnx.I_iUsrNivel)
             Assert.True(s.MDI.mnuDicion.Enabled)
             Assert.True(s.MDI.mnuTools.Enabled)
+            Assert.True(s.MDI.mnuToolOpc_006.Enabled)
             Assert.False(s.MDI.mnuArqOpc_000.Enabled)
             Assert.True(s.MDI.mnuArqOpc_003.Visible)
             Assert.Equal("SUPERVISOR", s.MDI.stBar.Panels(2).Text)
@@ -22,6 +23,22 @@ Public Class InicioTests
             Assert.True(s.MDI.mnuArqOpc_000.Enabled)
             Assert.Null(CRLibCnx.HDIC.Cnx)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub Login_RecursoDoPerfilDesligaUmItemDeMenu()
+        Sessao.Executa("INSERT INTO SIS_PERFIL_RECURSO (CodPerfil, NroModulo, ItemID, Privilegio) VALUES ('SUPERVISOR', 21, 'EXCLUSOR', '0000')")
+        Try
+            Using s As New Sessao()
+                s.Entra()
+                Assert.False(s.MDI.mnuToolOpc_006.Enabled)
+                Assert.True(s.MDI.mnuToolOpc_003.Enabled)
+                Assert.True(s.MDI.mnuTools.Enabled)
+                Assert.True(s.MDI.mnuDicion.Enabled)
+            End Using
+        Finally
+            Sessao.Executa("DELETE FROM SIS_PERFIL_RECURSO WHERE ItemID = 'EXCLUSOR'")
+        End Try
     End Sub
 
     <Fact>
