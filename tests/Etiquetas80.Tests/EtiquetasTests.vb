@@ -128,6 +128,25 @@ Public Class EtiquetasTests
     End Sub
 
     <Fact>
+    Public Sub AnotacoesDeFerias_DatasDigitadasFicamAoVoltarAosCampos()
+        Using d As New Inicio("OPERADOR", "oper123")
+            d.Mdi().mnuEtiquetaOpcao(1).PerformClick()
+            Dim f As fEtiqHFer = A_Main.fEtiqHFer1
+            Gera(f, 1, 0, "01/07/2026", "31/07/2026", "Ana Souza")
+            ' back into both dates (their GotFocus sets the mask again), then Gera once more
+            f.SSTab1.Tab = 0
+            f.MskData1.Focus()
+            f.MskData2.Focus()
+            Application.DoEvents()
+            Inicio.ApagaRelatorio("EtiqFer")
+            f.cmdGera.PerformClick()
+            Assert.Equal({"01/07/2026", "31/07/2026"}, {f.MskData1.Text, f.MskData2.Text})
+            Assert.Contains("({HIST_FERIAS_GOZO.hfgInicUsofruicao} >= Date(2026,07,01) AND {HIST_FERIAS_GOZO.hfgInicUsofruicao} <= Date(2026,07,31))", Linha("EtiqFer", "Selecao").Single())
+            Assert.Empty(d.Mensagens)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub CTPS_DemitidosEAdmissoesDoPeriodo_PedeEtiqCTPSComRamoDeAtividade()
         Using d As New Inicio("OPERADOR", "oper123")
             d.Mdi().mnuEtiquetaOpcao(2).PerformClick()

@@ -286,6 +286,16 @@ Namespace VBLibrary
             End Set
         End Property
 
+        ' Setting the mask the box already has keeps its text, as in VB6 (Mono's MaskedTextBox clears it).
+        Public Shadows Property Mask() As String
+            Get
+                Return MyBase.Mask
+            End Get
+            Set(ByVal value As String)
+                If value <> MyBase.Mask Then MyBase.Mask = value
+            End Set
+        End Property
+
         ' With AutoTab the focus goes on to the next control once the mask is full.
         Public Property AutoTab() As Boolean
 
