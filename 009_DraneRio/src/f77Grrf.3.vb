@@ -358,14 +358,13 @@ TrataErro:
 		Reg00.grr00Telef = Telefone
 		Reg00.grr00EMail = endEMail
 		
-		' The receipt date is written as DDMMYYYY. Format "00" pads the day and month back to two
-		' digits after the Short conversion.
+		' The receipt date is written as DDMMYYYY; Format6 "0#" gives the day and month two digits.
 		dd = VBLibrary.VB6Methods.Format6(Day(CDate(txeDtRec.FormattedText)), "0#", 0, 0)
 		mm = VBLibrary.VB6Methods.Format6(Month(CDate(txeDtRec.FormattedText)), "0#", 0, 0)
 		aa = Year(CDate(txeDtRec.FormattedText))
 		
 		
-		Reg00.grr00DtRecGrrf = Format(dd, "00") & Format(mm, "00") & CStr(aa)
+		Reg00.grr00DtRecGrrf = dd & mm & aa
 		Reg00.grr00Fill2 = Space(60)
 		Reg00.grr00FinalLin = VBLibrary.VB6Methods.String6(1, "*")
 		

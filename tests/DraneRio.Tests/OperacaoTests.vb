@@ -214,6 +214,9 @@ Public Class OperacaoTests
             Dim s() As String = Linhas("GRRF.RE", 360)
             ' 40: Bruno's PIS and name, code I1 on 15/03/2024, 1,400.00 of March and 2,800.00 of February
             Assert.Equal("00,10,40,90", Tipos(s))
+            ' 00: the collection date typed, in columns 292-299 of the file and of the GRRF row
+            Assert.Equal("05042024", s(0).Substring(291, 8))
+            Assert.Equal("05042024", CR77LibLogin.HSIS.BDConexao.Execute("SELECT SUBSTR(grrParte2, 42, 8) FROM GRRF WHERE grrTpReg = '00'").Fields(0).Value)
             Assert.Equal({"10987654321", "BRUNO LIMA COSTA"}, {s(2).Substring(32, 11), s(2).Substring(53, 70).Trim()})
             Assert.Contains("I115032024", s(2))
             Assert.Contains("000000000140000000000000280000", s(2))
