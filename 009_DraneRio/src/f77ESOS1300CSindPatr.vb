@@ -832,7 +832,7 @@ ErrorHandler:
             End If
 
             '--- Cria caminho dos arquivos gerados caso não exista
-            If Dir(gCaminhoGeraXMLeSocial, FileAttribute.Directory) = "" Then MkDir(gCaminhoGeraXMLeSocial)
+            If Dir6(gCaminhoGeraXMLeSocial, FileAttribute.Directory) = "" Then MkDir(gCaminhoGeraXMLeSocial)
 
             loXml.CaminhoArquivo = gCaminhoGeraXMLeSocial
             liCodErro12 = loXml.GerarArquivo(HGeraXML.NS_ClsGeraXML.ClsGeraXML.hTipoArquivoXSD.TAXSDNome_eSocial_EvtContrSindPatr, loEvt)

@@ -88,6 +88,9 @@ Public Class PainelTests
 
     <Fact>
     Public Sub S1300_GeraAssinaContribuicaoSindicalPatronal()
+        ' the session's first export, into the XML folder present and empty
+        Directory.CreateDirectory("/tmp/suite-sistema/eSocial/01/XML/")
+        Array.ForEach(Directory.GetFiles("/tmp/suite-sistema/eSocial/01/XML/"), AddressOf File.Delete)
         Using d As New Sessao("SUPERVISOR", "super123")
             ' d009_painel.sql's contribution of the current competence
             Dim oDoc As XmlDocument = TabelasESocialTests.GeraEvento(d, 15, "f77ESOS1300CSindPatr", "S1300", pMenu:="mnueSocMensal").Single()
