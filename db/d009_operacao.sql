@@ -558,7 +558,6 @@ ALTER TABLE GPRS ADD COLUMN IF NOT EXISTS grpAliqRATAjustada NUMERIC(15,2),
 CREATE TABLE IF NOT EXISTS GPS_MAPA (CodEmpresa VARCHAR);
 ALTER TABLE GPS_MAPA ADD COLUMN IF NOT EXISTS CodGps INTEGER,
     ADD COLUMN IF NOT EXISTS CodLotacao VARCHAR,
-    ADD COLUMN IF NOT EXISTS grpDenominacao VARCHAR,
     ADD COLUMN IF NOT EXISTS NroFilial INTEGER;
 
 CREATE TABLE IF NOT EXISTS SELECAO_RESCISAO (rscAvisoIndenizado INTEGER);
@@ -1011,10 +1010,10 @@ INSERT INTO GPRS (grpCodEmpresa, grpCodGRPS, grpDenominacao, grpTipoRecolhimento
     ('01', 2, 'GPS Tomador Cliente', 2, '150', '515', '0115', 2.00, '2100', 0, 0, 10000.00, 0, 1, '44555666000199', '', '',
      'Cliente Obra Ltda', 'do Cliente', '10', '', 'Batel', 'Curitiba', 'PR', '80420000', 1);
 
-INSERT INTO GPS_MAPA (CodEmpresa, NroFilial, CodLotacao, CodGps, grpDenominacao) VALUES
-    ('01', 1, 'ADM', 1, 'GPS Empresa'),
-    ('01', 1, 'PRD', 2, 'GPS Tomador Cliente'),
-    ('01', 2, 'PRD', 2, 'GPS Tomador Cliente');
+INSERT INTO GPS_MAPA (CodEmpresa, NroFilial, CodLotacao, CodGps) VALUES
+    ('01', 1, 'ADM', 1),
+    ('01', 1, 'PRD', 2),
+    ('01', 2, 'PRD', 2);
 
 -- SEFIP codes offered by the collection-code list.
 INSERT INTO TABCDREC (cadCodDetAssunto, cadDenominacao, cadreserva) VALUES

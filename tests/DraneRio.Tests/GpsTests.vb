@@ -194,8 +194,9 @@ Public Class GpsTests
             Assert.Contains("Código inválido ou não informado.", d.Mensagens)
             Assert.Equal("1", Valor("SELECT COUNT(*) FROM GPS_MAPA WHERE CodEmpresa = '01' AND NroFilial = 1 AND CodLotacao = 'ADM' AND CodGps = 3"))
 
-            ' the new guide in the tree is picked and deleted (the question answered Yes)
+            ' the new guide in the tree, with its name, is picked and deleted (the question answered Yes)
             Dim no As VBLibrary.VB6Node = m.TWMpGps.Nodes.Item("F1@ADM+3")
+            Assert.Equal("3  -  GPS Matriz", no.Text)
             Chama(m, "TWMpGps_NodeClick", no)
             d.Resposta = DialogResult.Yes
             Clica(m.CRTBAR1, CRToolBar80.crEnumTBBotoes.crEXCLUI)
