@@ -8,7 +8,8 @@
 -- Seed: 9001 Ana (branch 1, in service since 2015), 9002 Bruno (branch 1, dismissed without cause on
 -- 15/03/2024, GRRF I1), 9003 Carla (branch 2, first job, admitted 04/03/2024, GPS 2 of a tomador).
 -- Payroll 01.01 of 2024/03 (PARAMCALC); pay codes 1 salary, 2 indemnified notice; group 12 (SEFIP
--- and GRRF): subgroup 3 pay without 13th, 11 and 18 notice; RATEIO_LOTAC splits Ana's pay 60/40
+-- and GRRF): subgroup 3 pay without 13th, 11 and 18 notice (HomologNet: 101 and 102, see GRUPAMENTO); union 001
+-- on the sheets; RATEIO_LOTAC splits Ana's pay 60/40
 -- between lotações ADM (GPS 1) and PRD (GPS 2); module option 6/8 = 1 (allocation by lotação).
 
 -- ---------------------------------------------------------------------------------------------
@@ -981,10 +982,11 @@ INSERT INTO GRUPAMENTO_RUBRICA (grrCodEmpresa, grrCodGrupo, grrCodSubGrupo, grrC
     ('01', 12, 18, 2, 1, 1);
 
 INSERT INTO FICHAFINANC_HEADER (fihCodEmpresa, fihCodPessoa, fihDataCompet, fihTipoFolha, fihTipoFolhaSecund, fihDtInicVigencia,
-                                fihDtFimVigencia, fihCaracFolha, fihNroFilial, fihCodLotacao, fihCodGrps, fihDataPagto) VALUES
-    ('01', 9001, 202403, '01', '0101', '2024-03-01', '2024-03-31', 0, 1, 'ADM', 1, '2024-04-05'),
-    ('01', 9002, 202403, '01', '0101', '2024-03-01', '2024-03-31', 0, 1, 'PRD', 1, '2024-04-05'),
-    ('01', 9003, 202403, '01', '0101', '2024-03-01', '2024-03-31', 0, 2, 'PRD', 2, '2024-04-05');
+                                fihDtFimVigencia, fihCaracFolha, fihNroFilial, fihCodLotacao, fihCodGrps, fihDataPagto,
+                                fihTipoSalario, fihCodSindicato) VALUES
+    ('01', 9001, 202403, '01', '0101', '2024-03-01', '2024-03-31', 0, 1, 'ADM', 1, '2024-04-05', 2, '001'),
+    ('01', 9002, 202403, '01', '0101', '2024-03-01', '2024-03-31', 0, 1, 'PRD', 1, '2024-04-05', 2, '001'),
+    ('01', 9003, 202403, '01', '0101', '2024-03-01', '2024-03-31', 0, 2, 'PRD', 2, '2024-04-05', 2, '001');
 
 INSERT INTO FICHAFINANC_DETALHE (finCodPessoa, finDataCompet, finCodigoRubrica, finTipoFolha, finTipoFolhaSecund,
                                  finDtInicVigencia, finDtFimVigencia, finCaracFolha, finValorReferencia, finValorMonetario) VALUES
@@ -1057,14 +1059,36 @@ INSERT INTO PARAMCALC (pclCodEmpresa, pclCodFolha, pclDataCompetencia, pclDtInic
     ('01', '0301', 202403, '2024-03-15', '2024-03-15', 0, 0, '2024-03-25', '1');
 INSERT INTO FICHAFINANC_HEADER (fihCodEmpresa, fihCodPessoa, fihDataCompet, fihTipoFolha, fihTipoFolhaSecund, fihDtInicVigencia,
                                 fihDtFimVigencia, fihCaracFolha, fihNroFilial, fihCodLotacao, fihCodGrps, fihDataPagto,
-                                fihDepIRRF, fihDepSalFamilia) VALUES
-    ('01', 9002, 202403, '03', '0301', '2024-03-15', '2024-03-15', 0, 1, 'PRD', 1, '2024-03-25', 0, 0);
+                                fihDepIRRF, fihDepSalFamilia, fihTipoSalario, fihCodSindicato) VALUES
+    ('01', 9002, 202403, '03', '0301', '2024-03-15', '2024-03-15', 0, 1, 'PRD', 1, '2024-03-25', 0, 0, 2, '001');
 
--- The employees' union (HomologNet's header reads its CNPJ, union code and collective agreement date).
-CREATE TABLE IF NOT EXISTS SINDICATO (sinCodSindicato VARCHAR PRIMARY KEY, sinDenominacao VARCHAR, sinCGCCompleto VARCHAR,
+-- The employees' union (HomologNet lists the enabled unions (sinHabilitado NULL or 0) and its header reads CNPJ, union
+-- code and collective agreement date).
+CREATE TABLE IF NOT EXISTS SINDICATO (sinCodSindicato VARCHAR PRIMARY KEY, sinNomeSindicato VARCHAR, sinCGCCompleto VARCHAR,
                                       sinCodigoSindical VARCHAR, sinDataDissidio DATE);
-INSERT INTO SINDICATO (sinCodSindicato, sinDenominacao, sinCGCCompleto, sinCodigoSindical, sinDataDissidio) VALUES
-    ('001', 'Sindicato dos Comerciários de Curitiba', '33444555000166', '000123456', '2024-05-01');
+ALTER TABLE SINDICATO ADD COLUMN IF NOT EXISTS sinHabilitado INTEGER DEFAULT 0, ADD COLUMN IF NOT EXISTS sinEndRua VARCHAR,
+    ADD COLUMN IF NOT EXISTS sinEndNumero VARCHAR, ADD COLUMN IF NOT EXISTS sinEndComplem VARCHAR,
+    ADD COLUMN IF NOT EXISTS sinEndBairro VARCHAR, ADD COLUMN IF NOT EXISTS sinEndCidade VARCHAR,
+    ADD COLUMN IF NOT EXISTS sinEndEstado VARCHAR, ADD COLUMN IF NOT EXISTS sinEndCEP VARCHAR,
+    ADD COLUMN IF NOT EXISTS sinTelefone VARCHAR, ADD COLUMN IF NOT EXISTS sinRamal VARCHAR, ADD COLUMN IF NOT EXISTS sinFax VARCHAR,
+    ADD COLUMN IF NOT EXISTS sinDirigenteSindical VARCHAR, ADD COLUMN IF NOT EXISTS sinReserva VARCHAR,
+    ADD COLUMN IF NOT EXISTS sinEstabilLicMater INTEGER, ADD COLUMN IF NOT EXISTS sinMesContribSind INTEGER;
+INSERT INTO SINDICATO (sinCodSindicato, sinNomeSindicato, sinCGCCompleto, sinCodigoSindical, sinDataDissidio, sinHabilitado) VALUES
+    ('001', 'Sindicato dos Comerciários de Curitiba', '33444555000166', '000123456', '2024-05-01', 0);
+
+-- Vacation parameters HomologNet reads: 4 the absences pay code, 13 the pay code that deducts from them.
+CREATE TABLE IF NOT EXISTS PARAMETRO_FERIAS (pfrNroParametro INTEGER, pfrNroOcorPar INTEGER, pfrDescricao VARCHAR,
+                                             pfrValor VARCHAR, pfrLimite INTEGER, PRIMARY KEY (pfrNroParametro, pfrNroOcorPar));
+INSERT INTO PARAMETRO_FERIAS (pfrNroParametro, pfrNroOcorPar, pfrDescricao, pfrValor, pfrLimite) VALUES
+    (4, 1, 'Rubrica de faltas', '50', 0), (13, 1, 'Rubrica que deduz das faltas', '51', 0) ON CONFLICT DO NOTHING;
+
+-- HomologNet's pay lines (group 12, groupings by code and species: IN in the dismissal month, EF before it): the
+-- salary as pay item 001, the indemnified notice as outside item 301 (incidence 001, FGTS 002); salary kind 2 monthly.
+INSERT INTO GRUPAMENTO (gsgCodEmpresa, gsgCodGrupo, gsgCodSubGrupo, gsgCodGrupamento, gsgDenomGrupamento, gsgReserva) VALUES
+    ('01', 12, 101, '001-IN', 'Salário', NULL), ('01', 12, 102, '301-IN', 'Aviso prévio indenizado', '001002');
+INSERT INTO GRUPAMENTO_RUBRICA (grrCodEmpresa, grrCodGrupo, grrCodSubGrupo, grrCodigoRubrica, grrFatorMultipl, grrFatorDivisao) VALUES
+    ('01', 12, 101, 1, 1, 1), ('01', 12, 102, 2, 1, 1);
+INSERT INTO TIPOSAL (cadCodDetAssunto, cadDenominacao, cadTipoSalESocial, cadTipoSalHmlg) VALUES ('2', 'Mensalista', '5', 1);
 
 -- Vacation periods already granted (HomologNet's vacation lines): none in the seed.
 CREATE TABLE IF NOT EXISTS HIST_FERIAS_AQS (hfaCodPessoa INTEGER, hfaInicPerAquisitivo DATE, hfaFimPerAquisitivo DATE,

@@ -226,7 +226,9 @@ Public Class OperacaoTests
             Dim mdi As MDIObteLorial = d.Mdi()
             Sessao.Menu(mdi, "mnuRescOpc", 2)
             Dim f As f77HomologNet = Aberta(Of f77HomologNet)()
-            d.Mensagens.Clear()
+            ' it opens without a message, the enabled unions listed
+            Assert.Empty(d.Mensagens)
+            Assert.Equal("001 - Sindicato dos Comerciários de Curitiba", f.lstSind.List(0))
             f.cmdGeraGrrf.PerformClick()
             Competencia(f.txeCompet, "202403")
             ' only rescission payrolls are listed: Bruno's
@@ -237,6 +239,7 @@ Public Class OperacaoTests
 
             Marca(f.grCot, 1, 2)
             f.lstEmpresa.Selected(0) = True
+            f.lstSind.Selected(0) = True
             f.SSTab1.Tab = 10
             MarcaTodos(f.lstColab)
             NovaPasta()
@@ -263,6 +266,12 @@ Public Class OperacaoTests
                          {contr.Element(ns + "TPCausaAfastamento").Value, contr.Element(ns + "NRCnpjEslCees").Value,
                           contr.Element(ns + "DTAdmissao").Value, contr.Element(ns + "DTAfastamento").Value})
             Assert.Equal("20230801", contr.Descendants(ns + "DTInicio").First().Value)
+            ' the dismissal month's pay: salary as item 001, the indemnified notice as outside item 301
+            Dim sal As XElement = contr.Descendants(ns + "Salario").Single()
+            Assert.Equal({"202403", "1", "001", "1400.00", "301", "2800.00"},
+                         {sal.Element(ns + "DTAnoMes").Value, sal.Element(ns + "TPSalario").Value,
+                          sal.Descendants(ns + "CDTipoRubrica").Single().Value, sal.Descendants(ns + "VLRubrica").Single().Value,
+                          sal.Descendants(ns + "CDRubricaExterna").Single().Value, sal.Descendants(ns + "VLVerbaRescisoria").Single().Value})
         End Using
     End Sub
 
