@@ -302,16 +302,12 @@ Public Class GpsTests
             cn.Execute("INSERT INTO GPRS (grpCodEmpresa, grpCodGRPS, grpDenominacao) VALUES ('001', 5, 'GPS Rural')")
             Dim sCampo As String = "", sLog As String = "", bLiberada As Boolean = True
             Try
-                d.Dialogo = Responde(New Dictionary(Of String, Action(Of Form)) From {
+                Dim r As Action(Of Form) = Responde(New Dictionary(Of String, Action(Of Form)) From {
                     {pTela, Sub(dlg)
                                 CallByName(dlg, "cmdLayout", CallType.Get).PerformClick()
                                 CallByName(dlg, "cmdImportVal" & pImporta, CallType.Get).PerformClick()
                                 CallByName(dlg, "CRTBAR1", CallType.Get).CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crSAI)
                             End Sub},
-                    {pLayout, Sub(dlg)
-                                  sCampo = CallByName(dlg, "Grid1", CallType.Get).get_TextMatrix(1, 2)
-                                  dlg.Close()
-                              End Sub},
                     {"f77Importa" & pImporta & "Prod", Sub(dlg)
                                                            Dim i As Object = dlg
                                                            File.WriteAllText(sPasta & pArquivo & ".TXT", pLinhaRuim & vbCrLf)
@@ -324,13 +320,25 @@ Public Class GpsTests
                                                            i.cmdComando(1).PerformClick()
                                                            i.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crSAI)
                                                        End Sub}})
+                ' the layout screen lets events run while it loads: its grid is read once filled
+                d.Dialogo = Sub(dlg)
+                                If dlg.GetType().Name <> pLayout Then
+                                    r(dlg)
+                                ElseIf CallByName(dlg, "Grid1", CallType.Get).get_TextMatrix(1, 2) <> "" Then
+                                    sCampo = CallByName(dlg, "Grid1", CallType.Get).get_TextMatrix(1, 2)
+                                    dlg.Close()
+                                End If
+                            End Sub
 
                 CallByName(f, If(pImporta = "Aquis", "cmdAqsProducao", "cmdComProducao"), CallType.Get).PerformClick()
 
                 Assert.Equal("Código da Empresa", sCampo)
                 Assert.Contains("Campo 001: Campo Obrigatório!", sLog)
                 Assert.False(bLiberada)
-                Assert.Contains("Importação Realizada Com Sucesso!", d.Mensagens)
+                ' the good file: one success, no error after it, the bad file's log removed
+                Assert.Single(d.Mensagens, "Importação Realizada Com Sucesso!")
+                Assert.DoesNotContain(d.Mensagens, Function(m) m.StartsWith("Erro") OrElse m.Contains("log de erros da importação"))
+                Assert.Empty(Directory.GetFiles(sPasta, pArquivo & "_LOG*"))
                 Assert.Equal(pEsperado, Valor(pConsulta))
             Finally
                 cn.Execute("DELETE FROM EMPRESA WHERE empCodEmpresa = '001'")

@@ -74,6 +74,11 @@ Public Module VisualBasic6_Support
         Return VB6ArrayMethods.UBound6(Array, Dimension)
     End Function
 
+    ' VB6 Kill: the name is found as Windows finds it, whatever its case (as Dir6 does).
+    Public Sub Kill(ByVal PathName As String)
+        Microsoft.VisualBasic.FileSystem.Kill(VB6FileMethods.NativePath(PathName))
+    End Sub
+
     ' A VB6 fixed-length string (String * n): always n characters, filled with spaces or cut.
     Public Class FixedString
         Private ReadOnly mLength As Integer
