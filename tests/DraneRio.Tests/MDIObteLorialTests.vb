@@ -17,6 +17,18 @@ Public Class MDIObteLorialTests
         Return CInt(cmd.Execute().Fields(0).Value)
     End Function
 
+    ''' <summary>Runs pSQL on a connection of the test's own (the program's may be closed); the first value, if any.</summary>
+    Private Shared Function Executa(ByVal pSql As String) As String
+        Dim oCnx As New ADODB.Connection
+        oCnx.Open("DSN=suite")
+        Try
+            Dim rs As ADODB.Recordset = oCnx.Execute(pSql)
+            Return If(rs.State = 0 OrElse rs.EOF, Nothing, "" & rs.Fields(0).Value)
+        Finally
+            oCnx.Close()
+        End Try
+    End Function
+
     <Fact>
     Public Sub Carga_EmpresasMenusToolbarStatusETimers()
         Using d As New Sessao("SUPERVISOR", "super123")
@@ -166,6 +178,25 @@ Public Class MDIObteLorialTests
             d.Dialogo = Sub(f) f.DialogResult = DialogResult.Cancel
             mdi.mnuOpcoes.PerformClick()
             Assert.Equal({"Form"}, d.Dialogos)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Opcoes_OSupervisorAlteraUmaOpcaoQueOModuloRecarrega()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim mdi As MDIObteLorial = d.Mdi()
+            Executa("INSERT INTO SIS_OPCAO_MODULO (NroModulo, NroOpcao, Conteudo) VALUES (19, 1, 'N')")
+            Try
+                d.Dialogo = Sub(f)
+                                f.Controls.OfType(Of DataGridView)().First().Rows(0).Cells(1).Value = "S"
+                                f.DialogResult = DialogResult.OK
+                            End Sub
+                mdi.mnuOpcoes.PerformClick()
+                Assert.Equal("S", Executa("SELECT Conteudo FROM SIS_OPCAO_MODULO WHERE NroModulo = 19 AND NroOpcao = 1"))
+                Assert.True(L_LIB.F_Opcoes.ProcGfipFolhaEncerrada)
+            Finally
+                Executa("DELETE FROM SIS_OPCAO_MODULO WHERE NroModulo = 19")
+            End Try
         End Using
     End Sub
 

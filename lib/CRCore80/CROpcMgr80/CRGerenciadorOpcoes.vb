@@ -55,11 +55,11 @@ Namespace CROpcMgr80
                 f.Controls.Add(pnl)
                 f.CancelButton = cmdCancela
                 If f.ShowDialog() <> DialogResult.OK OrElse CR_UserNivel <> 0 Then Return 0
+                For Each r As DataGridViewRow In grd.Rows
+                    CRLibFAD80.modAcessoDados.Executa(oCnx, "UPDATE SIS_OPCAO_MODULO SET Conteudo = ? WHERE NroModulo = ? AND NroOpcao = ?",
+                                                      "" & r.Cells(1).Value, CInt(CR_NroModulo), CInt(r.Cells(0).Value))
+                Next
             End Using
-            For Each r As DataGridViewRow In grd.Rows
-                CRLibFAD80.modAcessoDados.Executa(oCnx, "UPDATE SIS_OPCAO_MODULO SET Conteudo = ? WHERE NroModulo = ? AND NroOpcao = ?",
-                                                  "" & r.Cells(1).Value, CInt(CR_NroModulo), CInt(r.Cells(0).Value))
-            Next
             Return 1
         End Function
 
