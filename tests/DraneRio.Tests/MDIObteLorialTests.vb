@@ -153,9 +153,13 @@ Public Class MDIObteLorialTests
     End Sub
 
     <Fact>
-    Public Sub Sair_PedeConfirmacaoFechaCustomizacoesEAConexao()
+    Public Sub Sair_PedeConfirmacaoFechaCustomizacoesEAConexaoELiberaAEstacao()
+        Const sEstacao As String = "SELECT etbLogin || '/' || etbLogout FROM ESTACAO_TRABALHO WHERE etbCodEmpresa = '01' AND etbNroEstacao = "
+        Dim iEstacao As Short
         Using d As New Sessao("SUPERVISOR", "super123")
             Dim mdi As MDIObteLorial = d.Mdi()
+            iEstacao = CR77LibLogin.HSIS.NroEstacao
+            Assert.Equal("-1/0", Executa(sEstacao & iEstacao))
             CR77LibLogin.HSIS.ConfEncModulo = 1
             d.Mensagens.Clear()
             d.Resposta = DialogResult.No
@@ -168,6 +172,15 @@ Public Class MDIObteLorialTests
             Assert.Equal({"Confirma o encerramento do módulo?", "Confirma o encerramento do módulo?"}, d.Mensagens)
             Assert.Equal("<lista vazia>", mdi.mnuCustomOpc(0).Caption)
             Assert.Null(CR77LibLogin.HSIS.BDConexao)
+            ' logged out: the station's seat is free
+            Assert.Equal("", CR77LibLogin.HSIS.UsrNome)
+            Assert.Equal("0/-1", Executa(sEstacao & iEstacao))
+        End Using
+        ' the same station starts and logs in again, taking the seat
+        Using d As New Sessao("SUPERVISOR", "super123")
+            d.Mdi()
+            Assert.Equal(iEstacao, CR77LibLogin.HSIS.NroEstacao)
+            Assert.Equal("-1/0", Executa(sEstacao & iEstacao))
         End Using
     End Sub
 
