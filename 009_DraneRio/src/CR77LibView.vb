@@ -9,12 +9,17 @@ Friend Module CR77LibView
     ''' <summary>The program's MDI window (each program's own MDI form: its menus are read late-bound).</summary>
     Public FMDI As Object
 
-    ''' <summary>Keeps pForm as the program's main window and shows the user in its title.</summary>
+    ''' <summary>
+    ''' Keeps pForm as the program's main window, shows the user in its title and starts its
+    ''' access-control check (Timer1) at one a minute; a main window without Timer1 has none.
+    ''' </summary>
     Public Sub CR_s76SetMDI(ByVal pForm As Object)
+        On Error Resume Next
         FMDI = pForm
         If Trim(HSIS.UsrNome & "") <> "" Then
             pForm.Text = pForm.Text & " - " & HSIS.UsrNome
         End If
+        pForm.Timer1.Interval = 60000
     End Sub
 
     ''' <summary>Screen (0, 1) the main window lies on, kept by the main window.</summary>

@@ -54,7 +54,7 @@ Public Class MDIObteLorialTests
             Assert.Empty(d.Mensagens)
             Assert.Equal(1, Application.OpenForms.Count)
             Assert.Equal(30000, mdi.tmrMsgXML.Interval)
-            Assert.Equal(0, mdi.Timer1.Interval)
+            Assert.Equal(60000, mdi.Timer1.Interval)
         End Using
     End Sub
 

@@ -104,11 +104,14 @@ Namespace VBLibrary
             Return Application.OpenForms.Count
         End Function
 
-        ' VB6 Len of a Variant: the length of its text; Null and Empty are 0.
+        ' VB6 Len of a Variant: the length of its text; Null and Empty are 0. Of a user-defined type
+        ' (a Structure): its size in bytes.
         Public Function Len6(ByVal Expression As Object) As Integer
             Expression = VB6VariantMethods.VariantValue(Expression)
             If Expression Is Nothing OrElse TypeOf Expression Is DBNull Then Return 0
             If TypeOf Expression Is String Then Return DirectCast(Expression, String).Length
+            Dim t As Type = Expression.GetType()
+            If t.IsValueType AndAlso Not (t.IsPrimitive OrElse t.IsEnum OrElse TypeOf Expression Is Date OrElse TypeOf Expression Is Decimal) Then Return Runtime.InteropServices.Marshal.SizeOf(Expression)
             Return CStr(Expression).Length
         End Function
 
