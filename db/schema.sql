@@ -34,7 +34,7 @@ CREATE TABLE SIS_ADMIN (
 CREATE TABLE SIS_PERFIL (
     Codigo VARCHAR(20) PRIMARY KEY,
     Descricao VARCHAR(60),
-    Supervisor INTEGER                      -- <> 0: supervisor profile
+    Supervisor INTEGER                      -- <> 0: its time restrictions (SIS_PERFIL_RESTRICAO) hold for users below level 0
 );
 
 CREATE TABLE SIS_USUARIO_PERFIL (

@@ -1139,8 +1139,9 @@ TrataErro:
     End Sub
 
     ''' <summary>
-    ''' True when now falls in a restricted time of the user's non-supervisor profiles for today
-    ''' (SIS_PERFIL_RESTRICAO, HHMM); sets I_RestricaoHorario when the user has restrictions.
+    ''' True when now falls in a restricted time of the user's profiles for today (SIS_PERFIL_RESTRICAO,
+    ''' HHMM, of the profiles with Supervisor &lt;&gt; 0, as the main window's check reads them); sets
+    ''' I_RestricaoHorario when the user has restrictions.
     ''' </summary>
     Private Function fVerificaRestrHorario() As Boolean
         Dim oRs As ADODB.Recordset
@@ -1149,7 +1150,7 @@ TrataErro:
         fVerificaRestrHorario = False
         I_RestricaoHorario = 0
         oRs = fConsulta("SELECT PR.InicioRestricao, PR.FimRestricao FROM SIS_PERFIL_RESTRICAO PR, SIS_USUARIO_PERFIL UP, SIS_PERFIL P" &
-                        " WHERE UP.CodUsuario = ? AND UP.CodPerfil = PR.CodPerfil AND UP.CodPerfil = P.Codigo AND P.Supervisor = 0" &
+                        " WHERE UP.CodUsuario = ? AND UP.CodPerfil = PR.CodPerfil AND UP.CodPerfil = P.Codigo AND P.Supervisor <> 0" &
                         " AND PR.DiaSemana = ?", UCase(HSIS.UsrNome), CInt(Weekday(Today, FirstDayOfWeek.Sunday)))
         Do While Not oRs.EOF
             I_RestricaoHorario = 1

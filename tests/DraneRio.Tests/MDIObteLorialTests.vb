@@ -29,6 +29,11 @@ Public Class MDIObteLorialTests
         End Try
     End Function
 
+    ''' <summary>One tick of the main window's Timer1, as its interval raises it.</summary>
+    Private Shared Sub Tique(ByVal pMdi As MDIObteLorial)
+        GetType(VBLibrary.VB6Timer).GetMethod("OnTick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(pMdi.Timer1, {Nothing, EventArgs.Empty})
+    End Sub
+
     <Fact>
     Public Sub Carga_EmpresasMenusToolbarStatusETimers()
         Using d As New Sessao("SUPERVISOR", "super123")
@@ -139,6 +144,36 @@ Public Class MDIObteLorialTests
             Assert.True(mdi.mnuArqOpc(0).Enabled)
             Assert.True(mdi.Toolbar.Buttons("EMPRESA").Enabled)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub RestricaoDeHorario_QueComecaNaSessaoBloqueiaEOLoginDesbloqueia()
+        ' the operator's restricted profile, whose restriction today has not begun when the module starts
+        Executa("INSERT INTO SIS_PERFIL (Codigo, Descricao, Supervisor) VALUES ('TURNO', 'Turno', 1)")
+        Executa("INSERT INTO SIS_USUARIO_PERFIL (CodUsuario, CodPerfil) VALUES ('OPERADOR', 'TURNO')")
+        Executa("INSERT INTO SIS_PERFIL_RESTRICAO (CodPerfil, DiaSemana, InicioRestricao, FimRestricao) VALUES ('TURNO', " & Weekday(Today, FirstDayOfWeek.Sunday) & ", '2400', '2400')")
+        Try
+            Using d As New Sessao("OPERADOR", "oper123")
+                Dim mdi As MDIObteLorial = d.Mdi()
+                Assert.Equal(60000, mdi.Timer1.Interval)
+                Executa("UPDATE SIS_PERFIL_RESTRICAO SET InicioRestricao = '0000', FimRestricao = '2359' WHERE CodPerfil = 'TURNO'")
+                ' the minute's check locks; a wrong password keeps it locked, checked every second
+                d.Senha = "errada"
+                Tique(mdi)
+                Assert.Equal("BLOQUEADO", mdi.stBar_Panel3.Text)
+                Assert.False(mdi.mnuArqOpc(0).Enabled)
+                Assert.Equal(1000, mdi.Timer1.Interval)
+                d.Senha = "oper123"
+                Tique(mdi)
+                Assert.Equal("ATIVO", mdi.stBar_Panel3.Text)
+                Assert.True(mdi.mnuArqOpc(0).Enabled)
+                Assert.Equal(60000, mdi.Timer1.Interval)
+            End Using
+        Finally
+            Executa("DELETE FROM SIS_PERFIL_RESTRICAO")
+            Executa("DELETE FROM SIS_USUARIO_PERFIL WHERE CodPerfil = 'TURNO'")
+            Executa("DELETE FROM SIS_PERFIL WHERE Codigo = 'TURNO'")
+        End Try
     End Sub
 
     <Fact>

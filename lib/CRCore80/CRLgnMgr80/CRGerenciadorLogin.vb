@@ -5,9 +5,9 @@ Namespace CRLgnMgr80
 
     ''' <summary>
     ''' Login manager. Users are SIS_USUARIO rows (Codigo upper case, Senha as the hex SHA-256 of
-    ''' the password, Situacao 1 = disabled, last-access columns); a user whose profile
-    ''' (SIS_USUARIO_PERFIL → SIS_PERFIL) has Supervisor &lt;&gt; 0 is level 0, any other level 1;
-    ''' SIS_ADMIN.UserID marks system administrators. The station number is the first free
+    ''' the password, Situacao 1 = disabled, last-access columns); the user's level is
+    ''' usrNvlAcesso (0 = supervisor, as the programs read it), any other level 1;
+    ''' SIS_ADMIN.UserID marks system administrators (level 0). The station number is the first free
     ''' ESTACAO_TRABALHO seat (etbLogin = 0), taken at login (etbLogin -1, etbLogout 0).
     ''' </summary>
     Public Class CRGerenciadorLogin
@@ -112,9 +112,9 @@ Namespace CRLgnMgr80
             Dim vSit As Object = CRLibFAD80.modAcessoDados.Valor(oCnx, "SELECT Situacao FROM SIS_USUARIO WHERE Codigo = ?", sUser)
             If vSit Is Nothing OrElse (Not IsDBNull(vSit) AndAlso Val(vSit) = 1) Then Return Nothing
             Dim o As New CRPerfil With {.CR_UserID = sUser}
-            Dim vSup As Object = CRLibFAD80.modAcessoDados.Valor(oCnx, "SELECT COUNT(*) FROM SIS_USUARIO_PERFIL UP, SIS_PERFIL P WHERE UP.CodUsuario = ? AND UP.CodPerfil = P.Codigo AND P.Supervisor <> 0", sUser)
+            Dim vNivel As Object = CRLibFAD80.modAcessoDados.Valor(oCnx, "SELECT usrNvlAcesso FROM SIS_USUARIO WHERE Codigo = ?", sUser)
             o.CR_SysAdmin = CRLibFAD80.modAcessoDados.Valor(oCnx, "SELECT UserID FROM SIS_ADMIN WHERE UserID = ?", sUser) IsNot Nothing
-            If Val("" & vSup) > 0 OrElse o.CR_SysAdmin Then
+            If "" & vNivel = "0" OrElse o.CR_SysAdmin Then
                 o.CR_UserNivel = NIVEL_SUPERVISOR
                 o.CR_UserNomeNivel = "Supervisor"
                 o.CR_UserPrivilegioNivel = "1111"
