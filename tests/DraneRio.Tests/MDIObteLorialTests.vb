@@ -17,6 +17,23 @@ Public Class MDIObteLorialTests
         Return CInt(cmd.Execute().Fields(0).Value)
     End Function
 
+    ''' <summary>Runs pSQL on a connection of the test's own (the program's may be closed); the first value, if any.</summary>
+    Private Shared Function Executa(ByVal pSql As String) As String
+        Dim oCnx As New ADODB.Connection
+        oCnx.Open("DSN=suite")
+        Try
+            Dim rs As ADODB.Recordset = oCnx.Execute(pSql)
+            Return If(rs.State = 0 OrElse rs.EOF, Nothing, "" & rs.Fields(0).Value)
+        Finally
+            oCnx.Close()
+        End Try
+    End Function
+
+    ''' <summary>One tick of the main window's Timer1, as its interval raises it.</summary>
+    Private Shared Sub Tique(ByVal pMdi As MDIObteLorial)
+        GetType(VBLibrary.VB6Timer).GetMethod("OnTick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(pMdi.Timer1, {Nothing, EventArgs.Empty})
+    End Sub
+
     <Fact>
     Public Sub Carga_EmpresasMenusToolbarStatusETimers()
         Using d As New Sessao("SUPERVISOR", "super123")
@@ -42,7 +59,7 @@ Public Class MDIObteLorialTests
             Assert.Empty(d.Mensagens)
             Assert.Equal(1, Application.OpenForms.Count)
             Assert.Equal(30000, mdi.tmrMsgXML.Interval)
-            Assert.Equal(0, mdi.Timer1.Interval)
+            Assert.Equal(60000, mdi.Timer1.Interval)
         End Using
     End Sub
 
@@ -130,6 +147,36 @@ Public Class MDIObteLorialTests
     End Sub
 
     <Fact>
+    Public Sub RestricaoDeHorario_QueComecaNaSessaoBloqueiaEOLoginDesbloqueia()
+        ' the operator's restricted profile, whose restriction today has not begun when the module starts
+        Executa("INSERT INTO SIS_PERFIL (Codigo, Descricao, Supervisor) VALUES ('TURNO', 'Turno', 1)")
+        Executa("INSERT INTO SIS_USUARIO_PERFIL (CodUsuario, CodPerfil) VALUES ('OPERADOR', 'TURNO')")
+        Executa("INSERT INTO SIS_PERFIL_RESTRICAO (CodPerfil, DiaSemana, InicioRestricao, FimRestricao) VALUES ('TURNO', " & Weekday(Today, FirstDayOfWeek.Sunday) & ", '2400', '2400')")
+        Try
+            Using d As New Sessao("OPERADOR", "oper123")
+                Dim mdi As MDIObteLorial = d.Mdi()
+                Assert.Equal(60000, mdi.Timer1.Interval)
+                Executa("UPDATE SIS_PERFIL_RESTRICAO SET InicioRestricao = '0000', FimRestricao = '2359' WHERE CodPerfil = 'TURNO'")
+                ' the minute's check locks; a wrong password keeps it locked, checked every second
+                d.Senha = "errada"
+                Tique(mdi)
+                Assert.Equal("BLOQUEADO", mdi.stBar_Panel3.Text)
+                Assert.False(mdi.mnuArqOpc(0).Enabled)
+                Assert.Equal(1000, mdi.Timer1.Interval)
+                d.Senha = "oper123"
+                Tique(mdi)
+                Assert.Equal("ATIVO", mdi.stBar_Panel3.Text)
+                Assert.True(mdi.mnuArqOpc(0).Enabled)
+                Assert.Equal(60000, mdi.Timer1.Interval)
+            End Using
+        Finally
+            Executa("DELETE FROM SIS_PERFIL_RESTRICAO")
+            Executa("DELETE FROM SIS_USUARIO_PERFIL WHERE CodPerfil = 'TURNO'")
+            Executa("DELETE FROM SIS_PERFIL WHERE Codigo = 'TURNO'")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub MostraTituloToolbar_AlternaAMarcaEHSIS()
         Using d As New Sessao("SUPERVISOR", "super123")
             Dim mdi As MDIObteLorial = d.Mdi()
@@ -141,9 +188,13 @@ Public Class MDIObteLorialTests
     End Sub
 
     <Fact>
-    Public Sub Sair_PedeConfirmacaoFechaCustomizacoesEAConexao()
+    Public Sub Sair_PedeConfirmacaoFechaCustomizacoesEAConexaoELiberaAEstacao()
+        Const sEstacao As String = "SELECT etbLogin || '/' || etbLogout FROM ESTACAO_TRABALHO WHERE etbCodEmpresa = '01' AND etbNroEstacao = "
+        Dim iEstacao As Short
         Using d As New Sessao("SUPERVISOR", "super123")
             Dim mdi As MDIObteLorial = d.Mdi()
+            iEstacao = CR77LibLogin.HSIS.NroEstacao
+            Assert.Equal("-1/0", Executa(sEstacao & iEstacao))
             CR77LibLogin.HSIS.ConfEncModulo = 1
             d.Mensagens.Clear()
             d.Resposta = DialogResult.No
@@ -156,6 +207,15 @@ Public Class MDIObteLorialTests
             Assert.Equal({"Confirma o encerramento do módulo?", "Confirma o encerramento do módulo?"}, d.Mensagens)
             Assert.Equal("<lista vazia>", mdi.mnuCustomOpc(0).Caption)
             Assert.Null(CR77LibLogin.HSIS.BDConexao)
+            ' logged out: the station's seat is free
+            Assert.Equal("", CR77LibLogin.HSIS.UsrNome)
+            Assert.Equal("0/-1", Executa(sEstacao & iEstacao))
+        End Using
+        ' the same station starts and logs in again, taking the seat
+        Using d As New Sessao("SUPERVISOR", "super123")
+            d.Mdi()
+            Assert.Equal(iEstacao, CR77LibLogin.HSIS.NroEstacao)
+            Assert.Equal("-1/0", Executa(sEstacao & iEstacao))
         End Using
     End Sub
 
@@ -166,6 +226,25 @@ Public Class MDIObteLorialTests
             d.Dialogo = Sub(f) f.DialogResult = DialogResult.Cancel
             mdi.mnuOpcoes.PerformClick()
             Assert.Equal({"Form"}, d.Dialogos)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Opcoes_OSupervisorAlteraUmaOpcaoQueOModuloRecarrega()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim mdi As MDIObteLorial = d.Mdi()
+            Executa("INSERT INTO SIS_OPCAO_MODULO (NroModulo, NroOpcao, Conteudo) VALUES (19, 1, 'N')")
+            Try
+                d.Dialogo = Sub(f)
+                                f.Controls.OfType(Of DataGridView)().First().Rows(0).Cells(1).Value = "S"
+                                f.DialogResult = DialogResult.OK
+                            End Sub
+                mdi.mnuOpcoes.PerformClick()
+                Assert.Equal("S", Executa("SELECT Conteudo FROM SIS_OPCAO_MODULO WHERE NroModulo = 19 AND NroOpcao = 1"))
+                Assert.True(L_LIB.F_Opcoes.ProcGfipFolhaEncerrada)
+            Finally
+                Executa("DELETE FROM SIS_OPCAO_MODULO WHERE NroModulo = 19")
+            End Try
         End Using
     End Sub
 
