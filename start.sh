@@ -23,7 +23,7 @@ fi
 bash db/start.sh >/dev/null || { echo "db/start.sh failed"; exit 1; }
 bash db/settings.sh "$exe" || exit 1
 export MONO_IOMAP=all LANG=pt_BR.UTF-8 LC_ALL=pt_BR.UTF-8  # the code expects Brazilian dates and numbers
-export PATH="$root/stubs/vbnc:$PATH"
+export PATH="$root/stubs/vbnc:$root/stubs/calc:$PATH"
 cd "$(dirname "$exe")"
 [ "$name" = QuabeRix ] && mkdir -p "C:/Rh800"  # its start log C:\Rh800\HToolProcIn_*.log, here under MONO_IOMAP
 exec mono "$name.exe" "$@"

@@ -8,7 +8,7 @@ root=$PWD
 export MONO_IOMAP=all LANG=pt_BR.UTF-8 LC_ALL=pt_BR.UTF-8  # the code expects Brazilian dates and numbers
 export TMPDIR=$(mktemp -d /tmp/suite_tests_XXXXXX)  # a temp folder of this run (programs keep their running-instance mark there)
 export MONO_REGISTRY_PATH=$TMPDIR/registry  # and a registry of its own (db/settings.sh writes the programs' keys there)
-export PATH="$root/stubs/vbnc:$PATH"
+export PATH="$root/stubs/vbnc:$root/stubs/calc:$PATH"
 
 if ! dotnet build Enterprise.sln -nologo -v q -clp:ErrorsOnly; then
     echo "build failed"

@@ -186,7 +186,7 @@ Public Class MDIObteLorialTests
     End Sub
 
     <Fact>
-    Public Sub Calendario_DevolveAData_CalculadoraSemCalcExe()
+    Public Sub Calendario_DevolveAData_CalculadoraAbre()
         Using d As New Sessao("SUPERVISOR", "super123")
             Dim mdi As MDIObteLorial = d.Mdi()
             d.Mensagens.Clear()
@@ -197,8 +197,9 @@ Public Class MDIObteLorialTests
                         End Sub
             Sessao.Botao(mdi, "CALENDAR")
             Assert.Equal("15/03/2024", CR77Lib.I_dArgRet)
-            ' calc.exe is a Windows program: Shell raises, and the button's handler has no error path of its own
-            Assert.Throws(Of IO.FileNotFoundException)(Sub() Sessao.Botao(mdi, "CALC"))
+            ' calc.exe is the stand-in on the PATH of the test run: the handler ends and the wait cursor goes
+            Sessao.Botao(mdi, "CALC")
+            Assert.Equal(VBLibrary.VBRUN.MousePointerConstants.vbDefault, mdi.MousePointer)
         End Using
     End Sub
 
