@@ -2995,7 +2995,7 @@ ALTER TABLE ESO_TEMP_RETORNO_5000 ADD COLUMN IF NOT EXISTS NroEstacao INTEGER,
     ADD COLUMN IF NOT EXISTS NroFilial VARCHAR(4), ADD COLUMN IF NOT EXISTS cpfTrab VARCHAR(11),
     ADD COLUMN IF NOT EXISTS nomeTrab VARCHAR(70), ADD COLUMN IF NOT EXISTS indApuracao VARCHAR(30),
     ADD COLUMN IF NOT EXISTS perApuracao VARCHAR(7), ADD COLUMN IF NOT EXISTS tpInscricao VARCHAR(20),
-    ADD COLUMN IF NOT EXISTS nrInscricao VARCHAR(14);
+    ADD COLUMN IF NOT EXISTS nrInscricao VARCHAR(18);
 
 
 -- ---------------------------------------------------------------------------------------------

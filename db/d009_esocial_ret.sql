@@ -15,5 +15,5 @@ CREATE TABLE IF NOT EXISTS ESO_TEMP_RETORNO_5000 (
     indApuracao VARCHAR(30),
     perApuracao VARCHAR(7),
     tpInscricao VARCHAR(20),
-    nrInscricao VARCHAR(14)
+    nrInscricao VARCHAR(18)
 );

@@ -224,3 +224,13 @@ CREATE TABLE PARAMETRO_ESOCIAL_FILIAL (
     parFilConteudoParam VARCHAR(255),
     PRIMARY KEY (parFilCodEmpresa, parFilNroFilial, parFilNroSequencial)
 );
+
+-- Edit masks read by CR_fGetMascEdicao(field number, criterion, mask, format): the MaskEdBox mask and
+-- the VB Format string of a field, 'global' or per bank branch.
+CREATE TABLE MASCARA_EDICAO (
+    masNroCampo INTEGER,
+    masCampoDesemp VARCHAR(20),
+    masEdicaoFormat VARCHAR(60),
+    masEdicaoMask VARCHAR(60),
+    PRIMARY KEY (masNroCampo, masCampoDesemp)
+);

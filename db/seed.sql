@@ -81,3 +81,12 @@ INSERT INTO PARAMETRO_INSTALACAO (parInsNroSequencial, parInsNomeParametro, parI
     (10, 'Beneficio compartilhado', '0'), (11, 'CIPA', '0'), (12, 'Equipamento compartilhado', '0'),
     (13, 'Exame medico compartilhado', '0'), (14, 'Numeracao de matriculas', '1'), (15, 'Controle de matricula', '1'),
     (16, 'Matricula por agrupamento', '0');
+
+-- Edit masks ('global'): 4 CNPJ, 5 CEI, 6 CPF, 12 IBGE municipality code, 14 PIS, 20 CAEPF.
+INSERT INTO MASCARA_EDICAO (masNroCampo, masCampoDesemp, masEdicaoFormat, masEdicaoMask) VALUES
+    (4, 'global', '@@\.@@@\.@@@\/@@@@\-@@', '##\.###\.###\/####\-##'),
+    (5, 'global', '@@\.@@@\.@@@@@\/@@', '##\.###\.#####\/##'),
+    (6, 'global', '@@@\.@@@\.@@@\-@@', '###\.###\.###\-##'),
+    (12, 'global', '@@@@@@@', '#######'),
+    (14, 'global', '@@@\.@@@@@\.@@\-@', '###\.#####\.##\-#'),
+    (20, 'global', '@@@\.@@@\.@@@\/@@@\-@@', '###\.###\.###\/###\-##');

@@ -386,6 +386,9 @@ Public Class GpsTests
             Assert.Contains("{FICHAFINANC_HEADER.fihCodEmpresa} = '01'", sPedido)
             Assert.Contains("{FICHAFINANC_HEADER.fihTipoFolhaSecund} = '0101'", sPedido)
             Assert.Contains("Formula: DtCompetAux= '202403'", sPedido)
+            ' the CNPJ and CEI print masks, from the edit masks 4 and 5
+            Assert.Contains("Formula: maskImpFilial= 'XX.XXX.XXX/XXXX-XX'", sPedido)
+            Assert.Contains("Formula: maskImpCEI= 'XX.XXX.XXXXX/XX'", sPedido)
             g.Close()
         End Using
     End Sub
