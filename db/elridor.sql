@@ -254,7 +254,8 @@ INSERT INTO SIS_OPCAO_MODULO (NroModulo, NroOpcao, Conteudo) VALUES (9, 18, 'SUP
 -- The resources (menu items) a profile may use in a module, with their privilege string (execute, include,
 -- delete, print), which CRSegMgr80.RecursoSistema reads for the user's profiles (009 and 006 read it too).
 -- A resource without a row keeps the user's level; a user without any row of the module gets its menus
--- closed by 011, so the supervisor's profile has one row of module 21 that grants all.
+-- closed (011, 009, 006), so the supervisor's profile has one row of module 21 (011) that grants all, and the
+-- operator's one row of modules 19 (009) and 20 (006) at its level's privilege.
 CREATE TABLE IF NOT EXISTS SIS_PERFIL_RECURSO (
     CodPerfil VARCHAR(20),
     NroModulo INTEGER,
@@ -263,4 +264,5 @@ CREATE TABLE IF NOT EXISTS SIS_PERFIL_RECURSO (
     PRIMARY KEY (CodPerfil, NroModulo, ItemID)
 );
 
-INSERT INTO SIS_PERFIL_RECURSO (CodPerfil, NroModulo, ItemID, Privilegio) VALUES ('SUPERVISOR', 21, 'DICIONARIO', '1111');
+INSERT INTO SIS_PERFIL_RECURSO (CodPerfil, NroModulo, ItemID, Privilegio) VALUES ('SUPERVISOR', 21, 'DICIONARIO', '1111'),
+    ('OPERADOR', 19, 'CADASTRO', '1000'), ('OPERADOR', 20, 'CADASTRO', '1000');

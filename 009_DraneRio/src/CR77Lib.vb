@@ -448,7 +448,7 @@ TrataErro:
         Return CDbl(pValor)
     End Function
 
-    ''' <summary>Asks to confirm leaving the module when so configured, and logs out on leaving; returns the Cancel value (1 = stay).</summary>
+    ''' <summary>Asks to confirm leaving the module when so configured; returns the Cancel value (1 = stay).</summary>
     Public Function CR_f76ConfirmaEncerramento() As Short
         CR_f76ConfirmaEncerramento = 0
         If HSIS.ConfEncModulo = 1 Then
@@ -456,7 +456,6 @@ TrataErro:
                 CR_f76ConfirmaEncerramento = 1
             End If
         End If
-        If CR_f76ConfirmaEncerramento = 0 Then Call CR_s77LogOut()
     End Function
 
     ''' <summary>Shows the current error (pErr) with its catalogue text.</summary>

@@ -10,8 +10,9 @@ Friend Module CR77LibView
     Public FMDI As Object
 
     ''' <summary>
-    ''' Keeps pForm as the program's main window, shows the user in its title and starts its
-    ''' access-control check (Timer1) at one a minute; a main window without Timer1 has none.
+    ''' Keeps pForm as the program's main window, shows the user in its title, starts its
+    ''' access-control check (Timer1) at one a minute (a main window without Timer1 has none) and
+    ''' logs out (frees the station's seat) once the window has closed.
     ''' </summary>
     Public Sub CR_s76SetMDI(ByVal pForm As Object)
         On Error Resume Next
@@ -19,6 +20,7 @@ Friend Module CR77LibView
         If Trim(HSIS.UsrNome & "") <> "" Then
             pForm.Text = pForm.Text & " - " & HSIS.UsrNome
         End If
+        AddHandler CType(pForm, System.Windows.Forms.Form).FormClosed, AddressOf CR_s77LogOut
         pForm.Timer1.Interval = 60000
     End Sub
 

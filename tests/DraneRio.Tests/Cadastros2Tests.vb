@@ -193,8 +193,7 @@ Public Class Cadastros2Tests
 
             Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crINCLUI)
 
-            ' the number is kept as the CNPJ edit mask shows it (Mono's MaskedTextBox gives Text with the literals once a mask is set)
-            Assert.Equal("1|1|11.222.333/0001-81|3|1000.00|1000.00", Valor("SELECT NroSeq || '|' || tpInsc || '|' || nrInsc || '|' || codLotacao || '|' || vrBcCp00 || '|' || vrBcFgts FROM ESO_CAD_TRABALHADOR_AVULSO_NP WHERE CodEmpresa = '01' AND Competencia = " & sCompet))
+            Assert.Equal("1|1|11222333000181|3|1000.00|1000.00", Valor("SELECT NroSeq || '|' || tpInsc || '|' || nrInsc || '|' || codLotacao || '|' || vrBcCp00 || '|' || vrBcFgts FROM ESO_CAD_TRABALHADOR_AVULSO_NP WHERE CodEmpresa = '01' AND Competencia = " & sCompet))
             Assert.Equal("1", f.grCot.get_TextMatrix(1, 0))
 
             ' the row is opened again and its discount changed
@@ -205,7 +204,7 @@ Public Class Cadastros2Tests
                                                        End Sub)
             Linha(f.grCot, 1)
             Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crEDITA)
-            Assert.Equal("80.00|11.222.333/0001-81", Valor("SELECT vrDescCP || '|' || nrInsc FROM ESO_CAD_TRABALHADOR_AVULSO_NP WHERE Competencia = " & sCompet))
+            Assert.Equal("80.00|11222333000181", Valor("SELECT vrDescCP || '|' || nrInsc FROM ESO_CAD_TRABALHADOR_AVULSO_NP WHERE Competencia = " & sCompet))
             Fecha(f)
         End Using
     End Sub

@@ -63,6 +63,7 @@ Public Class EtiquetasTests
 
             mdi.mnuArqOpc(0).PerformClick()
             Assert.True(mdi.IsDisposed)
+            Assert.Equal("", CR77LibLogin.HSIS.UsrNome)  ' logged out
             Assert.Single(d.Mensagens)
         End Using
     End Sub
@@ -112,7 +113,7 @@ Public Class EtiquetasTests
             d.Mdi().mnuEtiquetaOpcao(1).PerformClick()
             Dim f As fEtiqHFer = A_Main.fEtiqHFer1
             Inicio.ApagaRelatorio("EtiqFer")
-            Gera(f, 1, 0, "01/07/2026", "", "Ana Souza")
+            Gera(f, 1, 0, "31/07/2026", "01/07/2026", "Ana Souza")
             Assert.Equal({CRITICA_DATAS}, d.Mensagens)
             Assert.Empty(Inicio.Relatorio("EtiqFer"))
 

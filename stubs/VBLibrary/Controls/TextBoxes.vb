@@ -286,13 +286,17 @@ Namespace VBLibrary
             End Set
         End Property
 
-        ' Setting the mask the box already has keeps its text, as in VB6 (Mono's MaskedTextBox clears it).
+        ' Setting the mask the box already has keeps its text, as in VB6 (Mono's MaskedTextBox clears it);
+        ' a new mask keeps the TextMaskFormat, as WinForms does (Mono's resets it to IncludeLiterals).
         Public Shadows Property Mask() As String
             Get
                 Return MyBase.Mask
             End Get
             Set(ByVal value As String)
-                If value <> MyBase.Mask Then MyBase.Mask = value
+                If value = MyBase.Mask Then Exit Property
+                Dim formato As MaskFormat = Me.TextMaskFormat
+                MyBase.Mask = value
+                Me.TextMaskFormat = formato
             End Set
         End Property
 
