@@ -1064,14 +1064,11 @@ INSERT INTO FICHAFINANC_HEADER (fihCodEmpresa, fihCodPessoa, fihDataCompet, fihT
 -- The employees' union (HomologNet lists the enabled unions (sinHabilitado NULL or 0) and its header reads CNPJ, union
 -- code and collective agreement date).
 CREATE TABLE IF NOT EXISTS SINDICATO (sinCodSindicato VARCHAR PRIMARY KEY, sinNomeSindicato VARCHAR, sinCGCCompleto VARCHAR,
-                                      sinCodigoSindical VARCHAR, sinDataDissidio DATE);
-ALTER TABLE SINDICATO ADD COLUMN IF NOT EXISTS sinHabilitado INTEGER DEFAULT 0, ADD COLUMN IF NOT EXISTS sinEndRua VARCHAR,
-    ADD COLUMN IF NOT EXISTS sinEndNumero VARCHAR, ADD COLUMN IF NOT EXISTS sinEndComplem VARCHAR,
-    ADD COLUMN IF NOT EXISTS sinEndBairro VARCHAR, ADD COLUMN IF NOT EXISTS sinEndCidade VARCHAR,
-    ADD COLUMN IF NOT EXISTS sinEndEstado VARCHAR, ADD COLUMN IF NOT EXISTS sinEndCEP VARCHAR,
-    ADD COLUMN IF NOT EXISTS sinTelefone VARCHAR, ADD COLUMN IF NOT EXISTS sinRamal VARCHAR, ADD COLUMN IF NOT EXISTS sinFax VARCHAR,
-    ADD COLUMN IF NOT EXISTS sinDirigenteSindical VARCHAR, ADD COLUMN IF NOT EXISTS sinReserva VARCHAR,
-    ADD COLUMN IF NOT EXISTS sinEstabilLicMater INTEGER, ADD COLUMN IF NOT EXISTS sinMesContribSind INTEGER;
+                                      sinCodigoSindical VARCHAR, sinDataDissidio DATE, sinHabilitado INTEGER DEFAULT 0,
+                                      sinEndRua VARCHAR, sinEndNumero VARCHAR, sinEndComplem VARCHAR, sinEndBairro VARCHAR,
+                                      sinEndCidade VARCHAR, sinEndEstado VARCHAR, sinEndCEP VARCHAR, sinTelefone VARCHAR,
+                                      sinRamal VARCHAR, sinFax VARCHAR, sinDirigenteSindical VARCHAR, sinReserva VARCHAR,
+                                      sinEstabilLicMater INTEGER, sinMesContribSind INTEGER);
 INSERT INTO SINDICATO (sinCodSindicato, sinNomeSindicato, sinCGCCompleto, sinCodigoSindical, sinDataDissidio, sinHabilitado) VALUES
     ('001', 'Sindicato dos Comerciários de Curitiba', '33444555000166', '000123456', '2024-05-01', 0);
 
