@@ -2783,11 +2783,41 @@ namespace CrystalActiveXReportViewerLib13
         }
 
         /// <summary>
-        /// Only suppresses finalization. It neither unadvises the helpers nor releases
-        /// m_ConnectionPoint, so each subscription stays advised until its remove_ method runs.
+        /// Unadvises every helper still listed, releases m_ConnectionPoint and sets both fields to
+        /// null, then suppresses finalization. A later add_ call reconnects through Init.
         /// </summary>
         public void Dispose()
         {
+            bool flag = false;
+            try
+            {
+                Monitor.Enter(this, ref flag);
+                if (this.m_ConnectionPoint != null)
+                {
+                    try
+                    {
+                        int count = this.m_aEventSinkHelpers.Count;
+                        for (int index = 0; index < count; index++)
+                        {
+                            _ICRViewerEvents_SinkHelper item = (_ICRViewerEvents_SinkHelper)this.m_aEventSinkHelpers[index];
+                            this.m_ConnectionPoint.Unadvise(item.m_dwCookie);
+                        }
+                    }
+                    finally
+                    {
+                        Marshal.ReleaseComObject(this.m_ConnectionPoint);
+                        this.m_ConnectionPoint = null;
+                        this.m_aEventSinkHelpers = null;
+                    }
+                }
+            }
+            finally
+            {
+                if (flag)
+                {
+                    Monitor.Exit(this);
+                }
+            }
             GC.SuppressFinalize(this);
         }
     }
