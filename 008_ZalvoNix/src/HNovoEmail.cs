@@ -113,8 +113,17 @@ namespace ZalvoNix
             if (mDestinatariosEmail.Substring(mDestinatariosEmail.Length - 1, 1) == ";")
                 vDestinatarios2 = mDestinatariosEmail.Substring(0, mDestinatariosEmail.Length - 1);
             vDestinatarios = vDestinatarios2.Split(';');
-            for (vCont = 0; vCont <= Information.UBound(vDestinatarios, 1); vCont++)
-                mMail.To.Add(new MailAddress(vDestinatarios[vCont]));
+            try
+            {
+                for (vCont = 0; vCont <= Information.UBound(vDestinatarios, 1); vCont++)
+                    mMail.To.Add(new MailAddress(vDestinatarios[vCont]));
+            }
+            catch (Exception ex)
+            {
+                pRetornoErro = ex.Message + " - " + ex.StackTrace;
+                mMail.Dispose();
+                return 1;
+            }
             mMail.Subject = pAssunto;
             mMail.Body = pMensagem;
             mMail.IsBodyHtml = true;
