@@ -177,6 +177,36 @@ namespace CrystalActiveXReportViewerLib13
 
         public void Dispose()
         {
+            bool lockTaken = false;
+            try
+            {
+                System.Threading.Monitor.Enter(this, ref lockTaken);
+                // Every sink still advised is unadvised and the connection point released, so
+                // handlers never removed do not keep the viewer's connection alive.
+                if (this.m_ConnectionPoint != null)
+                {
+                    try
+                    {
+                        foreach (_ICRViewerSelectionEvents_SinkHelper tmp in this.m_aEventSinkHelpers)
+                        {
+                            this.m_ConnectionPoint.Unadvise(tmp.m_dwCookie);
+                        }
+                    }
+                    finally
+                    {
+                        System.Runtime.InteropServices.Marshal.ReleaseComObject(this.m_ConnectionPoint);
+                        this.m_ConnectionPoint = null;
+                        this.m_aEventSinkHelpers = null;
+                    }
+                }
+            }
+            finally
+            {
+                if (lockTaken)
+                {
+                    System.Threading.Monitor.Exit(this);
+                }
+            }
             // Invoking Object.Finalize through reflection dispatches virtually, so any finalizer
             // this class declares runs here. SuppressFinalize then keeps the GC from running it a
             // second time.
