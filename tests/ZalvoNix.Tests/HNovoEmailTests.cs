@@ -77,5 +77,18 @@ namespace ZalvoNix.Tests
             Assert.Equal(1, email.EnviarEmailRet("Assunto", "texto", ref erro));
             Assert.Equal("inalterado", erro);
         }
+
+        [Fact]
+        public void DestinatarioMalFormadoRetornaUmComOErro()
+        {
+            var email = new HNovoEmail();
+            email.ConfiguraServidor("127.0.0.1", 25, false);
+            email.Remetente("Folha", "rh@empresa.test", "senha");
+            email.AdicionarDestinatario("ana.empresa.test");
+            string erro = "";
+
+            Assert.Equal(1, email.EnviarEmailRet("Assunto", "texto", ref erro));
+            Assert.NotEqual("", erro);
+        }
     }
 }
