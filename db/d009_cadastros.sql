@@ -1,4 +1,4 @@
--- 009_DraneRio, Cadastros / Históricos / Relatórios jobs (issue 8): the tables the GPS register and
+-- 009_DraneRio, Cadastros / Históricos / Relatórios jobs: the tables the GPS register and
 -- what it opens, the eSocial processes and parameters, the benefit, union-contribution, casual-worker
 -- and S-2190 registers, the GFIP code history and the GPS print read and write, with the code tables
 -- their pick lists and descriptions read, and a few seed rows for company 01.

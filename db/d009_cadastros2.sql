@@ -1,4 +1,4 @@
--- 009_DraneRio, Cadastros (part 2, issue 8): loaded after d009_cadastros.sql.
+-- 009_DraneRio, Cadastros (part 2): loaded after d009_cadastros.sql.
 -- Employers' union contribution (f77EsoContrSindPatronal, o77EsoContrSindPatr): the sequence is
 -- counted per payment date (ProximoRegistro, Salva, Exclui all key on DtRecolhCS), so two payments
 -- of one competence on different dates each get sequence 1; the key includes the date.

@@ -1,4 +1,4 @@
--- 009_DraneRio, main window and eSocial jobs (issues 7, 10, 11, 12): the tables MDIObteLorial's load
+-- 009_DraneRio, main window and eSocial jobs: the tables MDIObteLorial's load
 -- and timers read (eSocial parameters, certificate, protocols, return and preliminary-registration
 -- tables, REMAG_TRAB_RATEIO, PESSOA_FIS_FUNC.pffCAGEDSegDesemprego), the HR, payroll and health tables
 -- the eSocial event forms read (workers, dependants, contracts, leaves, accidents, exams, risks,

@@ -1,4 +1,4 @@
--- 009_DraneRio, start and main window (issue 7): the audit trail the main window writes (password
+-- 009_DraneRio, start and main window: the audit trail the main window writes (password
 -- change, lock and unlock), and a second company (09, one branch, eSocial production environment)
 -- with its profile grants, so that the company pick of MDIObteLorial has a choice.
 -- Loaded by db/start.sh after schema.sql and before seed.sql (company 01 and the users come from there).
