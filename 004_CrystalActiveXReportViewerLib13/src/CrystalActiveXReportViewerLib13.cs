@@ -56,15 +56,15 @@ namespace CrystalActiveXReportViewerLib13
 
         private void Init()
         {
-            System.Runtime.InteropServices.ComTypes.IConnectionPoint tmp = null;
+            System.Runtime.InteropServices.ComTypes.IConnectionPoint point = null;
             // This is the interface id of the selection-event interface whose connection point is
             // requested. If the viewer exposes no connection point for it, the lookup fails and
             // the add throws.
-            System.Guid tmp2 = new System.Guid(new byte[16] { 108, 164, 248, 198, 179, 177, 160, 66, 156, 106, 143, 101, 220, 17, 46, 48 });
+            System.Guid iid = new System.Guid(new byte[16] { 108, 164, 248, 198, 179, 177, 160, 66, 156, 106, 143, 101, 220, 17, 46, 48 });
 
-            this.m_ConnectionPointContainer.FindConnectionPoint(ref tmp2, out tmp);
+            this.m_ConnectionPointContainer.FindConnectionPoint(ref iid, out point);
 
-            this.m_ConnectionPoint = (System.Runtime.InteropServices.ComTypes.IConnectionPoint)tmp;
+            this.m_ConnectionPoint = point;
             this.m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
         public void add_SelectionStatusUpdate(_ICRViewerSelectionEvents_SelectionStatusUpdateEventHandler uEvent)
@@ -81,19 +81,19 @@ namespace CrystalActiveXReportViewerLib13
                 {
                     this.Init();
                 }
-                _ICRViewerSelectionEvents_SinkHelper tmp = new _ICRViewerSelectionEvents_SinkHelper();
-                int tmp2 = 0;
+                _ICRViewerSelectionEvents_SinkHelper item = new _ICRViewerSelectionEvents_SinkHelper();
+                int cookie = 0;
 
                 // Each handler gets its own sink and its own Advise call, so every subscribed
                 // handler is called separately and each has its own cookie.
-                this.m_ConnectionPoint.Advise(tmp, out tmp2);
+                this.m_ConnectionPoint.Advise(item, out cookie);
 
                 // The cookie is kept on the sink because remove can only Unadvise with it.
-                tmp.m_dwCookie = tmp2;
+                item.m_dwCookie = cookie;
                 // The delegate is set only after Advise returns; an event raised in between finds
                 // it null and the sink skips it.
-                tmp.m_SelectionStatusUpdateDelegate = uEvent;
-                this.m_aEventSinkHelpers.Add(tmp);
+                item.m_SelectionStatusUpdateDelegate = uEvent;
+                this.m_aEventSinkHelpers.Add(item);
             }
             finally
             {
@@ -113,34 +113,34 @@ namespace CrystalActiveXReportViewerLib13
                 // does nothing, as does removing a handler that was never added.
                 if (this.m_aEventSinkHelpers != null)
                 {
-                    int tmp = this.m_aEventSinkHelpers.Count;
+                    int count = this.m_aEventSinkHelpers.Count;
 
-                    int tmp2;
+                    int index;
 
-                    tmp2 = 0;
+                    index = 0;
 
-                    if (0 < tmp)
+                    if (0 < count)
                     {
                         do
                         {
-                            _ICRViewerSelectionEvents_SinkHelper tmp3 = (_ICRViewerSelectionEvents_SinkHelper)this.m_aEventSinkHelpers[tmp2];
+                            _ICRViewerSelectionEvents_SinkHelper item = (_ICRViewerSelectionEvents_SinkHelper)this.m_aEventSinkHelpers[index];
                             // Delegate equality compares target and method, so a new delegate
                             // built for the same method on the same object matches the one added
                             // earlier.
-                            if (tmp3.m_SelectionStatusUpdateDelegate != null && tmp3.m_SelectionStatusUpdateDelegate.Equals(uEvent))
+                            if (item.m_SelectionStatusUpdateDelegate != null && item.m_SelectionStatusUpdateDelegate.Equals(uEvent))
                             {
                                 // Only the first sink whose delegate equals uEvent is removed, so
                                 // a handler added twice needs two removes. Removing by index
                                 // inside the loop is fine because every path breaks right after
                                 // it.
-                                this.m_aEventSinkHelpers.RemoveAt(tmp2);
+                                this.m_aEventSinkHelpers.RemoveAt(index);
                                 // Unadvise needs the cookie that Advise returned for this same
                                 // sink; after it, the viewer no longer calls into that sink.
-                                this.m_ConnectionPoint.Unadvise(tmp3.m_dwCookie);
-                                // tmp holds the count taken before RemoveAt, so a value above 1
+                                this.m_ConnectionPoint.Unadvise(item.m_dwCookie);
+                                // count was taken before RemoveAt, so a value above 1
                                 // means other sinks are still advised and the connection point
                                 // must stay alive.
-                                if (tmp > 1)
+                                if (count > 1)
                                 {
                                     break;
                                 }
@@ -153,9 +153,9 @@ namespace CrystalActiveXReportViewerLib13
                                 this.m_aEventSinkHelpers = null;
                                 break;
                             }
-                            tmp2++;
+                            index++;
                         }
-                        while (tmp2 < tmp);
+                        while (index < count);
                     }
                 }
             }
@@ -187,9 +187,9 @@ namespace CrystalActiveXReportViewerLib13
                 {
                     try
                     {
-                        foreach (_ICRViewerSelectionEvents_SinkHelper tmp in this.m_aEventSinkHelpers)
+                        foreach (_ICRViewerSelectionEvents_SinkHelper item in this.m_aEventSinkHelpers)
                         {
-                            this.m_ConnectionPoint.Unadvise(tmp.m_dwCookie);
+                            this.m_ConnectionPoint.Unadvise(item.m_dwCookie);
                         }
                     }
                     finally

@@ -57,7 +57,7 @@ namespace CrystalActiveXReportViewerLib13
             // an exception. A container that does not source this interface therefore ends the
             // add_ call here, before any helper is created or advised.
             this.m_ConnectionPointContainer.FindConnectionPoint(ref iID, out ppCP);
-            this.m_ConnectionPoint = (IConnectionPoint)ppCP;
+            this.m_ConnectionPoint = ppCP;
             // A new list for each Init call. The previous one was dropped when remove_ released
             // the old connection point.
             this.m_aEventSinkHelpers = new ArrayList();
@@ -70,15 +70,15 @@ namespace CrystalActiveXReportViewerLib13
         /// </summary>
         public void add_CloseButtonClicked(_ICRViewerEvents_CloseButtonClickedEventHandler NewDelegate)
         {
-            int num;
+            int cookie;
             _ICRViewerEvents_SinkHelper item;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                // Monitor.Enter(object, ref bool) sets flag only once the lock is actually held.
+                // Monitor.Enter(object, ref bool) sets lockTaken only once the lock is actually held.
                 // The finally block therefore never calls Exit on a lock this thread does not own,
                 // even if Enter is interrupted.
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 // The connection is made lazily on the first subscription. It is made again after
                 // the last remove_ call has released it.
                 if (this.m_ConnectionPoint == null)
@@ -87,13 +87,13 @@ namespace CrystalActiveXReportViewerLib13
                 }
 
                 item = new _ICRViewerEvents_SinkHelper();
-                num = 0;
+                cookie = 0;
                 // Advise returns the cookie that Unadvise needs later. If Advise throws, nothing
                 // has been stored and the list is unchanged.
-                this.m_ConnectionPoint.Advise(item, out num);
+                this.m_ConnectionPoint.Advise(item, out cookie);
                 // The cookie is kept on the helper itself, because each helper is advised
                 // separately and must be unadvised with its own cookie.
-                item.m_dwCookie = num;
+                item.m_dwCookie = cookie;
                 item.m_CloseButtonClickedDelegate = NewDelegate;
                 // The helper becomes findable by remove_ only once it is in the list, which
                 // happens after it is advised and its delegate is set.
@@ -101,7 +101,7 @@ namespace CrystalActiveXReportViewerLib13
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -118,10 +118,10 @@ namespace CrystalActiveXReportViewerLib13
         public void remove_CloseButtonClicked(_ICRViewerEvents_CloseButtonClickedEventHandler RemoveDelegate)
         {
             int count;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 // This is null before the first add_ call and after the last remove_ call, and
                 // then there is nothing to unsubscribe.
                 if (this.m_aEventSinkHelpers != null)
@@ -178,7 +178,7 @@ namespace CrystalActiveXReportViewerLib13
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -191,27 +191,27 @@ namespace CrystalActiveXReportViewerLib13
         /// </summary>
         public void add_FirstPageButtonClicked(_ICRViewerEvents_FirstPageButtonClickedEventHandler NewDelegate)
         {
-            int num;
+            int cookie;
             _ICRViewerEvents_SinkHelper item;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     Init();
                 }
 
                 item = new _ICRViewerEvents_SinkHelper();
-                num = 0;
-                this.m_ConnectionPoint.Advise(item, out num);
-                item.m_dwCookie = num;
+                cookie = 0;
+                this.m_ConnectionPoint.Advise(item, out cookie);
+                item.m_dwCookie = cookie;
                 item.m_FirstPageButtonClickedDelegate = NewDelegate;
                 this.m_aEventSinkHelpers.Add(item);
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -225,10 +225,10 @@ namespace CrystalActiveXReportViewerLib13
         public void remove_FirstPageButtonClicked(_ICRViewerEvents_FirstPageButtonClickedEventHandler RemoveDelegate)
         {
             int count;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
                     count = this.m_aEventSinkHelpers.Count;
@@ -261,7 +261,7 @@ namespace CrystalActiveXReportViewerLib13
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -274,27 +274,27 @@ namespace CrystalActiveXReportViewerLib13
         /// </summary>
         public void add_LastPageButtonClicked(_ICRViewerEvents_LastPageButtonClickedEventHandler NewDelegate)
         {
-            int num;
+            int cookie;
             _ICRViewerEvents_SinkHelper item;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     Init();
                 }
 
                 item = new _ICRViewerEvents_SinkHelper();
-                num = 0;
-                this.m_ConnectionPoint.Advise(item, out num);
-                item.m_dwCookie = num;
+                cookie = 0;
+                this.m_ConnectionPoint.Advise(item, out cookie);
+                item.m_dwCookie = cookie;
                 item.m_LastPageButtonClickedDelegate = NewDelegate;
                 this.m_aEventSinkHelpers.Add(item);
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -308,10 +308,10 @@ namespace CrystalActiveXReportViewerLib13
         public void remove_LastPageButtonClicked(_ICRViewerEvents_LastPageButtonClickedEventHandler RemoveDelegate)
         {
             int count;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
                     count = this.m_aEventSinkHelpers.Count;
@@ -342,7 +342,7 @@ namespace CrystalActiveXReportViewerLib13
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -355,27 +355,27 @@ namespace CrystalActiveXReportViewerLib13
         /// </summary>
         public void add_PrevPageButtonClicked(_ICRViewerEvents_PrevPageButtonClickedEventHandler NewDelegate)
         {
-            int num;
+            int cookie;
             _ICRViewerEvents_SinkHelper item;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     Init();
                 }
 
                 item = new _ICRViewerEvents_SinkHelper();
-                num = 0;
-                this.m_ConnectionPoint.Advise(item, out num);
-                item.m_dwCookie = num;
+                cookie = 0;
+                this.m_ConnectionPoint.Advise(item, out cookie);
+                item.m_dwCookie = cookie;
                 item.m_PrevPageButtonClickedDelegate = NewDelegate;
                 this.m_aEventSinkHelpers.Add(item);
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -389,10 +389,10 @@ namespace CrystalActiveXReportViewerLib13
         public void remove_PrevPageButtonClicked(_ICRViewerEvents_PrevPageButtonClickedEventHandler RemoveDelegate)
         {
             int count;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
                     count = this.m_aEventSinkHelpers.Count;
@@ -423,7 +423,7 @@ namespace CrystalActiveXReportViewerLib13
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -436,26 +436,26 @@ namespace CrystalActiveXReportViewerLib13
         /// </summary>
         public void add_NextPageButtonClicked(_ICRViewerEvents_NextPageButtonClickedEventHandler NewDelegate)
         {
-            int num;
+            int cookie;
             _ICRViewerEvents_SinkHelper item;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     Init();
                 }
                 item = new _ICRViewerEvents_SinkHelper();
-                num = 0;
-                this.m_ConnectionPoint.Advise(item, out num);
-                item.m_dwCookie = num;
+                cookie = 0;
+                this.m_ConnectionPoint.Advise(item, out cookie);
+                item.m_dwCookie = cookie;
                 item.m_NextPageButtonClickedDelegate = NewDelegate;
                 this.m_aEventSinkHelpers.Add(item);
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -469,10 +469,10 @@ namespace CrystalActiveXReportViewerLib13
         public void remove_NextPageButtonClicked(_ICRViewerEvents_NextPageButtonClickedEventHandler RemoveDelegate)
         {
             int count;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
                     count = this.m_aEventSinkHelpers.Count;
@@ -503,7 +503,7 @@ namespace CrystalActiveXReportViewerLib13
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -516,26 +516,26 @@ namespace CrystalActiveXReportViewerLib13
         /// </summary>
         public void add_GoToPageNClicked(_ICRViewerEvents_GoToPageNClickedEventHandler NewDelegate)
         {
-            int num;
+            int cookie;
             _ICRViewerEvents_SinkHelper item;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     Init();
                 }
                 item = new _ICRViewerEvents_SinkHelper();
-                num = 0;
-                this.m_ConnectionPoint.Advise(item, out num);
-                item.m_dwCookie = num;
+                cookie = 0;
+                this.m_ConnectionPoint.Advise(item, out cookie);
+                item.m_dwCookie = cookie;
                 item.m_GoToPageNClickedDelegate = NewDelegate;
                 this.m_aEventSinkHelpers.Add(item);
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -549,10 +549,10 @@ namespace CrystalActiveXReportViewerLib13
         public void remove_GoToPageNClicked(_ICRViewerEvents_GoToPageNClickedEventHandler RemoveDelegate)
         {
             int count;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
                     count = this.m_aEventSinkHelpers.Count;
@@ -583,7 +583,7 @@ namespace CrystalActiveXReportViewerLib13
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -596,27 +596,27 @@ namespace CrystalActiveXReportViewerLib13
         /// </summary>
         public void add_StopButtonClicked(_ICRViewerEvents_StopButtonClickedEventHandler NewDelegate)
         {
-            int num;
+            int cookie;
             _ICRViewerEvents_SinkHelper item;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     Init();
                 }
 
                 item = new _ICRViewerEvents_SinkHelper();
-                num = 0;
-                this.m_ConnectionPoint.Advise(item, out num);
-                item.m_dwCookie = num;
+                cookie = 0;
+                this.m_ConnectionPoint.Advise(item, out cookie);
+                item.m_dwCookie = cookie;
                 item.m_StopButtonClickedDelegate = NewDelegate;
                 this.m_aEventSinkHelpers.Add(item);
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -630,10 +630,10 @@ namespace CrystalActiveXReportViewerLib13
         public void remove_StopButtonClicked(_ICRViewerEvents_StopButtonClickedEventHandler RemoveDelegate)
         {
             int count;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
                     count = this.m_aEventSinkHelpers.Count;
@@ -664,7 +664,7 @@ namespace CrystalActiveXReportViewerLib13
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -677,27 +677,27 @@ namespace CrystalActiveXReportViewerLib13
         /// </summary>
         public void add_RefreshButtonClicked(_ICRViewerEvents_RefreshButtonClickedEventHandler NewDelegate)
         {
-            int num;
+            int cookie;
             _ICRViewerEvents_SinkHelper item;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     Init();
                 }
 
                 item = new _ICRViewerEvents_SinkHelper();
-                num = 0;
-                this.m_ConnectionPoint.Advise(item, out num);
-                item.m_dwCookie = num;
+                cookie = 0;
+                this.m_ConnectionPoint.Advise(item, out cookie);
+                item.m_dwCookie = cookie;
                 item.m_RefreshButtonClickedDelegate = NewDelegate;
                 this.m_aEventSinkHelpers.Add(item);
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -711,10 +711,10 @@ namespace CrystalActiveXReportViewerLib13
         public void remove_RefreshButtonClicked(_ICRViewerEvents_RefreshButtonClickedEventHandler RemoveDelegate)
         {
             int count;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
                     count = this.m_aEventSinkHelpers.Count;
@@ -745,7 +745,7 @@ namespace CrystalActiveXReportViewerLib13
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -758,27 +758,27 @@ namespace CrystalActiveXReportViewerLib13
         /// </summary>
         public void add_PrintButtonClicked(_ICRViewerEvents_PrintButtonClickedEventHandler NewDelegate)
         {
-            int num;
+            int cookie;
             _ICRViewerEvents_SinkHelper item;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     Init();
                 }
 
                 item = new _ICRViewerEvents_SinkHelper();
-                num = 0;
-                this.m_ConnectionPoint.Advise(item, out num);
-                item.m_dwCookie = num;
+                cookie = 0;
+                this.m_ConnectionPoint.Advise(item, out cookie);
+                item.m_dwCookie = cookie;
                 item.m_PrintButtonClickedDelegate = NewDelegate;
                 this.m_aEventSinkHelpers.Add(item);
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -792,10 +792,10 @@ namespace CrystalActiveXReportViewerLib13
         public void remove_PrintButtonClicked(_ICRViewerEvents_PrintButtonClickedEventHandler RemoveDelegate)
         {
             int count;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
                     count = this.m_aEventSinkHelpers.Count;
@@ -826,7 +826,7 @@ namespace CrystalActiveXReportViewerLib13
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -839,27 +839,27 @@ namespace CrystalActiveXReportViewerLib13
         /// </summary>
         public void add_GroupTreeButtonClicked(_ICRViewerEvents_GroupTreeButtonClickedEventHandler NewDelegate)
         {
-            int num;
+            int cookie;
             _ICRViewerEvents_SinkHelper item;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     Init();
                 }
 
                 item = new _ICRViewerEvents_SinkHelper();
-                num = 0;
-                this.m_ConnectionPoint.Advise(item, out num);
-                item.m_dwCookie = num;
+                cookie = 0;
+                this.m_ConnectionPoint.Advise(item, out cookie);
+                item.m_dwCookie = cookie;
                 item.m_GroupTreeButtonClickedDelegate = NewDelegate;
                 this.m_aEventSinkHelpers.Add(item);
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -873,10 +873,10 @@ namespace CrystalActiveXReportViewerLib13
         public void remove_GroupTreeButtonClicked(_ICRViewerEvents_GroupTreeButtonClickedEventHandler RemoveDelegate)
         {
             int count;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
                     count = this.m_aEventSinkHelpers.Count;
@@ -907,7 +907,7 @@ namespace CrystalActiveXReportViewerLib13
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -920,27 +920,27 @@ namespace CrystalActiveXReportViewerLib13
         /// </summary>
         public void add_ZoomLevelChanged(_ICRViewerEvents_ZoomLevelChangedEventHandler NewDelegate)
         {
-            int num;
+            int cookie;
             _ICRViewerEvents_SinkHelper item;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     Init();
                 }
 
                 item = new _ICRViewerEvents_SinkHelper();
-                num = 0;
-                this.m_ConnectionPoint.Advise(item, out num);
-                item.m_dwCookie = num;
+                cookie = 0;
+                this.m_ConnectionPoint.Advise(item, out cookie);
+                item.m_dwCookie = cookie;
                 item.m_ZoomLevelChangedDelegate = NewDelegate;
                 this.m_aEventSinkHelpers.Add(item);
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -954,10 +954,10 @@ namespace CrystalActiveXReportViewerLib13
         public void remove_ZoomLevelChanged(_ICRViewerEvents_ZoomLevelChangedEventHandler RemoveDelegate)
         {
             int count;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
                     count = this.m_aEventSinkHelpers.Count;
@@ -988,7 +988,7 @@ namespace CrystalActiveXReportViewerLib13
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -1001,27 +1001,27 @@ namespace CrystalActiveXReportViewerLib13
         /// </summary>
         public void add_SearchButtonClicked(_ICRViewerEvents_SearchButtonClickedEventHandler NewDelegate)
         {
-            int num;
+            int cookie;
             _ICRViewerEvents_SinkHelper item;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     Init();
                 }
 
                 item = new _ICRViewerEvents_SinkHelper();
-                num = 0;
-                this.m_ConnectionPoint.Advise(item, out num);
-                item.m_dwCookie = num;
+                cookie = 0;
+                this.m_ConnectionPoint.Advise(item, out cookie);
+                item.m_dwCookie = cookie;
                 item.m_SearchButtonClickedDelegate = NewDelegate;
                 this.m_aEventSinkHelpers.Add(item);
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -1035,10 +1035,10 @@ namespace CrystalActiveXReportViewerLib13
         public void remove_SearchButtonClicked(_ICRViewerEvents_SearchButtonClickedEventHandler RemoveDelegate)
         {
             int count;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
                     count = this.m_aEventSinkHelpers.Count;
@@ -1069,7 +1069,7 @@ namespace CrystalActiveXReportViewerLib13
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -1082,27 +1082,27 @@ namespace CrystalActiveXReportViewerLib13
         /// </summary>
         public void add_DrillOnGroup(_ICRViewerEvents_DrillOnGroupEventHandler NewDelegate)
         {
-            int num;
+            int cookie;
             _ICRViewerEvents_SinkHelper item;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     Init();
                 }
 
                 item = new _ICRViewerEvents_SinkHelper();
-                num = 0;
-                this.m_ConnectionPoint.Advise(item, out num);
-                item.m_dwCookie = num;
+                cookie = 0;
+                this.m_ConnectionPoint.Advise(item, out cookie);
+                item.m_dwCookie = cookie;
                 item.m_DrillOnGroupDelegate = NewDelegate;
                 this.m_aEventSinkHelpers.Add(item);
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -1116,10 +1116,10 @@ namespace CrystalActiveXReportViewerLib13
         public void remove_DrillOnGroup(_ICRViewerEvents_DrillOnGroupEventHandler RemoveDelegate)
         {
             int count;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
                     count = this.m_aEventSinkHelpers.Count;
@@ -1150,7 +1150,7 @@ namespace CrystalActiveXReportViewerLib13
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -1163,27 +1163,27 @@ namespace CrystalActiveXReportViewerLib13
         /// </summary>
         public void add_ShowGroup(_ICRViewerEvents_ShowGroupEventHandler NewDelegate)
         {
-            int num;
+            int cookie;
             _ICRViewerEvents_SinkHelper item;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     Init();
                 }
 
                 item = new _ICRViewerEvents_SinkHelper();
-                num = 0;
-                this.m_ConnectionPoint.Advise(item, out num);
-                item.m_dwCookie = num;
+                cookie = 0;
+                this.m_ConnectionPoint.Advise(item, out cookie);
+                item.m_dwCookie = cookie;
                 item.m_ShowGroupDelegate = NewDelegate;
                 this.m_aEventSinkHelpers.Add(item);
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -1197,10 +1197,10 @@ namespace CrystalActiveXReportViewerLib13
         public void remove_ShowGroup(_ICRViewerEvents_ShowGroupEventHandler RemoveDelegate)
         {
             int count;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
                     count = this.m_aEventSinkHelpers.Count;
@@ -1231,7 +1231,7 @@ namespace CrystalActiveXReportViewerLib13
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -1244,27 +1244,27 @@ namespace CrystalActiveXReportViewerLib13
         /// </summary>
         public void add_SelectionFormulaButtonClicked(_ICRViewerEvents_SelectionFormulaButtonClickedEventHandler NewDelegate)
         {
-            int num;
+            int cookie;
             _ICRViewerEvents_SinkHelper item;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     Init();
                 }
 
                 item = new _ICRViewerEvents_SinkHelper();
-                num = 0;
-                this.m_ConnectionPoint.Advise(item, out num);
-                item.m_dwCookie = num;
+                cookie = 0;
+                this.m_ConnectionPoint.Advise(item, out cookie);
+                item.m_dwCookie = cookie;
                 item.m_SelectionFormulaButtonClickedDelegate = NewDelegate;
                 this.m_aEventSinkHelpers.Add(item);
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -1278,10 +1278,10 @@ namespace CrystalActiveXReportViewerLib13
         public void remove_SelectionFormulaButtonClicked(_ICRViewerEvents_SelectionFormulaButtonClickedEventHandler RemoveDelegate)
         {
             int count;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
                     count = this.m_aEventSinkHelpers.Count;
@@ -1312,7 +1312,7 @@ namespace CrystalActiveXReportViewerLib13
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -1325,26 +1325,26 @@ namespace CrystalActiveXReportViewerLib13
         /// </summary>
         public void add_SelectionFormulaBuilt(_ICRViewerEvents_SelectionFormulaBuiltEventHandler NewDelegate)
         {
-            int num;
+            int cookie;
             _ICRViewerEvents_SinkHelper item;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     Init();
                 }
                 item = new _ICRViewerEvents_SinkHelper();
-                num = 0;
-                this.m_ConnectionPoint.Advise(item, out num);
-                item.m_dwCookie = num;
+                cookie = 0;
+                this.m_ConnectionPoint.Advise(item, out cookie);
+                item.m_dwCookie = cookie;
                 item.m_SelectionFormulaBuiltDelegate = NewDelegate;
                 this.m_aEventSinkHelpers.Add(item);
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -1358,10 +1358,10 @@ namespace CrystalActiveXReportViewerLib13
         public void remove_SelectionFormulaBuilt(_ICRViewerEvents_SelectionFormulaBuiltEventHandler RemoveDelegate)
         {
             int count;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
                     count = this.m_aEventSinkHelpers.Count;
@@ -1392,7 +1392,7 @@ namespace CrystalActiveXReportViewerLib13
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -1405,27 +1405,27 @@ namespace CrystalActiveXReportViewerLib13
         /// </summary>
         public void add_Clicked(_ICRViewerEvents_ClickedEventHandler NewDelegate)
         {
-            int num;
+            int cookie;
             _ICRViewerEvents_SinkHelper item;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     Init();
                 }
 
                 item = new _ICRViewerEvents_SinkHelper();
-                num = 0;
-                this.m_ConnectionPoint.Advise(item, out num);
-                item.m_dwCookie = num;
+                cookie = 0;
+                this.m_ConnectionPoint.Advise(item, out cookie);
+                item.m_dwCookie = cookie;
                 item.m_ClickedDelegate = NewDelegate;
                 this.m_aEventSinkHelpers.Add(item);
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -1439,10 +1439,10 @@ namespace CrystalActiveXReportViewerLib13
         public void remove_Clicked(_ICRViewerEvents_ClickedEventHandler RemoveDelegate)
         {
             int count;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
                     count = this.m_aEventSinkHelpers.Count;
@@ -1473,7 +1473,7 @@ namespace CrystalActiveXReportViewerLib13
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -1486,27 +1486,27 @@ namespace CrystalActiveXReportViewerLib13
         /// </summary>
         public void add_DblClicked(_ICRViewerEvents_DblClickedEventHandler NewDelegate)
         {
-            int num;
+            int cookie;
             _ICRViewerEvents_SinkHelper item;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     Init();
                 }
 
                 item = new _ICRViewerEvents_SinkHelper();
-                num = 0;
-                this.m_ConnectionPoint.Advise(item, out num);
-                item.m_dwCookie = num;
+                cookie = 0;
+                this.m_ConnectionPoint.Advise(item, out cookie);
+                item.m_dwCookie = cookie;
                 item.m_DblClickedDelegate = NewDelegate;
                 this.m_aEventSinkHelpers.Add(item);
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -1520,10 +1520,10 @@ namespace CrystalActiveXReportViewerLib13
         public void remove_DblClicked(_ICRViewerEvents_DblClickedEventHandler RemoveDelegate)
         {
             int count;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
                     count = this.m_aEventSinkHelpers.Count;
@@ -1554,7 +1554,7 @@ namespace CrystalActiveXReportViewerLib13
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -1567,27 +1567,27 @@ namespace CrystalActiveXReportViewerLib13
         /// </summary>
         public void add_DownloadStarted(_ICRViewerEvents_DownloadStartedEventHandler NewDelegate)
         {
-            int num;
+            int cookie;
             _ICRViewerEvents_SinkHelper item;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     Init();
                 }
 
                 item = new _ICRViewerEvents_SinkHelper();
-                num = 0;
-                this.m_ConnectionPoint.Advise(item, out num);
-                item.m_dwCookie = num;
+                cookie = 0;
+                this.m_ConnectionPoint.Advise(item, out cookie);
+                item.m_dwCookie = cookie;
                 item.m_DownloadStartedDelegate = NewDelegate;
                 this.m_aEventSinkHelpers.Add(item);
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -1601,10 +1601,10 @@ namespace CrystalActiveXReportViewerLib13
         public void remove_DownloadStarted(_ICRViewerEvents_DownloadStartedEventHandler RemoveDelegate)
         {
             int count;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
                     count = this.m_aEventSinkHelpers.Count;
@@ -1635,7 +1635,7 @@ namespace CrystalActiveXReportViewerLib13
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -1648,26 +1648,26 @@ namespace CrystalActiveXReportViewerLib13
         /// </summary>
         public void add_DownloadFinished(_ICRViewerEvents_DownloadFinishedEventHandler NewDelegate)
         {
-            int num;
+            int cookie;
             _ICRViewerEvents_SinkHelper item;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     Init();
                 }
                 item = new _ICRViewerEvents_SinkHelper();
-                num = 0;
-                this.m_ConnectionPoint.Advise(item, out num);
-                item.m_dwCookie = num;
+                cookie = 0;
+                this.m_ConnectionPoint.Advise(item, out cookie);
+                item.m_dwCookie = cookie;
                 item.m_DownloadFinishedDelegate = NewDelegate;
                 this.m_aEventSinkHelpers.Add(item);
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -1681,10 +1681,10 @@ namespace CrystalActiveXReportViewerLib13
         public void remove_DownloadFinished(_ICRViewerEvents_DownloadFinishedEventHandler RemoveDelegate)
         {
             int count;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
                     count = this.m_aEventSinkHelpers.Count;
@@ -1715,7 +1715,7 @@ namespace CrystalActiveXReportViewerLib13
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -1728,27 +1728,27 @@ namespace CrystalActiveXReportViewerLib13
         /// </summary>
         public void add_ViewChanging(_ICRViewerEvents_ViewChangingEventHandler NewDelegate)
         {
-            int num;
+            int cookie;
             _ICRViewerEvents_SinkHelper item;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     Init();
                 }
 
                 item = new _ICRViewerEvents_SinkHelper();
-                num = 0;
-                this.m_ConnectionPoint.Advise(item, out num);
-                item.m_dwCookie = num;
+                cookie = 0;
+                this.m_ConnectionPoint.Advise(item, out cookie);
+                item.m_dwCookie = cookie;
                 item.m_ViewChangingDelegate = NewDelegate;
                 this.m_aEventSinkHelpers.Add(item);
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -1762,10 +1762,10 @@ namespace CrystalActiveXReportViewerLib13
         public void remove_ViewChanging(_ICRViewerEvents_ViewChangingEventHandler RemoveDelegate)
         {
             int count;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
                     count = this.m_aEventSinkHelpers.Count;
@@ -1796,7 +1796,7 @@ namespace CrystalActiveXReportViewerLib13
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -1809,27 +1809,27 @@ namespace CrystalActiveXReportViewerLib13
         /// </summary>
         public void add_ViewChanged(_ICRViewerEvents_ViewChangedEventHandler NewDelegate)
         {
-            int num;
+            int cookie;
             _ICRViewerEvents_SinkHelper item;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     Init();
                 }
 
                 item = new _ICRViewerEvents_SinkHelper();
-                num = 0;
-                this.m_ConnectionPoint.Advise(item, out num);
-                item.m_dwCookie = num;
+                cookie = 0;
+                this.m_ConnectionPoint.Advise(item, out cookie);
+                item.m_dwCookie = cookie;
                 item.m_ViewChangedDelegate = NewDelegate;
                 this.m_aEventSinkHelpers.Add(item);
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -1843,10 +1843,10 @@ namespace CrystalActiveXReportViewerLib13
         public void remove_ViewChanged(_ICRViewerEvents_ViewChangedEventHandler RemoveDelegate)
         {
             int count;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
                     count = this.m_aEventSinkHelpers.Count;
@@ -1877,7 +1877,7 @@ namespace CrystalActiveXReportViewerLib13
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -1890,27 +1890,27 @@ namespace CrystalActiveXReportViewerLib13
         /// </summary>
         public void add_OnReportSourceError(_ICRViewerEvents_OnReportSourceErrorEventHandler NewDelegate)
         {
-            int num;
+            int cookie;
             _ICRViewerEvents_SinkHelper item;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     Init();
                 }
 
                 item = new _ICRViewerEvents_SinkHelper();
-                num = 0;
-                this.m_ConnectionPoint.Advise(item, out num);
-                item.m_dwCookie = num;
+                cookie = 0;
+                this.m_ConnectionPoint.Advise(item, out cookie);
+                item.m_dwCookie = cookie;
                 item.m_OnReportSourceErrorDelegate = NewDelegate;
                 this.m_aEventSinkHelpers.Add(item);
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -1924,10 +1924,10 @@ namespace CrystalActiveXReportViewerLib13
         public void remove_OnReportSourceError(_ICRViewerEvents_OnReportSourceErrorEventHandler RemoveDelegate)
         {
             int count;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
                     count = this.m_aEventSinkHelpers.Count;
@@ -1958,7 +1958,7 @@ namespace CrystalActiveXReportViewerLib13
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -1971,27 +1971,27 @@ namespace CrystalActiveXReportViewerLib13
         /// </summary>
         public void add_ExportButtonClicked(_ICRViewerEvents_ExportButtonClickedEventHandler NewDelegate)
         {
-            int num;
+            int cookie;
             _ICRViewerEvents_SinkHelper item;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     Init();
                 }
 
                 item = new _ICRViewerEvents_SinkHelper();
-                num = 0;
-                this.m_ConnectionPoint.Advise(item, out num);
-                item.m_dwCookie = num;
+                cookie = 0;
+                this.m_ConnectionPoint.Advise(item, out cookie);
+                item.m_dwCookie = cookie;
                 item.m_ExportButtonClickedDelegate = NewDelegate;
                 this.m_aEventSinkHelpers.Add(item);
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -2005,10 +2005,10 @@ namespace CrystalActiveXReportViewerLib13
         public void remove_ExportButtonClicked(_ICRViewerEvents_ExportButtonClickedEventHandler RemoveDelegate)
         {
             int count;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
                     count = this.m_aEventSinkHelpers.Count;
@@ -2039,7 +2039,7 @@ namespace CrystalActiveXReportViewerLib13
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -2052,27 +2052,27 @@ namespace CrystalActiveXReportViewerLib13
         /// </summary>
         public void add_SearchExpertButtonClicked(_ICRViewerEvents_SearchExpertButtonClickedEventHandler NewDelegate)
         {
-            int num;
+            int cookie;
             _ICRViewerEvents_SinkHelper item;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     Init();
                 }
 
                 item = new _ICRViewerEvents_SinkHelper();
-                num = 0;
-                this.m_ConnectionPoint.Advise(item, out num);
-                item.m_dwCookie = num;
+                cookie = 0;
+                this.m_ConnectionPoint.Advise(item, out cookie);
+                item.m_dwCookie = cookie;
                 item.m_SearchExpertButtonClickedDelegate = NewDelegate;
                 this.m_aEventSinkHelpers.Add(item);
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -2086,10 +2086,10 @@ namespace CrystalActiveXReportViewerLib13
         public void remove_SearchExpertButtonClicked(_ICRViewerEvents_SearchExpertButtonClickedEventHandler RemoveDelegate)
         {
             int count;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
                     count = this.m_aEventSinkHelpers.Count;
@@ -2120,7 +2120,7 @@ namespace CrystalActiveXReportViewerLib13
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -2133,27 +2133,27 @@ namespace CrystalActiveXReportViewerLib13
         /// </summary>
         public void add_DrillOnGraph(_ICRViewerEvents_DrillOnGraphEventHandler NewDelegate)
         {
-            int num;
+            int cookie;
             _ICRViewerEvents_SinkHelper item;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     Init();
                 }
 
                 item = new _ICRViewerEvents_SinkHelper();
-                num = 0;
-                this.m_ConnectionPoint.Advise(item, out num);
-                item.m_dwCookie = num;
+                cookie = 0;
+                this.m_ConnectionPoint.Advise(item, out cookie);
+                item.m_dwCookie = cookie;
                 item.m_DrillOnGraphDelegate = NewDelegate;
                 this.m_aEventSinkHelpers.Add(item);
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -2167,10 +2167,10 @@ namespace CrystalActiveXReportViewerLib13
         public void remove_DrillOnGraph(_ICRViewerEvents_DrillOnGraphEventHandler RemoveDelegate)
         {
             int count;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
                     count = this.m_aEventSinkHelpers.Count;
@@ -2201,7 +2201,7 @@ namespace CrystalActiveXReportViewerLib13
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -2214,27 +2214,27 @@ namespace CrystalActiveXReportViewerLib13
         /// </summary>
         public void add_DrillOnSubreport(_ICRViewerEvents_DrillOnSubreportEventHandler NewDelegate)
         {
-            int num;
+            int cookie;
             _ICRViewerEvents_SinkHelper item;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     Init();
                 }
 
                 item = new _ICRViewerEvents_SinkHelper();
-                num = 0;
-                this.m_ConnectionPoint.Advise(item, out num);
-                item.m_dwCookie = num;
+                cookie = 0;
+                this.m_ConnectionPoint.Advise(item, out cookie);
+                item.m_dwCookie = cookie;
                 item.m_DrillOnSubreportDelegate = NewDelegate;
                 this.m_aEventSinkHelpers.Add(item);
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -2248,10 +2248,10 @@ namespace CrystalActiveXReportViewerLib13
         public void remove_DrillOnSubreport(_ICRViewerEvents_DrillOnSubreportEventHandler RemoveDelegate)
         {
             int count;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
                     count = this.m_aEventSinkHelpers.Count;
@@ -2282,7 +2282,7 @@ namespace CrystalActiveXReportViewerLib13
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -2295,26 +2295,26 @@ namespace CrystalActiveXReportViewerLib13
         /// </summary>
         public void add_HelpButtonClicked(_ICRViewerEvents_HelpButtonClickedEventHandler NewDelegate)
         {
-            int num;
+            int cookie;
             _ICRViewerEvents_SinkHelper item;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     Init();
                 }
                 item = new _ICRViewerEvents_SinkHelper();
-                num = 0;
-                this.m_ConnectionPoint.Advise(item, out num);
-                item.m_dwCookie = num;
+                cookie = 0;
+                this.m_ConnectionPoint.Advise(item, out cookie);
+                item.m_dwCookie = cookie;
                 item.m_HelpButtonClickedDelegate = NewDelegate;
                 this.m_aEventSinkHelpers.Add(item);
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -2328,10 +2328,10 @@ namespace CrystalActiveXReportViewerLib13
         public void remove_HelpButtonClicked(_ICRViewerEvents_HelpButtonClickedEventHandler RemoveDelegate)
         {
             int count;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
                     count = this.m_aEventSinkHelpers.Count;
@@ -2362,7 +2362,7 @@ namespace CrystalActiveXReportViewerLib13
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -2375,26 +2375,26 @@ namespace CrystalActiveXReportViewerLib13
         /// </summary>
         public void add_FocusChanged(_ICRViewerEvents_FocusChangedEventHandler NewDelegate)
         {
-            int num;
+            int cookie;
             _ICRViewerEvents_SinkHelper item;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     Init();
                 }
                 item = new _ICRViewerEvents_SinkHelper();
-                num = 0;
-                this.m_ConnectionPoint.Advise(item, out num);
-                item.m_dwCookie = num;
+                cookie = 0;
+                this.m_ConnectionPoint.Advise(item, out cookie);
+                item.m_dwCookie = cookie;
                 item.m_FocusChangedDelegate = NewDelegate;
                 this.m_aEventSinkHelpers.Add(item);
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -2408,10 +2408,10 @@ namespace CrystalActiveXReportViewerLib13
         public void remove_FocusChanged(_ICRViewerEvents_FocusChangedEventHandler RemoveDelegate)
         {
             int count;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
                     count = this.m_aEventSinkHelpers.Count;
@@ -2442,7 +2442,7 @@ namespace CrystalActiveXReportViewerLib13
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -2455,27 +2455,27 @@ namespace CrystalActiveXReportViewerLib13
         /// </summary>
         public void add_OnContextMenu(_ICRViewerEvents_OnContextMenuEventHandler NewDelegate)
         {
-            int num;
+            int cookie;
             _ICRViewerEvents_SinkHelper item;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     Init();
                 }
 
                 item = new _ICRViewerEvents_SinkHelper();
-                num = 0;
-                this.m_ConnectionPoint.Advise(item, out num);
-                item.m_dwCookie = num;
+                cookie = 0;
+                this.m_ConnectionPoint.Advise(item, out cookie);
+                item.m_dwCookie = cookie;
                 item.m_OnContextMenuDelegate = NewDelegate;
                 this.m_aEventSinkHelpers.Add(item);
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -2489,10 +2489,10 @@ namespace CrystalActiveXReportViewerLib13
         public void remove_OnContextMenu(_ICRViewerEvents_OnContextMenuEventHandler RemoveDelegate)
         {
             int count;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
                     count = this.m_aEventSinkHelpers.Count;
@@ -2523,7 +2523,7 @@ namespace CrystalActiveXReportViewerLib13
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -2536,27 +2536,27 @@ namespace CrystalActiveXReportViewerLib13
         /// </summary>
         public void add_OnChangeObjectRect(_ICRViewerEvents_OnChangeObjectRectEventHandler NewDelegate)
         {
-            int num;
+            int cookie;
             _ICRViewerEvents_SinkHelper item;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     Init();
                 }
 
                 item = new _ICRViewerEvents_SinkHelper();
-                num = 0;
-                this.m_ConnectionPoint.Advise(item, out num);
-                item.m_dwCookie = num;
+                cookie = 0;
+                this.m_ConnectionPoint.Advise(item, out cookie);
+                item.m_dwCookie = cookie;
                 item.m_OnChangeObjectRectDelegate = NewDelegate;
                 this.m_aEventSinkHelpers.Add(item);
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -2570,10 +2570,10 @@ namespace CrystalActiveXReportViewerLib13
         public void remove_OnChangeObjectRect(_ICRViewerEvents_OnChangeObjectRectEventHandler RemoveDelegate)
         {
             int count;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
                     count = this.m_aEventSinkHelpers.Count;
@@ -2604,7 +2604,7 @@ namespace CrystalActiveXReportViewerLib13
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -2617,27 +2617,27 @@ namespace CrystalActiveXReportViewerLib13
         /// </summary>
         public void add_OnLaunchHyperlink(_ICRViewerEvents_OnLaunchHyperlinkEventHandler NewDelegate)
         {
-            int num;
+            int cookie;
             _ICRViewerEvents_SinkHelper item;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     Init();
                 }
 
                 item = new _ICRViewerEvents_SinkHelper();
-                num = 0;
-                this.m_ConnectionPoint.Advise(item, out num);
-                item.m_dwCookie = num;
+                cookie = 0;
+                this.m_ConnectionPoint.Advise(item, out cookie);
+                item.m_dwCookie = cookie;
                 item.m_OnLaunchHyperlinkDelegate = NewDelegate;
                 this.m_aEventSinkHelpers.Add(item);
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -2651,10 +2651,10 @@ namespace CrystalActiveXReportViewerLib13
         public void remove_OnLaunchHyperlink(_ICRViewerEvents_OnLaunchHyperlinkEventHandler RemoveDelegate)
         {
             int count;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
                     count = this.m_aEventSinkHelpers.Count;
@@ -2685,7 +2685,7 @@ namespace CrystalActiveXReportViewerLib13
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -2698,26 +2698,26 @@ namespace CrystalActiveXReportViewerLib13
         /// </summary>
         public void add_ViewClosed(_ICRViewerEvents_ViewClosedEventHandler NewDelegate)
         {
-            int num;
+            int cookie;
             _ICRViewerEvents_SinkHelper item;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     Init();
                 }
                 item = new _ICRViewerEvents_SinkHelper();
-                num = 0;
-                this.m_ConnectionPoint.Advise(item, out num);
-                item.m_dwCookie = num;
+                cookie = 0;
+                this.m_ConnectionPoint.Advise(item, out cookie);
+                item.m_dwCookie = cookie;
                 item.m_ViewClosedDelegate = NewDelegate;
                 this.m_aEventSinkHelpers.Add(item);
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -2731,10 +2731,10 @@ namespace CrystalActiveXReportViewerLib13
         public void remove_ViewClosed(_ICRViewerEvents_ViewClosedEventHandler RemoveDelegate)
         {
             int count;
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
                     count = this.m_aEventSinkHelpers.Count;
@@ -2765,7 +2765,7 @@ namespace CrystalActiveXReportViewerLib13
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -2788,10 +2788,10 @@ namespace CrystalActiveXReportViewerLib13
         /// </summary>
         public void Dispose()
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint != null)
                 {
                     try
@@ -2813,7 +2813,7 @@ namespace CrystalActiveXReportViewerLib13
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
