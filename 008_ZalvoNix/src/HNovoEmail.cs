@@ -142,10 +142,9 @@ namespace ZalvoNix
             mMail.Priority = MailPriority.Normal;
             mMail.BodyEncoding = Encoding.UTF8;
             vSmtp = new SmtpClient(mSMTP, mPorta);
-            SmtpClient vCliente = vSmtp;
-            vCliente.UseDefaultCredentials = false;
-            vCliente.PickupDirectoryLocation = Conversions.ToString(2);
-            vCliente.Credentials = new NetworkCredential(mRemetenteEmail, mRemetentePwd);
+            vSmtp.UseDefaultCredentials = false;
+            vSmtp.PickupDirectoryLocation = Conversions.ToString(2);
+            vSmtp.Credentials = new NetworkCredential(mRemetenteEmail, mRemetentePwd);
             // Ports 465, 587 and 993 always force encryption; any other port uses the flag from
             // ConfiguraServidor.
             switch (vSmtp.Port)
@@ -154,13 +153,13 @@ namespace ZalvoNix
                 case 587:
                 case 993:
                     {
-                        vCliente.EnableSsl = true;
+                        vSmtp.EnableSsl = true;
                         break;
                     }
 
                 default:
                     {
-                        vCliente.EnableSsl = mSSL;
+                        vSmtp.EnableSsl = mSSL;
                         break;
                     }
             }
