@@ -245,9 +245,8 @@ Public Module Core
     End Sub
 
     Private Function AssemblyResolve(sender As Object, e As System.ResolveEventArgs) As Reflection.Assembly
-        ' The format string has no placeholder, so every failed load is answered with the same
-        ' embedded resource, whatever its name.
-        Dim dllName As String = String.Format("[AxInterop.CRToolBar80.dll]", e.Name.Split(","c)(0))
+        ' The embedded resource name is built from the simple name of the requested assembly.
+        Dim dllName As String = String.Format("[{0}.dll]", e.Name.Split(","c)(0))
         Dim execAssembly As Assembly = Assembly.GetExecutingAssembly()
         Using resourceStream As IO.Stream = execAssembly.GetManifestResourceStream(dllName)
             If resourceStream IsNot Nothing Then
