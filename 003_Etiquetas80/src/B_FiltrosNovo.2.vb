@@ -209,7 +209,7 @@ Partial Module B_FiltrosNovo
         vFiltros(19).Grupo = False
         vFiltros(19).Habilitado = False
         vFiltros(19).Guia = "Fornecedor"
-        vFiltros(19).Label = If(CR77Lib.P_EmpPrest <> "000", "Empresa - Benefício - Denominação", "Benefício - Denominação")
+        vFiltros(19).Label = If(CR77Lib.P_EmpPrest <> "000", "Empresa - Fornecedor - Denominação", "Fornecedor - Denominação")
 
         ReDim Preserve vFiltros(20)
         vFiltros(20).Empresa = CR77Lib.P_EmpBenef <> "000"
