@@ -99,7 +99,7 @@ Partial Module B_FiltrosNovo
                     HSIS.BDConexao.Execute(sFrom, , CommandTypeEnum.adCmdText)
 
                     ' view V1 para view V2
-                    SQL = "SELECT FILIAL.filCodEmpresa AS CODEMPRESA, FILIAL.filNroFilial AS NROFILIAL, LOTACAO.lotCodlotacao AS CODLOTACAO"
+                    SQL = "SELECT DISTINCT FILIAL.filCodEmpresa AS CODEMPRESA, FILIAL.filNroFilial AS NROFILIAL, LOTACAO.lotCodlotacao AS CODLOTACAO"
                     SQL = SQL & " FROM "
                     SQL = SQL & "("
                     SQL = SQL & "("
@@ -134,6 +134,7 @@ Partial Module B_FiltrosNovo
                     ' The rows are counted first only to size the progress step.
                     SQL = "SELECT COUNT(1) AS TotReg"
                     SQL = SQL & sSQLT
+                    lRst.Close()
                     lRst = HSIS.BDConexao.Execute(SQL, , 0)
 
                     ' A zero count skips the division and the inserts.
@@ -167,6 +168,7 @@ Partial Module B_FiltrosNovo
                         SQL = "SELECT CODEMPRESA, NROFILIAL, CODLOTACAO"
                         SQL = SQL & " FROM "
                         SQL = SQL & sNomeView2
+                        lRst.Close()
                         lRst = HSIS.BDConexao.Execute(SQL, , 0)
 
                         iItemProc = 0
@@ -252,6 +254,7 @@ Partial Module B_FiltrosNovo
                         SQL = SQL & " WHERE FILIAL.filCodEmpresa = '" & Replace(HSIS.CodEmpresa, "'", "''") & "'"
                     End If
 
+                    lRst.Close()
                     lRst = HSIS.BDConexao.Execute(SQL, , 0)
 
                     iItemProc = 0
@@ -328,6 +331,7 @@ Partial Module B_FiltrosNovo
                     SQL = SQL & " WHERE FILIAL.filCodEmpresa = '" & Replace(HSIS.CodEmpresa, "'", "''") & "'"
                 End If
 
+                lRst.Close()
                 lRst = HSIS.BDConexao.Execute(SQL, , 0)
                 iItemProc = 0
                 Do While Not lRst.EOF
@@ -348,7 +352,7 @@ L_Sair:
 
         ' lRst is Nothing here when the exit came from an unknown restriction type.
         If Not lRst Is Nothing Then
-            lRst.Close()
+            If lRst.State = ADODB.ObjectStateEnum.adStateOpen Then lRst.Close()
         End If
         lRst = Nothing
         ' The progress window is closed even when it was never configured, because this runs on
