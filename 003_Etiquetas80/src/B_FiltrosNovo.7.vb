@@ -101,7 +101,7 @@ Partial Module B_FiltrosNovo
                         sSQL = sSQL & "SIS_PERFIL_EMPRESA.CodEmpresa, SIS_PERFIL_FILIAL.NroFilial, SIS_PERFIL_LOTACAO.CodLotacao"
                         sSQL = sSQL & sRestricao
                         ' This pass reads only the profile rows that name a specific department.
-                        sSQL = sSQL & " AND SIS_PERFIL_LOTACAO.NroFilial <> NULL AND SIS_PERFIL_LOTACAO.CodLotacao <> NULL"
+                        sSQL = sSQL & " AND SIS_PERFIL_LOTACAO.NroFilial IS NOT NULL AND SIS_PERFIL_LOTACAO.CodLotacao IS NOT NULL"
                         rsRestricao = HSIS.BDConexao.Execute(sSQL, , 0)
 
                         sCodsLotacao = ""
@@ -116,7 +116,7 @@ Partial Module B_FiltrosNovo
                             Do While Not rsRestricao.EOF
                                 'UPGRADE_WARNING: Couldn't resolve default property of object rsRestricao().Fields(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                                 'UPGRADE_WARNING: Couldn't resolve default property of object rsRestricao().Fields(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-                                If sCodEmpresa <> rsRestricao.Fields("CodEmpresa").Value And sNroFilial <> rsRestricao.Fields("NroFilial").Value Then
+                                If sCodEmpresa <> rsRestricao.Fields("CodEmpresa").Value Or sNroFilial <> rsRestricao.Fields("NroFilial").Value Then
                                     ' Drops the trailing comma before the list is used. For rows A
                                     ' and B, "'A','B'," becomes "'A','B'".
                                     sCodsLotacao = Left(sCodsLotacao, VB6Methods.Len6(sCodsLotacao) - 1)
@@ -134,6 +134,7 @@ Partial Module B_FiltrosNovo
                                     sSQL = sSQL & " AND "
                                     sSQL = sSQL & "SIS_RESTRICAO_EFL_USR.CodLotacao NOT IN (" & sCodsLotacao & ")"
                                     HSIS.BDConexao.Execute(sSQL)
+                                    sCodsLotacao = ""
 
                                     'UPGRADE_WARNING: Couldn't resolve default property of object rsRestricao().Fields(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                                     sCodEmpresa = rsRestricao.Fields("CodEmpresa").Value
@@ -169,9 +170,11 @@ Partial Module B_FiltrosNovo
                         sSQL = "SELECT DISTINCT SIS_USUARIO_PERFIL.CodUsuario, "
                         sSQL = sSQL & "SIS_PERFIL_EMPRESA.CodEmpresa, SIS_PERFIL_FILIAL.NroFilial"
                         sSQL = sSQL & sRestricao
-                        ' This pass reads only profile branches that have no department
-                        ' restriction.
-                        sSQL = sSQL & " AND SIS_PERFIL_FILIAL.NroFilial <> NULL AND SIS_PERFIL_LOTACAO.CodLotacao IS NULL"
+                        ' This pass reads every profile branch, with or without a department
+                        ' restriction, so a branch narrowed above is not deleted here.
+                        sSQL = sSQL & " AND SIS_PERFIL_FILIAL.NroFilial IS NOT NULL"
+                        If Not rsRestricao Is Nothing Then rsRestricao.Close()
+                        rsRestricao = Nothing
                         rsRestricao = HSIS.BDConexao.Execute(sSQL, , 0)
 
                         sCodsLotacao = ""
@@ -185,7 +188,7 @@ Partial Module B_FiltrosNovo
                             Do While Not rsRestricao.EOF
                                 'UPGRADE_WARNING: Couldn't resolve default property of object rsRestricao().Fields(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                                 'UPGRADE_WARNING: Couldn't resolve default property of object rsRestricao().Fields(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-                                If sCodEmpresa <> rsRestricao.Fields("CodEmpresa").Value And sNroFilial <> rsRestricao.Fields("NroFilial").Value Then
+                                If sCodEmpresa <> rsRestricao.Fields("CodEmpresa").Value Then
                                     sCodsLotacao = Left(sCodsLotacao, VB6Methods.Len6(sCodsLotacao) - 1)
                                     sSQL = "DELETE FROM SIS_RESTRICAO_EFL_USR"
                                     sSQL = sSQL & " WHERE "
@@ -199,6 +202,7 @@ Partial Module B_FiltrosNovo
                                     ' instead of department codes.
                                     sSQL = sSQL & "SIS_RESTRICAO_EFL_USR.NroFilial NOT IN (" & sCodsLotacao & ")"
                                     HSIS.BDConexao.Execute(sSQL)
+                                    sCodsLotacao = ""
 
                                     'UPGRADE_WARNING: Couldn't resolve default property of object rsRestricao().Fields(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                                     sCodEmpresa = rsRestricao.Fields("CodEmpresa").Value
@@ -229,6 +233,8 @@ Partial Module B_FiltrosNovo
                         ' is listed whatever its branch rows. Rows of companies outside that list
                         ' are removed.
                         sSQL = sSQL & sRestricao
+                        If Not rsRestricao Is Nothing Then rsRestricao.Close()
+                        rsRestricao = Nothing
                         rsRestricao = HSIS.BDConexao.Execute(sSQL, , 0)
 
                         sCodsLotacao = ""
