@@ -216,21 +216,23 @@ Partial Module B_FiltrosNovo
 
                     Case "frmBRR16375"
 
-                        ' Four brackets, one for each join below.
+                        ' One bracket for each join below.
                         sFROM = sFROM & "("
                         sFROM = sFROM & "("
                         sFROM = sFROM & "("
-                        sFROM = sFROM & "("
+                        If vFiltros(10).Grupo = False Then sFROM = sFROM & "("
                         sFROM = sFROM & sValor
 
                         sFROM = sFROM & "LEFT JOIN BANCO_AGENCIA ON PESSOA_FUNC.pfuCodBancoPgto = BANCO_AGENCIA.bcoCodBancoAgencia"
                         sFROM = sFROM & ") "
 
-                        sFROM = sFROM & "INNER JOIN GRUPAMENTO_RUBRICA ON FICHAFINANC_DETALHE.finCodigoRubrica = GRUPAMENTO_RUBRICA.grrCodigoRubrica"
-                        sFROM = sFROM & " AND EMPRESA_DESCRITOR.dcrCodEmpRubrica = GRUPAMENTO_RUBRICA.grrCodEmpresa"
-                        sFROM = sFROM & ") "
+                        If vFiltros(10).Grupo = False Then
+                            sFROM = sFROM & "INNER JOIN GRUPAMENTO_RUBRICA ON FICHAFINANC_DETALHE.finCodigoRubrica = GRUPAMENTO_RUBRICA.grrCodigoRubrica"
+                            sFROM = sFROM & " AND EMPRESA_DESCRITOR.dcrCodEmpRubrica = GRUPAMENTO_RUBRICA.grrCodEmpresa"
+                            sFROM = sFROM & ") "
+                        End If
 
-                        ' GRUPAMENTO is keyed from GRUPAMENTO_RUBRICA, which is joined just above,
+                        ' GRUPAMENTO is keyed from GRUPAMENTO_RUBRICA, which is joined before it,
                         ' so this order must stay.
                         sFROM = sFROM & "INNER JOIN GRUPAMENTO ON GRUPAMENTO_RUBRICA.grrCodSubGrupo = GRUPAMENTO.gsgCodSubGrupo"
                         sFROM = sFROM & " AND GRUPAMENTO_RUBRICA.grrCodGrupo = GRUPAMENTO.gsgCodGrupo"
