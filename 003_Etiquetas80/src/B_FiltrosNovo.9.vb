@@ -577,6 +577,7 @@ Partial Module B_FiltrosNovo
 					vSqlFrom = vSqlFrom & "BNF_OPCAO_PESSOA.bopCodPlano = BNF_BENEFICIO_PLANO.bnpCodPlano"
 					vSqlFrom = vSqlFrom & " AND "
 					vSqlFrom = vSqlFrom & "BNF_OPCAO_PESSOA.bopCodBeneficio = BNF_BENEFICIO_PLANO.bnpCodBeneficio"
+					vSqlFrom = vSqlFrom & " AND EMPRESA_DESCRITOR.dcrCodEmpBenef = BNF_BENEFICIO_PLANO.bnpCodEmpresa"
 					vSqlFrom = vSqlFrom & ") "
 					vSqlFrom = vSqlFrom & "LEFT JOIN BENEFICIO ON "
 					vSqlFrom = vSqlFrom & "BNF_BENEFICIO_PLANO.bnpCodBeneficio = BENEFICIO.bnfCodBeneficio"
