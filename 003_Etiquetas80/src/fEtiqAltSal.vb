@@ -72,7 +72,7 @@ Friend Class fEtiqAltSal
 				MskData1.SetFocus()
 				Exit Sub
 			Else
-				If VB6Methods.Format6(MskData1.Text, "yyyy/mm/dd") > VB6Methods.Format6(MskData2.Text, "yyyy/mm/dd") Then
+				If Trim(CStr(CRBiblioteca.GetTextBoxValue(MskData2))) <> "" AndAlso VB6Methods.Format6(MskData1.Text, "yyyy/mm/dd") > VB6Methods.Format6(MskData2.Text, "yyyy/mm/dd") Then
 					VB6Methods.MsgBox6("Data Inicial não pode ser maior que a Final !", MsgBoxStyle.Critical, "Crítica")
 					MskData1.SetFocus()
 					Exit Sub
