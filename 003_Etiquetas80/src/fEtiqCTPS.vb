@@ -197,9 +197,9 @@ Friend Class fEtiqCTPS
 			oFAD.CR_fGetParamGEF(1, HSIS.CodEmpresa, 0, 39, vFilAux)
 
 			Report1.SetFormula("RamoAtiv = '" & vFilAux & "'", 1)
-
-			Report1.ReportFileName = CR_f76MontaNomeExterno("EtiqCTPS.rpt", True, 0)
 		End If
+
+		Report1.ReportFileName = CR_f76MontaNomeExterno("EtiqCTPS.rpt", True, 0)
 
 		' Action returns False when printing fails, and the report's own code and message are then
 		' shown.
