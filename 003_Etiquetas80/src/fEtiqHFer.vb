@@ -88,7 +88,7 @@ Partial Friend Class fEtiqHFer
             End If
             ' Both dates are reformatted as yyyy/mm/dd so that a plain string comparison follows
             ' calendar order.
-            If Format6(MskData1.Text, "yyyy/mm/dd", 0, 0) > Format6(MskData2.Text, "yyyy/mm/dd", 0, 0) Then
+            If Trim(CRLib80.CRBiblioteca.GetTextBoxValue(MskData2)) <> "" AndAlso Format6(MskData1.Text, "yyyy/mm/dd", 0, 0) > Format6(MskData2.Text, "yyyy/mm/dd", 0, 0) Then
                 MsgBox6("Data Inicial não pode ser maior que a Final !", MsgBoxStyle.Critical, "Crítica")
                 MskData1.SetFocus()
                 'UPGRADE_WARNING: Exit Sub has a new behavior. Click for more: 'ms-help://MS.VSCC.v80/dv_commoner/local/redirect.htm?keyword="2EED02CB-5C0E-4DC1-AE94-4FAA3A30F51A"'
