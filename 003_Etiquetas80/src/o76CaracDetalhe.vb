@@ -485,7 +485,9 @@ Trata_Erro:
 			If mvarIdTabRais Or mvarIdCdAdm = 3 Then
 				Comandos = Comandos & ",cadCodRAIS='" & fAspas(mcadCodRAIS) & "'"
 			End If
-			If mvarIdTabNivel Then
+			If mvarIdTpLograd Then
+				Comandos = Comandos & ",cadReserva='" & fAspas(mcadTpLograd) & "'"
+			ElseIf mvarIdTabNivel Then
 				Comandos = Comandos & ",cadCodNivel='" & fAspas(mcadCodNivel) & "'"
 			ElseIf mvarIdGrauInst Then 
 				Comandos = Comandos & ",cadCodRAIS='" & fAspas(mcadCodRAISGrauInst) & "'"
@@ -560,7 +562,7 @@ Trata_erro1:
 			' three-digit suffix. "ABCDEF12" gives "ABCDEF012"; longer codes are copied as they
 			' are.
 			If VBLibrary.VB6Methods.Len6(Mid(rGrupo.Fields("cadCodDetAssunto").Value, 7)) < 3 Then
-				Comandos = Comandos & ",cadReserva='" & fAspas(Left(rGrupo.Fields("cadCodDetAssunto").Value, 6) & Right("000" & Right(rGrupo.Fields("cadCodDetAssunto").Value, 2), 3)) & "'"
+				Comandos = Comandos & ",cadReserva='" & fAspas(Left(rGrupo.Fields("cadCodDetAssunto").Value, 6) & Right("000" & Mid(rGrupo.Fields("cadCodDetAssunto").Value, 7), 3)) & "'"
 			Else
 				Comandos = Comandos & ",cadReserva='" & fAspas(rGrupo.Fields("cadCodDetAssunto").Value) & "'"
 			End If
@@ -749,7 +751,7 @@ TrataErro:
 				sqlvcat = sqlvcat & ",'" & fAspas(mcadCodRsRAIS) & "'"
 				sqlvcat = sqlvcat & ",'" & fAspas(mcadCodRsCAGED) & "')"
 			ElseIf mvarIdGrauInst Then 
-				sqlvcat = sqlvcat & ",'" & fAspas(mcadCodRAIS) & "'"
+				sqlvcat = sqlvcat & ",'" & fAspas(mcadCodRAISGrauInst) & "'"
 				sqlvcat = sqlvcat & ",'" & fAspas(mcadCodGrauInst) & "')"
 			ElseIf mvarNvlIDM Then 
 				sqlvcat = sqlvcat & ",'" & fAspas(mcadReserva) & "')"
@@ -799,7 +801,7 @@ TrataErro:
 				sqlvcat = sqlvcat & ",cadCodAdmRAIS='" & fAspas(mcadCodRsRAIS) & "'"
 				sqlvcat = sqlvcat & ",cadCodAdmCAGED='" & fAspas(mcadCodRsCAGED) & "'"
 			ElseIf mvarIdGrauInst Then 
-				sqlvcat = sqlvcat & ",cadCodRAIS='" & fAspas(mcadCodRAIS) & "'"
+				sqlvcat = sqlvcat & ",cadCodRAIS='" & fAspas(mcadCodRAISGrauInst) & "'"
 				sqlvcat = sqlvcat & ",cadGrauInstESocial='" & fAspas(mcadCodGrauInst) & "'"
 			End If
 			sqlvcat = sqlvcat & " WHERE "
