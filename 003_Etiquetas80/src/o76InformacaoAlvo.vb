@@ -161,6 +161,7 @@ trata_erro:
             oErr.CR_TrataErros(Err.Number, Err.Description, 0, "Carga dos Campos")
             mvarRetorno = 2
 		End If
+		Resume FechaTabelas
 	End Sub
 	
     Public Property TipoBanco() As Short
@@ -420,6 +421,7 @@ trata_erro:
             oErr.CR_TrataErros(Err.Number, Err.Description, 0, "Carga dos Campos")
             mvarRetorno = 2
         End If
+        Resume FechaTabelas
     End Sub
 	
     Public Function fSalvaClausula(ByVal pCodClausula As String, ByVal ptexto As String) As Boolean
@@ -518,6 +520,7 @@ trata_erro:
         Dim mvarDsetAux As ADODB.Recordset
 		Dim mvarCont As Integer
 		Dim mvarFinaliza As Boolean
+verifica_registro:
 		
 		mvarSQL = ""
 		On Error GoTo trata_erro
@@ -590,9 +593,10 @@ fim_salva:
         Exit Sub
 		
 trata_erro: 
-        ' When the error handler answers 4, the insert or update is tried again from
-        ' grava_registro. Any other answer ends with Retorno 2.
+        ' When the error handler answers 4, the existence check is tried again if it did not
+        ' complete, else the insert or update from grava_registro. Any other answer ends with Retorno 2.
         If oErr.CR_TrataErros(Err.Number, Err.Description, 0, "Método: Salva") = 4 Then
+            If mvarDsetAux Is Nothing Then Resume verifica_registro
             Resume grava_registro
         End If
 
@@ -890,6 +894,11 @@ trata_erro:
                 mvarSQL = mvarSQL & " ORDER BY griNroSegmento, griCodClausula"
         End Select
 
+        'fecha o recordset se estiver aberto
+        If Not mvarDset Is Nothing Then
+            If mvarDset.State = ADODB.ObjectStateEnum.adStateOpen Then mvarDset.Close()
+        End If
+
         mvarDset = mvarCn.Execute(mvarSQL, , 0)
 
         If mvarDset.EOF Then
@@ -904,6 +913,7 @@ fim_busca:
 
 trata_erro:
         oErr.CR_TrataErros(Err.Number, Err.Description, 0, "Método: BuscaClausulaCons: " & mgriCodInfAlvo)
+        mvarRetorno = 2
 
         Resume fim_busca
 
@@ -1062,6 +1072,7 @@ trata_erro:
             ' "00000041" gives "00000042". The descending sort compares text, so it finds the
             ' highest number only while every code has the same 8-digit width.
             ConsultaProxIncl = Format6((Val(mvarDset.Fields("griCodInfAlvo").Value) + 1), "00000000", 0, 0)
+            mvarRetorno = 0
         End If
 
         Exit Function
