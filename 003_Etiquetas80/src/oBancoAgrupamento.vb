@@ -196,6 +196,7 @@ Friend Class oBancoAgrupamento
 		'
 		CalcNroRegs = 0 & rst.Fields("TotReg").Value
 Final: 
+		If Not rst Is Nothing AndAlso rst.State = ADODB.ObjectStateEnum.adStateOpen Then rst.Close()
 		rst = Nothing
 		Exit Function
 		'
@@ -385,6 +386,7 @@ Trata_Erro:
 			Exit Sub
 		End If
 		'
+		If Not mRst Is Nothing AndAlso mRst.State = ADODB.ObjectStateEnum.adStateOpen Then mRst.Close()
 		mRst = Nothing
 		mRst = New ADODB.Recordset
 		'
@@ -481,6 +483,7 @@ Trata_Erro:
 		'
 		On Error Resume Next
 		'
+		If Not mRst Is Nothing AndAlso mRst.State = ADODB.ObjectStateEnum.adStateOpen Then mRst.Close()
 		mRst = Nothing
 		mCnx = Nothing
 	End Sub
