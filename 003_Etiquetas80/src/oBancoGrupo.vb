@@ -112,15 +112,17 @@ Friend Class oBancoGrupo
         mSQL = mSQL & " FROM "
         mSQL = mSQL & "BANCO_GRUPO"
 
-        ' Unlike Exclui and MontaSet, the branch condition is always added here, even when
-        ' bcgCodBancoAgencia is blank.
+        ' As in Exclui and MontaSet, the branch condition is added only when
+        ' bcgCodBancoAgencia is not blank.
         If Not mTotalSet Then
             mSQL = mSQL & " WHERE "
             ' The number is prefixed with % and the text is wrapped in $[ ] for CR_Traduz. The
             ' SQL that actually runs is CR_SQLGerado.
             mSQL = mSQL & "bcgCodAgrup = %" & mbcgCodAgrup
-            mSQL = mSQL & " AND "
-            mSQL = mSQL & "bcgCodBancoAgencia =$[" & mbcgCodBancoAgencia & "]"
+            If Trim(mbcgCodBancoAgencia) <> "" Then
+                mSQL = mSQL & " AND "
+                mSQL = mSQL & "bcgCodBancoAgencia =$[" & mbcgCodBancoAgencia & "]"
+            End If
         End If
         With CR77Lib.oSQL
             If .CR_Traduz(mSQL, False) Then
