@@ -206,6 +206,9 @@ Friend Class oCST_CUSTOMIZACAO
 		CalcNroRegs = VAux.Fields("c").Value
 		
 TrataSaida: 
+		If Not VAux Is Nothing Then
+			If (VAux.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then VAux.Close()
+		End If
 		VAux = Nothing
 		Exit Function
 		
@@ -423,6 +426,9 @@ TrataErro:
 		End If
 		
 		' Drops the set from any earlier call before the new query runs.
+		If Not mDset Is Nothing Then
+			If (mDset.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then mDset.Close()
+		End If
 		mDset = Nothing
 		mDset = New ADODB.Recordset
 		
@@ -543,6 +549,9 @@ TrataErro:
 
     Private Sub Class_Terminate_VB6()
         On Error Resume Next
+        If Not mDset Is Nothing Then
+            If (mDset.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then mDset.Close()
+        End If
         mDset = Nothing
         mCnx = Nothing
     End Sub
@@ -554,7 +563,7 @@ TrataErro:
     End Sub
 
     ''' <summary>
-    ''' Only drops references. The recordset is not closed, and the connection supplied through
+    ''' Closes the recordset and drops references. The connection supplied through
     ''' BDConexao is not closed here.
     ''' </summary>
     Protected Overridable Sub Dispose(disposing As Boolean)
