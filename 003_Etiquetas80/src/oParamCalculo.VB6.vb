@@ -189,6 +189,7 @@ Friend Class oParamCalculo
                 ' The earlier set is closed before it is replaced, so calling MontaSet again
                 ' restarts the walk from the first matching row.
                 mvarDset.Close()
+                mvarDset = Nothing
             End If
 10040:      Sql = "SELECT * "
 10045:      Sql = Sql & " FROM PARAMCALC WHERE "
