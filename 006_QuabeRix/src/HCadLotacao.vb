@@ -328,6 +328,8 @@ Public Class HCadLotacao
                 prs.MoveNext()
             Loop
 
+            prs.Close()
+
         Catch excpt As Exception
             'Erro inesperado
 
@@ -388,6 +390,8 @@ Public Class HCadLotacao
                 CCusto.Descricao = prs.Fields("ccuDenominacao").Value
             End If
 
+            prs.Close()
+
         Catch excpt As Exception
             'Houve um erro inesperado
 
@@ -433,6 +437,7 @@ Public Class HCadLotacao
             vStrSql = "SELECT lotCodLotacao,lotDenominacao"
             vStrSql = vStrSql & " FROM MAPA_CUSTO, LOTACAO"
             vStrSql = vStrSql & " WHERE mapCodEmpresa=lotCodEmpresa"
+            vStrSql = vStrSql & " AND mapCodLotacao=lotCodLotacao"
             ' The company literal's closing quote starts the next line. Edit the two lines
             ' together.
             vStrSql = vStrSql & " AND mapCodEmpresa = '" & Replace(pEmpLotacao, "'", "''")
@@ -444,6 +449,8 @@ Public Class HCadLotacao
                 Lotacao.Codigo = prs.Fields("lotCodLotacao").Value
                 Lotacao.Descricao = prs.Fields("lotDenominacao").Value
             End If
+
+            prs.Close()
 
         Catch excpt As Exception
             'Houve um erro inesperado
