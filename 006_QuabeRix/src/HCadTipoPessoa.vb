@@ -15,6 +15,7 @@ Public Class HCadTipoPessoa
 	Private mvarRetorno As Short
 	Private mvarTotalSet As Boolean
 	Private mvarOrdemSet As Short
+	Private mvarTiposPessoa As HTiposPessoa
 	''' <summary>
 	''' -1 means the database type is unset. Both loaders refuse to run while it is -1.
 	''' </summary>
@@ -63,12 +64,21 @@ Public Class HCadTipoPessoa
 		End Set
 	End Property
 	
+	''' <summary>
+	''' Person types filled by the last call to Carrega.
+	''' </summary>
+	Public ReadOnly Property TiposPessoa() As HTiposPessoa
+		Get
+			TiposPessoa = mvarTiposPessoa
+		End Get
+	End Property
+	
 	Public Sub Carrega()
-		CarregaTPessoa("", False)
+		mvarTiposPessoa = CarregaTPessoa("", False)
 	End Sub
 	
 	Public Sub Carrega(ByVal CodTipoPessoa As String)
-		CarregaTPessoa(CodTipoPessoa, False)
+		mvarTiposPessoa = CarregaTPessoa(CodTipoPessoa, False)
 	End Sub
 	
 	''' <summary>
@@ -76,7 +86,7 @@ Public Class HCadTipoPessoa
 	''' overload.
 	''' </summary>
 	Public Sub Carrega(ByVal UserID As String, ByVal Restricao As Boolean)
-		CarregaTPessoa(UserID, Restricao)
+		mvarTiposPessoa = CarregaTPessoa(UserID, Restricao)
 	End Sub
 	
 	Private Function CarregaTPessoa(ByVal pArg As String, ByVal pRestricao As Boolean) As HTiposPessoa
@@ -85,6 +95,7 @@ Public Class HCadTipoPessoa
 		Dim oTiposPessoa As New HTiposPessoa
 		Dim vSQL As String
 		
+		CarregaTPessoa = oTiposPessoa
 		Try
 			
 			' These checks report the problem and stop before any SQL is built or run.
