@@ -189,6 +189,7 @@ Public Class HCadastroChefias
                 mvarEmpresas.Inclui(oEmpresa)
                 mvarDset.MoveNext()
             Loop
+            mvarDset.Close()
 
         Catch e As Exception
             CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, 16, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
@@ -304,6 +305,7 @@ Public Class HCadastroChefias
                 mvarEmpresas.Inclui(oEmpresa)
                 mvarDset.MoveNext()
             Loop
+            mvarDset.Close()
 
         Catch e As Exception
             CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, 16, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
@@ -382,6 +384,7 @@ Public Class HCadastroChefias
                 mvarFiliais.Inclui(oFilial)
                 mvarDset.MoveNext()
             Loop
+            mvarDset.Close()
 
         Catch e As Exception
             CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, 16, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
@@ -458,6 +461,7 @@ Public Class HCadastroChefias
                 mvarLotacoes.Inclui(oLotacao)
                 mvarDset.MoveNext()
             Loop
+            mvarDset.Close()
 
         Catch e As Exception
             CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, 16, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
@@ -513,6 +517,9 @@ Public Class HCadastroChefias
             mvarSQL = mvarSQL & " INNER JOIN TIPO_PESSOA on pesTipoPessoa = tppCodTipoPessoa)"
 
             mvarSQL = mvarSQL & " where PESSOA_FUNC.pfuCodPessoaSuperv = " & pCodPessoa
+            If pCodEmpresa <> "" Then
+                mvarSQL = mvarSQL & " AND PESSOA_FUNC.pfuCodPessoa IN (SELECT mteCodPessoa FROM MATRICULA_EXTERNA WHERE mteCodEmpresa = '" & Replace(pCodEmpresa, "'", "''") & "')"
+            End If
             mvarSQL = mvarSQL & " ORDER BY tppCodTipoPessoa ASC"
 
             'abre tabelas
@@ -554,6 +561,7 @@ Public Class HCadastroChefias
                 mvarTipoPessoas.Inclui(oTipoPessoa)
                 mvarDset.MoveNext()
             Loop
+            mvarDset.Close()
 
         Catch e As Exception
             CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, 16, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
@@ -613,6 +621,7 @@ Public Class HCadastroChefias
                     .NroFilial = 0 & mvarDset.Fields("eccNroFilial").Value
                 End With
             End If
+            mvarDset.Close()
 
         Catch e As Exception
             CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, 16, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
@@ -670,6 +679,7 @@ Public Class HCadastroChefias
             Else
                 mvarCodPessoaSup = 0
             End If
+            mvarDset.Close()
 
             'prepara sql
             mvarSQL = "SELECT mteCodPessoa FROM MATRICULA_EXTERNA"
@@ -685,6 +695,7 @@ Public Class HCadastroChefias
             If mvarDset.EOF Then
                 mvarCodPessoaSup = 0
             End If
+            mvarDset.Close()
 
         Catch e As Exception
             CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, 16, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
@@ -729,6 +740,7 @@ Public Class HCadastroChefias
                 ' conversion to Integer drops. Example: 0 & 3 gives "03", which becomes 3.
                 mvarNivel = 0 & mvarDset.Fields("eccNivelChefia").Value
             End If
+            mvarDset.Close()
 
         Catch e As Exception
             CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, 16, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
@@ -778,6 +790,7 @@ Public Class HCadastroChefias
             If Not mvarDset.EOF Then
                 mvarEstrut = mvarDset.Fields("eccEstrutNavegacao").Value.ToString.Substring(0, mvarPos) & ""
             End If
+            mvarDset.Close()
 
         Catch e As Exception
             CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, 16, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
@@ -878,6 +891,8 @@ Public Class HCadastroChefias
                 mvarSQL = mvarSQL & " AND tppPesFisCadastro =" & CInt(pTipoCadastro)
             End If
 
+            mvarSQL = mvarSQL & " AND mteCodEmpresa='" & Replace(pCodEmp, "'", "''") & "'"
+
             If mSubordinadosDiretos Then
                 ' Direct subordinates sit exactly one level below. Example: a supervisor at level
                 ' 2 keeps only eccNivelChefia = 3.
@@ -948,6 +963,7 @@ Public Class HCadastroChefias
                 mvarPessoaAnt = mvarDset.Fields("pfuCodPessoa").Value
                 mvarDset.MoveNext()
             Loop
+            mvarDset.Close()
 
         Catch e As Exception
             CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, 16, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
@@ -1074,7 +1090,7 @@ Public Class HCadastroChefias
                 mvarLocLotacoes = Left(mvarLocLotacoes, Len(mvarLocLotacoes) - 1)
                 mvarSQL = mvarSQL & " And pfuCodLotacao IN (" & mvarLocLotacoes & ")"
             End If
-            If pTiposPessoa.Trim <> "" And pTiposPessoa.IndexOf(",") = 0 Then
+            If pTiposPessoa.Trim <> "" And pTiposPessoa.IndexOf(",") = -1 Then
                 mvarSQL = mvarSQL & " And tppCodTipoPessoa='" & Replace(pTiposPessoa, "'", "''") & "'"
             ElseIf pTiposPessoa.Trim <> "" Then
                 mvarLoc = Split(pTiposPessoa, ",")
@@ -1147,6 +1163,7 @@ Public Class HCadastroChefias
                 mvarPessoaAnt = mvarDset.Fields("pfuCodPessoa").Value
                 mvarDset.MoveNext()
             Loop
+            mvarDset.Close()
 
         Catch e As Exception
             mvarRetorno = CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, 16, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
@@ -1185,8 +1202,9 @@ Public Class HCadastroChefias
 
             'prepara sql
             mvarSQL = "SELECT * FROM ESTRUTURA_CHEFIAS"
-            ' There is no prefix filter, so every ESTRUTURA_CHEFIAS row is returned in navigation
-            ' order.
+            ' Only rows under the person's prefix are returned, in navigation order.
+            mvarSQL = mvarSQL & " WHERE " & fGetTipoSubstring(mvarTipoBanco) & "(eccEstrutNavegacao, 1, " & mvarPos & ") = "
+            mvarSQL = mvarSQL & "'" & mvarEstrut & "'"
             mvarSQL = mvarSQL & " ORDER BY eccEstrutNavegacao ASC"
 
             'abre tabelas
@@ -1214,6 +1232,7 @@ Public Class HCadastroChefias
                 mvarRegistros.Inclui(oRegistro)
                 mvarDset.MoveNext()
             Loop
+            mvarDset.Close()
 
         Catch e As Exception
             CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, 16, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
@@ -1436,6 +1455,10 @@ Public Class HCadastroChefias
 
             mvarSQL = mvarSQL & " AND eccNivelChefia = " & mvarNivelChefia + 1
 
+            If pCodEmp <> "" Then
+                mvarSQL = mvarSQL & " AND mteCodEmpresa='" & Replace(pCodEmp, "'", "''") & "'"
+            End If
+
             If pCodPessoa > 0 Then
                 mvarSQL = mvarSQL & " AND pfuCodPessoa = " & pCodPessoa
                 mvarSQL = mvarSQL & " AND pfuCodPessoaSuperv = " & pCodPessoaSuperv
@@ -1492,6 +1515,7 @@ Public Class HCadastroChefias
 
                 mvarDset.MoveNext()
             Loop
+            mvarDset.Close()
 
         Catch e As Exception
             CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, 16, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
