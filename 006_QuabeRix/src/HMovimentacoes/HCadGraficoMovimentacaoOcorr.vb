@@ -182,6 +182,7 @@ Namespace HMovimentacoes
                 Else
                     BuscaChave = True
                 End If
+                mvarDset.Close()
             Catch ex As Exception
                 CR77Lib.oErr.CR_ExibeErros(Err().Number, Err().Description & vbCrLf & ex.StackTrace, vbCritical + vbOKOnly, "Graf. Movimentação Ocorr - " & MethodBase.GetCurrentMethod().Name, 0)
                 mvarRetorno = 2
