@@ -107,6 +107,7 @@ Public Class HCadGraficoMovimentacaoTrab
                     End If
                 End With
             End If
+            lDr.Close()
 
         Catch ex As Exception
             Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & vbNewLine & ex.StackTrace, 16, "Graf. Movimentação Trab - " & System.Reflection.MethodInfo.GetCurrentMethod.Name, 0)
@@ -145,9 +146,11 @@ Public Class HCadGraficoMovimentacaoTrab
 
             lDr = oCon.Execute(lSql, , 0)
             If lDr.EOF = False Then
+                lDr.Close()
                 BuscaChave = True
                 Exit Function
             End If
+            lDr.Close()
 
 
             BuscaChave = False
@@ -249,6 +252,9 @@ Public Class HCadGraficoMovimentacaoTrab
                     pControleQuebra = 0
                     Exit Function
                 Else
+                    If Trim(pSqlDr) <> "" Then
+                        oCon.Execute(pSqlDr)
+                    End If
                     pSqlDr = ""
                     pControleQuebra = 0
                     Exit Function
