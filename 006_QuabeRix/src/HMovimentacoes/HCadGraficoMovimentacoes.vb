@@ -170,7 +170,7 @@ Partial Public Class HCadGraficoMovimentacoes
                 hvoGrafMovimentacao.CodPessoa = 0 & hDR.Fields("CodPessoa").Value
                 hvoGrafMovimentacao.Competencia = 0 & hDR.Fields("Competencia").Value
                 hvoGrafMovimentacao.CodQuebra = 0 & hDR.Fields("CodQuebra").Value
-                hvoGrafMovimentacao.DenomQuebra = 0 & hDR.Fields("DenomQuebra").Value
+                hvoGrafMovimentacao.DenomQuebra = "" & hDR.Fields("DenomQuebra").Value
                 hvoGrafMovimentacao.ValorInteiro = 0 & hDR.Fields("ValorInteiro").Value
                 hvoGrafMovimentacao.ValorFinanc = 0 & hDR.Fields("ValorFinanc").Value
 
@@ -269,7 +269,7 @@ Partial Public Class HCadGraficoMovimentacoes
                 hvoGrafMovimentacao.CodPessoa = 0 & hDR.Fields("CodPessoa").Value
                 hvoGrafMovimentacao.Competencia = 0 & hDR.Fields("Competencia").Value
                 hvoGrafMovimentacao.CodQuebra = 0 & hDR.Fields("CodQuebra").Value
-                hvoGrafMovimentacao.DenomQuebra = 0 & hDR.Fields("DenomQuebra").Value
+                hvoGrafMovimentacao.DenomQuebra = "" & hDR.Fields("DenomQuebra").Value
                 hvoGrafMovimentacao.ValorInteiro = 0 & hDR.Fields("ValorInteiro").Value
                 hvoGrafMovimentacao.ValorFinanc = 0 & hDR.Fields("ValorFinanc").Value
 
@@ -643,12 +643,14 @@ proxjan:                '
                             '**
                             '
                         End If
+                        oDRvr.Close()
                         '
 proxjan1:
                         llCont = llCont + 1
                         oDRmte.MoveNext()
 
                     Loop
+                    oDRmte.Close()
 
                 Next
                 ''
@@ -716,12 +718,13 @@ proxjan1:
                 'determinar o modo de ordenacao que sera apresentado 
                 'o relatorio
                 '
-                lsSql = "SELECT Count(CodPessoa) as Total"
+                lsSql = "SELECT Count(DISTINCT CodPessoa) as Total"
                 lsSql = lsSql & Sqln
 
                 oDRcgo = oCon.Execute(lsSql)
 
                 llTotal = oDRcgo.Fields("Total").Value
+                oDRcgo.Close()
                 If llTotal <> 0 Then
                     ' Each row is worth 100/Total percent, so 40 rows give 2.5. A month with no
                     ' rows writes no chart rows at all.
@@ -729,7 +732,7 @@ proxjan1:
 
                     llCont = 0
                     '
-                    lsSql = "SELECT CodPessoa, NroFilial, NomeColab, CodLotacao,"
+                    lsSql = "SELECT DISTINCT CodPessoa, NroFilial, NomeColab, CodLotacao,"
                     lsSql = lsSql & " pesTipoPessoa, pesMatrExterna, pesNroFilial,"
                     lsSql = lsSql & " pesNomeExtenso,"
                     lsSql = lsSql & " pffDtRescisao, pffCAGEDCausaResc, pffCAGEDTpAdmissao,"
@@ -857,6 +860,7 @@ l0:                     llCont = llCont + 1
                         oDRcgo.MoveNext()
 
                     Loop
+                    oDRcgo.Close()
                     '
                     'Grava a quebra geral com as quebras inferiores
                     '
@@ -1034,12 +1038,14 @@ l0:                     llCont = llCont + 1
             hsSQL = hsSQL & " Or hmvTipoMovimentacao ='IE' OR hmvTipoMovimentacao ='TE')"
             hsSQL = hsSQL & " ORDER BY hmvDataMovimentacao DESC"
             '
-            If Not oCon.Execute(hsSQL).EOF Then
+            Dim rsVerif As ADODB.Recordset = oCon.Execute(hsSQL)
+            If Not rsVerif.EOF Then
                 'tem registro valido(verifico nos chamadores)
                 fVerifTransf = 0
             Else
                 fVerifTransf = 1
             End If
+            rsVerif.Close()
 
             Exit Function
 
@@ -1129,7 +1135,11 @@ l0:                     llCont = llCont + 1
                 Sql = Sql & " Or hmvTipoMovimentacao ='IS' OR hmvTipoMovimentacao ='TS')"
                 Sql = Sql & " ORDER BY hmvDataMovimentacao DESC"
                 '
-                If Not oCon.Execute(Sql).EOF Then
+                Dim rsSaida As ADODB.Recordset = oCon.Execute(Sql)
+                Dim bSaida As Boolean = Not rsSaida.EOF
+                rsSaida.Close()
+                If bSaida Then
+                    rsCAGED.Close()
                     fGeraRegC = 0
                     Exit Function
                 End If
@@ -1140,7 +1150,7 @@ l0:                     llCont = llCont + 1
                         'testa se o colaborador fez parte da estatística anteriormente
                         'Solicitação : 1008 - 18/08/2003
                         If Not IsDBNull(rsCAGED.Fields("hmvCodMovimCAGED").Value) _
-                           And rsCAGED.Fields("hmvCodMovimCAGED").Value = "70" Then
+                           AndAlso rsCAGED.Fields("hmvCodMovimCAGED").Value = "70" Then
                             'não entra no mes
                             vrTotUDia = vrTotUDia + 1
                             vrTotTraEn = vrTotTraEn + 1
@@ -1204,6 +1214,7 @@ l0:                     llCont = llCont + 1
             End If
 
 l0:
+            rsCAGED.Close()
             'solicitação 1008
 
             If Not IsDBNull(oDRcgo.Fields("pffDtRescisao").Value) Then
@@ -1239,6 +1250,7 @@ l0:
                     End If
 
                 End If
+                rsCAGED.Close()
 
             End If
 
@@ -1311,7 +1323,7 @@ l0:
 
                 If Not rsCAGED.EOF Then
                     'Solicitação: 1008 - 18/08/2003
-                    If Not IsDBNull(rsCAGED.Fields("hmvCodMovimCAGED").Value) And rsCAGED.Fields("hmvCodMovimCAGED").Value = "80" Then
+                    If Not IsDBNull(rsCAGED.Fields("hmvCodMovimCAGED").Value) AndAlso rsCAGED.Fields("hmvCodMovimCAGED").Value = "80" Then
                         vrTotUDia = vrTotUDia - 1
                         vrTotTraSa = vrTotTraSa + 1
                     Else
@@ -1323,6 +1335,7 @@ l0:
                         End If
                     End If
                 End If
+                rsCAGED.Close()
             End If
 l1:
             fGeraRegC = 0
