@@ -1,23 +1,22 @@
 Option Strict Off
 Option Explicit On
 ''' <summary>
-''' Person search filter. Every field is Shared, so all instances see the same values. Setting a
-''' property on one filter changes every other filter, and values carry over between searches until
-''' they are reset.
+''' Person search filter. Each instance holds its own values. Setting a property on one filter
+''' does not change any other filter, and a new filter starts with the default values.
 ''' </summary>
 Public Class HPessoaFiltroCh
 	
-	Private Shared mCodPessoa As Integer
-	Private Shared mMatricula As Integer = 0
-	Private Shared mEmpresa As String = ""
-	Private Shared mFilial As Integer = 0
-	Private Shared mCodLotacao As String = ""
-	Private Shared mCodCargo As String = ""
-	Private Shared mCodTipoPessoa As String = ""
+	Private mCodPessoa As Integer
+	Private mMatricula As Integer = 0
+	Private mEmpresa As String = ""
+	Private mFilial As Integer = 0
+	Private mCodLotacao As String = ""
+	Private mCodCargo As String = ""
+	Private mCodTipoPessoa As String = ""
 	''' <summary>
 	''' crTodos (9) is the default, so a new filter does not restrict by situation.
 	''' </summary>
-	Private Shared mSituacao As crFiltroSituacao = crFiltroSituacao.crTodos
+	Private mSituacao As crFiltroSituacao = crFiltroSituacao.crTodos
 	
 	Public Enum crFiltroSituacao
 		crAtivo = 0
