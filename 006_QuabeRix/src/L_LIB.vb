@@ -592,8 +592,7 @@ L1:
                     End If
                 Case "MOTIVOAFDT"
                     If lNivel = 0 Then
-                        A_Priv.CadOcorrPonto = A_Rec(ICont).Privilegio
-                        If Not CR_f76ChecaUsrPriv(A_Priv.CadOcorrPonto, crEnumPrivilegios.Executar, 1) Then
+                        If Not CR_f76ChecaUsrPriv(A_Rec(ICont).Privilegio, crEnumPrivilegios.Executar, 1) Then
                             FMDI.mnuCadOpc(11).Enabled = False
                         End If
                     End If
@@ -957,13 +956,13 @@ L1:
         ' the loop, so longer addresses are rejected here.
         If lIt = 3 Then
             For lIt = 0 To 3
-                ' The numeric test must come first, because CShort on non-numeric text raises an
+                ' The numeric test must come first, because CDbl on non-numeric text raises an
                 ' error.
                 If VB6Methods.IsNumeric6(lIP(lIt)) = False Then
                     lStatus = False
                     Exit For
                 End If
-                If CShort(lIP(lIt)) < 0 Or CShort(lIP(lIt)) > 255 Then
+                If CDbl(lIP(lIt)) < 0 Or CDbl(lIP(lIt)) > 255 Then
                     lStatus = False
                     Exit For
                 End If
@@ -1294,11 +1293,9 @@ L1:
                         Case 70
                             lRegPto.UsaQuadroBHComp = lParamReg.Valor
 
-                        ' Code 71 also sets UsaRateio, so whichever of codes 25 and 71 comes later
-                        ' in the collection decides UsaRateio.
+                        ' Code 71 sets only UsaGpsPWEB; UsaRateio comes from code 25.
                         Case 71
                             lRegPto.UsaGpsPWEB = lParamReg.Valor
-                            lRegPto.UsaRateio = lParamReg.Valor
 
                         Case 73
                             lRegPto.PermiteProcFuturo = lParamReg.Valor
@@ -1444,8 +1441,8 @@ L1:
         If VB6Methods.Len6(lStr) < 8 Or lStr = "" Then Exit Function
 
         ' Longer input is cut to eight characters, so "10031999xx" is read as "10031999".
-        If VB6Methods.Len6(pData) > 8 Then
-            lStr = Left(pData, 8)
+        If VB6Methods.Len6(lStr) > 8 Then
+            lStr = Left(lStr, 8)
         End If
 
         lDia = VB6Methods.Format6(Left(lStr, 2), "0#", 0, 0)
