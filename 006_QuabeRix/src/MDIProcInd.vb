@@ -168,14 +168,9 @@ ErrExists:
     End Sub
     Private Sub GetPosMonitor()
         If Screen.AllScreens.Count >= 2 Then
-            ' Monitor 1 is chosen when the window's centre lies past the primary screen width.
-            ' With X=1800, width 400 and a primary width of 1920, the centre is 2000, so the index
-            ' is 1.
-            If (Me.Location.X + (Me.Size.Width \ 2)) > Screen.AllScreens(0).Bounds.Width Then
-                FMDINroTela = 1
-            Else
-                FMDINroTela = 0
-            End If
+            ' The monitor index is the position in AllScreens of the screen holding the window's centre.
+            Dim ptCentro As New System.Drawing.Point(Me.Location.X + (Me.Size.Width \ 2), Me.Location.Y + (Me.Size.Height \ 2))
+            FMDINroTela = CShort(Array.IndexOf(Screen.AllScreens, Screen.FromPoint(ptCentro)))
         Else
             FMDINroTela = 0
         End If
