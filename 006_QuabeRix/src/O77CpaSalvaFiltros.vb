@@ -152,6 +152,9 @@ Friend Class o77CpaSalvaFiltros
             Exit Sub
         End If
 
+        If Not mDset Is Nothing AndAlso mDset.State <> ObjectStateEnum.adStateClosed Then
+            mDset.Close()
+        End If
         mDset = Nothing
         mDset = New Recordset    '*** Alocação aqui para resolver bug do ADO
 
@@ -251,6 +254,9 @@ Trata_Erro:
         mBuscaChave = True
 
 Trata_Fim:
+        If Not vDset Is Nothing AndAlso vDset.State <> ObjectStateEnum.adStateClosed Then
+            vDset.Close()
+        End If
         vDset = Nothing
         Exit Function
 
@@ -333,6 +339,7 @@ Monta_Sql:
                 mCnx.Execute(.CR_SQLGerado)
             Else
                 Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
@@ -506,6 +513,9 @@ Trata_Erro:
         On Error Resume Next
 
         '*** Destroi o conjunto de dados
+        If Not mDset Is Nothing AndAlso mDset.State <> ObjectStateEnum.adStateClosed Then
+            mDset.Close()
+        End If
         mDset = Nothing
 
         mCnx = Nothing
@@ -549,6 +559,7 @@ Trata_Erro:
             ' Codes are padded to eight digits, so text order matches numeric order and the first
             ' row holds the highest code.
             ConsultaProxIncl = Format6((Val(mDset.Fields("csfCodConsulta").Value) + 1), "00000000", 0, 0)
+            mRetorno = 0
             Exit Function
         End If
 
@@ -608,6 +619,7 @@ Trata_Erro:
             Exit Function
         Else
             CampoProxIncl = mDset.Fields("csfCampoIndex").Value + 1
+            mRetorno = 0
             Exit Function
         End If
 
