@@ -34,7 +34,7 @@ Module Pathing
             ' result, unmapped or failed, leaves the path unchanged.
             If WNetGetConnection(originalPath.Substring(0, 2), builder, startIndex) = 0 Then
                 Dim directory As New DirectoryInfo(originalPath)
-                currentPath = Path.GetFullPath(originalPath).Substring(Path.GetPathRoot(originalPath).Length)
+                currentPath = Path.GetFullPath(originalPath).Substring(2)
                 Return builder.ToString().Trim() & currentPath
             End If
         End If
