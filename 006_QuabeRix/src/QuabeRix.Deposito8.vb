@@ -300,6 +300,8 @@ Friend Class o77CadDispMsg
 			BuscaChave = True
 		End If
 		
+		vRsAux.Close()
+		
 		'UPGRADE_NOTE: Object vRsAux may not be destroyed until it is garbage collected. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6E35BFF6-CD74-4B09-9689-3E1A43DF8969"'
 		vRsAux = Nothing
 		
