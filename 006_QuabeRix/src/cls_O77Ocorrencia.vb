@@ -335,9 +335,9 @@ Friend Class o77Ocorrencia
             Case crEnumOcorrenciaPonto.crAfastNovoAfnaorel60dias
                 vR = "Novo Af. dec. mesmo ac./doença(02) não rel.60 dias"
             Case crEnumOcorrenciaPonto.crAfastAfastRegProprioSemRemun
-                vR = "Afast./Licença prevista em reg.próprio, sem remun."
+                vR = "Afast./Lic. prev. reg.próprio sem remun."
             Case crEnumOcorrenciaPonto.crAfastAfastRegProprioComRemun
-                vR = "Afast./Licença prevista em reg.próprio, com remun."
+                vR = "Afast./Lic. prev. reg.próprio com remun."
             Case crEnumOcorrenciaPonto.crAfastAcidTrabalhoSemAfastamento
                 vR = "Acid.Trabalho s/Afastamento"
             Case crEnumOcorrenciaPonto.crAfastLicPaternidade
