@@ -244,6 +244,8 @@ Public Class f80Processa
             Loop
         Catch ex As Exception
             CR77Lib.oErr.CR_TrataErros(Err.Number, ErrorToString(), 0, "fBuscaSubordinadosCh")
+        Finally
+            If Not rc Is Nothing Then rc.Close()
         End Try
 
         Return Retorno
@@ -276,6 +278,8 @@ Public Class f80Processa
 
         Catch ex As Exception
             CR77Lib.oErr.CR_TrataErros(Err.Number, ErrorToString(), 0, "SetEstruturaNivelChefia")
+        Finally
+            If Not rc Is Nothing Then rc.Close()
         End Try
 
 
@@ -302,6 +306,8 @@ Public Class f80Processa
             End If
         Catch ex As Exception
             CR77Lib.oErr.CR_TrataErros(Err.Number, ErrorToString(), 0, "GetNivelChefia")
+        Finally
+            If Not rc Is Nothing Then rc.Close()
         End Try
 
         Return Retorno
@@ -374,9 +380,11 @@ Erro:
             ' The subordinate query filters person types by parameter 102 or 103 according to the
             ' indicator, so the type has to be known before the managers are loaded.
             Call sCarregaChefias(mTipoIndicador)
+            If IsNothing(mGestores) Then Exit Sub
 
             Dim opRes As Short = 0
             For Each gestor In mGestores
+                Try
                 contadorPessoas += 1
                 ' The manager code offset by one million becomes the station number that keys
                 ' every temp and chart row for this manager. For example, manager 4521 uses
@@ -428,10 +436,14 @@ Erro:
                     Case FINANCEIRO
                         Call TransmiteFINdaTemp(codPessoa)
                 End Select
+                Catch ex As Exception
+                    CR77Lib.oErr.CR_TrataErros(Err.Number, ErrorToString(), 0, "cmdProcessa_Click")
+                End Try
             Next
 
             cronometro.Stop()
         Catch ex As Exception
+            CR77Lib.oErr.CR_TrataErros(Err.Number, ErrorToString(), 0, "cmdProcessa_Click")
         End Try
     End Sub
     ''' <summary>
@@ -549,15 +561,18 @@ Erro:
             sContParam111 = sContParam111.Substring(0, sContParam111.Length - 1)
         End If
         ' This makes a quoted SQL list. "A, B,C," becomes "A,B,C" and then "'A','B','C'", with any
-        ' embedded quote doubled. Only 102, 103 and 108 are used inside IN as strings.
+        ' embedded quote doubled. Only 102, 103, 105 and 108 are used inside IN as strings.
         sContParam102 = sContParam102.Replace(" ", "")
-        sContParam102 = "'" & sContParam102.Replace("'", "''").Replace(",", "','") & "'"
+        If sContParam102 <> "" Then sContParam102 = "'" & sContParam102.Replace("'", "''").Replace(",", "','") & "'"
 
         sContParam103 = sContParam103.Replace(" ", "")
-        sContParam103 = "'" & sContParam103.Replace("'", "''").Replace(",", "','") & "'"
+        If sContParam103 <> "" Then sContParam103 = "'" & sContParam103.Replace("'", "''").Replace(",", "','") & "'"
+
+        sContParam105 = sContParam105.Replace(" ", "")
+        If sContParam105 <> "" Then sContParam105 = "'" & sContParam105.Replace("'", "''").Replace(",", "','") & "'"
 
         sContParam108 = sContParam108.Replace(" ", "")
-        sContParam108 = "'" & sContParam108.Replace("'", "''").Replace(",", "','") & "'"
+        If sContParam108 <> "" Then sContParam108 = "'" & sContParam108.Replace("'", "''").Replace(",", "','") & "'"
 
 
         Dim votpasso() As String
@@ -1502,8 +1517,8 @@ Erro:
         sqlu1 += " AND fihDtInicVigencia >= " & CR77Lib.oLib.CR_FormatData(dInicEpocaCont, CR77LibLogin.HSIS.BDClasse)
         sqlu1 += " AND fihDtFimVigencia <= " & CR77Lib.oLib.CR_FormatData(dFim, CR77LibLogin.HSIS.BDClasse)
 
-        If sContParam102.Trim <> "" Then
-            sqlu0 += " AND fihTipoFolhaSecund IN (" & tpControle & ")"
+        If sContParam108.Trim <> "" Then
+            sqlu1 += " AND fihTipoFolhaSecund IN (" & tpControle & ")"
         End If
 
         sqlu1 += " AND fihCodPessoa IN (" & pCodPessoas & ")"
@@ -2058,9 +2073,9 @@ Erro:
                         oGrfAf.CodArea = "xxxxxxxxxxxxxxxxx"
                         oGrfAf.CodPessoa = dset.Fields("mteCodPessoa").Value
 
-                        ' At level 2, zero rows are seeded only when the branch and the lotação
-                        ' both differ from the last seeded pair.
-                        If iNroFilialAnt <> dset.Fields("mteNroFilial").Value And sCodLotacaoAnt <> dset.Fields("pfuCodLotacao").Value Then
+                        ' At level 2, zero rows are seeded when the branch or the lotação
+                        ' differs from the last seeded pair.
+                        If iNroFilialAnt <> dset.Fields("mteNroFilial").Value Or sCodLotacaoAnt <> dset.Fields("pfuCodLotacao").Value Then
                             varControlAfast = True
                             iNroFilialAnt = dset.Fields("mteNroFilial").Value
                             sCodLotacaoAnt = dset.Fields("pfuCodLotacao").Value
@@ -2345,7 +2360,7 @@ Erro:
         sqlu1 += " AND fihDtFimVigencia <= " & CR77Lib.oLib.CR_FormatData(dFim, CR77LibLogin.HSIS.BDClasse)
 
         If sContParam105.Trim <> "" Then
-            sqlu0 += " AND fihTipoFolhaSecund IN (" & tpControle & ")"
+            sqlu1 += " AND fihTipoFolhaSecund IN (" & tpControle & ")"
         End If
 
         sqlu1 += " AND fihCodPessoa IN (" & pCodPessoas & ")"
