@@ -343,7 +343,7 @@ MontaSet_Err:
             Exit Sub
         End If
 
-        mvarDset = Nothing
+        mvarDaux = Nothing
 
         vSQL = "SELECT R.rubCodigoRubrica, R.rubDenominacao, T.ttrTipoFolha "
         ' The left join keeps pay items that have no link row. Their ttrTipoFolha comes back NULL.
@@ -501,6 +501,7 @@ MontaSetTfr_Err:
 
         '********************************
 Salva_Sai:
+        If Not rs Is Nothing AndAlso rs.State = ObjectStateEnum.adStateOpen Then rs.Close()
         rs = Nothing
         Exit Sub
 Salva_Err:
@@ -778,13 +779,16 @@ LimpaTfr_Err:
     End Sub
 
     ''' <summary>
-    ''' Only the reference to mvarDset is dropped here. mvarDaux and the connection are never
+    ''' Both recordsets are closed and dropped here. The connection is never
     ''' closed.
     ''' </summary>
     Private Sub Class_Terminate_VB6()
         'fecha recordsets
         On Error Resume Next
+        If Not mvarDset Is Nothing Then mvarDset.Close()
         mvarDset = Nothing
+        If Not mvarDaux Is Nothing Then mvarDaux.Close()
+        mvarDaux = Nothing
     End Sub
 
     ''' <summary>
