@@ -240,6 +240,7 @@ Trata_Erro:
             Exit Sub
         End If
 
+        If Not mvarDset Is Nothing AndAlso (mvarDset.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then mvarDset.Close()
         mvarDset = Nothing
 
         If pQual = crEnumCCustoSelectSet.crCCustoTabelaPrincipal Then
@@ -307,6 +308,7 @@ Trata_Erro:
         End If
 		
 LblSaida: 
+		If Not wrs Is Nothing Then wrs.Close()
 		wrs = Nothing
 		Exit Function
 		
@@ -676,6 +678,7 @@ Trata_Erro:
         End If
 
 LblSaida:
+        If Not wrs Is Nothing Then wrs.Close()
         wrs = Nothing
         Exit Function
 Trata_Erro:
