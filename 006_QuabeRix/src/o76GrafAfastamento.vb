@@ -119,6 +119,7 @@ Friend Class o76GrafAfastamento
 
 Sair_BuscaChavePrincipal:
 
+        If Not vRSet Is Nothing AndAlso vRSet.State = ADODB.ObjectStateEnum.adStateOpen Then vRSet.Close()
         vRSet = Nothing
         Exit Function
 
@@ -451,6 +452,7 @@ Erro_MontaSet:
 
 Sair_BuscaChave:
 
+        If Not vRSet Is Nothing AndAlso vRSet.State = ADODB.ObjectStateEnum.adStateOpen Then vRSet.Close()
         vRSet = Nothing
         Exit Function
 
@@ -540,6 +542,7 @@ Erro_BuscaChave:
         If Not Obj.CR_Traduz(vSql) Then
             nRet = oErr.CR_ExibeErros(1019, Obj.CR_MsgErro & vbNewLine & Obj.CR_SQLGerado,
                                       16, "Método: Salva", 0)
+            mRetorno = 2
             Exit Sub
         End If
 
@@ -584,11 +587,7 @@ Erro_Salva:
                 ' This skips the round trip when nothing was queued. For type 1 an idle buffer
                 ' holds only "Begin ", which trims to "BEGIN".
                 If Not Trim(SqlDr) = "" And Not UCase(Trim(SqlDr)) = "BEGIN" Then
-                    If mTipoBanco = 1 Then
-                        SqlDr += "End;"
-                    End If
-
-                    mCnx.Execute(SqlDr)
+                    mCnx.Execute(If(mTipoBanco = 1, SqlDr & "End;", SqlDr))
                 End If
 
                 mRetorno = 0
@@ -649,6 +648,7 @@ Erro_Salva:
             If Not Obj.CR_Traduz(vSql) Then
                 nRet = oErr.CR_ExibeErros(1019, Obj.CR_MsgErro & vbNewLine & Obj.CR_SQLGerado,
                                           16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
 
@@ -662,6 +662,7 @@ Erro_Salva:
             If Not Obj.CR_Traduz(vSql) Then
                 nRet = oErr.CR_ExibeErros(1019, Obj.CR_MsgErro & vbNewLine & Obj.CR_SQLGerado,
                                           16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
 
@@ -677,10 +678,7 @@ Erro_Salva:
                 SqlDr += ";"
                 ' For type 1, the batch is wrapped as "Begin stmt; stmt; ... End;". Type 2 sends
                 ' the semicolon-separated statements without a wrapper.
-                If mTipoBanco = 1 Then
-                    SqlDr += "End;"
-                End If
-                mCnx.Execute(SqlDr)
+                mCnx.Execute(If(mTipoBanco = 1, SqlDr & "End;", SqlDr))
 
                 SqlDr = ""
                 If mTipoBanco = 1 Then
