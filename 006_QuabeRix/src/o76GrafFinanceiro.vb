@@ -261,6 +261,7 @@ Friend Class o76GrafFinanceiro
 
 		' A new recordset is opened on every call, so LeProximo moves through the result of the
 		' latest MontaSet only.
+		If mDset IsNot Nothing AndAlso mDset.State <> 0 Then mDset.Close()
 		mDset = Nothing
 		mDset = New ADODB.Recordset
 
@@ -362,7 +363,7 @@ TrataErro:
 			BuscaChave = True
 		End If
 		mBuscaChave = True
-		BuscaChave = True
+		BuscaChave = mChaveExiste
 
 Fim:
 		pDs = Nothing
@@ -431,7 +432,7 @@ Inicio:
 			Case Else 'Update
 				' The UPDATE writes only the non-key columns, and the key fields pick the row to
 				' change.
-				Sql = "UPDATE GRAF_FINANCEIRO SET "
+				Sql = "UPDATE GRAF_FINANCEIRO" & If(pTemp, "_TMP", "") & " SET "
 
 				Sql = Sql & "TipoRelatorio = %" & mTipoRelatorio & ","
 				Sql = Sql & "TipoQuebraRelatorio = %" & mTipoQuebraRelatorio & ","
@@ -463,6 +464,7 @@ Inicio:
 				mCnx.Execute(.CR_SQLGerado)
 			Else
 				CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+				mRetorno = 2
 				Exit Sub
 			End If
 		End With
@@ -494,8 +496,7 @@ TrataErro:
 				' The batch is skipped when nothing was added: the buffer is empty, or for type 1
 				' it holds only "Begin ".
 				If Trim(SqlDr) <> "" And UCase(Trim(SqlDr)) <> "BEGIN" Then
-					If mTipoBanco = 1 Then SqlDr = SqlDr & "End;"
-					mCnx.Execute(SqlDr)
+					mCnx.Execute(If(mTipoBanco = 1, SqlDr & "End;", SqlDr))
 				End If
 				mRetorno = 0
 				SqlDr = ""
@@ -565,6 +566,7 @@ Inicio:
 					mCnx.Execute(.CR_SQLGerado)
 				Else
 					CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+					mRetorno = 2
 					Exit Sub
 				End If
 			End With
@@ -575,6 +577,7 @@ Inicio:
 					SqlDr = SqlDr & .CR_SQLGerado
 				Else
 					CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+					mRetorno = 2
 					Exit Sub
 				End If
 			End With
@@ -588,9 +591,8 @@ Inicio:
 				mRetorno = 0
 			Else
 				SqlDr = SqlDr & ";"
-				If mTipoBanco = 1 Then SqlDr = SqlDr & "End;"
 				' After a group of 50 runs, the buffer and counter start again from the beginning.
-				mCnx.Execute(SqlDr)
+				mCnx.Execute(If(mTipoBanco = 1, SqlDr & "End;", SqlDr))
 				SqlDr = ""
 				If mTipoBanco = 1 Then SqlDr = "Begin "
 				mControleQuebra = 0
@@ -601,7 +603,7 @@ Inicio:
 Fim:
 		Exit Sub
 TrataErro: 
-		If CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Salva", 0) = 4 Then Resume Inicio
+		If CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Salva", 0) = 4 Then Resume
 		mRetorno = 2
 		Resume Fim
 	End Sub
@@ -797,6 +799,7 @@ TrataErro:
 	''' </summary>
 	Private Sub Class_Terminate_VB6()
 		On Error Resume Next
+		If mDset IsNot Nothing AndAlso mDset.State <> 0 Then mDset.Close()
 		mDset = Nothing
 		mCnx = Nothing
 	End Sub
