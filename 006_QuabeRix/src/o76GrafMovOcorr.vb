@@ -258,11 +258,12 @@ ErrorHandler:
 
         If pTemp = False Then
             mBuscaChave = True
-            BuscaChave = True
+            BuscaChave = mChaveExiste
         End If
 
 saida:
 
+        If lDset IsNot Nothing AndAlso lDset.State = ADODB.ObjectStateEnum.adStateOpen Then lDset.Close()
         lDset = Nothing
 
         Exit Function
@@ -334,6 +335,7 @@ Reaplica:
                 mCnx.Execute(.CR_SQLGerado)
             Else
                 oErr.CR_ExibeErros(1019,.CR_MsgErro & vbCrLf & .CR_SQLGerado,,"Método: Salva",0)
+                mRetorno = CR77Lib_Definicoes.eRetorno.Erro
                 Exit Sub
             End If
         End With
