@@ -167,6 +167,9 @@ Friend Class o76GrafMovTrab
             mRetorno = 2
             Exit Sub
         End If
+        If Not mDset Is Nothing Then
+            If mDset.State <> ADODB.ObjectStateEnum.adStateClosed Then mDset.Close()
+        End If
         mDset = Nothing
         mDset = New ADODB.Recordset
         ' The $[...] and % markers are left for CR_Traduz to turn into the database's own SQL
@@ -249,9 +252,12 @@ Erro_MontaSet:
         ' The key-check flag is only set for the main table, not for the _TMP copy.
         If Not pTemp Then
             mBuscaChave = True
-            BuscaChave = True
+            BuscaChave = mChaveExiste
         End If
 Fim_BuscaChave:
+        If Not hSet Is Nothing Then
+            If hSet.State <> ADODB.ObjectStateEnum.adStateClosed Then hSet.Close()
+        End If
         hSet = Nothing
         Exit Function
 Erro_BuscaChave:
@@ -310,6 +316,7 @@ Select Case pModo
             mCnx.Execute(mvarSql.CR_SQLGerado)
         Else
             Call oErr.CR_ExibeErros(1019, mvarSql.CR_MsgErro & vbNewLine & mvarSql.CR_SQLGerado, 16, "Método: Salva", 0)
+            mRetorno = 2
             Exit Sub
         End If
         mvarSql = Nothing
@@ -333,6 +340,7 @@ Erro_Salva:
     Public Sub SalvaDireto(ByVal pModo As Short, Optional ByVal pTemp As Boolean = False)
         On Error GoTo Erro_SalvaDireto
         Dim sSql As String = ""
+        Dim sSqlDrAnt As String = SqlDr
 
         ' Mode 9 must be called after the last insert, or the statements still queued are never
         ' executed.
@@ -341,10 +349,11 @@ Erro_Salva:
                 ' A buffer that is blank or holds only "Begin" has nothing queued, so nothing is
                 ' executed.
                 If Not Trim(SqlDr) = "" And Not UCase(Trim(SqlDr)) = "BEGIN" Then
+                    Dim sLote As String = SqlDr
                     If mTipoBanco = 1 Then
-                        SqlDr &= "End;"
+                        sLote &= "End;"
                     End If
-                    mCnx.Execute(SqlDr, , CType(-1, Integer))
+                    mCnx.Execute(sLote, , CType(-1, Integer))
                 End If
                 mRetorno = 0
                 SqlDr = ""
@@ -393,6 +402,7 @@ RetrySalvaDireto:
                 SqlDr &= mvarSql.CR_SQLGerado
             Else
                 Call oErr.CR_ExibeErros(1019, mvarSql.CR_MsgErro & vbNewLine & mvarSql.CR_SQLGerado, 16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
 
@@ -406,11 +416,13 @@ RetrySalvaDireto:
                 mRetorno = 0
                 Exit Sub
             Else
-                SqlDr &= ";"
+                Dim sLote As String = SqlDr & ";"
                 If mTipoBanco = 1 Then
-                    SqlDr &= "End;"
+                    sLote &= "End;"
                 End If
-                mCnx.Execute(SqlDr, , CType(-1, Integer))
+                SqlDr = sSqlDrAnt
+                mControleQuebra -= 1
+                mCnx.Execute(sLote, , CType(-1, Integer))
 
                 SqlDr = ""
                 If mTipoBanco = 1 Then
@@ -424,6 +436,7 @@ RetrySalvaDireto:
                 mCnx.Execute(mvarSql.CR_SQLGerado, , CType(-1, Integer))
             Else
                 Call oErr.CR_ExibeErros(1019, mvarSql.CR_MsgErro & vbNewLine & mvarSql.CR_SQLGerado, 16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
             mvarSql = Nothing
@@ -549,10 +562,11 @@ Erro_Exclui:
     Private Sub Class_Initialize_VB6()
     End Sub
     ''' <summary>
-    ''' Only drops the references; neither the recordset nor the connection is closed here.
+    ''' Closes the recordset and drops the references; the connection is not closed here.
     ''' </summary>
     Private Sub Class_Terminate_VB6()
         On Error Resume Next
+        If Not mDset Is Nothing Then mDset.Close()
         mDset = Nothing
         mCnx = Nothing
     End Sub
