@@ -271,7 +271,7 @@ Friend Class o76GrafMovimento
 			Exit Sub
 		End If
 		
-		mDset = Nothing
+		sFechaSet()
 		mDset = New ADODB.Recordset
 		' Values go into the text with marker prefixes, and CR_Traduz turns this text into the SQL
 		' that is executed. A failed translation is shown with code 1019.
@@ -373,14 +373,16 @@ ErrCarregaSet:
 			BuscaChave = True
 		End If
 		
-		' For the main table the result is True whenever the query ran, match or not. Only a _TMP
-		' lookup returns whether the row exists. mChaveExiste holds the match in both cases.
+		' mChaveExiste holds the match in both cases.
 		If Not pTemp Then
 			mBuscaChave = True
-			BuscaChave = True
+			BuscaChave = mChaveExiste
 		End If
 BuscaChave_Fim: 
 		
+		If Not mDs Is Nothing Then
+			If (mDs.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then mDs.Close()
+		End If
 		mDs = Nothing
 		
 		Exit Function
@@ -469,6 +471,7 @@ BuscaChave_Error:
 		Else
 			' erro na Traducao do SQL
 			CR77Lib.oErr.CR_ExibeErros(1019, tmpSQL2.CR_MsgErro & vbNewLine & tmpSQL2.CR_SQLGerado, 16, "Método: Salva", 0)
+			mRetorno = 2
 			Exit Sub
 		End If
 		tmpSQL2 = Nothing
@@ -511,10 +514,7 @@ Salva_Error:
 				' The buffer holding only "Begin " (type 1) or being empty (type 2) means nothing
 				' is queued, so no empty block is sent.
 				If Trim(SqlDr) <> "" And UCase(Trim(SqlDr)) <> "BEGIN" Then
-					If mTipoBanco = 1 Then
-						SqlDr = SqlDr & "End;"
-					End If
-					mCnx.Execute(SqlDr)
+					mCnx.Execute(If(mTipoBanco = 1, SqlDr & "End;", SqlDr))
 				End If
 				mRetorno = 0
 				SqlDr = ""
@@ -578,6 +578,7 @@ Salva_Error:
 			Else
 				' erro na Traducao do SQL
 				CR77Lib.oErr.CR_ExibeErros(1019, tmpSQL2.CR_MsgErro & vbNewLine & tmpSQL2.CR_SQLGerado, 16, "Método: Salva", 0)
+				mRetorno = 2
 				Exit Sub
 			End If
 			tmpSQL2 = Nothing
@@ -591,6 +592,7 @@ Salva_Error:
 			Else
 				' erro na Traducao do SQL
 				CR77Lib.oErr.CR_ExibeErros(1019, tmpSQL.CR_MsgErro & vbNewLine & tmpSQL.CR_SQLGerado, 16, "Método: Salva", 0)
+				mRetorno = 2
 				Exit Sub
 			End If
 			tmpSQL = Nothing
@@ -605,10 +607,7 @@ Salva_Error:
 				SqlDr = SqlDr & ";"
 				' Type 1 sends the batch as one "Begin stmt;stmt;...;End;" block. Type 2 sends the
 				' statements joined by ";" with no wrapper.
-				If mTipoBanco = 1 Then
-					SqlDr = SqlDr & "End;"
-				End If
-				mCnx.Execute(SqlDr)
+				mCnx.Execute(If(mTipoBanco = 1, SqlDr & "End;", SqlDr))
 				SqlDr = ""
 				If mTipoBanco = 1 Then
 					SqlDr = "Begin "
@@ -826,14 +825,21 @@ Exclui_Error:
 	Private Sub Class_Initialize_VB6()
 	End Sub
 	
+	Private Sub sFechaSet()
+		If Not mDset Is Nothing Then
+			If (mDset.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then mDset.Close()
+		End If
+		mDset = Nothing
+	End Sub
+	
 	''' <summary>
-	''' Only drops the references to the recordset and connection. Closing them is left to their
-	''' owner.
+	''' Closes the recordset this class opened and drops the connection reference. Closing the
+	''' connection is left to its owner.
 	''' </summary>
 	Private Sub Class_Terminate_VB6()
 		On Error Resume Next
 		
-		mDset = Nothing
+		sFechaSet()
 		mCnx = Nothing
 		
 	End Sub
