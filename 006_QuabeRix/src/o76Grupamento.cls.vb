@@ -213,7 +213,7 @@ TrataErro:
             vSql = vSql & "'" & oLib.CR_fCheckTexto(mgsgReserva) & "')"
         Else
             vSql = "UPDATE GRUPAMENTO SET "
-            vSql = vSql & "gsgDenomGrupamento ='" & oLib.CR_fCheckTexto(mgsgDenomGrupamento) & " ',"
+            vSql = vSql & "gsgDenomGrupamento ='" & oLib.CR_fCheckTexto(mgsgDenomGrupamento) & "',"
             vSql = vSql & "gsgCodGrupamento ='" & Replace(mgsgCodGrupamento, "'", "''") & "',"
             vSql = vSql & "gsgReserva ='" & oLib.CR_fCheckTexto(mgsgReserva) & "'"
             vSql = vSql & " WHERE "
