@@ -169,6 +169,7 @@ TrataErro:
                 mRst = mCnx.Execute(.CR_SQLGerado, , 0)
             Else
                 CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, MessageBoxIcon.Error, "Método: BuscaChave", 0)
+                mRetorno = 2
                 GoTo Fim
             End If
         End With
@@ -208,6 +209,7 @@ Laco:
                 mCnx.Execute(.CR_SQLGerado, , -1)
             Else
                 CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, MessageBoxIcon.Error, "Método: Salva", 0)
+                mRetorno = 2
                 GoTo Fim
             End If
         End With
