@@ -185,6 +185,9 @@ Friend Class o76HorarioGrupo
 			Exit Sub
 		End If
 		
+		If Not mDset Is Nothing Then
+			If mDset.State <> ADODB.ObjectStateEnum.adStateClosed Then mDset.Close()
+		End If
 		mDset = Nothing
 		mDset = New ADODB.Recordset
 		
@@ -287,6 +290,9 @@ TrataErro:
 		BuscaChave = True
 		
 Sair: 
+		If Not rs Is Nothing Then
+			If rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
+		End If
 		rs = Nothing
 		
 		Exit Function
@@ -383,6 +389,7 @@ MontaSql:
 				mCnx.Execute(.CR_SQLGerado)
 			Else
 				Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+				mRetorno = 2
 				Exit Sub
 			End If
 		End With
@@ -544,6 +551,9 @@ TrataErro:
 	''' </summary>
 	Private Sub Class_Terminate_VB6()
 		On Error Resume Next
+		If Not mDset Is Nothing Then
+			If mDset.State <> ADODB.ObjectStateEnum.adStateClosed Then mDset.Close()
+		End If
 		mDset = Nothing
 	End Sub
 	
