@@ -375,6 +375,7 @@ BuscaChave_Error:
 				mCnx.Execute(.CR_SQLGerado, , -1)
 			Else
 				Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: Salva", 0)
+				mRetorno = 2
 				Exit Sub
 			End If
 		End With
