@@ -237,6 +237,7 @@ ROTINA_ERRO:
                     .CR_MsgErro & vbNewLine &
                     .CR_SQLGerado, 16, "Método: BuscaChave",
                     0)
+                mRetorno = 2
                 GoTo ROTINA_SAIDA
             End If
         End With
@@ -292,6 +293,7 @@ ROTINA_INSERE_OK:
                     .CR_MsgErro & vbNewLine &
                     .CR_SQLGerado, 16, "Método: Salva",
                     0)
+                mRetorno = 2
                 GoTo ROTINA_SAIDA
             End If
         End With
