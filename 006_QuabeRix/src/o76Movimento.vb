@@ -665,6 +665,7 @@ TrataErro:
 		vValMin = oLib.CR_fFormataValor(vRs.Fields("rubValorMinimo").Value)
 		vValMax = oLib.CR_fFormataValor(vRs.Fields("rubValorMaximo").Value)
 		
+		vRs.Close()
 		vRs = Nothing
 		
 		vSQLAux = "SELECT * FROM MOVIMENTO "
@@ -807,19 +808,19 @@ TrataErro:
 			vSQLAux = vSQLAux & " AND movCodRubrica=" & mmovCodRubrica
 			vSQLAux = vSQLAux & " AND movCodLotacao='" & fSqlTexto(mmovCodLotacao) & "'"
 			vSQLAux = vSQLAux & " AND movDtLancamento=" & oLib.CR_FormatData(mmovDtLancamento, mvarTipoBanco)
-
-			' Apesar de ter um como que sera preenchido o campo em qualquer cenário, essa validação
-			' foi verificada para o caso de a classe vir a ser utilizada pela View Geral 
-			If mvarFlagSoma Then
-				' The in-memory fields now hold the summed totals, so the caller sees the values
-				' as stored.
-				mmovReferencia = mmovReferencia + vRefPessoa
-				mmovValor = mmovValor + vValPessoa
-			End If
 			
 		End If
 		
 		mvarCn.Execute(vSQLAux, , -1)
+		
+		' Apesar de ter um como que sera preenchido o campo em qualquer cenário, essa validação
+		' foi verificada para o caso de a classe vir a ser utilizada pela View Geral 
+		If mvarFlagSoma Then
+			' The in-memory fields now hold the summed totals, so the caller sees the values
+			' as stored.
+			mmovReferencia = mmovReferencia + vRefPessoa
+			mmovValor = mmovValor + vValPessoa
+		End If
 		
 		' This marks the point after which errors go to the notice retry path. The flag must stay
 		' after the MOVIMENTO write so that a failing save is still reported through
