@@ -167,6 +167,7 @@ Friend Class o77AFDGerenciador
             End If
         End With
 
+        xdSet.Close()
         xdSet = Nothing
     End Sub
     Public Sub AFDTGeraArquivo(ByVal pArqNome As String, ByVal pFilial As Short)
@@ -221,6 +222,7 @@ Friend Class o77AFDGerenciador
         xLinha = xLinha & CR_f77DesformataHora(VB.TimeOfDay)
 
         VB6FileMethods.FilePrintLine6(fa, xLinha)
+        xdSet.Close()
 
         xSeq = 2
         ' *****************************************************************************
@@ -259,6 +261,7 @@ Friend Class o77AFDGerenciador
         If Val(xdSet.Fields("Total").Value) > 0 Then
             xPerc = 100 / xdSet.Fields("Total").Value
         End If
+        xdSet.Close()
         '
         xSQL = "select c.* from cpa_afdt_tr2 c, pessoa_fisica p, matricula_externa m"
         xSQL = xSQL & " WHERE c.DataMarcacao >= @" & mDataInicio
@@ -565,6 +568,10 @@ Trata_erro:
 
         xDSet = HSIS.BDConexao.Execute(xSQL, , 0)
         '
+        If xDSet.EOF Then
+            xDSet.Close()
+            Exit Function
+        End If
         xPis = xDSet.Fields("pfiPISNumeroDigito").Value
         '
         ' ****************************************************************************************
@@ -633,6 +640,10 @@ Trata_erro:
 
         xDSet = HSIS.BDConexao.Execute(xSQL, , 0)
         '
+        If xDSet.EOF Then
+            xDSet.Close()
+            Exit Function
+        End If
         xPis = xDSet.Fields("pfiPISNumeroDigito").Value
         '
         ' ****************************************************************************************
@@ -1813,6 +1824,7 @@ FazINSERT:
                 End With
 
             End If
+            MyOK2.Close()
             MyOK1.MoveNext()
             VB6Methods.DoEvents6()
         Loop
@@ -1931,6 +1943,7 @@ FazINSERT:
             ' *****************************************************************************
             '      Preencher o tipo 3 com quaisquer ocorrencias deste dia
             KR = 0
+            regTr3 = New o77ACJEFTR3
 
             If Not MyOK2.EOF Then
                 Do While Not MyOK2.EOF
@@ -1995,6 +2008,7 @@ FazINSERT:
 
 
             End If
+            MyOK2.Close()
             '
             MyOK1.MoveNext()
             VB6Methods.DoEvents6()
