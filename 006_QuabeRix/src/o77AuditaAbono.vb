@@ -405,6 +405,9 @@ MontaSet_Err:
 		mBuscaChave = True
 		
 BuscaChave_Exit: 
+        If Not mDset Is Nothing Then
+            If (mDset.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then mDset.Close()
+        End If
         mDset = Nothing
         Exit Function
 		
@@ -492,6 +495,7 @@ BuscaChave_Err:
             mCnx.Execute((mSQLObj.CR_SQLGerado))
         Else
             ret = CR77Lib.oErr.CR_ExibeErros(1019, mSQLObj.CR_MsgErro & vbCrLf & mSQLObj.CR_SQLGerado, 16, "Método: Salva", 0)
+            mRetorno = 2 'Erro
             Exit Sub
         End If
 		mSQLObj = Nothing
@@ -718,6 +722,7 @@ Exclui_Err:
 	
 	Private Sub Class_Terminate_VB6()
 		On Error Resume Next
+		mDset.Close()
 		mDset = Nothing
 		mCnx = Nothing
 	End Sub
