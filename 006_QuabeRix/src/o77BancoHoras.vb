@@ -119,25 +119,28 @@ Friend Class o77BancoHoras
                 Err.Raise(1019, ctObj & "BuscaRubricas", .CR_MsgErro & vbCrLf & .CR_SQLGerado, ctErr)
             End If
         End With
-        Do While Not rst.EOF
-            mRubricaPonto = New o77RubricaPonto
-            mRubricaPonto.CodRubrica = rst.Fields.Item("finCodigoRubrica").Value
-            ' Prefixing "" turns a Null field into empty text instead of an error.
-            mRubricaPonto.Descricao = "" & rst.Fields.Item("rubDenominacao").Value
-            ' 0 & value concatenates as text: Null becomes "0" rather than an error, and 12
-            ' becomes "012", which still converts to 12.
-            mRubricaPonto.Referencia = 0 & rst.Fields.Item("finValorReferencia").Value
-            mRubricaPonto.Valor = 0 & rst.Fields.Item("finValorMonetario").Value
+        Try
+            Do While Not rst.EOF
+                mRubricaPonto = New o77RubricaPonto
+                mRubricaPonto.CodRubrica = rst.Fields.Item("finCodigoRubrica").Value
+                ' Prefixing "" turns a Null field into empty text instead of an error.
+                mRubricaPonto.Descricao = "" & rst.Fields.Item("rubDenominacao").Value
+                ' A Null field becomes 0 rather than an error; any other value, negative included,
+                ' is kept as it is.
+                mRubricaPonto.Referencia = If(IsDBNull(rst.Fields.Item("finValorReferencia").Value), 0, rst.Fields.Item("finValorReferencia").Value)
+                mRubricaPonto.Valor = If(IsDBNull(rst.Fields.Item("finValorMonetario").Value), 0, rst.Fields.Item("finValorMonetario").Value)
 
-            BuscaRubricas.Add(mRubricaPonto)
+                BuscaRubricas.Add(mRubricaPonto)
 
-            rst.MoveNext()
-            ' Runs once per row, letting pending Windows Forms events be handled while large
-            ' result sets are read.
-            VBLibrary.VB6Methods.DoEvents6()
-        Loop
-        rst.Close()
-        rst = Nothing
+                rst.MoveNext()
+                ' Runs once per row, letting pending Windows Forms events be handled while large
+                ' result sets are read.
+                VBLibrary.VB6Methods.DoEvents6()
+            Loop
+        Finally
+            rst.Close()
+            rst = Nothing
+        End Try
     End Function
 
 End Class
