@@ -323,6 +323,7 @@ Friend Class o77CadAusencia
                             ElseIf VB6Methods.CDate6(pData) > VB6Methods.CDate6(.DataTermino) Then
                                 mSelMes = VB6Methods.Format6(VB6VariantMethods.DateAdd6("m", 1, pData), "YYYYMM", 0, 0)
                             End If
+                            .Monta(mSelMes, L_LIB.oRegParam.DiaFechamPonto)
                         End With
 
                         mMesRef = mSelMes
@@ -357,6 +358,7 @@ Friend Class o77CadAusencia
                         mSemana = VB6Support.Weekday6(CDate(pData), vbSunday)
                         ' This reloads oCadHor, so its Horarios now hold only this schedule.
                         mHorario = fBuscaJornada(mRegs.Fields("pffCodHorario").Value)
+                        If mHorario Is Nothing Then GoTo Proximo
                         ' Absences are recorded only when DiaCalendario returns 0 for the date.
                         If oCadHor.DiaCalendario(CR77Lib.P_EmpHorar, mHorario.CodGrupo, pData) = 0 Then
 
@@ -428,9 +430,12 @@ Proximo:
 
                 Loop
             End If
+            mRegs.Close()
             mRegs = Nothing
 
 
+        Else
+            mRegs.Close()
         End If
     End Sub
 
