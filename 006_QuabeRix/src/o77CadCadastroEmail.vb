@@ -77,6 +77,7 @@ Public Class o77CadCadastroEmail
                 BuscaChave = True
             End If
 
+            oReg.Close()
             oReg = Nothing
             Exit Function
 
@@ -244,9 +245,9 @@ Public Class o77CadCadastroEmail
                 lSQL = lSQL & "'" & TrataAspas(.CodTipoEmail) & "',"
                 lSQL = lSQL & "'" & TrataAspas(.Descricao) & "',"
                 lSQL = lSQL & "'" & TrataAspas(.CodEmailCorp) & "',"
-                lSQL = lSQL & "%" & .TipoEmail & ","
-                lSQL = lSQL & "%" & .Habilitado & ","
-                lSQL = lSQL & "%" & .Automatico & ","
+                lSQL = lSQL & .TipoEmail & ","
+                lSQL = lSQL & .Habilitado & ","
+                lSQL = lSQL & .Automatico & ","
                 lSQL = lSQL & "'" & TrataAspas(.AnexoEmail) & "',"
                 lSQL = lSQL & "'" & TrataAspas(.TextoEmail1) & "',"
                 lSQL = lSQL & "'" & TrataAspas(.TextoEmail2) & "',"
@@ -286,9 +287,9 @@ Public Class o77CadCadastroEmail
                 lSQL = "UPDATE EML_CADASTRO_EMAIL SET "
                 lSQL = lSQL & "Descricao ='" & TrataAspas(.Descricao) & "',"
                 lSQL = lSQL & "CodEmailCorp ='" & TrataAspas(.CodEmailCorp) & "',"
-                lSQL = lSQL & "TipoEmail = %" & .TipoEmail & ","
-                lSQL = lSQL & "Habilitado = %" & .Habilitado & ","
-                lSQL = lSQL & "Automatico = %" & .Automatico & ","
+                lSQL = lSQL & "TipoEmail = " & .TipoEmail & ","
+                lSQL = lSQL & "Habilitado = " & .Habilitado & ","
+                lSQL = lSQL & "Automatico = " & .Automatico & ","
                 lSQL = lSQL & "AnexoEmail ='" & TrataAspas(.AnexoEmail) & "',"
                 lSQL = lSQL & "TextoEmail1 ='" & TrataAspas(.TextoEmail1) & "',"
                 lSQL = lSQL & "TextoEmail2 ='" & TrataAspas(.TextoEmail2) & "',"
@@ -366,6 +367,7 @@ Public Class o77CadCadastroEmail
                 lSQL = lSQL & " CodTipoEmail = '" & TrataAspas(pCodTipoEmail) & "'"
                 ' The edited row must exist. If it does not, reading Habilitado below fails and
                 ' the error is rethrown.
+                If lRegs.State <> 0 Then lRegs.Close()
                 lRegs = oCon.Execute(lSQL, , 0)
                 Select Case lCont
                     Case 0
@@ -389,7 +391,7 @@ Public Class o77CadCadastroEmail
         Catch ex As Exception
             Throw New Exception(ctObj & "ExisteHabilitado: " & ex.Message & " " & vbCrLf & ex.StackTrace)
         Finally
-            If lRegs.State Then lRegs.Close()
+            If lRegs IsNot Nothing AndAlso lRegs.State <> 0 Then lRegs.Close()
             lRegs = Nothing
         End Try
 
