@@ -169,6 +169,8 @@ Friend Class o77CadCracha
 			End If
 		End If
 		
+		mDset.Close()
+		
 		Dim bGrupoMatrOK As Boolean = False
 		
 		sSQL = "SELECT parInsConteudoParam FROM PARAMETRO_INSTALACAO WHERE parInsNroSequencial=%16"
@@ -187,6 +189,7 @@ Friend Class o77CadCracha
 			End If
 		End If
 		
+		mDset.Close()
 		mDset = Nothing
 		
 		' Global enrollment counts as on only when both installation parameters hold "2".
@@ -246,7 +249,12 @@ Friend Class o77CadCracha
 			sSQL = sSQL & " WHERE Codigo = '" & Replace(pCodigo, "'", "''") & "'"
 		Else
 			' An empty code loads every badge.
-			sSQL = sSQL & " where (codigo <>'' or not codigo is null) "
+			' Oracle stores '' as NULL, where <>'' is never true.
+			If HSIS.BDClasse = BDClasseEnum.bdOracle Then
+				sSQL = sSQL & " where not codigo is null "
+			Else
+				sSQL = sSQL & " where (codigo <>'' and not codigo is null) "
+			End If
 			If CR77Lib.oModObj.CR_f77CodCrachaNumerico() = True Then
 				If HSIS.BDClasse = BDClasseEnum.bdOracle Then
 					sSQL = sSQL & " Order By to_number(Codigo) asc "
@@ -396,6 +404,7 @@ Friend Class o77CadCracha
 			BuscaChave = True
 		End If
 		
+		mDset.Close()
 		mDset = Nothing
 	End Function
 	
@@ -435,7 +444,13 @@ Friend Class o77CadCracha
 		' Stays -1 if the query returns no row.
 		Proximo = -1
 		
-		sSQL = "SELECT MAX(Codigo) as M FROM CPA_CRACHA"
+		If HSIS.BDClasse = BDClasseEnum.bdOracle Then
+			sSQL = "SELECT MAX(to_number(Codigo)) as M FROM CPA_CRACHA"
+		ElseIf HSIS.BDClasse = BDClasseEnum.bdAccess Then
+			sSQL = "SELECT MAX(val(Codigo)) as M FROM CPA_CRACHA"
+		Else
+			sSQL = "SELECT MAX(cast(Codigo as decimal)) as M FROM CPA_CRACHA WHERE Codigo <> ''"
+		End If
 		
 		With oSQL
 			If .CR_Traduz(sSQL, False) Then
