@@ -92,8 +92,8 @@ Class o77CadDiaPonte
       oDiaPonte = New o77DiaPonte
       oDiaPonte.DataPte = "" & oRdo.Fields("DataPte").Value
       oDiaPonte.CodPessoa = 0 & oRdo.Fields("CodPessoa").Value
-      oDiaPonte.Inicio = 0 & oRdo.Fields("inicio").Value
-      oDiaPonte.FIM = 0 & oRdo.Fields("FIM").Value
+      oDiaPonte.Inicio = "" & oRdo.Fields("inicio").Value
+      oDiaPonte.FIM = "" & oRdo.Fields("FIM").Value
       oDiaPonte.Horas = 0 & oRdo.Fields("Horas").Value
       oDiaPonte.HorasDebito = 0 & oRdo.Fields("HorasDebito").Value
       oDiaPonte.Matricula = oRdo.Fields("mteNroMatrExterno").Value
@@ -150,8 +150,8 @@ Class o77CadDiaPonte
     Do While Not mDset.EOF
       oDiaPonte = New o77DiaPonte
       oDiaPonte.DataPte = "" & mDset.Fields("DataPte").Value
-      oDiaPonte.inicio = 0 & mDset.Fields("inicio").Value
-      oDiaPonte.FIM = 0 & mDset.Fields("FIM").Value
+      oDiaPonte.inicio = "" & mDset.Fields("inicio").Value
+      oDiaPonte.FIM = "" & mDset.Fields("FIM").Value
       oDiaPonte.Horas = 0 & mDset.Fields("Horas").Value
       mDiasPonte.Add(oDiaPonte)
       mDset.MoveNext()
@@ -298,6 +298,7 @@ Class o77CadDiaPonte
     Else
       BuscaChave = True
     End If
+    oRdo.Close()
     oRdo = Nothing
 
   End Function
@@ -379,8 +380,8 @@ Class o77CadDiaPonte
           oDiaPonte = New o77DiaPonte
           oDiaPonte.DataPte = "" & oRdo.Fields("DataPte").Value
           oDiaPonte.CodPessoa = 0 & oRdo.Fields("CodPessoa").Value
-          oDiaPonte.Inicio = 0 & oRdo.Fields("inicio").Value
-          oDiaPonte.FIM = 0 & oRdo.Fields("FIM").Value
+          oDiaPonte.Inicio = "" & oRdo.Fields("inicio").Value
+          oDiaPonte.FIM = "" & oRdo.Fields("FIM").Value
           oDiaPonte.Horas = 0 & oRdo.Fields("Horas").Value
           oDiaPonte.HorasDebito = 0 & oRdo.Fields("HorasDebito").Value
           oDiaPonte.CompetInicio = oRdo.Fields("CompetInicio").Value
@@ -393,6 +394,7 @@ Class o77CadDiaPonte
         Loop
       End If
     End If
+    oRdo.Close()
     oRdo = Nothing
 
   End Function
@@ -430,6 +432,7 @@ Class o77CadDiaPonte
     Else
       ValidaPeriodo = False
     End If
+    oRdo.Close()
     oRdo = Nothing
 
   End Function
@@ -472,6 +475,7 @@ Class o77CadDiaPonte
     Else
       BuscaSaldoPago = IsDBNullToDouble(oRdo.Fields("Total").Value)
     End If
+    oRdo.Close()
     oRdo = Nothing
 
   End Function
