@@ -313,6 +313,7 @@ Friend Class o77CadDissollelor
         Else
             BuscaChave = True
         End If
+        mDs.Close()
         mDs = Nothing
 
     End Function
@@ -347,8 +348,9 @@ Friend Class o77CadDissollelor
         If mDs.EOF Then
             GetNomeDissollelor = ""
         Else
-            GetNomeDissollelor = mDs.Fields("Denominacao").Value
+            GetNomeDissollelor = "" & mDs.Fields("Denominacao").Value
         End If
+        mDs.Close()
         mDs = Nothing
 
     End Function
@@ -417,6 +419,7 @@ Friend Class o77CadDissollelor
                 Proximo = mDs.Fields("m").Value + 1
             End If
         End If
+        mDs.Close()
         mDs = Nothing
 
     End Function
