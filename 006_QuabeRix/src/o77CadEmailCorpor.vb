@@ -160,10 +160,9 @@ Public Class o77CadEmailCorpor
 
             ConectAndGetBDClasse()
 
-            If Not (mEmailsCorpor Is Nothing) Then
-                mEmailsCorpor = Nothing
+            If mEmailsCorpor Is Nothing Then
+                mEmailsCorpor = New Collection
             End If
-            mEmailsCorpor = New Collection
 
             'Seleciona todos os registros da tabela
             sSql = "SELECT Descricao FROM EML_EMAIL_CORPORATIVO"
@@ -175,7 +174,7 @@ Public Class o77CadEmailCorpor
 
                 oEmailCorp = New o77EmailCorpor
 
-                BuscaDescricao = rsTemp.Fields("Descricao").Value
+                BuscaDescricao = "" & rsTemp.Fields("Descricao").Value
             Else
                 BuscaDescricao = ""
             End If
