@@ -184,7 +184,7 @@ Class o77CadEscDetalheNew
         vSQl = vSQL & " AND CPA_ESCALA_DETALHE.cracha = CPA_PESSOA.cracha"
         vSQL = vSQL & " AND CodEscala = $[" & pCodEscala & "]"
         If pCracha <> "" Then
-            vSQL = vSQL & " AND Cracha = $[" & pCracha & "]"
+            vSQL = vSQL & " AND CPA_ESCALA_DETALHE.Cracha = $[" & pCracha & "]"
             If pDataEscalada <> "" Then
                 vSQL = vSQL & " AND DataEscalada = @" & pDataEscalada
             Else
@@ -556,6 +556,9 @@ Class o77CadEscDetalheNew
         BuscaCalendario = dia
 Fim:
         'FECHAR CONJUNTO DE DADOS
+        If Not oDSet Is Nothing Then
+            If oDSet.State <> ADODB.ObjectStateEnum.adStateClosed Then oDSet.Close()
+        End If
         oDSet = Nothing
 
         Exit Function
