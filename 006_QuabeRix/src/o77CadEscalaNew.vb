@@ -116,6 +116,7 @@ Friend Class o77CadEscalaNew
         If Not mEscalas Is Nothing Then
             mEscalas = Nothing
         End If
+        mEscalas = New Collection
 
         'limpa o objeto erro
         Err.Clear()
@@ -342,6 +343,7 @@ Friend Class o77CadEscalaNew
             BuscaChave = True
         End If
 
+        mdset.Close()
         mdset = Nothing
 
     End Function
@@ -429,6 +431,9 @@ Friend Class o77CadEscalaNew
         If mdset.EOF = False Then
             BuscaGrupoHorario = "" & mdset.Fields("CodGrupo").Value
         End If
+
+        mdset.Close()
+        mdset = Nothing
 
     End Function
 
