@@ -256,6 +256,7 @@ Friend Class o77CadFabricante
         Else
             BuscaChave = True
         End If
+        mObj.Close()
         mObj = Nothing
         '-----------------------------------------------------------
     End Function
@@ -322,6 +323,7 @@ Friend Class o77CadFabricante
                 Proximo = mObj.Fields("m").Value + 1
             End If
         End If
+        mObj.Close()
         mObj = Nothing
         '-----------------------------------------------------------
     End Function
