@@ -190,9 +190,11 @@ Friend Class o77CadHistoricoHorario
                 End If
             End With
             If Not mDset.EOF Then
+                mDset.Close()
                 VBLibrary.VB6Methods.MsgBox6("Existem informações na tabela RGL_HISTORICO_HORARIO, Histórico não atualizado.", MsgBoxStyle.OkOnly, Nothing)
                 Exit Sub
             End If
+            mDset.Close()
         End If
 
         lSQL = "SELECT pfuCodPessoa,pfuDtInicioContrato,pffCodHorario"
@@ -237,6 +239,7 @@ Friend Class o77CadHistoricoHorario
             VBLibrary.VB6Methods.DoEvents6()
         Loop
 
+        mDset.Close()
         mDset = Nothing
         Item = Nothing
 
@@ -509,6 +512,7 @@ Final:
         End If
 
         'Fecha o recordset local True
+        lDset.Close()
         lDset = Nothing
 
     End Function
@@ -559,6 +563,7 @@ Final:
             PesquisaFutura = True
         End If
 
+        lDset.Close()
         lDset = Nothing
     End Function
 
