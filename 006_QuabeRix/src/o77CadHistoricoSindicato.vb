@@ -132,9 +132,11 @@ Friend Class o77CadHistoricoSindicato
 			lCmd = Nothing
 			
 			If Not lFuncs.EOF Then
+				lFuncs.Close()
 				VBLibrary.VB6Methods.MsgBox6("Existem informações na tabela RGL_HISTORICO_SINDICATO, Histórico não atualizado.", MsgBoxStyle.OkOnly, Nothing)
 				Exit Sub
 			End If
+			lFuncs.Close()
 		End If
 		
 		lSQL = "SELECT pfuCodPessoa,pfuDtInicioContrato,pffCodSindicato"
@@ -169,6 +171,7 @@ Friend Class o77CadHistoricoSindicato
 			VBLibrary.VB6Methods.DoEvents6()
 		Loop 
 		
+		lFuncs.Close()
 		lFuncs = Nothing
 		lHistSindicato = Nothing
 		
@@ -385,6 +388,7 @@ Friend Class o77CadHistoricoSindicato
 			BuscaChave = True
 		End If
 		
+		lHistoricoSindicato.Close()
 		lHistoricoSindicato = Nothing
 	End Function
 	
