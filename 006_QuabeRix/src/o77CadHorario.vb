@@ -390,6 +390,7 @@ L1:
             BuscaChave = True
         End If
 
+        lDset.Close()
         lDset = Nothing
     End Function
 
@@ -550,6 +551,7 @@ L1:
             End If          'If IsDBNull(lDset!m)
         End If              'If Not lDset.Eof
 
+        lDset.Close()
         lDset = Nothing
     End Function
 
@@ -592,6 +594,9 @@ L1:
             lHorario.DescontaIntervaloTunico = 0 & lSet.Fields("DescontaIntervaloTunico").Value
             lHorario.MudaFlexFixo = 0 & lSet.Fields("MudaFlexFixo").Value
         End If
+
+        lSet.Close()
+        lSet = Nothing
 
         ' An empty o77Horario is returned, never Nothing, when no row matches. CodHorario is
         ' filled from the argument only when a row is found.
@@ -711,6 +716,7 @@ L1:
             End If
         End With
 
+        lSet.Close()
         lSet = Nothing
     End Sub
 
@@ -958,8 +964,8 @@ L1:
         ' Fewer than 4 characters after trimming is always invalid. Hours must be 0 to 24 and
         ' minutes 0 to 59, and 24 is allowed only as 24:00.
         If VB6Methods.Len6(Trim(lHora)) >= 4 Then
-            lHH = Left(pHora, 2)
-            lMM = Right(pHora, 2)
+            lHH = Left(lHora, 2)
+            lMM = Right(lHora, 2)
 
             If lHH < 0 Or lHH > 24 Then
                 Exit Function
@@ -1041,6 +1047,7 @@ L1:
 
         BuscaCalendario = lRetorno
 L0:
+        If lDSet IsNot Nothing AndAlso lDSet.State = ObjectStateEnum.adStateOpen Then lDSet.Close()
         lDSet = Nothing
         Exit Function
 L1:
