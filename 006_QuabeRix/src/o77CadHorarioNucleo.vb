@@ -120,6 +120,7 @@ Class o77CadHorarioNucleo
         mDset = Nothing
 
 L0:
+        If Not mDset Is Nothing AndAlso mDset.State <> ObjectStateEnum.adStateClosed Then mDset.Close()
         mDset = Nothing
         Exit Sub
 
@@ -143,7 +144,7 @@ L1:
         End If
         Sint = Fix(pPerc)
         ' Only the first character of sDec is kept, so digits past the tenths are dropped.
-        sDec = (pPerc - Sint) * 10
+        sDec = (CDec(pPerc) - CDec(Sint)) * 10
 
         If Len6(Sint) > 3 Then
             Sint = Right(Sint, 3)
@@ -242,8 +243,12 @@ L1:
 
         If Len6(pHora) = 1 Then
             strHora = "0" & pHora & ":00"
+        ElseIf Len6(pHora) = 2 Then
+            strHora = pHora & ":00"
         ElseIf Len6(pHora) < 5 Then
-            If Mid(pHora, 3, 1) <> ":" Then
+            If Len6(pHora) = 4 And Mid(pHora, 2, 1) = ":" Then
+                strHora = "0" & pHora
+            ElseIf Mid(pHora, 3, 1) <> ":" Then
                 strHora = Left(pHora, 2) & ":" & Right(pHora, 2)
             Else
                 ' Two to four characters with a colon in third place, such as "08:3", are rejected
@@ -292,8 +297,12 @@ L0:
             GoTo L0
         End If
 
-        Dim intHora As Short = Left(pHora, 2)
-        Dim intMin As Short = Right(pHora, 2)
+        If Len6(cHora) = 4 And Mid(cHora, 2, 1) = ":" Then
+            cHora = "0" & cHora
+        End If
+
+        Dim intHora As Short = Left(cHora, 2)
+        Dim intMin As Short = Right(cHora, 2)
 
         If intHora < 0 Or intHora > 24 Then
             GoTo L0
