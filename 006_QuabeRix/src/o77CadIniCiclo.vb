@@ -56,7 +56,11 @@ Class o77CadIniCiclo
 
     Public ReadOnly Property Contador() As Short
         Get
-            Contador = mInicCiclos.Count
+            If mInicCiclos Is Nothing Then
+                Contador = 0
+            Else
+                Contador = mInicCiclos.Count
+            End If
         End Get
     End Property
 
@@ -258,6 +262,7 @@ Class o77CadIniCiclo
             BuscaChave = True
         End If
 
+        lRE.Close()
         lRE = Nothing
 
     End Function
