@@ -432,6 +432,7 @@ Friend Class o77CadLayout
                 mSql = mSql & " AND NroCampo = %" & .NroCampo
             End If
         End With
+        mDsetI.Close()
         '
         '*****
         'Executa a Instrucao SQL
@@ -544,6 +545,7 @@ Friend Class o77CadLayout
                 DetalheProximo = mDset.Fields("m").Value + 1
             End If
         End If
+        mDset.Close()
         '
         '*****
         'Finaliza o Tratamento com o DataSet
@@ -611,6 +613,7 @@ Friend Class o77CadLayout
         Else
             BuscaChave = True
         End If
+        mDset.Close()
         '
         '*****
         'Finaliza o Tratamento com o DataSet
@@ -709,6 +712,7 @@ Friend Class o77CadLayout
                 Proximo = mDset.Fields("m").Value + 1
             End If
         End If
+        mDset.Close()
         '
         '*****
         'Finaliza o Tratamento com o DataSet
@@ -762,6 +766,7 @@ Friend Class o77CadLayout
         Else
             CalculaTamRegistro = 0
         End If
+        mDset.Close()
         '
         '*****
         'Finaliza o Tratamento com o DataSet
