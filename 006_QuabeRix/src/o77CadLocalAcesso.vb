@@ -56,6 +56,7 @@ Friend Class o77CadLocalAcesso
 	'--------------------------------------------------------------
 	Public ReadOnly Property Contador() As Short
 		Get
+			If mLocaisAcesso Is Nothing Then Return 0
 			Contador = mLocaisAcesso.Count
 		End Get
 	End Property
@@ -216,6 +217,7 @@ Friend Class o77CadLocalAcesso
 		Else
 			BuscaChave = True
 		End If
+		lDset.Close()
 		lDset = Nothing
 	End Function
 	'-----------------------------------------------------------------------
@@ -277,6 +279,7 @@ Friend Class o77CadLocalAcesso
 				End If
 			End If
 		End With
+		lDset.Close()
 		lDset = Nothing
 	End Function
 	Private Sub Class_Initialize_VB6()
