@@ -48,7 +48,7 @@ Friend Class o77CadOcorrenciaDSR
     '--------------------------------------------------------------
     Public ReadOnly Property Contador() As Short
         Get
-            Contador = mOcorrencias.Count
+            If mOcorrencias Is Nothing Then Contador = 0 Else Contador = mOcorrencias.Count
         End Get
     End Property
     '---------------------------------------------------------
@@ -205,6 +205,7 @@ Friend Class o77CadOcorrenciaDSR
         Else
             BuscaChave = True
         End If
+        lDset.Close()
         lDset = Nothing
     End Function
     Private Sub Class_Initialize_VB6()
