@@ -79,6 +79,7 @@ Public Sub Carrega(ByVal pSind As String)
     If Not mOcorrencias Is Nothing Then
         mOcorrencias = Nothing
     End If
+    mOcorrencias = New Collection
 
     Err.Clear()
 
@@ -255,6 +256,7 @@ Private Function BuscaChave(ByVal pSind As String, _
         BuscaChave = True
     End If
 
+    dRec.Close()
     dRec = Nothing
 
 End Function
