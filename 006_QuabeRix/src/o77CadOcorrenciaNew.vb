@@ -39,6 +39,8 @@ Friend Class o77CadOcorrenciaNew
 		Dim iCodigo As Short
 		Dim NroOcorPreDef As Short
 		Dim iInicial As Short
+		Dim dsExiste As ADODB.Recordset
+		Dim bNovo As Boolean
 		
 		If mCnx Is Nothing Then
 			Err.Raise(1002, ctObj & "Consiste", , ctErr)
@@ -125,7 +127,10 @@ Friend Class o77CadOcorrenciaNew
 				' The existence check matches the code alone, so any row with that code, whatever
 				' its union or person type, stops the seed.
 				sSql = "SELECT * FROM CPA_OCORRENCIA where codigo = " & iCodigo
-				If HSIS.BDConexao.Execute(sSql, , 0).EOF Then
+				dsExiste = HSIS.BDConexao.Execute(sSql, , 0)
+				bNovo = dsExiste.EOF
+				dsExiste.Close()
+				If bNovo Then
 					oOcorr = New o77Ocorrencia
 					With oOcorr
 						.Codigo = iCodigo
@@ -144,6 +149,7 @@ Friend Class o77CadOcorrenciaNew
 			End If
 			dsOcorr.MoveNext()
 		End While
+		dsOcorr.Close()
 	End Sub
 	
 	Public WriteOnly Property OrdemSet() As Short
@@ -570,6 +576,7 @@ Friend Class o77CadOcorrenciaNew
 				sDescrAfast2 = dsOcorrencia.Fields("Descricao").Value
 			End If
 		End If
+		dsOcorrencia.Close()
 		dsOcorrencia = Nothing
 	End Function
 	
@@ -607,6 +614,7 @@ Friend Class o77CadOcorrenciaNew
 				End If
 			End If
 		End If
+		ds.Close()
 		ds = Nothing
 		
 		Proximo = iProximo
@@ -624,7 +632,7 @@ Friend Class o77CadOcorrenciaNew
 		End If
 		
 		sSql = "SELECT count(Codigo) as C FROM CPA_OCORRENCIA"
-		sSql = sSql & " WHERE CodRubrica <> %0"
+		sSql = sSql & " WHERE CodRubrica = %0"
 		With oSQL
 			If .CR_Traduz(sSql, False) Then
 				ds = mCnx.Execute(.CR_SQLGerado, , 0)
@@ -635,8 +643,8 @@ Friend Class o77CadOcorrenciaNew
 		
 		If ds.EOF Then
 			TemOcorrenciaSemRubrica = False
-		ElseIf Val(0 & ds.Fields("c").Value) = 0 Then 
-			TemOcorrenciaSemRubrica = ds.Fields("c").Value
+		ElseIf Val(0 & ds.Fields("c").Value) <> 0 Then 
+			TemOcorrenciaSemRubrica = True
 		Else
 			TemOcorrenciaSemRubrica = False
 		End If
