@@ -372,6 +372,7 @@ Friend Class o77CadParametro
                BuscaChave = True
            End If
 
+           rs.Close()
            rs = Nothing
 
        End Function
