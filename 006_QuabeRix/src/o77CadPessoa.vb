@@ -884,6 +884,7 @@ Friend Class o77CadPessoa
 			BuscaChave = True
 		End If
 
+		dSet.Close()
 		dSet = Nothing
 
 	End Function
