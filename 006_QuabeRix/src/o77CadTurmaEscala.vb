@@ -297,6 +297,7 @@ Friend Class o77CadTurmaEscala
       BuscaChave = True
     End If
 
+    mdsBusca.Close()
     mdsBusca = Nothing
   End Function
 
