@@ -291,6 +291,7 @@ Friend Class o77CadTurmaEscalaNew
       BuscaChave = True
     End If
 
+    mdsBusca.Close()
     mdsBusca = Nothing
   End Function
 
