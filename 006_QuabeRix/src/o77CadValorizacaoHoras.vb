@@ -261,6 +261,7 @@ Friend Class o77CadValorizacaoHoras
         Else
             BuscaChave = True
         End If
+        xRsAux.Close()
         xRsAux = Nothing
 
     End Function
