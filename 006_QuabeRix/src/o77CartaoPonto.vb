@@ -585,6 +585,9 @@ Friend Class o77CartaoPonto
 			mDia.Sindicato = "" & mConn.Fields("Sindicato").Value
 		End If
 
+		mConn.Close()
+		mConn = Nothing
+
 		' RETORNA OS DADOS ENCONTRADOS
 		BuscaJornada = mDia
 
@@ -704,6 +707,7 @@ Friend Class o77CartaoPonto
 						End If
 					End With
 
+					mConn.Close()
 					mConn = Nothing
 				End If
 			End If
@@ -814,6 +818,7 @@ Friend Class o77CartaoPonto
 				End If
 			End With
 
+			mConn.Close()
 			mConn = Nothing
 		End If
 
@@ -1083,6 +1088,7 @@ Friend Class o77CartaoPonto
 		End If
 
 		' RETORNA O RECORDSET MONTADO POR ESTA FUNÇÃO
+		mConn.Close()
 		mConn = Nothing
 
 	End Function
@@ -1187,7 +1193,7 @@ Friend Class o77CartaoPonto
 		Dim mSQL As String = ""
 		Dim mJust As String = Replace(pDO.Justificativa, "'", "''")
 
-		If HSIS.BDClasse = 2 Then
+		If HSIS.BDClasse = 0 Or HSIS.BDClasse = 2 Then
 
 			mSQL = "update top(1) CPA_OCORRENCIA_PONTO set Justificativa = '" & mJust & "'"
 			mSQL = mSQL & " Where Codpessoa = " & pDO.CodPessoa
@@ -1668,10 +1674,10 @@ Friend Class o77CartaoPonto
 				mSQL = mSQL & " order by datamarcada desc"
 
 			Case 1
-				mSQL = "SELECT Ciclo, datamarcada FROM CPA_IMAGEM_PONTO "
+				mSQL = "SELECT Ciclo, datamarcada FROM (SELECT Ciclo, datamarcada FROM CPA_IMAGEM_PONTO "
 				mSQL = mSQL & " Where CodPessoa = " & pIUP
-				mSQL = mSQL & " and rownum < 2"
-				mSQL = mSQL & " order by datamarcada desc"
+				mSQL = mSQL & " order by datamarcada desc)"
+				mSQL = mSQL & " where rownum < 2"
 
 			Case 3
 
