@@ -301,6 +301,7 @@ Friend Class o77EmailNovo
             End If
         End With
 
+        mDSethist.Close()
         wSQL = "SELECT MAX(eeeID) + 1 as Seq FROM HIST_EML_EMAIL_ENVIO "
         mDSethist = CR77LibLogin.HSIS.BDConexao.Execute(wSQL, , 0)
         With mDSethist
@@ -313,11 +314,13 @@ Friend Class o77EmailNovo
             End If
         End With
 
+        mDSethist.Close()
         If mID1 > mID2 Then Return mID1
         Return mID2
 ProxNroSai:
         Exit Function
 ProxNroErr:
+        Err.Raise(Err.Number, Err.Source, Err.Description)
         Resume ProxNroSai
     End Function
 
