@@ -610,6 +610,7 @@ Exec_Salva:
                 mCnx.Execute(.CR_SQLGerado())
             Else
                 Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: Salva", False)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
@@ -705,6 +706,7 @@ Exec_Salva:
                     mCnx.Execute(.CR_SQLGerado())
                 Else
                     retornoErro = CShort(CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: Salva", False))
+                    mRetorno = 2
                     Exit Sub
                 End If
             End With
@@ -715,6 +717,7 @@ Exec_Salva:
                     SqlDr = SqlDr & .CR_SQLGerado()
                 Else
                     retornoErro = CShort(CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: Salva", False))
+                    mRetorno = 2
                     Exit Sub
                 End If
             End With
@@ -731,6 +734,7 @@ Exec_Salva:
                 SqlDr = SqlDr & ";"
                 If mTipoBanco = 1 Then SqlDr = SqlDr & "End;"
 
+Exec_Lote:
                 mCnx.Execute(SqlDr)
                 SqlDr = ""
                 If mTipoBanco = 1 Then SqlDr = "Begin "
@@ -746,11 +750,18 @@ Trata_Erro:
         retornoErro = CShort(CR77Lib.oErr.CR_ExibeErros(Err().Number, Err().Description, 16, "Método: Salva", False))
 
         ' A return of 4 from CR_ExibeErros is the retry answer. Execution restarts at the
-        ' INSERT build with the same property values.
+        ' INSERT build with the same property values, or resends the closed batch if that
+        ' send failed.
         If retornoErro = 4 Then
+            If mControleQuebra >= 20 Then Resume Exec_Lote
             Resume Exec_Salva    'Tentar novamente
         End If
 
+        If mControleQuebra >= 20 Then
+            SqlDr = ""
+            If mTipoBanco = 1 Then SqlDr = "Begin "
+            mControleQuebra = 0
+        End If
         mRetorno = 2
         Resume Exit_Salva
         Resume
