@@ -245,8 +245,8 @@ Friend Class o77HorarioJornada
 	End Function
 	
 	''' <summary>
-	''' A pTurno of 1 or 2 returns that shift alone as the plain end minus start. Any other value
-	''' returns the daily total, and only that branch adds 1440 to a negative span.
+	''' A pTurno of 1 or 2 returns that shift alone as end minus start. Any other value
+	''' returns the daily total. Every branch adds 1440 to a negative span.
 	''' </summary>
 	Public Function CalculaCHTurno(ByVal pTurno As Short) As Short
 		'retorna a carga horaria de determinado plantao
@@ -265,6 +265,9 @@ Friend Class o77HorarioJornada
         Exit Function
 			End If
 			dblT1 = mTurno1Fim - mTurno1Inicio
+			If dblT1 < 0 Then
+        dblT1 = dblT1 + (24 * 60)
+			End If
 			
       'turno 2
 		ElseIf pTurno = 2 Then 
@@ -274,6 +277,9 @@ Friend Class o77HorarioJornada
         Exit Function
 			End If
 			dblT2 = mTurno2Fim - mTurno2Inicio
+			If dblT2 < 0 Then
+        dblT2 = dblT2 + (24 * 60)
+			End If
 			
       'Carga Horaria Diaria
 		Else
