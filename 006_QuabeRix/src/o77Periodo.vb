@@ -123,7 +123,9 @@ Friend Class o77Periodo
         If wRet >= 0 Then
             ' If Monta has not built a period, the raw day difference from DataInicio is returned.
             If mNDias > 0 Then
-                If Month(pData) = mP1Mes Then
+                If VB6VariantMethods.DateDiff6("d", mDataTermino, pData, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) > 0 Then
+                    wRet = mNDias + 1
+                ElseIf Month(pData) = mP1Mes Then
                     wRet = Day(pData) - mP1DiaInicio + 1
                 Else
                     ' A day equal to P2NDias maps to the last index. A later day maps to one past
@@ -192,7 +194,7 @@ Trata_Erro:
         '. Datas
         mDataInicio = VB6Methods.Format6(wDia & "/" & wMes & "/" & wAno, "dd/mm/yyyy", 0, 0)
 
-        ' The end is one month after the start, minus one day.
+        ' The end is one month after the start, minus one day; P2 below moves it to the cut-off day when that day exists.
         mDataTermino = VB6VariantMethods.DateAdd6("m", 1, mDataInicio)
         mDataTermino = VB6VariantMethods.DateAdd6("d", -1, mDataTermino)
         mDataTermino = VB6Methods.Format6(mDataTermino, "dd/mm/yyyy", 0, 0)
@@ -218,6 +220,9 @@ Trata_Erro:
                 mP2Ano = wAno + 1
             End If
             mP2NDias = mP2DiaFim
+            If mP2DiaFim <= oLib.CR_fUltimoDiaMes(mP2Mes, mP2Ano) Then
+                mDataTermino = VB6Methods.Format6(mP2DiaFim & "/" & mP2Mes & "/" & mP2Ano, "dd/mm/yyyy", 0, 0)
+            End If
         Else
             mP2DiaInicio = 0
             mP2DiaFim = 0
