@@ -22,7 +22,7 @@ Friend Class o77PilhA
     Public Function Pop() As o77ObjPilha
         mPointer = mPointer - 1
         If mPointer >= 0 Then
-            Pop = CType(mPilha.Item(mPointer), o77ObjPilha)
+            Pop = CType(mPilha.Item(mPointer + 1), o77ObjPilha)
         Else
             Pop = Nothing
         End If
