@@ -358,6 +358,7 @@ lErro:
         mBuscaChave = True
 
 SaiObjeto:
+        If Not lDset Is Nothing AndAlso lDset.State = ADODB.ObjectStateEnum.adStateOpen Then lDset.Close()
         lDset = Nothing
         Exit Function
 
@@ -487,6 +488,7 @@ lErro:
         With oSQL
             If .CR_Traduz(lsSql) = False Then
                 MsgBox6(.CR_SQLGerado, vbInformation, "Método: Salva")
+                mRetorno = 2
                 Exit Sub
             Else
                 lsSql = Replace(.CR_SQLGerado, "CST_PONTO_MOVEL", sLink)
@@ -501,12 +503,8 @@ SaiObjeto:
 
 lErro:
         MsgBox6(Err.Description, vbInformation, "Método: Salva")
-        If lModoLocal = enuModoSalva.Inclui Then
-            Resume
-        Else
-            mRetorno = 2
-            Resume SaiObjeto
-        End If
+        mRetorno = 2
+        Resume SaiObjeto
 
     End Sub
 
