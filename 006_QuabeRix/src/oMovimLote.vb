@@ -214,6 +214,7 @@ Friend Class oMovimLote
 		' opened here.
 		If Not mvarDset Is Nothing Then 
 			mvarDset.Close()
+			mvarDset = Nothing
 		End If
 		mvarNroRegs = 1
 		If mvarNroRegs = 0 Then
