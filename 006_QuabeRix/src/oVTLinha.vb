@@ -162,6 +162,7 @@ Friend Class oVTLinha
 		' same recordset.
 		If Not mvarDset Is Nothing Then
 			mvarDset.Close()
+			mvarDset = Nothing
 		End If
 		
 		sSql = "SELECT * FROM LINHA, PRESTADOR_BENEFICIO "
@@ -213,6 +214,7 @@ MontaSetErr:
 		
 		If Not mvarDset Is Nothing Then
 			mvarDset.Close()
+			mvarDset = Nothing
 		End If
 		
 		sSql = "SELECT L.*, P.*, LP.lprValorPassagem, LP.lprReserva AS ReservaPreco FROM "
@@ -223,9 +225,10 @@ MontaSetErr:
 		sSql = sSql & " WHERE P.prsCodEmpresa = $[" & CR77Lib.P_EmpPrest & "]"
 		If mvarTpAcesso = 1 Then
 			sSql = sSql & " AND L.linCodLinha = $[" & mlinCodLinha & "]"
+			sSql = sSql & " ORDER BY L.linCodLinha ASC, LP.lprDataPreco Desc"
 		Else
 			If Trim(pCodPrestador) <> "" Then
-				sSql = sSql & " AND L.linCodLinha = $[" & pCodPrestador & "]"
+				sSql = sSql & " AND L.linCodPrestador = $[" & pCodPrestador & "]"
 			End If
 			If bSomenteAtivos = True Then
 				sSql = sSql & " AND  P.prsHabilitado <> %1"
@@ -299,6 +302,7 @@ MontaSetErr:
 		
 		If Not mvarDset Is Nothing Then
 			mvarDset.Close()
+			mvarDset = Nothing
 		End If
 		
 		sSql = "SELECT L.*, P.*, LP.lprValorPassagem, LP.lprReserva AS ReservaPreco FROM "
@@ -309,6 +313,7 @@ MontaSetErr:
 		sSql = sSql & " WHERE P.prsCodEmpresa = $[" & CR77Lib.P_EmpPrest & "]"
 		If mvarTpAcesso = 1 Then
 			sSql = sSql & " AND L.linCodLinha = $[" & mlinCodLinha & "]"
+			sSql = sSql & " ORDER BY L.linCodLinha ASC, LP.lprDataPreco Desc"
 		Else
 			sSql = sSql & " ORDER BY L.linCodLinha ASC, LP.lprDataPreco Desc"
 		End If
@@ -653,6 +658,7 @@ ExcluiErr:
 		End If
 		
 		mvarDset.MoveNext()
+		mDefPrecoAtual = 0
 		' Rows for the line loaded last (mLinAnt) are skipped, so each line is returned once, with
 		' the price row that sorts first for it.
 		Do While Not mvarDset.EOF
