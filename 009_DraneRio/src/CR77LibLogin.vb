@@ -68,9 +68,9 @@ Friend Module CR77LibLogin
                         sUsrID = ""
                     End If
                 Else
-                    'Procura em Variaveis de ambiente
-                    If Environ("USERNAME") <> "" Then
-                        sUsrID = UCase(Environ("USERNAME"))
+                    'Procura o usuário logado no S.O.
+                    If System.Environment.UserName <> "" Then
+                        sUsrID = UCase(System.Environment.UserName)
                         Call CR77Lib.CR_fGetUsuarioSistema(sUsrID, sResp)
                         If Trim$(sResp) = "" Then
                             sUsrID = ""
