@@ -270,7 +270,7 @@ CR_sCarregaFiliaisLstBox_Err:
             Exit Sub
         End If
 
-        If Trim(pCbEmp.Text) = "" Then
+        If Trim(pCodEmp) = "" Then
             iErro = CR77Lib.oErr.CR_Msg(504, vbCritical, "Assinala Empresa")
         Else
             iLnCounts = pCbEmp.ListCount - 1
@@ -399,7 +399,7 @@ CR_sCarregaFiliaisLstBox_Err:
     ''' Reads only parameter sequence 1, parsed with CShort after Trim. All errors, including a
     ''' non-numeric value, are ignored.
     ''' </summary>
-    Public Sub CR_sCarregaParEmp(ByVal pEmp As String, ByVal pSalDia As Short)
+    Public Sub CR_sCarregaParEmp(ByVal pEmp As String, ByRef pSalDia As Short)
         ' ------------------------------------------------------------------
         '   Carrega + usada dos Par da Empresa
         ' ------------------------------------------------------------------
@@ -414,7 +414,7 @@ CR_sCarregaFiliaisLstBox_Err:
 
         rRs = CR77LibLogin.HSIS.BDConexao.Execute(sSql)
 
-        While rRs.EOF = False
+        While Not rRs Is Nothing AndAlso rRs.EOF = False
             Select Case rRs.Fields("parEmpNroSequencial").Value
                 Case 1
                     pSalDia = CShort(Trim(rRs.Fields("parEmpConteudoParam").Value))
@@ -620,6 +620,7 @@ CR_sCarregaEmpresas_Err:
                 oRegistro.SetValue(pModulo, CStr(pModo))
                 CR_f76SetModoImpressao = vbTrue
             End If
+            oRegistro.Close()
         End If
 
 
@@ -724,6 +725,7 @@ CR_fIncluiMatricExt_Err:
             Else
                 CR77Lib.RP_iHeight = CShort(sTmp)
             End If
+            oRegistro.Close()
         End If
 
 
