@@ -593,6 +593,7 @@ Rot_Erro:
             MsgBox6("Execute o Serviço de Atualização nº 764! Rotina de exames toxicológicos para motoristas desativada", MsgBoxStyle.Information, "Exames Médicos CAGED")
             chkRotExmCaged.Value = VBRUN.CheckBoxConstants.vbUnchecked
             chkRotExmCaged.Enabled = False
+            I_ProcGeracaoAtivo += 1
             Exit Sub
         End If
 
