@@ -84,25 +84,6 @@ Partial Friend Class f77ESOS2100CadInicialVinc
             nCont = 0
             While Not rs77.EOF
 
-                ' The row is marked exported before its XML is built, and a later generation or
-                ' signing error does not undo the mark. With the per-branch filter on, a marked
-                ' row is left out of the next export of the same batch.
-                sSql = ""
-                sSql = sSql & " UPDATE ESO_CAD_TRABALHADOR SET "
-                sSql = sSql & " Exportado = $[S] "
-                sSql = sSql & " WHERE DataGeracao = @" & VB.Left(lstLista.Text, 10)
-                sSql = sSql & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-                sSql = sSql & " AND CodEmpresa = $[" & CR77LibLogin.HSIS.CodEmpresa & "]"
-                sSql = sSql & " AND Evento = $[S-2190]"
-                sSql = sSql & " AND idEvento = $[" & rs77.Fields("idEvento").Value & "]"
-                If CR77Lib.oSQL.CR_Traduz(sSql, False) Then
-                    CR77LibLogin.HSIS.BDConexao.Execute(CR77Lib.oSQL.CR_SQLGerado)
-                Else
-                    nStatus = CR77Lib.oErr.CR_ExibeErros(1019, CR77Lib.oSQL.CR_MsgErro & vbCrLf & CR77Lib.oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
-                    Exit Sub
-                End If
-
-
                 oEventsoEsocial = New HGeraXML.NS_evtAdmPrelim.eSocial()
 
                 nCont = nCont + 1
@@ -120,7 +101,7 @@ Partial Friend Class f77ESOS2100CadInicialVinc
                 oEventsoEsocial.evtAdmPrelim.infoRegPrelim.dtAdm = If(IsNull6(rs77.Fields("DtAdmissao").Value), "", CR77Lib.ESO_Valida_Data(rs77.Fields("DtAdmissao").Value))
 
                 If CR77LibWS_eSocial.gCaminhoGeraXMLeSocial = "" Then
-                    MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information) : Exit Sub
+                    MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information) : GoTo vFecha
                 Else
                     ' The output folder comes from company parameter 4 and is created when it does
                     ' not exist.
@@ -149,6 +130,24 @@ Partial Friend Class f77ESOS2100CadInicialVinc
                 ElseIf liRetAssXML Then
                     IsOk = False
                     vMensagemRet = vMensagemRet & " " & rs77.Fields("idEvento").Value & " - HASSINA " & liRetAssXML
+                Else
+                    ' The row is marked exported only after its XML is built and signed. With the
+                    ' per-branch filter on, a marked row is left out of the next export of the same
+                    ' batch.
+                    sSql = ""
+                    sSql = sSql & " UPDATE ESO_CAD_TRABALHADOR SET "
+                    sSql = sSql & " Exportado = $[S] "
+                    sSql = sSql & " WHERE DataGeracao = @" & VB.Left(lstLista.Text, 10)
+                    sSql = sSql & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
+                    sSql = sSql & " AND CodEmpresa = $[" & CR77LibLogin.HSIS.CodEmpresa & "]"
+                    sSql = sSql & " AND Evento = $[S-2190]"
+                    sSql = sSql & " AND idEvento = $[" & rs77.Fields("idEvento").Value & "]"
+                    If CR77Lib.oSQL.CR_Traduz(sSql, False) Then
+                        CR77LibLogin.HSIS.BDConexao.Execute(CR77Lib.oSQL.CR_SQLGerado)
+                    Else
+                        nStatus = CR77Lib.oErr.CR_ExibeErros(1019, CR77Lib.oSQL.CR_MsgErro & vbCrLf & CR77Lib.oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                        GoTo vFecha
+                    End If
                 End If
 
                 rs77.MoveNext()
@@ -170,9 +169,19 @@ Partial Friend Class f77ESOS2100CadInicialVinc
         rs77 = Nothing
 
         Exit Sub
+vFecha:
+        CR77Lib.oProgresso.CR_Termina()
+        rs77.Close()
+        rs77 = Nothing
+        Exit Sub
 vError:
         ' Erl reports the numbered line where the error was raised.
         nStatus = CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Exportação XML ambiente eSocial Lin.: " & Erl, 0)
+        If Not rs77 Is Nothing Then
+            If rs77.State <> ADODB.ObjectStateEnum.adStateClosed Then rs77.Close()
+            rs77 = Nothing
+        End If
+        CR77Lib.oProgresso.CR_Termina()
     End Sub
 
 
@@ -198,12 +207,11 @@ vError:
 
         Dim iCountReg As Short
         Dim longSeconds As Double
-        ' Spins until the timer passes start plus one second, so at least one second goes by
+        ' Waits one second, so at least one second goes by
         ' before the time stamp below is taken. Two quick clicks therefore get different
         ' HoraGeracao values.
         longSeconds = Timer6()
-        Do While Timer6() <= longSeconds + 1
-        Loop
+        System.Threading.Thread.Sleep(1000)
         Dim str01 As String = ""
         Dim bMensagemOri As Boolean = False
 
