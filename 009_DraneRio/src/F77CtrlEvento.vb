@@ -105,6 +105,7 @@ Friend Class F77CtrlEvento
 
 #Region "Métodos Private 'Ocultos'"
     Private Sub cmdExibeLog_Click() Handles cmdExibeLog.Click
+        If Me.fLoading Then Exit Sub
 
         ' A blank box passes the check. Val of blank text is 0, the same value as typing 0, which
         ' the tooltip calls the complete history.
@@ -179,8 +180,7 @@ erro_Renamed:
                     .Col = 0 : .CellAlignment = MSFlexGridLib.AlignmentSettings.flexAlignCenterBottom : .Text = Me.oEvenExec.CodEvento
                     .Col = 1 : .CellAlignment = MSFlexGridLib.AlignmentSettings.flexAlignLeftBottom
                     scodEvento = Me.oEvenExec.CodEvento
-                    ' sBuscaNome also sets fLoading to False and the pointer back to default, so
-                    ' both change after the first row.
+                    ' sBuscaNome leaves fLoading and the pointer as they are while rows load.
                     Call sBuscaNome()
                     .Text = sNomeEvento
                     .Col = 2 : .CellAlignment = MSFlexGridLib.AlignmentSettings.flexAlignCenterBottom : .Text = Me.oEvenExec.DtEvento
@@ -270,6 +270,7 @@ erro_Renamed:
     ''' reloads the log.
     ''' </summary>
     Private Sub grGrid_Click() Handles grGrid.Click
+        If Me.fLoading Then Exit Sub
 
         With grGrid
             .Col = 0 : .Row = .RowSel
@@ -367,13 +368,14 @@ erro_Renamed:
     End Sub
 
     ''' <summary>
-    ''' Maps scodEvento to the display name in sNomeEvento. An unlisted code leaves sNomeEvento as
-    ''' it was, so the caller writes the last name set.
+    ''' Maps scodEvento to the display name in sNomeEvento. An unlisted code leaves sNomeEvento
+    ''' blank.
     ''' </summary>
     Private Sub sBuscaNome()
 
         On Error GoTo erro_Renamed
 
+        sNomeEvento = ""
         Select Case scodEvento
             Case "S-1000"
                 sNomeEvento = "Informações do Empregador/Contribuinte"
@@ -466,9 +468,9 @@ erro_Renamed:
             Case "S-5012"
                 sNomeEvento = "Informações do IRRF consolidadas por contribuinte"
         End Select
+        Exit Sub
 
-' Runs on every call, clearing fLoading and resetting the pointer even in the middle of a grid
-' load.
+' Runs only after an error, clearing fLoading and resetting the pointer.
 saida:
         fLoading = False
         Me.MousePointer = VBRUN.MousePointerConstants.vbDefault
