@@ -89,7 +89,7 @@ Friend Class f77EsoGpsComProducaoEdita
 
     ''' <summary>
     ''' A value of 1 opens an empty form with CNPJ selected. Any other value loads the existing
-    ''' record in sMostraTela. After a save it is set to 2.
+    ''' record in sMostraTela. After a successful save it is set to 2.
     ''' </summary>
     Public WriteOnly Property CR_ModoOperacao() As Short
         Set(ByVal value As Short)
@@ -442,11 +442,13 @@ Friend Class f77EsoGpsComProducaoEdita
                     CR77Lib.oModObj.CR_f77CtrGerEventoAlt("S-1260")
                     'FIM 001
 
-                    mModoOperacao = 2
+                    If .Retorno = 0 Then
+                        mModoOperacao = 2
 
-                    frInfContratante.Enabled = False
-                    txSerie.Enabled = False
-                    txNumDocto.Enabled = False
+                        frInfContratante.Enabled = False
+                        txSerie.Enabled = False
+                        txNumDocto.Enabled = False
+                    End If
 
                 End With
 
