@@ -15,8 +15,8 @@ Partial Class f77ESOS1020TabLotacoes
 		Inherits VBLibrary.VB6Form
 	
 	''' <summary>
-	''' Exports the S-1020 records of the batch picked in lstLista. Each pending row is marked
-	''' exported, turned into one XML file, then signed; one failure anywhere blocks the final
+	''' Exports the S-1020 records of the batch picked in lstLista. Each pending row is turned
+	''' into one XML file, signed, then marked exported; one failure anywhere blocks the final
 	''' success report for the whole batch.
 	''' </summary>
 	Private Sub cmdExportacao_Click() Handles cmdExportacao.Click
@@ -95,9 +95,8 @@ Partial Class f77ESOS1020TabLotacoes
             Do While Not RSS.EOF
                 '-- Atualiza tabela de controle gerado X exportado
                 sSQL = ""
-                ' The row is marked exported before its file is generated or signed. A later
-                ' failure for this record, or an exit further down, still leaves it marked "S",
-                ' and with the "1" setting it will not be selected again.
+                ' The row is marked exported only after its file is generated and signed. A
+                ' failure for this record, or an exit further down, leaves it unmarked.
                 sSQL = sSQL & " UPDATE ESO_S1020_TAB_LOTACAO SET "
                 sSQL = sSQL & " Exportado = $[S] "
                 sSQL = sSQL & " WHERE DataGeracao = @" & CStr(Left(CStr(lstLista.Text), 10))
@@ -106,12 +105,6 @@ Partial Class f77ESOS1020TabLotacoes
                 ' idEvento narrows the update to the current row only, within the same batch and
                 ' company.
                 sSQL = sSQL & " AND idEvento = $[" & RSS.Fields("idEvento").Value & "]"
-                If oSQL.CR_Traduz(sSQL, False) Then
-                    CR77LibLogin.HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
-                Else
-                    iRetorno = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
-                    Exit Sub
-                End If
                 ' New objects for every row, so no field or optional group from the previous
                 ' record leaks into this one.
                 XMLTabLotacao = New NS_evtTabLotacao.eSocial()
@@ -133,61 +126,61 @@ Partial Class f77ESOS1020TabLotacoes
                 Redim6(ProcJudTerceiro, 0, 0)
                 ' A slot is added only when its process number is non-empty. codProcJudTercN and
                 ' codSuspN of the same index travel with it.
-                If (Not IsNull6(RSS.Fields("nrProcJud0").Value)) And (RSS.Fields("nrProcJud0").Value <> "") Then
+                If (Not IsNull6(RSS.Fields("nrProcJud0").Value)) AndAlso (RSS.Fields("nrProcJud0").Value <> "") Then
                     RedimPreserve6(ProcJudTerceiro, 0, UBound(ProcJudTerceiro) + 1)
                     ProcJudTerceiro(UBound(ProcJudTerceiro)).codTerc = If(IsNull6(RSS.Fields("codProcJudTerc0").Value), "", RSS.Fields("codProcJudTerc0").Value)
                     ProcJudTerceiro(UBound(ProcJudTerceiro)).nrProcJud = If(IsNull6(RSS.Fields("nrProcJud0").Value), "", RSS.Fields("nrProcJud0").Value)
                     ProcJudTerceiro(UBound(ProcJudTerceiro)).codSusp = If(IsNull6(RSS.Fields("codSusp0").Value), 0, If(RSS.Fields("codSusp0").Value = 0, 0, RSS.Fields("codSusp0").Value))
                 End If
-                If (Not IsNull6(RSS.Fields("nrProcJud1").Value)) And (RSS.Fields("nrProcJud1").Value <> "") Then
+                If (Not IsNull6(RSS.Fields("nrProcJud1").Value)) AndAlso (RSS.Fields("nrProcJud1").Value <> "") Then
                     RedimPreserve6(ProcJudTerceiro, 0, UBound(ProcJudTerceiro) + 1)
                     ProcJudTerceiro(UBound(ProcJudTerceiro)).codTerc = If(IsNull6(RSS.Fields("codProcJudTerc1").Value), "", RSS.Fields("codProcJudTerc1").Value)
                     ProcJudTerceiro(UBound(ProcJudTerceiro)).nrProcJud = If(IsNull6(RSS.Fields("nrProcJud1").Value), "", RSS.Fields("nrProcJud1").Value)
                     ProcJudTerceiro(UBound(ProcJudTerceiro)).codSusp = If(IsNull6(RSS.Fields("codSusp1").Value), 0, If(RSS.Fields("codSusp1").Value = 0, 0, RSS.Fields("codSusp1").Value))
                 End If
-                If (Not IsNull6(RSS.Fields("nrProcJud2").Value)) And (RSS.Fields("nrProcJud2").Value <> "") Then
+                If (Not IsNull6(RSS.Fields("nrProcJud2").Value)) AndAlso (RSS.Fields("nrProcJud2").Value <> "") Then
                     RedimPreserve6(ProcJudTerceiro, 0, UBound(ProcJudTerceiro) + 1)
                     ProcJudTerceiro(UBound(ProcJudTerceiro)).codTerc = If(IsNull6(RSS.Fields("codProcJudTerc2").Value), "", RSS.Fields("codProcJudTerc2").Value)
                     ProcJudTerceiro(UBound(ProcJudTerceiro)).nrProcJud = If(IsNull6(RSS.Fields("nrProcJud2").Value), "", RSS.Fields("nrProcJud2").Value)
                     ProcJudTerceiro(UBound(ProcJudTerceiro)).codSusp = If(IsNull6(RSS.Fields("codSusp2").Value), 0, If(RSS.Fields("codSusp2").Value = 0, 0, RSS.Fields("codSusp2").Value))
                 End If
-                If (Not IsNull6(RSS.Fields("nrProcJud3").Value)) And (RSS.Fields("nrProcJud3").Value <> "") Then
+                If (Not IsNull6(RSS.Fields("nrProcJud3").Value)) AndAlso (RSS.Fields("nrProcJud3").Value <> "") Then
                     RedimPreserve6(ProcJudTerceiro, 0, UBound(ProcJudTerceiro) + 1)
                     ProcJudTerceiro(UBound(ProcJudTerceiro)).codTerc = If(IsNull6(RSS.Fields("codProcJudTerc3").Value), "", RSS.Fields("codProcJudTerc3").Value)
                     ProcJudTerceiro(UBound(ProcJudTerceiro)).nrProcJud = If(IsNull6(RSS.Fields("nrProcJud3").Value), "", RSS.Fields("nrProcJud3").Value)
                     ProcJudTerceiro(UBound(ProcJudTerceiro)).codSusp = If(IsNull6(RSS.Fields("codSusp3").Value), 0, If(RSS.Fields("codSusp3").Value = 0, 0, RSS.Fields("codSusp3").Value))
                 End If
-                If (Not IsNull6(RSS.Fields("nrProcJud4").Value)) And (RSS.Fields("nrProcJud4").Value <> "") Then
+                If (Not IsNull6(RSS.Fields("nrProcJud4").Value)) AndAlso (RSS.Fields("nrProcJud4").Value <> "") Then
                     RedimPreserve6(ProcJudTerceiro, 0, UBound(ProcJudTerceiro) + 1)
                     ProcJudTerceiro(UBound(ProcJudTerceiro)).codTerc = If(IsNull6(RSS.Fields("codProcJudTerc4").Value), "", RSS.Fields("codProcJudTerc4").Value)
                     ProcJudTerceiro(UBound(ProcJudTerceiro)).nrProcJud = If(IsNull6(RSS.Fields("nrProcJud4").Value), "", RSS.Fields("nrProcJud4").Value)
                     ProcJudTerceiro(UBound(ProcJudTerceiro)).codSusp = If(IsNull6(RSS.Fields("codSusp4").Value), 0, If(RSS.Fields("codSusp4").Value = 0, 0, RSS.Fields("codSusp4").Value))
                 End If
-                If (Not IsNull6(RSS.Fields("nrProcJud5").Value)) And (RSS.Fields("nrProcJud5").Value <> "") Then
+                If (Not IsNull6(RSS.Fields("nrProcJud5").Value)) AndAlso (RSS.Fields("nrProcJud5").Value <> "") Then
                     RedimPreserve6(ProcJudTerceiro, 0, UBound(ProcJudTerceiro) + 1)
                     ProcJudTerceiro(UBound(ProcJudTerceiro)).codTerc = If(IsNull6(RSS.Fields("codProcJudTerc5").Value), "", RSS.Fields("codProcJudTerc5").Value)
                     ProcJudTerceiro(UBound(ProcJudTerceiro)).nrProcJud = If(IsNull6(RSS.Fields("nrProcJud5").Value), "", RSS.Fields("nrProcJud5").Value)
                     ProcJudTerceiro(UBound(ProcJudTerceiro)).codSusp = If(IsNull6(RSS.Fields("codSusp5").Value), 0, If(RSS.Fields("codSusp5").Value = 0, 0, RSS.Fields("codSusp5").Value))
                 End If
-                If (Not IsNull6(RSS.Fields("nrProcJud6").Value)) And (RSS.Fields("nrProcJud6").Value <> "") Then
+                If (Not IsNull6(RSS.Fields("nrProcJud6").Value)) AndAlso (RSS.Fields("nrProcJud6").Value <> "") Then
                     RedimPreserve6(ProcJudTerceiro, 0, UBound(ProcJudTerceiro) + 1)
                     ProcJudTerceiro(UBound(ProcJudTerceiro)).codTerc = If(IsNull6(RSS.Fields("codProcJudTerc6").Value), "", RSS.Fields("codProcJudTerc6").Value)
                     ProcJudTerceiro(UBound(ProcJudTerceiro)).nrProcJud = If(IsNull6(RSS.Fields("nrProcJud6").Value), "", RSS.Fields("nrProcJud6").Value)
                     ProcJudTerceiro(UBound(ProcJudTerceiro)).codSusp = If(IsNull6(RSS.Fields("codSusp6").Value), 0, If(RSS.Fields("codSusp6").Value = 0, 0, RSS.Fields("codSusp6").Value))
                 End If
-                If (Not IsNull6(RSS.Fields("nrProcJud7").Value)) And (RSS.Fields("nrProcJud7").Value <> "") Then
+                If (Not IsNull6(RSS.Fields("nrProcJud7").Value)) AndAlso (RSS.Fields("nrProcJud7").Value <> "") Then
                     RedimPreserve6(ProcJudTerceiro, 0, UBound(ProcJudTerceiro) + 1)
                     ProcJudTerceiro(UBound(ProcJudTerceiro)).codTerc = If(IsNull6(RSS.Fields("codProcJudTerc7").Value), "", RSS.Fields("codProcJudTerc7").Value)
                     ProcJudTerceiro(UBound(ProcJudTerceiro)).nrProcJud = If(IsNull6(RSS.Fields("nrProcJud7").Value), "", RSS.Fields("nrProcJud7").Value)
                     ProcJudTerceiro(UBound(ProcJudTerceiro)).codSusp = If(IsNull6(RSS.Fields("codSusp7").Value), 0, If(RSS.Fields("codSusp7").Value = 0, 0, RSS.Fields("codSusp7").Value))
                 End If
-                If (Not IsNull6(RSS.Fields("nrProcJud8").Value)) And (RSS.Fields("nrProcJud8").Value <> "") Then
+                If (Not IsNull6(RSS.Fields("nrProcJud8").Value)) AndAlso (RSS.Fields("nrProcJud8").Value <> "") Then
                     RedimPreserve6(ProcJudTerceiro, 0, UBound(ProcJudTerceiro) + 1)
                     ProcJudTerceiro(UBound(ProcJudTerceiro)).codTerc = If(IsNull6(RSS.Fields("codProcJudTerc8").Value), "", RSS.Fields("codProcJudTerc8").Value)
                     ProcJudTerceiro(UBound(ProcJudTerceiro)).nrProcJud = If(IsNull6(RSS.Fields("nrProcJud8").Value), "", RSS.Fields("nrProcJud8").Value)
                     ProcJudTerceiro(UBound(ProcJudTerceiro)).codSusp = If(IsNull6(RSS.Fields("codSusp8").Value), 0, If(RSS.Fields("codSusp8").Value = 0, 0, RSS.Fields("codSusp8").Value))
                 End If
-                If (Not IsNull6(RSS.Fields("nrProcJud9").Value)) And (RSS.Fields("nrProcJud9").Value <> "") Then
+                If (Not IsNull6(RSS.Fields("nrProcJud9").Value)) AndAlso (RSS.Fields("nrProcJud9").Value <> "") Then
                     RedimPreserve6(ProcJudTerceiro, 0, UBound(ProcJudTerceiro) + 1)
                     ProcJudTerceiro(UBound(ProcJudTerceiro)).codTerc = If(IsNull6(RSS.Fields("codProcJudTerc9").Value), "", RSS.Fields("codProcJudTerc9").Value)
                     ProcJudTerceiro(UBound(ProcJudTerceiro)).nrProcJud = If(IsNull6(RSS.Fields("nrProcJud9").Value), "", RSS.Fields("nrProcJud9").Value)
@@ -207,7 +200,7 @@ Partial Class f77ESOS1020TabLotacoes
                     XMLTabLotacaoInclusao.dadosLotacao.tpLotacao = If(IsNull6(RSS.Fields("tpLotacao").Value), "", Right("0" & RSS.Fields("tpLotacao").Value, 2))
                     ' tpInscSpecified decides whether the XML serializer writes tpInsc. A null or
                     ' zero tpInscEstab is treated as absent and the element is left out.
-                    If (Not IsNull6(RSS.Fields("tpInscEstab").Value)) And (RSS.Fields("tpInscEstab").Value <> 0) Then
+                    If (Not IsNull6(RSS.Fields("tpInscEstab").Value)) AndAlso (RSS.Fields("tpInscEstab").Value <> 0) Then
                         XMLTabLotacaoInclusao.dadosLotacao.tpInscSpecified = True
                         XMLTabLotacaoInclusao.dadosLotacao.tpInsc = If(IsNull6(RSS.Fields("tpInscEstab").Value), Empty6, If(RSS.Fields("tpInscEstab").Value = 0, Empty6, RSS.Fields("tpInscEstab").Value))
                     Else
@@ -219,7 +212,7 @@ Partial Class f77ESOS1020TabLotacoes
                     XMLTabLotacaoInclusao.dadosLotacao.fpasLotacao.codTercsSusp = If(IsNull6(RSS.Fields("codTercsSusp").Value), Empty6, If(RSS.Fields("codTercsSusp").Value = "", Empty6, RSS.Fields("codTercsSusp").Value))
                     ' The partial-employer group is filled only when the contractor type is
                     ' non-empty. Otherwise it is set to Nothing so the group is not written.
-                    If (Not IsNull6(RSS.Fields("tpInscContratante").Value)) And (RSS.Fields("tpInscContratante").Value <> "") Then
+                    If (Not IsNull6(RSS.Fields("tpInscContratante").Value)) AndAlso (RSS.Fields("tpInscContratante").Value <> "") Then
                         XMLTabLotacaoInclusao.dadosLotacao.infoEmprParcial.tpInscContrat = If(IsNull6(RSS.Fields("tpInscContratante").Value), 0, Val(RSS.Fields("tpInscContratante").Value))
                         XMLTabLotacaoInclusao.dadosLotacao.infoEmprParcial.nrInscContrat = If(IsNull6(RSS.Fields("nrInscContratante").Value), "", RSS.Fields("nrInscContratante").Value)
                         XMLTabLotacaoInclusao.dadosLotacao.infoEmprParcial.tpInscProp = If(IsNull6(RSS.Fields("tpInscProprietario").Value), 0, Val(RSS.Fields("tpInscProprietario").Value))
@@ -239,7 +232,7 @@ Partial Class f77ESOS1020TabLotacoes
                     XMLTabLotacaoAlteracao.ideLotacao.fimValid = If(IsNull6(RSS.Fields("dtFimValidade").Value), Empty6, If(RSS.Fields("dtFimValidade").Value = "", Empty6, RSS.Fields("dtFimValidade").Value))
                     XMLTabLotacaoAlteracao.dadosLotacao.tpLotacao = If(IsNull6(RSS.Fields("tpLotacao").Value), "", Right("0" & RSS.Fields("tpLotacao").Value, 2))
                     ' Same rule as for inclusion: zero or null means tpInsc is not written.
-                    If (Not IsNull6(RSS.Fields("tpInscEstab").Value)) And (RSS.Fields("tpInscEstab").Value <> 0) Then
+                    If (Not IsNull6(RSS.Fields("tpInscEstab").Value)) AndAlso (RSS.Fields("tpInscEstab").Value <> 0) Then
                         XMLTabLotacaoAlteracao.dadosLotacao.tpInscSpecified = True
                         XMLTabLotacaoAlteracao.dadosLotacao.tpInsc = If(IsNull6(RSS.Fields("tpInscEstab").Value), Empty6, If(RSS.Fields("tpInscEstab").Value = 0, Empty6, RSS.Fields("tpInscEstab").Value))
                     Else
@@ -249,7 +242,7 @@ Partial Class f77ESOS1020TabLotacoes
                     XMLTabLotacaoAlteracao.dadosLotacao.fpasLotacao.fpas = If(IsNull6(RSS.Fields("fpas").Value), 0, RSS.Fields("fpas").Value)
                     XMLTabLotacaoAlteracao.dadosLotacao.fpasLotacao.codTercs = If(IsNull6(RSS.Fields("codTerceiros").Value), "", RSS.Fields("codTerceiros").Value)
                     XMLTabLotacaoAlteracao.dadosLotacao.fpasLotacao.codTercsSusp = If(IsNull6(RSS.Fields("codTercsSusp").Value), Empty6, If(RSS.Fields("codTercsSusp").Value = "", Empty6, RSS.Fields("codTercsSusp").Value))
-                    If (Not IsNull6(RSS.Fields("tpInscContratante").Value)) And (RSS.Fields("tpInscContratante").Value <> "") Then
+                    If (Not IsNull6(RSS.Fields("tpInscContratante").Value)) AndAlso (RSS.Fields("tpInscContratante").Value <> "") Then
                         XMLTabLotacaoAlteracao.dadosLotacao.infoEmprParcial.tpInscContrat = If(IsNull6(RSS.Fields("tpInscContratante").Value), 0, Val(RSS.Fields("tpInscContratante").Value))
                         XMLTabLotacaoAlteracao.dadosLotacao.infoEmprParcial.nrInscContrat = If(IsNull6(RSS.Fields("nrInscContratante").Value), "", RSS.Fields("nrInscContratante").Value)
                         XMLTabLotacaoAlteracao.dadosLotacao.infoEmprParcial.tpInscProp = If(IsNull6(RSS.Fields("tpInscProprietario").Value), 0, Val(RSS.Fields("tpInscProprietario").Value))
@@ -274,10 +267,12 @@ Partial Class f77ESOS1020TabLotacoes
                     XMLTabLotacao.EvtTabLotacao.infoLotacao.Item = XMLTabLotacaoExclusao
                 End If
                 
-                ' This is checked per record, after the UPDATE. Leaving here keeps the current row
-                ' marked exported.
+                ' This is checked per record, before the UPDATE. Leaving here keeps the current row
+                ' unmarked.
                 If gCaminhoGeraXMLeSocial = "" Then
                     MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information Or MsgBoxStyle.OKOnly)
+                    RSS.Close()
+                    oProgresso.CR_Termina()
                     Exit Sub
                 End If
                 If Dir6(gCaminhoGeraXMLeSocial, FileAttribute.Directory) = vbNullString Then
@@ -304,6 +299,15 @@ Partial Class f77ESOS1020TabLotacoes
                 ElseIf sRecibo Then
                     bGravaBanco = False
                     msgErroGera = msgErroGera & " " & RSS.Fields("idEvento").Value & " - HASSINA " & sRecibo
+                Else
+                    If oSQL.CR_Traduz(sSQL, False) Then
+                        CR77LibLogin.HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
+                    Else
+                        iRetorno = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                        RSS.Close()
+                        oProgresso.CR_Termina()
+                        Exit Sub
+                    End If
                 End If
                 RSS.MoveNext()
             Loop
