@@ -165,7 +165,7 @@ Private Sub cmdAtualizacao_Click() Handles cmdAtualizacao.Click
 
     If iFilialResp = 0 Then
         VB6Methods.MsgBox6("Defina a filial matriz/empregador em Parâmetros de Empresa eSocial (parâmetro nro. 1)!", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Crítica")
-        Exit Sub
+        GoTo L4
     End If
 
     ' rotina principal de geração do arquivo
@@ -304,8 +304,10 @@ LoopBuscaSocial:
             ' when the history was saved, or every day will look new.
             If oHorar.ESHorDiaVariavel = 1 Then
                 lsCodJornada = oHorar.CodHorario & "-12_" & CStr(oHorarDia.DiaSemana)
+                s1 = Val(CStr(oHorarDia.DiaSemana))
             Else
                 lsCodJornada = oHorar.CodHorario & "-12_" & oHorarDia.CodJorESocial
+                s1 = Val(CStr(oHorarDia.CodJorESocial))
             End If
 
 
@@ -1003,8 +1005,8 @@ LoopBuscaSocial:
                             .Exportado = ""
                             .dtIniNovaValidadeAlt = .dtIniValidade
                             ' antes o campo era null
-                            TAno = Year(BDataGeracao)
-                            TMes = Month(BDataGeracao)
+                            TAno = Val(Strings.Left(txeCompet.Text, 4))
+                            TMes = Val(Strings.Right(txeCompet.Text, 2))
                             TMes = TMes - 1
                             If TMes = 0 Then
                                 TMes = 12
