@@ -98,23 +98,6 @@ Partial Friend Class f77ESOS1080TabOperPortuarios
 
             While Not rsMontaSet.EOF()
 
-                sSQL = ""
-                ' The row is flagged before its file is built or signed. With parameter 630 set to
-                ' "1", a row that fails later is still skipped on the next run.
-                sSQL = sSQL & " UPDATE ESO_S1080_TAB_OPERPORTUARIO SET "
-                sSQL = sSQL & " Exportado = $[S] "
-                sSQL = sSQL & " WHERE DataGeracao = @" & Strings.Left(lstLista.Text, 10)
-                sSQL = sSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-                sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-                sSQL = sSQL & " AND idEvento = $[" & rsMontaSet.Fields("idEvento").Value & "]"
-
-                If oSQL.CR_Traduz(sSQL, False) Then
-                    HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
-                Else
-                    iErro = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
-                    Exit Sub
-                End If
-
                 ' ------------------------------------------------------------
                 ' TRANSMISSÃO XML P/ RECEITA FEDERAL
                 ' ------------------------------------------------------------
@@ -176,10 +159,11 @@ Partial Friend Class f77ESOS1080TabOperPortuarios
 
                 End If
 
-                ' The path is checked for every row. An empty path stops the batch after the
-                ' current row has already been flagged as exported.
+                ' The path is checked for every row. An empty path stops the batch before the
+                ' current row is flagged as exported.
                 If CR77LibWS_eSocial.gCaminhoGeraXMLeSocial = "" Then
                     VB6Methods.MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information, Nothing)
+                    LiberaExportacao(rsMontaSet)
                     Exit Sub
                 Else
                     If VB6Methods.Dir6(CR77LibWS_eSocial.gCaminhoGeraXMLeSocial, FileAttribute.Directory) = "" Then
@@ -220,6 +204,26 @@ Partial Friend Class f77ESOS1080TabOperPortuarios
                     bEMitido = False
                     sMSGSoc = sMSGSoc & " " & rsMontaSet.Fields("idEvento").Value & " - HASSINA " & iRetAssinatura
 
+                Else
+
+                    sSQL = ""
+                    ' The row is flagged only after its file is built and signed, so with parameter
+                    ' 630 set to "1" a row that failed is read again on the next run.
+                    sSQL = sSQL & " UPDATE ESO_S1080_TAB_OPERPORTUARIO SET "
+                    sSQL = sSQL & " Exportado = $[S] "
+                    sSQL = sSQL & " WHERE DataGeracao = @" & Strings.Left(lstLista.Text, 10)
+                    sSQL = sSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
+                    sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+                    sSQL = sSQL & " AND idEvento = $[" & rsMontaSet.Fields("idEvento").Value & "]"
+
+                    If oSQL.CR_Traduz(sSQL, False) Then
+                        HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
+                    Else
+                        iErro = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                        LiberaExportacao(rsMontaSet)
+                        Exit Sub
+                    End If
+
                 End If
 
                 rsMontaSet.MoveNext()
@@ -247,7 +251,15 @@ Partial Friend Class f77ESOS1080TabOperPortuarios
 		Exit Sub
 TrataErro: 
 		iErro = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Exportação XML ambiente eSocial Lin.: " & Erl(), 0)
+		LiberaExportacao(rsMontaSet)
 		Exit Sub
 		
+	End Sub
+	
+	Private Sub LiberaExportacao(ByRef rs As ADODB.Recordset)
+		On Error Resume Next
+		If rs IsNot Nothing AndAlso (rs.State And ObjectStateEnum.adStateOpen) <> 0 Then rs.Close()
+		rs = Nothing
+		oProgresso.CR_Termina()
 	End Sub
 End Class
