@@ -336,14 +336,16 @@ Partial Class f77ESOS1200RemunRGPS
             iUltimoDia = CR77Lib.oLib.CR_fUltimoDiaMes(iMes, iAno)
             VB6Methods.Format6(iUltimoDia & "/" & VB6Methods.Format6(iMes, "0#", 0, 0) & "/" & iAno, "dd/mm/yyyy", 0, 0)
 
-            ' The loop runs until Timer6 passes its start value by more than a second. The
-            ' date and the time to the second are stamped on every record, so this keeps the
-            ' stamp apart from that of a run started in the same second.
+            ' The loop runs until Timer6 passes its start value by more than a second, or
+            ' wraps at midnight. The date and the time to the second are stamped on every
+            ' record, so this keeps the stamp apart from that of a run started in the same
+            ' second.
             fTempo = VB6Methods.Timer6()
             Do
-                If VB6Methods.Timer6() > fTempo + 1 Then
+                If VB6Methods.Timer6() > fTempo + 1 Or VB6Methods.Timer6() < fTempo Then
                     Exit Do
                 End If
+                System.Threading.Thread.Sleep(50)
             Loop
             ' Formatting today to dd/mm/yyyy and reading it back drops any time part.
             dtSistema = CDate(VB6Methods.Format6(Today, "dd/mm/yyyy", 0, 0))
@@ -1082,12 +1084,14 @@ Partial Class f77ESOS1200RemunRGPS
                                 rsRubricas = CR77LibLogin.HSIS.BDConexao.Execute(sSql, , 0)
                                 If Not rsRubricas.EOF Then
                                     ' qtdDiasAv is filled only for collection types 8 and 9,
-                                    ' and this branch does not assign it for other types. It
-                                    ' is set to 0 when the header has no rubrics.
+                                    ' and is set to 0 for other types or when the header has
+                                    ' no rubrics.
                                     Select Case Val(0 & rsHeader.Fields("grpESTipoRecolhimento").Value)
                                         Case 8, 9
                                             fBuscaRubEsp(CInt(rsHeader.Fields("fihCodPessoa").Value), CInt(txeCompetFiltro.ClipText), idRubDiasTrabAv, 0, iQtdDiasAv)
                                             oEsoS1200RemRecIt.qtdDiasAv = iQtdDiasAv
+                                        Case Else
+                                            oEsoS1200RemRecIt.qtdDiasAv = 0
                                     End Select
                                 Else
                                     oEsoS1200RemRecIt.qtdDiasAv = 0
@@ -1300,7 +1304,7 @@ Partial Class f77ESOS1200RemunRGPS
                                     sSql = sSql & " WHERE rtlCodPessoa = " & rsHeader.Fields("fihCodPessoa").Value
                                     sSql = sSql & " AND rtlCodEmpresa = " & rsHeader.Fields("fihCodEmpresa").Value
                                     sSql = sSql & " AND rtlNroFilial = " & rsRateio.Fields("rtlNroFilial").Value
-                                    sSql = sSql & " AND rtlCodLotacao = " & rsRateio.Fields("rtlCodLotacao").Value
+                                    sSql = sSql & " AND rtlCodLotacao = '" & rsRateio.Fields("rtlCodLotacao").Value & "'"
                                     sSql = sSql & " AND rtlDataCompet = " & rsHeader.Fields("fihDataCompet").Value
                                     sSql = sSql & " AND rtlTipoFolha = '" & rsHeader.Fields("fihTipoFolha").Value & "'"
                                     sSql = sSql & " AND rtlTipoFolhaSecund = '" & rsHeader.Fields("fihTipoFolhaSecund").Value & "'"
@@ -1918,7 +1922,7 @@ Partial Class f77ESOS1200RemunRGPS
                                                     sSql = sSql & " WHERE rtlCodPessoa = " & rsHeaderOrig.Fields("fihCodPessoa").Value
                                                     sSql = sSql & " AND rtlCodEmpresa = " & rsHeaderOrig.Fields("fihCodEmpresa").Value
                                                     sSql = sSql & " AND rtlNroFilial = " & rsRateio.Fields("rtlNroFilial").Value
-                                                    sSql = sSql & " AND rtlCodLotacao = " & rsRateio.Fields("rtlCodLotacao").Value
+                                                    sSql = sSql & " AND rtlCodLotacao = '" & rsRateio.Fields("rtlCodLotacao").Value & "'"
                                                     sSql = sSql & " AND rtlDataCompet = " & rsHeaderOrig.Fields("fihDataCompet").Value
                                                     sSql = sSql & " AND rtlTipoFolha = '" & rsHeaderOrig.Fields("fihTipoFolha").Value & "'"
                                                     sSql = sSql & " AND rtlTipoFolhaSecund = '" & rsHeaderOrig.Fields("fihTipoFolhaSecund").Value & "'"
