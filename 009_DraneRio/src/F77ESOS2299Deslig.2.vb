@@ -30,6 +30,7 @@ Partial Friend Class f77ESOS2299Deslig
 		Dim vRetorno As Boolean
 		
 		Dim lsSQL As String = ""
+		Dim lsSQLExp As String = ""
 		
 		Dim loRs As ADODB.Recordset
 		Dim loRs2 As ADODB.Recordset
@@ -141,10 +142,10 @@ Partial Friend Class f77ESOS2299Deslig
 				lsSQL = lsSQL & " AND idEvento = $[" & loRs.Fields("idEvento").Value & "]"
 				
 				If CR77Lib.oSQL.CR_Traduz(lsSQL) Then
-					' Each record is flagged Exportado = S before its XML is built. A later
-					' failure for that record, or an early Exit Sub, leaves it flagged, so under
-					' insPrestador = "1" it is skipped on the next run of the same batch.
-					CR77LibLogin.HSIS.BDConexao.Execute(CR77Lib.oSQL.CR_SQLGerado, , -1)
+					' The translated UPDATE is kept here and run only after the record's XML was
+					' generated and signed without error, so a record that fails or is
+					' interrupted stays unflagged and is read again on the next run.
+					lsSQLExp = CR77Lib.oSQL.CR_SQLGerado
 				Else
 					lReturn = CR77Lib.oErr.CR_ExibeErros(1019, CR77Lib.oSQL.CR_MsgErro & vbCrLf & CR77Lib.oSQL.CR_SQLGerado, , "Método: MontaSet")
 					Exit Sub
@@ -187,8 +188,8 @@ Partial Friend Class f77ESOS2299Deslig
 				
 				' Any value other than "S", null included, is sent as "N". dtProjFimAPI is emitted
 				' only for "S".
-				oRegistro.EvtDeslig.infoDeslig.indPagtoAPI = If(loRs.Fields("indPagtoAPI").Value = "S", "S", "N")
-				If loRs.Fields("indPagtoAPI").Value = "S" Then
+				oRegistro.EvtDeslig.infoDeslig.indPagtoAPI = If(Not IsNull6(loRs.Fields("indPagtoAPI").Value) AndAlso loRs.Fields("indPagtoAPI").Value = "S", "S", "N")
+				If Not IsNull6(loRs.Fields("indPagtoAPI").Value) AndAlso loRs.Fields("indPagtoAPI").Value = "S" Then
 					oRegistro.EvtDeslig.infoDeslig.dtProjFimAPISpecified = True
 					oRegistro.EvtDeslig.infoDeslig.dtProjFimAPI = If(IsNull6(loRs.Fields("dtProjFimAPI").Value), Empty6, CR77Lib.ESO_Valida_Data(loRs.Fields("dtProjFimAPI").Value))
 				Else
@@ -198,14 +199,14 @@ Partial Friend Class f77ESOS2299Deslig
 				oRegistro.EvtDeslig.infoDeslig.pensAlim = If(IsNull6(loRs.Fields("idPensaoAlim").Value), 0, loRs.Fields("idPensaoAlim").Value)
 				' Codes 1 and 3 emit percAliment, and codes 2 and 3 emit vrAlim. Code 3 therefore
 				' emits both, and other codes emit neither.
-				If loRs.Fields("idPensaoAlim").Value = 1 Or loRs.Fields("idPensaoAlim").Value = 3 Then
+				If Not IsNull6(loRs.Fields("idPensaoAlim").Value) AndAlso (loRs.Fields("idPensaoAlim").Value = 1 Or loRs.Fields("idPensaoAlim").Value = 3) Then
 					oRegistro.EvtDeslig.infoDeslig.percAlimentSpecified = True
 					oRegistro.EvtDeslig.infoDeslig.percAliment = If(IsNull6(loRs.Fields("percAliment").Value), 0, CR77Lib.ESO_Valida_Valor(loRs.Fields("percAliment").Value, 2))
 				Else
 					oRegistro.EvtDeslig.infoDeslig.percAlimentSpecified = False
 				End If
 				
-				If loRs.Fields("idPensaoAlim").Value = 2 Or loRs.Fields("idPensaoAlim").Value = 3 Then
+				If Not IsNull6(loRs.Fields("idPensaoAlim").Value) AndAlso (loRs.Fields("idPensaoAlim").Value = 2 Or loRs.Fields("idPensaoAlim").Value = 3) Then
 					oRegistro.EvtDeslig.infoDeslig.vrAlimSpecified = True
 					oRegistro.EvtDeslig.infoDeslig.vrAlim = If(IsNull6(loRs.Fields("vrPensaoAlim").Value), 0, CR77Lib.ESO_Valida_Valor(loRs.Fields("vrPensaoAlim").Value, 2))
 				Else
@@ -664,6 +665,7 @@ Partial Friend Class f77ESOS2299Deslig
 								End If
 								oDetPeriodo.grauExp = If(IsNull6(loRs4.Fields("grauExp").Value), 0, loRs4.Fields("grauExp").Value)
 								oDetPeriodoS.indSimples = If(IsNull6(loRs4.Fields("indSimples").Value), 0, loRs4.Fields("indSimples").Value)
+								vADC(UBound6(vADC, 1)).idePeriodo = CloneArray6(vPeri)
 								loRs4.MoveNext()
 								
 							Loop 'loRs4
@@ -872,6 +874,8 @@ Partial Friend Class f77ESOS2299Deslig
 				ElseIf lReturnXmlDocumento <> 0 Then
 					vRetorno = False
 					vTpArq = vTpArq & " " & loRs.Fields("idEvento").Value & " - HASSINA " & lReturnXmlDocumento
+				Else
+					CR77LibLogin.HSIS.BDConexao.Execute(lsSQLExp, , -1)
 				End If
 				loRs.MoveNext()
 				
