@@ -193,6 +193,10 @@ Partial Class f77ESOS2399Deslig
                 txeCompetFiltro.SetFocus()
                 Exit Sub
             End If
+        Else
+            oErr.CR_Msg(535, 16, "Crítica")
+            txeCompetFiltro.SetFocus()
+            Exit Sub
         End If
 		If IsDate(txeDataInicial.FormattedText) = False Then
 			oErr.CR_Msg(22, 64, "Crítica")
@@ -827,9 +831,15 @@ Partial Class f77ESOS2399Deslig
 
                         rsPessoa = HSIS.BDConexao.Execute(sComando)
 
-                        .mtvDeslig = "" & rsPessoa.Fields("rscESDiretorNaoEmpregado").Value
-                        .dtDeslig = "" & rsPessoa.Fields("rscDataRescisao").Value
-                        .dtFimQuar = "" & rsPessoa.Fields("rscESDtFimQuarentena").Value
+                        If rsPessoa.EOF = False Then
+                            .mtvDeslig = "" & rsPessoa.Fields("rscESDiretorNaoEmpregado").Value
+                            .dtDeslig = "" & rsPessoa.Fields("rscDataRescisao").Value
+                            .dtFimQuar = "" & rsPessoa.Fields("rscESDtFimQuarentena").Value
+                        Else
+                            .mtvDeslig = ""
+                            .dtDeslig = ""
+                            .dtFimQuar = ""
+                        End If
 
                         ' ExcluiVinc runs before the header is saved. The MV, process, receipt and
                         ' item records for this worker are written only afterwards.
@@ -931,7 +941,7 @@ Partial Class f77ESOS2399Deslig
                             .CodEmpresa = HSIS.CodEmpresa
                             .Competencia = iCompetFolhaMV
                             .chvIdentificacao = F_LEGAIS.oCadPes.CR_EEMCodPessoa
-                            .ProcJudTpTrib = 2
+                            .ProcJudTpTrib = 3  'FGTS
                             .ProcJudNrProcJud = F_LEGAIS.oCadPes.CR_PFFESProcJudFGTSNro
                             .ProcJudCodSusp = oModObj.CR_f77GetCodSuspProcesso(.CodEmpresa, .ProcJudNrProcJud)
                             If .BuscaChave() = False Then
@@ -945,7 +955,7 @@ Partial Class f77ESOS2399Deslig
                             .CodEmpresa = HSIS.CodEmpresa
                             .Competencia = iCompetFolhaMV
                             .chvIdentificacao = F_LEGAIS.oCadPes.CR_EEMCodPessoa
-                            .ProcJudTpTrib = 2
+                            .ProcJudTpTrib = 4  'Contribuição sindical
                             .ProcJudNrProcJud = F_LEGAIS.oCadPes.CR_PFFESProcJudCSindNro
                             .ProcJudCodSusp = oModObj.CR_f77GetCodSuspProcesso(.CodEmpresa, .ProcJudNrProcJud)
                             If .BuscaChave() = False Then
@@ -1205,11 +1215,11 @@ Partial Class f77ESOS2399Deslig
                                     'Caso seja rubrica com dia , e se o campo horas-mês estiver informado
                                     'faz referência com o campo "Horas Dia", caso contrário, pega referência do campo
                                     If rsRateio!rubESRefDivCHDia.Value = 1 Then
-                                        dValor = oLib.CR_fFormataValor(CStr(rsRateio!finValorReferencia.Value))
+                                        dValor = oLib.CR_fFormataValor(CStr(rsRateio!rtlValorReferencia.Value))
                                         sTexto = Format6(dValor / rsFin!fihHorasDia.Value, "##0.00")
                                         dValor = oLib.CR_fTrunca(sTexto, 2)
                                     Else
-                                        sTexto = Format6(oLib.CR_fFormataValor(CStr(rsRateio!finValorReferencia.Value)), "##0.00")
+                                        sTexto = Format6(oLib.CR_fFormataValor(CStr(rsRateio!rtlValorReferencia.Value)), "##0.00")
                                         dValor = oLib.CR_fTrunca(sTexto, 2)
                                     End If
 
@@ -1241,7 +1251,7 @@ Partial Class f77ESOS2399Deslig
 
                                     Select Case UCase(rsRateio!rubVinculacao.Value)
                                         Case "LIQUIDO"
-                                            oEsoS2399RemRec.vrRec = oEsoS2399RemRec.vrRec + oLib.CR_fTrunca(Format6(oLib.CR_fFormataValor(CStr(rsRateio!finValorMonetario.Value)), "##0.0000"), 2)
+                                            oEsoS2399RemRec.vrRec = oEsoS2399RemRec.vrRec + oLib.CR_fTrunca(Format6(oLib.CR_fFormataValor(CStr(rsRateio!rtlValorMonetario.Value)), "##0.0000"), 2)
                                         Case Else
                                             .SalvaDireto(1)
                                     End Select
