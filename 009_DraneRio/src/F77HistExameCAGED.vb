@@ -441,7 +441,7 @@ L35:
 
     Private Sub grCot_DblClick() Handles grCot.DblClick
 
-        If CR77Lib.CR_f76ChecaUsrPriv(lsUsrPrivInd, CRSegMgr80.crEnumPrivilegios.crPrivAlterar, 0) = False Then Exit Sub
+        If CR77Lib.CR_f76ChecaUsrPriv(P_Priv.PagDiver, CRSegMgr80.crEnumPrivilegios.crPrivAlterar, 0) = False Then Exit Sub
         
         grCot.Col = 0
         
