@@ -94,7 +94,8 @@ Friend Class F77HistExameCAGEDImp
         ' Rows whose last situation is '3' are dropped only when the box is unchecked, and never
         ' for the single-employee option.
         If optOpc(2).Value <> True And chkInclRes.Value = 0 Then
-            wFormula = wFormula & " AND {MATRICULA_EXTERNA.mteUltSituacao} <> '3'"
+            If wFormula <> "" Then wFormula = wFormula & " AND "
+            wFormula = wFormula & "{MATRICULA_EXTERNA.mteUltSituacao} <> '3'"
         End If
 
         ' ClipText excludes the mask literals, so an untouched start field adds no date filter.
@@ -186,6 +187,7 @@ L1:
         If oSegMgr.CR_Restricao = 0 Then
             optOpc(3).Enabled = True
         Else
+            If optOpc(3).Value = True Then optOpc(0).Value = True
             optOpc(3).Enabled = False
         End If
 
