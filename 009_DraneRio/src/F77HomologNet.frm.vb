@@ -172,7 +172,11 @@ Partial Friend Class f77HomologNet
 
 			SqlBase = SqlBase & " WHERE fihCodEmpresa = '" & Replace(sCodEmp, "'", "''") & "'"
 			bCont = fMontaSqlCond(sSQLCond)
-			If Not bCont Then Exit Sub
+			If Not bCont Then
+				CR77Lib.CR_sResetProgresso()
+				Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
+				Exit Sub
+			End If
 			
 			'......Se usuário informou a opção SELECIONADOS
 			If UBound6(vtColab, 1) > 0 Then
@@ -356,10 +360,12 @@ proximo:
 
 			' DataChave and HoraChave stamp this run. The grouping queries and the file report
 			' below select header rows by exactly these two values.
-			DataChave = Format6(Today, "dd/mm/yyyy", 0, 0)
-			HoraChave = Format6(TimeOfDay, "hh:mm:ss", 0, 0)
-			'Vetor com Códigos do HomologNet Deve estar zerado
-			ReDim Preserve Tb_Codigo(0)
+			If iNrEmpProc = 1 Then
+				DataChave = Format6(Today, "dd/mm/yyyy", 0, 0)
+				HoraChave = Format6(TimeOfDay, "hh:mm:ss", 0, 0)
+				'Vetor com Códigos do HomologNet Deve estar zerado
+				ReDim Preserve Tb_Codigo(0)
+			End If
 
 			'......Parte 1: Variaveis de Pessoal
 			SqlCampos = "SELECT HOMOLOG_TRAB.*, pesTipoPessoa, pesMatrExterna, pesNroFilial, pesNomeExtenso,"
@@ -590,7 +596,7 @@ proximo:
 			If Not bConsist Then GoTo GeraHomolog_Undo2
 
 			'.. O Empregador pode ser modificado de grupo para grupo
-			If (UltOperadr = dsetHea.Fields("CodEmpresa").Value) Or (UltNroFilial <> dsetHea.Fields("NroFilial").Value) Then
+			If (UltOperadr <> dsetHea.Fields("CodEmpresa").Value) Or (UltNroFilial <> dsetHea.Fields("NroFilial").Value) Then
 				bConsist = fGeraXmlEmpregador()
 				If Not bConsist Then GoTo GeraHomolog_Undo2
 				'Segundo
@@ -649,6 +655,7 @@ proximo:
 			'Verifica o Close deve ser dado
 			If Flag = -1 Then
 				FileClose6(iArquivo)
+				Flag = 0
 			End If
 
 			'Incrementa o Fase Perc
@@ -660,6 +667,10 @@ proximo:
 ' Aborts and normal completion both continue to the reports below.
 GeraHomolog_Undo:
 GeraHomolog_Undo2:
+		If Flag = -1 Then
+			FileClose6(iArquivo)
+			Flag = 0
+		End If
 		CR77Lib.CR_sResetProgresso()
 
 		Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
