@@ -258,6 +258,7 @@ Partial Class MDIObteLorial
                 If rsConta.EOF Then
                     MsgBox6("ATENÇÃO - Execute a rotina de geração de matrículas do eSocial! Após, reinicie o módulo!", MsgBoxStyle.Exclamation)
                 End If
+                rsConta.Close()
             End If
         End If
 
@@ -337,6 +338,9 @@ Saida:
 
         'FIM Verificação para mensagem de validade do certificado digital
 msgCertificado_Error:
+        If Not rsMsgCert Is Nothing AndAlso rsMsgCert.State = ADODB.ObjectStateEnum.adStateOpen Then
+            rsMsgCert.Close()
+        End If
 
     End Sub
 
