@@ -445,7 +445,7 @@ TrataErro:
         GetLastInputInfo(lilast_Inp_info)
         ' Whole seconds since the last keyboard or mouse input anywhere in the session; for
         ' example, 125400 ms gives 125.
-        Dim ssec As Short = CShort(FormatNumber((GetTickCount() - lilast_Inp_info.dwTime) / 1000, 0))
+        Dim ssec As Short = CShort(FormatNumber(Math.Min((GetTickCount() - lilast_Inp_info.dwTime) / 1000, Short.MaxValue), 0))
 
         If I_ModBloqInatRestAcesso = False Then 'Controle de acesso
             ' Idle seconds from the last unlocked tick; the unlock check compares against this to
