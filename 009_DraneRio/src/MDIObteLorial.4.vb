@@ -202,7 +202,9 @@ Partial Friend Class MDIObteLorial
     Exit Sub
 trata_erro:
 
-        VB6Methods.MsgBox6("Parâmetro do caminho de geração e/ou envio de arquivos XML inválido!", MsgBoxStyle.Information, "Parâmetros eSocial")
+        tmrMsgXML.Enabled = False
+        VB6Methods.MsgBox6("Parâmetro do caminho de geração e/ou envio de arquivos XML inválido!" & vbCrLf & Err.Description, MsgBoxStyle.Information, "Parâmetros eSocial")
+        tmrMsgXML.Enabled = True
 
 
     End Sub
