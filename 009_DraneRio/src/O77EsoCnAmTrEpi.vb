@@ -499,6 +499,9 @@ MontaSet_Err:
         mBuscaChave = True
 
 BuscaChaveFim:
+        If Not rstDset Is Nothing Then
+            If rstDset.State = ADODB.ObjectStateEnum.adStateOpen Then rstDset.Close()
+        End If
         rstDset = Nothing
         Exit Function
         'EXCEPTION
@@ -716,6 +719,7 @@ Salva_Exec:
                 mCnx.Execute(.CR_SQLGerado, , -1)
             Else
                 Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
 
             End If
