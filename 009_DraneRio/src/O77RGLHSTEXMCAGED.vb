@@ -337,6 +337,9 @@ MontaSet_Err:
 		mBuscaChave = True
 		
 Exit_Function: 
+		If Not mDset Is Nothing Then
+			If mDset.State <> 0 Then mDset.Close()
+		End If
 		mDset = Nothing
 		Exit Function
 		
@@ -460,6 +463,7 @@ Salva_Exec:
 		With CR77Lib.oSQL
 			If Not .CR_Traduz(SQL, False) Then
 				CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+				mRetorno = 2
 				Exit Sub
 			Else
 				mCnx.Execute(.CR_SQLGerado, , -1)
