@@ -746,6 +746,7 @@ lDeuErro:
         ' Erl reports the numbered line where the error occurred, if any, and the pointer is
         ' restored before leaving.
         oErr.CR_TrataErros(Err.Number, ErrorToString(), 0, "Exibição da Tela Linha: " & CStr(Erl()))
+        lfLoading = False
         MousePointer = MousePointerConstants.vbDefault
         Exit Sub
 
