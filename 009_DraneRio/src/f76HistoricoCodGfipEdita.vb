@@ -134,7 +134,8 @@ Friend Class f76HistoricoCodGfipEdita
                     End If
                 Else
                     ' On any nonzero Retorno the fields keep their previous content. lfLoading
-                    ' also stays True here, so later edits do not switch the toolbar.
+                    ' is cleared here, so later edits switch the toolbar.
+                    lfLoading = False
                     GoTo L0
                 End If
             End With
@@ -378,6 +379,7 @@ L1:
 
                     If .Retorno = 0 Then
                         oAudit.CR_Registra("Hist. GFIP/Manutenção/Matr.: " & P_hcgNroMatricula)
+                        lfModoEdicao = 0
                         Call sMostraTela(3)
                         CRTBAR1.CR_SetBarra("00022")
                     End If
@@ -490,6 +492,10 @@ L0:
             Case 8
                 txESGrauExp.Text = PL1.Retorno1
                 lblESGrauExp.Caption = PL1.Retorno2
+
+            Case 9      'Tipo de Movimento
+                txTipoMovimento.Text = PL1.Retorno1
+                lblTipoMovimento.Caption = PL1.Retorno2
 
         End Select
 
