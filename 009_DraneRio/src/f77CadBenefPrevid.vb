@@ -425,6 +425,7 @@ LTrataErro:
 					' o_CarregaMatriculas, which clears those fields.
 					oAudit.CR_Registra("Convocação/Individual/Inclui/Edita/Matr:" & CodigoMatricula & " Nro.Seql.Benef./TipoBenef.: " & txNroSeq.Text & "/" & txTipoBenef.Text)
 
+					iNroSeql = CShort(txNroSeq.Text)
 					' Only an insert adds a tree node, so the list is rebuilt only in mode 1.
 					If lfModoEdicao = 1 Then
 						Call o_CarregaMatriculas()
