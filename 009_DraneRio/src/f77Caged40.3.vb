@@ -107,7 +107,7 @@ Trata_Erro:
             RegA.cgaAltera = "1"
         End If
 
-        RegA.cgaNumSeq = VBLibrary.VB6Methods.Format6(vrNrSeq, "000000", 0, 0)
+        RegA.cgaNumSeq = VBLibrary.VB6Methods.Format6(vrNrSeq, "00000", 0, 0)
         If opTpProc(0).Value = True Then
             RegA.cgaTpIdent = tipo_inscr
             RegA.cgaNomEmp = CR77Lib.oLib.CR_fEliminaAcentos(CR77LibLogin.HSIS.NomeEmpresa, True)
