@@ -105,7 +105,7 @@ Partial Friend Class f77Caged40
             If Format6(grst_Histmov.Fields("hmvDataMovimentacao").Value, "yyyy/mm/dd") >= Format6(DtInicio, "yyyy/mm/dd") Then
                 ' An entry inside the period is reported only with CAGED code 70. Any other code
                 ' is logged, and processing goes on to the exit checks without an entry line.
-                If Not IsNull6(grst_Histmov.Fields("hmvCodMovimCAGED").Value) And grst_Histmov.Fields("hmvCodMovimCAGED").Value = "70" Then
+                If Not IsNull6(grst_Histmov.Fields("hmvCodMovimCAGED").Value) AndAlso grst_Histmov.Fields("hmvCodMovimCAGED").Value = "70" Then
                     ' vrTotUDia goes up by one for each entry line and down by one for each exit
                     ' line. An employee who enters and is dismissed in the same month therefore
                     ' adds zero.
@@ -247,6 +247,8 @@ pulaadmissaosim:
             Sql = Sql & " AND hmvCodEmpresa ='" & Replace(sCodEmp, "'", "''") & "' and hmvNroFilial = " & dsetcgo.Fields("cgtNroFilial").Value
             Sql = Sql & " AND hmvDataMovimentacao <= " & oLib.CR_FormatData(dtFim, HSIS.BDClasse)
             Sql = Sql & " ORDER BY hmvDataMovimentacao DESC"
+            If Not (grst_Histmov Is Nothing) Then grst_Histmov.Close()
+            grst_Histmov = Nothing
             grst_Histmov = HSIS.BDConexao.Execute(Sql, , 0)
             If Not grst_Histmov.EOF Then
                 ' When the most recent movement up to dtFim is an exit (CS, FS, IS, TS), the
@@ -347,9 +349,11 @@ pulaadmissaosim:
             Sql = Sql & " AND (hmvTipoMovimentacao ='CS' OR hmvTipoMovimentacao ='FS'"
             Sql = Sql & " Or hmvTipoMovimentacao ='IS' OR hmvTipoMovimentacao ='TS')"
             Sql = Sql & " ORDER BY hmvDataMovimentacao DESC"
+            If Not (grst_Histmov Is Nothing) Then grst_Histmov.Close()
+            grst_Histmov = Nothing
             grst_Histmov = HSIS.BDConexao.Execute(Sql, , 0)
             If Not grst_Histmov.EOF Then
-                If Not IsNull6(grst_Histmov.Fields("hmvCodMovimCAGED").Value) And grst_Histmov.Fields("hmvCodMovimCAGED").Value = "80" Then
+                If Not IsNull6(grst_Histmov.Fields("hmvCodMovimCAGED").Value) AndAlso grst_Histmov.Fields("hmvCodMovimCAGED").Value = "80" Then
                     vrTotUDia = vrTotUDia - 1
                     vrTotTraSa = vrTotTraSa + 1
                     RegC.cgcTpMovto = grst_Histmov.Fields("hmvCodMovimCAGED").Value
