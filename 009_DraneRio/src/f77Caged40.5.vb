@@ -313,7 +313,7 @@ fGetRubVinc_error:
 		sSql = sSql & " AND finDataCompet=" & llCompetencia
 		sSql = sSql & " AND finCodigoRubrica=" & rubRemCaged
 
-		sSql = sSql & " ORDER BY finDtInicVigencia DESC"
+		sSql = sSql & " ORDER BY finDtInicVigencia ASC"
 		oConta = CR77LibLogin.HSIS.BDConexao.Execute(sSql)
 		' Every matching row overwrites vlrRemCaged, so the row read last decides the value. With
 		' no rows, vlrRemCaged keeps what it held before.
@@ -327,6 +327,7 @@ fGetRubVinc_error:
 		Loop
 		fGetVlrFicha = 0
 fGetVlrFicha_exit:
+		If Not (oConta Is Nothing) Then oConta.Close()
 		oConta = Nothing
 		Exit Function
 
@@ -598,6 +599,8 @@ Lbl_prox_Filial:
 						' tried, the body is skipped and the branch is reported missing.
 						For vr_tel = vr_tel + 1 To VB6ArrayMethods.UBound6(tbEmpUnif, 1)
 							w_cod_empresa = tbEmpUnif(vr_tel)
+							dsetfil.Close()
+							dsetfil = Nothing
 							GoTo Lbl_prox_Filial
 						Next vr_tel
 						VB6Methods.MsgBox6("Filial inexistente no Cadastro de Filiais! CAGED - PesquisaFilial " _
