@@ -180,6 +180,7 @@ PROXEMPRESA:
                 For IdxE = IdxE + 1 To VBLibrary.VB6ArrayMethods.UBound6(tbEmpUnif, 1)
                     sCodEmpAux = tbEmpUnif(IdxE)
 
+                    R.Close()
                     GoTo PROXEMPRESA
                 Next IdxE
                 VBLibrary.VB6Methods.MsgBox6("Parâmetros de Filial inexistentes! CAGED - PesquisaParFilial  " & sCodEmpAux & "-" & CStr(pNroFilial), MsgBoxStyle.Critical, "Crítica")
@@ -268,6 +269,9 @@ TrataErro:
 
 
 ProcSaindo:
+        If Not R Is Nothing Then
+            R.Close()
+        End If
         R = Nothing
         Exit Sub
 
