@@ -141,6 +141,8 @@ Partial Friend Class f77Caged40
 		End If
 		
 		Sql = "SELECT * FROM PARAMETRO_EMPRESA WHERE parEmpNroSequencial = 30"
+		RsParEmp.Close()
+		RsParEmp = Nothing
 		' Matches the code trimmed above, so stored values with surrounding spaces are not
 		' found. The current company matches its own parameter, so it is always in tbEmpUnif,
 		' starting at index 1.
@@ -185,6 +187,8 @@ Partial Friend Class f77Caged40
 		Sql = Sql & ")"
 		Sql = Sql & " AND parFilNroSequencial = 39"
 		Sql = Sql & " ORDER BY parFilCodEmpresa, parFilNroFilial"
+		RsParEmp.Close()
+		RsParEmp = Nothing
 		RsParEmp = HSIS.BDConexao.Execute(Sql)
 		
 		If Not RsParEmp.EOF Then
