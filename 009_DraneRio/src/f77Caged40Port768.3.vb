@@ -624,6 +624,7 @@ Filial:
         If chkProcUnif.Value = CheckBoxConstants.vbChecked Then
             ' In unified mode several source branches share one unified number. Only the first of
             ' them is processed, and the rest jump to proxfil.
+            vFaixa = False
             For i = 1 To VB6ArrayMethods.UBound6(tbEmp, 1)
                 If (dsetfil.Fields("FilCodEmpresa").Value = tbEmp(i) And dsetfil.Fields("FilNroFilial").Value = tbFil(i)) Then
                     If tbFilProc(tbFilUni(i)) = 1 Then
@@ -632,9 +633,11 @@ Filial:
                         tbFilProc(tbFilUni(i)) = 1
                     End If
                     iFilUni = tbFilUni(i)
+                    vFaixa = True
                     Exit For
                 End If
             Next
+            If Not vFaixa Then GoTo proxfil
         End If
 
         If chkProcUnif.Value = CheckBoxConstants.vbChecked Then
@@ -855,7 +858,7 @@ TratarSaida:
             End If
 
             Report1.SetFormula("", 0)
-            Report1.SetFormula("NomEmpr= '" & HSIS.NomeEmpresa & "'", 1)
+            Report1.SetFormula("NomEmpr= '" & Replace(HSIS.NomeEmpresa, "'", "''") & "'", 1)
 
 
             Report1.ReportFileName = CR_f76MontaNomeExterno("rrocag", False, 0)
