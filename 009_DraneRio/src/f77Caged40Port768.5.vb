@@ -482,6 +482,10 @@ __RetResc90:
                 End If
             Else
                 vpEtapaTrata = 9
+                If Not Rst Is Nothing Then
+                    Rst.Close()
+                End If
+                Rst = Nothing
                 Sql = "SELECT * FROM HIST_MOVIMENTACAO WHERE hmvCodPessoa=" & dsetcgo.Fields("cgtCodPessoa").Value
                 Sql = Sql & " AND hmvCodEmpresa ='" & Replace(sCodEmp, "'", "''") & "' and hmvNroFilial = " & dsetcgo.Fields("cgtNroFilial").Value
                 Sql = Sql & " AND hmvDataMovimentacao <= " & oLib.CR_FormatData(dtFim, HSIS.BDClasse)
