@@ -636,6 +636,7 @@ Partial Module B_FiltrosNovo
                         sFROM = sFROM & " AND "
 
                         sFROM = sFROM & "BNF_OPCAO_PESSOA.bopCodBeneficio = BNF_BENEFICIO_PLANO.bnpCodBeneficio"
+                        sFROM = sFROM & " AND EMPRESA_DESCRITOR.dcrCodEmpBenef = BNF_BENEFICIO_PLANO.bnpCodEmpresa"
                         sFROM = sFROM & ") "
 
                         sFROM = sFROM & "LEFT JOIN BENEFICIO ON "
