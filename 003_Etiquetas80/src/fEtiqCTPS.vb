@@ -64,7 +64,7 @@ Friend Class fEtiqCTPS
 			
 			' Both dates are reformatted as yyyy/mm/dd so that comparing them as strings follows
 			' calendar order, which dd/mm/yyyy text would not.
-			If Format6(MskData1.Text, "yyyy/mm/dd", 0, 0) > Format6(MskData2.Text, "yyyy/mm/dd", 0, 0) Then
+			If Trim(CRLib80.CRBiblioteca.GetTextBoxValue(MskData2)) <> "" AndAlso Format6(MskData1.Text, "yyyy/mm/dd", 0, 0) > Format6(MskData2.Text, "yyyy/mm/dd", 0, 0) Then
 				MsgBox6("Data Inicial não pode ser maior que a Final !", MsgBoxStyle.Critical + MsgBoxStyle.OKOnly, "Crítica")
 				MskData1.SetFocus()
 				Exit Sub
