@@ -230,7 +230,7 @@ L1:
            ' The tenths are taken before the whole part is cut to 3 digits, so cutting does not
            ' change them. Examples: 50.5 gives "050"+"5" = "0505", 125.25 gives "125"+"2" =
            ' "1252", 1234.5 gives "234"+"5" = "2345", and 50 gives "0500".
-           lCont2 = (pPerc - lCont) * 10
+           lCont2 = (CDec(pPerc) - CDec(lCont)) * 10
            If VB6Methods.Len6(lCont) > 3 Then
               lCont = Right(lCont, 3)
            End If
@@ -900,12 +900,17 @@ L1:
         If VB6Methods.Len6(pHora) = 1 Then
             lHora = "0" & pHora & ":00"
         Else
-            ' Texts of 2 to 4 characters are read as HHMM when the third character is not a colon,
-            ' so "0830" becomes "08:30" = 510. With 3 characters the two ends overlap: "830"
-            ' becomes "83:30" and the hour range rejects it. A colon in third place with fewer
-            ' than 5 characters, such as "08:3", returns 0.
+            ' Two characters are a whole hour: "10" becomes "10:00" = 600, and "8:30" becomes
+            ' "08:30". Other texts of 3 or 4 characters are read as HHMM when the third character
+            ' is not a colon, so "0830" becomes "08:30" = 510. With 3 characters the two ends
+            ' overlap: "830" becomes "83:30" and the hour range rejects it. A colon in third
+            ' place with fewer than 5 characters, such as "08:3", returns 0.
             If VB6Methods.Len6(pHora) < 5 Then
-                If Mid(pHora, 3, 1) <> ":" Then
+                If VB6Methods.Len6(pHora) = 2 Then
+                    lHora = pHora & ":00"
+                ElseIf VB6Methods.Len6(pHora) = 4 And Mid(pHora, 2, 1) = ":" Then
+                    lHora = "0" & pHora
+                ElseIf Mid(pHora, 3, 1) <> ":" Then
                     lHora = Left(pHora, 2) & ":" & Right(pHora, 2)
                 Else
                     Exit Function
@@ -959,6 +964,10 @@ L1:
 
         If VB6Methods.Len6(Trim(lHora)) > 5 Then
             lHora = (Left(Trim(pHora), 5))
+        End If
+
+        If VB6Methods.Len6(lHora) = 4 And Mid(lHora, 2, 1) = ":" Then
+            lHora = "0" & lHora
         End If
 
         ' Fewer than 4 characters after trimming is always invalid. Hours must be 0 to 24 and
