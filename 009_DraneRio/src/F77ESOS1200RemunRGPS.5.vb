@@ -873,7 +873,7 @@ Partial Class f77ESOS1200RemunRGPS
                                     .CodEmpresa = CR77LibLogin.HSIS.CodEmpresa
                                     .Competencia = iCompet
                                     .cpfTrab = rsCPF.Fields("pfiCPFNumeroDigito").Value
-                                    .ProcJudTpTrib = 2
+                                    .ProcJudTpTrib = 3
                                     .ProcJudNrProcJud = F_LEGAIS.oCadPes.CR_PFFESProcJudFGTSNro
                                     .ProcJudCodSusp = CR77Lib.oModObj.CR_f77GetCodSuspProcesso(.CodEmpresa, .ProcJudNrProcJud)
                                     If Not .BuscaChave() Then
@@ -886,7 +886,7 @@ Partial Class f77ESOS1200RemunRGPS
                                     .CodEmpresa = CR77LibLogin.HSIS.CodEmpresa
                                     .Competencia = iCompet
                                     .cpfTrab = rsCPF.Fields("pfiCPFNumeroDigito").Value
-                                    .ProcJudTpTrib = 2
+                                    .ProcJudTpTrib = 4
                                     .ProcJudNrProcJud = F_LEGAIS.oCadPes.CR_PFFESProcJudCSindNro
                                     .ProcJudCodSusp = CR77Lib.oModObj.CR_f77GetCodSuspProcesso(.CodEmpresa, .ProcJudNrProcJud)
                                     If Not .BuscaChave() Then
@@ -937,7 +937,7 @@ Partial Class f77ESOS1200RemunRGPS
                                         .CodEmpresa = CR77LibLogin.HSIS.CodEmpresa
                                         .Competencia = iCompet
                                         .cpfTrab = rsCPF.Fields("pfiCPFNumeroDigito").Value
-                                        .ProcJudTpTrib = 2
+                                        .ProcJudTpTrib = 3
                                         .ProcJudNrProcJud = F_LEGAIS.oCadPes.CR_PFFESProcJudFGTSNro
                                         .ProcJudCodSusp = CR77Lib.oModObj.CR_f77GetCodSuspProcesso(.CodEmpresa, .ProcJudNrProcJud)
                                         If Not .BuscaChave() Then
@@ -950,7 +950,7 @@ Partial Class f77ESOS1200RemunRGPS
                                         .CodEmpresa = CR77LibLogin.HSIS.CodEmpresa
                                         .Competencia = iCompet
                                         .cpfTrab = rsCPF.Fields("pfiCPFNumeroDigito").Value
-                                        .ProcJudTpTrib = 2
+                                        .ProcJudTpTrib = 4
                                         .ProcJudNrProcJud = F_LEGAIS.oCadPes.CR_PFFESProcJudCSindNro
                                         .ProcJudCodSusp = CR77Lib.oModObj.CR_f77GetCodSuspProcesso(.CodEmpresa, .ProcJudNrProcJud)
                                         If Not .BuscaChave() Then
