@@ -69,9 +69,6 @@ Partial Friend Class f77ESOS2100CadInicialVinc
             nCont = 0
             While Not rs77.EOF
 
-                fConsulta("UPDATE ESO_CAD_TRABALHADOR SET Exportado = 'S' WHERE DataGeracao = ? AND HoraGeracao = ? AND CodEmpresa = ? AND Evento = ? AND idEvento = ?",
-                            dGeracao, Mid(lstLista.Text, 14, 8), CR77LibLogin.HSIS.CodEmpresa, pEvento, rs77.Fields("idEvento").Value)
-
                 nCont = nCont + 1
                 If pEvento = "S-2200" Then
                     oEventsoEsocial = fMontaS2200(rs77)
@@ -108,6 +105,9 @@ Partial Friend Class f77ESOS2100CadInicialVinc
                 ElseIf liRetAssXML Then
                     IsOk = False
                     vMensagemRet = vMensagemRet & " " & rs77.Fields("idEvento").Value & " - HASSINA " & liRetAssXML
+                Else
+                    fConsulta("UPDATE ESO_CAD_TRABALHADOR SET Exportado = 'S' WHERE DataGeracao = ? AND HoraGeracao = ? AND CodEmpresa = ? AND Evento = ? AND idEvento = ?",
+                                dGeracao, Mid(lstLista.Text, 14, 8), CR77LibLogin.HSIS.CodEmpresa, pEvento, rs77.Fields("idEvento").Value)
                 End If
 
                 rs77.MoveNext()
