@@ -241,11 +241,9 @@ Partial Friend Class f77ESOS2100CadInicialVinc
 
         MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbHourglass
         dTempoIni = Timer6()
-        ' Busy-waits just over one second before the date/time key is taken. The key has
-        ' one-second resolution, so a run started right after another one always gets a later
-        ' HoraChave.
-        Do While Timer6() <= dTempoIni + 1
-        Loop
+        ' Waits one second before the date/time key is taken. The key has one-second
+        ' resolution, so a run started right after another one always gets a later HoraChave.
+        System.Threading.Thread.Sleep(1000)
 
         'Obtém a data do sistema para montar o ID do Evento
         DataChave = Format6(Today, "dd/mm/yyyy", 0, 0)
