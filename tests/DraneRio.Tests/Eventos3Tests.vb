@@ -75,4 +75,39 @@ Public Class Eventos3Tests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub S2299_SemIndicativoDePagamentoNemPensao_Exporta()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            For Each s As String In Directory.GetFiles(PASTA_XML, "S2299_*.xml")
+                File.Delete(s)
+            Next
+            ' Elias dismissed on 30/04/2026 (as EventosDesligamentoTests), every sheet of the period
+            Dim f As Form = TabelasESocialTests.Atualiza(d, 18, "f77ESOS2299Deslig", , "mnueSocEventos",
+                Sub(x As Form)
+                    Dim f2299 As f77ESOS2299Deslig = CType(x, f77ESOS2299Deslig)
+                    f2299.txeCompetFiltro.Text = "202604"
+                    f2299.txeDataInicial.Text = "01042026"
+                    f2299.txeDataFinal.Text = "30042026"
+                    f2299.chkVerifTransfEmpresa.Checked = False
+                    TabelasESocialTests.Clica(f2299, "CmdSelTodasFolhas")
+                End Sub)
+            Dim sGeracao As String = " WHERE CodEmpresa = '01' AND HoraGeracao = '" &
+                Mid(CType(f.Controls.Find("lstLista", True)(0), VBLibrary.VB6ListBox).Text, 14, 8) & "'"
+            Try
+                ' no API payment indicator and no alimony code recorded: the columns are null
+                Executa("UPDATE ESO_S2299_REMUN SET indPagtoAPI = NULL, idPensaoAlim = NULL" & sGeracao)
+                TabelasESocialTests.Clica(f, "cmdExportacao")
+                Assert.True(d.Mensagens.Any(Function(m) m.StartsWith("Arquivos XML gerados com sucesso")), String.Join(" | ", d.Mensagens))
+                Assert.NotEmpty(Directory.GetFiles(PASTA_XML, "S2299_*.xml"))
+            Finally
+                ' this generation taken back, so EventosDesligamentoTests finds Elias's event alone
+                For Each sTabela As String In {"ESO_S2299_REMUN", "ESO_S2299_REMUN_PROC_JUDICIAL", "ESO_S2299_REMUN_REC", "ESO_S2299_REMUN_REC_ITENS",
+                                               "ESO_S2299_REMUN_OUTR_REM_MV", "ESO_S2299_REMUN_REC_PA", "ESO_S2299_REMUN_REC_ITENS_PA",
+                                               "ESO_S2299_REMUN_REC_PLSAUOP", "ESO_S2299_REMUN_REC_PLSAUOPDP"}
+                    Executa("DELETE FROM " & sTabela & sGeracao)
+                Next
+            End Try
+        End Using
+    End Sub
+
 End Class
