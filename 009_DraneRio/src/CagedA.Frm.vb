@@ -339,7 +339,7 @@ Rot_Erro_Nr:
         lSQL = lSQL & " AND finDataCompet=" & llCompetencia
         lSQL = lSQL & " AND finCodigoRubrica=" & rubRemCaged
 
-        lSQL = lSQL & " ORDER BY finDtInicVigencia DESC"
+        lSQL = lSQL & " ORDER BY finDtInicVigencia ASC"
 
         rs = hsis.BDConexao.Execute(lSQL)
 
