@@ -529,6 +529,7 @@ Proximo_registro:
                         End If
                     End If
                 Next
+                If iAux > VB6ArrayMethods.UBound6(tbEmp, 1) Then GoTo Proximo_Reg_Fil
             End If
 
             If chkProcUnif.Value = VBRUN.CheckBoxConstants.vbChecked Then 'Unificação Filiais
