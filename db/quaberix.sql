@@ -354,3 +354,81 @@ SELECT fihCodPessoa, fihDataCompet, r.rub, fihTipoFolha, fihTipoFolhaSecund, fih
   FROM FICHAFINANC_HEADER, (VALUES (400, 40, 400), (401, 5, 650)) AS r (rub, ref, vlr)
  WHERE fihCodPessoa = 6013
    AND fihDataCompet = to_char(date_trunc('month', CURRENT_DATE) - INTERVAL '3 months', 'YYYYMM')::int;
+
+-- ---------------------------------------------------------------------------------------------
+-- Second seed company (07) for tests/QuabeRix.Tests/IndicadoresTests.vb: manager 7001 (Gil, branch 1,
+-- lotação L71) over employees 7011 (Hugo, L71) and 7012 (Ivo, L72), both in branch 1. Codes of
+-- lotações and posts of its own, so the joins of company 06 meet none of its rows.
+-- Hugo: sickness (10) from the 3rd to the 6th of two months ago; Ivo: sickness from the 10th to the
+-- 11th of last month. Hugo's payroll of two months ago: secondary type 00 (salary 1000, 8 hours
+-- absent) and secondary type 01 (salary 300, 4 hours absent).
+-- ---------------------------------------------------------------------------------------------
+INSERT INTO EMPRESA (empCodEmpresa, empRazaoSocial, empNomeFantasia, empCodEmpresaMae, empTipoEmpresa, empNroLicenca,
+                     empNroEstacoes) VALUES
+    ('07', 'Chefias Modelo Ltda', 'Chefias Modelo', '07', '1', 0, 5);
+
+INSERT INTO FILIAL (filCodEmpresa, filNroFilial, filNomeFilial, filCGCCompleto, filEndCidade, filEndEstado, filHabilitado) VALUES
+    ('07', 1, 'Matriz', '55666777000107', 'Curitiba', 'PR', 0);
+
+INSERT INTO EMPRESA_DESCRITOR (dcrCodEmpresa, dcrCodEmpBenef, dcrCodEmpCargo, dcrCodEmpCCusto, dcrCodEmpEquip,
+                               dcrCodEmpExMed, dcrCodEmpHorar, dcrCodEmpLotac, dcrCodEmpPrest, dcrCodEmpRubrica,
+                               dcrCodEmpTpFolha) VALUES
+    ('07', '07', '07', '07', '07', '07', '07', '07', '07', '07', '07');
+
+INSERT INTO LOTACAO (lotCodEmpresa, lotCodLotacao, lotDenominacao, lotHabilitado) VALUES
+    ('07', 'L71', 'Setor Um', 0), ('07', 'L72', 'Setor Dois', 0) ON CONFLICT DO NOTHING;
+
+INSERT INTO CES_CARGO (CodEmpresa, CodCargo, Denominacao) VALUES
+    ('07', 'C71', 'Chefe'), ('07', 'C72', 'Auxiliar') ON CONFLICT DO NOTHING;
+
+INSERT INTO PESSOA_PESS (pesCodPessoa, pesTipoPessoa, pesNomeExtenso, pesNroFilial, pesMatrExterna) VALUES
+    (7001, '01', 'Gil Chefe', 1, 701),
+    (7011, '01', 'Hugo Alves', 1, 711),
+    (7012, '01', 'Ivo Dias', 1, 712);
+
+INSERT INTO PESSOA_FISICA (pfiCodPessoa, pfiPISNumeroDigito) VALUES
+    (7001, '10000000701'), (7011, '10000000711'), (7012, '10000000712');
+
+INSERT INTO PESSOA_FUNC (pfuCodPessoa, pfuCodPessoaSuperv, pfuCodLotacao, pfuDtInicioContrato) VALUES
+    (7001, 0, 'L71', DATE '2016-02-01'),
+    (7011, 7001, 'L71', DATE '2019-04-01'),
+    (7012, 7001, 'L72', DATE '2020-08-03');
+
+INSERT INTO PESSOA_FIS_FUNC (pffCodPessoa, pffCodCargo, pffDtRescisao, pffCAGEDCausaResc, pffCAGEDTpAdmissao) VALUES
+    (7001, 'C71', NULL, NULL, '10'),
+    (7011, 'C72', NULL, NULL, '10'),
+    (7012, 'C72', NULL, NULL, '10');
+
+INSERT INTO MATRICULA_EXTERNA (mteCodPessoa, mteCodEmpresa, mteNroFilial, mteNroMatrExterno, mteCodAgrupMatr,
+                               mteNomeExtenso, mteUltSituacao, mteCandidato) VALUES
+    (7001, '07', 1, 701, '01', 'Gil Chefe', '1', 0),
+    (7011, '07', 1, 711, '01', 'Hugo Alves', '1', 0),
+    (7012, '07', 1, 712, '01', 'Ivo Dias', '1', 0);
+
+INSERT INTO ESTRUTURA_CHEFIAS (eccCodPessoa, eccCodEmpresa, eccNroFilial, eccCodLotacao, eccCodCargo, eccCodEmpCargo,
+                               eccCodEmpLotac, eccCodGPS, eccNivelChefia, eccEstrutEspecifica, eccEstrutNavegacao) VALUES
+    (7001, '07', 1, 'L71', 'C71', '07', '07', 1, 1, 'Gil', '000000007001'),
+    (7011, '07', 1, 'L71', 'C72', '07', '07', 0, 2, 'Gil/Hugo', '000000007001000000007011'),
+    (7012, '07', 1, 'L72', 'C72', '07', '07', 0, 2, 'Gil/Ivo', '000000007001000000007012');
+
+INSERT INTO HIST_AFASTAMENTO (hafCodPessoa, hafCodEmpresa, hafNroFilial, hafTipoAfastamento, hafDataInicioAfast,
+                              hafDataRetorno) VALUES
+    (7011, '07', 1, '10', (date_trunc('month', CURRENT_DATE) - INTERVAL '2 months' + INTERVAL '2 days')::date,
+                          (date_trunc('month', CURRENT_DATE) - INTERVAL '2 months' + INTERVAL '5 days')::date),
+    (7012, '07', 1, '10', (date_trunc('month', CURRENT_DATE) - INTERVAL '1 month' + INTERVAL '9 days')::date,
+                          (date_trunc('month', CURRENT_DATE) - INTERVAL '1 month' + INTERVAL '10 days')::date);
+
+INSERT INTO FICHAFINANC_HEADER (fihCodEmpresa, fihCodPessoa, fihDataCompet, fihTipoFolha, fihTipoFolhaSecund,
+                                fihDtInicVigencia, fihDtFimVigencia, fihCaracFolha, fihNroFilial, fihCodLotacao)
+SELECT '07', 7011, to_char(m.ini, 'YYYYMM')::int, '1', s.sec, m.ini::date,
+       (m.ini + INTERVAL '1 month' - INTERVAL '1 day')::date, 1, 1, 'L71'
+  FROM (SELECT date_trunc('month', CURRENT_DATE) - INTERVAL '2 months' AS ini) AS m, (VALUES ('00'), ('01')) AS s (sec);
+
+INSERT INTO FICHAFINANC_DETALHE (finCodPessoa, finDataCompet, finCodigoRubrica, finTipoFolha, finTipoFolhaSecund,
+                                 finDtInicVigencia, finDtFimVigencia, finCaracFolha, finValorReferencia,
+                                 finValorMonetario)
+SELECT fihCodPessoa, fihDataCompet, r.rub, fihTipoFolha, fihTipoFolhaSecund, fihDtInicVigencia, fihDtFimVigencia,
+       fihCaracFolha, CASE fihTipoFolhaSecund WHEN '00' THEN r.ref ELSE r.ref / 2 END,
+       CASE fihTipoFolhaSecund WHEN '00' THEN r.vlr ELSE r.vlr * 3 / 10 END
+  FROM FICHAFINANC_HEADER, (VALUES (1, 30, 1000), (400, 8, 200)) AS r (rub, ref, vlr)
+ WHERE fihCodPessoa = 7011;

@@ -5,7 +5,8 @@ Imports Xunit
 ''' The four indicators of the scheduled processing (/S/n), through the program's start behind the
 ''' licence, on the seed of db/quaberix.sql (company 06): managers Ana (station 1006001: Bruno, Carla, Davi,
 ''' Elisa) and Bruno (station 1006002: Carla, admitted four months ago, and Davi, dismissed two
-''' months ago). Rows of the general break (TipoQuebraRelatorio 1).
+''' months ago). Rows of the general break (TipoQuebraRelatorio 1). Company 07: manager Gil (station
+''' 1007001) over Hugo (lotação L71) and Ivo (L72), both in branch 1.
 ''' </summary>
 Public Class IndicadoresTests
 
@@ -73,6 +74,66 @@ Public Class IndicadoresTests
         Assert.Equal(1500D, CDec(Valor(sFin & "NroEstacao = 1006002 AND CodQuebra = 2")))
         ' Ana's add Bruno (9000) and Elisa (4000) over twelve months.
         Assert.Equal(201000D, CDec(Valor(sFin & "NroEstacao = 1006001 AND CodQuebra = 1")))
+    End Sub
+
+    ''' <summary>Runs pSQL (no rows) in the database the program uses.</summary>
+    Private Shared Sub Executa_SQL(ByVal pSQL As String)
+        Dim oCnx As New ADODB.Connection
+        oCnx.Open("DSN=suite")
+        Try
+            oCnx.Execute(pSQL)
+        Finally
+            oCnx.Close()
+        End Try
+    End Sub
+
+    ''' <summary>Sets global parameter pNro to pValor for one run of pArgs, then puts back what was there.</summary>
+    Private Shared Sub ProcessaComParametro(ByVal pNro As Integer, ByVal pValor As String, ByVal pArgs As String)
+        Dim oAntes As Object = Valor($"SELECT parGloConteudoParam FROM PARAMETRO_GLOBAL WHERE parGloNroSequencial = {pNro}")
+        Executa_SQL($"DELETE FROM PARAMETRO_GLOBAL WHERE parGloNroSequencial = {pNro}")
+        Executa_SQL($"INSERT INTO PARAMETRO_GLOBAL (parGloNroSequencial, parGloConteudoParam) VALUES ({pNro}, '{pValor}')")
+        Try
+            Processa(pArgs)
+        Finally
+            Executa_SQL($"DELETE FROM PARAMETRO_GLOBAL WHERE parGloNroSequencial = {pNro}")
+            If oAntes IsNot Nothing Then
+                Executa_SQL($"INSERT INTO PARAMETRO_GLOBAL (parGloNroSequencial, parGloConteudoParam) VALUES ({pNro}, '{oAntes}')")
+            End If
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Absenteismo_SoTiposDeFolhaSecundariaDoParametro108()
+        Processa("/S/3")
+
+        ' Parameter 108 = 00: Hugo's 8 hours of type 00, not the 4 of type 01.
+        Assert.Equal(8D, CDec(Valor($"SELECT ValorFinanc FROM GRAF_FINANCEIRO WHERE CodRelatorio = 'GRFABS' AND TipoQuebraRelatorio = 1 AND NroEstacao = 1007001 AND CodPessoa = 7011 AND CodQuebra = 1 AND Competencia = {Compet(2)}")))
+    End Sub
+
+    <Fact>
+    Public Sub Financeiro_Parametro105_SoTiposDeFolhaSecundaria()
+        ProcessaComParametro(105, "00", "/S/4")
+
+        ' Hugo's salary of type 00 (1000), not the 300 of type 01.
+        Assert.Equal(1000D, CDec(Valor("SELECT SUM(ValorFinanc) FROM GRAF_FINANCEIRO WHERE CodRelatorio = 'GRFFIN' AND TipoQuebraRelatorio = 1 AND NroEstacao = 1007001 AND CodQuebra = 1")))
+    End Sub
+
+    <Fact>
+    Public Sub Afastamento_QuebraPorLotacao_TodosOsMesesEmCadaLotacao()
+        Processa("/S/2")
+
+        ' Branch and lotação break: L71 and L72 of the same branch each get the twelve months.
+        Dim sMeses As String = "SELECT COUNT(DISTINCT Competencia) FROM RGL_GRAF_AFASTAMENTO WHERE CodRelatorio = 'GRFAFAST' AND TipoQuebraRelatorio = 3 AND NroEstacao = 1007001 AND NroFilial = 1 AND TipoAfastamento = '10' AND CodGPS = 0 AND "
+        Assert.Equal(12, CInt(Valor(sMeses & "CodLotacao = 'L71'")))
+        Assert.Equal(12, CInt(Valor(sMeses & "CodLotacao = 'L72'")))
+    End Sub
+
+    <Fact>
+    Public Sub Afastamento_TiposDePessoaEmBranco_TodosOsSubordinados()
+        ProcessaComParametro(103, "", "/S/2")
+
+        ' Parameter 103 blank: no restriction of person types; Hugo's four days two months ago.
+        Assert.Equal(4, CInt(Valor($"SELECT COALESCE(SUM(Valor), 0) FROM RGL_GRAF_AFASTAMENTO WHERE CodRelatorio = 'GRFAFAST' AND TipoQuebraRelatorio = 1 AND NroEstacao = 1007001 AND TipoAfastamento = '10' AND CodGPS = 0 AND Competencia = {Compet(2)}")))
     End Sub
 
     <Fact>
