@@ -275,19 +275,14 @@ trata_erro:
 
     End Sub
     ''' <summary>
-    ''' With two or more screens, the window counts as screen 1 when its horizontal center lies past
-    ''' the width of screen 0. Example: screen 0 is 1920 wide, X is 1500 and the width is 1000, so
-    ''' the center is 2000 and the window counts as screen 1. This assumes screen 0 starts at X 0
-    ''' and the other screens lie to its right. A third screen also maps to 1.
+    ''' With two or more screens, the window counts as the screen, by its position in AllScreens,
+    ''' that holds the window's centre.
     ''' </summary>
     Private Sub GetPosMonitor()
 
         If System.Windows.Forms.Screen.AllScreens.Count >= 2 Then
-            If (Me.Location.X + (Me.Size.Width \ 2)) > System.Windows.Forms.Screen.AllScreens(0).Bounds.Width Then
-                CR77LibView.FMDINroTela = 1
-            Else
-                CR77LibView.FMDINroTela = 0
-            End If
+            Dim ptCentro As New System.Drawing.Point(Me.Location.X + (Me.Size.Width \ 2), Me.Location.Y + (Me.Size.Height \ 2))
+            CR77LibView.FMDINroTela = CShort(Array.IndexOf(System.Windows.Forms.Screen.AllScreens, System.Windows.Forms.Screen.FromPoint(ptCentro)))
         Else
             CR77LibView.FMDINroTela = 0
         End If
