@@ -254,7 +254,7 @@ Partial Friend Class f77ESOCondAmbFatRisco
         ' Busy-waits until Timer6 exceeds the start value by more than 1. No events are processed
         ' during the wait.
         Do
-            If Timer6() > p + 1 Then
+            If Timer6() > p + 1 OrElse Timer6() < p Then
                 Exit Do
             End If
         Loop

@@ -118,7 +118,7 @@ Private Sub cmdAtualizacao_Click() Handles cmdAtualizacao.Click
     ' Busy-waits until Timer6 passes the start value plus one second. The generation stamps below
     ' are therefore taken at least one second after the log header.
     lmet = VB6Methods.Timer6()
-    Do Until VB6Methods.Timer6() > (lmet + 1)
+    Do Until VB6Methods.Timer6() > (lmet + 1) OrElse VB6Methods.Timer6() < lmet
     Loop
 
 

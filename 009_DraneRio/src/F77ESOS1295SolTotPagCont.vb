@@ -116,7 +116,7 @@ Partial Friend Class F77ESOS1295SolTotPagCont
         ' A second generation in the same second would repeat the key: wait one second.
         Dim lTiPValDtApur As Double
         lTiPValDtApur = VB6Methods.Timer6()
-        While VB6Methods.Timer6() <= lTiPValDtApur + 1
+        While VB6Methods.Timer6() <= lTiPValDtApur + 1 AndAlso VB6Methods.Timer6() >= lTiPValDtApur
         End While
 
         dDataGeracao = VB6Methods.Format6(Today, "dd/mm/yyyy")

@@ -401,7 +401,7 @@ Partial Class f77ESOS2399Deslig
 		lTempo = Timer6
 		Do 
 			
-			If Timer6 > lTempo + 1 Then
+			If Timer6 > lTempo + 1 OrElse Timer6 < lTempo Then
 				Exit Do
 			End If
 		Loop 

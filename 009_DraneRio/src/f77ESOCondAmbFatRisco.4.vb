@@ -104,7 +104,7 @@ Dim exc As Boolean
 
 	'Espera de 1 segundo para trocar a data/hora de geracao do evento
 	Do 
-	Loop Until Timer6() > StartTimer + 1
+	Loop Until Timer6() > StartTimer + 1 OrElse Timer6() < StartTimer
 	
 	
 	

@@ -20,7 +20,7 @@ Partial Class f77ESOMonitSauTrab
         ' the window meanwhile.
         liTempo = VBLibrary.VB6Methods.Timer6()
         lHoraGeracao = ""
-        Do While VBLibrary.VB6Methods.Timer6() <= liTempo + 1
+        Do While VBLibrary.VB6Methods.Timer6() <= liTempo + 1 AndAlso VBLibrary.VB6Methods.Timer6() >= liTempo
         Loop
         ' The date goes through a dd/mm/yyyy string and back, so CDate depends on the system
         ' culture reading that order.

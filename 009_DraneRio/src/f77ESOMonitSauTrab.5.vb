@@ -151,7 +151,7 @@ Partial Friend Class f77ESOMonitSauTrab
         dSegInicial = Timer6
         ' Spins until more than one second has passed before taking the time stamp. The date and
         ' time taken next are written to every record of this run and to the summary.
-        Do Until Timer6 > dSegInicial + 1
+        Do Until Timer6 > dSegInicial + 1 OrElse Timer6 < dSegInicial
         Loop
         sDataCorrente = Format6(Today, "dd/mm/yyyy")
         sHoraCorrente = Format6(TimeOfDay, "hh:mm:ss")

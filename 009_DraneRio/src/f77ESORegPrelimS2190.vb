@@ -691,7 +691,7 @@ Trata_Erro:
     ' whole seconds, so without this wait a run started right after another could get the same
     ' generation key, and pGeraXML2190 would then pick up rows from both runs.
     Dim t As Double = Timer6()
-    Do Until Timer6() > t + 1
+    Do Until Timer6() > t + 1 OrElse Timer6() < t
       'espera um tempinho =]
     Loop
 

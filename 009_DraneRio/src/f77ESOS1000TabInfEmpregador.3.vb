@@ -175,7 +175,7 @@ TrataErro:
 		' Busy wait of at least one second before taking the date and time, so two runs started in
 		' quick succession do not get the same DataGeracao and HoraGeracao, which are shown at
 		' second resolution.
-		Do While VB6Methods.Timer6() <= dTimer + 1
+		Do While VB6Methods.Timer6() <= dTimer + 1 AndAlso VB6Methods.Timer6() >= dTimer
 			'Aguarda 1 Segundo para gerar a fixa
 		Loop 
 		dDtGeracao = VB6Methods.Format6(VB.Today, "dd/mm/yyyy")

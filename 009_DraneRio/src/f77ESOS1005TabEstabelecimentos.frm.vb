@@ -67,7 +67,7 @@ Partial Friend Class f77ESOS1005TabEstabelecimentos
         ' This busy-waits for about one second on the UI thread before the generation date and
         ' time are captured.
         Dim curTime2 As Double = VB6Methods.Timer6()
-        Do Until VB6Methods.Timer6() > curTime2 + 1
+        Do Until VB6Methods.Timer6() > curTime2 + 1 OrElse VB6Methods.Timer6() < curTime2
         Loop
 
         ' vData keeps only the date and vHora is "hh:mm:ss". Both are captured once, so every

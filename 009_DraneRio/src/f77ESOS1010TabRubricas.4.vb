@@ -72,7 +72,7 @@ Partial Friend Class f77ESOS1010TabRubricas
 
         ' The screen blocks for just over one second of Timer6 before generation starts.
         dInicio = VB6Methods.Timer6()
-        Do Until VB6Methods.Timer6() > dInicio + 1
+        Do Until VB6Methods.Timer6() > dInicio + 1 OrElse VB6Methods.Timer6() < dInicio
         Loop
 
         bNaoGerou = True

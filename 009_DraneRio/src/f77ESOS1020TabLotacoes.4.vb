@@ -86,7 +86,7 @@ Partial Class f77ESOS1020TabLotacoes
         ' This spins until the timer reports more than one second past the first reading, and the
         ' form does not respond meanwhile.
         Do
-            If VB6Methods.Timer6() > wSequencial + 1 Then
+            If VB6Methods.Timer6() > wSequencial + 1 OrElse VB6Methods.Timer6() < wSequencial Then
                 Exit Do
             End If
         Loop

@@ -132,7 +132,7 @@ Trata_Erro:
         Dim dTime As Double
         dTime = Timer6()
         Do
-            If Timer6() > dTime + 1 Then
+            If Timer6() > dTime + 1 OrElse Timer6() < dTime Then
                 Exit Do
             End If
         Loop

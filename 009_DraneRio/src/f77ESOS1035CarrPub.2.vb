@@ -106,7 +106,7 @@ Partial Friend Class f77ESOS1035CarrPub
 		TL = VB6Methods.Timer6()
 		' Busy-waits at least one second before the generation date and time are taken, since they
 		' form part of each record's key.
-		While VB6Methods.Timer6() <= TL + 1  'Espera pelo menos 1 Segundos
+		While VB6Methods.Timer6() <= TL + 1 AndAlso VB6Methods.Timer6() >= TL  'Espera pelo menos 1 Segundos
 		End While
 
 		dtDataGeracao = VB6Methods.Format6(Today(), "dd/mm/yyyy", 0, 0)

@@ -70,7 +70,7 @@ Partial Friend Class f77ESOS1040TabFuncaoCC
         ' after a previous one therefore gets a later stamp, and CmdBusca_Click finds a run's
         ' records by that date and time.
         Do While True
-            If VBLibrary.VB6Methods.Timer6() > sTimer + 1 Then Exit Do
+            If VBLibrary.VB6Methods.Timer6() > sTimer + 1 OrElse VBLibrary.VB6Methods.Timer6() < sTimer Then Exit Do
         Loop
 
         ' Keeps only the date part of the generation stamp.

@@ -99,7 +99,7 @@ Partial Friend Class f77ESOS1060AmbTrabalho
         ' The loop spins for just over one second without calling DoEvents6, so the form does not
         ' respond during that time.
         Do
-            If Timer6() > dTempo + 1 Then Exit Do
+            If Timer6() > dTempo + 1 OrElse Timer6() < dTempo Then Exit Do
         Loop
         'Define data e hora vigente antes de iniciar loop no conjunto de ambiente de trabalho
         dDataAtual = Format6(Today, "dd/mm/yyyy")

@@ -143,7 +143,7 @@ sCarregaLista_Sair:
             ' then takes the stamp below.
             ldTimer = VB6Methods.Timer6()
 
-            Do Until VB6Methods.Timer6() > ldTimer + 1
+            Do Until VB6Methods.Timer6() > ldTimer + 1 OrElse VB6Methods.Timer6() < ldTimer
             Loop
 
             ' One date and one hh:mm:ss stamp are shared by every record of this run, and

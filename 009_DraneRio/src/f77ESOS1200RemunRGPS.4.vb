@@ -15,7 +15,7 @@ Partial Class f77ESOS1200RemunRGPS
         ' generation stamp is taken.
         nTaskTime = Timer6()
         Do
-        Loop Until Timer6() > nTaskTime + 1
+        Loop Until Timer6() > nTaskTime + 1 OrElse Timer6() < nTaskTime
 
         ' Date and time are taken once, so every exclusion event created by one click shares the
         ' same DataGeracao and HoraGeracao.

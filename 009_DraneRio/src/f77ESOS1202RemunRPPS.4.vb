@@ -19,7 +19,7 @@ Private Sub cmdGeraExclEvento_Click() Handles cmdGeraExclEvento.Click
 
         ' Busy-waits until Timer6 has moved more than one second past its starting value before
         ' the generation date and time are taken.
-        Do While Not VB6Methods.Timer6() > HoraIni + 1
+        Do While Not (VB6Methods.Timer6() > HoraIni + 1 OrElse VB6Methods.Timer6() < HoraIni)
 
         Loop
 

@@ -339,7 +339,7 @@ Partial Class f77ESOS1202RemunRPPS
         sDtAux = VB6Methods.Format6(sDtAux, "dd/mm/yyyy", 0, 0)
 
         ltime = VB6Methods.Timer6()
-        While VB6Methods.Timer6() <= ltime + 1
+        While VB6Methods.Timer6() <= ltime + 1 AndAlso VB6Methods.Timer6() >= ltime
         End While
 
         dDataRef = VB6Methods.Format6(Today, "dd/mm/yyyy", 0, 0)

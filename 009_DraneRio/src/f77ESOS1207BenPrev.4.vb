@@ -18,7 +18,7 @@ Partial Class f77ESOS1207BenPrev
 
         ' Spins until Timer6 reaches at least one second past Inicio, so one second always passes
         ' before the generation date and time are taken.
-        Do While VB6Methods.Timer6() <= Inicio + 1
+        Do While VB6Methods.Timer6() <= Inicio + 1 AndAlso VB6Methods.Timer6() >= Inicio
         Loop
 
         dataGeracao = VB6Methods.Format6(Today, "dd/mm/yyyy", 0, 0)

@@ -362,7 +362,7 @@ ProcessaGeracao:
         ' Busy-waits just over one second. dData and sHora, taken next, form part of the key of
         ' every record saved in this run.
         dAux = Timer6()
-        Do While Timer6() <= dAux + 1
+        Do While Timer6() <= dAux + 1 AndAlso Timer6() >= dAux
         Loop
 
         '-- Marca a data de inicio do processamento

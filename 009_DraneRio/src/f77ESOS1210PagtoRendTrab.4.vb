@@ -19,7 +19,7 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
         sHoraGeracao = ""
         ' Spin until Timer6 has moved more than one unit past its start, so the generation time
         ' below is taken only after that wait.
-        Do While Not Timer6() > lTimer + 1
+        Do While Not (Timer6() > lTimer + 1 OrElse Timer6() < lTimer)
         Loop
 
         ' Date and time are captured once, so every deletion event made in this run gets the same

@@ -151,7 +151,7 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
 		' stamp.
 		vRelogio = VB6Methods.Timer6()
 		
-		While VB6Methods.Timer6() <= vRelogio + 1
+		While VB6Methods.Timer6() <= vRelogio + 1 AndAlso VB6Methods.Timer6() >= vRelogio
 		End While
 		
 		

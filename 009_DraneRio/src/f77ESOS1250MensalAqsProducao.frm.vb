@@ -17,7 +17,7 @@ Partial Friend Class f77ESOS1250MensalAqsProducao
         ' Waits just over one second before taking the time, so this run's HoraGeracao, kept to
         ' the second, cannot equal that of a run started in the same second.
         Do
-        Loop Until Timer6() > dInicio + 1
+        Loop Until Timer6() > dInicio + 1 OrElse Timer6() < dInicio
 
         dDataGeracao = Format6(Today, "dd/mm/yyyy")
         sHoraGeracao = Format6(TimeOfDay, "hh:mm:ss")

@@ -148,7 +148,7 @@ Partial Friend Class f77ESOS1250MensalAqsProducao
         ' Busy-waits until the clock is more than one second past the click, so the hh:mm:ss stamp
         ' taken below differs from that of a run started in the same second.
         dCompet = Timer6()
-        Do While Timer6() <= dCompet + 1
+        Do While Timer6() <= dCompet + 1 AndAlso Timer6() >= dCompet
         Loop
 
         ' Date and time are fixed once for the whole run, because every row saved below and the

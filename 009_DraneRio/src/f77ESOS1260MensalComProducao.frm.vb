@@ -13,7 +13,7 @@ Partial Class f77ESOS1260MensalComProducao
 
         ' Waits until the clock has moved on by at least one second, so the second-resolution date
         ' and time stamped below differ from any generation stamped when this click began.
-        Do While Timer6() <= vTimer + 1
+        Do While Timer6() <= vTimer + 1 AndAlso Timer6() >= vTimer
             '--- Dorme por 1 segundos
         Loop
 

@@ -198,7 +198,7 @@ Partial Class f77ESOS1270CadTrabAvulNP
         ' by DataGeracao plus HoraGeracao to the second, so a run started right after another
         ' would otherwise share its time and merge with it in the list and in keyed lookups.
         X = Timer6()
-        Do While Timer6() <= X + 1
+        Do While Timer6() <= X + 1 AndAlso Timer6() >= X
         Loop
 
         dData = CDate(Format6(Today, "dd/mm/yyyy"))
@@ -924,7 +924,7 @@ Trata_Erro:
         Dim sHora As String = ""
         ' Same one-second wait as in generation, so this batch of S-3000 records gets a time
         ' different from any earlier batch.
-        Do While Timer6() <= X + 1
+        Do While Timer6() <= X + 1 AndAlso Timer6() >= X
         Loop
         dData = CDate(Format6(Today, "dd/mm/yyyy"))
         sHora = Format6(TimeOfDay, "hh:mm:ss")

@@ -160,7 +160,7 @@ Partial Friend Class f77ESOS1280InfoComplPeriod
         ' Waits at least one second so that the hh:mm:ss stamp taken next differs from one taken
         ' by a generation that ended moments earlier. Date and time form the key of a generation.
         PctRegs = VB6Methods.Timer6()
-        Do While VB6Methods.Timer6() <= PctRegs + 1
+        Do While VB6Methods.Timer6() <= PctRegs + 1 AndAlso VB6Methods.Timer6() >= PctRegs
         Loop
         ' Formatting to dd/mm/yyyy and parsing back leaves the date without a time part.
         vsDatasegdiag = CDate(VB6Methods.Format6(VB.Today, "dd/mm/yyyy", 0, 0))
@@ -847,7 +847,7 @@ TrataErro:
         ' time key of their own.
         PCT = VB6Methods.Timer6()
         Do
-        Loop Until VB6Methods.Timer6() > PCT + 1
+        Loop Until VB6Methods.Timer6() > PCT + 1 OrElse VB6Methods.Timer6() < PCT
         vdata = CDate(VB6Methods.Format6(VB.Today, "dd/mm/yyyy", 0, 0))
         vhora = VB6Methods.Format6(VB.TimeOfDay, "hh:mm:ss", 0, 0)
 

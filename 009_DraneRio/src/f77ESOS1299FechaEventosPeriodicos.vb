@@ -161,7 +161,7 @@ Friend Class f77ESOS1299FechaEventosPeriodicos
 
         dTimer = VB6Methods.Timer6()
         'aguardar 1 segundo
-        Do While VB6Methods.Timer6() <= dTimer + 1
+        Do While VB6Methods.Timer6() <= dTimer + 1 AndAlso VB6Methods.Timer6() >= dTimer
         Loop
 
         ' Formatting the date and converting it back drops any time part, so DataGeracao holds
@@ -807,7 +807,7 @@ TrataErro:
         ' Same one-second wait as in cmdAtualizacao_Click, so the exclusion record cannot reuse a
         ' date and time stamp taken in the same second.
         Do
-        Loop Until VB6Methods.Timer6() > dTimer + 1
+        Loop Until VB6Methods.Timer6() > dTimer + 1 OrElse VB6Methods.Timer6() < dTimer
 
         dtAtualExc = CDate(VB6Methods.Format6(Today, "dd/mm/yyyy"))
         sHrAtualExc = VB6Methods.Format6(TimeOfDay, "hh:mm:ss")

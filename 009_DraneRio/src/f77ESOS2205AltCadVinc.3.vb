@@ -303,7 +303,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
             ' from the previous pass.
             dTimerBarra = VB6Methods.Timer6()
             Do While True
-                If VB6Methods.Timer6() > dTimerBarra + 1 Then
+                If VB6Methods.Timer6() > dTimerBarra + 1 OrElse VB6Methods.Timer6() < dTimerBarra Then
                     Exit Do
                 End If
             Loop

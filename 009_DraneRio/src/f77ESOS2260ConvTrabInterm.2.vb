@@ -216,7 +216,7 @@ Partial Friend Class f77EsoS2260ConvTrabInterm
         Do
             DoEvents6()
 
-            If Timer6 > dtTimer + 1 Then Exit Do
+            If Timer6 > dtTimer + 1 OrElse Timer6 < dtTimer Then Exit Do
 
         Loop
 

@@ -8,7 +8,7 @@ Partial Friend Class f77ESOS2299Deslig
 		Dim wTimerValue As Double
 		wTimerValue = VB6Methods.Timer6()
 		Do
-		Loop Until VB6Methods.Timer6() > wTimerValue + 1
+		Loop Until VB6Methods.Timer6() > wTimerValue + 1 OrElse VB6Methods.Timer6() < wTimerValue
 		Dim wdata As Date
 		Dim whora As String = ""
 		wdata = CDate(VB6Methods.Format6(Today, "dd/mm/yyyy", 0, 0))

@@ -304,7 +304,7 @@ Partial Friend Class f77ESOS2299Deslig
         ' below with second precision is therefore read at least one second after this point.
         Temp = Timer6()
         Do
-            If (Timer6() > (Temp + 1)) Then Exit Do
+            If (Timer6() > (Temp + 1)) OrElse (Timer6() < Temp) Then Exit Do
         Loop
 
         ' Date and time of this run. Every record written below carries them, so they must be

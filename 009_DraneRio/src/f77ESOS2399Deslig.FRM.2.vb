@@ -17,7 +17,7 @@ Partial Friend Class f77ESOS2399Deslig
 		vTime = VBLibrary.VB6Methods.Timer6()
 		sHora = ""
 		Do 
-		Loop Until VBLibrary.VB6Methods.Timer6() > vTime + 1
+		Loop Until VBLibrary.VB6Methods.Timer6() > vTime + 1 OrElse VBLibrary.VB6Methods.Timer6() < vTime
 		
 		' Keeps the date only. dData and sHora are taken once, so every exclusion queued by this
 		' click carries the same timestamp.

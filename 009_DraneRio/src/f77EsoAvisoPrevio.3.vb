@@ -199,7 +199,7 @@ Partial Class f77EsoAvisoPrevio
         Dim dInicio As Double = Timer6()
 
         Do
-            If Timer6() > dInicio + 1 Then Exit Do
+            If Timer6() > dInicio + 1 OrElse Timer6() < dInicio Then Exit Do
         Loop
 
         ' One date and time stamp is taken per run and written on every event and in the summary.

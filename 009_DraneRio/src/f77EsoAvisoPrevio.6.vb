@@ -18,7 +18,7 @@ Partial Friend Class f77EsoAvisoPrevio
 		' the date and time. Every exclusion row saved in this run shares that single
 		' DataGeracao/HoraGeracao pair.
 		Do
-		Loop Until VB6Methods.Timer6() > scaracter + 1
+		Loop Until VB6Methods.Timer6() > scaracter + 1 OrElse VB6Methods.Timer6() < scaracter
 		
 		Dim ldDatGeracao As Date
 		Dim lsHorGeracao As String = ""

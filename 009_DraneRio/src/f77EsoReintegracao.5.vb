@@ -239,7 +239,7 @@ Erro_Rotina:
         dt = Timer6()
         ' Spins for just over one second before the exclusion time is taken, and the UI thread is
         ' blocked while it waits.
-        Do While Not (Timer6() > dt + 1)
+        Do While Not (Timer6() > dt + 1 OrElse Timer6() < dt)
         Loop
 
         ' The format round trip keeps only the day. All exclusion events from one click share this

@@ -18,7 +18,7 @@ Partial Friend Class f77EsoS2260ConvTrabInterm
 		' captured. The generation time is stored only to the second (hh:mm:ss).
 		inExp = VB6Methods.Timer6()
 		Do 
-		Loop Until VB6Methods.Timer6() > inExp + 1
+		Loop Until VB6Methods.Timer6() > inExp + 1 OrElse VB6Methods.Timer6() < inExp
 		
 		vData = VB6Methods.Format6(Today, "dd/mm/yyyy")
 		vHora = VB6Methods.Format6(TimeOfDay, "hh:mm:ss")

@@ -154,7 +154,7 @@ Partial Class f77EsoS2400BenefPrevid
         ' Waits a little over one second before the generation stamp is taken. The form does not
         ' respond during the wait.
         dTime = Timer6()
-        Do Until Timer6() > dTime + 1
+        Do Until Timer6() > dTime + 1 OrElse Timer6() < dTime
         Loop
 
         ' Date and time are taken once, so every record of this run shares the same generation

@@ -264,7 +264,7 @@ TrataErro:
 
         'Aguardar 1 segundo
         dSeg = VB6Methods.Timer6()
-        Do While VB6Methods.Timer6() <= dSeg + 1
+        Do While VB6Methods.Timer6() <= dSeg + 1 AndAlso VB6Methods.Timer6() >= dSeg
             'Aguarda
         Loop
 

@@ -207,7 +207,7 @@ Partial Friend Class f77EsoSolicitTotBases
         ' generation in the list and in the record lookups. Waiting just over one second stops two
         ' runs started back to back from sharing the same HoraGeracao.
         Do
-            If VB6Methods.Timer6() > ldTempo + 1 Then
+            If VB6Methods.Timer6() > ldTempo + 1 OrElse VB6Methods.Timer6() < ldTempo Then
                 Exit Do
             End If
         Loop
