@@ -120,24 +120,6 @@ Friend Class f77ESORegPrelimS2190
       bGerou = True
       i = 0
       Do While Not rs.EOF
-        bTexto = ""
-        ' The row is flagged Exportado = S before its XML is built, so the flag is set whatever
-        ' the outcome of generation and signing below.
-        bTexto = bTexto & " UPDATE ESO_CAD_TRABALHADOR SET "
-        bTexto = bTexto & " Exportado = $[S] "
-        bTexto = bTexto & " WHERE DataGeracao = @" & DataChave
-        bTexto = bTexto & " AND HoraGeracao = $[" & HoraChave & "]"
-        bTexto = bTexto & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-        bTexto = bTexto & " AND Evento = $[S-2190]"
-        bTexto = bTexto & " AND idEvento = $[" & rs.Fields("idEvento").Value & "]"
-
-        If oSQL.CR_Traduz(bTexto, False) Then
-          HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , -1)
-        Else
-          iErro = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
-          Exit Sub
-        End If
-
         wChave = New HGeraXML.NS_evtAdmPrelim.eSocial
         i = i + 1
 
@@ -189,6 +171,22 @@ Friend Class f77ESORegPrelimS2190
         ElseIf iAssinado <> 0 Then
           bGerou = False
           sArquivosNaoGerados = sArquivosNaoGerados & " " & rs.Fields("idEvento").Value & " - HASSINA " & iAssinado
+        Else
+          bTexto = ""
+          bTexto = bTexto & " UPDATE ESO_CAD_TRABALHADOR SET "
+          bTexto = bTexto & " Exportado = $[S] "
+          bTexto = bTexto & " WHERE DataGeracao = @" & DataChave
+          bTexto = bTexto & " AND HoraGeracao = $[" & HoraChave & "]"
+          bTexto = bTexto & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+          bTexto = bTexto & " AND Evento = $[S-2190]"
+          bTexto = bTexto & " AND idEvento = $[" & rs.Fields("idEvento").Value & "]"
+
+          If oSQL.CR_Traduz(bTexto, False) Then
+            HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , -1)
+          Else
+            iErro = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+            Exit Sub
+          End If
         End If
 
         rs.MoveNext()

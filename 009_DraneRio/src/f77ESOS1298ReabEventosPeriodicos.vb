@@ -602,24 +602,6 @@ Erro:
 
             bSalvoOK = True
 
-            sSQL = ""
-            sSQL = sSQL & " UPDATE ESO_S1298_REABERTURA_EVENTO SET "
-            sSQL = sSQL & " Exportado = $[S] "
-            sSQL = sSQL & " WHERE DataGeracao = @" & Strings.Left(lstLista.Text, 10)
-            sSQL = sSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-            sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-            sSQL = sSQL & " AND Evento = $[S-1298]"
-            ' The UPDATE is limited to the idEvento of the row being exported, so other rows of
-            ' the same generation keep their Exportado value.
-            sSQL = sSQL & " AND idEvento = $[" & rs.Fields("idEvento").Value & "]"
-
-            If oSQL.CR_Traduz(sSQL) Then
-                HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
-            Else
-                i = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
-                Exit Sub
-            End If
-
             iCountLote = 0
 
             ' Late-bound, so the property names below are resolved only at run time and must match
@@ -676,6 +658,24 @@ Erro:
             ElseIf j <> 0 Then
                 bSalvoOK = False
                 sMsgGeraXML = sMsgGeraXML & " " & rs.Fields("idEvento").Value & " - HASSINA " & j
+            Else
+                sSQL = ""
+                sSQL = sSQL & " UPDATE ESO_S1298_REABERTURA_EVENTO SET "
+                sSQL = sSQL & " Exportado = $[S] "
+                sSQL = sSQL & " WHERE DataGeracao = @" & Strings.Left(lstLista.Text, 10)
+                sSQL = sSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
+                sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+                sSQL = sSQL & " AND Evento = $[S-1298]"
+                ' The UPDATE is limited to the idEvento of the row being exported, so other rows of
+                ' the same generation keep their Exportado value.
+                sSQL = sSQL & " AND idEvento = $[" & rs.Fields("idEvento").Value & "]"
+
+                If oSQL.CR_Traduz(sSQL) Then
+                    HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
+                Else
+                    i = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                    Exit Sub
+                End If
             End If
 
         End If
