@@ -206,11 +206,9 @@ vError:
         Dim iQtdNumReg As Short
 
         Dim iCountReg As Short
-        Dim longSeconds As Double
         ' Waits one second, so at least one second goes by
         ' before the time stamp below is taken. Two quick clicks therefore get different
         ' HoraGeracao values.
-        longSeconds = Timer6()
         System.Threading.Thread.Sleep(1000)
         Dim str01 As String = ""
         Dim bMensagemOri As Boolean = False

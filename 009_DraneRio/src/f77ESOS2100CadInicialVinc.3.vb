@@ -31,7 +31,6 @@ Partial Friend Class f77ESOS2100CadInicialVinc
         Dim lTotReg As Integer
         Dim iCodMediHist As Integer
         Dim lTot As Integer
-        Dim dTempoIni As Double
         Dim fQtdHora As Double
         Dim sTPSNumero As String = ""
         Dim sTpInsc As String = ""
@@ -240,7 +239,6 @@ Partial Friend Class f77ESOS2100CadInicialVinc
         End If
 
         MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbHourglass
-        dTempoIni = Timer6()
         ' Waits one second before the date/time key is taken. The key has one-second
         ' resolution, so a run started right after another one always gets a later HoraChave.
         System.Threading.Thread.Sleep(1000)
