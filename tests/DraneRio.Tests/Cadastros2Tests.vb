@@ -377,6 +377,38 @@ Public Class Cadastros2Tests
         End Using
     End Sub
 
+    ' The GFIP history row just included is edited in the same dialog and saved again: the second
+    ' save updates it.
+    <Fact>
+    Public Sub HistoricoGfip_IncluiEAlteraNoMesmoDialogo()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim mdi As MDIObteLorial = d.Mdi()
+            Executa("DELETE FROM HIST_COD_GFIP WHERE hcgCodPessoa = 9001")
+            Sessao.Menu(mdi, "mnuHistOpc", 0)
+            Dim f As f76HistoricoCodGfip = Global.DraneRio.My.MyProject.Forms.f76HistoricoCodGfip
+            f.CRMATR1.CR_SetPessoa(9001)
+            Application.DoEvents()
+            Responde(Of f76HistoricoCodGfipEdita)(d, Sub(e)
+                                                         e.txeDataCodigo.Text = "01032024"
+                                                         e.txCategoria.Text = "01"
+                                                         e.txOcorrencia.Text = "04"
+                                                         e.txCodGPS.Text = "3"
+                                                         e.txESCodCateg.Text = "101"
+                                                         e.txESGrauExp.Text = "4"
+                                                         Clica(e.CRTBAR1, CRToolBar80.crEnumTBBotoes.crSALVA)
+                                                         e.txOcorrencia.Text = "02"
+                                                         Clica(e.CRTBAR1, CRToolBar80.crEnumTBBotoes.crSALVA)
+                                                         Clica(e.CRTBAR1, CRToolBar80.crEnumTBBotoes.crSAI)
+                                                     End Sub)
+            d.Mensagens.Clear()
+            Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crINCLUI)
+
+            Assert.Empty(d.Mensagens)
+            Assert.Equal("1|02", Valor("SELECT COUNT(*) || '|' || MAX(hcgOcorrencia) FROM HIST_COD_GFIP WHERE hcgCodPessoa = 9001"))
+            Fecha(f)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub HistoricoGfip_SemCategoriaNaoSalva()
         Using d As New Sessao("SUPERVISOR", "super123")

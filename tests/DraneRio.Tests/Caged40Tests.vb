@@ -98,48 +98,4 @@ Public Class Caged40Tests
         End Using
     End Sub
 
-    ' Each modal dialog of type T is handed once to pAcao, after the session's timer tick (as
-    ' Cadastros2Tests does).
-    Private Shared Sub Responde(Of T As Form)(ByVal d As Sessao, ByVal pAcao As Action(Of T))
-        Dim vVistos As New HashSet(Of Form)
-        d.Dialogo = Sub(dlg As Form)
-                        Dim e As T = TryCast(dlg, T)
-                        If e Is Nothing OrElse Not e.Visible OrElse Not vVistos.Add(e) Then Exit Sub
-                        e.BeginInvoke(Sub() pAcao(e))
-                    End Sub
-    End Sub
-
-    ' The GFIP history row just included is edited in the same dialog and saved again: the second
-    ' save updates it.
-    <Fact>
-    Public Sub HistoricoGfip_IncluiEAlteraNoMesmoDialogo()
-        Using d As New Sessao("SUPERVISOR", "super123")
-            Dim mdi As MDIObteLorial = d.Mdi()
-            Executa("DELETE FROM HIST_COD_GFIP WHERE hcgCodPessoa = 9001")
-            Sessao.Menu(mdi, "mnuHistOpc", 0)
-            Dim f As f76HistoricoCodGfip = Global.DraneRio.My.MyProject.Forms.f76HistoricoCodGfip
-            f.CRMATR1.CR_SetPessoa(9001)
-            Application.DoEvents()
-            Responde(Of f76HistoricoCodGfipEdita)(d, Sub(e)
-                                                         e.txeDataCodigo.Text = "01032024"
-                                                         e.txCategoria.Text = "01"
-                                                         e.txOcorrencia.Text = "04"
-                                                         e.txCodGPS.Text = "3"
-                                                         e.txESCodCateg.Text = "101"
-                                                         e.txESGrauExp.Text = "4"
-                                                         CadastrosTests.Clica(e.CRTBAR1, CRToolBar80.crEnumTBBotoes.crSALVA)
-                                                         e.txOcorrencia.Text = "02"
-                                                         CadastrosTests.Clica(e.CRTBAR1, CRToolBar80.crEnumTBBotoes.crSALVA)
-                                                         CadastrosTests.Clica(e.CRTBAR1, CRToolBar80.crEnumTBBotoes.crSAI)
-                                                     End Sub)
-            d.Mensagens.Clear()
-            CadastrosTests.Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crINCLUI)
-
-            Assert.Empty(d.Mensagens)
-            Assert.Equal("1|02", CadastrosTests.Valor("SELECT COUNT(*) || '|' || MAX(hcgOcorrencia) FROM HIST_COD_GFIP WHERE hcgCodPessoa = 9001"))
-            f.Close()
-            Application.DoEvents()
-        End Using
-    End Sub
-
 End Class
