@@ -90,6 +90,8 @@ Leitura_Filial:
                     ' is skipped and the message below is shown.
                     For nlcont = nlcont To VB6ArrayMethods.UBound6(tbEmpUnif, 1)
                         lsEmp = tbEmpUnif(nlcont)
+                        rsFilial.Close()
+                        rsFilial = Nothing
                         GoTo Leitura_Filial
                     Next
                     VB6Methods.MsgBox6("Filial inexistente no Cadastro de Filiais! CAGED - PesquisaFilial " & CStr(pTpFl) & " " & lsEmp & "-" & CStr(pNroFilial), MsgBoxStyle.Critical, "Crítica")
@@ -117,7 +119,7 @@ Leitura_Filial:
             Else
                 ' The CGC is used only when it is neither Null nor blank; in every other case the
                 ' CEI field is taken.
-                If Not VB6VariantMethods.IsNull6(rsFilial.Fields.Item("filCGCCompleto").Value) And Trim(rsFilial.Fields.Item("filCGCCompleto").Value) <> "" Then
+                If Not VB6VariantMethods.IsNull6(rsFilial.Fields.Item("filCGCCompleto").Value) AndAlso Trim(rsFilial.Fields.Item("filCGCCompleto").Value) <> "" Then
                     If pTpFl = 1 Then
                         inscr_filial_conv = rsFilial.Fields.Item("filCGCCompleto").Value
                     Else
@@ -286,6 +288,8 @@ Leitura_Filial:
                 ' once the list runs out.
                 For nlcont = nlcont To VB6ArrayMethods.UBound6(tbEmpUnif, 1)
                     lsEmp = tbEmpUnif(nlcont)
+                    rsParFil.Close()
+                    rsParFil = Nothing
                     GoTo Leitura_Filial
                 Next
                 VB6Methods.MsgBox6("Parâmetros de Filial inexistentes! CAGED - PesquisaParFilial  " & lsEmp & "-" & pNroFilial, MsgBoxStyle.Critical, "Crítica")
@@ -374,6 +378,9 @@ AdicionaTpPess:
             GoTo AdicionaTpPess
         End If
 FimSub:
+        If Not rs Is Nothing Then
+            rs.Close()
+        End If
         rs = Nothing
         Exit Sub
 
