@@ -101,6 +101,8 @@ Partial Friend Class f77Caged40Port768
         ' the logged-in company, so at least one row is expected.
         sSql = "SELECT * FROM PARAMETRO_EMPRESA WHERE parEmpNroSequencial = " & "30"
         sSql = sSql & " AND parEmpConteudoParam='" & Replace(sCodEmpUnif, "'", "''") & "'"
+        dsetmte.Close()
+        dsetmte = Nothing
         dsetmte = CR77LibLogin.HSIS.BDConexao.Execute(sSql)
         intRegAtu = 0
         Do While dsetmte.EOF = False
@@ -138,6 +140,8 @@ Partial Friend Class f77Caged40Port768
         ' Sorted by company and branch so the parallel arrays come out in that order.
         sSql = sSql & " ORDER BY parFilCodEmpresa, parFilNroFilial"
 
+        dsetmte.Close()
+        dsetmte = Nothing
         dsetmte = CR77LibLogin.HSIS.BDConexao.Execute(sSql)
         If dsetmte.EOF = False Then
             intRegAtu = 0
@@ -152,7 +156,7 @@ Partial Friend Class f77Caged40Port768
                         NomeFilial = CR77Lib.oModObj.CR_fGetNomeFilial(dsetmte.Fields("parFilNroFilial").Value)
                         If Trim(NomeFilial) = "" Then
                             'UPGRADE_WARNING: MsgBox has a new behavior. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6BA9B8D2-2A32-4B6E-8D36-44949974A5B4"'
-                            MsgBox6("Filial indicada pelo Parâmentro de Filial 39 inexistente!", MsgBoxStyle.Critical, "Crítica ('" & dsetmte.Fields("parFilCodEmpresa").Value & "'-" & dsetmte.Fields("parFilCodEmpresa").Value & ")")
+                            MsgBox6("Filial indicada pelo Parâmentro de Filial 39 inexistente!", MsgBoxStyle.Critical, "Crítica ('" & dsetmte.Fields("parFilCodEmpresa").Value & "'-" & dsetmte.Fields("parFilNroFilial").Value & ")")
                             fMontaProcUnif = -1
                             GoTo RetornaFuncao_Sort
                         Else
@@ -170,13 +174,13 @@ Partial Friend Class f77Caged40Port768
                         End If
                     Else
                         'UPGRADE_WARNING: MsgBox has a new behavior. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6BA9B8D2-2A32-4B6E-8D36-44949974A5B4"'
-                        MsgBox6("Parâmentro de Filial 39 inexistente!", MsgBoxStyle.Critical, "Crítica ('" & dsetmte.Fields("parFilCodEmpresa").Value & "'-" & dsetmte.Fields("parFilCodEmpresa").Value & ")")
+                        MsgBox6("Parâmentro de Filial 39 inexistente!", MsgBoxStyle.Critical, "Crítica ('" & dsetmte.Fields("parFilCodEmpresa").Value & "'-" & dsetmte.Fields("parFilNroFilial").Value & ")")
                         fMontaProcUnif = -1
                         GoTo RetornaFuncao_Sort
                     End If
                 Else
                     'UPGRADE_WARNING: MsgBox has a new behavior. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6BA9B8D2-2A32-4B6E-8D36-44949974A5B4"'
-                    MsgBox6("Parâmentro de Filial 39 inexistente!", MsgBoxStyle.Critical, "Crítica ('" & dsetmte.Fields("parFilCodEmpresa").Value & "'-" & dsetmte.Fields("parFilCodEmpresa").Value & ")")
+                    MsgBox6("Parâmentro de Filial 39 inexistente!", MsgBoxStyle.Critical, "Crítica ('" & dsetmte.Fields("parFilCodEmpresa").Value & "'-" & dsetmte.Fields("parFilNroFilial").Value & ")")
                     fMontaProcUnif = -1
                     GoTo RetornaFuncao_Sort
                 End If
@@ -241,6 +245,10 @@ BuscaHistorico:
         ' change before that date.
         Sql = Sql & " AND DataAlteracao < " & CR77Lib.oLib.CR_FormatData(dtMovim, CR77LibLogin.HSIS.BDClasse)
         Sql = Sql & " ORDER BY DataAlteracao DESC"
+        If Not rsHist Is Nothing Then
+            rsHist.Close()
+            rsHist = Nothing
+        End If
         rsHist = CR77LibLogin.HSIS.BDConexao.Execute(Sql)
         If Not rsHist.EOF Then
             ' A null cargo becomes 0, which later yields an empty CBO rather than an error.
@@ -272,6 +280,10 @@ BuscaHistorico:
                 Sql = Sql & " AND CodEmpresa = '" & Replace(CR77Lib.P_EmpCargo, "'", "''") & "'"
             Else
                 Sql = Sql & " AND CodEmpresa = '" & Replace(sEmpCargo, "'", "''") & "'"
+            End If
+            If Not rsHist Is Nothing Then
+                rsHist.Close()
+                rsHist = Nothing
             End If
             rsHist = CR77LibLogin.HSIS.BDConexao.Execute(Sql)
             If Not rsHist.EOF Then
