@@ -144,11 +144,10 @@ Partial Friend Class f77ESOCondAmbFatRisco
                 ElseIf mTipoEvento = 2 Then
                     With oEsoCnInPeAp
                         If iExclGeracao Then
-                            ' For this event type, the batch key is read from the selected grid
-                            ' row, not from lstLista.
-                            .DataGeracao = GridHeader.get_TextMatrix(GridHeader.RowSel, 1)
-                            .HoraGeracao = GridHeader.get_TextMatrix(GridHeader.RowSel, 2)
-                            .CodEmpresa = GridHeader.get_TextMatrix(GridHeader.RowSel, 3)
+                            ' For this event type, the batch key is also read from lstLista.
+                            .DataGeracao = VB.Left(lstLista.Text, 10)
+                            .HoraGeracao = VB.Mid(lstLista.Text, 14, 8)
+                            .CodEmpresa = HSIS.CodEmpresa
                             .NroFilial = 0
                             .chvIdentificacao = ""
                         Else
