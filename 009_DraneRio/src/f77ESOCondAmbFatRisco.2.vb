@@ -111,31 +111,6 @@ Partial Friend Class f77ESOCondAmbFatRisco
       ' iLin is reused from here on as the count of processed events for the progress bar.
       iLin = 0
       Do While Not rssOS.EOF
-        ssSQL = ""
-        ' The row is flagged Exported = 'S' before its XML is built or signed, so an event that
-        ' fails below stays flagged. When parameter 630 is "1", such an event is no longer picked
-        ' up by the selection query.
-        ssSQL = ssSQL & " UPDATE ESO_COND_AMB_TRAB SET "
-        ssSQL = ssSQL & " Exportado = $[S] "
-        ssSQL = ssSQL & " WHERE DataGeracao = @" & VB.Left(lstLista.Text, 10)
-        ssSQL = ssSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-        ssSQL = ssSQL & " AND CodEmpresa = $[" & CR77LibLogin.HSIS.CodEmpresa & "]"
-        ssSQL = ssSQL & " AND Evento = $[" & "S-2240" & "]"
-        ' The update targets only the current idEvento within the selected generation.
-        ssSQL = ssSQL & " AND idEvento = $[" & rssOS.Fields("idEvento").Value & "]"
-
-        If (oSQL.CR_Traduz(ssSQL, False)) Then
-          CR77LibLogin.HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
-        Else
-          fiRet = oErr.CR_ExibeErros(1019, _
-                                     oSQL.CR_MsgErro & vbNewLine & _
-                                     oSQL.CR_SQLGerado, _
-                                     vbCritical, _
-                                     "Método: MontaSet", _
-                                     0)
-          Exit Sub
-        End If
-
         'S-2240 - Condições Ambientais de Trabalho
         fXML_S2240 = New HGeraXML.NS_evtExpRisco.eSocial
         iLin = iLin + 1
@@ -234,6 +209,7 @@ Partial Friend Class f77ESOCondAmbFatRisco
             Call VBLibrary.VB6ArrayMethods.RedimPreserve6(fXML_S2240_AmbienteFREPC, 0, UBound6(fXML_S2240_AmbienteFREPC, 1) + 1)
             fXML_S2240_AmbienteFREPC(UBound6(fXML_S2240_AmbienteFREPC, 1)).utilizEPC = If(IsNull6(rssF.Fields("utilizacaoEPC").Value), "", rssF.Fields("utilizacaoEPC").Value)
             fXML_S2240_AmbienteFREPC(UBound6(fXML_S2240_AmbienteFREPC, 1)).utilizEPI = If(IsNull6(rssF.Fields("utilizacaoEPI").Value), "", rssF.Fields("utilizacaoEPI").Value)
+            fXML_S2240_AmbienteFR(UBound6(fXML_S2240_AmbienteFR, 1)).epcEpi = fXML_S2240_AmbienteFREPC(UBound6(fXML_S2240_AmbienteFREPC, 1))
             ssSQL = ""
             ' This query is keyed by environment, not by risk factor, so every risk factor of the
             ' environment gets the same epc and epi lists.
@@ -327,13 +303,13 @@ Partial Friend Class f77ESOCondAmbFatRisco
         End If
 
         'CodAmbienteInicial identifica que é o registro inicial do Ambiente
-        If Trim(rssOS.Fields("CodAmbienteIni").Value) <> "" Then
+        If Trim("" & rssOS.Fields("CodAmbienteIni").Value) <> "" Then
           fXML_S2240.evtExpRisco.infoExpRisco.iniExpRisco.dtIniCondicao = If(IsNull6(rssOS.Fields("dtIniCondicao").Value), Empty6, ESO_Valida_Data(rssOS.Fields("dtIniCondicao").Value))
           fXML_S2240_Ambiente(UBound6(fXML_S2240_Ambiente, 1)).codAmb = If(IsNull6(rssOS.Fields("CodAmbienteIni").Value), "", rssOS.Fields("CodAmbienteIni").Value)
-        ElseIf Trim(rssOS.Fields("CodAmbienteAlt").Value) <> "" Then
+        ElseIf Trim("" & rssOS.Fields("CodAmbienteAlt").Value) <> "" Then
           fXML_S2240.evtExpRisco.infoExpRisco.altExpRisco.dtAltCondicao = If(IsNull6(rssOS.Fields("dtAltCondicao").Value), Empty6, ESO_Valida_Data(rssOS.Fields("dtAltCondicao").Value))
           fXML_S2240_Ambiente(UBound6(fXML_S2240_Ambiente, 1)).codAmb = If(IsNull6(rssOS.Fields("CodAmbienteAlt").Value), "", rssOS.Fields("CodAmbienteAlt").Value)
-        ElseIf Trim(rssOS.Fields("CodAmbienteFim").Value) <> "" Then
+        ElseIf Trim("" & rssOS.Fields("CodAmbienteFim").Value) <> "" Then
           fXML_S2240.evtExpRisco.infoExpRisco.fimExpRisco.dtFimCondicao = If(IsNull6(rssOS.Fields("dtFimCondicao").Value), Empty6, ESO_Valida_Data(rssOS.Fields("dtFimCondicao").Value))
           fXML_S2240_Ambiente(UBound6(fXML_S2240_Ambiente, 1)).codAmb = If(IsNull6(rssOS.Fields("CodAmbienteFim").Value), "", rssOS.Fields("CodAmbienteFim").Value)
         End If
@@ -379,6 +355,32 @@ Partial Friend Class f77ESOCondAmbFatRisco
         ElseIf fiRetAssinado <> 0 Then
           fbGeraXML = False
           fMsgNãoExporta = fMsgNãoExporta & " " & rssOS.Fields("idEvento").Value & " - HASSINA " & fiRetAssinado
+        End If
+
+        If fiRet = 0 AndAlso fiRetAssinado = 0 Then
+          ssSQL = ""
+          ' The row is flagged Exported = 'S' only after its XML is built and signed, so an event
+          ' that fails stays unflagged and is picked up again by the selection query.
+          ssSQL = ssSQL & " UPDATE ESO_COND_AMB_TRAB SET "
+          ssSQL = ssSQL & " Exportado = $[S] "
+          ssSQL = ssSQL & " WHERE DataGeracao = @" & VB.Left(lstLista.Text, 10)
+          ssSQL = ssSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
+          ssSQL = ssSQL & " AND CodEmpresa = $[" & CR77LibLogin.HSIS.CodEmpresa & "]"
+          ssSQL = ssSQL & " AND Evento = $[" & "S-2240" & "]"
+          ' The update targets only the current idEvento within the selected generation.
+          ssSQL = ssSQL & " AND idEvento = $[" & rssOS.Fields("idEvento").Value & "]"
+
+          If (oSQL.CR_Traduz(ssSQL, False)) Then
+            CR77LibLogin.HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
+          Else
+            fiRet = oErr.CR_ExibeErros(1019, _
+                                       oSQL.CR_MsgErro & vbNewLine & _
+                                       oSQL.CR_SQLGerado, _
+                                       vbCritical, _
+                                       "Método: MontaSet", _
+                                       0)
+            Exit Sub
+          End If
         End If
 
         rssOS.MoveNext()
