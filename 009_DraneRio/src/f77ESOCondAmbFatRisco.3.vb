@@ -108,9 +108,8 @@ Partial Friend Class f77ESOCondAmbFatRisco
 
                     While Not oOrigemRs.EOF
 
-                        ' The row is flagged as exported before its XML is generated or signed.
-                        ' With only-pending mode on, a later run skips it even when this pass
-                        ' reports an error for it.
+                        ' The statement that flags the row as exported is built here and run
+                        ' only after its XML is generated and signed.
                         cSQL = ""
                         cSQL = cSQL & " UPDATE ESO_COND_INS_PER_APOS SET "
                         cSQL = cSQL & " Exportado = $[S] "
@@ -125,7 +124,7 @@ Partial Friend Class f77ESOCondAmbFatRisco
                             iRet = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
                             Exit Sub
                         End If
-                        CR77LibLogin.HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
+                        Dim cSQLExportado As String = oSQL.CR_SQLGerado
                         'the document
                         vXML = New HGeraXML.NS_evtInsApo.eSocial
                         ' Short counter, so a batch of more than 32,767 rows overflows it.
@@ -198,7 +197,10 @@ Partial Friend Class f77ESOCondAmbFatRisco
 
                             End While
 
+                        Else
+                            Erase tInsAmbFatRis, tAltAmbFatRis
                         End If
+                        oOrigemRs1.Close()
 
                         ' Fatores de Riscos Aposentados
                         cSQL = ""
@@ -231,7 +233,10 @@ Partial Friend Class f77ESOCondAmbFatRisco
                                 oOrigemRs2.MoveNext()
                             End While
 
+                        Else
+                            Erase tAposAmbFatRis, tAltAposAmbFatRis
                         End If
+                        oOrigemRs2.Close()
 
                         ' Every list is reset to a single element per record, so UBound6 is 0 and
                         ' each codAmb and fatRisco below lands in element 0.
@@ -273,7 +278,7 @@ Partial Friend Class f77ESOCondAmbFatRisco
                             tInsAmb(0).fatRisco = CloneArray6(tInsAmbFatRis, False)
                             tAposAmb(0).fatRisco = CloneArray6(tAposAmbFatRis, False)
 
-                            vXML.EvtInsApo.insalPeric.iniInsalPeric.infoAmb = tAposAmb
+                            vXML.EvtInsApo.insalPeric.iniInsalPeric.infoAmb = tInsAmb
 
                         ElseIf Not IsNull6(oOrigemRs.Fields("InsPerAltCodAmbiente").Value) AndAlso Trim(oOrigemRs.Fields("InsPerAltCodAmbiente").Value) <> "" Then
 
@@ -294,7 +299,7 @@ Partial Friend Class f77ESOCondAmbFatRisco
                             tAltAmb(0).fatRisco = CloneArray6(tAltAmbFatRis, False)
                             tAltAposAmb(0).fatRisco = CloneArray6(tAltAposAmbFatRis, False)
 
-                            vXML.EvtInsApo.insalPeric.altInsalPeric.infoAmb = tAltAposAmb
+                            vXML.EvtInsApo.insalPeric.altInsalPeric.infoAmb = tAltAmb
 
                         ElseIf Not IsNull6(oOrigemRs.Fields("InsPerFimCodAmbiente").Value) AndAlso Trim(oOrigemRs.Fields("InsPerFimCodAmbiente").Value) <> "" Then
 
@@ -309,13 +314,15 @@ Partial Friend Class f77ESOCondAmbFatRisco
                             vXML.evtInsApo.insalPeric.fiminsalperic.dtFimCondicao = If(IsNull6(oOrigemRs.Fields("InsPerDtFimCondicao").Value), Empty6, ESO_Valida_Data(oOrigemRs.Fields("InsPerDtFimCondicao").Value))
                             vXML.evtInsApo.aposentEsp.FimAposentEsp.dtFimCondicao = If(IsNull6(oOrigemRs.Fields("AposEspDtFimCondicao").Value), Empty6, ESO_Valida_Data(oOrigemRs.Fields("AposEspDtFimCondicao").Value))
 
+                            tFimInsPriInfoAmb(UBound6(tFimInsPriInfoAmb, 1)).codAmb = If(IsNull6(oOrigemRs.Fields("InsPerFimCodAmbiente").Value), "", oOrigemRs.Fields("InsPerFimCodAmbiente").Value)
+                            vXML.evtInsApo.insalPeric.fiminsalperic.infoAmb = tFimInsPriInfoAmb
                             tFimAposEspInfoAmb(UBound6(tFimAposEspInfoAmb, 1)).codAmb = If(IsNull6(oOrigemRs.Fields("AposEspFimCodAmbiente").Value), "", oOrigemRs.Fields("AposEspFimCodAmbiente").Value)
                             vXML.evtInsApo.aposentEsp.FimAposentEsp.infoAmb = tFimAposEspInfoAmb
 
                         End If
 
-                        ' This check runs inside the loop, after the current row was already
-                        ' flagged. Exiting here skips the final progress and result messages.
+                        ' This check runs inside the loop, before the current row is flagged.
+                        ' Exiting here skips the final progress and result messages.
                         If gCaminhoGeraXMLeSocial = "" Then
                             MsgBox6("Informe o parâmetro de empresa nº 4", vbInformation)
                             Exit Sub
@@ -353,6 +360,8 @@ Partial Friend Class f77ESOCondAmbFatRisco
                         ElseIf iAssinado <> 0 Then
                             vOK = False
                             cMsgErro = cMsgErro & " " & oOrigemRs.Fields("idEvento").Value & " - HASSINA " & iAssinado
+                        Else
+                            CR77LibLogin.HSIS.BDConexao.Execute(cSQLExportado)
                         End If
 
                         oOrigemRs.MoveNext()
@@ -383,5 +392,7 @@ Partial Friend Class f77ESOCondAmbFatRisco
                 Exit Sub
 ErrorHandler: 
                 iRet = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Exportação XML ambiente eSocial Lin.: " & Erl, 0)
+                If Not oOrigemRs1 Is Nothing AndAlso oOrigemRs1.State = ObjectStateEnum.adStateOpen Then oOrigemRs1.Close()
+                If Not oOrigemRs2 Is Nothing AndAlso oOrigemRs2.State = ObjectStateEnum.adStateOpen Then oOrigemRs2.Close()
 	End Sub
 End Class
