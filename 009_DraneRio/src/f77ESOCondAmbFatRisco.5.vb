@@ -167,8 +167,8 @@ Partial Friend Class f77ESOCondAmbFatRisco
 			End If
 		End If
 		
-		GridHeader.Redraw = True
 SaiPesquisa: 
+		GridHeader.Redraw = True
 		MousePointer = VBRUN.MousePointerConstants.vbDefault
 		Exit Sub
 TrataErro: 
