@@ -131,6 +131,7 @@ Partial Friend Class f77ESOCondAmbFatRisco
                lstLista.Selected(0) = True
                Call CmdBusca_Click()
            End If
+           rs.Close()
 
        End Sub
 
@@ -230,6 +231,7 @@ Partial Friend Class f77ESOCondAmbFatRisco
 
 ' Every exit, including the error path, passes here and resets the mouse pointer.
 sLeitura_Fim:
+           If Not Rst Is Nothing AndAlso Rst.State = ObjectStateEnum.adStateOpen Then Rst.Close()
            Me.MousePointer = 0
            Exit Sub
 
