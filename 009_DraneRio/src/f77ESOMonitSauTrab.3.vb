@@ -88,21 +88,6 @@ Partial Friend Class f77ESOMonitSauTrab
             iCont = 0
             Do While Not rs.EOF
 
-                sSql = ""
-                sSql = sSql & " UPDATE ESO_MONIT_SAU_TRAB SET "
-                sSql = sSql & " Exportado = $[S] "
-                sSql = sSql & " WHERE DataGeracao = @" & Left(lstLista.Text, 10)
-                sSql = sSql & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-                sSql = sSql & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-                sSql = sSql & " AND Evento = $[S-2220]"
-                sSql = sSql & " AND idEvento = $[" & rs("idEvento").Value & "]"
-
-                If Not oSQL.CR_Traduz(sSql, False) Then
-                    iRetorno = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, vbCritical, "Método: MontaSet", 0)
-                    Exit Sub
-                End If
-                HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
-
                 oEvento = New NS_evtMonit.eSocial
                 iCont = iCont + 1
 
@@ -111,7 +96,7 @@ Partial Friend Class f77ESOMonitSauTrab
                 oEvento.EvtMonit.ideEvento.indRetif = If(IsNull6(rs("indRetificacao").Value), 0, rs("indRetificacao").Value)
                 ' The receipt number is sent only when indRetificacao is 2; any other value,
                 ' including null, leaves it Empty6.
-                If Not IsNull6(rs("indRetificacao").Value) And rs("indRetificacao").Value = 2 Then
+                If Not IsNull6(rs("indRetificacao").Value) AndAlso rs("indRetificacao").Value = 2 Then
                     oEvento.EvtMonit.ideEvento.nrRecibo = If(IsNull6(rs("nrRecibo").Value), "", rs("nrRecibo").Value)
                 Else
                     oEvento.evtMonit.ideEvento.nrRecibo = Empty6
@@ -142,9 +127,14 @@ Partial Friend Class f77ESOMonitSauTrab
                 sSql = sSql & " WHERE DataGeracao = @" & rs("DataGeracao").Value
                 sSql = sSql & " AND HoraGeracao = $[" & rs("HoraGeracao").Value & "]"
                 sSql = sSql & " AND CodEmpresa = $[" & rs("CodEmpresa").Value & "]"
+                sSql = sSql & " AND NroFilial = %" & rs("NroFilial").Value
+                sSql = sSql & " AND chvIdentificacao = $[" & rs("chvIdentificacao").Value & "]"
+                sSql = sSql & " AND dtASO = @" & rs("dtASO").Value
+                sSql = sSql & " AND tpASO = %" & rs("tpASO").Value
 
                 If Not oSQL.CR_Traduz(sSql, False) Then
                     iRetorno = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, vbCritical, "Método: MontaSet", 0)
+                    rs.Close()
                     Exit Sub
                 End If
                 rs2 = HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , 0)
@@ -175,6 +165,7 @@ Partial Friend Class f77ESOMonitSauTrab
                     oEvento.EvtMonit.aso.exame = evt2220
 
                 End If
+                rs2.Close()
 
                 evt2220RespMonit.nisResp = If(IsNull6(rs("nisResponsavelMonit").Value), "", rs("nisResponsavelMonit").Value)
                 evt2220RespMonit.nrConsClasse = If(IsNull6(rs("nrCRMRespMonit").Value), "", rs("nrCRMRespMonit").Value)
@@ -202,6 +193,7 @@ Partial Friend Class f77ESOMonitSauTrab
                     ' The output folder comes from company parameter 4. Without it nothing is
                     ' written, and the run stops at the first record.
                     MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information, Nothing)
+                    rs.Close()
                     Exit Sub
                 Else
 
@@ -235,6 +227,22 @@ Partial Friend Class f77ESOMonitSauTrab
                 ElseIf iRetornoAssina <> 0 Then
                     bExportado = False
                     sRetorno = sRetorno & " " & rs("idEvento").Value & " - HASSINA " & iRetornoAssina
+                Else
+                    sSql = ""
+                    sSql = sSql & " UPDATE ESO_MONIT_SAU_TRAB SET "
+                    sSql = sSql & " Exportado = $[S] "
+                    sSql = sSql & " WHERE DataGeracao = @" & Left(lstLista.Text, 10)
+                    sSql = sSql & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
+                    sSql = sSql & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+                    sSql = sSql & " AND Evento = $[S-2220]"
+                    sSql = sSql & " AND idEvento = $[" & rs("idEvento").Value & "]"
+
+                    If Not oSQL.CR_Traduz(sSql, False) Then
+                        iRetorno = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, vbCritical, "Método: MontaSet", 0)
+                        rs.Close()
+                        Exit Sub
+                    End If
+                    HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
                 End If
 
 
@@ -256,6 +264,7 @@ Partial Friend Class f77ESOMonitSauTrab
             MsgBox6("ATENÇÃO - Não houve geração de arquivos XML!" & sRetorno, MsgBoxStyle.Exclamation, Nothing)
         End If
 
+        rs.Close()
         rs = Nothing
         rs2 = Nothing
         Exit Sub
@@ -263,6 +272,8 @@ Partial Friend Class f77ESOMonitSauTrab
 Trata_Erro:
         ' Any runtime error ends the export here, after the error is shown.
         iRetorno = oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Exportação XML ambiente eSocial Lin.: " & Erl(), 0)
+        If Not rs2 Is Nothing AndAlso rs2.State <> 0 Then rs2.Close()
+        If Not rs Is Nothing AndAlso rs.State <> 0 Then rs.Close()
 
     End Sub
 End Class
