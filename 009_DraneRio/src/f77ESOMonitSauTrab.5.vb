@@ -25,6 +25,7 @@ Partial Friend Class f77ESOMonitSauTrab
         Dim dSegInicial As Double
         Dim iCount As Integer
         Dim iCountPessoa As Integer
+        Dim sPessoasContadas As String
         Dim iLoop, iLoop1 As Short
         Dim iGDia, iGMes, iGAno As Short
         Dim fQuebra_Geral As Object
@@ -189,7 +190,7 @@ Partial Friend Class f77ESOMonitSauTrab
         If iFilialResp = 0 Then
             'Informe a filial matriz/responsável do contrato na tabela do E-social
             MsgBox6("Defina a filial matriz/empregador em Parâmetros de Empresa eSocial (parâmetro nro. 1)!", vbOKOnly + vbCritical, "Crítica")
-            Exit Sub
+            GoTo Terminar
         End If
         '
         With oFilial
@@ -276,12 +277,13 @@ Partial Friend Class f77ESOMonitSauTrab
         End If
         '
         iCountPessoa = 0
+        sPessoasContadas = ";"
         oFilial.CodEmpresa = HSIS.CodEmpresa
         oFilial.Habilitado = 9
         oFilial.TotalSet = True
         oFilial.MontaSet()
         Do While oFilial.Retorno = 0
-            ' Every returned exam row produces an event, not only the newest. Ordering by person,
+            ' Every returned exam row dated within the interval produces an event, not only the newest. Ordering by person,
             ' then exam date descending, keeps each person's rows together with the latest first.
             sSQL = "SELECT mteCodPessoa, mteNroMatrExterno, mteNomeExtenso, TIPO_PESSOA.*,"
             sSQL = sSQL & " EXAME_MEDICO_PESSOA.*"
@@ -356,7 +358,13 @@ Partial Friend Class f77ESOMonitSauTrab
             End If
             '
             Do While Not rRs.EOF 'gera eventos de monitoração do trabalhador
-                iCountPessoa = iCountPessoa + 1
+                If InStr(sPessoasContadas, ";" & rRs.Fields("mteCodPessoa").Value & ";") = 0 Then
+                    sPessoasContadas = sPessoasContadas & rRs.Fields("mteCodPessoa").Value & ";"
+                    iCountPessoa = iCountPessoa + 1
+                End If
+                If DateDiff6("d", txeDataInicial.FormattedText, rRs.Fields("expDataExame").Value) < 0 Or DateDiff6("d", rRs.Fields("expDataExame").Value, txeDataFinal.FormattedText) < 0 Then
+                    GoTo Prox_Pessoa
+                End If
                 With F_LEGAIS.oCadPes
                     .CR_iPessoaFisica = True
                     .CR_EEMCodEmpresa = oFilial.CodEmpresa
@@ -595,7 +603,7 @@ Prox_Filial:
             lPKSeqParam = lPKSeqParam + 1
             oProgresso.CR_iTituloProcesso = "Processando ...Filial: " & oFilial.NroFilial
             oProgresso.CR_SetProgresso("Atestado de Saúde Ocupacional (S-2220)...", CShort(lPKSeqParam * dProgresso))
-            ' iCountPessoa counts returned rows (one per exam) across all branches so far. When
+            ' iCountPessoa counts distinct people returned across all branches so far. When
             ' monitored staff are selected, scanning stops once that count equals the number of
             ' selected people. With none selected, UBound6 is 0 and the iCountPessoa <> 0 guard
             ' keeps the loop going.
