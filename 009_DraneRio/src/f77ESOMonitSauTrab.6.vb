@@ -33,6 +33,8 @@ Partial Friend Class f77ESOMonitSauTrab
 			' The event filter is applied only when an event id is set.
 			If midEvento <> "" Then
 				.idEvento = midEvento
+			Else
+				.idEvento = ""
 			End If
 			.TotalSet = True
 			.MontaSet()
@@ -117,9 +119,9 @@ ErrorHandler:
 	End Sub
 	
 	Private Sub cmdExames_Click() Handles cmdExames.Click
-		' When a padding row is selected, the failing conversions are skipped and the form still
-		' opens.
-		On Error Resume Next
+		' When a padding row is selected, the failing conversion is reported and the form is not
+		' opened. The ASO type cell left empty for type 0 (admissional) is read as 0.
+		On Error GoTo ErrorHandler
 		
 		f77ESOMonitSauTrabExames.CR_DataGeracao = GridHeader.TextMatrix(GridHeader.RowSel, 1)
 		f77ESOMonitSauTrabExames.CR_HoraGeracao = GridHeader.TextMatrix(GridHeader.RowSel, 2)
@@ -133,9 +135,13 @@ ErrorHandler:
 		f77ESOMonitSauTrabExames.CR_NomeTrabalhador = GridHeader.TextMatrix(GridHeader.RowSel, 28)
 		
 		f77ESOMonitSauTrabExames.CR_dtASO = GridHeader.TextMatrix(GridHeader.RowSel, 29)
-		f77ESOMonitSauTrabExames.CR_tpASO = CShort(Left(GridHeader.TextMatrix(GridHeader.RowSel, 30), 1))
+		f77ESOMonitSauTrabExames.CR_tpASO = CShort(Val(Left(GridHeader.TextMatrix(GridHeader.RowSel, 30), 1)))
 		
 		f77ESOMonitSauTrabExames.Show(1, Nothing)
+		Exit Sub
+		
+ErrorHandler: 
+		X = oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "cmdExames_Click", 0)
 	End Sub
 	
 	Private Sub cmdSelecionaTodos_Click() Handles cmdSelecionaTodos.Click
