@@ -65,13 +65,14 @@ Partial Friend Class f77ESOMonitSauTrab
             lstLista.AddItem(CStr(rs.Fields("DataGeracao").Value & " - " & rs.Fields("HoraGeracao").Value & " - " & VBLibrary.VB6Methods.Format6(rs.Fields("NroFilial").Value, "000#", 0, 0)), -1)
             lstLista.Selected(0) = True
         End If
+        rs.Close()
     End Sub
 
     Private Sub sCarregaLista()
         ' Any error in this routine shows a message and then resumes at L0, so the mouse pointer
         ' is always reset to the default.
         On Error GoTo L1
-        Dim rs As ADODB.Recordset
+        Dim rs As ADODB.Recordset = Nothing
         Dim sSql As String = ""
         Dim iCont As Short
         Dim sCompet As String = ""
@@ -136,6 +137,9 @@ Partial Friend Class f77ESOMonitSauTrab
             End If
         End If
 L0:
+        If Not rs Is Nothing Then
+            If rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
+        End If
         MyBase.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 L1:
