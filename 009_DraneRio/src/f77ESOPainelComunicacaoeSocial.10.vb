@@ -39,6 +39,8 @@ Partial Friend Class f77ESOPainelComunicacaoeSocial
         sSQL = sSQL & " FROM ESO_PROT_CONT_OCR_PROC"
         sSQL = sSQL & " WHERE ESO_PROT_CONT_OCR_PROC.CodProtControle = '" & Replace(pCodProtControle, "'", "''") & "'"
         
+        rsAux.Close()
+        rsAux = Nothing
         rsAux = HSIS.BDConexao.Execute(sSQL)
         
         If (Not rsAux.EOF) Then
@@ -152,6 +154,8 @@ Trata_Erro:
         sSQL = sSQL & " WHERE ESO_PROT_CONT_OCR_EVT.CodProtControle = '" & Replace(pCodProtControle, "'", "''") & "'"
         sSQL = sSQL & " AND idevento = '" & Replace(pIdEvento, "'", "''") & "'"
         
+        rsAux.Close()
+        rsAux = Nothing
         rsAux = HSIS.BDConexao.Execute(sSQL)
         
         If (Not rsAux.EOF) Then
@@ -207,7 +211,7 @@ Trata_Erro:
             
         End If
         
-        If grdDetEvento.Rows > 50 Then
+        If grdDetEvento.Rows < 50 Then
             grdDetEvento.Rows = 50
         End If
 
@@ -267,6 +271,8 @@ Trata_Erro:
         ' Rows are grouped by event type, then by event id, within that type.
         sSQL = sSQL & " ORDER BY ESO_EVENTO_CONTROLE.Evento ASC, ESO_PROT_CONT_EVT.idEvento ASC "
         
+        rsAux.Close()
+        rsAux = Nothing
         rsAux = HSIS.BDConexao.Execute(sSQL)
         
         If (Not rsAux.EOF) Then
@@ -297,7 +303,7 @@ Trata_Erro:
             lblEvtExib2.Caption = "Total de Eventos Exibidos: " & (i - 1)
         End If
         
-        If grdEventoProcessado.Rows > 50 Then
+        If grdEventoProcessado.Rows < 50 Then
             grdEventoProcessado.Rows = 50
         End If
 
