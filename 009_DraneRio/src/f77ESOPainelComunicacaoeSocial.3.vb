@@ -484,7 +484,7 @@ Partial Friend Class f77ESOPainelComunicacaoeSocial
                             ' changes nothing more. The protocol goes in as a parameter rather
                             ' than being concatenated into the SQL.
                             cmdInutiliza.CommandText = "UPDATE ESO_PROT_CONT SET StatusLote = 3 WHERE CodProtControle = ? AND StatusLote = 1"
-                            cmdInutiliza.Parameters.Append(cmdInutiliza.CreateParameter("CodProtControle", ADODB.DataTypeEnum.adVarChar, ADODB.ParameterDirectionEnum.adParamInput, 255, .TextMatrix(.Row, 2)))
+                            cmdInutiliza.Parameters.Append(cmdInutiliza.CreateParameter("CodProtControle", ADODB.DataTypeEnum.adVarChar, ADODB.ParameterDirectionEnum.adParamInput, 255, .TextMatrix(.Row, 0)))
                             cmdInutiliza.Execute()
                             ' The audit entry is written whenever the user confirms, even when the
                             ' UPDATE matched no row.
