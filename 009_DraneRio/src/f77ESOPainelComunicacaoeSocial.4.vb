@@ -52,6 +52,7 @@ Partial Friend Class f77ESOPainelComunicacaoeSocial
         End If
 
 L0:
+		If rs IsNot Nothing Then rs.Close()
 		rs = Nothing
 		Exit Sub
 L1:
@@ -213,6 +214,9 @@ L1:
         End If
 
 L0:
+        If rs IsNot Nothing Then rs.Close()
+        rs = Nothing
+        If rsTrbGeral IsNot Nothing Then rsTrbGeral.Close()
         rsTrbGeral = Nothing
         Exit Sub
 L1:
@@ -266,6 +270,7 @@ L1:
         End If
 
 L0:
+        If rs IsNot Nothing Then rs.Close()
         rs = Nothing
         Exit Sub
 L1:
@@ -337,7 +342,7 @@ L1:
                 pTxt = rs.Fields("registros").Value
             End If
         Else
-            ' With no matching rows, pTxt is never assigned and keeps what the caller passed in.
+            ' With no matching rows, pTxt is set to zero.
             ' The count branch always gets one row, so it always sets pTxt.
             xReg = 0
             If rs.EOF = False Then
@@ -347,8 +352,8 @@ L1:
                     End If
                     rs.MoveNext()
                 Loop
-                pTxt = xReg
             End If
+            pTxt = xReg
         End If
 L0:
         ' rs is still Nothing if the query itself raised an error.
@@ -422,8 +427,8 @@ L1:
                     End If
                     rs.MoveNext()
                 Loop
-                pTxt = xReg
             End If
+            pTxt = xReg
         End If
 L0:
         If rs IsNot Nothing Then rs.Close()
