@@ -169,8 +169,9 @@ FimCarregaGrid:
 
         Exit Sub
 
-' Any error ends the load without a message, keeping the rows filled so far.
+' Any error ends the load with a message, keeping the rows filled so far.
 ErroCarregaGrid:
+        VB.Interaction.MsgBox("Erro ao carregar o grid de lotes: " & VB.Information.Err().Description, MsgBoxStyle.Exclamation)
         Resume FimCarregaGrid
     End Sub
 
