@@ -367,7 +367,7 @@ Partial Friend Class f77ESOPainelComunicacaoeSocial
           grdHistorico.Row = lin
 
           'Verifica Recibo
-          If VBLibrary.VB6VariantMethods.IsNull6(prConsulta.Fields("recibo").Value) = True Or prConsulta.Fields("recibo").Value = "" Then
+          If VBLibrary.VB6VariantMethods.IsNull6(prConsulta.Fields("recibo").Value) = True OrElse prConsulta.Fields("recibo").Value = "" Then
             i_Erro = i_Erro + 1
           Else
             i_OK = i_OK + 1
@@ -387,7 +387,7 @@ Partial Friend Class f77ESOPainelComunicacaoeSocial
           sCampoAux = sCampoAux & If(VBLibrary.VB6VariantMethods.IsNull6(prConsulta.Fields("CampoAux").Value) = False, Trim(prConsulta.Fields("CampoAux").Value), "")
           ' The separator is added only when CampoAux2 has text. For S-5001 to S-5012 rows both
           ' parts are empty and the column stays blank.
-          If VBLibrary.VB6VariantMethods.IsNull6(prConsulta.Fields("CampoAux2").Value) = False And prConsulta.Fields("CampoAux2").Value <> "" Then
+          If VBLibrary.VB6VariantMethods.IsNull6(prConsulta.Fields("CampoAux2").Value) = False AndAlso prConsulta.Fields("CampoAux2").Value <> "" Then
             sCampoAux = sCampoAux & " - " & If(VBLibrary.VB6VariantMethods.IsNull6(prConsulta.Fields("CampoAux2").Value) = False, Trim(prConsulta.Fields("CampoAux2").Value), "")
           End If
           grdHistorico.TextMatrix(lin, 7) = sCampoAux
