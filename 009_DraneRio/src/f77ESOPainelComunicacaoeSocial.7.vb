@@ -357,7 +357,7 @@ Partial Friend Class f77ESOPainelComunicacaoeSocial
 					' Appends " - " and the second field only when it holds text. CampoAux "12345"
 					' with CampoAux2 "Salário" shows "12345 - Salário", and an empty CampoAux2
 					' shows "12345" alone.
-					If Not VB6VariantMethods.IsNull6(RsAux.Fields.Item("CampoAux2").Value) And RsAux.Fields.Item("CampoAux2").Value <> "" Then
+					If Not VB6VariantMethods.IsNull6(RsAux.Fields.Item("CampoAux2").Value) AndAlso RsAux.Fields.Item("CampoAux2").Value <> "" Then
 						vCampoExtra = vCampoExtra & " - " & If(VB6VariantMethods.IsNull6(RsAux.Fields.Item("CampoAux2").Value), "", Trim(RsAux.Fields.Item("CampoAux2").Value))
 					End If
 					grdNaoEnviado.TextMatrix(J, 4) = vCampoExtra
