@@ -146,8 +146,9 @@ Partial Friend Class f77ESOPainelComunicacaoeSocial
             sSql = sSql & " FROM " & tabela
             sSql = sSql & " WHERE idevento = '" & oRs.Fields("idChave").Value & "'"
 
-            ' oRs is reused for the second query. The exit block then closes only this last
-            ' recordset.
+            ' The first recordset is closed before oRs is reused for the second query. The exit
+            ' block then closes this last recordset.
+            oRs.Close()
             oRs = HSIS.BDConexao.Execute(sSql)
 
             If Not oRs.EOF Then
