@@ -28,10 +28,10 @@ Partial Friend Class f77ESOPainelComunicacaoeSocial
         sSQL = sSQL & " SELECT DISTINCT ESO_PROT_CONT.CodProtControle, ESO_PROT_CONT.StatusLote, "
         sSQL = sSQL & " ESO_PROT_CONT.codProtLote, ESO_PROT_CONT.DataRecepcao, ESO_PROT_CONT.HoraRecepcao"
         sSQL = sSQL & " FROM ESO_PROT_CONT, ESO_EVENTO_CONTROLE, ESO_PROT_CONT_EVT "
-        sSQL = sSQL & " WHERE ESO_PROT_CONT.StatusLote = 9 or ESO_PROT_CONT.StatusLote = 4 "
+        sSQL = sSQL & " WHERE (ESO_PROT_CONT.StatusLote = 9 or ESO_PROT_CONT.StatusLote = 4) "
         sSQL = sSQL & " AND ESO_PROT_CONT_EVT.IdEvento = ESO_EVENTO_CONTROLE.IdChave "
         sSQL = sSQL & " AND ESO_PROT_CONT_EVT.CodProtControle = ESO_PROT_CONT.CodProtControle "
-        sSQL = sSQL & " WHERE ESO_PROT_CONT_EVT.nrRecibo Is not Null "
+        sSQL = sSQL & " AND ESO_PROT_CONT_EVT.nrRecibo Is not Null "
 
         ' Oracle stores an empty string as NULL, so the IS NOT NULL test already covers it there;
         ' other databases need the extra comparison.
@@ -136,6 +136,7 @@ TrataSaida:
         Exit Sub
 
 TrataErro:
+        MsgBox(Err.Description, MsgBoxStyle.Critical)
         Resume TrataSaida
     End Sub
 
@@ -183,10 +184,12 @@ TrataErro:
 
         sSQL = sSQL & " ORDER BY ESO_EVENTO_CONTROLE.Evento ASC, ESO_PROT_CONT_EVT.idEvento ASC "
 
+        rs.Close()
+        rs = Nothing
         rs = HSIS.BDConexao.Execute(sSQL, , 0)
 
-        ' When no event lacks a receipt, the grid and the displayed-count label keep their earlier
-        ' content.
+        ' When no event lacks a receipt, the grid and the displayed-count label keep what the
+        ' caller (grdEmProcessamento_Click) left: blank rows and the bare captions.
         If rs.EOF = False Then
             ' Rows = 1 keeps only the header row, and 50 adds blank rows for the new list.
             grdEventosLote.Rows = 1
@@ -284,9 +287,11 @@ TrataErro:
         sSQL = sSQL & " FROM ESO_PROT_CONT_OCR_ENVIO"
         sSQL = sSQL & " WHERE ESO_PROT_CONT_OCR_ENVIO.CodProtControle = '" & Replace(pCodProtControle, "'", "''") & "'"
 
+        rs.Close()
+        rs = Nothing
         rs = HSIS.BDConexao.Execute(sSQL, , 0)
 
-        ' With no occurrences, grdLoteEnvio keeps whatever it showed before.
+        ' With no occurrences, grdLoteEnvio keeps the blank rows the caller left.
         If rs.EOF = False Then
             grdLoteEnvio.Rows = 1
             grdLoteEnvio.Rows = 50
