@@ -992,6 +992,8 @@ vai_Proximo:
 
           End While
 vaiEnd:
+          rsFilial.Close()
+          rsFilial = Nothing
           iPreencher = iPreencher + 1
           oProgresso.CR_iTituloProcesso = "Processando ...Filial: " & oFilial.NroFilial
           ' For example, after 3 of 4 filiais the bar shows 3 * 25 = 75.
@@ -1029,6 +1031,11 @@ vaiEnd:
     End With
 
 Fim:
+
+    If Not rsFilial Is Nothing Then
+      If rsFilial.State <> ADODB.ObjectStateEnum.adStateClosed Then rsFilial.Close()
+      rsFilial = Nothing
+    End If
 
     oProgresso.CR_Termina()
 
