@@ -57,6 +57,9 @@ Partial Friend Class f77ESOS1000TabInfEmpregador
 			
 		End With
 		
+		rsLinha.Close()
+		rsLinha = Nothing
+		
 	End Sub
 	
 	''' <summary>
@@ -266,14 +269,14 @@ Partial Friend Class f77ESOS1000TabInfEmpregador
 		
 		If rsLinha.EOF = True Then
 			bHistAnterior = False
-			Exit Sub
+			GoTo Ender
 		End If
 		
 		' When the latest record's operation is "E" or "A", there is no previous history, even if
 		' older rows exist.
 		If rsLinha.Fields("Operacao").Value = "E" Or rsLinha.Fields("Operacao").Value = "A" Then
 			bHistAnterior = False
-			Exit Sub
+			GoTo Ender
 		End If
 		
 		bHistAnterior = True
