@@ -172,11 +172,12 @@ TrataErro:
 		End With
 		
 		dTimer = VB6Methods.Timer6()
-		' Busy wait of at least one second before taking the date and time, so two runs started in
+		' Wait of at least one second before taking the date and time, so two runs started in
 		' quick succession do not get the same DataGeracao and HoraGeracao, which are shown at
 		' second resolution.
 		Do While VB6Methods.Timer6() <= dTimer + 1 AndAlso VB6Methods.Timer6() >= dTimer
 			'Aguarda 1 Segundo para gerar a fixa
+			System.Threading.Thread.Sleep(50)
 		Loop 
 		dDtGeracao = VB6Methods.Format6(VB.Today, "dd/mm/yyyy")
 		sDtGeracao = VB6Methods.Format6(VB.TimeOfDay, "hh:mm:ss")
