@@ -48,6 +48,7 @@ Partial Friend Class f77ESOS1000TabInfEmpregador
                         End If
                     End If
                 Next X
+                nExportar = 1
                 .LeProximo()
             Loop
 
