@@ -128,7 +128,7 @@ Partial Class f77ESOS1000TabInfEmpregador
                             MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or _
                             MsgBoxStyle.DefaultButton2, _
                             "Exclusão") <> MsgBoxResult.Yes Then
-                            GoTo CHAO
+                            GoTo PulaExclusao
                         End If
 
                         ' This reuses the same object to write a second record: a new generation
@@ -158,6 +158,7 @@ Partial Class f77ESOS1000TabInfEmpregador
                         chkExclui.Value = VBRUN.CheckBoxConstants.vbUnchecked
                     End If
 
+PulaExclusao:
                     ' Retorno is from the last Salva. When the removal ran, the audit shows the
                     ' new generation's date and time, not the edited one.
                     If .Retorno = 0 Then
