@@ -138,6 +138,7 @@ Partial Friend Class f77ESOS1000TabInfEmpregador
             ' cursor on each time.
             Do While .Retorno = 0
                 For iLeitura = 1 To 5
+                    If .Retorno <> 0 Then Exit For
                     ' Values from sequences 10 to 40 stay in oEsoS1000SH until they are
                     ' overwritten. If a group has no row for one of them, the previous group's
                     ' value is still there when sequence 50 completes the record.
@@ -187,6 +188,7 @@ Partial Friend Class f77ESOS1000TabInfEmpregador
                                     ' On a translation failure the error 1019 dialog is shown and
                                     ' the function returns with its current result.
                                     LeProx = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                                    Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
                                     Exit Function
                                 End If
                             End With
@@ -202,6 +204,7 @@ Partial Friend Class f77ESOS1000TabInfEmpregador
                                     oEsoS1000SH.ChaveAlteracao = "0"
                                 End If
                             End If
+                            oRs.Close()
                             iConta += 1
                         End If
                     End If
@@ -219,6 +222,7 @@ Partial Friend Class f77ESOS1000TabInfEmpregador
                 oRs = HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , 0)
             Else
                 LeProx = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
                 Exit Function
             End If
         End With
@@ -242,6 +246,7 @@ Partial Friend Class f77ESOS1000TabInfEmpregador
                     oRs = HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , 0)
                 Else
                     LeProx = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                    Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
                     Exit Function
                 End If
             End With
@@ -259,6 +264,7 @@ Partial Friend Class f77ESOS1000TabInfEmpregador
                     End If
                 End If
             End If
+            oRs.Close()
         End If
 
         Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
