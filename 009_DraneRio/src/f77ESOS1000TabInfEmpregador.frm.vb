@@ -124,27 +124,10 @@ Partial Friend Class f77ESOS1000TabInfEmpregador
 			vExporta = True
 			lCont_Reg = 0
 			
-			' Each row is marked Exportado = S before its XML is built, so a row whose file later
-			' fails to generate or sign still stays marked. When the parameter read at 80 is "1",
-			' that row is not picked up again by the next run.
+			' Each row is marked Exportado = S only after its XML is generated and signed, so a row
+			' whose file fails to generate or sign stays unmarked. When the parameter read at 80 is
+			' "1", that row is picked up again by the next run.
 			While Not oRs.EOF
-				vComando = ""
-				vComando = vComando & " UPDATE ESO_S1000_TAB_EMPREGADOR SET "
-				vComando = vComando & " Exportado = $[S] "
-				vComando = vComando & " WHERE DataGeracao = @" & VB.Left(lstLista.Text, 10)
-				vComando = vComando & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-				vComando = vComando & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-				' idEvento picks out the single row of the batch being processed, so only that row
-				' is marked.
-				vComando = vComando & " AND idEvento = $[" & oRs("idEvento").Value & "]"
-				
-				If oSQL.CR_Traduz(vComando, False) Then
-					HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
-				Else
-					vRetErro = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & Chr(13) & Chr(10) & oSQL.CR_SQLGerado, vbCritical + vbOKOnly, "Método: MontaSet", 0)
-					Exit Sub
-				End If
-				
 				' inicializar as variaveis e limpar a memoria
 				oHEvtInfoEmpregador = New eSocial
 				oHEvtInfoEmpregador_InfoEmpregador_Inclusao = New EvtInfoEmpregadorInfoEmpregadorInclusao
@@ -216,7 +199,7 @@ Partial Friend Class f77ESOS1000TabInfEmpregador
 						oHEvtInfoEmpregador_InfoEmpregador_Inclusao.infoCadastro.nrRegEtt = Empty6
 					End If
 					'dadosIsencao
-					If Not IsNull6((oRs("ideMinLei").Value)) And (oRs("ideMinLei").Value <> "") Then
+					If Not IsNull6((oRs("ideMinLei").Value)) AndAlso (oRs("ideMinLei").Value <> "") Then
 						oHEvtInfoEmpregador_InfoEmpregador_Inclusao.infoCadastro.dadosIsencao.ideMinLei = If(IsNull6((oRs("ideMinLei").Value)), "", oRs("ideMinLei").Value)
 						oHEvtInfoEmpregador_InfoEmpregador_Inclusao.infoCadastro.dadosIsencao.nrCertif = If(IsNull6((oRs("nrCertificado").Value)), "", oRs("nrCertificado").Value)
 						oHEvtInfoEmpregador_InfoEmpregador_Inclusao.infoCadastro.dadosIsencao.dtEmisCertif = DoubleToDate6(If(IsNull6((oRs("dtEmissaoCertificado").Value)), Empty6, ESO_Valida_Data(oRs("dtEmissaoCertificado").Value)))
@@ -236,7 +219,7 @@ Partial Friend Class f77ESOS1000TabInfEmpregador
 					oHEvtInfoEmpregador_InfoEmpregador_Inclusao.infoCadastro.contato.foneCel = If(IsNull6((oRs("foneCelularContato").Value)), "", oRs("foneCelularContato").Value)
 					oHEvtInfoEmpregador_InfoEmpregador_Inclusao.infoCadastro.contato.email = If(IsNull6((oRs("emailContato").Value)), "", oRs("emailContato").Value)
 					'infoOP
-					If Not IsNull6((oRs("nrSiafi").Value)) And (oRs("nrSiafi").Value <> "") Then
+					If Not IsNull6((oRs("nrSiafi").Value)) AndAlso (oRs("nrSiafi").Value <> "") Then
 						oHEvtInfoEmpregador_InfoEmpregador_Inclusao.infoCadastro.infoOP.nrSiafi = If(IsNull6((oRs("nrSiafi").Value)), "", oRs("nrSiafi").Value)
 						
 						If Not IsNull6((oRs("ideEFR").Value)) And (oRs("ideEFR").Value = "S") Then
@@ -417,7 +400,6 @@ Partial Friend Class f77ESOS1000TabInfEmpregador
 					Redim6(oHEvtInfoEmpregador_Arr_InfoEmpSoftHouse, 0, 0)
 					
 					While Not oRs2.EOF
-						RedimPreserve6(oHEvtInfoEmpregador_Arr_InfoEmpSoftHouse, 0, UBound6(oHEvtInfoEmpregador_Arr_InfoEmpSoftHouse, 1) + 1)
 						
 						oHEvtInfoEmpregador_Arr_InfoEmpSoftHouse(UBound6(oHEvtInfoEmpregador_Arr_InfoEmpSoftHouse, 1)).cnpjSoftHouse = If(IsNull6((oRs2("cnpjSoftwareHouse").Value)), "", oRs2("cnpjSoftwareHouse").Value)
 						oHEvtInfoEmpregador_Arr_InfoEmpSoftHouse(UBound6(oHEvtInfoEmpregador_Arr_InfoEmpSoftHouse, 1)).nmRazao = If(IsNull6((oRs2("nomeRazaoSH").Value)), "", oRs2("nomeRazaoSH").Value)
@@ -429,6 +411,9 @@ Partial Friend Class f77ESOS1000TabInfEmpregador
 						oHEvtInfoEmpregador_Arr_InfoEmpSoftHouse(UBound6(oHEvtInfoEmpregador_Arr_InfoEmpSoftHouse, 1)).email = If(IsNull6((oRs2("emailSH").Value)), "", LCase(oRs2("emailSH").Value))
 						
 						oRs2.MoveNext()
+						If Not oRs2.EOF Then
+							RedimPreserve6(oHEvtInfoEmpregador_Arr_InfoEmpSoftHouse, 0, UBound6(oHEvtInfoEmpregador_Arr_InfoEmpSoftHouse, 1) + 1)
+						End If
 					End While
 					' carregar o array para o proprio a respectiva segundo a operacao
 					' I - Inclusao
@@ -473,6 +458,23 @@ Partial Friend Class f77ESOS1000TabInfEmpregador
 				ElseIf vAssinatura Then
 					vExporta = False
 					vMsg = vMsg & " " & oRs("idEvento").Value & " - HASSINA " & vAssinatura
+				Else
+					vComando = ""
+					vComando = vComando & " UPDATE ESO_S1000_TAB_EMPREGADOR SET "
+					vComando = vComando & " Exportado = $[S] "
+					vComando = vComando & " WHERE DataGeracao = @" & VB.Left(lstLista.Text, 10)
+					vComando = vComando & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
+					vComando = vComando & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+					' idEvento picks out the single row of the batch being processed, so only that row
+					' is marked.
+					vComando = vComando & " AND idEvento = $[" & oRs("idEvento").Value & "]"
+					
+					If oSQL.CR_Traduz(vComando, False) Then
+						HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
+					Else
+						vRetErro = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & Chr(13) & Chr(10) & oSQL.CR_SQLGerado, vbCritical + vbOKOnly, "Método: MontaSet", 0)
+						Exit Sub
+					End If
 				End If
 				
 				oRs.MoveNext()
