@@ -88,13 +88,13 @@ Partial Friend Class f77ESOS1005TabEstabelecimentos
 		R_Historico = CR77LibLogin.HSIS.BDConexao.Execute(vSql)
 		If R_Historico.EOF Then
 			bHistAnterior = False
-			Exit Sub
+			GoTo LeitorFim
 		End If
 		' Only the newest row decides this. If its Operacao is E or A there is no history, even
 		' when older accepted rows exist.
 		If R_Historico.Fields("Operacao").Value = "E" Or R_Historico.Fields("Operacao").Value = "A" Then
 			bHistAnterior = False
-			Exit Sub
+			GoTo LeitorFim
 		End If
 		
 		bHistAnterior = True
@@ -299,6 +299,7 @@ LeitorErro:
 		vSQL = vSQL & " WHERE IdEvento = '" & Replace(midEvento, "'", "''") & "'"
 		
 		rs = CR77LibLogin.HSIS.BDConexao.Execute(vSQL)
+		Try
 		If Not rs.EOF Then
 			lstLista.Clear()
 			With oEsoS1005
@@ -311,6 +312,10 @@ LeitorErro:
 				Call CmdBusca_Click()
 			End With
 		End If
+		Finally
+			rs.Close()
+			rs = Nothing
+		End Try
 	End Sub
 #End Region
 	
