@@ -81,6 +81,10 @@ Partial Friend Class f77ESOS1005TabEstabelecimentos
         End If
 
 Process_End:
+        If Not rs Is Nothing Then
+            If rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
+            rs = Nothing
+        End If
         Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 Process_Error:
