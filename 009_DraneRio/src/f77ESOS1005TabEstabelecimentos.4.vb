@@ -7,8 +7,8 @@ Partial Class f77ESOS1005TabEstabelecimentos
     Inherits VBLibrary.VB6Form
 
     ''' <summary>
-    ''' Exports the batch selected in lstLista. For each record it marks the record exported, builds
-    ''' the S-1005 event, writes the XML file and signs it, then reports failures by idEvento.
+    ''' Exports the batch selected in lstLista. For each record it builds the S-1005 event, writes
+    ''' the XML file, signs it and marks the record exported, then reports failures by idEvento.
     ''' </summary>
     Private Sub cmdExportacao_Click() Handles cmdExportacao.Click
 
@@ -94,26 +94,6 @@ Partial Class f77ESOS1005TabEstabelecimentos
 
             Do While Not rs.EOF
 
-                ' The record is marked exported before its XML is generated or signed. A record
-                ' whose file later fails therefore still carries Exportado = S, and with parameter
-                ' 630 equal to "1" a later run will skip it.
-                vSQL = ""
-                vSQL = vSQL & " UPDATE ESO_S1005_TAB_ESTABELECIMENTO SET "
-                vSQL = vSQL & " Exportado = $[S] "
-                vSQL = vSQL & " WHERE DataGeracao = @" & Strings.Left(lstLista.Text, 10)
-                vSQL = vSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-                vSQL = vSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-                vSQL = vSQL & " AND idEvento = $[" & rs.Fields("idEvento").Value & "]"
-
-                ' A translation failure here leaves the loop after earlier records were already
-                ' marked and exported.
-                If oSQL.CR_Traduz(vSQL, False) Then
-                    HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , -1)
-                Else
-                    iRetGeraXML = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
-                    Exit Sub
-                End If
-
                 ' Each record gets new event objects because the branches below set optional
                 ' groups to Nothing. Reusing objects would carry a removed group into the next
                 ' record.
@@ -144,52 +124,52 @@ Partial Class f77ESOS1005TabEstabelecimentos
                 ' For example, if only columns 0 and 3 are filled, UBound6 is 2.
                 Redim6(AuxArrayInfo, 0, 0)
 
-                If Not IsNull6(rs.Fields("nrInscEntEduc0").Value) And rs.Fields("nrInscEntEduc0").Value <> "" Then
+                If Not IsNull6(rs.Fields("nrInscEntEduc0").Value) AndAlso rs.Fields("nrInscEntEduc0").Value <> "" Then
                     RedimPreserve6(AuxArrayInfo, 0, UBound6(AuxArrayInfo, 1) + 1)
                     AuxArrayInfo(UBound6(AuxArrayInfo, 1)).nrInsc = If(IsNull6(rs.Fields("nrInscEntEduc0").Value), "", rs.Fields("nrInscEntEduc0").Value)
                 End If
 
-                If Not IsNull6(rs.Fields("nrInscEntEduc1").Value) And rs.Fields("nrInscEntEduc1").Value <> "" Then
+                If Not IsNull6(rs.Fields("nrInscEntEduc1").Value) AndAlso rs.Fields("nrInscEntEduc1").Value <> "" Then
                     RedimPreserve6(AuxArrayInfo, 0, UBound6(AuxArrayInfo, 1) + 1)
                     AuxArrayInfo(UBound6(AuxArrayInfo, 1)).nrInsc = If(IsNull6(rs.Fields("nrInscEntEduc1").Value), "", rs.Fields("nrInscEntEduc1").Value)
                 End If
 
-                If Not IsNull6(rs.Fields("nrInscEntEduc2").Value) And rs.Fields("nrInscEntEduc2").Value <> "" Then
+                If Not IsNull6(rs.Fields("nrInscEntEduc2").Value) AndAlso rs.Fields("nrInscEntEduc2").Value <> "" Then
                     RedimPreserve6(AuxArrayInfo, 0, UBound6(AuxArrayInfo, 1) + 1)
                     AuxArrayInfo(UBound6(AuxArrayInfo, 1)).nrInsc = If(IsNull6(rs.Fields("nrInscEntEduc2").Value), "", rs.Fields("nrInscEntEduc2").Value)
                 End If
 
-                If Not IsNull6(rs.Fields("nrInscEntEduc3").Value) And rs.Fields("nrInscEntEduc3").Value <> "" Then
+                If Not IsNull6(rs.Fields("nrInscEntEduc3").Value) AndAlso rs.Fields("nrInscEntEduc3").Value <> "" Then
                     RedimPreserve6(AuxArrayInfo, 0, UBound6(AuxArrayInfo, 1) + 1)
                     AuxArrayInfo(UBound6(AuxArrayInfo, 1)).nrInsc = If(IsNull6(rs.Fields("nrInscEntEduc3").Value), "", rs.Fields("nrInscEntEduc3").Value)
                 End If
 
-                If Not IsNull6(rs.Fields("nrInscEntEduc4").Value) And rs.Fields("nrInscEntEduc4").Value <> "" Then
+                If Not IsNull6(rs.Fields("nrInscEntEduc4").Value) AndAlso rs.Fields("nrInscEntEduc4").Value <> "" Then
                     RedimPreserve6(AuxArrayInfo, 0, UBound6(AuxArrayInfo, 1) + 1)
                     AuxArrayInfo(UBound6(AuxArrayInfo, 1)).nrInsc = If(IsNull6(rs.Fields("nrInscEntEduc4").Value), "", rs.Fields("nrInscEntEduc4").Value)
                 End If
 
-                If Not IsNull6(rs.Fields("nrInscEntEduc5").Value) And rs.Fields("nrInscEntEduc5").Value <> "" Then
+                If Not IsNull6(rs.Fields("nrInscEntEduc5").Value) AndAlso rs.Fields("nrInscEntEduc5").Value <> "" Then
                     RedimPreserve6(AuxArrayInfo, 0, UBound6(AuxArrayInfo, 1) + 1)
                     AuxArrayInfo(UBound6(AuxArrayInfo, 1)).nrInsc = If(IsNull6(rs.Fields("nrInscEntEduc5").Value), "", rs.Fields("nrInscEntEduc5").Value)
                 End If
 
-                If Not IsNull6(rs.Fields("nrInscEntEduc6").Value) And rs.Fields("nrInscEntEduc6").Value <> "" Then
+                If Not IsNull6(rs.Fields("nrInscEntEduc6").Value) AndAlso rs.Fields("nrInscEntEduc6").Value <> "" Then
                     RedimPreserve6(AuxArrayInfo, 0, UBound6(AuxArrayInfo, 1) + 1)
                     AuxArrayInfo(UBound6(AuxArrayInfo, 1)).nrInsc = If(IsNull6(rs.Fields("nrInscEntEduc6").Value), "", rs.Fields("nrInscEntEduc6").Value)
                 End If
 
-                If Not IsNull6(rs.Fields("nrInscEntEduc7").Value) And rs.Fields("nrInscEntEduc7").Value <> "" Then
+                If Not IsNull6(rs.Fields("nrInscEntEduc7").Value) AndAlso rs.Fields("nrInscEntEduc7").Value <> "" Then
                     RedimPreserve6(AuxArrayInfo, 0, UBound6(AuxArrayInfo, 1) + 1)
                     AuxArrayInfo(UBound6(AuxArrayInfo, 1)).nrInsc = If(IsNull6(rs.Fields("nrInscEntEduc7").Value), "", rs.Fields("nrInscEntEduc7").Value)
                 End If
 
-                If Not IsNull6(rs.Fields("nrInscEntEduc8").Value) And rs.Fields("nrInscEntEduc8").Value <> "" Then
+                If Not IsNull6(rs.Fields("nrInscEntEduc8").Value) AndAlso rs.Fields("nrInscEntEduc8").Value <> "" Then
                     RedimPreserve6(AuxArrayInfo, 0, UBound6(AuxArrayInfo, 1) + 1)
                     AuxArrayInfo(UBound6(AuxArrayInfo, 1)).nrInsc = If(IsNull6(rs.Fields("nrInscEntEduc8").Value), "", rs.Fields("nrInscEntEduc8").Value)
                 End If
 
-                If Not IsNull6(rs.Fields("nrInscEntEduc9").Value) And rs.Fields("nrInscEntEduc9").Value <> "" Then
+                If Not IsNull6(rs.Fields("nrInscEntEduc9").Value) AndAlso rs.Fields("nrInscEntEduc9").Value <> "" Then
                     RedimPreserve6(AuxArrayInfo, 0, UBound6(AuxArrayInfo, 1) + 1)
                     AuxArrayInfo(UBound6(AuxArrayInfo, 1)).nrInsc = If(IsNull6(rs.Fields("nrInscEntEduc9").Value), "", rs.Fields("nrInscEntEduc9").Value)
                 End If
@@ -211,7 +191,7 @@ Partial Class f77ESOS1005TabEstabelecimentos
                     ' The FAP and adjusted RAT values are only filled when the employer's
                     ' tpInscricao is 1. Their Specified flags are set together with the values, so
                     ' keep the flags and values paired.
-                    If Not IsNull6(rs.Fields("tpInscricao").Value) And rs.Fields("tpInscricao").Value = 1 Then
+                    If Not IsNull6(rs.Fields("tpInscricao").Value) AndAlso rs.Fields("tpInscricao").Value = 1 Then
 
                         voInclusao.dadosEstab.aliqGilrat.fapSpecified = True
                         voInclusao.dadosEstab.aliqGilrat.aliqRatAjustSpecified = True
@@ -233,7 +213,7 @@ Partial Class f77ESOS1005TabEstabelecimentos
 
                     ' A Null or 0 process type drops the whole procAdmJudRat group. A codSusp of 0
                     ' is treated as absent.
-                    If Not IsNull6(rs.Fields("tpProcAdmJudRat").Value) And rs.Fields("tpProcAdmJudRat").Value <> 0 Then
+                    If Not IsNull6(rs.Fields("tpProcAdmJudRat").Value) AndAlso rs.Fields("tpProcAdmJudRat").Value <> 0 Then
                         voInclusao.dadosEstab.aliqGilrat.procAdmJudRat.tpProc = If(IsNull6(rs.Fields("tpProcAdmJudRat").Value), 0, rs.Fields("tpProcAdmJudRat").Value)
                         voInclusao.dadosEstab.aliqGilrat.procAdmJudRat.nrProc = If(IsNull6(rs.Fields("nrProcAdmJudRat").Value), "", rs.Fields("nrProcAdmJudRat").Value)
                         voInclusao.dadosEstab.aliqGilrat.procAdmJudRat.codSusp = If(IsNull6(rs.Fields("codSuspAdmJudRat").Value), Empty6, If(rs.Fields("codSuspAdmJudRat").Value = 0, Empty6, rs.Fields("codSuspAdmJudRat").Value))
@@ -241,7 +221,7 @@ Partial Class f77ESOS1005TabEstabelecimentos
                         voInclusao.dadosEstab.aliqGilrat.procAdmJudRat = Nothing
                     End If
 
-                    If Not IsNull6(rs.Fields("tpProcAdmJudFap").Value) And rs.Fields("tpProcAdmJudFap").Value <> 0 Then
+                    If Not IsNull6(rs.Fields("tpProcAdmJudFap").Value) AndAlso rs.Fields("tpProcAdmJudFap").Value <> 0 Then
                         voInclusao.dadosEstab.aliqGilrat.procAdmJudFap.tpProc = If(IsNull6(rs.Fields("tpProcAdmJudFap").Value), 0, rs.Fields("tpProcAdmJudFap").Value)
                         voInclusao.dadosEstab.aliqGilrat.procAdmJudFap.nrProc = If(IsNull6(rs.Fields("nrProcAdmJudFap").Value), "", rs.Fields("nrProcAdmJudFap").Value)
                         voInclusao.dadosEstab.aliqGilrat.procAdmJudFap.codSusp = If(IsNull6(rs.Fields("codSuspAdmJudFap").Value), Empty6, If(rs.Fields("codSuspAdmJudFap").Value = 0, Empty6, rs.Fields("codSuspAdmJudFap").Value))
@@ -251,13 +231,13 @@ Partial Class f77ESOS1005TabEstabelecimentos
 
                     ' The CAEPF and obra groups follow the same rule: a Null or 0 indicator
                     ' removes the group.
-                    If Not IsNull6(rs.Fields("tpCaepf").Value) And rs.Fields("tpCaepf").Value <> 0 Then
+                    If Not IsNull6(rs.Fields("tpCaepf").Value) AndAlso rs.Fields("tpCaepf").Value <> 0 Then
                         voInclusao.dadosEstab.infoCaepf.tpCaepf = If(IsNull6(rs.Fields("tpCaepf").Value), 0, rs.Fields("tpCaepf").Value)
                     Else
                         voInclusao.dadosEstab.infoCaepf = Nothing
                     End If
 
-                    If Not IsNull6(rs.Fields("indSubstPatronalObra").Value) And rs.Fields("indSubstPatronalObra").Value <> 0 Then
+                    If Not IsNull6(rs.Fields("indSubstPatronalObra").Value) AndAlso rs.Fields("indSubstPatronalObra").Value <> 0 Then
                         voInclusao.dadosEstab.infoObra.indSubstPatrObra = If(IsNull6(rs.Fields("indSubstPatronalObra").Value), 0, rs.Fields("indSubstPatronalObra").Value)
                     Else
                         voInclusao.dadosEstab.infoObra = Nothing
@@ -307,7 +287,7 @@ Partial Class f77ESOS1005TabEstabelecimentos
                     voAlteracao.dadosEstab.cnaePrep = If(IsNull6(rs.Fields("cnaePreponderante").Value), 0, rs.Fields("cnaePreponderante").Value)
                     voAlteracao.dadosEstab.aliqGilrat.aliqRat = If(IsNull6(rs.Fields("aliqRat").Value), 0, rs.Fields("aliqRat").Value)
 
-                    If Not IsNull6(rs.Fields("tpInscricao").Value) And rs.Fields("tpInscricao").Value = 1 Then
+                    If Not IsNull6(rs.Fields("tpInscricao").Value) AndAlso rs.Fields("tpInscricao").Value = 1 Then
 
                         voAlteracao.dadosEstab.aliqGilrat.fapSpecified = True
                         voAlteracao.dadosEstab.aliqGilrat.aliqRatAjustSpecified = True
@@ -325,7 +305,7 @@ Partial Class f77ESOS1005TabEstabelecimentos
 
                     End If
 
-                    If Not IsNull6(rs.Fields("tpProcAdmJudRat").Value) And rs.Fields("tpProcAdmJudRat").Value <> 0 Then
+                    If Not IsNull6(rs.Fields("tpProcAdmJudRat").Value) AndAlso rs.Fields("tpProcAdmJudRat").Value <> 0 Then
                         voAlteracao.dadosEstab.aliqGilrat.procAdmJudRat.tpProc = If(IsNull6(rs.Fields("tpProcAdmJudRat").Value), 0, rs.Fields("tpProcAdmJudRat").Value)
                         voAlteracao.dadosEstab.aliqGilrat.procAdmJudRat.nrProc = If(IsNull6(rs.Fields("nrProcAdmJudRat").Value), "", rs.Fields("nrProcAdmJudRat").Value)
                         voAlteracao.dadosEstab.aliqGilrat.procAdmJudRat.codSusp = If(IsNull6(rs.Fields("codSuspAdmJudRat").Value), Empty6, If(rs.Fields("codSuspAdmJudRat").Value = 0, Empty6, rs.Fields("codSuspAdmJudRat").Value))
@@ -333,7 +313,7 @@ Partial Class f77ESOS1005TabEstabelecimentos
                         voAlteracao.dadosEstab.aliqGilrat.procAdmJudRat = Nothing
                     End If
 
-                    If Not IsNull6(rs.Fields("tpProcAdmJudFap").Value) And rs.Fields("tpProcAdmJudFap").Value <> 0 Then
+                    If Not IsNull6(rs.Fields("tpProcAdmJudFap").Value) AndAlso rs.Fields("tpProcAdmJudFap").Value <> 0 Then
                         voAlteracao.dadosEstab.aliqGilrat.procAdmJudFap.tpProc = If(IsNull6(rs.Fields("tpProcAdmJudFap").Value), 0, rs.Fields("tpProcAdmJudFap").Value)
                         voAlteracao.dadosEstab.aliqGilrat.procAdmJudFap.nrProc = If(IsNull6(rs.Fields("nrProcAdmJudFap").Value), "", rs.Fields("nrProcAdmJudFap").Value)
                         voAlteracao.dadosEstab.aliqGilrat.procAdmJudFap.codSusp = If(IsNull6(rs.Fields("codSuspAdmJudFap").Value), Empty6, If(rs.Fields("codSuspAdmJudFap").Value = 0, Empty6, rs.Fields("codSuspAdmJudFap").Value))
@@ -341,13 +321,13 @@ Partial Class f77ESOS1005TabEstabelecimentos
                         voAlteracao.dadosEstab.aliqGilrat.procAdmJudFap = Nothing
                     End If
 
-                    If Not IsNull6(rs.Fields("tpCaepf").Value) And rs.Fields("tpCaepf").Value <> 0 Then
+                    If Not IsNull6(rs.Fields("tpCaepf").Value) AndAlso rs.Fields("tpCaepf").Value <> 0 Then
                         voAlteracao.dadosEstab.infoCaepf.tpCaepf = If(IsNull6(rs.Fields("tpCaepf").Value), 0, rs.Fields("tpCaepf").Value)
                     Else
                         voAlteracao.dadosEstab.infoCaepf = Nothing
                     End If
 
-                    If Not IsNull6(rs.Fields("indSubstPatronalObra").Value) And rs.Fields("indSubstPatronalObra").Value <> 0 Then
+                    If Not IsNull6(rs.Fields("indSubstPatronalObra").Value) AndAlso rs.Fields("indSubstPatronalObra").Value <> 0 Then
                         voAlteracao.dadosEstab.infoObra.indSubstPatrObra = If(IsNull6(rs.Fields("indSubstPatronalObra").Value), 0, rs.Fields("indSubstPatronalObra").Value)
                     Else
                         voAlteracao.dadosEstab.infoObra = Nothing
@@ -403,6 +383,8 @@ Partial Class f77ESOS1005TabEstabelecimentos
 
                 If gCaminhoGeraXMLeSocial = "" Then
                     MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information, Nothing)
+                    rs.Close()
+                    oProgresso.CR_Termina()
                     Exit Sub
                 Else
                     ' The output folder is created when missing. Only its last level is created,
@@ -437,6 +419,27 @@ Partial Class f77ESOS1005TabEstabelecimentos
                 ElseIf iRetAssinaXML <> 0 Then
                     bGerou = False
                     vValidacao = vValidacao & " " & rs.Fields("idEvento").Value & " - HASSINA " & iRetAssinaXML
+                Else
+                    ' The record is marked exported only after its XML was generated and signed,
+                    ' so a record whose file failed is selected again by a later run.
+                    vSQL = ""
+                    vSQL = vSQL & " UPDATE ESO_S1005_TAB_ESTABELECIMENTO SET "
+                    vSQL = vSQL & " Exportado = $[S] "
+                    vSQL = vSQL & " WHERE DataGeracao = @" & Strings.Left(lstLista.Text, 10)
+                    vSQL = vSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
+                    vSQL = vSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+                    vSQL = vSQL & " AND idEvento = $[" & rs.Fields("idEvento").Value & "]"
+
+                    ' A translation failure here leaves the loop after earlier records were already
+                    ' marked and exported.
+                    If oSQL.CR_Traduz(vSQL, False) Then
+                        HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , -1)
+                    Else
+                        iRetGeraXML = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                        rs.Close()
+                        oProgresso.CR_Termina()
+                        Exit Sub
+                    End If
                 End If
 
                 rs.MoveNext()
@@ -472,6 +475,10 @@ Trata_Erro:
         ' The Erl() value is added to the message, and the return of CR_ExibeErros is discarded
         ' into iRetGeraXML.
         iRetGeraXML = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Exportação XML ambiente eSocial Lin.: " & Erl(), 0)
+        If Not rs Is Nothing Then
+            If rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
+        End If
+        oProgresso.CR_Termina()
 
     End Sub
 
