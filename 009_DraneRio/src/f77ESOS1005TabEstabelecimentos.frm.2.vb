@@ -172,7 +172,7 @@ Partial Friend Class f77ESOS1005TabEstabelecimentos
 
                     .Exclui()
                     If .Retorno = 0 Then
-                        Call oAudit.CR_Registra("S1005 Estabelecimentos/Exclui/Data-Hora " & .DataGeracao & "-" & .HoraGeracao & " /Empresa " & .CodEmpresa & " /Filial " & .NroFilial & " /Estabelecimento " & Strings.Left(.idChvEstabelecimento, 1) & "-" & Mid(.idChvEstabelecimento, 2))
+                        Call oAudit.CR_Registra("S1005 Estabelecimentos/Exclui/Data-Hora " & .DataGeracao & "-" & .HoraGeracao & " /Empresa " & .CodEmpresa & " /Filial " & .NroFilial & " /Estabelecimento " & Strings.Left(.IdentEstabelecimento, 1) & "-" & Mid(.IdentEstabelecimento, 2))
                         CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.TBBOT_ANTT)
                         sLimpaCampos()
                         sMontaGrid()
