@@ -64,10 +64,11 @@ Partial Friend Class f77ESOS1005TabEstabelecimentos
             GoTo L7
         End If
 
-        ' This busy-waits for about one second on the UI thread before the generation date and
+        ' This waits for about one second on the UI thread before the generation date and
         ' time are captured.
         Dim curTime2 As Double = VB6Methods.Timer6()
         Do Until VB6Methods.Timer6() > curTime2 + 1 OrElse VB6Methods.Timer6() < curTime2
+            System.Threading.Thread.Sleep(50)
         Loop
 
         ' vData keeps only the date and vHora is "hh:mm:ss". Both are captured once, so every
@@ -456,6 +457,8 @@ Partial Friend Class f77ESOS1005TabEstabelecimentos
                                                                           True, _
                                                                           "eprCodSusp", _
                                                                           lblObj.Text)
+                        Else
+                            .codSuspAdmJudRat = Nothing
                         End If
                         If .codSuspAdmJudRat <> HcodSuspAdmJudRat Then
                             bAlterado = True
@@ -471,6 +474,8 @@ Partial Friend Class f77ESOS1005TabEstabelecimentos
                                                                           True, _
                                                                           "eprCodSusp", _
                                                                           lblObj.Text)
+                        Else
+                            .codSuspAdmJudFap = Nothing
                         End If
                         If .codSuspAdmJudFap <> HcodSuspAdmJudFap Then
                             bAlterado = True
