@@ -167,6 +167,8 @@ Partial Friend Class f77ESOS1005TabEstabelecimentos
 
         End If
 
+        rs.Close()
+
 namesai:
         Exit Function
 
