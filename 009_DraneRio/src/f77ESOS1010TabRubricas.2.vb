@@ -203,14 +203,14 @@ Partial Friend Class f77ESOS1010TabRubricas
             '''retorna parametros em branco e assim gera um novo historioco como
             '''inclusão, pois deve ser a primeira vez que esta sendo transmitido
             '''para o eSocial esses dados
-            Exit Sub
+            GoTo LFIM
         Else
             ' Only the newest row is checked. When its Operacao is "E" or "A", the method stops
             ' with bHistAnterior False and every field still blank from the reset. Older rows with
             ' another Operacao are never looked at.
             If Rst.Fields("Operacao").Value = "E" Or Rst.Fields("Operacao").Value = "A" Then
                 bHistAnterior = False
-                Exit Sub
+                GoTo LFIM
             End If
             ' bHistAnterior becomes True only here, after a row was found and its Operacao was
             ' neither "E" nor "A".
