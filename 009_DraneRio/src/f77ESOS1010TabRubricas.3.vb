@@ -281,6 +281,11 @@ Partial Friend Class f77ESOS1010TabRubricas
 ' Common exit for the normal path and the error path, so the mouse pointer is restored in both
 ' cases.
 lCD_sFimDePrograma:
+        On Error Resume Next
+        If Not rRegistro Is Nothing Then
+            If rRegistro.State <> ObjectStateEnum.adStateClosed Then rRegistro.Close()
+            rRegistro = Nothing
+        End If
         Me.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Exit Sub
