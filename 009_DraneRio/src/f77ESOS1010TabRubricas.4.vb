@@ -73,6 +73,7 @@ Partial Friend Class f77ESOS1010TabRubricas
         ' The screen blocks for just over one second of Timer6 before generation starts.
         dInicio = VB6Methods.Timer6()
         Do Until VB6Methods.Timer6() > dInicio + 1 OrElse VB6Methods.Timer6() < dInicio
+            System.Threading.Thread.Sleep(50)
         Loop
 
         bNaoGerou = True
@@ -112,7 +113,7 @@ Partial Friend Class f77ESOS1010TabRubricas
         ' A zero or non-numeric parameter 1 stops the run here, before any branch or item is read.
         If iFilialResp = 0 Then
             VB6Methods.MsgBox6("Defina a filial matriz/empregador em Parâmetros de Empresa eSocial (parâmetro nro. 1)!", MsgBoxStyle.Critical, "Crítica")
-            Exit Sub
+            GoTo CR_T_ERRO
         End If
 
         'linhas incluidas no arquivo - AJUSTE REDMINE 19813
@@ -595,7 +596,7 @@ Partial Friend Class f77ESOS1010TabRubricas
                                 End If
                                 If .tpProcessoCP8 <> HtpProcessoCP8 Then bAlterou = True : iIdentCritica(63) = 1
 
-                                .extDecisaoCP8 = oRub.ESExtDecProcesso7INSS
+                                .extDecisaoCP8 = oRub.ESExtDecProcesso8INSS
                                 If .extDecisaoCP8 <> HextDecisaoCP8 Then bAlterou = True : iIdentCritica(64) = 1
 
                                 If .nrProcessoCP8 <> "" Then
@@ -622,7 +623,7 @@ Partial Friend Class f77ESOS1010TabRubricas
                                 End If
                                 If .tpProcessoCP9 <> HtpProcessoCP9 Then bAlterou = True : iIdentCritica(67) = 1
 
-                                .extDecisaoCP9 = oRub.ESExtDecProcesso7INSS
+                                .extDecisaoCP9 = oRub.ESExtDecProcesso9INSS
                                 If .extDecisaoCP9 <> HextDecisaoCP9 Then bAlterou = True : iIdentCritica(68) = 1
 
                                 If .nrProcessoCP9 <> "" Then
@@ -649,7 +650,7 @@ Partial Friend Class f77ESOS1010TabRubricas
                                 End If
                                 If .tpProcessoCP10 <> HtpProcessoCP10 Then bAlterou = True : iIdentCritica(71) = 1
 
-                                .extDecisaoCP10 = oRub.ESExtDecProcesso7INSS
+                                .extDecisaoCP10 = oRub.ESExtDecProcesso10INSS
                                 If .extDecisaoCP10 <> HextDecisaoCP10 Then bAlterou = True : iIdentCritica(72) = 1
 
                                 If .nrProcessoCP10 <> "" Then
@@ -676,7 +677,7 @@ Partial Friend Class f77ESOS1010TabRubricas
                                 End If
                                 If .tpProcessoCP11 <> HtpProcessoCP11 Then bAlterou = True : iIdentCritica(75) = 1
 
-                                .extDecisaoCP11 = oRub.ESExtDecProcesso7INSS
+                                .extDecisaoCP11 = oRub.ESExtDecProcesso11INSS
                                 If .extDecisaoCP11 <> HextDecisaoCP11 Then bAlterou = True : iIdentCritica(76) = 1
 
                                 If .nrProcessoCP11 <> "" Then
@@ -703,7 +704,7 @@ Partial Friend Class f77ESOS1010TabRubricas
                                 End If
                                 If .tpProcessoCP12 <> HtpProcessoCP12 Then bAlterou = True : iIdentCritica(79) = 1
 
-                                .extDecisaoCP12 = oRub.ESExtDecProcesso7INSS
+                                .extDecisaoCP12 = oRub.ESExtDecProcesso12INSS
                                 If .extDecisaoCP12 <> HextDecisaoCP12 Then bAlterou = True : iIdentCritica(80) = 1
 
                                 If .nrProcessoCP12 <> "" Then
@@ -730,7 +731,7 @@ Partial Friend Class f77ESOS1010TabRubricas
                                 End If
                                 If .tpProcessoCP13 <> HtpProcessoCP13 Then bAlterou = True : iIdentCritica(83) = 1
 
-                                .extDecisaoCP13 = oRub.ESExtDecProcesso7INSS
+                                .extDecisaoCP13 = oRub.ESExtDecProcesso13INSS
                                 If .extDecisaoCP13 <> HextDecisaoCP13 Then bAlterou = True : iIdentCritica(84) = 1
 
                                 If .nrProcessoCP13 <> "" Then
@@ -757,7 +758,7 @@ Partial Friend Class f77ESOS1010TabRubricas
                                 End If
                                 If .tpProcessoCP14 <> HtpProcessoCP14 Then bAlterou = True : iIdentCritica(87) = 1
 
-                                .extDecisaoCP14 = oRub.ESExtDecProcesso7INSS
+                                .extDecisaoCP14 = oRub.ESExtDecProcesso14INSS
                                 If .extDecisaoCP14 <> HextDecisaoCP14 Then bAlterou = True : iIdentCritica(88) = 1
 
                                 If .nrProcessoCP14 <> "" Then
@@ -771,7 +772,7 @@ Partial Friend Class f77ESOS1010TabRubricas
                             .tpProcessoCP15 = ""
                             .extDecisaoCP15 = 0
                             .codSuspCP15 = ""
-                            .nrProcessoCP15 = CR77Lib.ESO_Valida_Texto(VB6SpecialMethods.ByVal6(oRub.ESNroProcesso15INSS), 20)
+                            .nrProcessoCP15 = CR77Lib.ESO_Valida_Texto(VB6SpecialMethods.ByVal6(oRub.ESNroProcesso15INSS), 21)
                             If .nrProcessoCP15 <> HnrProcessoCP15 Then bAlterou = True : iIdentCritica(90) = 1
                             If .nrProcessoCP15 <> "" Then
                                 .tpProcessoCP15 = oModObj.CR_f77GetGenerica("ESO_PROCESSO_ESOCIAL", "eprTpProcesso", "", "", "eprNrProcesso='" & Replace(.nrProcessoCP15, "'", "''") & "'", True, "eprTpProcesso", lblAux.Text)
@@ -784,7 +785,7 @@ Partial Friend Class f77ESOS1010TabRubricas
                                 End If
                                 If .tpProcessoCP15 <> HtpProcessoCP15 Then bAlterou = True : iIdentCritica(91) = 1
 
-                                .extDecisaoCP15 = oRub.ESExtDecProcesso7INSS
+                                .extDecisaoCP15 = oRub.ESExtDecProcesso15INSS
                                 If .extDecisaoCP15 <> HextDecisaoCP15 Then bAlterou = True : iIdentCritica(92) = 1
 
                                 If .nrProcessoCP15 <> "" Then
