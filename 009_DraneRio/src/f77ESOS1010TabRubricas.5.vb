@@ -16,9 +16,9 @@ Partial Friend Class f77ESOS1010TabRubricas
 
     ''' <summary>
     ''' Exports one batch of payroll item events. The batch comes from the text of the selected
-    ''' lstLista entry. For each row it marks the row exported, builds an inclusion, change or
-    ''' deletion event with its legal case lists, writes the XML, signs it, and gathers per-event
-    ''' failures into a single closing message.
+    ''' lstLista entry. For each row it builds an inclusion, change or deletion event with its
+    ''' legal case lists, writes the XML, signs it, marks the row exported when both succeed,
+    ''' and gathers per-event failures into a single closing message.
     ''' </summary>
     Private Sub cmdExportacao_Click() Handles cmdExportacao.Click
 
@@ -112,28 +112,6 @@ Partial Friend Class f77ESOS1010TabRubricas
             bMsgOK = True
             iContReg = 0
             While Not tRst.EOF
-                ' *********** Update *******************
-                sSQL = ""
-                ' The row is marked exported before its XML is built or signed. A later failure
-                ' for this row still leaves it marked, so with parameter 630 at "1" a rerun will
-                ' not pick it up again.
-                sSQL = sSQL & " UPDATE ESO_S1010_TAB_RUBRICA SET "
-                sSQL = sSQL & " Exportado = $[S] "
-                sSQL = sSQL & " WHERE DataGeracao = @" & Strings.Left(lstLista.Text, 10)
-                sSQL = sSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-                sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-                ' idEvento narrows the update to the current row within the batch.
-                sSQL = sSQL & " AND idEvento = $[" & tRst.Fields("idEvento").Value & "]"
-
-                If oSQL.CR_Traduz(sSQL, False) Then
-                    HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
-                Else
-                    ' Stopping here leaves earlier rows already marked and their files already
-                    ' written, and no closing message is shown.
-                    iRetGeraXML = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, vbCritical, "Método: MontaSet", 0)
-                    Exit Sub
-                End If
-
                 ' All four objects are recreated per row so that nothing from the previous event
                 ' carries into this one.
                 objEvtTabRubrica = New eSocial
@@ -158,7 +136,7 @@ Partial Friend Class f77ESOS1010TabRubricas
                 ' process found goes into index 1. A UBound of 0 therefore means the row has no
                 ' process of that kind, and the matching ideProcesso array is then left unset. A
                 ' slot is added only when its process number is neither null nor "".
-                If Not IsNull6(tRst.Fields("nrProcessoCP0").Value) And tRst.Fields("nrProcessoCP0").Value <> "" Then
+                If Not IsNull6(tRst.Fields("nrProcessoCP0").Value) AndAlso tRst.Fields("nrProcessoCP0").Value <> "" Then
                     RedimPreserve6(arrProc, 0, UBound6(arrProc, 1) + 1)
                     ' tpProc is 1 for "A", 2 for any other non-null letter, and 0 when the field
                     ' is null.
@@ -168,7 +146,7 @@ Partial Friend Class f77ESOS1010TabRubricas
                     arrProc(UBound6(arrProc, 1)).codSusp = If(IsNull6(tRst.Fields("codSuspCP0").Value), 0, If(tRst.Fields("codSuspCP0").Value = 0, 0, tRst.Fields("codSuspCP0").Value))
                 End If
 
-                If Not IsNull6(tRst.Fields("nrProcessoCP1").Value) And tRst.Fields("nrProcessoCP1").Value <> "" Then
+                If Not IsNull6(tRst.Fields("nrProcessoCP1").Value) AndAlso tRst.Fields("nrProcessoCP1").Value <> "" Then
                     RedimPreserve6(arrProc, 0, UBound6(arrProc, 1) + 1)
                     arrProc(UBound6(arrProc, 1)).tpProc = If(IsNull6(tRst.Fields("tpProcessoCP1").Value), 0, If(tRst.Fields("tpProcessoCP1").Value = "A", 1, 2))
                     arrProc(UBound6(arrProc, 1)).nrProc = If(IsNull6(tRst.Fields("nrProcessoCP1").Value), "", tRst.Fields("nrProcessoCP1").Value)
@@ -176,7 +154,7 @@ Partial Friend Class f77ESOS1010TabRubricas
                     arrProc(UBound6(arrProc, 1)).codSusp = If(IsNull6(tRst.Fields("codSuspCP1").Value), 0, If(tRst.Fields("codSuspCP1").Value = 0, 0, tRst.Fields("codSuspCP1").Value))
                 End If
 
-                If Not IsNull6(tRst.Fields("nrProcessoCP2").Value) And tRst.Fields("nrProcessoCP2").Value <> "" Then
+                If Not IsNull6(tRst.Fields("nrProcessoCP2").Value) AndAlso tRst.Fields("nrProcessoCP2").Value <> "" Then
                     RedimPreserve6(arrProc, 0, UBound6(arrProc, 1) + 1)
                     arrProc(UBound6(arrProc, 1)).tpProc = If(IsNull6(tRst.Fields("tpProcessoCP2").Value), 0, If(tRst.Fields("tpProcessoCP2").Value = "A", 1, 2))
                     arrProc(UBound6(arrProc, 1)).nrProc = If(IsNull6(tRst.Fields("nrProcessoCP2").Value), "", tRst.Fields("nrProcessoCP2").Value)
@@ -184,7 +162,7 @@ Partial Friend Class f77ESOS1010TabRubricas
                     arrProc(UBound6(arrProc, 1)).codSusp = If(IsNull6(tRst.Fields("codSuspCP2").Value), 0, If(tRst.Fields("codSuspCP2").Value = 0, 0, tRst.Fields("codSuspCP2").Value))
                 End If
 
-                If Not IsNull6(tRst.Fields("nrProcessoCP3").Value) And tRst.Fields("nrProcessoCP3").Value <> "" Then
+                If Not IsNull6(tRst.Fields("nrProcessoCP3").Value) AndAlso tRst.Fields("nrProcessoCP3").Value <> "" Then
                     RedimPreserve6(arrProc, 0, UBound6(arrProc, 1) + 1)
                     arrProc(UBound6(arrProc, 1)).tpProc = If(IsNull6(tRst.Fields("tpProcessoCP3").Value), 0, If(tRst.Fields("tpProcessoCP3").Value = "A", 1, 2))
                     arrProc(UBound6(arrProc, 1)).nrProc = If(IsNull6(tRst.Fields("nrProcessoCP3").Value), "", tRst.Fields("nrProcessoCP3").Value)
@@ -192,7 +170,7 @@ Partial Friend Class f77ESOS1010TabRubricas
                     arrProc(UBound6(arrProc, 1)).codSusp = If(IsNull6(tRst.Fields("codSuspCP3").Value), 0, If(tRst.Fields("codSuspCP3").Value = 0, 0, tRst.Fields("codSuspCP3").Value))
                 End If
 
-                If Not IsNull6(tRst.Fields("nrProcessoCP4").Value) And tRst.Fields("nrProcessoCP4").Value <> "" Then
+                If Not IsNull6(tRst.Fields("nrProcessoCP4").Value) AndAlso tRst.Fields("nrProcessoCP4").Value <> "" Then
                     RedimPreserve6(arrProc, 0, UBound6(arrProc, 1) + 1)
                     arrProc(UBound6(arrProc, 1)).tpProc = If(IsNull6(tRst.Fields("tpProcessoCP4").Value), 0, If(tRst.Fields("tpProcessoCP4").Value = "A", 1, 2))
                     arrProc(UBound6(arrProc, 1)).nrProc = If(IsNull6(tRst.Fields("nrProcessoCP4").Value), "", tRst.Fields("nrProcessoCP4").Value)
@@ -200,7 +178,7 @@ Partial Friend Class f77ESOS1010TabRubricas
                     arrProc(UBound6(arrProc, 1)).codSusp = If(IsNull6(tRst.Fields("codSuspCP4").Value), 0, If(tRst.Fields("codSuspCP4").Value = 0, 0, tRst.Fields("codSuspCP4").Value))
                 End If
 
-                If Not IsNull6(tRst.Fields("nrProcessoCP5").Value) And tRst.Fields("nrProcessoCP5").Value <> "" Then
+                If Not IsNull6(tRst.Fields("nrProcessoCP5").Value) AndAlso tRst.Fields("nrProcessoCP5").Value <> "" Then
                     RedimPreserve6(arrProc, 0, UBound6(arrProc, 1) + 1)
                     arrProc(UBound6(arrProc, 1)).tpProc = If(IsNull6(tRst.Fields("tpProcessoCP5").Value), 0, If(tRst.Fields("tpProcessoCP5").Value = "A", 1, 2))
                     arrProc(UBound6(arrProc, 1)).nrProc = If(IsNull6(tRst.Fields("nrProcessoCP5").Value), "", tRst.Fields("nrProcessoCP5").Value)
@@ -208,7 +186,7 @@ Partial Friend Class f77ESOS1010TabRubricas
                     arrProc(UBound6(arrProc, 1)).codSusp = If(IsNull6(tRst.Fields("codSuspCP5").Value), 0, If(tRst.Fields("codSuspCP5").Value = 0, 0, tRst.Fields("codSuspCP5").Value))
                 End If
 
-                If Not IsNull6(tRst.Fields("nrProcessoCP6").Value) And tRst.Fields("nrProcessoCP6").Value <> "" Then
+                If Not IsNull6(tRst.Fields("nrProcessoCP6").Value) AndAlso tRst.Fields("nrProcessoCP6").Value <> "" Then
                     RedimPreserve6(arrProc, 0, UBound6(arrProc, 1) + 1)
                     arrProc(UBound6(arrProc, 1)).tpProc = If(IsNull6(tRst.Fields("tpProcessoCP6").Value), 0, If(tRst.Fields("tpProcessoCP6").Value = "A", 1, 2))
                     arrProc(UBound6(arrProc, 1)).nrProc = If(IsNull6(tRst.Fields("nrProcessoCP6").Value), "", tRst.Fields("nrProcessoCP6").Value)
@@ -218,7 +196,7 @@ Partial Friend Class f77ESOS1010TabRubricas
                     arrProc(UBound6(arrProc, 1)).codSusp = If(IsNull6(tRst.Fields("codSuspCP6").Value), 0, If(tRst.Fields("codSuspCP6").Value = 0, 0, tRst.Fields("codSuspCP6").Value))
                 End If
 
-                If Not IsNull6(tRst.Fields("nrProcessoCP7").Value) And tRst.Fields("nrProcessoCP7").Value <> "" Then
+                If Not IsNull6(tRst.Fields("nrProcessoCP7").Value) AndAlso tRst.Fields("nrProcessoCP7").Value <> "" Then
                     RedimPreserve6(arrProc, 0, UBound6(arrProc, 1) + 1)
                     arrProc(UBound6(arrProc, 1)).tpProc = If(IsNull6(tRst.Fields("tpProcessoCP7").Value), 0, If(tRst.Fields("tpProcessoCP7").Value = "A", 1, 2))
                     arrProc(UBound6(arrProc, 1)).nrProc = If(IsNull6(tRst.Fields("nrProcessoCP7").Value), "", tRst.Fields("nrProcessoCP7").Value)
@@ -231,7 +209,7 @@ Partial Friend Class f77ESOS1010TabRubricas
                 ' with only slots 0 to 7 still exports, because asking ADO for a field that is not
                 ' there would raise an error and jump to TrataErro.
                 If oModObj.CR_f77ExisteColunaTabela("ESO_S1010_TAB_RUBRICA", "extDecisaoCP8") Then
-                    If Not IsNull6(tRst.Fields("nrProcessoCP8").Value) And tRst.Fields("nrProcessoCP8").Value <> "" Then
+                    If Not IsNull6(tRst.Fields("nrProcessoCP8").Value) AndAlso tRst.Fields("nrProcessoCP8").Value <> "" Then
                         RedimPreserve6(arrProc, 0, UBound6(arrProc, 1) + 1)
                         arrProc(UBound6(arrProc, 1)).tpProc = If(IsNull6(tRst.Fields("tpProcessoCP8").Value), 0, If(tRst.Fields("tpProcessoCP8").Value = "A", 1, 2))
                         arrProc(UBound6(arrProc, 1)).nrProc = If(IsNull6(tRst.Fields("nrProcessoCP8").Value), "", tRst.Fields("nrProcessoCP8").Value)
@@ -239,7 +217,7 @@ Partial Friend Class f77ESOS1010TabRubricas
                         arrProc(UBound6(arrProc, 1)).codSusp = If(IsNull6(tRst.Fields("codSuspCP8").Value), 0, If(tRst.Fields("codSuspCP8").Value = 0, 0, tRst.Fields("codSuspCP8").Value))
                     End If
 
-                    If Not IsNull6(tRst.Fields("nrProcessoCP9").Value) And tRst.Fields("nrProcessoCP9").Value <> "" Then
+                    If Not IsNull6(tRst.Fields("nrProcessoCP9").Value) AndAlso tRst.Fields("nrProcessoCP9").Value <> "" Then
                         RedimPreserve6(arrProc, 0, UBound6(arrProc, 1) + 1)
                         arrProc(UBound6(arrProc, 1)).tpProc = If(IsNull6(tRst.Fields("tpProcessoCP9").Value), 0, If(tRst.Fields("tpProcessoCP9").Value = "A", 1, 2))
                         arrProc(UBound6(arrProc, 1)).nrProc = If(IsNull6(tRst.Fields("nrProcessoCP9").Value), "", tRst.Fields("nrProcessoCP9").Value)
@@ -247,7 +225,7 @@ Partial Friend Class f77ESOS1010TabRubricas
                         arrProc(UBound6(arrProc, 1)).codSusp = If(IsNull6(tRst.Fields("codSuspCP9").Value), 0, If(tRst.Fields("codSuspCP9").Value = 0, 0, tRst.Fields("codSuspCP9").Value))
                     End If
 
-                    If Not IsNull6(tRst.Fields("nrProcessoCP10").Value) And tRst.Fields("nrProcessoCP10").Value <> "" Then
+                    If Not IsNull6(tRst.Fields("nrProcessoCP10").Value) AndAlso tRst.Fields("nrProcessoCP10").Value <> "" Then
                         RedimPreserve6(arrProc, 0, UBound6(arrProc, 1) + 1)
                         arrProc(UBound6(arrProc, 1)).tpProc = If(IsNull6(tRst.Fields("tpProcessoCP10").Value), 0, If(tRst.Fields("tpProcessoCP10").Value = "A", 1, 2))
                         arrProc(UBound6(arrProc, 1)).nrProc = If(IsNull6(tRst.Fields("nrProcessoCP10").Value), "", tRst.Fields("nrProcessoCP10").Value)
@@ -255,7 +233,7 @@ Partial Friend Class f77ESOS1010TabRubricas
                         arrProc(UBound6(arrProc, 1)).codSusp = If(IsNull6(tRst.Fields("codSuspCP10").Value), 0, If(tRst.Fields("codSuspCP10").Value = 0, 0, tRst.Fields("codSuspCP10").Value))
                     End If
 
-                    If Not IsNull6(tRst.Fields("nrProcessoCP11").Value) And tRst.Fields("nrProcessoCP11").Value <> "" Then
+                    If Not IsNull6(tRst.Fields("nrProcessoCP11").Value) AndAlso tRst.Fields("nrProcessoCP11").Value <> "" Then
                         RedimPreserve6(arrProc, 0, UBound6(arrProc, 1) + 1)
                         arrProc(UBound6(arrProc, 1)).tpProc = If(IsNull6(tRst.Fields("tpProcessoCP11").Value), 0, If(tRst.Fields("tpProcessoCP11").Value = "A", 1, 2))
                         arrProc(UBound6(arrProc, 1)).nrProc = If(IsNull6(tRst.Fields("nrProcessoCP11").Value), "", tRst.Fields("nrProcessoCP11").Value)
@@ -263,7 +241,7 @@ Partial Friend Class f77ESOS1010TabRubricas
                         arrProc(UBound6(arrProc, 1)).codSusp = If(IsNull6(tRst.Fields("codSuspCP11").Value), 0, If(tRst.Fields("codSuspCP11").Value = 0, 0, tRst.Fields("codSuspCP11").Value))
                     End If
 
-                    If Not IsNull6(tRst.Fields("nrProcessoCP12").Value) And tRst.Fields("nrProcessoCP12").Value <> "" Then
+                    If Not IsNull6(tRst.Fields("nrProcessoCP12").Value) AndAlso tRst.Fields("nrProcessoCP12").Value <> "" Then
                         RedimPreserve6(arrProc, 0, UBound6(arrProc, 1) + 1)
                         arrProc(UBound6(arrProc, 1)).tpProc = If(IsNull6(tRst.Fields("tpProcessoCP12").Value), 0, If(tRst.Fields("tpProcessoCP12").Value = "A", 1, 2))
                         arrProc(UBound6(arrProc, 1)).nrProc = If(IsNull6(tRst.Fields("nrProcessoCP12").Value), "", tRst.Fields("nrProcessoCP12").Value)
@@ -271,7 +249,7 @@ Partial Friend Class f77ESOS1010TabRubricas
                         arrProc(UBound6(arrProc, 1)).codSusp = If(IsNull6(tRst.Fields("codSuspCP12").Value), 0, If(tRst.Fields("codSuspCP12").Value = 0, 0, tRst.Fields("codSuspCP12").Value))
                     End If
 
-                    If Not IsNull6(tRst.Fields("nrProcessoCP13").Value) And tRst.Fields("nrProcessoCP13").Value <> "" Then
+                    If Not IsNull6(tRst.Fields("nrProcessoCP13").Value) AndAlso tRst.Fields("nrProcessoCP13").Value <> "" Then
                         RedimPreserve6(arrProc, 0, UBound6(arrProc, 1) + 1)
                         arrProc(UBound6(arrProc, 1)).tpProc = If(IsNull6(tRst.Fields("tpProcessoCP13").Value), 0, If(tRst.Fields("tpProcessoCP13").Value = "A", 1, 2))
                         arrProc(UBound6(arrProc, 1)).nrProc = If(IsNull6(tRst.Fields("nrProcessoCP13").Value), "", tRst.Fields("nrProcessoCP13").Value)
@@ -279,7 +257,7 @@ Partial Friend Class f77ESOS1010TabRubricas
                         arrProc(UBound6(arrProc, 1)).codSusp = If(IsNull6(tRst.Fields("codSuspCP13").Value), 0, If(tRst.Fields("codSuspCP13").Value = 0, 0, tRst.Fields("codSuspCP13").Value))
                     End If
 
-                    If Not IsNull6(tRst.Fields("nrProcessoCP14").Value) And tRst.Fields("nrProcessoCP14").Value <> "" Then
+                    If Not IsNull6(tRst.Fields("nrProcessoCP14").Value) AndAlso tRst.Fields("nrProcessoCP14").Value <> "" Then
                         RedimPreserve6(arrProc, 0, UBound6(arrProc, 1) + 1)
                         arrProc(UBound6(arrProc, 1)).tpProc = If(IsNull6(tRst.Fields("tpProcessoCP14").Value), 0, If(tRst.Fields("tpProcessoCP14").Value = "A", 1, 2))
                         arrProc(UBound6(arrProc, 1)).nrProc = If(IsNull6(tRst.Fields("nrProcessoCP14").Value), "", tRst.Fields("nrProcessoCP14").Value)
@@ -287,7 +265,7 @@ Partial Friend Class f77ESOS1010TabRubricas
                         arrProc(UBound6(arrProc, 1)).codSusp = If(IsNull6(tRst.Fields("codSuspCP14").Value), 0, If(tRst.Fields("codSuspCP14").Value = 0, 0, tRst.Fields("codSuspCP14").Value))
                     End If
 
-                    If Not IsNull6(tRst.Fields("nrProcessoCP15").Value) And tRst.Fields("nrProcessoCP15").Value <> "" Then
+                    If Not IsNull6(tRst.Fields("nrProcessoCP15").Value) AndAlso tRst.Fields("nrProcessoCP15").Value <> "" Then
                         RedimPreserve6(arrProc, 0, UBound6(arrProc, 1) + 1)
                         arrProc(UBound6(arrProc, 1)).tpProc = If(IsNull6(tRst.Fields("tpProcessoCP15").Value), 0, If(tRst.Fields("tpProcessoCP15").Value = "A", 1, 2))
                         arrProc(UBound6(arrProc, 1)).nrProc = If(IsNull6(tRst.Fields("nrProcessoCP15").Value), "", tRst.Fields("nrProcessoCP15").Value)
@@ -300,53 +278,53 @@ Partial Friend Class f77ESOS1010TabRubricas
                 Redim6(arrProcIR, 0, 0)
                 ' The IRRF list has slots 0 to 9 and carries only the process number and
                 ' suspension code, with no tpProc or extDecisao.
-                If Not IsNull6(tRst.Fields("nrProcessoIRRF0").Value) And tRst.Fields("nrProcessoIRRF0").Value <> "" Then
+                If Not IsNull6(tRst.Fields("nrProcessoIRRF0").Value) AndAlso tRst.Fields("nrProcessoIRRF0").Value <> "" Then
                     RedimPreserve6(arrProcIR, 0, UBound6(arrProcIR, 1) + 1)
                     arrProcIR(UBound6(arrProcIR, 1)).nrProc = If(IsNull6(tRst.Fields("nrProcessoIRRF0").Value), "", tRst.Fields("nrProcessoIRRF0").Value)
                     arrProcIR(UBound6(arrProcIR, 1)).codSusp = If(IsNull6(tRst.Fields("codSuspIRRF0").Value), 0, If(tRst.Fields("codSuspIRRF0").Value = 0, 0, tRst.Fields("codSuspIRRF0").Value))
                 End If
 
-                If Not IsNull6(tRst.Fields("nrProcessoIRRF1").Value) And tRst.Fields("nrProcessoIRRF1").Value <> "" Then
+                If Not IsNull6(tRst.Fields("nrProcessoIRRF1").Value) AndAlso tRst.Fields("nrProcessoIRRF1").Value <> "" Then
                     RedimPreserve6(arrProcIR, 0, UBound6(arrProcIR, 1) + 1)
                     arrProcIR(UBound6(arrProcIR, 1)).nrProc = If(IsNull6(tRst.Fields("nrProcessoIRRF1").Value), "", tRst.Fields("nrProcessoIRRF1").Value)
                     arrProcIR(UBound6(arrProcIR, 1)).codSusp = If(IsNull6(tRst.Fields("codSuspIRRF1").Value), 0, If(tRst.Fields("codSuspIRRF1").Value = 0, 0, tRst.Fields("codSuspIRRF1").Value))
                 End If
-                If Not IsNull6(tRst.Fields("nrProcessoIRRF2").Value) And tRst.Fields("nrProcessoIRRF2").Value <> "" Then
+                If Not IsNull6(tRst.Fields("nrProcessoIRRF2").Value) AndAlso tRst.Fields("nrProcessoIRRF2").Value <> "" Then
                     RedimPreserve6(arrProcIR, 0, UBound6(arrProcIR, 1) + 1)
                     arrProcIR(UBound6(arrProcIR, 1)).nrProc = If(IsNull6(tRst.Fields("nrProcessoIRRF2").Value), "", tRst.Fields("nrProcessoIRRF2").Value)
                     arrProcIR(UBound6(arrProcIR, 1)).codSusp = If(IsNull6(tRst.Fields("codSuspIRRF2").Value), 0, If(tRst.Fields("codSuspIRRF2").Value = 0, 0, tRst.Fields("codSuspIRRF2").Value))
                 End If
-                If Not IsNull6(tRst.Fields("nrProcessoIRRF3").Value) And tRst.Fields("nrProcessoIRRF3").Value <> "" Then
+                If Not IsNull6(tRst.Fields("nrProcessoIRRF3").Value) AndAlso tRst.Fields("nrProcessoIRRF3").Value <> "" Then
                     RedimPreserve6(arrProcIR, 0, UBound6(arrProcIR, 1) + 1)
                     arrProcIR(UBound6(arrProcIR, 1)).nrProc = If(IsNull6(tRst.Fields("nrProcessoIRRF3").Value), "", tRst.Fields("nrProcessoIRRF3").Value)
                     arrProcIR(UBound6(arrProcIR, 1)).codSusp = If(IsNull6(tRst.Fields("codSuspIRRF3").Value), 0, If(tRst.Fields("codSuspIRRF3").Value = 0, 0, tRst.Fields("codSuspIRRF3").Value))
                 End If
-                If Not IsNull6(tRst.Fields("nrProcessoIRRF4").Value) And tRst.Fields("nrProcessoIRRF4").Value <> "" Then
+                If Not IsNull6(tRst.Fields("nrProcessoIRRF4").Value) AndAlso tRst.Fields("nrProcessoIRRF4").Value <> "" Then
                     RedimPreserve6(arrProcIR, 0, UBound6(arrProcIR, 1) + 1)
                     arrProcIR(UBound6(arrProcIR, 1)).nrProc = If(IsNull6(tRst.Fields("nrProcessoIRRF4").Value), "", tRst.Fields("nrProcessoIRRF4").Value)
                     arrProcIR(UBound6(arrProcIR, 1)).codSusp = If(IsNull6(tRst.Fields("codSuspIRRF4").Value), 0, If(tRst.Fields("codSuspIRRF4").Value = 0, 0, tRst.Fields("codSuspIRRF4").Value))
                 End If
-                If Not IsNull6(tRst.Fields("nrProcessoIRRF5").Value) And tRst.Fields("nrProcessoIRRF5").Value <> "" Then
+                If Not IsNull6(tRst.Fields("nrProcessoIRRF5").Value) AndAlso tRst.Fields("nrProcessoIRRF5").Value <> "" Then
                     RedimPreserve6(arrProcIR, 0, UBound6(arrProcIR, 1) + 1)
                     arrProcIR(UBound6(arrProcIR, 1)).nrProc = If(IsNull6(tRst.Fields("nrProcessoIRRF5").Value), "", tRst.Fields("nrProcessoIRRF5").Value)
                     arrProcIR(UBound6(arrProcIR, 1)).codSusp = If(IsNull6(tRst.Fields("codSuspIRRF5").Value), 0, If(tRst.Fields("codSuspIRRF5").Value = 0, 0, tRst.Fields("codSuspIRRF5").Value))
                 End If
-                If Not IsNull6(tRst.Fields("nrProcessoIRRF6").Value) And tRst.Fields("nrProcessoIRRF6").Value <> "" Then
+                If Not IsNull6(tRst.Fields("nrProcessoIRRF6").Value) AndAlso tRst.Fields("nrProcessoIRRF6").Value <> "" Then
                     RedimPreserve6(arrProcIR, 0, UBound6(arrProcIR, 1) + 1)
                     arrProcIR(UBound6(arrProcIR, 1)).nrProc = If(IsNull6(tRst.Fields("nrProcessoIRRF6").Value), "", tRst.Fields("nrProcessoIRRF6").Value)
                     arrProcIR(UBound6(arrProcIR, 1)).codSusp = If(IsNull6(tRst.Fields("codSuspIRRF6").Value), 0, If(tRst.Fields("codSuspIRRF6").Value = 0, 0, tRst.Fields("codSuspIRRF6").Value))
                 End If
-                If Not IsNull6(tRst.Fields("nrProcessoIRRF7").Value) And tRst.Fields("nrProcessoIRRF7").Value <> "" Then
+                If Not IsNull6(tRst.Fields("nrProcessoIRRF7").Value) AndAlso tRst.Fields("nrProcessoIRRF7").Value <> "" Then
                     RedimPreserve6(arrProcIR, 0, UBound6(arrProcIR, 1) + 1)
                     arrProcIR(UBound6(arrProcIR, 1)).nrProc = If(IsNull6(tRst.Fields("nrProcessoIRRF7").Value), "", tRst.Fields("nrProcessoIRRF7").Value)
                     arrProcIR(UBound6(arrProcIR, 1)).codSusp = If(IsNull6(tRst.Fields("codSuspIRRF7").Value), 0, If(tRst.Fields("codSuspIRRF7").Value = 0, 0, tRst.Fields("codSuspIRRF7").Value))
                 End If
-                If Not IsNull6(tRst.Fields("nrProcessoIRRF8").Value) And tRst.Fields("nrProcessoIRRF8").Value <> "" Then
+                If Not IsNull6(tRst.Fields("nrProcessoIRRF8").Value) AndAlso tRst.Fields("nrProcessoIRRF8").Value <> "" Then
                     RedimPreserve6(arrProcIR, 0, UBound6(arrProcIR, 1) + 1)
                     arrProcIR(UBound6(arrProcIR, 1)).nrProc = If(IsNull6(tRst.Fields("nrProcessoIRRF8").Value), "", tRst.Fields("nrProcessoIRRF8").Value)
                     arrProcIR(UBound6(arrProcIR, 1)).codSusp = If(IsNull6(tRst.Fields("codSuspIRRF8").Value), 0, If(tRst.Fields("codSuspIRRF8").Value = 0, 0, tRst.Fields("codSuspIRRF8").Value))
                 End If
-                If Not IsNull6(tRst.Fields("nrProcessoIRRF9").Value) And tRst.Fields("nrProcessoIRRF9").Value <> "" Then
+                If Not IsNull6(tRst.Fields("nrProcessoIRRF9").Value) AndAlso tRst.Fields("nrProcessoIRRF9").Value <> "" Then
                     RedimPreserve6(arrProcIR, 0, UBound6(arrProcIR, 1) + 1)
                     arrProcIR(UBound6(arrProcIR, 1)).nrProc = If(IsNull6(tRst.Fields("nrProcessoIRRF9").Value), "", tRst.Fields("nrProcessoIRRF9").Value)
                     arrProcIR(UBound6(arrProcIR, 1)).codSusp = If(IsNull6(tRst.Fields("codSuspIRRF9").Value), 0, If(tRst.Fields("codSuspIRRF9").Value = 0, 0, tRst.Fields("codSuspIRRF9").Value))
@@ -355,49 +333,49 @@ Partial Friend Class f77ESOS1010TabRubricas
                 '******************************************************************
                 Redim6(arrProcFG, 0, 0)
                 ' The FGTS list has slots 0 to 9 and carries only the process number.
-                If Not IsNull6(tRst.Fields("nrProcessoFGTS0").Value) And tRst.Fields("nrProcessoFGTS0").Value <> "" Then
+                If Not IsNull6(tRst.Fields("nrProcessoFGTS0").Value) AndAlso tRst.Fields("nrProcessoFGTS0").Value <> "" Then
                     RedimPreserve6(arrProcFG, 0, UBound6(arrProcFG, 1) + 1)
                     arrProcFG(UBound6(arrProcFG, 1)).nrProc = If(IsNull6(tRst.Fields("nrProcessoFGTS0").Value), "", tRst.Fields("nrProcessoFGTS0").Value)
                 End If
 
-                If Not IsNull6(tRst.Fields("nrProcessoFGTS1").Value) And tRst.Fields("nrProcessoFGTS1").Value <> "" Then
+                If Not IsNull6(tRst.Fields("nrProcessoFGTS1").Value) AndAlso tRst.Fields("nrProcessoFGTS1").Value <> "" Then
                     RedimPreserve6(arrProcFG, 0, UBound6(arrProcFG, 1) + 1)
                     arrProcFG(UBound6(arrProcFG, 1)).nrProc = If(IsNull6(tRst.Fields("nrProcessoFGTS1").Value), "", tRst.Fields("nrProcessoFGTS1").Value)
                 End If
 
-                If Not IsNull6(tRst.Fields("nrProcessoFGTS2").Value) And tRst.Fields("nrProcessoFGTS2").Value <> "" Then
+                If Not IsNull6(tRst.Fields("nrProcessoFGTS2").Value) AndAlso tRst.Fields("nrProcessoFGTS2").Value <> "" Then
                     RedimPreserve6(arrProcFG, 0, UBound6(arrProcFG, 1) + 1)
                     arrProcFG(UBound6(arrProcFG, 1)).nrProc = If(IsNull6(tRst.Fields("nrProcessoFGTS2").Value), "", tRst.Fields("nrProcessoFGTS2").Value)
                 End If
 
-                If Not IsNull6(tRst.Fields("nrProcessoFGTS3").Value) And tRst.Fields("nrProcessoFGTS3").Value <> "" Then
+                If Not IsNull6(tRst.Fields("nrProcessoFGTS3").Value) AndAlso tRst.Fields("nrProcessoFGTS3").Value <> "" Then
                     RedimPreserve6(arrProcFG, 0, UBound6(arrProcFG, 1) + 1)
                     arrProcFG(UBound6(arrProcFG, 1)).nrProc = If(IsNull6(tRst.Fields("nrProcessoFGTS3").Value), "", tRst.Fields("nrProcessoFGTS3").Value)
                 End If
 
-                If Not IsNull6(tRst.Fields("nrProcessoFGTS4").Value) And tRst.Fields("nrProcessoFGTS4").Value <> "" Then
+                If Not IsNull6(tRst.Fields("nrProcessoFGTS4").Value) AndAlso tRst.Fields("nrProcessoFGTS4").Value <> "" Then
                     RedimPreserve6(arrProcFG, 0, UBound6(arrProcFG, 1) + 1)
                     arrProcFG(UBound6(arrProcFG, 1)).nrProc = If(IsNull6(tRst.Fields("nrProcessoFGTS4").Value), "", tRst.Fields("nrProcessoFGTS4").Value)
                 End If
 
-                If Not IsNull6(tRst.Fields("nrProcessoFGTS5").Value) And tRst.Fields("nrProcessoFGTS5").Value <> "" Then
+                If Not IsNull6(tRst.Fields("nrProcessoFGTS5").Value) AndAlso tRst.Fields("nrProcessoFGTS5").Value <> "" Then
                     RedimPreserve6(arrProcFG, 0, UBound6(arrProcFG, 1) + 1)
                     arrProcFG(UBound6(arrProcFG, 1)).nrProc = If(IsNull6(tRst.Fields("nrProcessoFGTS5").Value), "", tRst.Fields("nrProcessoFGTS5").Value)
                 End If
 
-                If Not IsNull6(tRst.Fields("nrProcessoFGTS6").Value) And tRst.Fields("nrProcessoFGTS6").Value <> "" Then
+                If Not IsNull6(tRst.Fields("nrProcessoFGTS6").Value) AndAlso tRst.Fields("nrProcessoFGTS6").Value <> "" Then
                     RedimPreserve6(arrProcFG, 0, UBound6(arrProcFG, 1) + 1)
                     arrProcFG(UBound6(arrProcFG, 1)).nrProc = If(IsNull6(tRst.Fields("nrProcessoFGTS6").Value), "", tRst.Fields("nrProcessoFGTS6").Value)
                 End If
-                If Not IsNull6(tRst.Fields("nrProcessoFGTS7").Value) And tRst.Fields("nrProcessoFGTS7").Value <> "" Then
+                If Not IsNull6(tRst.Fields("nrProcessoFGTS7").Value) AndAlso tRst.Fields("nrProcessoFGTS7").Value <> "" Then
                     RedimPreserve6(arrProcFG, 0, UBound6(arrProcFG, 1) + 1)
                     arrProcFG(UBound6(arrProcFG, 1)).nrProc = If(IsNull6(tRst.Fields("nrProcessoFGTS7").Value), "", tRst.Fields("nrProcessoFGTS7").Value)
                 End If
-                If Not IsNull6(tRst.Fields("nrProcessoFGTS8").Value) And tRst.Fields("nrProcessoFGTS8").Value <> "" Then
+                If Not IsNull6(tRst.Fields("nrProcessoFGTS8").Value) AndAlso tRst.Fields("nrProcessoFGTS8").Value <> "" Then
                     RedimPreserve6(arrProcFG, 0, UBound6(arrProcFG, 1) + 1)
                     arrProcFG(UBound6(arrProcFG, 1)).nrProc = If(IsNull6(tRst.Fields("nrProcessoFGTS8").Value), "", tRst.Fields("nrProcessoFGTS8").Value)
                 End If
-                If Not IsNull6(tRst.Fields("nrProcessoFGTS9").Value) And tRst.Fields("nrProcessoFGTS9").Value <> "" Then
+                If Not IsNull6(tRst.Fields("nrProcessoFGTS9").Value) AndAlso tRst.Fields("nrProcessoFGTS9").Value <> "" Then
                     RedimPreserve6(arrProcFG, 0, UBound6(arrProcFG, 1) + 1)
                     arrProcFG(UBound6(arrProcFG, 1)).nrProc = If(IsNull6(tRst.Fields("nrProcessoFGTS9").Value), "", tRst.Fields("nrProcessoFGTS9").Value)
                 End If
@@ -405,52 +383,52 @@ Partial Friend Class f77ESOS1010TabRubricas
                 '******************************************************************
                 Redim6(arrProcSi, 0, 0)
                 ' The union (SIND) list has slots 0 to 9 and carries only the process number.
-                If Not IsNull6(tRst.Fields("nrProcessoSIND0").Value) And tRst.Fields("nrProcessoSIND0").Value <> "" Then
+                If Not IsNull6(tRst.Fields("nrProcessoSIND0").Value) AndAlso tRst.Fields("nrProcessoSIND0").Value <> "" Then
                     RedimPreserve6(arrProcSi, 0, UBound6(arrProcSi, 1) + 1)
                     arrProcSi(UBound6(arrProcSi, 1)).nrProc = If(IsNull6(tRst.Fields("nrProcessoSIND0").Value), "", tRst.Fields("nrProcessoSIND0").Value)
                 End If
 
-                If Not IsNull6(tRst.Fields("nrProcessoSIND1").Value) And tRst.Fields("nrProcessoSIND1").Value <> "" Then
+                If Not IsNull6(tRst.Fields("nrProcessoSIND1").Value) AndAlso tRst.Fields("nrProcessoSIND1").Value <> "" Then
                     RedimPreserve6(arrProcSi, 0, UBound6(arrProcSi, 1) + 1)
                     arrProcSi(UBound6(arrProcSi, 1)).nrProc = If(IsNull6(tRst.Fields("nrProcessoSIND1").Value), "", tRst.Fields("nrProcessoSIND1").Value)
                 End If
 
-                If Not IsNull6(tRst.Fields("nrProcessoSIND2").Value) And tRst.Fields("nrProcessoSIND2").Value <> "" Then
+                If Not IsNull6(tRst.Fields("nrProcessoSIND2").Value) AndAlso tRst.Fields("nrProcessoSIND2").Value <> "" Then
                     RedimPreserve6(arrProcSi, 0, UBound6(arrProcSi, 1) + 1)
                     arrProcSi(UBound6(arrProcSi, 1)).nrProc = If(IsNull6(tRst.Fields("nrProcessoSIND2").Value), "", tRst.Fields("nrProcessoSIND2").Value)
                 End If
 
-                If Not IsNull6(tRst.Fields("nrProcessoSIND3").Value) And tRst.Fields("nrProcessoSIND3").Value <> "" Then
+                If Not IsNull6(tRst.Fields("nrProcessoSIND3").Value) AndAlso tRst.Fields("nrProcessoSIND3").Value <> "" Then
                     RedimPreserve6(arrProcSi, 0, UBound6(arrProcSi, 1) + 1)
                     arrProcSi(UBound6(arrProcSi, 1)).nrProc = If(IsNull6(tRst.Fields("nrProcessoSIND3").Value), "", tRst.Fields("nrProcessoSIND3").Value)
                 End If
 
-                If Not IsNull6(tRst.Fields("nrProcessoSIND4").Value) And tRst.Fields("nrProcessoSIND4").Value <> "" Then
+                If Not IsNull6(tRst.Fields("nrProcessoSIND4").Value) AndAlso tRst.Fields("nrProcessoSIND4").Value <> "" Then
                     RedimPreserve6(arrProcSi, 0, UBound6(arrProcSi, 1) + 1)
                     arrProcSi(UBound6(arrProcSi, 1)).nrProc = If(IsNull6(tRst.Fields("nrProcessoSIND4").Value), "", tRst.Fields("nrProcessoSIND4").Value)
                 End If
 
-                If Not IsNull6(tRst.Fields("nrProcessoSIND5").Value) And tRst.Fields("nrProcessoSIND5").Value <> "" Then
+                If Not IsNull6(tRst.Fields("nrProcessoSIND5").Value) AndAlso tRst.Fields("nrProcessoSIND5").Value <> "" Then
                     RedimPreserve6(arrProcSi, 0, UBound6(arrProcSi, 1) + 1)
                     arrProcSi(UBound6(arrProcSi, 1)).nrProc = If(IsNull6(tRst.Fields("nrProcessoSIND5").Value), "", tRst.Fields("nrProcessoSIND5").Value)
                 End If
 
-                If Not IsNull6(tRst.Fields("nrProcessoSIND6").Value) And tRst.Fields("nrProcessoSIND6").Value <> "" Then
+                If Not IsNull6(tRst.Fields("nrProcessoSIND6").Value) AndAlso tRst.Fields("nrProcessoSIND6").Value <> "" Then
                     RedimPreserve6(arrProcSi, 0, UBound6(arrProcSi, 1) + 1)
                     arrProcSi(UBound6(arrProcSi, 1)).nrProc = If(IsNull6(tRst.Fields("nrProcessoSIND6").Value), "", tRst.Fields("nrProcessoSIND6").Value)
                 End If
 
-                If Not IsNull6(tRst.Fields("nrProcessoSIND7").Value) And tRst.Fields("nrProcessoSIND7").Value <> "" Then
+                If Not IsNull6(tRst.Fields("nrProcessoSIND7").Value) AndAlso tRst.Fields("nrProcessoSIND7").Value <> "" Then
                     RedimPreserve6(arrProcSi, 0, UBound6(arrProcSi, 1) + 1)
                     arrProcSi(UBound6(arrProcSi, 1)).nrProc = If(IsNull6(tRst.Fields("nrProcessoSIND7").Value), "", tRst.Fields("nrProcessoSIND7").Value)
                 End If
 
-                If Not IsNull6(tRst.Fields("nrProcessoSIND8").Value) And tRst.Fields("nrProcessoSIND8").Value <> "" Then
+                If Not IsNull6(tRst.Fields("nrProcessoSIND8").Value) AndAlso tRst.Fields("nrProcessoSIND8").Value <> "" Then
                     RedimPreserve6(arrProcSi, 0, UBound6(arrProcSi, 1) + 1)
                     arrProcSi(UBound6(arrProcSi, 1)).nrProc = If(IsNull6(tRst.Fields("nrProcessoSIND8").Value), "", tRst.Fields("nrProcessoSIND8").Value)
                 End If
 
-                If Not IsNull6(tRst.Fields("nrProcessoSIND9").Value) And tRst.Fields("nrProcessoSIND9").Value <> "" Then
+                If Not IsNull6(tRst.Fields("nrProcessoSIND9").Value) AndAlso tRst.Fields("nrProcessoSIND9").Value <> "" Then
                     RedimPreserve6(arrProcSi, 0, UBound6(arrProcSi, 1) + 1)
                     arrProcSi(UBound6(arrProcSi, 1)).nrProc = If(IsNull6(tRst.Fields("nrProcessoSIND9").Value), "", tRst.Fields("nrProcessoSIND9").Value)
                 End If
@@ -558,9 +536,8 @@ Partial Friend Class f77ESOS1010TabRubricas
                     objEvtTabRubrica.EvtTabRubrica.infoRubrica.Item = objExcRubica
                 End If
 
-                ' Parameter 4 is the output folder. It is checked per row and after the UPDATE, so
-                ' stopping here leaves the current row marked exported and skips the progress
-                ' close and the closing message.
+                ' Parameter 4 is the output folder. It is checked per row, so stopping here skips
+                ' the progress close and the closing message.
                 If oModObj.CR_f77GetParamEmpESocial(HSIS.CodEmpresa, 4) = "" Then
                     MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information)
                     Exit Sub
@@ -582,6 +559,29 @@ Partial Friend Class f77ESOS1010TabRubricas
                     ' followed by the id and ".xml". The certificate serial and path come from
                     ' CR77LibWS_eSocial.
                     iRetAssina = objAssinaXML.AssinarArquivo(oModObj.CR_f77GetParamEmpESocial(HSIS.CodEmpresa, 4) & "S1010_" & If(IsNull6(tRst.Fields("idEvento").Value), "", tRst.Fields("idEvento").Value) & ".xml", CR77LibWS_eSocial.vSerialCertificado, CR77LibWS_eSocial.vCaminhoCertificado)
+                End If
+
+                If iRetGeraXML = 0 AndAlso iRetAssina = 0 Then
+                    ' *********** Update *******************
+                    sSQL = ""
+                    ' The row is marked exported only after its XML was built and signed, so
+                    ' with parameter 630 at "1" a rerun picks up a row that failed.
+                    sSQL = sSQL & " UPDATE ESO_S1010_TAB_RUBRICA SET "
+                    sSQL = sSQL & " Exportado = $[S] "
+                    sSQL = sSQL & " WHERE DataGeracao = @" & Strings.Left(lstLista.Text, 10)
+                    sSQL = sSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
+                    sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+                    ' idEvento narrows the update to the current row within the batch.
+                    sSQL = sSQL & " AND idEvento = $[" & tRst.Fields("idEvento").Value & "]"
+
+                    If oSQL.CR_Traduz(sSQL, False) Then
+                        HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
+                    Else
+                        ' Stopping here leaves earlier rows already marked and their files already
+                        ' written, and no closing message is shown.
+                        iRetGeraXML = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, vbCritical, "Método: MontaSet", 0)
+                        Exit Sub
+                    End If
                 End If
 
                 oProgresso.CR_iTituloProcesso = "Processando... "
