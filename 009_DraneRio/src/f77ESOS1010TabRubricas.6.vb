@@ -230,6 +230,7 @@ TrataErro:
 			Exit Function
 		End If
 		
+		Try
 		' An empty generation saves nothing and leaves the list and fields untouched.
 		If Not rs.EOF Then
 			With oEsoS1010
@@ -304,6 +305,9 @@ TrataErro:
 			Call sLimpaCampos()
 			
 		End If
+		Finally
+			rs.Close()
+		End Try
 		' No return value is ever set, so callers get Nothing.
 		Exit Function
 		
