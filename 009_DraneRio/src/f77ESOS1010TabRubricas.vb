@@ -151,6 +151,9 @@ Partial Friend Class f77ESOS1010TabRubricas
 
         End If
 
+        oRs.Close()
+        oRs = Nothing
+
     End Sub
 
 
