@@ -64,6 +64,7 @@ Friend Partial Class f77ESOS1020TabLotacoes
         HcodProcJudTerc9 = ""
         HnrProcJud9 = ""
         HcodSusp9 = ""
+        HnroRecibo = ""
 
         sSql = "SELECT * FROM ESO_S1020_TAB_LOTACAO"
         ' Single quotes are doubled so that a code containing an apostrophe stays inside its SQL
@@ -89,6 +90,7 @@ Friend Partial Class f77ESOS1020TabLotacoes
 
         If rs.EOF Then
             bHistAnterior = False
+            rs.Close()
             Exit Sub
         Else
             ' Only the newest row is examined, so a latest record with Operacao "E" or "A" means
@@ -96,6 +98,7 @@ Friend Partial Class f77ESOS1020TabLotacoes
             ' set at the start.
             If rs.Fields("Operacao").Value = "E" Or rs.Fields("Operacao").Value = "A" Then
                 bHistAnterior = False
+                rs.Close()
                 Exit Sub
             End If
 
