@@ -15,7 +15,7 @@ Partial Friend Class f77ESOS1020TabLotacoes
 
         On Error GoTo TrataErro
 
-        Dim rstRegistros As ADODB.Recordset
+        Dim rstRegistros As ADODB.Recordset = Nothing
         Dim sSQL As String = ""
         Dim Cont As Short
         Dim sCompet As String = ""
@@ -83,6 +83,10 @@ Partial Friend Class f77ESOS1020TabLotacoes
         End If
 
 TrataSaida:
+        If Not rstRegistros Is Nothing Then
+            If rstRegistros.State = ADODB.ObjectStateEnum.adStateOpen Then rstRegistros.Close()
+            rstRegistros = Nothing
+        End If
         MousePointer = vbDefault
         Exit Sub
 
