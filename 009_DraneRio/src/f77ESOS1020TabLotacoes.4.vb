@@ -26,6 +26,7 @@ Partial Class f77ESOS1020TabLotacoes
         Dim sTpInscEstab As String = ""
         Dim sNrInscEstab As String = ""
         Dim sSelDados As String = ""
+        Dim rsRSAux As ADODB.Recordset = Nothing
 
         Dim sCGCEmpresa As String = ""     'Numero da inscrição da empresa
         Dim sTpAmb As String = ""
@@ -150,7 +151,7 @@ Partial Class f77ESOS1020TabLotacoes
 
         If iFilialResp = 0 Then
             VB6Methods.MsgBox6("Defina a filial matriz/empregador em Parâmetros de Empresa eSocial (parâmetro nro. 1)!", vbCritical + vbOKOnly, "Crítica")
-            Exit Sub
+            GoTo Finaliza
         End If
 
         '-------------------------------------
@@ -283,7 +284,6 @@ Partial Class f77ESOS1020TabLotacoes
                         sSqlSELECTAux = sSqlSELECTAux & " AND (grpHabilitado = 0 OR grpHabilitado Is Null)"
                         sSqlSELECTAux = sSqlSELECTAux & " ORDER BY grpCodGRPS"
                     End If
-                    Dim rsRSAux As ADODB.Recordset
                     rsRSAux = HSIS.BDConexao.Execute(sSqlSELECTAux, , 0)
 
                     Do While rsRSAux.EOF = False
@@ -319,6 +319,7 @@ Partial Class f77ESOS1020TabLotacoes
                             Case 23 ' Missões Diplomáticas
                                 sTpLotacao = CStr(21)
                             Case 12, 13, 14, 15, 16, 17, 18, 19, 20 'Consorcio 12 a 19 Rural 20 - E-social Sindicatos
+                                sTpLotacao = ""
                         End Select
 
                         'Finaliza o codigo da leitura da tabela de GRPS
@@ -888,6 +889,7 @@ PegaProximaPessoa:
 
 
                     Loop
+                    rsRSAux.Close()
 
                     ' Progress advances once per branch, e.g. after the third of four branches it
                     ' shows 3 * 25 = 75.
@@ -947,6 +949,7 @@ Finaliza:
 TrataErro:
         ' Trata erro
         oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "S-1020 Atualização Lotações", 0)
+        If rsRSAux IsNot Nothing AndAlso rsRSAux.State <> 0 Then rsRSAux.Close()
         Resume Finaliza
         Resume
     End Sub
