@@ -440,6 +440,7 @@ L1:
                 CmdBusca_Click()
             End With
         End If
+        Rst.Close()
 
     End Sub
 
@@ -524,6 +525,7 @@ L1:
             sCarregaLista()
             sLimpaCampos()
         End If
+        RstEvento.Close()
         
     End Function
 
