@@ -66,6 +66,7 @@ Partial Friend Class f77ESOS1030TabCargos
 					iQuantReg = iQuantReg + 1
 				Loop 
 			End If
+			rs.Close()
 		End If
 Saida: 
 		Me.MousePointer = VBRUN.MousePointerConstants.vbDefault
@@ -170,7 +171,7 @@ Trata_Erro:
         iFilialResp = Val(oModObj.CR_f77GetParamEmpESocial(HSIS.CodEmpresa, 1))
         If iFilialResp = 0 Then
             MsgBox6("Defina a filial matriz/empregador em Parâmetros de Empresa eSocial (parâmetro nro. 1)!", vbCritical, "Crítica")
-            GoTo Saida
+            GoTo NaoExisteDados
         End If
 
         'LER FILIAIS 
@@ -441,11 +442,11 @@ Trata_Erro:
                                     .nroRecibo = ""
                                     .Exportado = ""
                                     .dtIniNovaValidadeAlt = .dtIniValidade
-                                    ' The new validity ends in the month before the generation
-                                    ' month. For example, generating in month 7 gives "-06", and
-                                    ' generating in month 1 gives month 12 of the previous year.
-                                    iAnoFimNovaValidade = Year(dtGeracao)
-                                    iMesFimNovaValidade = Month(dtGeracao)
+                                    ' The new validity ends in the month before the competence
+                                    ' month. For example, competence month 7 gives "-06", and
+                                    ' competence month 1 gives month 12 of the previous year.
+                                    iAnoFimNovaValidade = Val(VB.Left(txeCompet.Text, 4))
+                                    iMesFimNovaValidade = Val(VB.Right(txeCompet.Text, 2))
                                     iMesFimNovaValidade = iMesFimNovaValidade - 1
                                     If iMesFimNovaValidade = 0 Then
                                         iMesFimNovaValidade = 12
