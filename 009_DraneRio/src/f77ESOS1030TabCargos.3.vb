@@ -136,8 +136,8 @@ Partial Friend Class f77ESOS1030TabCargos
             cmdExportacao.Enabled = False
             VBLibrary.VB6Methods.MsgBox6("ATENÇÃO - Não existe retorno do EVENTO S-1000!", MsgBoxStyle.Information, Nothing)
         End If
-        GridHeader.Redraw = True
 Saida:
+        GridHeader.Redraw = True
         MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 LeftErro:
