@@ -104,6 +104,8 @@ Partial Class f77ESOS1030TabCargos
 
         End If
 
+        rs.Close()
+
     End Function
 
     <DebuggerNonUserCode()>
