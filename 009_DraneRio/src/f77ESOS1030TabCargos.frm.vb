@@ -96,9 +96,8 @@ Partial Class f77ESOS1030TabCargos
 
                 'Atualiza indicador de eSocial enviado
                 sSql = ""
-                ' The record is marked exported as soon as it is read, before its XML is built or
-                ' signed. When parameter 630 is "1", a later run of the same batch skips it even
-                ' if its file failed.
+                ' The record is marked exported only after its XML is built and signed, so a
+                ' later run with parameter 630 set to "1" reads it again if its file failed.
                 sSql = sSql & " UPDATE ESO_S1030_TAB_CARGO SET "
                 sSql = sSql & " Exportado = $[S] "
                 sSql = sSql & " WHERE DataGeracao = @" & Left(Me.lstLista.Text, 10)
@@ -106,13 +105,6 @@ Partial Class f77ESOS1030TabCargos
                 sSql = sSql & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
 
                 sSql = sSql & " AND idEvento = $[" & rsGeral.Fields("idEvento").Value & "]"
-
-                If oSQL.CR_Traduz(sSql, False) Then
-                    HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
-                Else
-                    iRet = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
-                    Exit Sub
-                End If
 
                 ' New objects for each record, so no group filled for an earlier record carries
                 ' into this one.
@@ -244,6 +236,15 @@ Partial Class f77ESOS1030TabCargos
 
                 End If
 
+                If iRet = 0 AndAlso iRetAssin = 0 Then
+                    If oSQL.CR_Traduz(sSql, False) Then
+                        HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
+                    Else
+                        iRet = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                        Exit Sub
+                    End If
+                End If
+
 
                 rsGeral.MoveNext()
 
@@ -270,6 +271,9 @@ Partial Class f77ESOS1030TabCargos
         Exit Sub
 
 Erro_Cmd:
+        If rsGeral IsNot Nothing AndAlso rsGeral.State <> 0 Then rsGeral.Close()
+        rsGeral = Nothing
+        oProgresso.CR_Termina()
         ' Erl adds the numbered line where the error was raised.
         iRet = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Exportação XML ambiente eSocial Lin.: " & Erl, 0)
         Exit Sub
