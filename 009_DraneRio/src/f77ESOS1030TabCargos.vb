@@ -102,6 +102,8 @@ Partial Friend Class f77ESOS1030TabCargos
 			' added.
 			lstLista.Selected(0) = True
 		End If
+		rs.Close()
+		rs = Nothing
 	End Sub
 	
 	''' <summary>
@@ -150,7 +152,7 @@ Partial Friend Class f77ESOS1030TabCargos
 		'Se tiver registro é operação de inclusão quando E ou Alteração quando A
 		If rs.EOF Then
 			bHistAnterior = False
-			Exit Sub
+			GoTo Exit_BuscaHistorico
 			
 			'Se a operação anterior foi de Exclusão, significa que ja foi inserido
 			'pelo menos um registro na tabela e não pode ser alterado mais. Insere apenas um novo
@@ -161,7 +163,7 @@ Partial Friend Class f77ESOS1030TabCargos
 			' the fields below.
 			If rs.Fields("Operacao").Value = "E" Or rs.Fields("Operacao").Value = "A" Then
 				bHistAnterior = False
-				Exit Sub
+				GoTo Exit_BuscaHistorico
 			Else
 				bHistAnterior = True
 				If IsNull6(rs.Fields("dtIniValidade").Value) Then
