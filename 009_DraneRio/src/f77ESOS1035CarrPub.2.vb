@@ -143,7 +143,7 @@ Partial Friend Class f77ESOS1035CarrPub
 		iFilialResp = Val(oModObj.CR_f77GetParamEmpESocial(HSIS.CodEmpresa, 1))
 		If iFilialResp = 0 Then
 			VB6Methods.MsgBox6("Defina a filial matriz/empregador em Parâmetros de Empresa eSocial (parâmetro nro. 1)!", MsgBoxStyle.Critical, "Crítica")
-			Exit Sub
+			GoTo Saida
 		End If
 		oFilial.CodEmpresa = HSIS.CodEmpresa
 		oFilial.NroFilial = iFilialResp
@@ -421,11 +421,11 @@ Partial Friend Class f77ESOS1035CarrPub
 
 								.dtIniNovaValidadeAlt = .dtIniValidade
 
-								' Closes the old period at the month before generation. A January
-								' run gives month 12 of the previous year, and a March run gives
-								' "02" through the "0#" format.
-								sAno = Year(dtDataGeracao)
-								sMes = Month(dtDataGeracao)
+								' Closes the old period at the month before the new validity start.
+								' A January start gives month 12 of the previous year, and a March
+								' start gives "02" through the "0#" format.
+								sAno = Val(Strings.Left(txeCompet.Text, 4))
+								sMes = Val(Strings.Right(txeCompet.Text, 2))
 
 								sMes = sMes - 1
 								If sMes = 0 Then
@@ -470,9 +470,10 @@ Partial Friend Class f77ESOS1035CarrPub
 			VB6Methods.DoEvents6()
 		Loop
 
-		' Leaves before the final save, the list refresh and CR_ExibeResumo.
+		' Shows the summary and leaves before the final save and the list refresh.
 		If bPermGerou Then
 			oResumo.CR_GravaTexto("O evento S-1035 NÃO foi gerado por não haver alterações nos dados!")
+			oResumo.CR_ExibeResumo(True)
 			GoTo Saida
 		End If
 
@@ -609,6 +610,7 @@ ErrorHandler:
 		End If
 		GridHeader.Redraw = True
 Saida: 
+		GridHeader.Redraw = True
 		MousePointer = VBRUN.MousePointerConstants.vbDefault
 		Exit Sub
 
