@@ -90,25 +90,9 @@ On Error GoTo TrataErro
             bImportaXML = True
 
             iContReg = 0
-            ' Each record is marked as exported before its file is built. A record whose
-            ' generation or signing fails stays marked, and with the parameter set to "1" it is
-            ' not selected again.
+            ' Each record is marked as exported only after its file is built and signed. A record
+            ' whose generation or signing fails stays unmarked and is selected again.
             Do While Not rs.EOF
-                sSql = ""
-                sSql = sSql & " UPDATE ESO_S1035_CARR_PUB SET "
-                sSql = sSql & " Exportado = $[S] "
-                sSql = sSql & " WHERE DataGeracao = @" & Left(lstLista.Text, 10)
-                sSql = sSql & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-                sSql = sSql & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-                sSql = sSql & " AND idEvento = $[" & rs.Fields("idEvento").Value & "]"
-
-                If oSQL.CR_Traduz(sSql, False) Then
-                    HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
-                Else
-                    iRetGeraXML = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
-                    Exit Sub
-                End If
-
                 ' New objects are created for every record so that fields from the previous event
                 ' don't carry into this one.
                 oEvento = New HGeraXML.NS_evtTabCarreira.eSocial
@@ -171,10 +155,12 @@ On Error GoTo TrataErro
                 End If
 
 
-                ' This is checked for each record after that record was already marked as
-                ' exported. Leaving here skips the summary and the closing of the progress window.
+                ' This is checked for each record before that record is marked as exported.
+                ' Leaving here skips the summary.
                 If gCaminhoGeraXMLeSocial = "" Then
                     Call MsgBox6("Informe o parâmetro de empresa nº 4", vbInformation)
+                    rs.Close()
+                    oProgresso.CR_Termina()
                     Exit Sub
                 End If
 
@@ -208,6 +194,23 @@ On Error GoTo TrataErro
                 ElseIf iRetAssinaXML <> 0 Then
                     bImportaXML = False
                     sMsgErr = sMsgErr & " " & rs.Fields("idEvento").Value & " - HASSINA " & iRetAssinaXML
+                Else
+                    sSql = ""
+                    sSql = sSql & " UPDATE ESO_S1035_CARR_PUB SET "
+                    sSql = sSql & " Exportado = $[S] "
+                    sSql = sSql & " WHERE DataGeracao = @" & Left(lstLista.Text, 10)
+                    sSql = sSql & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
+                    sSql = sSql & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+                    sSql = sSql & " AND idEvento = $[" & rs.Fields("idEvento").Value & "]"
+
+                    If oSQL.CR_Traduz(sSql, False) Then
+                        HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
+                    Else
+                        iRetGeraXML = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                        rs.Close()
+                        oProgresso.CR_Termina()
+                        Exit Sub
+                    End If
                 End If
 
                 rs.MoveNext()
@@ -234,5 +237,9 @@ On Error GoTo TrataErro
 
 TrataErro:
         iRetGeraXML = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Exportação XML ambiente eSocial Lin.: " & Erl(), 0)
+        If Not rs Is Nothing Then
+            If rs.State <> 0 Then rs.Close()
+        End If
+        oProgresso.CR_Termina()
     End Sub
 End Class
