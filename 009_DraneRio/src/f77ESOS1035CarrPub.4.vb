@@ -344,6 +344,7 @@ TrataErro:
             txCampo(14).Text = .nroRecibo
 
             CRTBAR1.CR_SetBarra("2122200")
+            iExclGeracao = False
         End With
 
         Call sBloqueiaCampos(False)
