@@ -77,6 +77,7 @@ Partial Friend Class f77ESOS1035CarrPub
         End If
 
 
+        Try
         ' An empty batch leaves the list and the fields untouched.
         If Not RecSetCarreiraPub.EOF Then
 
@@ -141,6 +142,9 @@ Partial Friend Class f77ESOS1035CarrPub
             sLimpaCampos()
 
         End If
+        Finally
+            RecSetCarreiraPub.Close()
+        End Try
 
     End Function
 
