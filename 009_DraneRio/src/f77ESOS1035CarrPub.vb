@@ -84,6 +84,8 @@ Partial Friend Class f77ESOS1035CarrPub
                 lstLista.Selected(0) = True
             End With
         End If
+        rs.Close()
+        rs = Nothing
         
     End Sub
 
@@ -123,13 +125,13 @@ Partial Friend Class f77ESOS1035CarrPub
 
 		If rs.EOF Then
 			bHistAnterior = False
-			Exit Sub
+			GoTo TrataReturn
 		Else
 			' If the latest accepted record is an exclusion or an alteration, it is treated as no
 			' previous history.
 			If rs.Fields("Operacao").Value = "E" Or rs.Fields("Operacao").Value = "A" Then
 				bHistAnterior = False
-				Exit Sub
+				GoTo TrataReturn
 			Else
 				bHistAnterior = True
                 '
@@ -296,6 +298,8 @@ TrataErro:
 TrataReturn:
 		' The mouse pointer is reset on both the normal path and the error path.
 		Me.MousePointer = VBRUN.MousePointerConstants.vbDefault
+		If Not rs Is Nothing Then rs.Close()
+		rs = Nothing
 		Exit Sub
 		
 TrataErro: 
