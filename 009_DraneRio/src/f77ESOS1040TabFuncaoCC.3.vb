@@ -84,25 +84,6 @@ Partial Friend Class f77ESOS1040TabFuncaoCC
 
             Do While Not rsGravacao.EOF
 
-                ' The row is marked S before its file is generated or signed. With sPjt = "1", a
-                ' row whose file fails is therefore not picked up by a later export.
-                sSQL = ""
-                sSQL = sSQL & " UPDATE ESO_S1040_TAB_FUNCAOCC SET "
-                sSQL = sSQL & " Exportado = $[S] "
-                sSQL = sSQL & " WHERE DataGeracao = @" & Left(lstLista.Text, 10)
-                sSQL = sSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-                sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-                ' The idEvento filter limits the mark to the current row.
-                sSQL = sSQL & " AND idEvento = $[" & rsGravacao("idEvento").Value & "]"
-
-                If oSQL.CR_Traduz(sSQL, False) Then
-                    HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
-                Else
-                    iRet = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
-                    Exit Sub
-                End If
-
-
                 ' New objects for each row, so no field of the previous row reaches this file.
                 oEvtTabFuncao = New HGeraXML.NS_evtTabFuncao.eSocial
                 oEvtTabFuncaoInfoFuncaoInclusao = New HGeraXML.NS_evtTabFuncao.EvtTabFuncaoInfoFuncaoInclusao
@@ -161,10 +142,11 @@ Partial Friend Class f77ESOS1040TabFuncaoCC
 
                 End If
 
-                ' This is checked for each row after that row's update. Leaving here skips the
+                ' This is checked for each row before that row's update. Leaving here skips the
                 ' summary message.
                 If gCaminhoGeraXMLeSocial = "" Then
                     MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information)
+                    FechaExportacao(rsGravacao)
                     Exit Sub
                 End If
 
@@ -199,6 +181,25 @@ Partial Friend Class f77ESOS1040TabFuncaoCC
                 ElseIf iRetAssina <> 0 Then
                     lRet = False
                     sStrRet = sStrRet & " " & rsGravacao("idEvento").Value & " - HASSINA " & iRetAssina
+                Else
+                    ' The row is marked S only after its file is generated and signed, so a
+                    ' failed row is picked up by a later export.
+                    sSQL = ""
+                    sSQL = sSQL & " UPDATE ESO_S1040_TAB_FUNCAOCC SET "
+                    sSQL = sSQL & " Exportado = $[S] "
+                    sSQL = sSQL & " WHERE DataGeracao = @" & Left(lstLista.Text, 10)
+                    sSQL = sSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
+                    sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+                    ' The idEvento filter limits the mark to the current row.
+                    sSQL = sSQL & " AND idEvento = $[" & rsGravacao("idEvento").Value & "]"
+
+                    If oSQL.CR_Traduz(sSQL, False) Then
+                        HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
+                    Else
+                        iRet = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                        FechaExportacao(rsGravacao)
+                        Exit Sub
+                    End If
                 End If
                 rsGravacao.MoveNext()
             Loop
@@ -227,7 +228,15 @@ Partial Friend Class f77ESOS1040TabFuncaoCC
 Trata_Erro:
         ' Erl() adds the numbered line where the error occurred.
         iRet = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Exportação XML ambiente eSocial Lin.: " & Erl(), 0)
+        FechaExportacao(rsGravacao)
 
+    End Sub
+
+    Private Sub FechaExportacao(ByVal rs As ADODB.Recordset)
+        If Not rs Is Nothing Then
+            If rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
+        End If
+        oProgresso.CR_Termina()
     End Sub
 
 End Class
