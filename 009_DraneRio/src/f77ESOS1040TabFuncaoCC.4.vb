@@ -189,9 +189,9 @@ Partial Friend Class f77ESOS1040TabFuncaoCC
 
                         .NroFilial = txcampo(3).Text
 
-                        ' A single-record delete also keys on the gratification code held in field
-                        ' 12.
-                        .CodGratificacao = txcampo(12).Text
+                        ' A single-record delete also keys on the gratification code held in
+                        ' column 5 of the selected grid row.
+                        .CodGratificacao = GridHeader.TextMatrix(GridHeader.RowSel, 5)
                     End If
 
                     .Exclui()
