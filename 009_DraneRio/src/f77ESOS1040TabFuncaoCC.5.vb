@@ -135,6 +135,7 @@ Partial Friend Class f77ESOS1040TabFuncaoCC
             sCarregaLista()
             sLimpaCampos()
         End If
+        rsTemp.Close()
 
     End Function
 
