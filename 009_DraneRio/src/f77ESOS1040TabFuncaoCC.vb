@@ -81,6 +81,8 @@ Partial Friend Class f77ESOS1040TabFuncaoCC
             End Select
             lstLista.Selected(0) = True
         End If
+        rcSQL.Close()
+        rcSQL = Nothing
 
     End Sub
 
@@ -121,13 +123,13 @@ Partial Friend Class f77ESOS1040TabFuncaoCC
 
         If rsSQL.EOF Then
             bHistAnterior = False
-            Exit Sub
+            GoTo Fecha
         Else
             ' If the latest receipted record is an exclusion or an alteration, no prior
             ' history is reported and the H fields stay empty.
             If rsSQL.Fields("Operacao").Value = "E" Or rsSQL.Fields("Operacao").Value = "A" Then
                 bHistAnterior = False
-                Exit Sub
+                GoTo Fecha
             Else
                 bHistAnterior = True
 
@@ -292,6 +294,10 @@ Err_:
 Fecha:
         ' Reached on success and after an error, so the mouse pointer is always restored.
         MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
+        If Not rcCompet Is Nothing Then
+            rcCompet.Close()
+        End If
+        rcCompet = Nothing
         Exit Sub
 
 Err_:
