@@ -164,6 +164,12 @@ Partial Friend Class f77ESOS1050TabHorarios
 
 Sair:
 
+        On Error Resume Next
+        If Not dRs Is Nothing Then
+            If dRs.State = ADODB.ObjectStateEnum.adStateOpen Then dRs.Close()
+        End If
+        dRs = Nothing
+
         ' Reached on every exit, including after an error through Resume Sair, so the pointer is
         ' always reset.
         Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
