@@ -5,6 +5,15 @@ Partial Friend Class f77ESOS1050TabHorarios
 	Inherits VBLibrary.VB6Form
 
 
+    Private Sub FechaExportacao(ByRef oRs As ADODB.Recordset)
+        On Error Resume Next
+        CR77Lib.oProgresso.CR_Termina()
+        If Not oRs Is Nothing Then
+            If oRs.State <> 0 Then oRs.Close()
+        End If
+        oRs = Nothing
+    End Sub
+
     Private Sub cmdExportacao_Click() Handles cmdExportacao.Click
         Dim Tablocal As String = ""
         Dim oRs As ADODB.Recordset
@@ -85,24 +94,6 @@ Partial Friend Class f77ESOS1050TabHorarios
 
             Do Until oRs.EOF()
 
-                ' The row is marked as exported before its XML is written or signed, so it stays
-                ' marked even when generation or signing fails for it, or when the routine exits
-                ' further down.
-                Tablocal = ""
-                Tablocal = Tablocal & " UPDATE ESO_S1050_TAB_HORARIO SET "
-                Tablocal = Tablocal & " Exportado = $[S] "
-                Tablocal = Tablocal & " WHERE DataGeracao = @" & Strings.Left(Me.lstLista.Text, 10)
-                Tablocal = Tablocal & " AND HoraGeracao = $[" & Mid(Me.lstLista.Text, 14, 8) & "]"
-                Tablocal = Tablocal & " AND CodEmpresa = $[" & CR77LibLogin.HSIS.CodEmpresa & "]"
-                Tablocal = Tablocal & " AND idEvento = $[" & oRs.Fields("idEvento").Value & "]"
-
-                If CR77Lib.oSQL.CR_Traduz(Tablocal, False) Then
-                    CR77LibLogin.HSIS.BDConexao.Execute(CR77Lib.oSQL.CR_SQLGerado)
-                Else
-                    iRetorno = CR77Lib.oErr.CR_ExibeErros(1019, CR77Lib.oSQL.CR_MsgErro & vbNewLine & CR77Lib.oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
-                    Exit Sub
-                End If
-
                 ' New objects for each row keep fields set for an earlier row, such as the
                 ' interval list, out of the next event.
                 insXML = New HGeraXML.NS_evtTabHorTur.eSocial
@@ -174,10 +165,10 @@ Partial Friend Class f77ESOS1050TabHorarios
 
                 End If
 
-                ' This check runs for each row after the UPDATE, so exiting here leaves the
-                ' current row already marked.
+                ' This check runs for each row before the row is marked as exported.
                 If CR77LibWS_eSocial.gCaminhoGeraXMLeSocial = "" Then
                     VBLibrary.VB6Methods.MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information, Nothing)
+                    FechaExportacao(oRs)
                     Exit Sub
                 End If
 
@@ -208,6 +199,23 @@ Partial Friend Class f77ESOS1050TabHorarios
                 ElseIf iRetornoHASSINA <> 0 Then
                     lExportouEvento = False
                     sMsgRetorno = sMsgRetorno & " " & oRs.Fields("idEvento").Value & " - HASSINA " & iRetornoHASSINA
+                Else
+                    ' The row is marked as exported only after its XML was generated and signed.
+                    Tablocal = ""
+                    Tablocal = Tablocal & " UPDATE ESO_S1050_TAB_HORARIO SET "
+                    Tablocal = Tablocal & " Exportado = $[S] "
+                    Tablocal = Tablocal & " WHERE DataGeracao = @" & Strings.Left(Me.lstLista.Text, 10)
+                    Tablocal = Tablocal & " AND HoraGeracao = $[" & Mid(Me.lstLista.Text, 14, 8) & "]"
+                    Tablocal = Tablocal & " AND CodEmpresa = $[" & CR77LibLogin.HSIS.CodEmpresa & "]"
+                    Tablocal = Tablocal & " AND idEvento = $[" & oRs.Fields("idEvento").Value & "]"
+
+                    If CR77Lib.oSQL.CR_Traduz(Tablocal, False) Then
+                        CR77LibLogin.HSIS.BDConexao.Execute(CR77Lib.oSQL.CR_SQLGerado)
+                    Else
+                        iRetorno = CR77Lib.oErr.CR_ExibeErros(1019, CR77Lib.oSQL.CR_MsgErro & vbNewLine & CR77Lib.oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                        FechaExportacao(oRs)
+                        Exit Sub
+                    End If
                 End If
 
                 oRs.MoveNext()
@@ -239,6 +247,7 @@ Partial Friend Class f77ESOS1050TabHorarios
 TrataErro:
 
         iRetorno = CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Exportação XML ambiente eSocial Lin.: " & CStr(Erl()), 0)
+        FechaExportacao(oRs)
 
     End Sub
 	''Fim do Método cmdExportacao
