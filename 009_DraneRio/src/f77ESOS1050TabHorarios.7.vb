@@ -306,6 +306,8 @@ Partial Friend Class f77ESOS1050TabHorarios
 
         End If
 
+        oRs.Close()
+
     End Function
 
 End Class
