@@ -122,6 +122,7 @@ Partial Class f77ESOS1050TabHorarios
                 lstLista.Selected(0) = True
             End With
         End If
+        oRs.Close()
     End Sub
 
 End Class
