@@ -179,7 +179,7 @@ Partial Class f77ESOS1060AmbTrabalho
 
             'Valida exportação
             If ESO_Valida_Sem_Retorno_S1000() = False Then
-                cmdExportacao.Enabled = True
+                cmdExportacao.Enabled = (iLinha > 0)
             Else
                 cmdExportacao.Enabled = False
                 VB6Methods.MsgBox6("ATENÇÃO - Não existe retorno do EVENTO S-1000!", MsgBoxStyle.Information, Nothing)
