@@ -135,7 +135,7 @@ Partial Friend Class f77ESOS1060AmbTrabalho
         iFilialResp = VB.Val(oModObj.CR_f77GetParamEmpESocial(HSIS.CodEmpresa, 1))
         If iFilialResp = 0 Then
             MsgBox6("Defina a filial matriz/empregador em Parâmetros de Empresa eSocial (parâmetro nro. 1)!", MsgBoxStyle.Critical, "Crítica")
-            Exit Sub
+            GoTo Erro_Subrotina
         Else
             'Inicializa número da inscrição de acordo com cabeçalho indicado na matriz/emoregador
             With oFilial
@@ -210,6 +210,7 @@ Partial Friend Class f77ESOS1060AmbTrabalho
             GoTo Erro_Subrotina
         End If
         'Pesquisa ambiente de trabalho no mapa de risco
+        rs.Close()
         rs = HSIS.BDConexao.Execute(sComando)
         Do While Not rs.EOF
             'Busca ambiente de trabalho gravados no mapa de risco S-2240
@@ -622,6 +623,9 @@ Partial Friend Class f77ESOS1060AmbTrabalho
 ' Reached on normal completion, on the early jumps and after an error. It closes the progress
 ' window and restores the cursor.
 Erro_Subrotina:
+        If Not rs Is Nothing Then
+            If rs.State = ObjectStateEnum.adStateOpen Then rs.Close()
+        End If
         oProgresso.CR_Termina()
         'Define a posição do cursor
         MyBase.MousePointer = VBRUN.MousePointerConstants.vbDefault
