@@ -22,8 +22,8 @@ Partial Class f77ESOS1060AmbTrabalho
 #End Region
 
     ''' <summary>
-    ''' Exports the batch selected in lstLista. Each row is first marked as exported, then becomes
-    ''' one inclusion, change or deletion event and one signed XML file. The user sees a single
+    ''' Exports the batch selected in lstLista. Each row becomes one inclusion, change or deletion
+    ''' event and one signed XML file, and is marked as exported once its file is signed. The user sees a single
     ''' success or failure message at the end.
     ''' </summary>
     Private Sub cmdExportacao_Click() Handles cmdExportacao.Click
@@ -95,7 +95,7 @@ Partial Class f77ESOS1060AmbTrabalho
             sSQL += " AND (Exportado Is Null OR Exportado <> $[S]) "
         End If
 
-        sSQL = sSQL & " ORDER BY CodAmbiente ASC "
+        sSQL = sSQL & " ORDER BY idEvento ASC, CodAmbiente ASC "
 
         If oSQL.CR_Traduz(sSQL, False) Then
             rsDados = HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , 0)
@@ -112,23 +112,6 @@ Partial Class f77ESOS1060AmbTrabalho
             bErro = True
             iProgresso = 0
             Do While Not rsDados.EOF
-                ' The row is marked before its XML is built. A row whose file later fails, or the
-                ' row current when the method exits early, stays marked as exported. The mark
-                ' covers every row sharing this idEvento.
-                sSQL = ""
-                sSQL = sSQL & " UPDATE ESO_S1060_TAB_AMB_TRABALHO SET "
-                sSQL = sSQL & " Exportado = $[S] "
-                sSQL = sSQL & " WHERE DataGeracao = @" & Strings.Left(lstLista.Text, 10)
-                sSQL = sSQL & " AND HoraGeracao = $[" & Mid$(lstLista.Text, 14, 8) & "]"
-                sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-                sSQL = sSQL & " AND idEvento = $[" & rsDados.Fields("idEvento").Value & "]"
-
-                If oSQL.CR_Traduz(sSQL, False) Then
-                    HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , ADODB.CommandTypeEnum.adCmdUnspecified)
-                Else
-                    iRetorno = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
-                    Exit Sub
-                End If
 
                 'Esta tabela prevê Evento de Inclusão, Alteração e Exclusão
 
@@ -149,8 +132,8 @@ Partial Class f77ESOS1060AmbTrabalho
                 oEvento.EvtTabAmbiente.ideEmpregador.nrInsc = If(IsNull6(rsDados.Fields("nrInscricao").Value), "", rsDados.Fields("nrInscricao").Value)
 
                 ' Risk factors build up while consecutive rows share an idEvento and reset when it
-                ' changes. The query orders only by CodAmbiente, so rows of one event must already
-                ' sit together under that order. Each row writes its event with the factors
+                ' changes. The query orders by idEvento first, so rows of one event sit
+                ' together. Each row writes its event with the factors
                 ' gathered so far.
                 If idEventoAtual <> rsDados.Fields("idEvento").Value Then
                     idEventoAtual = rsDados.Fields("idEvento").Value
@@ -217,10 +200,12 @@ Partial Class f77ESOS1060AmbTrabalho
                     oEvento.EvtTabAmbiente.infoAmbiente.Item = oEventoExclusao
                 End If
 
-                ' This is checked per row after the UPDATE, so an empty path exits with the
-                ' current row already marked and the progress window still open.
+                ' This is checked per row before the UPDATE, so an empty path exits with the
+                ' current row unmarked, closing the recordset and the progress window.
                 If gCaminhoGeraXMLeSocial = "" Then
                     MsgBox6("Informe o parâmetro de empresa nº 4", vbInformation, Nothing)
+                    rsDados.Close()
+                    oProgresso.CR_Termina()
                     Exit Sub
                 End If
 
@@ -257,7 +242,27 @@ Partial Class f77ESOS1060AmbTrabalho
                     End If
                 End If
 
+                ' The event is marked only after the file of its last row, which holds all its
+                ' factors, is generated and signed. The mark covers every row sharing this idEvento.
                 rsDados.MoveNext()
+                If iRetorno = 0 AndAlso iRetornoAssinatura = 0 AndAlso (rsDados.EOF OrElse rsDados.Fields("idEvento").Value <> idEventoAtual) Then
+                    sSQL = ""
+                    sSQL = sSQL & " UPDATE ESO_S1060_TAB_AMB_TRABALHO SET "
+                    sSQL = sSQL & " Exportado = $[S] "
+                    sSQL = sSQL & " WHERE DataGeracao = @" & Strings.Left(lstLista.Text, 10)
+                    sSQL = sSQL & " AND HoraGeracao = $[" & Mid$(lstLista.Text, 14, 8) & "]"
+                    sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+                    sSQL = sSQL & " AND idEvento = $[" & idEventoAtual & "]"
+
+                    If oSQL.CR_Traduz(sSQL, False) Then
+                        HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , ADODB.CommandTypeEnum.adCmdUnspecified)
+                    Else
+                        iRetorno = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                        rsDados.Close()
+                        oProgresso.CR_Termina()
+                        Exit Sub
+                    End If
+                End If
             Loop
         End If
         oProgresso.CR_SetProgresso("Gerando envio do Evento ao Ambiente do eSocial...", 100)
@@ -279,5 +284,9 @@ Partial Class f77ESOS1060AmbTrabalho
         Exit Sub
 RotErro:
         iRetorno = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Exportação XML ambiente eSocial Lin.: " & Erl(), 0)
+        oProgresso.CR_Termina()
+        If Not rsDados Is Nothing Then
+            If rsDados.State = ADODB.ObjectStateEnum.adStateOpen Then rsDados.Close()
+        End If
     End Sub
 End Class
