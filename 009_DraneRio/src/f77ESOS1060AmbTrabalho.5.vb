@@ -224,6 +224,7 @@ Partial Friend Class f77ESOS1060AmbTrabalho
             sLimpaCampos()
 
         End If
+        oRS.Close()
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
