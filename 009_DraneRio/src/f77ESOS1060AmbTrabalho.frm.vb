@@ -76,6 +76,8 @@ Partial Class f77ESOS1060AmbTrabalho
 			
 			lstLista.Selected(0) = True
 		End If
+		rs.Close()
+		rs = Nothing
 	End Sub
 	
 	''' <summary>
@@ -127,14 +129,14 @@ Partial Class f77ESOS1060AmbTrabalho
 		rs = HSIS.BDConexao.Execute(sql)
 		If rs.EOF Then
 			bHistAnterior = False
-			Exit Sub
+			GoTo LimpaRSHistorico
 		End If
 		
 		' A latest export with operation "E" or "A" counts as no previous history, even if older
 		' inclusions exist.
 		If rs.Fields("Operacao").Value = "E" Or rs.Fields("Operacao").Value = "A" Then
 			bHistAnterior = False
-			Exit Sub
+			GoTo LimpaRSHistorico
 		End If
 		bHistAnterior = True
 		
@@ -144,6 +146,7 @@ Partial Class f77ESOS1060AmbTrabalho
 		sql = sql & " WHERE "
 		sql = sql & " DataGeracao = " & CR77Lib.oLib.CR_FormatData(rs.Fields("DataGeracao").Value, HSIS.BDClasse)
 		sql = sql & " AND HoraGeracao = '" & rs.Fields("HoraGeracao").Value & "'"
+		sql = sql & " AND tpAmb = " & gTipoAmbAtualeSocial
 		
 		sql = sql & " AND CodEmpresa = '" & Replace(pCodEmpresa, "'", "''") & "'"
 		sql = sql & " AND NroFilial = " & pNroFilial
@@ -160,6 +163,7 @@ Partial Class f77ESOS1060AmbTrabalho
 		End If
 		
 		sql = sql & " ORDER BY DataGeracao DESC, HoraGeracao DESC, nroRecibo DESC, codFatorRisco ASC"
+		rs.Close()
 		rs = HSIS.BDConexao.Execute(sql)
 		
 		' The first row of the generation supplies the validity, registration and description; the
@@ -213,7 +217,7 @@ Partial Class f77ESOS1060AmbTrabalho
 		Loop 
 		
 LimpaRSHistorico: 
-		If Not rs Is Nothing Then rs.Close()
+		If Not rs Is Nothing AndAlso rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
 		rs = Nothing
 		Exit Sub
 		
