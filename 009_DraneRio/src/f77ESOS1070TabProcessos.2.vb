@@ -100,6 +100,10 @@ Erro:
         Resume Termina
 
 Termina:
+        If Not oRs Is Nothing Then
+            If oRs.State = ADODB.ObjectStateEnum.adStateOpen Then oRs.Close()
+            oRs = Nothing
+        End If
         MousePointer = VBRUN.MousePointerConstants.vbDefault
 
     End Sub
@@ -204,7 +208,8 @@ Termina:
         iFilialResp = CShort(Val(oModObj.CR_f77GetParamEmpESocial(HSIS.CodEmpresa, 1)))
         If iFilialResp = 0 Then
             MsgBox6("Defina a filial matriz/empregador em Parâmetros de Empresa eSocial (parâmetro nro. 1)!", MsgBoxStyle.Critical, "Crítica")
-            Exit Sub
+            oResumo = Nothing
+            GoTo Termina
         End If
 
         With oFilial
