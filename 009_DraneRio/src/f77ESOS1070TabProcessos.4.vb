@@ -167,15 +167,15 @@ Partial Class f77ESOS1070TabProcessos
                         .HoraGeracao = txCampo(1).Text
                         .CodEmpresa = txCampo(2).Text
                         .NroFilial = txCampo(3).Text
-                        ' The process comes from column 32 of the selected grid row, so the
+                        ' The process comes from column 35 of the selected grid row, so the
                         ' selection must still be the row that filled the fields.
-                        .IdentProcesso = GridHeader.TextMatrix(GridHeader.RowSel, 32)
+                        .IdentProcesso = GridHeader.TextMatrix(GridHeader.RowSel, 35)
                         .idChvProcesso = "0"
                     End If
 
                     Call .Exclui()
                     If .Retorno = 0 Then
-                        oAudit.CR_Registra("S1070 Processos/Exclui/Data-Hora " & .DataGeracao & "-" & .HoraGeracao & " /Empresa " & .CodEmpresa & " /Filial " & .NroFilial & " /Processo " & Left(.idChvProcesso, 1) & "-" & Mid(.idChvProcesso, 2))
+                        oAudit.CR_Registra("S1070 Processos/Exclui/Data-Hora " & .DataGeracao & "-" & .HoraGeracao & " /Empresa " & .CodEmpresa & " /Filial " & .NroFilial & " /Processo " & Left(.IdentProcesso, 1) & "-" & Mid(.IdentProcesso, 2))
 
                         'Habilita toolbar
                         CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crToolbarCancela)
