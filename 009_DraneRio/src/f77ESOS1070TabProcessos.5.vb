@@ -205,6 +205,8 @@ Partial Friend Class f77ESOS1070TabProcessos
 
         End If
 
+        SQLSelect.Close()
+
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
