@@ -105,6 +105,7 @@ Friend Partial Class f77ESOS1070TabProcessos
             ' Index 0 is valid here because exactly one item was just added.
             lstLista.set_Selected(0, True)
         End If
+        oRs.Close()
     End Sub
     ''' <summary>
     ''' Loads the last exported record of one process into the H fields, so later code can compare
@@ -160,13 +161,13 @@ Friend Partial Class f77ESOS1070TabProcessos
 
         If oRsHist.EOF Then
             bHistAnterior = False
-            Exit Sub
+            GoTo Sair
         Else
             ' If the last record sent was an "E" or "A" operation, it is not kept as history. The
             ' H fields stay at their cleared values.
             If oRsHist.Fields("Operacao").Value = "E" Or oRsHist.Fields("Operacao").Value = "A" Then
                 bHistAnterior = False
-                Exit Sub
+                GoTo Sair
             Else
                 bHistAnterior = True
                 ' Null columns become "" for text and date fields, and 0 for the Short indicator
