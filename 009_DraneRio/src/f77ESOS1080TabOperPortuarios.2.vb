@@ -79,6 +79,9 @@ sCarregaLista_Erro:
         Resume sCarregaLista_Sair
 
 sCarregaLista_Sair:
+        If Not rs Is Nothing Then
+            If rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
+        End If
         Me.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
     End Sub
@@ -139,11 +142,12 @@ sCarregaLista_Sair:
                 .CR_GravaTexto(" ")
             End With
 
-            ' Busy-waits until Timer6 is more than one second past its starting reading, and only
-            ' then takes the stamp below.
+            ' Waits until Timer6 is more than one second past its starting reading, or wraps at
+            ' midnight, and only then takes the stamp below.
             ldTimer = VB6Methods.Timer6()
 
             Do Until VB6Methods.Timer6() > ldTimer + 1 OrElse VB6Methods.Timer6() < ldTimer
+                System.Threading.Thread.Sleep(50)
             Loop
 
             ' One date and one hh:mm:ss stamp are shared by every record of this run, and
@@ -180,7 +184,7 @@ sCarregaLista_Sair:
             iFilialResp = CShort(Val(CR77Lib.oModObj.CR_f77GetParamEmpESocial(CR77LibLogin.HSIS.CodEmpresa, 1)))
             If iFilialResp = 0 Then
                 VB6Methods.MsgBox6("Defina a filial matriz/empregador em Parâmetros de Empresa eSocial (parâmetro nro. 1)!", MsgBoxStyle.Critical, "Crítica")
-                Exit Sub
+                GoTo cmdAtualizacao_Click_Sair
             End If
             With oFilial
                 .CodEmpresa = CR77LibLogin.HSIS.CodEmpresa
@@ -476,6 +480,7 @@ cmdAtualizacao_Click_Proximo:
                             rs.MoveNext()
                         Loop
                     End If
+                    rs.Close()
 
                     ' Progress after each branch is lAtu * lAtuPer, e.g. 3 of 4 branches gives 75.
                     lAtu = lAtu + 1
@@ -529,6 +534,9 @@ cmdAtualizacao_Click_Erro:
 cmdAtualizacao_Click_Sair:
 
             ' Every path through this label closes the progress window and restores the cursor.
+            If Not rs Is Nothing Then
+                If rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
+            End If
             CR77Lib.oProgresso.CR_Termina()
             Me.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
