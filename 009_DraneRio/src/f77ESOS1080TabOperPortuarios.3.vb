@@ -36,9 +36,12 @@ Partial Friend Class f77ESOS1080TabOperPortuarios
                     .TotalSet = True
                     .MontaSet()
 
-                    ' With no records the routine leaves early, so the export button and the
-                    ' S-1000 check are not touched.
-                    If .Retorno <> 0 Then GoTo SaidaSub
+                    ' With no records the routine leaves early with the export button disabled,
+                    ' and the S-1000 check is not touched.
+                    If .Retorno <> 0 Then
+                        Me.cmdExportacao.Enabled = False
+                        GoTo SaidaSub
+                    End If
 
                     Call sAlinhaCamposDetalhe()
 
