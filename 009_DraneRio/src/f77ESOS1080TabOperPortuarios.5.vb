@@ -49,7 +49,7 @@ Partial Class f77ESOS1080TabOperPortuarios
 
             ' If no event has that stamp, the function returns without reloading the list or
             ' clearing the fields.
-            If .EOF Then Exit Function
+            If .EOF Then .Close() : Exit Function
 
             With oEsoS1080
 
@@ -112,6 +112,8 @@ Partial Class f77ESOS1080TabOperPortuarios
 
             Call sCarregaLista()
             Call sLimpaCampos()
+
+            .Close()
 
         End With
 
