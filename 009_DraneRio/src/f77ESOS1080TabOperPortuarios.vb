@@ -84,6 +84,8 @@ Partial Friend Class f77ESOS1080TabOperPortuarios
             Me.lstLista.AddItem(rsAux.Fields("DataGeracao").Value & " - " & rsAux.Fields("HoraGeracao").Value & " - " & VBLibrary.VB6Methods.Format6(rsAux.Fields("NroFilial").Value, "000#", 0, 0))
             Me.lstLista.Selected(0) = True
         End If
+		rsAux.Close()
+		rsAux = Nothing
 		
 	End Sub
 	
