@@ -22,7 +22,7 @@ Partial Friend Class f77ESOS1200Impressao
 
         Dim sComando As String = ""
         Dim sSQL As String = ""
-        Dim rs As ADODB.Recordset
+        Dim rs As ADODB.Recordset = Nothing
         Dim nPerc As Double = 0
         Dim nCont As Integer
 
@@ -76,6 +76,7 @@ Partial Friend Class f77ESOS1200Impressao
                 sSQL = sSQL & " AND tpAmb = " & CR77LibWS_eSocial.gTipoAmbAtualeSocial
                 sSQL = sSQL & " ORDER BY cpfTrab ASC, DataGeracao DESC, HoraGeracao DESC"
 
+                rs.Close()
                 rs = CR77LibLogin.HSIS.BDConexao.Execute(sSQL, , 0)
 
                 nCont = 0
@@ -167,6 +168,10 @@ Partial Friend Class f77ESOS1200Impressao
         End If
 
 FimImpressao:
+        If Not rs Is Nothing Then
+            If rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
+            rs = Nothing
+        End If
         Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 
