@@ -107,7 +107,7 @@ ErroLbl:
 
 		CR77LibView.CR_s76CenterForm(Me)
 
-		stBar_Panel1.Text = "CPF: " & mNroMatricula
+		stBar_Panel1.Text = "CPF: " & mCPF
 		stBar_Panel2.Text = mNomeTrabalhador
 
 		With grCot
