@@ -109,7 +109,7 @@ Form_CRTBAR1_Clicado_Error:
 		
 		CR77LibView.CR_s76CenterForm(Me)
 		
-		stBar_Panel1.Text = "CPF: " & mNroMatricula
+		stBar_Panel1.Text = "CPF: " & mCPF
 		stBar_Panel2.Text = mNomeTrabalhador
 		
 		grCot.Cols = 3
