@@ -162,7 +162,7 @@ L1:
         End With
         lsUsrPrivInd = ""
         CR77LibView.CR_s76CenterForm(Me)
-        stBar_Panel1.Text = "CPF: " & mNroMatricula
+        stBar_Panel1.Text = "CPF: " & mCPF
         stBar_Panel2.Text = mNomeTrabalhador
 
         '===================================================
