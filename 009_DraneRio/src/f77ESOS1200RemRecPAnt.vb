@@ -145,7 +145,7 @@ L1:
         ' Centraliza o form
         Call CR_s76CenterForm(Me)
 
-        stBar_Panel1.Text = "CPF: " & mNroMatricula
+        stBar_Panel1.Text = "CPF: " & mCPF
         stBar_Panel2.Text = mNomeTrabalhador
 
 
