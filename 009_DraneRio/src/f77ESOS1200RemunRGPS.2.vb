@@ -563,6 +563,10 @@ TrataErro:
 		Loop 
 
 TrataSaida: 
+		If Not rs Is Nothing AndAlso rs.State = 1 Then
+			rs.Close()
+		End If
+		rs = Nothing
 		Me.MousePointer = 0
 		Exit Sub
 
