@@ -11,8 +11,8 @@ Partial Class f77ESOS1200RemunRGPS
         Dim lGerou As Boolean
         Dim nQtdeEventos As Short
 
-        ' Busy-waits on the UI thread until Timer6 has advanced by more than 1 before the
-        ' generation stamp is taken.
+        ' Busy-waits on the UI thread until Timer6 has advanced by more than 1 (or wrapped at
+        ' midnight) before the generation stamp is taken.
         nTaskTime = Timer6()
         Do
         Loop Until Timer6() > nTaskTime + 1 OrElse Timer6() < nTaskTime
