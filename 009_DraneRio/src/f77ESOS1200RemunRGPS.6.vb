@@ -117,8 +117,9 @@ Dim lsIndiceApuracao As String
          Call .LeProximo()
        End While
 
-         If iInd < 30 Then
-            ' With fewer than 30 records the row count is reset from the grid height, e.g. a
+         If iInd < 30 And CInt(Me.GridHeader.Height / 230) > iInd Then
+            ' With fewer than 30 records, and when the grid height allows more rows than the loaded
+            ' records, the row count is reset from the grid height, e.g. a
             ' height of 4600 gives 20 rows. Rows past the loaded records are blank, and the other
             ' handlers treat a blank column 1 as a filler row.
             Me.GridHeader.Rows = Me.GridHeader.Height / 230
