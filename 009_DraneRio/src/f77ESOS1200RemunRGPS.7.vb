@@ -717,10 +717,10 @@ L1:
             If CR77Lib.oLib.CR_fValidaCompetencia(sComp) <> CRLib80.crEnumValCompetencia.crValCompOK Then
                 X = oErr.CR_Msg(535, 16, "Crítica")
                 txeCompetFiltro.SetFocus()
+                Exit Sub
             End If
 
-            ' The sheet search also runs after the error message, even when the competence was
-            ' rejected.
+            ' The sheet search runs only for an accepted competence.
             Call sBuscaFolhas()
 
         End If
