@@ -91,6 +91,8 @@ Partial Friend Class f77ESOS1200RemunRGPS
             cmdRemPerAnt.Enabled = False
 
         End If
+        rsRecordSet.Close()
+        rsRecordSet = Nothing
 
     End Sub
 
