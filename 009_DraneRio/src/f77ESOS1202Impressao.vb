@@ -83,6 +83,7 @@ Partial Friend Class f77ESOS1202Impressao
             sSql = sSql & " AND Exportado = 'S'"
             sSql = sSql & " AND tpAmb = " & gTipoAmbAtualeSocial
             sSql = sSql & " ORDER BY cpfTrab ASC, DataGeracao DESC, HoraGeracao DESC"
+            rs.Close()
             rs = HSIS.BDConexao.Execute(sSql, , 0)
             nCount = 0
             sCPF = ""
@@ -149,12 +150,14 @@ Partial Friend Class f77ESOS1202Impressao
         If optOpc(0).Value = True Then
             ' The value 2 matches rows marked as accepted by the loop above.
             sSelFormula = sSelFormula & " AND {ESO_S1202_RMRPPS.UltEvtCompet} = 2"
+            sSelFormula = sSelFormula & " AND {ESO_S1202_RMRPPS.tpAmb} = " & gTipoAmbAtualeSocial
             sSelFormula = sSelFormula & " AND {ESO_S1202_RMRPPS.Exportado} = 'S'"
             Report1.SetFormula("Titulo= 'Eventos de Remuneração (S-1202)'", RFormula.frTitle)
             Report1.SetFormula("SubTitulo= 'Exportações com Sucesso'", RFormula.frSubTitle)
         ElseIf optOpc(1).Value = True Then
             ' The value 1 matches latest events still without a receipt.
             sSelFormula = sSelFormula & " AND {ESO_S1202_RMRPPS.UltEvtCompet} = 1"
+            sSelFormula = sSelFormula & " AND {ESO_S1202_RMRPPS.tpAmb} = " & gTipoAmbAtualeSocial
             sSelFormula = sSelFormula & " AND {ESO_S1202_RMRPPS.Exportado} = 'S'"
             Report1.SetFormula("Titulo= 'Eventos de Remuneração (S-1202)'", RFormula.frTitle)
             Report1.SetFormula("SubTitulo= 'Exportações sem Recibo de Retorno'", RFormula.frSubTitle)
@@ -170,6 +173,8 @@ Partial Friend Class f77ESOS1202Impressao
             nResp = oErr.CR_ExibeErros(Report1.CodErro, Report1.MsgErro, 16, "Impressão", Nothing)
         End If
 L_Err_sImprime:
+        On Error Resume Next
+        If Not rs Is Nothing AndAlso rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
         Me.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 
