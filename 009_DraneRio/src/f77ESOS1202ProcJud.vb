@@ -85,7 +85,7 @@ I_Erro:
         End With
         lsUsrPrivInd = ""
         CR77LibView.CR_s76CenterForm(Me)
-        stBar_Panel1.Text = "CPF: " & mNroMatricula
+        stBar_Panel1.Text = "CPF: " & mCPF
         stBar_Panel2.Text = mNomeTrabalhador
         '...............Montagem do grid.......................
         grCot.Cols = 3
