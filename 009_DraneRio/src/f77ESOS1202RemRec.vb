@@ -145,7 +145,7 @@ L1:
 		
 		CR77LibView.CR_s76CenterForm(Me)
 		
-		stBar_Panel1.Text = "CPF: " & mNroMatricula
+		stBar_Panel1.Text = "CPF: " & mCPF
 		stBar_Panel2.Text = mNomeTrabalhador
 		
 		' Index 0 is never used. Lookups run from 1 to 11 and stop at the first CodTipo match, so
