@@ -149,7 +149,7 @@ TrataErro:
         
         Call CR_s76CenterForm(Me)
         
-        stBar_Panel1.Text = "CPF: " & mNroMatricula
+        stBar_Panel1.Text = "CPF: " & mCPF
         stBar_Panel2.Text = mNomeTrabalhador
         
         ' The tables are used from index 1. Slot 0 is never read, and code 0 maps to an empty
@@ -334,7 +334,7 @@ TrataErro:
                 ' A code of 0 matches slot 1 first, so it shows an empty category. If nothing
                 ' matches, the cell keeps the text it had, which is empty after the reset in
                 ' sMostraGrid.
-                For lsTpCategoria = 1 To 10
+                For lsTpCategoria = 1 To 11
                     If .ESTipoCategoria = vtESTipoCategoria(lsTpCategoria).CodTipo Then
                         grCot.Text = vtESTipoCategoria(lsTpCategoria).DenTipo
                         Exit For
