@@ -276,6 +276,8 @@ l_Erro:
         End If
 
 l_Final:
+        If Not P_Rst Is Nothing AndAlso P_Rst.State = 1 Then P_Rst.Close()
+        P_Rst = Nothing
         MousePointer = 0
         Exit Sub
 l_Erro:
