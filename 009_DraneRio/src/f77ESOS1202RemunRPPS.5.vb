@@ -119,6 +119,7 @@ Partial Class f77ESOS1202RemunRPPS
             If oLib.CR_fValidaCompetencia(sSemValidade) <> CRLib80.crEnumValCompetencia.VALCOMPET_OK Then
                 oErr.CR_Msg(535, CRErro80.CRENUMSEVERIDADE.ERRO_FATAL, "Crítica")
                 Me.txeCompetFiltro.SetFocus()
+                Exit Sub
             End If
         End If
 
@@ -132,7 +133,7 @@ Partial Class f77ESOS1202RemunRPPS
                 If Me.lstDados(0).Selected(iRowSel) Then
                     iFilSel = iFilSel + 1
                     ReDim Preserve vtCodFilial(iFilSel)
-                    vtCodFilial(iFilSel) = Val(Trim(Strings.Left(Me.lstDados(0).List(iRowSel), InStr(Me.lstDados(0).Text, "-") - 1)))
+                    vtCodFilial(iFilSel) = Val(Trim(Strings.Left(Me.lstDados(0).List(iRowSel), InStr(Me.lstDados(0).List(iRowSel), "-") - 1)))
                 End If
             Next iRowSel
         End If
@@ -147,7 +148,7 @@ Partial Class f77ESOS1202RemunRPPS
                 If Me.lstDados(1).Selected(iRowSel) Then
                     iFilSel = iFilSel + 1
                     ReDim Preserve vtCodLotacao(iFilSel)
-                    vtCodLotacao(iFilSel) = Trim(Strings.Left(Me.lstDados(1).List(iRowSel), InStr(Me.lstDados(1).Text, "-") - 1))
+                    vtCodLotacao(iFilSel) = Trim(Strings.Left(Me.lstDados(1).List(iRowSel), InStr(Me.lstDados(1).List(iRowSel), "-") - 1))
                 End If
             Next iRowSel
         End If
@@ -162,7 +163,7 @@ Partial Class f77ESOS1202RemunRPPS
                 If Me.lstDados(2).Selected(iRowSel) Then
                     iFilSel = iFilSel + 1
                     ReDim Preserve vtCodTipoPessoa(iFilSel)
-                    vtCodTipoPessoa(iFilSel) = Trim(Strings.Left(Me.lstDados(2).List(iRowSel), InStr(Me.lstDados(2).Text, "-") - 1))
+                    vtCodTipoPessoa(iFilSel) = Trim(Strings.Left(Me.lstDados(2).List(iRowSel), InStr(Me.lstDados(2).List(iRowSel), "-") - 1))
                 End If
             Next iRowSel
         Else
@@ -592,6 +593,7 @@ Partial Class f77ESOS1202RemunRPPS
 
         iContRegsTemp = 0
 
+        FechaRecordset(rsTC1246)
         rsTC1246 = HSIS.BDConexao.Execute(sSql & sSql1 & sOrdemCriterio)
 
         While rsTC1246.EOF = False
@@ -914,6 +916,7 @@ Partial Class f77ESOS1202RemunRPPS
 
             sOrdemCriterio = " ORDER BY pfiCPFNumeroDigito ASC, fihCodPessoa ASC, fihDtInicVigencia ASC, fihDataPagto ASC"
 
+            FechaRecordset(rsHeaderPa)
             rsHeaderPa = HSIS.BDConexao.Execute(sSqlPa & sSql2Pa & sSql1 & sSql3Pa & sOrdemCriterio)
             If rsHeaderPa.EOF = True Then
                 GoTo ProxrsTC1246
@@ -978,6 +981,7 @@ Partial Class f77ESOS1202RemunRPPS
                     sRescisao = sRescisao & " AND (rubESCompEvento = 1  or rubVinculacao = 'Liquido' or rubVinculacao = 'LIQUIDO')"
                     sRescisao = sRescisao & " AND finValorMonetario > 0 "
 
+                    FechaRecordset(rsRubricaPagtos)
                     rsRubricaPagtos = HSIS.BDConexao.Execute(sRescisao)
                     While rsRubricaPagtos.EOF = False
 
@@ -1052,7 +1056,7 @@ Partial Class f77ESOS1202RemunRPPS
                             Select Case UCase(rsRubricaPagtos.Fields("rubVinculacao").Value)
                                 Case "LIQUIDO"
 
-                                    oEsoS1202RemRec.vrRec = oLib.CR_fTrunca(Format(oLib.CR_fFormataValor(rsRubricaPagtos.Fields("finValorMonetario").Value), "##0.0000"), 2)
+                                    oEsoS1202RemRec.vrRec = oEsoS1202RemRec.vrRec + oLib.CR_fTrunca(Format(oLib.CR_fFormataValor(rsRubricaPagtos.Fields("finValorMonetario").Value), "##0.0000"), 2)
 
                                 Case Else
                                     .SalvaDireto(1)
@@ -1084,6 +1088,7 @@ Partial Class f77ESOS1202RemunRPPS
                     sRescisao = sRescisao & " AND rtlDtInicVigencia = " & oLib.CR_FormatData(rsHeaderPa.Fields("fihDtInicVigencia").Value, HSIS.BDClasse)
                     sRescisao = sRescisao & " AND rtlCaracFolha = " & rsHeaderPa.Fields("fihCaracFolha").Value
 
+                    FechaRecordset(rsTetoPrev)
                     rsTetoPrev = HSIS.BDConexao.Execute(sRescisao)
                     If rsTetoPrev.EOF = False Then
 
@@ -1097,6 +1102,7 @@ Partial Class f77ESOS1202RemunRPPS
                         sRescisao = sRescisao & " AND GPS_MAPA.CodEmpresa = FILIAL.filCodEmpresa"
                         sRescisao = sRescisao & " AND GPS_MAPA.NroFilial = FILIAL.filNroFilial"
 
+                        FechaRecordset(rsMapaGPS)
                         rsMapaGPS = HSIS.BDConexao.Execute(sRescisao)
                         If rsMapaGPS.EOF Then
                             MsgBox("Mapa de GPS inconsistente! Empresa/filial/lotação (" & rsHeaderPa.Fields("fihCodEmpresa").Value & "/" & rsTetoPrev.Fields("rtlNroFilial").Value & "/" & rsTetoPrev.Fields("rtlCodLotacao").Value & ")", MsgBoxStyle.Critical, "Crítica")
@@ -1111,7 +1117,7 @@ Partial Class f77ESOS1202RemunRPPS
                         sRescisao = sRescisao & " WHERE rtlCodPessoa = " & rsHeaderPa.Fields("fihCodPessoa").Value
                         sRescisao = sRescisao & " AND rtlCodEmpresa = " & rsHeaderPa.Fields("fihCodEmpresa").Value
                         sRescisao = sRescisao & " AND rtlNroFilial = " & rsTetoPrev.Fields("rtlNroFilial").Value
-                        sRescisao = sRescisao & " AND rtlCodLotacao = " & rsTetoPrev.Fields("rtlCodLotacao").Value
+                        sRescisao = sRescisao & " AND rtlCodLotacao = '" & rsTetoPrev.Fields("rtlCodLotacao").Value & "'"
                         sRescisao = sRescisao & " AND rtlDataCompet = " & rsHeaderPa.Fields("fihDataCompet").Value
                         sRescisao = sRescisao & " AND rtlTipoFolha = '" & rsHeaderPa.Fields("fihTipoFolha").Value & "'"
                         sRescisao = sRescisao & " AND rtlTipoFolhaSecund = '" & rsHeaderPa.Fields("fihTipoFolhaSecund").Value & "'"
@@ -1123,6 +1129,7 @@ Partial Class f77ESOS1202RemunRPPS
                         sRescisao = sRescisao & " AND (rubESCompEvento = 1  or rubVinculacao = 'Liquido' or rubVinculacao = 'LIQUIDO')"
                         sRescisao = sRescisao & " AND rtlValorMonetario > 0 "
 
+                        FechaRecordset(rsRubricaPagtos)
                         rsRubricaPagtos = HSIS.BDConexao.Execute(sRescisao)
                         While rsRubricaPagtos.EOF = False
 
@@ -1246,6 +1253,7 @@ Partial Class f77ESOS1202RemunRPPS
                 sRescisao = sRescisao & " AND (finValorMonetario > 0 OR finVlrCoParticipacao > 0)"
                 sRescisao = sRescisao & " ORDER BY prsCGCCompleto, finCodFornecedor ASC"
 
+                FechaRecordset(rsBenef)
                 rsBenef = HSIS.BDConexao.Execute(sRescisao)
 
                 While rsBenef.EOF = False
@@ -1277,6 +1285,7 @@ Partial Class f77ESOS1202RemunRPPS
                     sRescisao = sRescisao & " GROUP BY prsCGCCompleto, prsRegistroANS, finNroDependente"
                     sRescisao = sRescisao & " ORDER BY prsCGCCompleto, prsRegistroANS, finNroDependente ASC"
 
+                    FechaRecordset(rsRubrBenef)
                     rsRubrBenef = HSIS.BDConexao.Execute(sRescisao)
 
                     If rsRubrBenef.EOF = False Then
@@ -1420,9 +1429,10 @@ Partial Class f77ESOS1202RemunRPPS
                 sOrdemCriterio = " ORDER BY fihESDtLei, fihESNrLei, fihESDtEfLei, fihTipoFolha, fihTipoFolhaSecund, "
                 sOrdemCriterio = sOrdemCriterio & " fihDiaInicVigenciaOrig ASC"
 
+                FechaRecordset(rsComplem)
                 rsComplem = HSIS.BDConexao.Execute(sSqlPa & sSql2Pa & sSql2Comp1Pa & sSql1 & sSql3Comp1Pa & sSql3Pa & sSqlComp1Pa & sOrdemCriterio)
                 If rsComplem.EOF = True Then
-                    GoTo ProxrsTC1246
+                    GoTo ProxrsHeaderPa
                 End If
 
                 While rsComplem.EOF = False
@@ -1442,6 +1452,7 @@ Partial Class f77ESOS1202RemunRPPS
 
                         sOrdemCriterio = " ORDER BY fihDataCompetOrig ASC,  fihDtInicVigenciaOrig ASC"
 
+                        FechaRecordset(rsCompl)
                         rsCompl = HSIS.BDConexao.Execute(sSqlPa & sSql2Pa & sSql2Comp1Pa & sSql1 & sSql3Comp1Pa & sSql3Pa & sSqlComp1Pa & sOrdemCriterio)
 
                         If rsCompl.EOF = True Then
@@ -1468,6 +1479,7 @@ Partial Class f77ESOS1202RemunRPPS
 
                             sOrdemCriterio = " ORDER BY pfiCPFNumeroDigito ASC, fihCodPessoa ASC, fihDtInicVigenciaOrig ASC"
 
+                            FechaRecordset(rsFichaFinancComp1Pa)
                             rsFichaFinancComp1Pa = HSIS.BDConexao.Execute(sSqlPa & sSql2Pa & sSql2Comp1Pa & sSql1 & sSql3Comp1Pa & sSql3Pa & sSqlComp1Pa & sOrdemCriterio)
 
                             While rsFichaFinancComp1Pa.EOF = False
@@ -1521,6 +1533,7 @@ Partial Class f77ESOS1202RemunRPPS
                                     sSqlPa = sSqlPa & " AND (rubESCompEvento = 1  or rubVinculacao = 'Liquido' or rubVinculacao = 'LIQUIDO')"
                                     sSqlPa = sSqlPa & " AND finValorMonetario > 0 "
 
+                                    FechaRecordset(rsRubricaPagtos)
                                     rsRubricaPagtos = HSIS.BDConexao.Execute(sSqlPa)
 
                                     'tabela 18 - nova com lote de rubricas
@@ -1616,6 +1629,7 @@ Partial Class f77ESOS1202RemunRPPS
                                     sRescisao = sRescisao & " AND rtlDtInicVigencia = " & oLib.CR_FormatData(rsFichaFinancComp1Pa.Fields("fihDtInicVigencia").Value, HSIS.BDClasse)
                                     sRescisao = sRescisao & " AND rtlCaracFolha = " & rsFichaFinancComp1Pa.Fields("fihCaracFolha").Value
 
+                                    FechaRecordset(rsTetoPrev)
                                     rsTetoPrev = HSIS.BDConexao.Execute(sRescisao)
 
                                     If rsTetoPrev.EOF = False Then
@@ -1630,6 +1644,7 @@ Partial Class f77ESOS1202RemunRPPS
                                         sRescisao = sRescisao & " AND GPS_MAPA.CodEmpresa = FILIAL.filCodEmpresa"
                                         sRescisao = sRescisao & " AND GPS_MAPA.NroFilial = FILIAL.filNroFilial"
 
+                                        FechaRecordset(rsMapaGPS)
                                         rsMapaGPS = HSIS.BDConexao.Execute(sRescisao)
                                         If rsMapaGPS.EOF Then
                                             MsgBox("Mapa de GPS inconsistente! Empresa/filial/lotação (" & rsFichaFinancComp1Pa.Fields("fihCodEmpresa").Value & "/" & rsTetoPrev.Fields("rtlNroFilial").Value & "/" & rsTetoPrev.Fields("rtlCodLotacao").Value & ")", MsgBoxStyle.Critical, "Crítica")
@@ -1646,7 +1661,7 @@ Partial Class f77ESOS1202RemunRPPS
                                         sRescisao = sRescisao & " WHERE rtlCodPessoa = " & rsFichaFinancComp1Pa.Fields("fihCodPessoa").Value
                                         sRescisao = sRescisao & " AND rtlCodEmpresa = " & rsFichaFinancComp1Pa.Fields("fihCodEmpresa").Value
                                         sRescisao = sRescisao & " AND rtlNroFilial = " & rsTetoPrev.Fields("rtlNroFilial").Value
-                                        sRescisao = sRescisao & " AND rtlCodLotacao = " & rsTetoPrev.Fields("rtlCodLotacao").Value
+                                        sRescisao = sRescisao & " AND rtlCodLotacao = '" & rsTetoPrev.Fields("rtlCodLotacao").Value & "'"
                                         sRescisao = sRescisao & " AND rtlDataCompet = " & rsFichaFinancComp1Pa.Fields("fihDataCompet").Value
                                         sRescisao = sRescisao & " AND rtlTipoFolha = '" & rsFichaFinancComp1Pa.Fields("fihTipoFolha").Value & "'"
                                         sRescisao = sRescisao & " AND rtlTipoFolhaSecund = '" & rsFichaFinancComp1Pa.Fields("fihTipoFolhaSecund").Value & "'"
@@ -1657,6 +1672,7 @@ Partial Class f77ESOS1202RemunRPPS
                                         sRescisao = sRescisao & " AND rubESNatRub <> 0 "
                                         sRescisao = sRescisao & " AND rubESCompEvento = 1"
                                         sRescisao = sRescisao & " AND rtlValorMonetario > 0 "
+                                        FechaRecordset(rsRubricaPagtos)
                                         rsRubricaPagtos = HSIS.BDConexao.Execute(sRescisao)
 
                                         'tabela 18 - nova com lote de rubricas
@@ -1758,6 +1774,7 @@ Partial Class f77ESOS1202RemunRPPS
                     rsComplem.MoveNext()
                 End While
                 'fim de tabelas relacionadas à competencia de apuracao
+ProxrsHeaderPa:
                 rsHeaderPa.MoveNext()
             End While
 
@@ -1804,6 +1821,12 @@ Erro_cmdAtualizacao_Click:
         Resume TrataEventos
         Resume
 
+    End Sub
+
+    Private Sub FechaRecordset(ByRef rs As ADODB.Recordset)
+        If Not rs Is Nothing Then
+            If rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
+        End If
     End Sub
 
 End Class
