@@ -531,11 +531,12 @@ ErrorHandler:
         If VBLibrary.VB6Methods.Len6(txeCompetFiltro.ClipText) = 6 Then
             cCompet = Strings.Left(txeCompetFiltro.ClipText, 4) & Strings.Right(txeCompetFiltro.ClipText, 2)
 
-            ' After the message, the sheet search below runs whether or not the competence
-            ' validated.
+            ' After the message, the sheet search below is skipped when the competence does not
+            ' validate.
             If oLib.CR_fValidaCompetencia(cCompet) <> CRLib80.crEnumValCompetencia.VC_COMPOK Then
                 X = CR77Lib.oErr.CR_Msg(535, 16, "Crítica")
                 txeCompetFiltro.SetFocus()
+                Exit Sub
             End If
 
             Call sBuscaFolhas()
