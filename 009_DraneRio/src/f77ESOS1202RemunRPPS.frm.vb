@@ -66,6 +66,8 @@ Partial Friend Class f77ESOS1202RemunRPPS
 			Me.cmdRemPerApur.Enabled = False
 			Me.cmdRemPerAnt.Enabled = False
 		End If
+		rs.Close()
+		rs = Nothing
 		
 	End Sub
 	
@@ -370,8 +372,8 @@ L1:
                     ' after 31 March 21 years earlier is counted.
                     If VB6Methods.Format6(dDtNasc, "yyyy/mm/dd", 0, 0) >= VB6Methods.Format6(VB6VariantMethods.DateAdd6("yyyy", iIdade * -1, dDtMax), "yyyy/mm/dd", 0, 0) Then
                         ' A death date counts against the dependent only when it is on or before
-                        ' today's date, not the competence date.
-                        If Not VB6Methods.IsDate6(dDtFalec) Or (VB6Methods.IsDate6(dDtFalec) And VB6Methods.Format6(dDtFalec, "yyyy/mm/dd", 0, 0) > VB6Methods.Format6(Today, "yyyy/mm/dd", 0, 0)) Then
+                        ' the last day of the competence month.
+                        If Not VB6Methods.IsDate6(dDtFalec) Or (VB6Methods.IsDate6(dDtFalec) And VB6Methods.Format6(dDtFalec, "yyyy/mm/dd", 0, 0) > VB6Methods.Format6(dDtMax, "yyyy/mm/dd", 0, 0)) Then
                             pQtdFP = pQtdFP + 1
                         End If
                     End If
