@@ -44,7 +44,6 @@ Partial Friend Class f77ESOS1207BenPrev
         If Not rs.EOF Then
 
             fBuscaBenefPrevid = "" & rs.Fields("CBPNROBENEF").Value
-            fBuscaBenefPrevid = True
 
         End If
 
@@ -64,7 +63,7 @@ fBuscaBenefPrevid_Erro:
 
         Call oErr.CR_TrataErros(Err.Number, Err.Description, 0, "Busca Benefício Previdenciário")
 
-        fBuscaBenefPrevid = False
+        fBuscaBenefPrevid = ""
         Resume fBuscaBenefPrevid_Fim
 
     End Function
@@ -285,6 +284,12 @@ Trata_Erro:
         End If
 
 Saida:
+
+        If Not rs Is Nothing Then
+            rs.Close()
+        End If
+
+        rs = Nothing
 
         Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
 
