@@ -89,25 +89,6 @@ Partial Friend Class f77ESOS1207BenPrev
             pContador = 0
             Do While Not rsTab.EOF
 
-                ' This update runs before the XML is built, so the record stays marked as exported
-                ' even if generating or signing its file later fails.
-                sSQL = ""
-                sSQL = sSQL & " UPDATE ESO_S1207_BEN_PREV SET "
-                sSQL = sSQL & " Exportado = $[S] "
-                sSQL = sSQL & " WHERE DataGeracao = @" & Strings.Left(lstLista.Text, 10)
-                sSQL = sSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-                sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-                sSQL = sSQL & " AND Evento = $[S-1207]"
-                sSQL = sSQL & " AND idEvento = $[" & rsTab.Fields("idEvento").Value & "]"
-
-                'Atualiza coluna exportado 
-                If oSQL.CR_Traduz(sSQL, False) Then
-                    HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , -1)
-                Else
-                    iRetFuncao = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
-                    Exit Sub
-                End If
-
                 eSocial1207 = New HGeraXML.NS_evtBenPrRP.eSocial
                 ' pContador is a Short, so a batch of more than 32,767 records overflows and ends
                 ' in Trata_Erro.
@@ -157,6 +138,7 @@ Partial Friend Class f77ESOS1207BenPrev
 
                 If Not oSQL.CR_Traduz(sSQL, False) Then
                     iRetFuncao = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                    pFechaRecordsets(rsTab, rsTab1, rsTab2)
                     Exit Sub
                 Else
                     rsTab1 = HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , 0)
@@ -190,16 +172,17 @@ Partial Friend Class f77ESOS1207BenPrev
                         'Executa a query
                         If Not oSQL.CR_Traduz(sSQL, False) Then
                             iRetFuncao = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                            pFechaRecordsets(rsTab, rsTab1, rsTab2)
                             Exit Sub
                         Else
                             rsTab2 = HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , 0)
                         End If
 
-                        If rsTab2.EOF = False Then
+                        ' itens is shared by every dmDev entry and is reset for each entry
+                        ' before its item rows are read.
+                        Redim6(itens, 0, 0)
 
-                            ' itens is shared by every dmDev entry and is reset only when the
-                            ' current entry has item rows.
-                            Redim6(itens, 0, 0)
+                        If rsTab2.EOF = False Then
 
                             Do While Not rsTab2.EOF
 
@@ -220,6 +203,7 @@ Partial Friend Class f77ESOS1207BenPrev
                         ' The items are attached to the dmDev entry filled in this pass before
                         ' rsTab1 moves on.
                         dmDev(UBound6(dmDev, 1)).itens = CloneArray6(itens, False)
+                        rsTab2.Close()
 
                         rsTab1.MoveNext()
 
@@ -230,10 +214,12 @@ Partial Friend Class f77ESOS1207BenPrev
                     eSocial1207.EvtBenPrRP.dmDev = dmDev
 
                 End If
+                rsTab1.Close()
 
                 'Diretório para salvar os arquivos de envio
                 If gCaminhoGeraXMLeSocial = "" Then
                     MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information, Nothing)
+                    pFechaRecordsets(rsTab, rsTab1, rsTab2)
                     Exit Sub
                 Else
                     If Dir6(gCaminhoGeraXMLeSocial, FileAttribute.Directory) = "" Then
@@ -272,6 +258,25 @@ Partial Friend Class f77ESOS1207BenPrev
                     sMtrcEmi = sMtrcEmi & " " & rsTab.Fields("idEvento").Value & " - HASSINA " & iRetAssinatura
                 Else
                     ' não exiba
+                    ' This update runs only after the XML file was generated and signed, so a
+                    ' record whose file failed is not marked as exported.
+                    sSQL = ""
+                    sSQL = sSQL & " UPDATE ESO_S1207_BEN_PREV SET "
+                    sSQL = sSQL & " Exportado = $[S] "
+                    sSQL = sSQL & " WHERE DataGeracao = @" & Strings.Left(lstLista.Text, 10)
+                    sSQL = sSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
+                    sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+                    sSQL = sSQL & " AND Evento = $[S-1207]"
+                    sSQL = sSQL & " AND idEvento = $[" & rsTab.Fields("idEvento").Value & "]"
+
+                    'Atualiza coluna exportado 
+                    If oSQL.CR_Traduz(sSQL, False) Then
+                        HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , -1)
+                    Else
+                        iRetFuncao = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                        pFechaRecordsets(rsTab, rsTab1, rsTab2)
+                        Exit Sub
+                    End If
                 End If
 
                 rsTab.MoveNext()
@@ -294,6 +299,7 @@ Partial Friend Class f77ESOS1207BenPrev
         End If
 
         'Fecha recordset
+        pFechaRecordsets(rsTab, rsTab1, rsTab2)
         rsTab = Nothing
         rsTab1 = Nothing
 
@@ -303,7 +309,17 @@ Trata_Erro:
         ' Erl adds the failing line number to the message. Processing stops at the record where
         ' the error happened.
         iRetFuncao = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Exportação XML ambiente eSocial" & " Lin.: " & Erl(), 0)
+        pFechaRecordsets(rsTab, rsTab1, rsTab2)
 
+    End Sub
+
+    Private Sub pFechaRecordsets(ByRef rs0 As ADODB.Recordset, ByRef rs1 As ADODB.Recordset, ByRef rs2 As ADODB.Recordset)
+        For Each rs As ADODB.Recordset In New ADODB.Recordset() {rs0, rs1, rs2}
+            If rs IsNot Nothing AndAlso rs.State <> 0 Then rs.Close()
+        Next
+        rs0 = Nothing
+        rs1 = Nothing
+        rs2 = Nothing
     End Sub
 #End Region
 End Class
