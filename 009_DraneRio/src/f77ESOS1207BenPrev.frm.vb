@@ -112,13 +112,18 @@ Partial Class f77ESOS1207BenPrev
         FolhaAberta = False
         '' verifica se existem folhas não encerradas
         If Len6(txeCompetFiltro.ClipText) = 6 Then
-            ' Validated only when all 6 digits are filled in. sPeriodoApuracao is set again below
+            ' All 6 digits must be filled in and valid. sPeriodoApuracao is set again below
             ' from the chosen run type.
             sPeriodoApuracao = VB.Left(txeCompetFiltro.ClipText, 4) & VB.Right(txeCompetFiltro.ClipText, 2)
             If oLib.CR_fValidaCompetencia(sPeriodoApuracao) <> crValCompetenciaOK Then   ' Competencia invalida
                 oErr.CR_Msg(535, 16, "Crítica")
                 txeCompetFiltro.SetFocus()
+                Exit Sub
             End If
+        Else
+            oErr.CR_Msg(535, 16, "Crítica")
+            txeCompetFiltro.SetFocus()
+            Exit Sub
         End If
 
         '-- Coloca zero como valor inicial
@@ -816,6 +821,7 @@ ProcessaGeracao:
 
                 ' No payroll rows for these people: nothing is deleted or saved for this CPF.
                 If oRs2.EOF = True Then
+                    oRs2.Close()
                     GoTo SkipRegistro
                 End If
 
@@ -948,6 +954,7 @@ ProcessaGeracao:
                         oRs3.MoveNext()
 
                     End While
+                    oRs3.Close()
 
                     'Para cada tipo de benefício da folha
                     With oEsoS1207BnPrvRec
@@ -961,6 +968,7 @@ ProcessaGeracao:
                     End With
                     oRs2.MoveNext()
                 End While
+                oRs2.Close()
 
 SkipRegistro:
                 ' Skipped CPFs still advance the bar, so it reaches 100% even when some are
