@@ -59,6 +59,7 @@ Partial Friend Class f77ESOS1207BenPrev
         '//Inseridos - Geração ESOCIAL
         If midEvento <> "" Then
             sCarregaTelaId()
+            midEvento = ""
         End If
     End Sub
 
@@ -91,6 +92,8 @@ Partial Friend Class f77ESOS1207BenPrev
                 Next
             End With
         End If
+        rs.Close()
+        rs = Nothing
 
     End Sub
 
