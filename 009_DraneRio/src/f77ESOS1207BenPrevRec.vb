@@ -114,7 +114,7 @@ L1:
 
         CR77LibView.CR_s76CenterForm(Me)
 
-        stBar_Panel1.Text = "CPF: " & mNroMatricula
+        stBar_Panel1.Text = "CPF: " & mCPF
         stBar_Panel2.Text = mNomeTrabalhador
 
         ' Index 0 is left unused because the lookup loop runs from 1 to 11; code 0 maps to an
