@@ -10,7 +10,7 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
 
     ''' <summary>
     ''' Builds one signed S-1210 file per header row of the batch chosen in lstLista. Each header is
-    ''' marked exported before its file is built.
+    ''' marked exported once its file is built and signed.
     ''' </summary>
     Private Sub pGeraXML1210()
         ' Any runtime error jumps to LocalErr, which reports it and ends the run. Headers already
@@ -27,8 +27,8 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
         Dim rsServidor As Object = Nothing
         Dim clsGeraXML As New NS_ClsGeraXML.ClsGeraXML
         Dim clsAssinaXML As New HAssinaXML.ClsAssinaXML
-        ' These two objects are created once for the whole run, not per worker or group. Each use
-        ' overwrites their fields.
+        ' vIdePgtoExt is created once for the whole run, not per worker or group, and each use
+        ' overwrites its fields. vInfoPgtoBenPr is created anew for each type 6 detail row.
         Dim vInfoPgtoBenPr As New NS_evtPgtos.EvtPgtosIdeBenefInfoPgtoDetPgtoBenPr
         Dim vIdePgtoExt As Object = New Object
         Dim vInfoPgto() As NS_evtPgtos.EvtPgtosIdeBenefInfoPgto
@@ -128,26 +128,6 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
             bGerouArquivo = True
             iCont = 0
             Do While Not rsTitulo.EOF
-                ' Each header is marked exported before its file is built, so a failed generation
-                ' or signing still leaves it marked. When parameter 630 is "1", a rerun will skip
-                ' it.
-                sSQL = ""
-                sSQL = sSQL & " UPDATE ESO_S1210_PAGTO_REND_TRAB SET "
-                sSQL = sSQL & " Exportado = $[S] "
-                sSQL = sSQL & " WHERE DataGeracao = @" & Strings.Left(Me.lstLista.Text, 10)
-                sSQL = sSQL & " AND HoraGeracao = $[" & Mid(Me.lstLista.Text, 14, 8) & "]"
-                sSQL = sSQL & " AND CodEmpresa = $[" & CR77LibLogin.HSIS.CodEmpresa & "]"
-                sSQL = sSQL & " AND Evento = $[S-1210]"
-                ' idEvento narrows the update to the current header only.
-                sSQL = sSQL & " AND idEvento = $[" & rsTitulo.Fields("idEvento").Value & "]"
-
-                If CR77Lib.oSQL.CR_Traduz(sSQL, False) Then
-                    CR77LibLogin.HSIS.BDConexao.Execute(CR77Lib.oSQL.CR_SQLGerado)
-                Else
-                    viRet = CR77Lib.oErr.CR_ExibeErros(1019, CR77Lib.oSQL.CR_MsgErro & vbCrLf & CR77Lib.oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
-                    Exit Sub
-                End If
-
                 ' A new event object for each worker, so data from the previous worker does not
                 ' carry into this file.
                 rsServidor = New NS_evtPgtos.eSocial
@@ -222,8 +202,8 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
                 ' so the first real entry sits at index 1. Elsewhere an upper bound of 0 is read
                 ' as "nothing added".
                 Redim6(vInfoPgto, 0, 0)
-                ' Prior-period entries are reset for each worker. The type 9 branch resets them
-                ' again for each detail row it handles.
+                ' Prior-period entries are reset for each worker, and again for each payment
+                ' group.
                 Redim6(vInfoPgtoAnt, 0, 0)
 
                 If Not rsDet3.EOF Then
@@ -255,11 +235,12 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
                             Exit Sub
                         End If
 
-                        ' These two are reset once per payment group, not per detail row. Entries
+                        ' These are reset once per payment group, not per detail row. Entries
                         ' from all detail rows of the group pile up and are re-cloned onto the
                         ' same infoPgto entry after each row.
                         Redim6(vInfoPgtoFl, 0, 0)
                         Redim6(vInfoPgtoFer, 0, 0)
+                        Redim6(vInfoPgtoAnt, 0, 0)
 
                         If Not rsDet.EOF Then
                             Do While Not rsDet.EOF
@@ -391,8 +372,9 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
 
                                 ElseIf rsDet3.Fields("tpPgto").Value = 6 Then
                                     ' detPgtoBenPr holds a single entry, so each type 6 detail row
-                                    ' in the group overwrites these fields. It is attached only
+                                    ' in the group replaces it. It is attached only
                                     ' when payment items exist for the row.
+                                    vInfoPgtoBenPr = New NS_evtPgtos.EvtPgtosIdeBenefInfoPgtoDetPgtoBenPr
                                     vInfoPgtoBenPr.perRef = If(IsNull6(rsDet.Fields("perRefFol").Value), "", rsDet.Fields("perRefFol").Value)
                                     vInfoPgtoBenPr.ideDmDev = If(IsNull6(rsDet.Fields("ideRecPgtoFol").Value), "", rsDet.Fields("ideRecPgtoFol").Value)
                                     ' 1 maps to "S" and any other value to "N". Null gives "" in
@@ -568,8 +550,6 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
                                         Exit Sub
                                     End If
 
-                                    Redim6(vInfoPgtoAnt, 0, 0)
-
                                     If Not rsDet1.EOF Then
                                         Do While Not rsDet1.EOF
                                             RedimPreserve6(vInfoPgtoAnt, 0, UBound6(vInfoPgtoAnt, 1) + 1)
@@ -662,7 +642,7 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
                     rsServidor.evtPgtos.ideBenef.infoPgto = vInfoPgto
                 End If
 
-                ' This check runs inside the loop, after the current header was already marked
+                ' This check runs inside the loop, before the current header is marked
                 ' exported. Leaving here also skips the progress shutdown and the summary message
                 ' at the end.
                 If CR77LibWS_eSocial.gCaminhoGeraXMLeSocial = "" Then
@@ -702,6 +682,24 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
                 ElseIf viRetAssinatura <> 0 Then
                     bGerouArquivo = False
                     vCrase &= " " & rsTitulo.Fields("idEvento").Value & " - HASSINA " & viRetAssinatura
+                Else
+                    ' The header is marked exported only after its file was generated and signed.
+                    sSQL = ""
+                    sSQL = sSQL & " UPDATE ESO_S1210_PAGTO_REND_TRAB SET "
+                    sSQL = sSQL & " Exportado = $[S] "
+                    sSQL = sSQL & " WHERE DataGeracao = @" & Strings.Left(Me.lstLista.Text, 10)
+                    sSQL = sSQL & " AND HoraGeracao = $[" & Mid(Me.lstLista.Text, 14, 8) & "]"
+                    sSQL = sSQL & " AND CodEmpresa = $[" & CR77LibLogin.HSIS.CodEmpresa & "]"
+                    sSQL = sSQL & " AND Evento = $[S-1210]"
+                    ' idEvento narrows the update to the current header only.
+                    sSQL = sSQL & " AND idEvento = $[" & rsTitulo.Fields("idEvento").Value & "]"
+
+                    If CR77Lib.oSQL.CR_Traduz(sSQL, False) Then
+                        CR77LibLogin.HSIS.BDConexao.Execute(CR77Lib.oSQL.CR_SQLGerado)
+                    Else
+                        viRet = CR77Lib.oErr.CR_ExibeErros(1019, CR77Lib.oSQL.CR_MsgErro & vbCrLf & CR77Lib.oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                        Exit Sub
+                    End If
                 End If
 
                 rsTitulo.MoveNext()
