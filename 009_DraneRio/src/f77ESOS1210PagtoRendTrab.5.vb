@@ -104,6 +104,7 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
 					.CR_Msg(535, 16, "Crítica")
 				End With
 				txeCompetFiltro.SetFocus()
+				Exit Sub
 			End If
 		End If
 		
@@ -152,6 +153,7 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
 		vRelogio = VB6Methods.Timer6()
 		
 		While VB6Methods.Timer6() <= vRelogio + 1 AndAlso VB6Methods.Timer6() >= vRelogio
+			System.Threading.Thread.Sleep(50)
 		End While
 		
 		
@@ -984,6 +986,7 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
 						End With
 						rsDados2.MoveNext()
 					End While
+					rsDados2.Close()
 					
 					
 				ElseIf iFase = 9 Then 
@@ -1004,6 +1007,8 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
                     sSQL = sSQL & " AND fihDtInicVigencia=pclDtInicVigencia"
                     sSQL = sSQL & " AND fihCaracFolha=pclCaracFolha"
                     sSQL = sSQL & " AND fihCodPessoa = " & rsDados.Fields("fihCodPessoa").Value
+                    sSQL = sSQL & " AND fihDataCompet = " & rsDados.Fields("fihDataCompet").Value
+                    sSQL = sSQL & " AND fihDataPagto = " & CRLib77.oLib.CR_FormatData(rsDados.Fields("fihDataPagto").Value, CR77LibLogin.HSIS.BDClasse)
                     sSQL = sSQL & " AND fihDataCompet  < " & CInt(VB.Left(dtIniValidade, 4) & VB.Right(dtIniValidade, 2))
                     sSQL = sSQL & " AND fihDataPagto BETWEEN " & CRLib77.oLib.CR_FormatData(dtFirstDate, CR77LibLogin.HSIS.BDClasse)
                     sSQL = sSQL & " AND " & CRLib77.oLib.CR_FormatData(dtLastDate, CR77LibLogin.HSIS.BDClasse)
