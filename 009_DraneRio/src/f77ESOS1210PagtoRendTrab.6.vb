@@ -79,9 +79,9 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
 
                 .LeProximo()
             Loop
-            ' Under 30 records the row count comes from the grid height instead, e.g. a height of
-            ' 4600 gives 20 rows.
-            If Chave < 30 Then GridHeader.Rows = GridHeader.Height / 230
+            ' Under 30 records the grid is padded up to the row count given by its height, e.g. a
+            ' height of 4600 gives 20 rows.
+            If Chave < 30 And GridHeader.Height / 230 > GridHeader.Rows Then GridHeader.Rows = GridHeader.Height / 230
 
             ' Export is only possible with at least one record listed.
             If Chave > 0 Then
@@ -312,14 +312,14 @@ PROCESSA_ERRO:
 		DoEvents6()
 		If Status Then
 			With CRMATR1
+				sCPF = oModObj.CR_f77BuscaCPF(.CR_oCodPessoa)
 				For I = 0 To lstDados(1).ListCount - 1
 					' An already listed key ends the handler without adding a duplicate.
-					If .CR_oCodPessoa = Val(Microsoft.VisualBasic.Right(lstDados(1).List(I), 10)) Then
+					If Trim(Microsoft.VisualBasic.Right(lstDados(1).List(I), 12)) = Trim(oLib.CR_fAjustaDireita(sCPF, 12, "")) Then
 						Exit Sub
 					End If
 				Next I
 				
-				sCPF = oModObj.CR_f77BuscaCPF(.CR_oCodPessoa)
 				' The wide padding keeps the CPF key at the end of the item, where it is read back
 				' by position.
 				lstDados(1).AddItem(.CR_oMatricula & "  -  " & .CR_oNomePessoa & "  (Filial: " & .CR_oNroFilial & "  CPF: " & sCPF & ")" & Space(200) & oLib.CR_fAjustaDireita(sCPF, 12, ""), -1)
