@@ -75,6 +75,8 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
             End With
         End If
 
+        oRs.Close()
+
     End Sub
 
     Private Function fBuscaVlrEspSubGrupo(ByVal pCodPessoa As Integer, ByVal pCompet As Integer, ByVal pTipoFolhaSecund As String, _
@@ -269,12 +271,14 @@ lErro:
         ' Data de competencia é apenas um referencial para montagem da consulta em dias.
         dtDataCompet = VBLibrary.VB6Methods.Format6("01/" & VBLibrary.VB6Methods.Format6(iAno, "0#", 0, 0) & "/" & CStr(iMes), "dd/mm/yyyy", 0, 0)
 
+        If iAno <> 13 Then
         iUltimoDiaMes = oLib.CR_fUltimoDiaMes(iAno, iMes)
 
         ''Modificado para abranger o 13
         DtGeracao = VBLibrary.VB6Methods.Format6(CStr(iUltimoDiaMes) & "/" & VBLibrary.VB6Methods.Format6(iAno, "0#", 0, 0) & "/" & CStr(iMes), "dd/mm/yyyy", 0, 0)
 
         sSQL = sSQL & " AND Competencia = " & Year(DtGeracao) & VBLibrary.VB6Methods.Format6(Month(DtGeracao), "0#", 0, 0)
+        End If
 
         sMontaGrid()
 
@@ -322,6 +326,9 @@ lSaida:
 
         ' Every exit path, including the error path, resets the mouse pointer.
         MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
+
+        If Not oRs Is Nothing Then oRs.Close()
+        oRs = Nothing
 
         Exit Sub
 
