@@ -182,6 +182,7 @@ L1:
         ' Errors, including a failed branch conversion, are shown and then execution resumes at L0
         ' to restore the mouse pointer.
         X = oErr.CR_ExibeErros(Err().Number, Err().Description, vbCritical, "CmdBusca_Click", 0)
+        GridHeader.Redraw = True
         Resume L0
         Resume
     End Sub
