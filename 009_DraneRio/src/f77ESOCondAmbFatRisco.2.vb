@@ -171,6 +171,7 @@ Partial Friend Class f77ESOCondAmbFatRisco
           fXML_S2240_Ambiente(UBound6(fXML_S2240_Ambiente, 1)).infoAtiv.dscAtivDes = "" & rssC.Fields("dscAtivDes").Value & "" & rssC.Fields("dscAtivDes1").Value & "" & rssC.Fields("dscAtivDes2").Value & "" & rssC.Fields("dscAtivDes3").Value
           fXML_S2240.EvtExpRisco.infoExpRisco.iniExpRisco.infoAmb = fXML_S2240_Ambiente
         End If
+        rssC.Close()
 
         'fatRisco - Fatores de Risco
         ssSQL = ""
@@ -260,10 +261,12 @@ Partial Friend Class f77ESOCondAmbFatRisco
               fXML_S2240_AmbienteFR(UBound6(fXML_S2240_AmbienteFR, 1)).epcEpi.epc = VBLibrary.VB6Support.CloneArray6(fXML_S2240_AmbienteFREPCepc, False)
               fXML_S2240_AmbienteFR(UBound6(fXML_S2240_AmbienteFR, 1)).epcEpi.epi = VBLibrary.VB6Support.CloneArray6(fXML_S2240_AmbienteFREPCepi, False)
             End If
+            rssFT.Close()
             rssF.MoveNext()
           Loop
           fXML_S2240_Ambiente(UBound6(fXML_S2240_Ambiente, 1)).fatRisco = VBLibrary.VB6Support.CloneArray6(fXML_S2240_AmbienteFR, False)
         End If
+        rssF.Close()
 
         'respReg - Informações de Responsáveis pelos ambientes de trabalho
         ssSQL = ""
@@ -301,6 +304,7 @@ Partial Friend Class f77ESOCondAmbFatRisco
 
           fXML_S2240.EvtExpRisco.infoExpRisco.respReg = fXML_S2240_Responsavel
         End If
+        rssT.Close()
 
         'CodAmbienteInicial identifica que é o registro inicial do Ambiente
         If Trim("" & rssOS.Fields("CodAmbienteIni").Value) <> "" Then
@@ -409,6 +413,10 @@ Partial Friend Class f77ESOCondAmbFatRisco
 
 TrataErro:
     fiRet = oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Exportação XML ambiente eSocial " & "Lin.: " & Erl, 0)
+    If Not rssC Is Nothing AndAlso rssC.State = ObjectStateEnum.adStateOpen Then rssC.Close()
+    If Not rssF Is Nothing AndAlso rssF.State = ObjectStateEnum.adStateOpen Then rssF.Close()
+    If Not rssFT Is Nothing AndAlso rssFT.State = ObjectStateEnum.adStateOpen Then rssFT.Close()
+    If Not rssT Is Nothing AndAlso rssT.State = ObjectStateEnum.adStateOpen Then rssT.Close()
     Exit Sub
   End Sub
 #End Region
