@@ -5,7 +5,8 @@ Imports Xunit
 ''' <summary>
 ''' Issue 29's mends of the health and safety screens (S-2220 f77ESOMonitSauTrab, S-2240
 ''' f77ESOCondAmbFatRisco): the generation and export of EventosSstTests, on the seed of
-''' d009_esocial_sst.sql with the rows each case adds and removes again.
+''' d009_esocial_sst.sql, and of the CAGED screen f77Caged40Port768 as in Caged40Tests, with the rows
+''' each case adds and removes again.
 ''' </summary>
 <Collection("DraneRio")>
 Public Class Mends29SstTests
@@ -100,6 +101,34 @@ Public Class Mends29SstTests
             Assert.Equal("Dosimetria", TabelasESocialTests.Valor(oDoc, "fatRisco/tecMedicao"))
             Assert.NotNull(TabelasESocialTests.Valor(oDoc, "fatRisco/epcEpi/utilizEPC"))
             Assert.NotNull(TabelasESocialTests.Valor(oDoc, "fatRisco/epcEpi/utilizEPI"))
+        End Using
+    End Sub
+
+    ' CAGED of 2024/03 (f77Caged40Port768) with the registration taken from the data: branch 2 without
+    ' a CNPJ (Null) goes by its CEI instead of stopping the file.
+    <Fact>
+    Public Sub Caged_FilialSemCnpj_UsaOCei()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim mdi As MDIObteLorial = d.Mdi()
+            Executa("UPDATE FILIAL SET filCGCCompleto = NULL, filCEINumero = '510123456789' WHERE filCodEmpresa = '01' AND filNroFilial = 2")
+            Try
+                Sessao.Menu(mdi, "mnuOperOpc", 0)
+                Dim f As f77Caged40Port768 = OperacaoTests.Aberta(Of f77Caged40Port768)()
+                OperacaoTests.Competencia(f.txeCompet, "202403")
+                f.cmdSelTodos.PerformClick()
+                f.opGeracao_001.PerformClick()
+                f.opTpProc_001.Checked = True
+                OperacaoTests.Salva(d, f.CMDialog1, "CGED2024.M03")
+                d.Mensagens.Clear()
+                f.cmdGeraCaged.PerformClick()
+                Dim s As String = System.IO.File.ReadAllText(System.IO.Path.Combine(System.IO.Path.GetTempPath(), "d009_operacao", "CGED2024.M03"))
+                f.Close()
+                Application.DoEvents()
+                Assert.DoesNotContain(d.Mensagens, Function(m) m.StartsWith("Erro "))
+                Assert.Contains("510123456789", s)
+            Finally
+                Executa("UPDATE FILIAL SET filCGCCompleto = '11222333000262', filCEINumero = NULL WHERE filCodEmpresa = '01' AND filNroFilial = 2")
+            End Try
         End Using
     End Sub
 
