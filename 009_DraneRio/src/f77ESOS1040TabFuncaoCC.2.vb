@@ -111,7 +111,7 @@ Partial Friend Class f77ESOS1040TabFuncaoCC
 
             VBLibrary.VB6Methods.MsgBox6("Defina a filial matriz/empregador em Parâmetros de Empresa eSocial (parâmetro nro. 1)!", MsgBoxStyle.Critical, "Crítica")
 
-            Return
+            GoTo Fim_Trans
 
         End If
 
@@ -590,6 +590,8 @@ Trata_Erro:
         Me.GridHeader.Redraw = True
 
 Fim_Trans:
+
+        Me.GridHeader.Redraw = True
 
         Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
 
