@@ -35,8 +35,9 @@ On Error GoTo Erro_CmdBusca_Click
             End If
        .MontaSet()
 
-        ' With no records, skip straight to Final, which also leaves the export button as it was.
+        ' With no records, skip straight to Final with the export button disabled.
         If .Retorno <> 0 Then
+            cmdExportacao.Enabled = False
             GoTo Final
         End If
 
