@@ -88,9 +88,10 @@ Partial Class f77ESOS1202RemunRPPS
 					Call .LeProximo()
 				Loop 
 				
-				If i < 30 Then
-					' With fewer than 30 records, the row count comes from the grid height so
-					' blank rows fill the view. For example, 6900 / 230 = 30 rows.
+				If i < 30 And CInt(GridHeader.Height / 230) > i Then
+					' With fewer than 30 records, and when the grid height allows more rows than the
+					' loaded records, the row count comes from the grid height so blank rows fill the
+					' view. For example, 6900 / 230 = 30 rows.
 					GridHeader.Rows = GridHeader.Height / 230
 				End If
 				
