@@ -48,8 +48,8 @@ Dim lsIndiceApuracao As String
          lsIndiceVinculo = ""
          lsIndiceApuracao = ""
 
-         For I = 1 To 10
-            ' Only entries 1 to 10 of the lookup arrays are searched. A code with no match leaves
+         For I = 1 To 11
+            ' Entries 1 to 11 of the category table are searched. A code with no match leaves
             ' the text empty, and the grid then shows "MV".
             If .ESTipoCategoria = vtESTipoCategoria(I).CodTipo Then
                lsIndiceCategoria = vtESTipoCategoria(I).DenTipo

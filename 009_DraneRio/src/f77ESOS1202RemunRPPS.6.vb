@@ -54,8 +54,8 @@ Partial Class f77ESOS1202RemunRPPS
 					'==================================
 					'Busca indicador de tipo categoria
 					'==================================
-					For lnI = 1 To 10
-						' Only entries 1 to 10 are searched, so the tables need index 10. An
+					For lnI = 1 To 11
+						' Entries 1 to 11 are searched, so the table needs index 11. An
 						' unmatched code leaves the text empty, and the grid shows "MV".
 						If .ESTipoCategoria = vtESTipoCategoria(lnI).CodTipo Then
 							lsTipoCategoria = vtESTipoCategoria(lnI).DenTipo
