@@ -191,7 +191,7 @@ PROCESSA_ERRO:
                 GridDetalhe.AddItem(IIf(.CodPessoa = 0, "MV", .CodPessoa) & vbTab & IIf(.chvIdentificacao = "0", "MV", .chvIdentificacao) & vbTab & IIf(.matricula = "0", "MV", .matricula) & vbTab & Format6(.dtPgto, "dd/mm/yyyy") & vbTab & sTpRubr & vbTab & .perRefFol & vbTab & Format6(.vlrPgtoFol, "#,##0.00") & vbTab & .ideRecPgtoFol & vbTab & IIf(.indPgtoTt = 1, "S", "N") & vbTab & IIf(.tpPgto = 7, .CodCategFer, "") & vbTab & IIf(.tpPgto = 7, Format6(.dtIniGozFer, "dd/mm/yyyy"), "") & vbTab & IIf(.tpPgto = 7, .qtdiasFer, "") & vbTab & .nrReqArqRes & vbTab & IIf(sPrd = "", "MV", sPrd) & vbTab & IIf(sNatRub = "", "MV", sNatRub) & vbTab & .indResBr & vbTab & .codPaisExt & vbTab & IIf(.indResBr = "N", "", .indNIFExt) & vbTab & IIf(.indResBr = "N", "", .nifBenefExt) & vbTab & .dscLogradExt & vbTab & .nrLogradExt & vbTab & .complemExt & vbTab & .bairroExt & vbTab & .nmCidExt & vbTab & .codPostalExt & vbTab & .chvSegmento, -1)
                 .LeProximo()
             Loop
-            If Chave < 30 Then GridDetalhe.Rows = GridDetalhe.Height / 230
+            If Chave < 30 And GridDetalhe.Height / 230 > GridDetalhe.Rows Then GridDetalhe.Rows = GridDetalhe.Height / 230
 
         End With
 
