@@ -24,7 +24,7 @@ Public Class Mends29RemuneracaoTests
                                                         IIf(pEvento = "S1200", "_REMUN", "_RMRPPS")).Fields(0).Value)
     End Function
 
-    Private Shared Sub ApagaGeracoes(pEvento As String, pDesde As String)
+    Friend Shared Sub ApagaGeracoes(pEvento As String, pDesde As String)
         Executa("DO $$ DECLARE t text; BEGIN FOR t IN SELECT table_name FROM information_schema.columns WHERE table_schema = current_schema() " &
                 "AND table_name LIKE 'eso_" & pEvento.ToLower() & "%' AND column_name = 'horageracao' LOOP " &
                 "EXECUTE format('DELETE FROM %I WHERE HoraGeracao ~ ''^[0-9]{2}:[0-9]{2}:[0-9]{2}$'' AND DataGeracao + HoraGeracao::time > %L', t, '" & pDesde & "'); END LOOP; END $$")
