@@ -233,9 +233,8 @@ TrataErro:
             Me.lblEvtExib1.Caption = "Total de Eventos Exibidos: " & CStr(lngRow - 1)
 
         End If
-        ' The grid never keeps more than 50 rows, so filled rows from index 50 on are removed,
-        ' while the label above still counts them.
-        If grdEventosLote.Rows > 50 Then
+        ' The grid keeps at least 50 rows; rows grown for more events stay.
+        If grdEventosLote.Rows < 50 Then
             grdEventosLote.Rows = 50
         End If
 TrataSaida:
