@@ -318,7 +318,7 @@ fRetornaAmbiente_Err:
                 grdLoteProcessado.TextMatrix(iAux, 1) = If(IsNull6(oRs.Fields("DataRecepcao").Value), "", Format6(oRs.Fields("DataRecepcao").Value, "dd/mm/yy", 0, 0))
                 grdLoteProcessado.TextMatrix(iAux, 2) = If(IsNull6(oRs.Fields("HoraRecepcao").Value), "", oRs.Fields("HoraRecepcao").Value)
                 ' When there is no lot protocol, column 3 falls back to the control protocol.
-                If IsNull6(oRs.Fields("codProtLote").Value) Or oRs.Fields("codProtLote").Value = "" Then
+                If IsNull6(oRs.Fields("codProtLote").Value) OrElse oRs.Fields("codProtLote").Value = "" Then
                     sCodProtLoteInt = oRs.Fields("CodProtControle").Value
                 Else
                     sCodProtLoteInt = oRs.Fields("codProtLote").Value

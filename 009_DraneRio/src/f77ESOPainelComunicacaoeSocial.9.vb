@@ -94,7 +94,7 @@ Partial Friend Class f77ESOPainelComunicacaoeSocial
 
                 ' When a batch has no lot protocol, null or empty, column 3 shows its control code
                 ' instead.
-                If IsNull6(rs.Fields("codProtLote").Value) Or rs.Fields("codProtLote").Value = "" Then
+                If IsNull6(rs.Fields("codProtLote").Value) OrElse rs.Fields("codProtLote").Value = "" Then
                     sCodProtLoteOUControle = rs.Fields("CodProtControle").Value
                 Else
                     sCodProtLoteOUControle = rs.Fields("codProtLote").Value
