@@ -169,7 +169,7 @@ Partial Friend Class f77ESOS1000TabInfEmpregador
 					' only when tpInscricao is 1. The Specified flags follow whether the source
 					' column is null, so an absent indicator is left out instead of being sent as
 					' 0.
-					If Not IsNull6((oRs("tpInscricao").Value)) And (oRs("tpInscricao").Value = 1) Then
+					If Not IsNull6((oRs("tpInscricao").Value)) AndAlso (oRs("tpInscricao").Value = 1) Then
 						If Not IsNull6((oRs("indCooperativa").Value)) Then
 							oHEvtInfoEmpregador_InfoEmpregador_Inclusao.infoCadastro.indCoopSpecified = True
 						Else
@@ -193,7 +193,7 @@ Partial Friend Class f77ESOS1000TabInfEmpregador
 					oHEvtInfoEmpregador_InfoEmpregador_Inclusao.infoCadastro.indEtt = If(IsNull6((oRs("indEtt").Value)), "", oRs("indEtt").Value)
 					' nrRegEtt is filled only when indEtt is "S". Any other value leaves it as
 					' Empty6.
-					If Not IsNull6((oRs("indEtt").Value)) And (oRs("indEtt").Value = "S") Then
+					If Not IsNull6((oRs("indEtt").Value)) AndAlso (oRs("indEtt").Value = "S") Then
 						oHEvtInfoEmpregador_InfoEmpregador_Inclusao.infoCadastro.nrRegEtt = If(IsNull6((oRs("nrRegEtt").Value)), "", oRs("nrRegEtt").Value)
 					Else
 						oHEvtInfoEmpregador_InfoEmpregador_Inclusao.infoCadastro.nrRegEtt = Empty6
@@ -222,11 +222,11 @@ Partial Friend Class f77ESOS1000TabInfEmpregador
 					If Not IsNull6((oRs("nrSiafi").Value)) AndAlso (oRs("nrSiafi").Value <> "") Then
 						oHEvtInfoEmpregador_InfoEmpregador_Inclusao.infoCadastro.infoOP.nrSiafi = If(IsNull6((oRs("nrSiafi").Value)), "", oRs("nrSiafi").Value)
 						
-						If Not IsNull6((oRs("ideEFR").Value)) And (oRs("ideEFR").Value = "S") Then
+						If Not IsNull6((oRs("ideEFR").Value)) AndAlso (oRs("ideEFR").Value = "S") Then
 							oHEvtInfoEmpregador_InfoEmpregador_Inclusao.infoCadastro.infoOP.infoEFR.ideEFR = If(IsNull6((oRs("ideEFR").Value)), "", oRs("ideEFR").Value)
 							oHEvtInfoEmpregador_InfoEmpregador_Inclusao.infoCadastro.infoOP.infoEFR.cnpjEFR = If(IsNull6((oRs("cnpjEFR").Value)), Empty6, oRs("cnpjEFR").Value)
 							
-							If Not IsNull6((oRs("nmEnte").Value)) And (oRs("nmEnte").Value <> "") Then
+							If Not IsNull6((oRs("nmEnte").Value)) AndAlso (oRs("nmEnte").Value <> "") Then
 								oHEvtInfoEmpregador_InfoEmpregador_Inclusao.infoCadastro.infoOP.infoEnte.nmEnte = If(IsNull6((oRs("nmEnte").Value)), "", oRs("nmEnte").Value)
 								' The stored UF is concatenated with "" before CR_f77GetUFeSocial,
 								' so the function always receives a String.
@@ -246,7 +246,7 @@ Partial Friend Class f77ESOS1000TabInfEmpregador
 						oHEvtInfoEmpregador_InfoEmpregador_Inclusao.infoCadastro.infoOP = Nothing
 					End If
 					'infoOrgInternacional
-					If Not IsNull6((oRs("indAcordoIsencaoMulta").Value)) And (oRs("indAcordoIsencaoMulta").Value <> 0) Then
+					If Not IsNull6((oRs("indAcordoIsencaoMulta").Value)) AndAlso (oRs("indAcordoIsencaoMulta").Value <> 0) Then
 						oHEvtInfoEmpregador_InfoEmpregador_Inclusao.infoCadastro.infoOrgInternacional.indAcordoIsenMulta = If(IsNull6((oRs("indAcordoIsencaoMulta").Value)), 0, oRs("indAcordoIsencaoMulta").Value)
 					Else
 						oHEvtInfoEmpregador_InfoEmpregador_Inclusao.infoCadastro.infoOrgInternacional = Nothing
@@ -254,7 +254,7 @@ Partial Friend Class f77ESOS1000TabInfEmpregador
 					
 					' Exactly one of situacaoPJ and situacaoPF is kept. PJ is used when
 					' tpInscricao is 1, PF for any other value.
-					If Not IsNull6((oRs("tpInscricao").Value)) And (oRs("tpInscricao").Value = 1) Then
+					If Not IsNull6((oRs("tpInscricao").Value)) AndAlso (oRs("tpInscricao").Value = 1) Then
 						oHEvtInfoEmpregador_InfoEmpregador_Inclusao.infoCadastro.infoComplementares.situacaoPF = Nothing
 						'infoComplementares
 						oHEvtInfoEmpregador_InfoEmpregador_Inclusao.infoCadastro.infoComplementares.situacaoPJ.indSitPJ = If(IsNull6((oRs("indSituacaoEspecial").Value)), 0, oRs("indSituacaoEspecial").Value)
@@ -275,7 +275,7 @@ Partial Friend Class f77ESOS1000TabInfEmpregador
 					oHEvtInfoEmpregador_InfoEmpregador_Alteracao.infoCadastro.classTrib = If(IsNull6((oRs("classTrib").Value)), "", VB.Right("00" & oRs("classTrib").Value, 2))
 					oHEvtInfoEmpregador_InfoEmpregador_Alteracao.infoCadastro.indDesFolha = If(IsNull6((oRs("indDesFolha").Value)), 0, oRs("indDesFolha").Value)
 					oHEvtInfoEmpregador_InfoEmpregador_Alteracao.infoCadastro.indOptRegEletron = If(IsNull6((oRs("indOptRegEletron").Value)), 0, oRs("indOptRegEletron").Value)
-					If Not IsNull6((oRs("tpInscricao").Value)) And (oRs("tpInscricao").Value = 1) Then
+					If Not IsNull6((oRs("tpInscricao").Value)) AndAlso (oRs("tpInscricao").Value = 1) Then
 						If Not IsNull6((oRs("indCooperativa").Value)) Then
 							oHEvtInfoEmpregador_InfoEmpregador_Alteracao.infoCadastro.indCoopSpecified = True
 						Else
@@ -298,13 +298,13 @@ Partial Friend Class f77ESOS1000TabInfEmpregador
 					End If
 					
 					oHEvtInfoEmpregador_InfoEmpregador_Alteracao.infoCadastro.indEtt = If(IsNull6((oRs("indEtt").Value)), "", oRs("indEtt").Value)
-					If Not IsNull6((oRs("indEtt").Value)) And (oRs("indEtt").Value = "S") Then
+					If Not IsNull6((oRs("indEtt").Value)) AndAlso (oRs("indEtt").Value = "S") Then
 						oHEvtInfoEmpregador_InfoEmpregador_Alteracao.infoCadastro.nrRegEtt = If(IsNull6((oRs("nrRegEtt").Value)), "", oRs("nrRegEtt").Value)
 					Else
 						oHEvtInfoEmpregador_InfoEmpregador_Alteracao.infoCadastro.nrRegEtt = Empty6
 					End If
 					'dadosIsencao
-					If Not IsNull6((oRs("ideMinLei").Value)) And (oRs("ideMinLei").Value <> "") Then
+					If Not IsNull6((oRs("ideMinLei").Value)) AndAlso (oRs("ideMinLei").Value <> "") Then
 						oHEvtInfoEmpregador_InfoEmpregador_Alteracao.infoCadastro.dadosIsencao.ideMinLei = If(IsNull6((oRs("ideMinLei").Value)), "", oRs("ideMinLei").Value)
 						oHEvtInfoEmpregador_InfoEmpregador_Alteracao.infoCadastro.dadosIsencao.nrCertif = If(IsNull6((oRs("nrCertificado").Value)), "", oRs("nrCertificado").Value)
 						oHEvtInfoEmpregador_InfoEmpregador_Alteracao.infoCadastro.dadosIsencao.dtEmisCertif = DoubleToDate6(If(IsNull6((oRs("dtEmissaoCertificado").Value)), Empty6, ESO_Valida_Data(oRs("dtEmissaoCertificado").Value)))
@@ -325,14 +325,14 @@ Partial Friend Class f77ESOS1000TabInfEmpregador
 					oHEvtInfoEmpregador_InfoEmpregador_Alteracao.infoCadastro.contato.email = If(IsNull6((oRs("emailContato").Value)), "", oRs("emailContato").Value)
 					
 					'infoOP
-					If Not IsNull6((oRs("nrSiafi").Value)) And (oRs("nrSiafi").Value <> "") Then
+					If Not IsNull6((oRs("nrSiafi").Value)) AndAlso (oRs("nrSiafi").Value <> "") Then
 						oHEvtInfoEmpregador_InfoEmpregador_Alteracao.infoCadastro.infoOP.nrSiafi = If(IsNull6((oRs("nrSiafi").Value)), "", oRs("nrSiafi").Value)
 						
-						If Not IsNull6((oRs("ideEFR").Value)) And (oRs("ideEFR").Value = "S") Then
+						If Not IsNull6((oRs("ideEFR").Value)) AndAlso (oRs("ideEFR").Value = "S") Then
 							oHEvtInfoEmpregador_InfoEmpregador_Alteracao.infoCadastro.infoOP.infoEFR.ideEFR = If(IsNull6((oRs("ideEFR").Value)), "", oRs("ideEFR").Value)
 							oHEvtInfoEmpregador_InfoEmpregador_Alteracao.infoCadastro.infoOP.infoEFR.cnpjEFR = If(IsNull6((oRs("cnpjEFR").Value)), Empty6, oRs("cnpjEFR").Value)
 							
-							If Not IsNull6((oRs("nmEnte").Value)) And (oRs("nmEnte").Value <> "") Then
+							If Not IsNull6((oRs("nmEnte").Value)) AndAlso (oRs("nmEnte").Value <> "") Then
 								oHEvtInfoEmpregador_InfoEmpregador_Alteracao.infoCadastro.infoOP.infoEnte.nmEnte = If(IsNull6((oRs("nmEnte").Value)), "", oRs("nmEnte").Value)
 								oHEvtInfoEmpregador_InfoEmpregador_Alteracao.infoCadastro.infoOP.infoEnte.uf = If(IsNull6((oRs("ufEnteFed").Value)), "", CR_f77GetUFeSocial("" & oRs("ufEnteFed").Value))
 								oHEvtInfoEmpregador_InfoEmpregador_Alteracao.infoCadastro.infoOP.infoEnte.codMunic = If(IsNull6((oRs("codMunic").Value)), Empty6, oRs("codMunic").Value)
@@ -350,13 +350,13 @@ Partial Friend Class f77ESOS1000TabInfEmpregador
 						oHEvtInfoEmpregador_InfoEmpregador_Alteracao.infoCadastro.infoOP = Nothing
 					End If
 					'infoOrgInternacional
-					If Not IsNull6((oRs("indAcordoIsencaoMulta").Value)) And (oRs("indAcordoIsencaoMulta").Value <> 0) Then
+					If Not IsNull6((oRs("indAcordoIsencaoMulta").Value)) AndAlso (oRs("indAcordoIsencaoMulta").Value <> 0) Then
 						oHEvtInfoEmpregador_InfoEmpregador_Alteracao.infoCadastro.infoOrgInternacional.indAcordoIsenMulta = If(IsNull6((oRs("indAcordoIsencaoMulta").Value)), 0, oRs("indAcordoIsencaoMulta").Value)
 					Else
 						oHEvtInfoEmpregador_InfoEmpregador_Alteracao.infoCadastro.infoOrgInternacional = Nothing
 					End If
 					
-					If Not IsNull6((oRs("tpInscricao").Value)) And (oRs("tpInscricao").Value = 1) Then
+					If Not IsNull6((oRs("tpInscricao").Value)) AndAlso (oRs("tpInscricao").Value = 1) Then
 						oHEvtInfoEmpregador_InfoEmpregador_Alteracao.infoCadastro.infoComplementares.situacaoPF = Nothing
 						'infoComplementares
 						oHEvtInfoEmpregador_InfoEmpregador_Alteracao.infoCadastro.infoComplementares.situacaoPJ.indSitPJ = If(IsNull6((oRs("indSituacaoEspecial").Value)), 0, oRs("indSituacaoEspecial").Value)
