@@ -519,6 +519,7 @@ TrataErro:
             While .Retorno = 0
 
                 For wCont = 1 To 5
+                    If .Retorno <> 0 Then Exit For
 
                     If .FilNroSequencial = 10 Then
                         ' The second argument is the length limit for each field: 14, 100, 60, 13
