@@ -537,9 +537,11 @@ Partial Friend Class f77ESOS1010TabRubricas
                 End If
 
                 ' Parameter 4 is the output folder. It is checked per row, so stopping here skips
-                ' the progress close and the closing message.
+                ' the closing message.
                 If oModObj.CR_f77GetParamEmpESocial(HSIS.CodEmpresa, 4) = "" Then
                     MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information)
+                    tRst.Close()
+                    oProgresso.CR_Termina()
                     Exit Sub
                 End If
 
@@ -580,6 +582,8 @@ Partial Friend Class f77ESOS1010TabRubricas
                         ' Stopping here leaves earlier rows already marked and their files already
                         ' written, and no closing message is shown.
                         iRetGeraXML = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, vbCritical, "Método: MontaSet", 0)
+                        tRst.Close()
+                        oProgresso.CR_Termina()
                         Exit Sub
                     End If
                 End If
@@ -628,8 +632,6 @@ Partial Friend Class f77ESOS1010TabRubricas
             MsgBox6("ATENÇÃO - Não houve geração de arquivos XML!" & sMsgErro, MsgBoxStyle.Exclamation)
         End If
 
-        ' The recordset is closed only on the normal path. Exits inside the loop and the error
-        ' handler leave it open.
         tRst.Close()
         tRst = Nothing
 
@@ -640,6 +642,10 @@ TrataErro:
         ' the export here. Rows already marked stay marked, and files already written stay in
         ' place.
         iRetGeraXML = oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Exportação XML ambiente eSocial Lin.: " & Erl, 0)
+        If Not tRst Is Nothing Then
+            If tRst.State = ADODB.ObjectStateEnum.adStateOpen Then tRst.Close()
+        End If
+        oProgresso.CR_Termina()
         Exit Sub
 
         Resume
