@@ -681,12 +681,12 @@ Partial Friend Class f77ESOS1005TabEstabelecimentos
                                     .nroRecibo = ""
 
                                     .dtIniNovaValidadeAlt = .dtIniValidade
-                                    ' The new validity end is the month before the generation
-                                    ' date. For example, 10/05/2024 gives "2024-04", and
-                                    ' 15/01/2025 wraps to "2024-12". Format "000#" pads the year
+                                    ' The new validity end is the month before the competence.
+                                    ' For example, competence 2024/05 gives "2024-04", and
+                                    ' 2025/01 wraps to "2024-12". Format "000#" pads the year
                                     ' to four digits and "0#" pads the month to two.
-                                    Dim Ano As Short = Year(vData)
-                                    Dim Mes As Short = Month(vData)
+                                    Dim Ano As Short = Val(Microsoft.VisualBasic.Left(txeCompet.Text, 4))
+                                    Dim Mes As Short = Val(Microsoft.VisualBasic.Right(txeCompet.Text, 2))
                                     Mes = Mes - 1
                                     If Mes = 0 Then
                                         Mes = 12

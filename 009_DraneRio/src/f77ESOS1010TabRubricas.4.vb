@@ -1176,17 +1176,16 @@ Partial Friend Class f77ESOS1010TabRubricas
                                 .dtIniNovaValidadeAlt = .dtIniValidade
 
                                 Dim iAano, iMes As Short     '795818
-                                iAano = CShort(Year(dDataGeracao))
-                                ' The month and year come from the generation date, not from the
-                                ' competence text.
-                                iMes = CShort(Month(dDataGeracao))
+                                iAano = Val(VB.Left(txeCompet.Text, 4))
+                                ' The month and year come from the competence text.
+                                iMes = Val(Microsoft.VisualBasic.Right(txeCompet.Text, 2))
 
-                                ' The closing period is the month before the generation date.
-                                ' Month 1 wraps to month 12 of the previous year, so a generation
-                                ' in month 03 of 2024 closes at "2024-03" minus one, giving
+                                ' The closing period is the month before the competence.
+                                ' Month 1 wraps to month 12 of the previous year, so competence
+                                ' 2024/03 closes at "2024-03" minus one, giving
                                 ' "2024-02".
                                 iMes = iMes - 1
-                                ' Month zero means the generation date fell in month 1, so the
+                                ' Month zero means the competence fell in month 1, so the
                                 ' period rolls back into the previous year.
                                 If iMes = 0 Then
                                     ' December of the previous year closes the validity window in

@@ -850,11 +850,11 @@ Partial Class f77ESOS1020TabLotacoes
                                     ' BuscaRegHistorico, not the one computed earlier for the new
                                     ' inclusion.
                                     .dtIniNovaValidadeAlt = .dtIniValidade
-                                    ' The old validity ends in the month before generation.
+                                    ' The old validity ends in the month before the competence.
                                     ' January rolls back to month 12 of the previous year, and the
                                     ' year is formatted to four digits and the month to two.
-                                    wAno = CShort(Year(dData))
-                                    wMes = CShort(Month(dData))
+                                    wAno = Val(Strings.Left(txeCompet.Text, 4))
+                                    wMes = Val(Strings.Right(txeCompet.Text, 2))
                                     wMes = wMes - 1
                                     If wMes = 0 Then
                                         wMes = 12

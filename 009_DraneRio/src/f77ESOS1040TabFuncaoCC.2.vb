@@ -382,11 +382,11 @@ Partial Friend Class f77ESOS1040TabFuncaoCC
                                 Dim iMesAux As Short
                                 Dim varDataIniValidadeAux As String
 
-                                ' The new end is the month before generation. Month 1 wraps to
+                                ' The new end is the month before the competence. Month 1 wraps to
                                 ' month 12 of the previous year, and month 7 gives month 6 of the
                                 ' same year. Both are formatted as yyyy-MM.
-                                iDataAux = Year(DataGeracao)
-                                iMesAux = Month(DataGeracao)
+                                iDataAux = Val(VB.Left(txeCompet.Text, 4))
+                                iMesAux = Val(VB.Right(txeCompet.Text, 2))
                                 iMesAux = iMesAux - 1
                                 If iMesAux = 0 Then
                                     iMesAux = 12

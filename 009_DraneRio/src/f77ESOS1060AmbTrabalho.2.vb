@@ -550,8 +550,8 @@ Partial Friend Class f77ESOS1060AmbTrabalho
                                 .Exportado = ""
                                 .dtIniNovaValidadeAlt = .dtIniValidade
                                 'Prepara a data fim para fechar o registro excluído lógicamente
-                                iAno = Year(dDataAtual)
-                                iMes = Month(dDataAtual)
+                                iAno = Val(Microsoft.VisualBasic.Left(txeCompet.Text, 4))
+                                iMes = Val(Microsoft.VisualBasic.Right(txeCompet.Text, 2))
                                 iMes = iMes - 1
                                 If iMes = 0 Then
                                     iMes = 12

@@ -578,8 +578,8 @@ Termina:
                                         .nroRecibo = ""
                                         .Exportado = ""
                                         .dtIniNovaValidadeAlt = .dtIniValidade
-                                        X = Year(sDataAtual)
-                                        Y = Month(sDataAtual)
+                                        X = Val(VB.Left(txeCompet.Text, 4))
+                                        Y = Val(VB.Right(txeCompet.Text, 2))
                                         Y = Y - 1
 
                                         If Y = 0 Then
@@ -587,9 +587,9 @@ Termina:
                                             X = X - 1
                                         End If
 
-                                        ' The old validity is closed at the month before the run
-                                        ' date, in "yyyy-mm" form. A run in month 7 gives
-                                        ' "yyyy-06", and a run in January rolls back to December
+                                        ' The old validity is closed at the month before the
+                                        ' competence, in "yyyy-mm" form. Month 7 gives
+                                        ' "yyyy-06", and January rolls back to December
                                         ' of the previous year.
                                         .dtFimNovaValidadeAlt = Format6(X, "000#") & "-" & Format6(Y, "0#")
 

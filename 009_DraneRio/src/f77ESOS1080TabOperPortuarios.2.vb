@@ -446,11 +446,11 @@ sCarregaLista_Sair:
                                             ' object.
                                             .dtIniNovaValidadeAlt = .dtIniValidade
                                             ' The altered record ends in the month before the
-                                            ' generation date, and the year rolls back in January.
-                                            ' A run on 15/01/2025 gives 2024-12; a run on
-                                            ' 10/06/2025 gives 2025-05.
-                                            j = Year(ldData)
-                                            k = Month(ldData)
+                                            ' competence, and the year rolls back in January.
+                                            ' Competence 2025/01 gives 2024-12; competence
+                                            ' 2025/06 gives 2025-05.
+                                            j = Val(Strings.Left(txeCompet.Text, 4))
+                                            k = Val(Strings.Right(txeCompet.Text, 2))
                                             k = k - 1
                                             If k = 0 Then
                                                 k = 12
