@@ -216,7 +216,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
 
 				' dtBaseSpecified is True only for a non-zero mesdataBase. dtBase itself is
 				' assigned either way, and gets 0 when the column is null.
-				If Not IsNull6(rdoQ.Fields("mesdataBase").Value) And rdoQ.Fields("mesdataBase").Value <> 0 Then
+				If Not IsNull6(rdoQ.Fields("mesdataBase").Value) AndAlso rdoQ.Fields("mesdataBase").Value <> 0 Then
 					vVersaoeSocial.EvtAltContratual.altContratual.infoRegimeTrab.infoCeletista.dtBaseSpecified = True
 				Else
 					vVersaoeSocial.EvtAltContratual.altContratual.infoRegimeTrab.infoCeletista.dtBaseSpecified = False
@@ -247,7 +247,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
 
 				' The apprentice group is kept only for a non-zero tpInscrAprend. Otherwise aprend
 				' is set to Nothing so it is not filled for this row.
-				If Not IsNull6(rdoQ.Fields("tpInscrAprend").Value) And rdoQ.Fields("tpInscrAprend").Value <> 0 Then
+				If Not IsNull6(rdoQ.Fields("tpInscrAprend").Value) AndAlso rdoQ.Fields("tpInscrAprend").Value <> 0 Then
 					vVersaoeSocial.EvtAltContratual.altContratual.infoRegimeTrab.infoCeletista.aprend.tpInsc =
 													If(IsNull6(rdoQ.Fields("tpInscrAprend").Value), 0,
 													rdoQ.Fields("tpInscrAprend").Value)
@@ -261,7 +261,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
 				End If
 
 				' infoEstatutario survives only with a non-zero tpPlanRP.
-				If Not IsNull6(rdoQ.Fields("tpPlanRP").Value) And rdoQ.Fields("tpPlanRP").Value <> 0 Then
+				If Not IsNull6(rdoQ.Fields("tpPlanRP").Value) AndAlso rdoQ.Fields("tpPlanRP").Value <> 0 Then
 					vVersaoeSocial.EvtAltContratual.altContratual.infoRegimeTrab.infoEstatutario.tpPlanRP =
 														If(IsNull6(rdoQ.Fields("tpPlanRP").Value), 0,
 														rdoQ.Fields("tpPlanRP").Value)
@@ -315,7 +315,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
 																				rdoQ.Fields("TpContrato").Value)
 
 				'TEMPORARIO
-				If Not IsNull6(rdoQ.Fields("TpContrato").Value) And rdoQ.Fields("TpContrato").Value = 2 Then
+				If Not IsNull6(rdoQ.Fields("TpContrato").Value) AndAlso rdoQ.Fields("TpContrato").Value = 2 Then
 					' The end date is flagged as specified only for TpContrato = 2. A null or
 					' blank dtTermino still sets the flag, with dtTerm left as Empty6.
 					vVersaoeSocial.EvtAltContratual.altContratual.infoContrato.duracao.dtTermSpecified = True
@@ -333,7 +333,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
 				'-------------------------------------------------------------------------------
 				'LOCAL DE TRABALHO
 
-				If Not IsNull6(rdoQ.Fields("codCateg").Value) And rdoQ.Fields("codCateg").Value <> "104" Then
+				If Not IsNull6(rdoQ.Fields("codCateg").Value) AndAlso rdoQ.Fields("codCateg").Value <> "104" Then
 					'EMPREGADOR
 					vVersaoeSocial.EvtAltContratual.altContratual.infoContrato.localTrabalho.localTrabDom = Nothing
 					grupoLocalTrab.tpInsc = If(IsNull6(rdoQ.Fields("tpInscricaoLocTrab").Value), 0,
@@ -381,12 +381,12 @@ Partial Friend Class f77ESOS2205AltCadVinc
 
 				'-------------------------------------------------------------------------------
 				'HORÁRIO CONTRATUAL DO TRABALHADOR
-				If Not IsNull6(rdoQ.Fields("tpRegimeJor").Value) And rdoQ.Fields("tpRegimeJor").Value = 1 Then
+				If Not IsNull6(rdoQ.Fields("tpRegimeJor").Value) AndAlso rdoQ.Fields("tpRegimeJor").Value = 1 Then
 
 					' Category "111", and also a null codCateg, leave qtdHrsSem unspecified. Every
 					' other category sends the weekly hours rounded through ESO_Valida_Valor with
 					' 2 decimals.
-					If Not IsNull6(rdoQ.Fields("codCateg").Value) And rdoQ.Fields("codCateg").Value <> "111" Then
+					If Not IsNull6(rdoQ.Fields("codCateg").Value) AndAlso rdoQ.Fields("codCateg").Value <> "111" Then
 						vVersaoeSocial.EvtAltContratual.altContratual.infoContrato.horContratual.qtdHrsSemSpecified = True
 						vVersaoeSocial.EvtAltContratual.altContratual.infoContrato.horContratual.qtdHrsSem =
 												If(IsNull6(rdoQ.Fields("qtdHorasTF").Value), 0,
@@ -417,7 +417,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
 					'-------------------------------------------------------------------------------
 					Redim6(vVetorJornada, 0, 0)
 					vVetorJornada(UBound6(vVetorJornada, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoHorContratualHorario
-					If Not IsNull6(rdoQ.Fields("codJornadaSegTFix").Value) And rdoQ.Fields("codJornadaSegTFix").Value <> "" Then
+					If Not IsNull6(rdoQ.Fields("codJornadaSegTFix").Value) AndAlso rdoQ.Fields("codJornadaSegTFix").Value <> "" Then
 						If vVetorJornada(0).dia > 0 Then
 							RedimPreserve6(vVetorJornada, 0, UBound6(vVetorJornada, 1) + 1)
 							vVetorJornada(UBound6(vVetorJornada, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoHorContratualHorario
@@ -431,7 +431,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
 																									rdoQ.Fields("codJornadaSegTFix").Value)
 					End If
 
-					If Not IsNull6(rdoQ.Fields("codJornadaTerTFix").Value) And rdoQ.Fields("codJornadaTerTFix").Value <> "" Then
+					If Not IsNull6(rdoQ.Fields("codJornadaTerTFix").Value) AndAlso rdoQ.Fields("codJornadaTerTFix").Value <> "" Then
 						If vVetorJornada(0).dia > 0 Then
 							RedimPreserve6(vVetorJornada, 0, UBound6(vVetorJornada, 1) + 1)
 							vVetorJornada(UBound6(vVetorJornada, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoHorContratualHorario
@@ -441,7 +441,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
 																									rdoQ.Fields("codJornadaTerTFix").Value)
 					End If
 
-					If Not IsNull6(rdoQ.Fields("codJornadaQuaTFix").Value) And rdoQ.Fields("codJornadaQuaTFix").Value <> "" Then
+					If Not IsNull6(rdoQ.Fields("codJornadaQuaTFix").Value) AndAlso rdoQ.Fields("codJornadaQuaTFix").Value <> "" Then
 						If vVetorJornada(0).dia > 0 Then
 							RedimPreserve6(vVetorJornada, 0, UBound6(vVetorJornada, 1) + 1)
 							vVetorJornada(UBound6(vVetorJornada, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoHorContratualHorario
@@ -451,7 +451,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
 																									rdoQ.Fields("codJornadaQuaTFix").Value)
 					End If
 
-					If Not IsNull6(rdoQ.Fields("codJornadaQuiTFix").Value) And rdoQ.Fields("codJornadaQuiTFix").Value <> "" Then
+					If Not IsNull6(rdoQ.Fields("codJornadaQuiTFix").Value) AndAlso rdoQ.Fields("codJornadaQuiTFix").Value <> "" Then
 						If vVetorJornada(0).dia > 0 Then
 							RedimPreserve6(vVetorJornada, 0, UBound6(vVetorJornada, 1) + 1)
 							vVetorJornada(UBound6(vVetorJornada, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoHorContratualHorario
@@ -461,7 +461,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
 																									rdoQ.Fields("codJornadaQuiTFix").Value)
 					End If
 
-					If Not IsNull6(rdoQ.Fields("codJornadaSexTFix").Value) And rdoQ.Fields("codJornadaSexTFix").Value <> "" Then
+					If Not IsNull6(rdoQ.Fields("codJornadaSexTFix").Value) AndAlso rdoQ.Fields("codJornadaSexTFix").Value <> "" Then
 						If vVetorJornada(0).dia > 0 Then
 							RedimPreserve6(vVetorJornada, 0, UBound6(vVetorJornada, 1) + 1)
 							vVetorJornada(UBound6(vVetorJornada, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoHorContratualHorario
@@ -471,7 +471,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
 																									rdoQ.Fields("codJornadaSexTFix").Value)
 					End If
 
-					If Not IsNull6(rdoQ.Fields("codJornadaSabTFix").Value) And rdoQ.Fields("codJornadaSabTFix").Value <> "" Then
+					If Not IsNull6(rdoQ.Fields("codJornadaSabTFix").Value) AndAlso rdoQ.Fields("codJornadaSabTFix").Value <> "" Then
 						If vVetorJornada(0).dia > 0 Then
 							RedimPreserve6(vVetorJornada, 0, UBound6(vVetorJornada, 1) + 1)
 							vVetorJornada(UBound6(vVetorJornada, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoHorContratualHorario
@@ -481,7 +481,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
 																									rdoQ.Fields("codJornadaSabTFix").Value)
 					End If
 
-					If Not IsNull6(rdoQ.Fields("codJornadaDomTFix").Value) And rdoQ.Fields("codJornadaDomTFix").Value <> "" Then
+					If Not IsNull6(rdoQ.Fields("codJornadaDomTFix").Value) AndAlso rdoQ.Fields("codJornadaDomTFix").Value <> "" Then
 						If vVetorJornada(0).dia > 0 Then
 							RedimPreserve6(vVetorJornada, 0, UBound6(vVetorJornada, 1) + 1)
 							vVetorJornada(UBound6(vVetorJornada, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoHorContratualHorario
@@ -493,7 +493,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
 
 					'-------------------------------------------------------------------------------
 					'DIAS DA SEMANA VARIAVEIS - LOOP ENTRE ELES, CASO SEJA MAIS DE UM TIPO
-					If Not IsNull6(rdoQ.Fields("codJornadaDiaVarTFix").Value) And rdoQ.Fields("codJornadaDiaVarTFix").Value <> "" Then
+					If Not IsNull6(rdoQ.Fields("codJornadaDiaVarTFix").Value) AndAlso rdoQ.Fields("codJornadaDiaVarTFix").Value <> "" Then
 						' Only the outer spaces are trimmed, and every piece becomes its own dia-8
 						' entry. A trailing ";" such as "A;" therefore adds a second entry with an
 						' empty code.
@@ -525,7 +525,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
 				'-------------------------------------------------------------------------------
 				Redim6(alvoGrupoFiliacaoSindical, 0, 0)
 				alvoGrupoFiliacaoSindical(0) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoFiliacaoSindical
-				If Not IsNull6(rdoQ.Fields("cnpjSindTrabalhador").Value) And rdoQ.Fields("cnpjSindTrabalhador").Value <> "" Then
+				If Not IsNull6(rdoQ.Fields("cnpjSindTrabalhador").Value) AndAlso rdoQ.Fields("cnpjSindTrabalhador").Value <> "" Then
 					alvoGrupoFiliacaoSindical(UBound6(alvoGrupoFiliacaoSindical, 1)).cnpjSindTrab = If(IsNull6(rdoQ.Fields("cnpjSindTrabalhador").Value), "",
 																																																	rdoQ.Fields("cnpjSindTrabalhador").Value)
 				End If
@@ -533,7 +533,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
 
 				'-------------------------------------------------------------------------------
 				'ALVARAJUDICIAL
-				If Not IsNull6(rdoQ.Fields("nrProcJudAlvJud").Value) And rdoQ.Fields("nrProcJudAlvJud").Value <> "" Then
+				If Not IsNull6(rdoQ.Fields("nrProcJudAlvJud").Value) AndAlso rdoQ.Fields("nrProcJudAlvJud").Value <> "" Then
 					vVersaoeSocial.EvtAltContratual.altContratual.infoContrato.alvaraJudicial.nrProcJud =
 																					If(IsNull6(rdoQ.Fields("nrProcJudAlvJud").Value), Empty6,
 																					If(rdoQ.Fields("nrProcJudAlvJud").Value = "", Empty6,
@@ -544,107 +544,107 @@ Partial Friend Class f77ESOS2205AltCadVinc
 
 				'-------------------------------------------------------------------------------
 				'OBSERVACOES CONTRATUAIS
-				If Not IsNull6(rdoQ.Fields("obsContrTrab0").Value) And rdoQ.Fields("obsContrTrab0").Value <> "" Then
+				If Not IsNull6(rdoQ.Fields("obsContrTrab0").Value) AndAlso rdoQ.Fields("obsContrTrab0").Value <> "" Then
 					Redim6(alvoGrupoObservacoes, 0, 0)
 					alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoObservacoes
 					alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)).observacao = rdoQ.Fields("obsContrTrab0").Value
 
-					If Not IsNull6(rdoQ.Fields("obsContrTrab1").Value) And rdoQ.Fields("obsContrTrab1").Value <> "" Then
+					If Not IsNull6(rdoQ.Fields("obsContrTrab1").Value) AndAlso rdoQ.Fields("obsContrTrab1").Value <> "" Then
 						RedimPreserve6(alvoGrupoObservacoes, 0, UBound6(alvoGrupoObservacoes, 1) + 1)
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoObservacoes
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)).observacao = rdoQ.Fields("obsContrTrab1").Value
 					End If
-					If Not IsNull6(rdoQ.Fields("obsContrTrab2").Value) And rdoQ.Fields("obsContrTrab2").Value <> "" Then
+					If Not IsNull6(rdoQ.Fields("obsContrTrab2").Value) AndAlso rdoQ.Fields("obsContrTrab2").Value <> "" Then
 						RedimPreserve6(alvoGrupoObservacoes, 0, UBound6(alvoGrupoObservacoes, 1) + 1)
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoObservacoes
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)).observacao = rdoQ.Fields("obsContrTrab2").Value
 					End If
-					If Not IsNull6(rdoQ.Fields("obsContrTrab3").Value) And rdoQ.Fields("obsContrTrab3").Value <> "" Then
+					If Not IsNull6(rdoQ.Fields("obsContrTrab3").Value) AndAlso rdoQ.Fields("obsContrTrab3").Value <> "" Then
 						RedimPreserve6(alvoGrupoObservacoes, 0, UBound6(alvoGrupoObservacoes, 1) + 1)
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoObservacoes
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)).observacao = rdoQ.Fields("obsContrTrab3").Value
 					End If
-					If Not IsNull6(rdoQ.Fields("obsContrTrab4").Value) And rdoQ.Fields("obsContrTrab4").Value <> "" Then
+					If Not IsNull6(rdoQ.Fields("obsContrTrab4").Value) AndAlso rdoQ.Fields("obsContrTrab4").Value <> "" Then
 						RedimPreserve6(alvoGrupoObservacoes, 0, UBound6(alvoGrupoObservacoes, 1) + 1)
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoObservacoes
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)).observacao = rdoQ.Fields("obsContrTrab4").Value
 					End If
-					If Not IsNull6(rdoQ.Fields("obsContrTrab5").Value) And rdoQ.Fields("obsContrTrab5").Value <> "" Then
+					If Not IsNull6(rdoQ.Fields("obsContrTrab5").Value) AndAlso rdoQ.Fields("obsContrTrab5").Value <> "" Then
 						RedimPreserve6(alvoGrupoObservacoes, 0, UBound6(alvoGrupoObservacoes, 1) + 1)
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoObservacoes
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)).observacao = rdoQ.Fields("obsContrTrab5").Value
 					End If
-					If Not IsNull6(rdoQ.Fields("obsContrTrab6").Value) And rdoQ.Fields("obsContrTrab6").Value <> "" Then
+					If Not IsNull6(rdoQ.Fields("obsContrTrab6").Value) AndAlso rdoQ.Fields("obsContrTrab6").Value <> "" Then
 						RedimPreserve6(alvoGrupoObservacoes, 0, UBound6(alvoGrupoObservacoes, 1) + 1)
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoObservacoes
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)).observacao = rdoQ.Fields("obsContrTrab6").Value
 					End If
-					If Not IsNull6(rdoQ.Fields("obsContrTrab7").Value) And rdoQ.Fields("obsContrTrab7").Value <> "" Then
+					If Not IsNull6(rdoQ.Fields("obsContrTrab7").Value) AndAlso rdoQ.Fields("obsContrTrab7").Value <> "" Then
 						RedimPreserve6(alvoGrupoObservacoes, 0, UBound6(alvoGrupoObservacoes, 1) + 1)
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoObservacoes
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)).observacao = rdoQ.Fields("obsContrTrab7").Value
 					End If
-					If Not IsNull6(rdoQ.Fields("obsContrTrab8").Value) And rdoQ.Fields("obsContrTrab8").Value <> "" Then
+					If Not IsNull6(rdoQ.Fields("obsContrTrab8").Value) AndAlso rdoQ.Fields("obsContrTrab8").Value <> "" Then
 						RedimPreserve6(alvoGrupoObservacoes, 0, UBound6(alvoGrupoObservacoes, 1) + 1)
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoObservacoes
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)).observacao = rdoQ.Fields("obsContrTrab8").Value
 					End If
-					If Not IsNull6(rdoQ.Fields("obsContrTrab9").Value) And rdoQ.Fields("obsContrTrab9").Value <> "" Then
+					If Not IsNull6(rdoQ.Fields("obsContrTrab9").Value) AndAlso rdoQ.Fields("obsContrTrab9").Value <> "" Then
 						RedimPreserve6(alvoGrupoObservacoes, 0, UBound6(alvoGrupoObservacoes, 1) + 1)
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoObservacoes
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)).observacao = rdoQ.Fields("obsContrTrab9").Value
 					End If
-					If Not IsNull6(rdoQ.Fields("obsContrTrab10").Value) And rdoQ.Fields("obsContrTrab10").Value <> "" Then
+					If Not IsNull6(rdoQ.Fields("obsContrTrab10").Value) AndAlso rdoQ.Fields("obsContrTrab10").Value <> "" Then
 						RedimPreserve6(alvoGrupoObservacoes, 0, UBound6(alvoGrupoObservacoes, 1) + 1)
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoObservacoes
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)).observacao = rdoQ.Fields("obsContrTrab10").Value
 					End If
-					If Not IsNull6(rdoQ.Fields("obsContrTrab11").Value) And rdoQ.Fields("obsContrTrab11").Value <> "" Then
+					If Not IsNull6(rdoQ.Fields("obsContrTrab11").Value) AndAlso rdoQ.Fields("obsContrTrab11").Value <> "" Then
 						RedimPreserve6(alvoGrupoObservacoes, 0, UBound6(alvoGrupoObservacoes, 1) + 1)
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoObservacoes
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)).observacao = rdoQ.Fields("obsContrTrab11").Value
 					End If
-					If Not IsNull6(rdoQ.Fields("obsContrTrab12").Value) And rdoQ.Fields("obsContrTrab12").Value <> "" Then
+					If Not IsNull6(rdoQ.Fields("obsContrTrab12").Value) AndAlso rdoQ.Fields("obsContrTrab12").Value <> "" Then
 						RedimPreserve6(alvoGrupoObservacoes, 0, UBound6(alvoGrupoObservacoes, 1) + 1)
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoObservacoes
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)).observacao = rdoQ.Fields("obsContrTrab12").Value
 					End If
-					If Not IsNull6(rdoQ.Fields("obsContrTrab13").Value) And rdoQ.Fields("obsContrTrab13").Value <> "" Then
+					If Not IsNull6(rdoQ.Fields("obsContrTrab13").Value) AndAlso rdoQ.Fields("obsContrTrab13").Value <> "" Then
 						RedimPreserve6(alvoGrupoObservacoes, 0, UBound6(alvoGrupoObservacoes, 1) + 1)
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoObservacoes
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)).observacao = rdoQ.Fields("obsContrTrab13").Value
 					End If
-					If Not IsNull6(rdoQ.Fields("obsContrTrab14").Value) And rdoQ.Fields("obsContrTrab14").Value <> "" Then
+					If Not IsNull6(rdoQ.Fields("obsContrTrab14").Value) AndAlso rdoQ.Fields("obsContrTrab14").Value <> "" Then
 						RedimPreserve6(alvoGrupoObservacoes, 0, UBound6(alvoGrupoObservacoes, 1) + 1)
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoObservacoes
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)).observacao = rdoQ.Fields("obsContrTrab14").Value
 					End If
-					If Not IsNull6(rdoQ.Fields("obsContrTrab15").Value) And rdoQ.Fields("obsContrTrab15").Value <> "" Then
+					If Not IsNull6(rdoQ.Fields("obsContrTrab15").Value) AndAlso rdoQ.Fields("obsContrTrab15").Value <> "" Then
 						RedimPreserve6(alvoGrupoObservacoes, 0, UBound6(alvoGrupoObservacoes, 1) + 1)
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoObservacoes
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)).observacao = rdoQ.Fields("obsContrTrab15").Value
 					End If
-					If Not IsNull6(rdoQ.Fields("obsContrTrab16").Value) And rdoQ.Fields("obsContrTrab16").Value <> "" Then
+					If Not IsNull6(rdoQ.Fields("obsContrTrab16").Value) AndAlso rdoQ.Fields("obsContrTrab16").Value <> "" Then
 						RedimPreserve6(alvoGrupoObservacoes, 0, UBound6(alvoGrupoObservacoes, 1) + 1)
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoObservacoes
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)).observacao = rdoQ.Fields("obsContrTrab16").Value
 					End If
-					If Not IsNull6(rdoQ.Fields("obsContrTrab17").Value) And rdoQ.Fields("obsContrTrab17").Value <> "" Then
+					If Not IsNull6(rdoQ.Fields("obsContrTrab17").Value) AndAlso rdoQ.Fields("obsContrTrab17").Value <> "" Then
 						RedimPreserve6(alvoGrupoObservacoes, 0, UBound6(alvoGrupoObservacoes, 1) + 1)
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoObservacoes
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)).observacao = rdoQ.Fields("obsContrTrab17").Value
 					End If
-					If Not IsNull6(rdoQ.Fields("obsContrTrab18").Value) And rdoQ.Fields("obsContrTrab18").Value <> "" Then
+					If Not IsNull6(rdoQ.Fields("obsContrTrab18").Value) AndAlso rdoQ.Fields("obsContrTrab18").Value <> "" Then
 						RedimPreserve6(alvoGrupoObservacoes, 0, UBound6(alvoGrupoObservacoes, 1) + 1)
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoObservacoes
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)).observacao = rdoQ.Fields("obsContrTrab18").Value
 					End If
-					If Not IsNull6(rdoQ.Fields("obsContrTrab19").Value) And rdoQ.Fields("obsContrTrab19").Value <> "" Then
+					If Not IsNull6(rdoQ.Fields("obsContrTrab19").Value) AndAlso rdoQ.Fields("obsContrTrab19").Value <> "" Then
 						RedimPreserve6(alvoGrupoObservacoes, 0, UBound6(alvoGrupoObservacoes, 1) + 1)
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoObservacoes
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)).observacao = rdoQ.Fields("obsContrTrab19").Value
 					End If
-					If Not IsNull6(rdoQ.Fields("obsContrTrab20").Value) And rdoQ.Fields("obsContrTrab20").Value <> "" Then
+					If Not IsNull6(rdoQ.Fields("obsContrTrab20").Value) AndAlso rdoQ.Fields("obsContrTrab20").Value <> "" Then
 						RedimPreserve6(alvoGrupoObservacoes, 0, UBound6(alvoGrupoObservacoes, 1) + 1)
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)) = New HGeraXML.NS_evtAltContratual.EvtAltContratualAltContratualInfoContratoObservacoes
 						alvoGrupoObservacoes(UBound6(alvoGrupoObservacoes, 1)).observacao = rdoQ.Fields("obsContrTrab20").Value
@@ -661,7 +661,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
 				'-------------------------------------------------------------------------------
 				'SE FOR MARCADO O MOTIVO "7" E INFORMAR OBS 0, DÁ ERRO NA VALIDAÇÃO XSD
 				'O MOTIVO "7" ACRESCENTA A COMPETÊNCIA, GERANDO OUTRAS TAGS DINAMICAMENTE
-				If Not IsNull6(rdoQ.Fields("mtvAlter").Value) And rdoQ.Fields("mtvAlter").Value <> 0 Then
+				If Not IsNull6(rdoQ.Fields("mtvAlter").Value) AndAlso rdoQ.Fields("mtvAlter").Value <> 0 Then
 					vVersaoeSocial.EvtAltContratual.altContratual.infoContrato.servPubl.mtvAlter =
 																		If(IsNull6(rdoQ.Fields("mtvAlter").Value),
 																		Empty6, If(rdoQ.Fields("mtvAlter").Value = 0,

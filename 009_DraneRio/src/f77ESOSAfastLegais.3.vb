@@ -121,7 +121,7 @@ Partial Friend Class f77ESOSAfastLegais
                 lX.EvtCAT.ideEvento.indRetif = If(IsNull6(lRst0.Fields("indRetificacao").Value), 0, lRst0.Fields("indRetificacao").Value)
                 ' The receipt number is only sent for a rectification (indRetif = 2). Otherwise it
                 ' is cleared.
-                If Not IsNull6(lRst0.Fields("indRetificacao").Value) And lRst0.Fields("indRetificacao").Value = 2 Then
+                If Not IsNull6(lRst0.Fields("indRetificacao").Value) AndAlso lRst0.Fields("indRetificacao").Value = 2 Then
                     lX.evtCAT.ideEvento.nrRecibo = If(IsNull6(lRst0.Fields("nrRecibo").Value), "", lRst0.Fields("nrRecibo").Value)
                 Else
                     lX.evtCAT.ideEvento.nrRecibo = Empty6
@@ -134,7 +134,7 @@ Partial Friend Class f77ESOSAfastLegais
                 lX.EvtCAT.ideRegistrador.tpRegistrador = If(IsNull6(lRst0.Fields("tpRegistradorCAT").Value), 0, lRst0.Fields("tpRegistradorCAT").Value)
                 ' The registrar's registration is only filled when the registrar type is not 1.
                 ' Zero or empty values are cleared, not sent.
-                If Not IsNull6(lRst0.Fields("tpRegistradorCAT").Value) And lRst0.Fields("tpRegistradorCAT").Value <> 1 Then
+                If Not IsNull6(lRst0.Fields("tpRegistradorCAT").Value) AndAlso lRst0.Fields("tpRegistradorCAT").Value <> 1 Then
                     lX.EvtCAT.ideRegistrador.tpInsc = If(IsNull6(lRst0.Fields("tpInscRegCAT").Value), Empty6, If(lRst0.Fields("tpInscRegCAT").Value = 0, Empty6, lRst0.Fields("tpInscRegCAT").Value))
                     lX.EvtCAT.ideRegistrador.nrInsc = If(IsNull6(lRst0.Fields("nrInscRegCAT").Value), Empty6, If(lRst0.Fields("nrInscRegCAT").Value = "", Empty6, lRst0.Fields("nrInscRegCAT").Value))
                 Else

@@ -111,7 +111,7 @@ Partial Friend Class f77EsoAvisoPrevio
                 Ret.EvtAvPrevio.ideEvento.indRetif = If(IsNull6(rs.Fields("indRetificacao").Value), 0, rs.Fields("indRetificacao").Value)
                 ' The receipt number is sent only for a rectification (indRetificacao = 2). It is
                 ' left empty otherwise.
-                If Not IsNull6(rs.Fields("indRetificacao").Value) And rs.Fields("indRetificacao").Value = 2 Then
+                If Not IsNull6(rs.Fields("indRetificacao").Value) AndAlso rs.Fields("indRetificacao").Value = 2 Then
                     Ret.evtAvPrevio.ideEvento.nrRecibo = If(IsNull6(rs.Fields("nrRecibo").Value), "", rs.Fields("nrRecibo").Value)
                 Else
                     Ret.evtAvPrevio.ideEvento.nrRecibo = Empty6

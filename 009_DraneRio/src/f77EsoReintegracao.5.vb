@@ -126,7 +126,7 @@ Partial Friend Class f77EsoReintegracao
                         .indRetif = If(IsNull6(oRs("indRetificacao").Value), 0, oRs("indRetificacao").Value)
                         ' nrRecibo is only sent when indRetificacao is 2. Otherwise it is left
                         ' empty.
-                        If (Not IsNull6(oRs("indRetificacao").Value)) And (oRs("indRetificacao").Value = 2) Then
+                        If (Not IsNull6(oRs("indRetificacao").Value)) AndAlso (oRs("indRetificacao").Value = 2) Then
                             .nrRecibo = If(IsNull6(oRs("nrRecibo").Value), "", oRs("nrRecibo").Value)
                         Else
                             .nrRecibo = Empty6
