@@ -56,7 +56,7 @@ Partial Friend Class f77ESOS1080TabOperPortuarios
                         ' An empty or non-numeric branch number makes CShort raise. Control then
                         ' goes to ErrorHandler and nothing is saved.
                         .NroFilial = CShort(txCampo(3).Text)
-                        .IdentOperPortuario = GridHeader.TextMatrix(GridHeader.RowSel, 28)
+                        .IdentOperPortuario = GridHeader.TextMatrix(GridHeader.RowSel, 29)
                         .IndExportacao = txCampo(6).Text
                         .Exportado = txCampo(7).Text
                         .Evento = txCampo(8).Text
