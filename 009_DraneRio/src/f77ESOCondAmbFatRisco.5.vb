@@ -55,6 +55,8 @@ Partial Friend Class f77ESOCondAmbFatRisco
 				' When midEvento is set, only that event is searched.
 				If midEvento <> "" Then
 					.idEvento = midEvento
+				Else
+					.idEvento = ""
 				End If
 				.TotalSet = True
 				.MontaSet()
@@ -119,6 +121,8 @@ Partial Friend Class f77ESOCondAmbFatRisco
 					.NroFilial = CShort(Mid(lstLista.Text, 25, 4))
 					If midEvento <> "" Then
 						.idEvento = midEvento
+					Else
+						.idEvento = ""
 					End If
 					.TotalSet = True
 					.MontaSet()
