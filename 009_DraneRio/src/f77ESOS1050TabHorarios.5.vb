@@ -46,7 +46,7 @@ Partial Class f77ESOS1050TabHorarios
         iCtVet = 0
         ReDim vtEsoTrabNome(0)
 
-        ' Repainting is suspended while rows are added and restored at the end of the normal path.
+        ' Repainting is suspended while rows are added and restored at MethodExit, on every path.
         GridHeader.Redraw = False
 #Region "Tabela 50 - Horário"
 #Region " - Objeto da Tabela"
@@ -347,9 +347,9 @@ Prox:
             cmdExportacao.Enabled = True
         End If
 #End Region
-        GridHeader.Redraw = True
 #End Region
 MethodExit:
+        GridHeader.Redraw = True
         MousePointer = VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 
