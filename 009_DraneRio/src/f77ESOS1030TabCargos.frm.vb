@@ -197,6 +197,8 @@ Partial Class f77ESOS1030TabCargos
 
                 If gCaminhoGeraXMLeSocial = "" Then
                     Call MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information)
+                    rsGeral.Close()
+                    oProgresso.CR_Termina()
                     Exit Sub
                 End If
 
@@ -241,6 +243,8 @@ Partial Class f77ESOS1030TabCargos
                         HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
                     Else
                         iRet = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                        rsGeral.Close()
+                        oProgresso.CR_Termina()
                         Exit Sub
                     End If
                 End If
