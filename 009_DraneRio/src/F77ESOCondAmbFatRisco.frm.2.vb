@@ -160,7 +160,7 @@ Partial Friend Class f77ESOCondAmbFatRisco
                 If lstDados(0).Selected(i) Then
                     Registro = Registro + 1
                     ReDim Preserve FilialSelec(Registro)
-                    FilialSelec(Registro) = Val(Trim(Strings.Left(lstDados(0).List(i), InStr(lstDados(0).Text, "-") - 1)))
+                    FilialSelec(Registro) = Val(Trim(Strings.Left(lstDados(0).List(i), InStr(lstDados(0).List(i), "-") - 1)))
                 End If
             Next i
         End If
@@ -173,7 +173,7 @@ Partial Friend Class f77ESOCondAmbFatRisco
                 If lstDados(1).Selected(i) Then
                     Registro = Registro + 1
                     ReDim Preserve Lotacao(Registro)
-                    Lotacao(Registro) = Trim(Strings.Left(lstDados(1).List(i), InStr(lstDados(1).Text, "-") - 1))
+                    Lotacao(Registro) = Trim(Strings.Left(lstDados(1).List(i), InStr(lstDados(1).List(i), "-") - 1))
                 End If
             Next i
         End If
@@ -191,7 +191,7 @@ Partial Friend Class f77ESOCondAmbFatRisco
                 If lstDados(2).Selected(i) Then
                     Registro = Registro + 1
                     ReDim Preserve Cargo(Registro)
-                    Cargo(Registro) = Trim(Strings.Left(lstDados(2).List(i), InStr(lstDados(2).Text, "-") - 1))
+                    Cargo(Registro) = Trim(Strings.Left(lstDados(2).List(i), InStr(lstDados(2).List(i), "-") - 1))
                 End If
             Next i
         Else

@@ -142,7 +142,7 @@ Partial Friend Class f77ESOS2299Deslig
                     iNroElem = iNroElem + 1
                     ReDim Preserve VtFiliais(iNroElem)
                     ' The branch number is the numeric part before "-" in the list text.
-                    VtFiliais(iNroElem) = CShort(Val(Trim(Strings.Left(lstDados(0).List(iAux), InStr(lstDados(0).Text, "-") - 1))))
+                    VtFiliais(iNroElem) = CShort(Val(Trim(Strings.Left(lstDados(0).List(iAux), InStr(lstDados(0).List(iAux), "-") - 1))))
                 End If
             Next
         End If
@@ -154,7 +154,7 @@ Partial Friend Class f77ESOS2299Deslig
                 If lstDados(1).Selected(iAux) = True Then
                     iNroElem = iNroElem + 1
                     ReDim Preserve VtLotacoes(iNroElem)
-                    VtLotacoes(iNroElem) = Trim(Strings.Left(lstDados(1).List(iAux), InStr(lstDados(1).Text, "-") - 1))
+                    VtLotacoes(iNroElem) = Trim(Strings.Left(lstDados(1).List(iAux), InStr(lstDados(1).List(iAux), "-") - 1))
                 End If
             Next
         End If
@@ -166,7 +166,7 @@ Partial Friend Class f77ESOS2299Deslig
                 If lstDados(2).Selected(iAux) = True Then
                     iNroElem = iNroElem + 1
                     ReDim Preserve VtTipoPessoa(iNroElem)
-                    VtTipoPessoa(iNroElem) = Trim(Strings.Left(lstDados(2).List(iAux), InStr(lstDados(2).Text, "-") - 1))
+                    VtTipoPessoa(iNroElem) = Trim(Strings.Left(lstDados(2).List(iAux), InStr(lstDados(2).List(iAux), "-") - 1))
                 End If
             Next
         Else

@@ -139,11 +139,9 @@ Partial Friend Class f77ESOSAfastLegais
                 If lstDados(0).Selected(j) Then
                     iTotCol = iTotCol + 1
                     ReDim Preserve iFilial(iTotCol)
-                    ' The dash position is taken from the list's current Text and applied to
-                    ' every selected entry. All entries must therefore carry their code before
-                    ' a dash at the same column. Val turns the code into the branch number
-                    ' used in the IN filter.
-                    iFilial(iTotCol) = Val(Trim(Strings.Left(lstDados(0).List(j), InStr(lstDados(0).Text, "-") - 1)))
+                    ' The code is the text before the entry's dash. Val turns it into the
+                    ' branch number used in the IN filter.
+                    iFilial(iTotCol) = Val(Trim(Strings.Left(lstDados(0).List(j), InStr(lstDados(0).List(j), "-") - 1)))
                 End If
             Next
         End If
@@ -158,7 +156,7 @@ Partial Friend Class f77ESOSAfastLegais
                 If lstDados(1).Selected(j) Then
                     iTotCol = iTotCol + 1
                     ReDim Preserve ListaLotOK(iTotCol)
-                    ListaLotOK(iTotCol) = Trim(Strings.Left(lstDados(1).List(j), InStr(lstDados(1).Text, "-") - 1))
+                    ListaLotOK(iTotCol) = Trim(Strings.Left(lstDados(1).List(j), InStr(lstDados(1).List(j), "-") - 1))
                 End If
             Next
         End If
@@ -172,7 +170,7 @@ Partial Friend Class f77ESOSAfastLegais
                 If lstDados(2).Selected(j) Then
                     iTotCol = iTotCol + 1
                     ReDim Preserve ListaTipoPessoa(iTotCol)
-                    ListaTipoPessoa(iTotCol) = Trim(Strings.Left(lstDados(2).List(j), InStr(lstDados(2).Text, "-") - 1))
+                    ListaTipoPessoa(iTotCol) = Trim(Strings.Left(lstDados(2).List(j), InStr(lstDados(2).List(j), "-") - 1))
                 End If
             Next
         Else

@@ -90,7 +90,7 @@ Private Sub CRMATR1_Resposta(ByVal Status As Boolean) Handles CRMATR1.Resposta
 
             ' The employee is accepted only if their person type appears in lstDados(2).
             For I = 0 To lstDados(2).ListCount - 1
-                If .CR_oTpPessoaCodigo = Trim(Microsoft.VisualBasic.Left(lstDados(2).List(I), InStr(Me.lstDados(2).Text, "-") - 1)) Then
+                If .CR_oTpPessoaCodigo = Trim(Microsoft.VisualBasic.Left(lstDados(2).List(I), InStr(lstDados(2).List(I), "-") - 1)) Then
                     lbAchouStr = True
                     Exit For
                 End If

@@ -111,7 +111,7 @@ Partial Class f77EsoAvisoPrevio
                     ReDim Preserve iFilVali(iCont1)
                     ' Each selected entry contributes only the text before its hyphen. Index 0 of
                     ' the filter arrays stays empty, so the query loops start at 1.
-                    iFilVali(iCont1) = Val(Trim(Strings.Left(lstDados(0).List(iCont2), InStr(lstDados(0).Text, "-") - 1)))
+                    iFilVali(iCont1) = Val(Trim(Strings.Left(lstDados(0).List(iCont2), InStr(lstDados(0).List(iCont2), "-") - 1)))
                 End If
 
             Next iCont2
@@ -128,7 +128,7 @@ Partial Class f77EsoAvisoPrevio
                 If lstDados(1).Selected(iCont2) = True Then
                     iCont1 = iCont1 + 1
                     ReDim Preserve sLotacao(iCont1)
-                    sLotacao(iCont1) = Trim(Strings.Left(lstDados(1).List(iCont2), InStr(lstDados(1).Text, "-") - 1))
+                    sLotacao(iCont1) = Trim(Strings.Left(lstDados(1).List(iCont2), InStr(lstDados(1).List(iCont2), "-") - 1))
                 End If
 
             Next iCont2
@@ -144,7 +144,7 @@ Partial Class f77EsoAvisoPrevio
                 If lstDados(2).Selected(iCont2) = True Then
                     iCont1 = iCont1 + 1
                     ReDim Preserve sTipoPessoa(iCont1)
-                    sTipoPessoa(iCont1) = Trim(Strings.Left(lstDados(2).List(iCont2), InStr(lstDados(2).Text, "-") - 1))
+                    sTipoPessoa(iCont1) = Trim(Strings.Left(lstDados(2).List(iCont2), InStr(lstDados(2).List(iCont2), "-") - 1))
                 End If
             Next iCont2
         Else

@@ -83,7 +83,7 @@ Partial Friend Class f77EsoReintegracao
                 If lstDados.Item(0).Selected(iCont) = True Then
                     b = b + 1
                     ReDim Preserve vVetPossui(b)
-                    vVetPossui(b) = Val(Trim(Strings.Left(lstDados.Item(0).List(iCont), InStr(DirectCast(lstDados.Item(0), System.Windows.Forms.ListBox).Text, "-") - 1)))
+                    vVetPossui(b) = Val(Trim(Strings.Left(lstDados.Item(0).List(iCont), InStr(lstDados.Item(0).List(iCont), "-") - 1)))
                 End If
             Next
         End If
@@ -95,7 +95,7 @@ Partial Friend Class f77EsoReintegracao
                 If lstDados.Item(1).Selected(iCont) = True Then
                     b = b + 1
                     ReDim Preserve vVetPart(b)
-                    vVetPart(b) = Trim(Strings.Left(lstDados.Item(1).List(iCont), InStr(DirectCast(lstDados.Item(1), System.Windows.Forms.ListBox).Text, "-") - 1))
+                    vVetPart(b) = Trim(Strings.Left(lstDados.Item(1).List(iCont), InStr(lstDados.Item(1).List(iCont), "-") - 1))
                 End If
             Next
         End If
@@ -106,7 +106,7 @@ Partial Friend Class f77EsoReintegracao
                 If lstDados.Item(2).Selected(iCont) = True Then
                     b = b + 1
                     ReDim Preserve aVetCateg(b)
-                    aVetCateg(b) = Trim(Strings.Left(lstDados.Item(2).List(iCont), InStr(DirectCast(lstDados.Item(2), System.Windows.Forms.ListBox).Text, "-") - 1))
+                    aVetCateg(b) = Trim(Strings.Left(lstDados.Item(2).List(iCont), InStr(lstDados.Item(2).List(iCont), "-") - 1))
                 End If
             Next
         Else

@@ -120,7 +120,7 @@ Partial Friend Class f77EsoReintegracao
 				' A worker is accepted only if their person type code matches an entry in
 				' lstDados(2).
 				For i = 0 To lstDados(2).ListCount - 1
-					If .CR_oTpPessoaCodigo = Trim(VB.Left(lstDados(2).List(i), InStr(lstDados(2).Text, "-") - 1)) Then
+					If .CR_oTpPessoaCodigo = Trim(VB.Left(lstDados(2).List(i), InStr(lstDados(2).List(i), "-") - 1)) Then
 						iColabApt = True
 						Exit For
 					End If

@@ -88,7 +88,7 @@ Partial Class f77EsoS2400BenefPrevid
                     iRepet = iRepet + 1
                     ReDim Preserve iArray(iRepet)
                     ' The code is the text before the first hyphen of the entry, trimmed.
-                    iArray(iRepet) = Val(Trim(Strings.Left(lstDados(0).List(iFim), InStr(lstDados(0).Text, "-") - 1)))
+                    iArray(iRepet) = Val(Trim(Strings.Left(lstDados(0).List(iFim), InStr(lstDados(0).List(iFim), "-") - 1)))
                 End If
             Next
         End If
@@ -100,7 +100,7 @@ Partial Class f77EsoS2400BenefPrevid
                 If lstDados(1).Selected(iFim) Then
                     iRepet = iRepet + 1
                     ReDim Preserve sEstab(iRepet)
-                    sEstab(iRepet) = Trim(Strings.Left(lstDados(1).List(iFim), InStr(lstDados(1).Text, "-") - 1))
+                    sEstab(iRepet) = Trim(Strings.Left(lstDados(1).List(iFim), InStr(lstDados(1).List(iFim), "-") - 1))
                 End If
             Next
         End If
@@ -112,7 +112,7 @@ Partial Class f77EsoS2400BenefPrevid
                 If lstDados(2).Selected(iFim) Then
                     iRepet = iRepet + 1
                     ReDim Preserve sTpPess(iRepet)
-                    sTpPess(iRepet) = Trim(Strings.Left(lstDados(2).List(iFim), InStr(lstDados(2).Text, "-") - 1))
+                    sTpPess(iRepet) = Trim(Strings.Left(lstDados(2).List(iFim), InStr(lstDados(2).List(iFim), "-") - 1))
                 End If
             Next
         Else

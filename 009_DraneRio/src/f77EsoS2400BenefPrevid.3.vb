@@ -447,7 +447,7 @@ TrataErro:
                 bAchouTpPess = False
                 For i = 0 To lstDados.Item(2).ListCount - 1
                     ' List 2 items start with the person-type code followed by "-".
-                    If .CR_oTpPessoaCodigo = Trim(Strings.Left(lstDados.Item(2).List(i), InStr(lstDados.Item(2).Text, "-") - 1)) Then
+                    If .CR_oTpPessoaCodigo = Trim(Strings.Left(lstDados.Item(2).List(i), InStr(lstDados.Item(2).List(i), "-") - 1)) Then
                         bAchouTpPess = True
                         Exit For
                     End If
