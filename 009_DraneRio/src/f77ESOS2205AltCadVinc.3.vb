@@ -73,10 +73,8 @@ Partial Friend Class f77ESOS2205AltCadVinc
                 If Me.lstDados.Item(0).Selected(iLin) = True Then
                     iTotLsDadosItem1 = iTotLsDadosItem1 + 1
                     ReDim Preserve mCodFil(iTotLsDadosItem1)
-                    ' The code is the text before the dash, converted with Val. The dash position
-                    ' comes from the list's Text, not from the item, so every item must have its
-                    ' dash in the same column.
-                    mCodFil(iTotLsDadosItem1) = Val(Trim(VB.Left(lstDados.Item(0).List(iLin), VB.InStr(lstDados.Item(0).Text, "-") - 1)))
+                    ' The code is the text before the item's dash, converted with Val.
+                    mCodFil(iTotLsDadosItem1) = Val(Trim(VB.Left(lstDados.Item(0).List(iLin), VB.InStr(lstDados.Item(0).List(iLin), "-") - 1)))
                 End If
             Next iLin
         End If
@@ -89,7 +87,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
                 If Me.lstDados.Item(1).Selected(iLin) = True Then
                     iTotLsDadosItem1 = iTotLsDadosItem1 + 1
                     ReDim Preserve mCodLotacao(iTotLsDadosItem1)
-                    mCodLotacao(iTotLsDadosItem1) = Trim(VB.Left(lstDados.Item(1).List(iLin), VB.InStr(lstDados.Item(1).Text, "-") - 1))
+                    mCodLotacao(iTotLsDadosItem1) = Trim(VB.Left(lstDados.Item(1).List(iLin), VB.InStr(lstDados.Item(1).List(iLin), "-") - 1))
                 End If
             Next iLin
         End If
@@ -102,13 +100,12 @@ Partial Friend Class f77ESOS2205AltCadVinc
                 If Me.lstDados.Item(2).Selected(iLin) = True Then
                     iTotLsDadosItem1 = iTotLsDadosItem1 + 1
                     ReDim Preserve mCodTipoPess(iTotLsDadosItem1)
-                    mCodTipoPess(iTotLsDadosItem1) = Trim(VB.Left(lstDados.Item(2).List(iLin), VB.InStr(lstDados.Item(2).Text, "-") - 1))
+                    mCodTipoPess(iTotLsDadosItem1) = Trim(VB.Left(lstDados.Item(2).List(iLin), VB.InStr(lstDados.Item(2).List(iLin), "-") - 1))
                 End If
             Next iLin
         Else
             ' With no person type selected, every item in the list is taken. The pesTipoPessoa IN
-            ' clause is therefore always built. No item is current then (Text is empty), so each
-            ' item's own dash is used.
+            ' clause is therefore always built.
             iTotLsDadosItem1 = 0
             For iLin = 0 To Me.lstDados.Item(2).ListCount - 1
                 iTotLsDadosItem1 = iTotLsDadosItem1 + 1

@@ -137,7 +137,7 @@ Partial Friend Class f77ESOSaneamentoInfo
 				' iIndexTpPessoa is not used after this loop, so it has no effect on what gets
 				' added.
 				For iIndexTpPessoa = 0 To lstDados.Item(2).ListCount - 1
-					If .CR_oTpPessoaCodigo = VB.Trim(VB.Left(lstDados.Item(2).List(iIndexTpPessoa), InStr(lstDados.Item(2).Text, "-") - 1)) Then Exit For
+					If .CR_oTpPessoaCodigo = VB.Trim(VB.Left(lstDados.Item(2).List(iIndexTpPessoa), InStr(lstDados.Item(2).List(iIndexTpPessoa), "-") - 1)) Then Exit For
 				Next 
 				
 				For iIndex = 0 To lstDados.Item(3).ListCount - 1

@@ -165,7 +165,7 @@ Partial Friend Class f77EsoS2260ConvTrabInterm
                     ' The person's type code is compared with the text before the first "-" of a
                     ' list 2 entry. If no entry matches, the person is rejected and lCodPessoa
                     ' keeps its previous value.
-                    If Trim(.CR_oTpPessoaCodigo) = Left(lstDados(CShort(2)).List(i), InStr(lstDados(CShort(2)).Text, "-") - 1) Then
+                    If Trim(.CR_oTpPessoaCodigo) = Left(lstDados(CShort(2)).List(i), InStr(lstDados(CShort(2)).List(i), "-") - 1) Then
                         achou = True
                         Exit For
                     End If
