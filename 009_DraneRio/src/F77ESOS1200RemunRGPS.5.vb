@@ -1267,7 +1267,7 @@ Partial Class f77ESOS1200RemunRGPS
                                 ' but the payment record is still saved below.
                                 sSql = "SELECT DISTINCT  rtlNroFilial, rtlCodLotacao FROM RATEIO_LOTAC"
                                 sSql = sSql & " WHERE rtlCodPessoa = " & rsHeader.Fields("fihCodPessoa").Value
-                                sSql = sSql & " AND rtlCodEmpresa = " & rsHeader.Fields("fihCodEmpresa").Value
+                                sSql = sSql & " AND rtlCodEmpresa = '" & rsHeader.Fields("fihCodEmpresa").Value & "'"
                                 sSql = sSql & " AND rtlNroFilial = " & rsHeader.Fields("fihNroFilial").Value
                                 sSql = sSql & " AND rtlDataCompet = " & rsHeader.Fields("fihDataCompet").Value
                                 sSql = sSql & " AND rtlTipoFolha = '" & rsHeader.Fields("fihTipoFolha").Value & "'"
@@ -1302,7 +1302,7 @@ Partial Class f77ESOS1200RemunRGPS
                                 Do While Not rsRateio.EOF
                                     sSql = "SELECT * FROM RATEIO_LOTAC,RUBRICA"
                                     sSql = sSql & " WHERE rtlCodPessoa = " & rsHeader.Fields("fihCodPessoa").Value
-                                    sSql = sSql & " AND rtlCodEmpresa = " & rsHeader.Fields("fihCodEmpresa").Value
+                                    sSql = sSql & " AND rtlCodEmpresa = '" & rsHeader.Fields("fihCodEmpresa").Value & "'"
                                     sSql = sSql & " AND rtlNroFilial = " & rsRateio.Fields("rtlNroFilial").Value
                                     sSql = sSql & " AND rtlCodLotacao = '" & rsRateio.Fields("rtlCodLotacao").Value & "'"
                                     sSql = sSql & " AND rtlDataCompet = " & rsHeader.Fields("fihDataCompet").Value
@@ -1891,7 +1891,7 @@ Partial Class f77ESOS1200RemunRGPS
                                             Else
                                                 sSql = "SELECT DISTINCT  rtlNroFilial, rtlCodLotacao FROM RATEIO_LOTAC"
                                                 sSql = sSql & " WHERE rtlCodPessoa = " & rsHeaderOrig.Fields("fihCodPessoa").Value
-                                                sSql = sSql & " AND rtlCodEmpresa = " & rsHeaderOrig.Fields("fihCodEmpresa").Value
+                                                sSql = sSql & " AND rtlCodEmpresa = '" & rsHeaderOrig.Fields("fihCodEmpresa").Value & "'"
                                                 sSql = sSql & " AND rtlNroFilial = " & rsHeaderOrig.Fields("fihNroFilial").Value
                                                 sSql = sSql & " AND rtlDataCompet = " & rsHeaderOrig.Fields("fihDataCompet").Value
                                                 sSql = sSql & " AND rtlTipoFolha = '" & rsHeaderOrig.Fields("fihTipoFolha").Value & "'"
@@ -1920,7 +1920,7 @@ Partial Class f77ESOS1200RemunRGPS
                                                 Do While Not rsRateio.EOF
                                                     sSql = "SELECT * FROM RATEIO_LOTAC,RUBRICA"
                                                     sSql = sSql & " WHERE rtlCodPessoa = " & rsHeaderOrig.Fields("fihCodPessoa").Value
-                                                    sSql = sSql & " AND rtlCodEmpresa = " & rsHeaderOrig.Fields("fihCodEmpresa").Value
+                                                    sSql = sSql & " AND rtlCodEmpresa = '" & rsHeaderOrig.Fields("fihCodEmpresa").Value & "'"
                                                     sSql = sSql & " AND rtlNroFilial = " & rsRateio.Fields("rtlNroFilial").Value
                                                     sSql = sSql & " AND rtlCodLotacao = '" & rsRateio.Fields("rtlCodLotacao").Value & "'"
                                                     sSql = sSql & " AND rtlDataCompet = " & rsHeaderOrig.Fields("fihDataCompet").Value

@@ -1130,7 +1130,7 @@ Partial Class f77ESOS2399Deslig
                     'Iniciando o rateio pela lotação
                     sComando = "SELECT DISTINCT  rtlNroFilial, rtlCodLotacao FROM RATEIO_LOTAC"
                     sComando = sComando & " WHERE rtlCodPessoa = " & rsFin!fihCodPessoa.Value
-                    sComando = sComando & " AND rtlCodEmpresa = " & rsFin!fihCodEmpresa.Value
+                    sComando = sComando & " AND rtlCodEmpresa = '" & rsFin!fihCodEmpresa.Value & "'"
                     sComando = sComando & " AND rtlNroFilial = " & rsFin!fihNroFilial.Value
                     sComando = sComando & " AND rtlDataCompet = " & rsFin!fihDataCompet.Value
                     sComando = sComando & " AND rtlTipoFolha = '" & rsFin!fihTipoFolha.Value & "'"
@@ -1165,7 +1165,7 @@ Partial Class f77ESOS2399Deslig
 
                             sComando = "SELECT * FROM RATEIO_LOTAC,RUBRICA"
                             sComando = sComando & " WHERE rtlCodPessoa = " & rsFin!fihCodPessoa.Value
-                            sComando = sComando & " AND rtlCodEmpresa = " & rsFin!fihCodEmpresa.Value
+                            sComando = sComando & " AND rtlCodEmpresa = '" & rsFin!fihCodEmpresa.Value & "'"
                             sComando = sComando & " AND rtlNroFilial = " & rsLotacao!rtlNroFilial.Value
                             sComando = sComando & " AND rtlCodLotacao = '" & rsLotacao!rtlCodLotacao.Value & "'"
                             sComando = sComando & " AND rtlDataCompet = " & rsFin!fihDataCompet.Value

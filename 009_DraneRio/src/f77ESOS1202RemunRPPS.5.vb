@@ -1080,7 +1080,7 @@ Partial Class f77ESOS1202RemunRPPS
                 Else
                     sRescisao = "SELECT DISTINCT  rtlNroFilial, rtlCodLotacao FROM RATEIO_LOTAC"
                     sRescisao = sRescisao & " WHERE rtlCodPessoa = " & rsHeaderPa.Fields("fihCodPessoa").Value
-                    sRescisao = sRescisao & " AND rtlCodEmpresa = " & rsHeaderPa.Fields("fihCodEmpresa").Value
+                    sRescisao = sRescisao & " AND rtlCodEmpresa = '" & rsHeaderPa.Fields("fihCodEmpresa").Value & "'"
                     sRescisao = sRescisao & " AND rtlNroFilial = " & rsHeaderPa.Fields("fihNroFilial").Value
                     sRescisao = sRescisao & " AND rtlDataCompet = " & rsHeaderPa.Fields("fihDataCompet").Value
                     sRescisao = sRescisao & " AND rtlTipoFolha = '" & rsHeaderPa.Fields("fihTipoFolha").Value & "'"
@@ -1115,7 +1115,7 @@ Partial Class f77ESOS1202RemunRPPS
                     While rsTetoPrev.EOF = False
                         sRescisao = "SELECT * FROM RATEIO_LOTAC,RUBRICA"
                         sRescisao = sRescisao & " WHERE rtlCodPessoa = " & rsHeaderPa.Fields("fihCodPessoa").Value
-                        sRescisao = sRescisao & " AND rtlCodEmpresa = " & rsHeaderPa.Fields("fihCodEmpresa").Value
+                        sRescisao = sRescisao & " AND rtlCodEmpresa = '" & rsHeaderPa.Fields("fihCodEmpresa").Value & "'"
                         sRescisao = sRescisao & " AND rtlNroFilial = " & rsTetoPrev.Fields("rtlNroFilial").Value
                         sRescisao = sRescisao & " AND rtlCodLotacao = '" & rsTetoPrev.Fields("rtlCodLotacao").Value & "'"
                         sRescisao = sRescisao & " AND rtlDataCompet = " & rsHeaderPa.Fields("fihDataCompet").Value
@@ -1621,7 +1621,7 @@ Partial Class f77ESOS1202RemunRPPS
                                 Else
                                     sRescisao = "SELECT DISTINCT  rtlNroFilial, rtlCodLotacao FROM RATEIO_LOTAC"
                                     sRescisao = sRescisao & " WHERE rtlCodPessoa = " & rsFichaFinancComp1Pa.Fields("fihCodPessoa").Value
-                                    sRescisao = sRescisao & " AND rtlCodEmpresa = " & rsFichaFinancComp1Pa.Fields("fihCodEmpresa").Value
+                                    sRescisao = sRescisao & " AND rtlCodEmpresa = '" & rsFichaFinancComp1Pa.Fields("fihCodEmpresa").Value & "'"
                                     sRescisao = sRescisao & " AND rtlNroFilial = " & rsFichaFinancComp1Pa.Fields("fihNroFilial").Value
                                     sRescisao = sRescisao & " AND rtlDataCompet = " & rsFichaFinancComp1Pa.Fields("fihDataCompet").Value
                                     sRescisao = sRescisao & " AND rtlTipoFolha = '" & rsFichaFinancComp1Pa.Fields("fihTipoFolha").Value & "'"
@@ -1659,7 +1659,7 @@ Partial Class f77ESOS1202RemunRPPS
                                     While rsTetoPrev.EOF = False
                                         sRescisao = "SELECT * FROM RATEIO_LOTAC,RUBRICA"
                                         sRescisao = sRescisao & " WHERE rtlCodPessoa = " & rsFichaFinancComp1Pa.Fields("fihCodPessoa").Value
-                                        sRescisao = sRescisao & " AND rtlCodEmpresa = " & rsFichaFinancComp1Pa.Fields("fihCodEmpresa").Value
+                                        sRescisao = sRescisao & " AND rtlCodEmpresa = '" & rsFichaFinancComp1Pa.Fields("fihCodEmpresa").Value & "'"
                                         sRescisao = sRescisao & " AND rtlNroFilial = " & rsTetoPrev.Fields("rtlNroFilial").Value
                                         sRescisao = sRescisao & " AND rtlCodLotacao = '" & rsTetoPrev.Fields("rtlCodLotacao").Value & "'"
                                         sRescisao = sRescisao & " AND rtlDataCompet = " & rsFichaFinancComp1Pa.Fields("fihDataCompet").Value

@@ -1280,7 +1280,7 @@ Partial Friend Class f77ESOS2299Deslig
                         sSelect = sSelect & " WHERE rtlCodPessoa = " & rsFolha.Fields("fihCodPessoa").Value
                         sSelect = sSelect & " AND rtlCodEmpresa = '" & rsFolha.Fields("fihCodEmpresa").Value & "'"
                         sSelect = sSelect & " AND rtlNroFilial = " & rs_Geral_rtl.Fields("rtlNroFilial").Value
-                        sSelect = sSelect & " AND rtlCodLotacao = " & rs_Geral_rtl.Fields("rtlCodLotacao").Value
+                        sSelect = sSelect & " AND rtlCodLotacao = '" & rs_Geral_rtl.Fields("rtlCodLotacao").Value & "'"
                         sSelect = sSelect & " AND rtlDataCompet = " & rsFolha.Fields("fihDataCompet").Value
 
                         sSelect = sSelect & " AND rtlTipoFolha = '" & rsFolha.Fields("fihTipoFolha").Value & "'"
@@ -1749,7 +1749,7 @@ Partial Friend Class f77ESOS2299Deslig
 
                                     sSelect = "SELECT DISTINCT  rtlNroFilial, rtlCodLotacao FROM RATEIO_LOTAC"
                                     sSelect = sSelect & " WHERE rtlCodPessoa = " & rs_Geral_FicFin.Fields("fihCodPessoa").Value
-                                    sSelect = sSelect & " AND rtlCodEmpresa = " & rs_Geral_FicFin.Fields("fihCodEmpresa").Value
+                                    sSelect = sSelect & " AND rtlCodEmpresa = '" & rs_Geral_FicFin.Fields("fihCodEmpresa").Value & "'"
                                     sSelect = sSelect & " AND rtlNroFilial = " & rs_Geral_FicFin.Fields("fihNroFilial").Value
                                     sSelect = sSelect & " AND rtlDataCompet = " & rs_Geral_FicFin.Fields("fihDataCompet").Value
                                     sSelect = sSelect & " AND rtlTipoFolha = '" & rs_Geral_FicFin.Fields("fihTipoFolha").Value & "'"
@@ -1779,9 +1779,9 @@ Partial Friend Class f77ESOS2299Deslig
                                         'Vai gravando cada ocorrencia da rubrica existente no rateio não-agrupado
                                         sSelect = "SELECT * FROM RATEIO_LOTAC,RUBRICA"
                                         sSelect = sSelect & " WHERE rtlCodPessoa = " & rs_Geral_FicFin.Fields("fihCodPessoa").Value
-                                        sSelect = sSelect & " AND rtlCodEmpresa = " & rs_Geral_FicFin.Fields("fihCodEmpresa").Value
+                                        sSelect = sSelect & " AND rtlCodEmpresa = '" & rs_Geral_FicFin.Fields("fihCodEmpresa").Value & "'"
                                         sSelect = sSelect & " AND rtlNroFilial = " & rs_Geral_rtl.Fields("rtlNroFilial").Value
-                                        sSelect = sSelect & " AND rtlCodLotacao = " & rs_Geral_rtl.Fields("rtlCodLotacao").Value
+                                        sSelect = sSelect & " AND rtlCodLotacao = '" & rs_Geral_rtl.Fields("rtlCodLotacao").Value & "'"
                                         sSelect = sSelect & " AND rtlDataCompet = " & rs_Geral_FicFin.Fields("fihDataCompet").Value
 
                                         sSelect = sSelect & " AND rtlTipoFolha = '" & rs_Geral_FicFin.Fields("fihTipoFolha").Value & "'"
