@@ -143,12 +143,14 @@ Partial Friend Class f77ESOS1200Impressao
 
         If optOpc.Item(0).Value Then
             sComando = sComando & " AND {ESO_S1200_REMUN.UltEvtCompet} = 2"
+            sComando = sComando & " AND {ESO_S1200_REMUN.tpAmb} = " & CR77LibWS_eSocial.gTipoAmbAtualeSocial
             sComando = sComando & " AND {ESO_S1200_REMUN.Exportado} = 'S'"
             Report1.SetFormula("Titulo= 'Eventos de Remuneração (S-1200)'", 1)
             Report1.SetFormula("SubTitulo= 'Exportações com Sucesso'", 2)
         ElseIf optOpc.Item(1).Value Then
             'eSocial
             sComando = sComando & " AND {ESO_S1200_REMUN.UltEvtCompet} = 1"
+            sComando = sComando & " AND {ESO_S1200_REMUN.tpAmb} = " & CR77LibWS_eSocial.gTipoAmbAtualeSocial
             sComando = sComando & " AND {ESO_S1200_REMUN.Exportado} = 'S'"
             Report1.SetFormula("Titulo= 'Eventos de Remuneração (S-1200)'", 1)
             Report1.SetFormula("SubTitulo= 'Exportações sem Recibo de Retorno'", 2)

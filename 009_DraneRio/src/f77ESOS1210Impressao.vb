@@ -135,11 +135,13 @@ Private Sub sImprime()
         .SetFormula("NomEmpr= '" & Replace(HSIS.NomeEmpresa, "'", "''") & "'", 0)
         If Me.optOpc(0).Value = True Then
             sFormula = sFormula & " AND {ESO_S1210_PAGTO_REND_TRAB.UltEvtCompet} = 2"
+            sFormula = sFormula & " AND {ESO_S1210_PAGTO_REND_TRAB.tpAmb} = " & gTipoAmbAtualeSocial
             sFormula = sFormula & " AND {ESO_S1210_PAGTO_REND_TRAB.Exportado} = '" & "S" & "'"
             .SetFormula("Titulo= 'Eventos de Pagamento (S-1210)'", 1)
             .SetFormula("SubTitulo= 'Exportações com Sucesso'", 2)
         ElseIf Me.optOpc(1).Value = True Then
             sFormula = sFormula & " AND {ESO_S1210_PAGTO_REND_TRAB.UltEvtCompet} = 1"
+            sFormula = sFormula & " AND {ESO_S1210_PAGTO_REND_TRAB.tpAmb} = " & gTipoAmbAtualeSocial
             sFormula = sFormula & " AND {ESO_S1210_PAGTO_REND_TRAB.Exportado} = '" & "S" & "'"
             .SetFormula("Titulo= 'Eventos de Pagamento (S-1210)'", 1)
             .SetFormula("SubTitulo= 'Exportações sem Recibo de Retorno'", 2)

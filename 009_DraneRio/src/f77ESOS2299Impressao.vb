@@ -173,6 +173,7 @@ Partial Friend Class f77ESOS2299Impressao
 
             ' Value 2 marks the latest event with a return receipt.
             sFiltro = sFiltro & " AND {ESO_S2299_REMUN.UltEvtCompet} = 2"
+            sFiltro = sFiltro & " AND {ESO_S2299_REMUN.tpAmb} = " & gTipoAmbAtualeSocial
             sFiltro = sFiltro & " AND {ESO_S2299_REMUN.Exportado} = 'S'"
 
             Report1.SetFormula("Titulo= 'Eventos de Remuneração (S-2299)'", 1)
@@ -181,6 +182,7 @@ Partial Friend Class f77ESOS2299Impressao
         ElseIf Me.optOpc(1).Value = True Then
             ' Value 1 marks the latest event without a return receipt.
             sFiltro = sFiltro & " AND {ESO_S2299_REMUN.UltEvtCompet} = 1"
+            sFiltro = sFiltro & " AND {ESO_S2299_REMUN.tpAmb} = " & gTipoAmbAtualeSocial
             sFiltro = sFiltro & " AND {ESO_S2299_REMUN.Exportado} = 'S'"
 
             Report1.SetFormula("Titulo= 'Eventos de Remuneração (S-2299)'", 1)

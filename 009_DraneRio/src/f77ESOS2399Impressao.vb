@@ -178,6 +178,7 @@ Friend Class f77ESOS2399Impressao
         If optOpc(0).Value = True Then
 
             sSelFormula = sSelFormula & " AND {ESO_S2399_REMUN.UltEvtCompet} = 2"
+            sSelFormula = sSelFormula & " AND {ESO_S2399_REMUN.tpAmb} = " & gTipoAmbAtualeSocial
             sSelFormula = sSelFormula & " AND {ESO_S2399_REMUN.Exportado} = 'S'"
 
             Report1.SetFormula("Titulo= 'Eventos de Remuneração (S-2399)'", 1)
@@ -186,6 +187,7 @@ Friend Class f77ESOS2399Impressao
         ElseIf optOpc(1).Value = True Then
 
             sSelFormula = sSelFormula & " AND {ESO_S2399_REMUN.UltEvtCompet} = 1"
+            sSelFormula = sSelFormula & " AND {ESO_S2399_REMUN.tpAmb} = " & gTipoAmbAtualeSocial
             sSelFormula = sSelFormula & " AND {ESO_S2399_REMUN.Exportado} = 'S'"
 
             Report1.SetFormula("Titulo= 'Eventos de Remuneração (S-2399)'", 1)
