@@ -125,9 +125,9 @@ Partial Friend Class f77ESOS1207BenPrev
 
                     .LeProximo()
                 Loop
-                ' With fewer than 30 records, blank rows fill the visible height at 230 units per
-                ' row. For example, a height of 4600 gives 20 rows.
-                If iTotReg < 30 Then
+                ' With fewer than 30 records, blank rows pad the grid up to the visible height at 230
+                ' units per row. For example, a height of 4600 gives 20 rows.
+                If iTotReg < 30 And GridHeader.Height / 230 > GridHeader.Rows Then
                     GridHeader.Rows = ((GridHeader.Height / 230))
                 End If
                 If iTotReg > 0 Then

@@ -285,7 +285,7 @@ Erro:
                 .LeProximo()
             Loop
 
-            If i1 < 14 Then
+            If i1 < 14 And GridHeader.Height / 230 > GridHeader.Rows Then
                 GridHeader.Rows = GridHeader.Height / 230
             End If
             For i = 1 To 30

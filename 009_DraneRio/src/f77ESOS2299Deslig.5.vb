@@ -154,9 +154,9 @@ TrataErro:
 
 				Loop
 
-				' When there are few records, the row count is derived from the grid height, so
-				' blank rows fill the visible area. For example, a height of 4600 gives 20 rows.
-				If vlReg < 30 Then
+				' When there are few records, blank rows pad the grid up to the row count derived
+				' from its height. For example, a height of 4600 gives 20 rows.
+				If vlReg < 30 And GridHeader.Height / 230 > GridHeader.Rows Then
 					GridHeader.Rows = GridHeader.Height / 230
 				End If
 

@@ -125,7 +125,7 @@ Partial Class f77ESOS2399Deslig
 
                 ' Pads the grid with blank rows to fill its height, at 230 per row. For example, a
                 ' height of 4600 gives 20 rows.
-                If Lp < 30 Then
+                If Lp < 30 And GridHeader.Height / 230 > GridHeader.Rows Then
                     GridHeader.Rows = GridHeader.Height / 230
                 End If
 
