@@ -468,7 +468,7 @@ Partial Friend Class f77ESOS2299Deslig
                     If rsPgtoVinculo.Fields("hmvCodEmpresa").Value <> rsPgto.Fields("hmvCodEmpresa").Value Then
                         ' Without the eSocial movement code, only a message is shown and no record
                         ' is written for this person; the loop goes on.
-                        If IsNull6(rsPgto.Fields("hmvCodMovimESocial").Value) Or Trim(CStr(rsPgto.Fields("hmvCodMovimESocial").Value)) = "" Then
+                        If IsNull6(rsPgto.Fields("hmvCodMovimESocial").Value) OrElse Trim(CStr(rsPgto.Fields("hmvCodMovimESocial").Value)) = "" Then
                             MsgBox6("Colaborador " & rsPgtoVinculo.Fields("hmvNroMatrExterno").Value & " transferido para empr. " & rsPgtoVinculo.Fields("hmvCodEmpresa").Value & " sem preenchimento do cód. movimentação eSocial", MsgBoxStyle.Critical, "Crítica")
                         Else
                             With oEsoS2299Rem

@@ -153,7 +153,7 @@ Partial Friend Class f77ESOS2399Deslig
                 ' carregando dados da versão de leiaute e identificação do evento
                 '----------------------------------------------------------------------------
                 sArqGerado.evtTSVTermino.ideEvento.indRetif = If(VB6VariantMethods.IsNull6(Qry.Fields("indRetificacao").Value), 0, Qry.Fields("indRetificacao").Value)
-                If (Not VB6VariantMethods.IsNull6(Qry.Fields("indRetificacao").Value)) And Qry.Fields("indRetificacao").Value = 2 Then
+                If (Not VB6VariantMethods.IsNull6(Qry.Fields("indRetificacao").Value)) AndAlso Qry.Fields("indRetificacao").Value = 2 Then
                     sArqGerado.evtTSVTermino.ideEvento.nrRecibo = If(VB6VariantMethods.IsNull6(Qry.Fields("nrRecibo").Value), "", Qry.Fields("nrRecibo").Value)
                 Else
                     sArqGerado.evtTSVTermino.ideEvento.nrRecibo = VB6VariantMethods.Empty6
