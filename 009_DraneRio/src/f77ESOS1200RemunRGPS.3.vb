@@ -118,26 +118,6 @@ Partial Friend Class f77ESOS1200RemunRGPS
 			bExportado = True
 			iContReg = 0
 			Do While Not rsTrab.EOF
-				'Marca a tabela de controle como Exportado
-				ADOSQL = ""
-				' The row is marked exported before its XML is built, and the mark stays even
-				' if generation or signing fails later. With parameter 630 set to "1", such an
-				' event is skipped on the next run of the same batch.
-				ADOSQL = ADOSQL & " UPDATE " & "ESO_S1200_REMUN SET "
-				ADOSQL = ADOSQL & " Exportado = $[S] "
-				ADOSQL = ADOSQL & " WHERE DataGeracao = @" & VB.Left(lstLista.Text, 10)
-				ADOSQL = ADOSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-				ADOSQL = ADOSQL & " AND CodEmpresa = $[" & CR77LibLogin.HSIS.CodEmpresa & "]"
-				ADOSQL = ADOSQL & " AND Evento = $[" & "S-1200" & "]"
-				' The update is narrowed to one idEvento, so only the event being built is
-				' marked.
-				ADOSQL = ADOSQL & " AND idEvento = $[" & rsTrab.Fields("idEvento").Value & "]"
-				If CR77Lib.oSQL.CR_Traduz(ADOSQL, False) Then
-					CR77LibLogin.HSIS.BDConexao.Execute(CR77Lib.oSQL.CR_SQLGerado)
-				Else
-					lRetGer = CR77Lib.oErr.CR_ExibeErros(1019, CR77Lib.oSQL.CR_MsgErro & vbNewLine & CR77Lib.oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
-					Exit Sub
-				End If
 				' A new eSocial object is created for every worker, so groups filled for the
 				' previous worker never carry into this one.
 				uEvEventoTrabalhador = New HGeraXML.NS_evtRemun.eSocial
@@ -853,6 +833,25 @@ Partial Friend Class f77ESOS1200RemunRGPS
 				ElseIf lRetAsn <> 0 Then
 					bExportado = False
 					sMsgGeracao = sMsgGeracao & " " & rsTrab.Fields("idEvento").Value & " - HASSINA " & lRetAsn
+				Else
+					'Marca a tabela de controle como Exportado
+					ADOSQL = ""
+					' The row is marked exported only once its XML was generated and signed.
+					ADOSQL = ADOSQL & " UPDATE " & "ESO_S1200_REMUN SET "
+					ADOSQL = ADOSQL & " Exportado = $[S] "
+					ADOSQL = ADOSQL & " WHERE DataGeracao = @" & VB.Left(lstLista.Text, 10)
+					ADOSQL = ADOSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
+					ADOSQL = ADOSQL & " AND CodEmpresa = $[" & CR77LibLogin.HSIS.CodEmpresa & "]"
+					ADOSQL = ADOSQL & " AND Evento = $[" & "S-1200" & "]"
+					' The update is narrowed to one idEvento, so only the event being built is
+					' marked.
+					ADOSQL = ADOSQL & " AND idEvento = $[" & rsTrab.Fields("idEvento").Value & "]"
+					If CR77Lib.oSQL.CR_Traduz(ADOSQL, False) Then
+						CR77LibLogin.HSIS.BDConexao.Execute(CR77Lib.oSQL.CR_SQLGerado)
+					Else
+						lRetGer = CR77Lib.oErr.CR_ExibeErros(1019, CR77Lib.oSQL.CR_MsgErro & vbNewLine & CR77Lib.oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+						Exit Sub
+					End If
 				End If
 				rsTrab.MoveNext()
 			Loop

@@ -158,22 +158,6 @@ Partial Friend Class f77ESOS1202RemunRPPS
 
 			' ----------------------------- Atualiza Exportado S-1202, Gera ID e ideEvento
 			Do While Not rsT.EOF
-				sSql = ""
-				sSql = sSql & " UPDATE ESO_S1202_RMRPPS SET "
-				sSql = sSql & " Exportado = $[S] "
-				sSql = sSql & " WHERE DataGeracao = @" & VB.Left(Me.lstLista.Text, 10)
-				sSql = sSql & " AND HoraGeracao = $[" & Mid(Me.lstLista.Text, 14, 8) & "]"
-				sSql = sSql & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-				sSql = sSql & " AND Evento = $[S-1202]"
-				sSql = sSql & " AND idEvento = $[" & rsT.Fields("idEvento").Value & "]"
-
-				If oSQL.CR_Traduz(sSql, False) Then
-                    HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , ADODB.ExecuteOptionEnum.adOptionUnspecified)
-				Else
-                    iRet = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, MsgBoxStyle.Critical, "Método: MontaSet", 0)
-					Exit Sub
-				End If
-
 				' A new eSocial object is created for each event, so no data from the previous
 				' worker carries over into the next file.
 				objETrab1202 = New HGeraXML.NS_evtRmnRPPS.eSocial
@@ -714,7 +698,7 @@ Partial Friend Class f77ESOS1202RemunRPPS
                 End With
 
                 ' This check runs for every event. An empty output path stops the whole run right
-                ' there, and the current row has already been marked exported.
+                ' there, before the current row is marked exported.
                 If CR77LibWS_eSocial.gCaminhoGeraXMLeSocial = "" Then
                     MsgBox("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information)
                     Exit Sub
@@ -751,6 +735,22 @@ Partial Friend Class f77ESOS1202RemunRPPS
                 ElseIf Hassinaxml_iRetorno <> 0 Then
                     vGerado = False
                     sMsgErroJoin = sMsgErroJoin & " " & rsT.Fields("idEvento").Value & " - HASSINA " & Hassinaxml_iRetorno
+                Else
+                    sSql = ""
+                    sSql = sSql & " UPDATE ESO_S1202_RMRPPS SET "
+                    sSql = sSql & " Exportado = $[S] "
+                    sSql = sSql & " WHERE DataGeracao = @" & VB.Left(Me.lstLista.Text, 10)
+                    sSql = sSql & " AND HoraGeracao = $[" & Mid(Me.lstLista.Text, 14, 8) & "]"
+                    sSql = sSql & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+                    sSql = sSql & " AND Evento = $[S-1202]"
+                    sSql = sSql & " AND idEvento = $[" & rsT.Fields("idEvento").Value & "]"
+
+                    If oSQL.CR_Traduz(sSql, False) Then
+                        HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , ADODB.ExecuteOptionEnum.adOptionUnspecified)
+                    Else
+                        iRet = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, MsgBoxStyle.Critical, "Método: MontaSet", 0)
+                        Exit Sub
+                    End If
                 End If
 
                 rsT.MoveNext()

@@ -151,28 +151,6 @@ Partial Friend Class f77ESOS1250MensalAqsProducao
 					
 					Do While Not oRsFil.EOF
 						iQtdEventos = iQtdEventos + 1
-						lsSQL = ""
-						' The rows are marked exported before the XML is built and signed. A later
-						' failure of generation, signing or the output-path check leaves this
-						' event marked.
-						lsSQL = lsSQL & " UPDATE ESO_S1250_MENSAL_AQS_PRODUCAO SET "
-						lsSQL = lsSQL & " Exportado = $[S] "
-						
-						lsSQL = lsSQL & " WHERE DataGeracao = @" & VB.Left(lstLista.Text, 10)
-						lsSQL = lsSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-						lsSQL = lsSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-						lsSQL = lsSQL & " AND Evento = $[S-1250]"
-						lsSQL = lsSQL & " AND idEvento = $[" & oRsFil.Fields("idEvento").Value & "]"
-						
-						If oSQL.CR_Traduz(lsSQL, False) Then
-							HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , ADODB.CommandTypeEnum.adCmdUnspecified)
-						Else
-							sMsgErro = oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado
-							iCodErro = oErr.CR_ExibeErros(1019, sMsgErro, vbCritical + _
-							vbOKOnly, "Método: MontaSet", 0)
-							Exit Sub
-						End If
-						
 						oeSocial = New HGeraXML.NS_evtAqProd.eSocial
 						
 						oeSocial.evtAqProd.id = If(VB6VariantMethods.IsNull6(oRsFil.Fields("idEvento").Value), "", oRsFil.Fields("idEvento").Value)
@@ -349,7 +327,7 @@ Partial Friend Class f77ESOS1250MensalAqsProducao
 							oeSocial.evtAqProd.infoAquisProd.ideEstabAdquir.tpAquis = aTpAquis
 						End If
 						
-						' The output path is checked for each event, after that event's rows were
+						' The output path is checked for each event, before that event's rows are
 						' marked. An empty path stops the export with no summary message.
 						If CR77LibWS_eSocial.gCaminhoGeraXMLeSocial = "" Then
 							MsgBox6("Informe o parâmetro de empresa nº 4", vbInformation, Nothing)
@@ -394,6 +372,26 @@ Partial Friend Class f77ESOS1250MensalAqsProducao
 						ElseIf iRetASSI <> 0 Then
 							bGeraArqXML = False
 							sMsgErro = sMsgErro & " " & oRsFil.Fields("idEvento").Value & " - HASSINA " & iRetASSI
+						Else
+							lsSQL = ""
+							' The rows are marked exported only once the XML was built and signed.
+							lsSQL = lsSQL & " UPDATE ESO_S1250_MENSAL_AQS_PRODUCAO SET "
+							lsSQL = lsSQL & " Exportado = $[S] "
+						
+							lsSQL = lsSQL & " WHERE DataGeracao = @" & VB.Left(lstLista.Text, 10)
+							lsSQL = lsSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
+							lsSQL = lsSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+							lsSQL = lsSQL & " AND Evento = $[S-1250]"
+							lsSQL = lsSQL & " AND idEvento = $[" & oRsFil.Fields("idEvento").Value & "]"
+						
+							If oSQL.CR_Traduz(lsSQL, False) Then
+								HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , ADODB.CommandTypeEnum.adCmdUnspecified)
+							Else
+								sMsgErro = oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado
+								iCodErro = oErr.CR_ExibeErros(1019, sMsgErro, vbCritical + _
+								vbOKOnly, "Método: MontaSet", 0)
+								Exit Sub
+							End If
 						End If
 						
 						oRsFil.MoveNext()

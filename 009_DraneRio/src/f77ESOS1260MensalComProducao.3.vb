@@ -144,24 +144,6 @@ Partial Class f77ESOS1260MensalComProducao
 
                 qtdReg = 0
 
-                ' This update runs before the XML is built or signed, so the rows of this idEvento
-                ' are set to S whatever the later generation or signing result is.
-                sSQL = ""
-                sSQL = sSQL & " UPDATE ESO_S1260_MENSAL_COM_PRODUCAO SET "
-                sSQL = sSQL & " Exportado = $[S] "
-                sSQL = sSQL & " WHERE DataGeracao = @" & VB.Left(lstLista.Text, 10)
-                sSQL = sSQL & " AND HoraGeracao = $[" & VB.Mid(lstLista.Text, 14, 8) & "]"
-                sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-                sSQL = sSQL & " AND Evento = $[S-1260]"
-                sSQL = sSQL & " AND idEvento = $[" & rs1260.Fields("idEvento").Value & "]"
-
-                If oSQL.CR_Traduz(sSQL, False) Then
-                    HSIS.BDConexao.Execute(oSQL.CR_SQLGerado,  , ADODB.ExecuteOptionEnum.adOptionUnspecified)
-                Else
-                    iRetorno = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: " & "MontaSet", 0)
-                    Exit Sub
-                End If
-
                 ' A new event object is built for each idEvento. It is late bound, so member names
                 ' are resolved only when the code runs.
                 Evento = New HGeraXML.NS_evtComProd.eSocial
@@ -363,7 +345,7 @@ Partial Class f77ESOS1260MensalComProducao
 
                 End If
 
-                ' The output path is checked for each event, after that event's rows were updated.
+                ' The output path is checked for each event, before that event's rows are updated.
                 ' When it is empty, the export stops at this event, and the message names company
                 ' parameter 4.
                 If CR77LibWS_eSocial.gCaminhoGeraXMLeSocial = "" Then
@@ -399,6 +381,24 @@ Partial Class f77ESOS1260MensalComProducao
                 ElseIf iRetornoAssina <> 0 Then
                     ArqGerado = False
                     sErro = sErro & " " & rs1260.Fields("idEvento").Value & " - HASSINA " & iRetornoAssina
+                Else
+                    ' This update runs only once the XML was built and signed, so the rows of this
+                    ' idEvento are set to S only for a file ready to send.
+                    sSQL = ""
+                    sSQL = sSQL & " UPDATE ESO_S1260_MENSAL_COM_PRODUCAO SET "
+                    sSQL = sSQL & " Exportado = $[S] "
+                    sSQL = sSQL & " WHERE DataGeracao = @" & VB.Left(lstLista.Text, 10)
+                    sSQL = sSQL & " AND HoraGeracao = $[" & VB.Mid(lstLista.Text, 14, 8) & "]"
+                    sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+                    sSQL = sSQL & " AND Evento = $[S-1260]"
+                    sSQL = sSQL & " AND idEvento = $[" & rs1260.Fields("idEvento").Value & "]"
+
+                    If oSQL.CR_Traduz(sSQL, False) Then
+                        HSIS.BDConexao.Execute(oSQL.CR_SQLGerado,  , ADODB.ExecuteOptionEnum.adOptionUnspecified)
+                    Else
+                        iRetorno = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: " & "MontaSet", 0)
+                        Exit Sub
+                    End If
                 End If
 
                 rs1260.MoveNext()

@@ -793,24 +793,6 @@ Trata_Erro:
         ' nrInscContr, fill remunAvNP.
         If Not oRs.EOF Then
             gravaXML = True
-            ' atualiza status de todos os eventos selecionados para 'S'=status processando registro
-            sSql = ""
-            sSql = sSql & " UPDATE ESO_S1270_CAD_TRAB_AVUL_NP SET "
-            sSql = sSql & " Exportado = $[S] "
-            sSql = sSql & " WHERE DataGeracao = @" & Strings.Left(lstLista.Text, 10)
-            sSql = sSql & " AND HoraGeracao = $[" & Mid(lstLista.Text, 13 + 1, 8) & "]"
-            sSql = sSql & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-            sSql = sSql & " AND Evento = $[S-1270]"
-            ' Only rows carrying the first row's idEvento are marked 'S'.
-            sSql = sSql & " AND idEvento = $[" & oRs.Fields("idEvento").Value & "]"
-
-            If oSQL.CR_Traduz(sSql) Then
-                HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , -1)
-            Else
-                iRc = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet")
-                Exit Sub
-            End If
-
             Jx = 0
             s1270 = New HGeraXML.NS_evtContratAvNP.eSocial
             s1270.evtContratAvNP.id = If(IsNull6(oRs.Fields("idEvento").Value), "", oRs.Fields("idEvento").Value)
@@ -890,6 +872,24 @@ Trata_Erro:
             ElseIf iRcAssina <> 0 Then
                 gravaXML = False
                 sMensGeraXML = sMensGeraXML & " " & s1270.evtContratAvNP.id & " - HASSINA " & iRcAssina
+            Else
+                ' atualiza status de todos os eventos selecionados para 'S'=status processando registro
+                sSql = ""
+                sSql = sSql & " UPDATE ESO_S1270_CAD_TRAB_AVUL_NP SET "
+                sSql = sSql & " Exportado = $[S] "
+                sSql = sSql & " WHERE DataGeracao = @" & Strings.Left(lstLista.Text, 10)
+                sSql = sSql & " AND HoraGeracao = $[" & Mid(lstLista.Text, 13 + 1, 8) & "]"
+                sSql = sSql & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+                sSql = sSql & " AND Evento = $[S-1270]"
+                ' Only rows carrying the first row's idEvento are marked 'S'.
+                sSql = sSql & " AND idEvento = $[" & s1270.evtContratAvNP.id & "]"
+
+                If oSQL.CR_Traduz(sSql) Then
+                    HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , -1)
+                Else
+                    iRc = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet")
+                    Exit Sub
+                End If
             End If
 
         End If

@@ -701,27 +701,6 @@ TrataErro:
         If Not rsDados.EOF Then
             bXMLGerado = True
             '***********************************************************************************
-            '             '-UPDATE -  ATUALIZA REGISTROS NÃO SELECIONADOS - GERA CSV
-            '--------------------------------------------------------------
-            ssql = ""
-            ' The whole generation is marked S before any XML is written. If generation or signing
-            ' fails later, the rows stay marked S.
-            ssql = ssql & " UPDATE ESO_S1280_INFO_COMPL_PERIODIC SET "
-            ssql = ssql & " Exportado = $[S] "
-            ssql = ssql & " WHERE DataGeracao = @" & VB.Left(lstLista.Text, 10)
-            ssql = ssql & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-            ssql = ssql & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-            ssql = ssql & " AND Evento = $[S-1280]"
-            ' The filter uses the first row's idEvento. Rows from one run all share that id, so
-            ' this marks every row of the selected generation.
-            ssql = ssql & " AND idEvento = $[" & rsDados!idEvento.Value & "]"
-
-            If oSQL.CR_Traduz(ssql, False) Then
-                HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , -1) 'recordsaffected não retorna o valor correto
-            Else
-                iErro = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
-                Exit Sub
-            End If
             viCont = 0
 
 
@@ -807,6 +786,27 @@ TrataErro:
                 If iAssinaXML <> 0 Then
                     bXMLGerado = False
                     vsMsg = vsMsg & " " & Objeto1280.evtInfoComplPer.id & " - HASSINA " & iAssinaXML
+                Else
+                    '             '-UPDATE -  ATUALIZA REGISTROS NÃO SELECIONADOS - GERA CSV
+                    '--------------------------------------------------------------
+                    ssql = ""
+                    ' The whole generation is marked S only once its XML was written and signed.
+                    ssql = ssql & " UPDATE ESO_S1280_INFO_COMPL_PERIODIC SET "
+                    ssql = ssql & " Exportado = $[S] "
+                    ssql = ssql & " WHERE DataGeracao = @" & VB.Left(lstLista.Text, 10)
+                    ssql = ssql & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
+                    ssql = ssql & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+                    ssql = ssql & " AND Evento = $[S-1280]"
+                    ' The filter uses the first row's idEvento. Rows from one run all share that id, so
+                    ' this marks every row of the selected generation.
+                    ssql = ssql & " AND idEvento = $[" & Objeto1280.evtInfoComplPer.id & "]"
+
+                    If oSQL.CR_Traduz(ssql, False) Then
+                        HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , -1) 'recordsaffected não retorna o valor correto
+                    Else
+                        iErro = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                        Exit Sub
+                    End If
                 End If
             End If
         End If

@@ -656,28 +656,6 @@ TrataErro:
         If Not rRst.EOF Then
             bArqGerado = True
 
-            lsSQL = ""
-            lsSQL = lsSQL & " UPDATE ESO_S1299_FECHAMENTO_EVENTO SET "
-            lsSQL = lsSQL & " Exportado = $[S] "
-
-            lsSQL = lsSQL & " WHERE DataGeracao = @" & VB.Left(lstLista.Text, 10)
-            lsSQL = lsSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-            lsSQL = lsSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-            lsSQL = lsSQL & " AND Evento = $[S-1299]"
-
-            ' The UPDATE is limited to the idEvento of that first row, so other rows of the same
-            ' run keep their Exportado value.
-            lsSQL = lsSQL & " AND idEvento = $[" & rRst.Fields("idEvento").Value & "]"
-
-
-            If oSQL.CR_Traduz(lsSQL) Then
-                HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
-            Else
-                iRet = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
-                Exit Sub
-            End If
-
-
             'cria registro header HGERA
             iContEventos = 0
             rsCab = New HGeraXML.NS_evtFechaEvPer.eSocial
@@ -764,6 +742,27 @@ TrataErro:
                 bArqGerado = False
                 lsMsg = lsMsg & " " & rRst.Fields("idEvento").Value & " - HASSINA " & iRetHAssinaXML
 
+            Else
+                lsSQL = ""
+                lsSQL = lsSQL & " UPDATE ESO_S1299_FECHAMENTO_EVENTO SET "
+                lsSQL = lsSQL & " Exportado = $[S] "
+
+                lsSQL = lsSQL & " WHERE DataGeracao = @" & VB.Left(lstLista.Text, 10)
+                lsSQL = lsSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
+                lsSQL = lsSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+                lsSQL = lsSQL & " AND Evento = $[S-1299]"
+
+                ' The UPDATE is limited to the idEvento of that first row, so other rows of the same
+                ' run keep their Exportado value.
+                lsSQL = lsSQL & " AND idEvento = $[" & rRst.Fields("idEvento").Value & "]"
+
+
+                If oSQL.CR_Traduz(lsSQL) Then
+                    HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
+                Else
+                    iRet = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                    Exit Sub
+                End If
             End If
 
         End If

@@ -759,25 +759,6 @@ ErrorHandler:
         If Not lrSql.EOF Then
             lblGeraXML = True
 
-            '--- SOMENTE REGISTROS EXPORTADOS ANTERIORMENTE VÃO TER EVENTO EXCLUIDO
-            '--- atualiza flg de exportado
-            lsSql = ""
-            lsSql = lsSql & " UPDATE ESO_S1300_CONTR_SIND_PATRON SET "
-            lsSql = lsSql & " Exportado = $[S] "
-            lsSql = lsSql & " WHERE DataGeracao = @" & VB.Left(lstLista.Text, 10)
-            lsSql = lsSql & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-            lsSql = lsSql & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-            lsSql = lsSql & " AND Evento = $[S-1300]"
-            ' Only rows carrying the first row's idEvento are flagged as exported.
-            lsSql = lsSql & " AND idEvento = $[" & lrSql!idEvento & "]"
-
-            If oSQL.CR_Traduz(lsSql, False) Then
-                Call HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , ADODB.CommandTypeEnum.adCmdUnspecified)
-            Else
-                liCodErro12 = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
-                Exit Sub
-            End If
-
             liCont = 0
 
             loEvt = New HGeraXML.NS_evtContrSindPatr.eSocial
@@ -850,6 +831,25 @@ ErrorHandler:
             ElseIf (liCodErroAss <> 0) Then
                 lblGeraXML = False
                 lsMsgErroXML = lsMsgErroXML & " " & loEvt.evtContrSindPatr.id & " - HASSINA " & liCodErroAss
+            Else
+                '--- SOMENTE REGISTROS EXPORTADOS ANTERIORMENTE VÃO TER EVENTO EXCLUIDO
+                '--- atualiza flg de exportado
+                lsSql = ""
+                lsSql = lsSql & " UPDATE ESO_S1300_CONTR_SIND_PATRON SET "
+                lsSql = lsSql & " Exportado = $[S] "
+                lsSql = lsSql & " WHERE DataGeracao = @" & VB.Left(lstLista.Text, 10)
+                lsSql = lsSql & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
+                lsSql = lsSql & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+                lsSql = lsSql & " AND Evento = $[S-1300]"
+                ' Only rows carrying the first row's idEvento are flagged as exported.
+                lsSql = lsSql & " AND idEvento = $[" & loEvt.EvtContrSindPatr.Id & "]"
+
+                If oSQL.CR_Traduz(lsSql, False) Then
+                    Call HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , ADODB.CommandTypeEnum.adCmdUnspecified)
+                Else
+                    liCodErro12 = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                    Exit Sub
+                End If
             End If
 
         End If
