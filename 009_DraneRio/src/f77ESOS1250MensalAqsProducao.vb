@@ -183,7 +183,7 @@ Partial Friend Class f77ESOS1250MensalAqsProducao
 
         If iFilialResp = 0 Then
             MsgBox6("Defina a filial matriz/empregador em Parâmetros de Empresa eSocial (parâmetro nro. 1)!", vbCritical + vbOKOnly, "Crítica")
-            Exit Sub
+            GoTo Trata_Saida
         Else
             With oFilial
                 .CodEmpresa = HSIS.CodEmpresa

@@ -233,7 +233,7 @@ Partial Class f77ESOS1270CadTrabAvulNP
         ' Stops before anything is deleted or written when company parameter 1 is not set.
         If iFilialResp = 0 Then
             MsgBox6("Defina a filial matriz/empregador em Parâmetros de Empresa eSocial (parâmetro nro. 1)!", MsgBoxStyle.Critical, "Crítica")
-            Exit Sub
+            GoTo Sai_Geracao
         End If
 
         oFilial.CodEmpresa = HSIS.CodEmpresa

@@ -191,11 +191,11 @@ Partial Friend Class f77ESOS1280InfoComplPeriod
         '------------------------------------
         'Busca dados da filial responsável
         iFilialResp = Val(oModObj.CR_f77GetParamEmpESocial(HSIS.CodEmpresa, 1))
-        ' Without parameter 1 the routine returns at once, so neither the progress end nor the
-        ' summary is shown.
+        ' Without parameter 1 the run stops here. Final still closes the progress window and
+        ' shows the summary.
         If iFilialResp = 0 Then
             Call VB6Methods.MsgBox6("Defina a filial matriz/empregador em Parâmetros de Empresa eSocial (parâmetro nro. 1)!", MsgBoxStyle.Critical, "Crítica")
-            Exit Sub
+            GoTo Final
         End If
 
         oFilial.CodEmpresa = HSIS.CodEmpresa

@@ -198,7 +198,7 @@ Partial Friend Class f77ESOS1298ReabEventosPeriodicos
         iFilialResp = Val(oModObj.CR_f77GetParamEmpESocial(HSIS.CodEmpresa, 1))
         If iFilialResp = 0 Then
             VB6Methods.MsgBox6("Defina a filial matriz/empregador em Parâmetros de Empresa eSocial (parâmetro nro. 1)!", MsgBoxStyle.Critical, "Crítica")
-            Exit Sub
+            GoTo Final
         Else
             With oFilial
                 .CodEmpresa = HSIS.CodEmpresa

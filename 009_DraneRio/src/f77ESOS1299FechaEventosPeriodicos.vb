@@ -195,7 +195,7 @@ Friend Class f77ESOS1299FechaEventosPeriodicos
         ' Company parameter 1 names the responsible branch. Without it, nothing is generated.
         If iFilialResp = 0 Then
             VB6Methods.MsgBox6("Defina a filial matriz/empregador em Parâmetros de Empresa eSocial (parâmetro nro. 1)!", MsgBoxStyle.Critical, "Crítica")
-            Exit Sub
+            GoTo sair
         Else
             oFilial.CodEmpresa = HSIS.CodEmpresa
             oFilial.NroFilial = iFilialResp

@@ -303,7 +303,7 @@ Partial Friend Class f77ESOS2100CadInicialVinc
         'de Empresa do eSocial
         If iFilialResp = 0 Then
             MsgBox6("Defina a filial matriz/empregador em Parâmetros de Empresa eSocial (parâmetro nro. 1)!", MsgBoxStyle.Critical, "Crítica")
-            Exit Sub
+            GoTo Saida
         End If
 
         ' The button stays disabled until Saida. The DoEvents6 calls in the loops therefore cannot
