@@ -15,6 +15,7 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
     Private dtIniValidade
     Private iTipoMatricula As Short
     Private idRubDiasTrabCI As Short
+    Private bIdCarregado As Boolean
 
     Private components As System.ComponentModel.IContainer
     Public txCampo As VBLibrary.VB6ControlArray(Of VBLibrary.VB6TextBox)
@@ -26,16 +27,18 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
     Public WriteOnly Property CR_IdEvento() As String
         Set(ByVal Value As String)
             midEvento = Value
+            bIdCarregado = False
         End Set
     End Property
 
     ''' <summary>
-    ''' Activate can fire more than once, so the event's batch is reselected every time the form
-    ''' becomes active while midEvento is set.
+    ''' Activate can fire more than once, so the event's batch is selected only on the first
+    ''' activation after midEvento is set. midEvento itself is kept, since CmdBusca narrows to it.
     ''' </summary>
     Private Sub Form_Activate() Handles Me.Activate
-        If midEvento <> "" Then
+        If midEvento <> "" AndAlso Not bIdCarregado Then
             sCarregaTelaId()
+            bIdCarregado = True
         End If
 
     End Sub
