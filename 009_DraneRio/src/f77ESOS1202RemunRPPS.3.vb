@@ -174,7 +174,7 @@ Partial Friend Class f77ESOS1202RemunRPPS
                     '  - 1 Não (Atribuir mesmo nrRecibo, limpar NFS e campo Hash)
                     '  - 2 Sim, é uma retificação (Informar nrRecibo, limpar NFS e campo Hash)
                     '  - 3 Sim, substituir e desconsiderar completamente (Preencher NFS e campo Hash, limpar NFE e nrRecibo)
-                    If Not IsDBNull(rsT.Fields("indRetificacao").Value) And rsT.Fields("indRetificacao").Value = 2 Then
+                    If Not IsDBNull(rsT.Fields("indRetificacao").Value) AndAlso rsT.Fields("indRetificacao").Value = 2 Then
                         .evtRmnRPPS.ideEvento.nrRecibo = If(IsDBNull(rsT.Fields("nrRecibo").Value), "", rsT.Fields("nrRecibo").Value)
                     Else
                         .evtRmnRPPS.ideEvento.nrRecibo = VB6VariantMethods.Empty6

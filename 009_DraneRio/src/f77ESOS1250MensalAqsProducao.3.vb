@@ -158,7 +158,7 @@ Partial Friend Class f77ESOS1250MensalAqsProducao
 						
 						' nrRecibo is sent only when indRetificacao is 2. Every other value, and
 						' null, leaves it Empty.
-						If Not VB6VariantMethods.IsNull6(oRsFil.Fields("indRetificacao").Value) And oRsFil.Fields("indRetificacao").Value = 2 Then
+						If Not VB6VariantMethods.IsNull6(oRsFil.Fields("indRetificacao").Value) AndAlso oRsFil.Fields("indRetificacao").Value = 2 Then
 							oeSocial.evtAqProd.ideEvento.nrRecibo = If(VB6VariantMethods.IsNull6(oRsFil.Fields("nrRecibo").Value), VB6VariantMethods.Empty6, oRsFil.Fields("nrRecibo").Value)
 						Else
 							oeSocial.evtAqProd.ideEvento.nrRecibo = VB6VariantMethods.Empty6

@@ -152,7 +152,7 @@ Partial Class f77ESOS1260MensalComProducao
 
                 Evento.evtComProd.ideEvento.indRetif = If(VB6VariantMethods.IsNull6(rs1260.Fields("indRetificacao").Value), 0, rs1260.Fields("indRetificacao").Value)
                 ' nrRecibo is sent only when indRetificacao is 2; in every other case it is Empty.
-                If (Not VB6VariantMethods.IsNull6(rs1260.Fields("indRetificacao").Value)) And rs1260.Fields("indRetificacao").Value = 2 Then
+                If (Not VB6VariantMethods.IsNull6(rs1260.Fields("indRetificacao").Value)) AndAlso rs1260.Fields("indRetificacao").Value = 2 Then
                     Evento.evtComProd.ideEvento.nrRecibo = If(VB6VariantMethods.IsNull6(rs1260.Fields("nrRecibo").Value), "", rs1260.Fields("nrRecibo").Value)
                 Else
                     Evento.evtComProd.ideEvento.nrRecibo = VB6VariantMethods.Empty6

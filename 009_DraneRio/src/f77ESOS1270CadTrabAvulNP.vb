@@ -800,7 +800,7 @@ Trata_Erro:
 
             ' The receipt is sent only for a rectification (2); an original carries Empty6
             ' instead.
-            If Not IsNull6(oRs.Fields("indRetificacao").Value) And oRs.Fields("indRetificacao").Value = 2 Then
+            If Not IsNull6(oRs.Fields("indRetificacao").Value) AndAlso oRs.Fields("indRetificacao").Value = 2 Then
                 s1270.evtContratAvNP.ideEvento.nrRecibo = If(IsNull6(oRs.Fields("nrRecibo").Value), "", oRs.Fields("nrRecibo").Value)
             Else
                 s1270.evtContratAvNP.ideEvento.nrRecibo = Empty6

@@ -711,7 +711,7 @@ TrataErro:
             Objeto1280.evtInfoComplPer.Id = If(VB6VariantMethods.IsNull6(rsDados!idEvento.Value), "", rsDados!idEvento.Value)
 
             Objeto1280.evtInfoComplPer.ideEvento.indRetif = If(VB6VariantMethods.IsNull6(rsDados!indRetificacao.Value), 0, rsDados!indRetificacao.Value)
-            If Not VB6VariantMethods.IsNull6(rsDados!indRetificacao.Value) And rsDados!indRetificacao.Value = 2 Then
+            If Not VB6VariantMethods.IsNull6(rsDados!indRetificacao.Value) AndAlso rsDados!indRetificacao.Value = 2 Then
                 Objeto1280.evtInfoComplPer.ideEvento.nrRecibo = If(VB6VariantMethods.IsNull6(rsDados!nrRecibo.Value), "", rsDados!nrRecibo.Value)
             Else
                 Objeto1280.evtInfoComplPer.ideEvento.nrRecibo = VB6VariantMethods.Empty6

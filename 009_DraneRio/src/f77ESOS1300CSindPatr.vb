@@ -770,7 +770,7 @@ ErrorHandler:
             'evtContrSindPatr.ideEvento
             loEvt.EvtContrSindPatr.ideEvento.indRetif = If(IsNull(lrSql!indRetificacao), 0, lrSql!indRetificacao)
 
-            If Not IsNull(lrSql!indRetificacao) And lrSql!indRetificacao = 2 Then
+            If Not IsNull(lrSql!indRetificacao) AndAlso lrSql!indRetificacao = 2 Then
                 loEvt.evtContrSindPatr.ideEvento.nrRecibo = If(IsNull(lrSql!nrRecibo), VBLibrary.VB6VariantMethods.Empty6, lrSql!nrRecibo)
             Else
                 loEvt.evtContrSindPatr.ideEvento.nrRecibo = VBLibrary.VB6VariantMethods.Empty6
