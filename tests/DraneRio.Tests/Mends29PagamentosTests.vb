@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Reflection
 Imports System.Security.Cryptography.Xml
 Imports System.Xml
 Imports DraneRio
@@ -34,21 +33,11 @@ Public Class Mends29PagamentosTests
         Return rs.Fields(0).Value
     End Function
 
-    ' The competence pCompet typed into field pCampo, as a user types it.
-    Private Shared Sub Competencia(f As Form, pCampo As String, pCompet As String)
-        Dim tx As Control = f.Controls.Find(pCampo, True)(0)
-        For Each sEvento As String In {"GotFocus", "LostFocus"}
-            If sEvento = "LostFocus" Then tx.Text = pCompet
-            GetType(Control).GetMethod("On" & sEvento, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(tx, {EventArgs.Empty})
-        Next
-        Application.DoEvents()
-    End Sub
-
     ''' <summary>S-1207 of 2026/11 (monthly, every sheet marked) updated; the form, its newest generation selected.</summary>
     Private Shared Function AtualizaS1207(d As Sessao) As Form
         Return TabelasESocialTests.Atualiza(d, 2, "f77ESOS1207BenPrev", pMenu:="mnueSocMensal",
             pPrepara:=Sub(f)
-                          Competencia(f, "txeCompetFiltro", "202611")
+                          PeriodicosTests.Competencia(f, "txeCompetFiltro", "202611")
                           CType(f.Controls.Find("opTpApur_000", True)(0), VBLibrary.VB6OptionButton).Value = True
                           TabelasESocialTests.Clica(f, "CmdSelTodasFolhas")
                       End Sub)
@@ -60,7 +49,7 @@ Public Class Mends29PagamentosTests
         Executa("UPDATE ESO_S1200_REMUN SET nrReciboRetorno = '1.1.000000000000000' || substr(cpfTrab, 1, 4) WHERE Competencia = 202611 AND Exportado = 'S'" &
                 " AND DataGeracao + HoraGeracao::time > TIMESTAMP '" & mDesde & "'")
         Return TabelasESocialTests.Atualiza(d, 3, "f77ESOS1210PagtoRendTrab", pMenu:="mnueSocMensal",
-            pPrepara:=Sub(f) Competencia(f, "txeCompetFiltro", "202612"))
+            pPrepara:=Sub(f) PeriodicosTests.Competencia(f, "txeCompetFiltro", "202612"))
     End Function
 
     Private Shared Function Hora(f As Form) As String

@@ -22,11 +22,7 @@ Public Class Mends29PeriodicosTests
             ' S-1200 of 2026/11 (monthly, every sheet marked) updated, its newest generation selected
             Dim f As Form = TabelasESocialTests.Atualiza(d, 0, "f77ESOS1200RemunRGPS", pMenu:="mnueSocMensal",
                 pPrepara:=Sub(x)
-                              Dim tx As Control = x.Controls.Find("txeCompetFiltro", True)(0)
-                              For Each sEvento As String In {"GotFocus", "LostFocus"}
-                                  If sEvento = "LostFocus" Then tx.Text = "202611"
-                                  GetType(Control).GetMethod("On" & sEvento, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(tx, {EventArgs.Empty})
-                              Next
+                              PeriodicosTests.Competencia(x, "txeCompetFiltro", "202611")
                               CType(x.Controls.Find("opTpApur_000", True)(0), VBLibrary.VB6OptionButton).Value = True
                               TabelasESocialTests.Clica(x, "CmdSelTodasFolhas")
                           End Sub)

@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports System.Xml
 Imports DraneRio
 Imports Xunit
@@ -30,16 +29,6 @@ Public Class Mends29RemuneracaoTests
                 "EXECUTE format('DELETE FROM %I WHERE HoraGeracao ~ ''^[0-9]{2}:[0-9]{2}:[0-9]{2}$'' AND DataGeracao + HoraGeracao::time > %L', t, '" & pDesde & "'); END LOOP; END $$")
     End Sub
 
-    ' The competence pCompet typed into field pCampo of form f, as a user types it.
-    Private Shared Sub Competencia(f As Form, pCampo As String, pCompet As String)
-        Dim tx As Control = f.Controls.Find(pCampo, True)(0)
-        For Each sEvento As String In {"OnGotFocus", "OnLostFocus"}
-            If sEvento = "OnLostFocus" Then tx.Text = pCompet
-            GetType(Control).GetMethod(sEvento, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(tx, {EventArgs.Empty})
-        Next
-        Application.DoEvents()
-    End Sub
-
     Private Shared Sub Imprime(f As Form)
         CType(f.Controls.Find("CRTBAR1", True)(0), CRToolBar80.CRTBAR).CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crIMPRIME)
         Application.DoEvents()
@@ -49,7 +38,7 @@ Public Class Mends29RemuneracaoTests
     Private Shared Function GeraS1202(d As Sessao) As List(Of XmlDocument)
         Return TabelasESocialTests.GeraEvento(d, 1, "f77ESOS1202RemunRPPS", "S1202", pMenu:="mnueSocMensal",
             pPrepara:=Sub(f)
-                          Competencia(f, "txeCompetFiltro", "202611")
+                          PeriodicosTests.Competencia(f, "txeCompetFiltro", "202611")
                           CType(f.Controls.Find("opTpApur_000", True)(0), VBLibrary.VB6OptionButton).Value = True
                           TabelasESocialTests.Clica(f, "CmdSelTodasFolhas")
                       End Sub)
@@ -112,7 +101,7 @@ Public Class Mends29RemuneracaoTests
                 ' the events exported with success: the markers are set for the current environment only
                 Imprime(Application.OpenForms.OfType(Of f77ESOS1202RemunRPPS)().Last())
                 Dim fImp = Application.OpenForms.OfType(Of f77ESOS1202Impressao)().Last()
-                Competencia(fImp, "txeCompet", "202611")
+                PeriodicosTests.Competencia(fImp, "txeCompet", "202611")
                 fImp.optOpc(0).Value = True
                 Dim sArq As String = IO.Path.Combine(IO.Path.GetTempPath(), "rr1202.txt")
                 If IO.File.Exists(sArq) Then IO.File.Delete(sArq)

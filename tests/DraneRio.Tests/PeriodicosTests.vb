@@ -22,7 +22,7 @@ Public Class PeriodicosTests
     End Sub
 
     ' The competence pCompet typed into field pCampo of form f, as a user types it.
-    Private Shared Sub Competencia(f As Form, pCampo As String, pCompet As String)
+    Friend Shared Sub Competencia(f As Form, pCampo As String, pCompet As String)
         Dim tx As Control = f.Controls.Find(pCampo, True)(0)
         Evento(tx, "GotFocus")
         tx.Text = pCompet
