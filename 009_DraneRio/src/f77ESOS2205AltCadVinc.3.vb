@@ -209,7 +209,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
 
         If iFilialResp = 0 Then
             VB6Methods.MsgBox6("Defina a filial matriz/empregador em Parâmetros de Empresa eSocial (parâmetro nro. 1)!", MsgBoxStyle.Critical, "Crítica")
-            Exit Sub
+            GoTo Err_Form
         Else
             ' The button stays disabled until the common exit re-enables it, preventing a second
             ' run from starting during the scan.
