@@ -105,30 +105,6 @@ Partial Friend Class f77ESOS2205AltCadVinc
 			Do While Not rdoQ.EOF
 
 				'-------------------------------------------------------------------------------
-				'MARCA COMO EXPORTADO
-				'-------------------------------------------------------------------------------
-				steSocQ = ""
-				' The row is flagged as exported before its XML is built. If generation or signing
-				' fails further down, or the routine stops at the folder check, the row stays
-				' flagged, and when vFilial is "1" the next run will not select it again.
-				steSocQ = steSocQ & " UPDATE ESO_CAD_TRABALHADOR SET "
-				steSocQ = steSocQ & " Exportado = $[S] "
-				steSocQ = steSocQ & " WHERE DataGeracao = @" & VB.Left(lstLista.Text, 10)
-				steSocQ = steSocQ & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-				steSocQ = steSocQ & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-				steSocQ = steSocQ & " AND Evento = $[S-2206]"
-				steSocQ = steSocQ & " AND idEvento = $[" & rdoQ.Fields("idEvento").Value & "]"
-
-				If oSQL.CR_Traduz(steSocQ, False) Then
-					Call HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , -1)
-				Else
-					vRetorno = oErr.CR_ExibeErros(1019,
-																	 oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado,
-																	 vbCritical, "Método: MontaSet", 0)
-					Exit Sub
-				End If
-
-				'-------------------------------------------------------------------------------
 				'CRIA UM ITEM NO ARQUIVO XML (HGERA)
 				'-------------------------------------------------------------------------------
 				vVersaoeSocial = New HGeraXML.NS_evtAltContratual.eSocial
@@ -670,8 +646,8 @@ Partial Friend Class f77ESOS2205AltCadVinc
 					vVersaoeSocial.EvtAltContratual.altContratual.infoContrato.servPubl = Nothing
 				End If
 
-				' This check runs inside the loop, after the current row has already been flagged.
-				' Leaving here skips the progress shutdown and the summary message.
+				' This check runs inside the loop. Leaving here skips the progress shutdown and the
+				' summary message.
 				If gCaminhoGeraXMLeSocial = "" Then
 					MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information, Nothing)
 					Exit Sub
@@ -715,6 +691,28 @@ Partial Friend Class f77ESOS2205AltCadVinc
 					If vRetAssina <> 0 Then
 						vSucesso = False
 						vTodosRetornos = vTodosRetornos & " " & rdoQ.Fields("idEvento").Value & " - HASSINA " & vRetAssina
+					Else
+						'-------------------------------------------------------------------------------
+						'MARCA COMO EXPORTADO
+						'-------------------------------------------------------------------------------
+						steSocQ = ""
+						' The row is flagged as exported only once its XML was generated and signed.
+						steSocQ = steSocQ & " UPDATE ESO_CAD_TRABALHADOR SET "
+						steSocQ = steSocQ & " Exportado = $[S] "
+						steSocQ = steSocQ & " WHERE DataGeracao = @" & VB.Left(lstLista.Text, 10)
+						steSocQ = steSocQ & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
+						steSocQ = steSocQ & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+						steSocQ = steSocQ & " AND Evento = $[S-2206]"
+						steSocQ = steSocQ & " AND idEvento = $[" & rdoQ.Fields("idEvento").Value & "]"
+
+						If oSQL.CR_Traduz(steSocQ, False) Then
+							Call HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , -1)
+						Else
+							vRetorno = oErr.CR_ExibeErros(1019,
+																			 oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado,
+																			 vbCritical, "Método: MontaSet", 0)
+							Exit Sub
+						End If
 					End If
 				End If
 

@@ -120,25 +120,6 @@ Partial Friend Class f77ESOS2399Deslig
             bExportou = True
             wIncrem = 0
             Do While Not Qry.EOF
-                ' The row is marked exported before its XML is built or signed, and nothing
-                ' here clears the mark again. A generation or signing failure, or an early
-                ' exit further down, therefore leaves it marked. With parameter 630 set to 1
-                ' the next run skips it.
-                sSQL = ""
-                sSQL = sSQL & " UPDATE ESO_S2399_REMUN SET "
-                sSQL = sSQL & " Exportado = $[S] "
-                sSQL = sSQL & " WHERE DataGeracao = @" & Microsoft.VisualBasic.Left(lstLista.Text, 10)
-                sSQL = sSQL & " AND HoraGeracao = $[" & Microsoft.VisualBasic.Mid(lstLista.Text, 14, 8) & "]"
-                sSQL = sSQL & " AND CodEmpresa = $[" & CR77LibLogin.HSIS.CodEmpresa & "]"
-                sSQL = sSQL & " AND Evento = $[S-2399]"
-                sSQL = sSQL & " AND idEvento = $[" & Qry.Fields("idEvento").Value & "]"
-                If CR77Lib.oSQL.CR_Traduz(sSQL, False) Then
-                    CR77LibLogin.HSIS.BDConexao.Execute(CR77Lib.oSQL.CR_SQLGerado)
-                Else
-                    iRet = CR77Lib.oErr.CR_ExibeErros(1019, CR77Lib.oSQL.CR_MsgErro & vbCrLf & CR77Lib.oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
-                    Exit Sub
-                End If
-
                 ' A fresh event object is created for each row, so fields set to Nothing for
                 ' one event do not affect the next.
                 sArqGerado = New HGeraXML.NS_evtTSVTermino.eSocial
@@ -506,8 +487,7 @@ Partial Friend Class f77ESOS2399Deslig
                 End If
 
                 ' The output folder is checked once per event. An empty company parameter 4
-                ' ends the sub after the current row has already been marked exported. A
-                ' missing folder is created before the first file is written.
+                ' ends the sub. A missing folder is created before the first file is written.
                 If CR77LibWS_eSocial.gCaminhoGeraXMLeSocial = "" Then
                     VB6Methods.MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information, Nothing)
                     Exit Sub
@@ -541,6 +521,22 @@ Partial Friend Class f77ESOS2399Deslig
                 ElseIf iRetAssina <> 0 Then
                     bExportou = False
                     sMsg = sMsg & " " & Qry.Fields("idEvento").Value & " - HASSINA " & iRetAssina
+                Else
+                    ' The row is marked exported only once its XML was generated and signed.
+                    sSQL = ""
+                    sSQL = sSQL & " UPDATE ESO_S2399_REMUN SET "
+                    sSQL = sSQL & " Exportado = $[S] "
+                    sSQL = sSQL & " WHERE DataGeracao = @" & Microsoft.VisualBasic.Left(lstLista.Text, 10)
+                    sSQL = sSQL & " AND HoraGeracao = $[" & Microsoft.VisualBasic.Mid(lstLista.Text, 14, 8) & "]"
+                    sSQL = sSQL & " AND CodEmpresa = $[" & CR77LibLogin.HSIS.CodEmpresa & "]"
+                    sSQL = sSQL & " AND Evento = $[S-2399]"
+                    sSQL = sSQL & " AND idEvento = $[" & Qry.Fields("idEvento").Value & "]"
+                    If CR77Lib.oSQL.CR_Traduz(sSQL, False) Then
+                        CR77LibLogin.HSIS.BDConexao.Execute(CR77Lib.oSQL.CR_SQLGerado)
+                    Else
+                        iRet = CR77Lib.oErr.CR_ExibeErros(1019, CR77Lib.oSQL.CR_MsgErro & vbCrLf & CR77Lib.oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                        Exit Sub
+                    End If
 
                 End If
 

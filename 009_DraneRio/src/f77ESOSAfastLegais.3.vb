@@ -88,26 +88,6 @@ Partial Friend Class f77ESOSAfastLegais
 
             Do While lRst0.EOF = False
 
-                ' This record is marked exported before its XML is built or signed, so it stays
-                ' marked even if generation, signing or a later step fails. When parameter 630 is
-                ' "1", such a record is then left out of the next run.
-                sSql = ""
-                sSql = sSql & " UPDATE ESO_ACID_TRABALHO SET "
-                sSql = sSql & " Exportado = $[S] "
-                sSql = sSql & " WHERE DataGeracao = @" & Microsoft.VisualBasic.Left(lstLista.Text, 10)
-                sSql = sSql & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-                sSql = sSql & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-                sSql = sSql & " AND Evento = $[S-2210]"
-                ' idEvento limits the update to the current record, not the whole batch.
-                sSql = sSql & " AND idEvento = $[" & lRst0.Fields("idEvento").Value & "]"
-
-                If oSQL.CR_Traduz(sSql, False) Then
-                    HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , -1)
-                Else
-                    iRetorno = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, vbCritical Or vbOKOnly, "Método: MontaSet", 0)
-                    Exit Sub
-                End If
-
                 ' A fresh object for each record, so no value from the previous event carries into
                 ' this one.
                 lX = New HGeraXML.NS_evtCAT.eSocial
@@ -315,6 +295,24 @@ Partial Friend Class f77ESOSAfastLegais
                 ElseIf iRetGera Then
                     bAssinarXML = False
                     sArquivos = sArquivos & " " & lRst0.Fields("idEvento").Value & " - HASSINA " & iRetGera
+                Else
+                    ' This record is marked exported only once its XML was generated and signed.
+                    sSql = ""
+                    sSql = sSql & " UPDATE ESO_ACID_TRABALHO SET "
+                    sSql = sSql & " Exportado = $[S] "
+                    sSql = sSql & " WHERE DataGeracao = @" & Microsoft.VisualBasic.Left(lstLista.Text, 10)
+                    sSql = sSql & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
+                    sSql = sSql & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+                    sSql = sSql & " AND Evento = $[S-2210]"
+                    ' idEvento limits the update to the current record, not the whole batch.
+                    sSql = sSql & " AND idEvento = $[" & lRst0.Fields("idEvento").Value & "]"
+
+                    If oSQL.CR_Traduz(sSql, False) Then
+                        HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , -1)
+                    Else
+                        iRetorno = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, vbCritical Or vbOKOnly, "Método: MontaSet", 0)
+                        Exit Sub
+                    End If
                 End If
 
                 lRst0.MoveNext()

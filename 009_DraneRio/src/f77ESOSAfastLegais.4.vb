@@ -101,27 +101,6 @@ Partial Friend Class f77ESOSAfastLegais
 
                 While Not rsRetorno.EOF
 
-                    ' The row is marked exported before its file is built, and a later generation,
-                    ' signing or runtime failure does not undo the mark. When parameter 630 is
-                    ' "1", such a row is left out of the next run.
-                    sSQL = ""
-                    sSQL = sSQL & " UPDATE ESO_AFAST_TEMPORARIO SET "
-                    sSQL = sSQL & " Exportado = $[S] "
-                    sSQL = sSQL & " WHERE DataGeracao = @" & VB.Left(CType(Me.lstLista, ListBox).Text, 10)
-                    sSQL = sSQL & " AND HoraGeracao = $[" & VB.Mid(CType(Me.lstLista, ListBox).Text, 14, 8) & "]"
-                    sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-                    sSQL = sSQL & " AND Evento = $[S-2230]"
-                    ' Only the current event is marked, within the same batch keys used by the
-                    ' select.
-                    sSQL = sSQL & " AND idEvento = $[" & rsRetorno.Fields("idEvento").Value & "]"
-
-                    If oSQL.CR_Traduz(sSQL, False) Then
-                        HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
-                    Else
-                        iRetorno = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
-                        Exit Sub
-                    End If
-
                     ' A new event object is created for every row. This keeps optional groups set
                     ' to Nothing for an earlier row from leaking into the next one.
                     objEsocial = New HGeraXML.NS_evtAfastTemp.eSocial 'Instancia variavel de servico do evento
@@ -281,8 +260,7 @@ Partial Friend Class f77ESOSAfastLegais
                     'Geração do XML
                     If gCaminhoGeraXMLeSocial = "" Then
                         VB6Methods.MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information, Nothing)
-                        ' Leaving here skips the progress close and the summary, and the current
-                        ' row has already been marked exported.
+                        ' Leaving here skips the progress close and the summary.
                         Exit Sub
                     Else
                         ' The output folder is created when it does not exist yet.
@@ -321,6 +299,25 @@ Partial Friend Class f77ESOSAfastLegais
                             bSucesso = False
                             vOBSErros = vOBSErros & " " & rsRetorno.Fields("idEvento").Value & " - HASSINA " & CType(iRetAsssinaXML, String)
                             GoTo Prox
+                        Else
+                            ' The row is marked exported only once its file was generated and signed.
+                            sSQL = ""
+                            sSQL = sSQL & " UPDATE ESO_AFAST_TEMPORARIO SET "
+                            sSQL = sSQL & " Exportado = $[S] "
+                            sSQL = sSQL & " WHERE DataGeracao = @" & VB.Left(CType(Me.lstLista, ListBox).Text, 10)
+                            sSQL = sSQL & " AND HoraGeracao = $[" & VB.Mid(CType(Me.lstLista, ListBox).Text, 14, 8) & "]"
+                            sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+                            sSQL = sSQL & " AND Evento = $[S-2230]"
+                            ' Only the current event is marked, within the same batch keys used by the
+                            ' select.
+                            sSQL = sSQL & " AND idEvento = $[" & rsRetorno.Fields("idEvento").Value & "]"
+
+                            If oSQL.CR_Traduz(sSQL, False) Then
+                                HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
+                            Else
+                                iRetorno = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                                Exit Sub
+                            End If
 
                         End If
 
