@@ -30,9 +30,6 @@ Public Class Eventos3Tests
         Using d As New Sessao("SUPERVISOR", "super123")
             d.Dialogo = Sub(x As Form) x.Close()   ' the update's summary
             Dim mdi As MDIObteLorial = d.Mdi()
-            ' the A1 file that branch parameter 900 names is not there (as the main window read it)
-            Dim sCertificado As String = CR77LibWS_eSocial.vCaminhoCertificado
-            CR77LibWS_eSocial.vCaminhoCertificado = "/tmp/suite-sistema/Certificados/ausente.pfx"
             Executa("UPDATE PESSOA_FIS_FUNC SET pffESMatrESocial = 721 WHERE pffCodPessoa = 7201")
             Try
                 Sessao.Menu(mdi, "mnueSocEventos", pItem)
@@ -47,12 +44,11 @@ Public Class Eventos3Tests
                 Dim sGeracao As String = " FROM ESO_CAD_TRABALHADOR WHERE CodEmpresa = '01' AND Evento = '" & pEvento &
                                          "' AND HoraGeracao = '" & Mid(lst.Text, 14, 8) & "'"
                 Assert.True(CInt(Executa("SELECT COUNT(*)" & sGeracao)) > 0)
-                TabelasESocialTests.Clica(f, "cmdExportacao")
-                Assert.True(d.Mensagens.Any(Function(m) m.StartsWith("ATENÇÃO - Não houve geração de arquivos XML!")), String.Join(" | ", d.Mensagens))
+                ' the A1 file that branch parameter 900 names is not there (as the main window read it)
+                TabelasESocialTests.ExportaSemCertificado(d, f)
                 ' the unsigned worker is taken again by the next export
                 Assert.Equal(0, CInt(Executa("SELECT COUNT(*)" & sGeracao & " AND Exportado = 'S'")))
             Finally
-                CR77LibWS_eSocial.vCaminhoCertificado = sCertificado
                 Executa("UPDATE PESSOA_FIS_FUNC SET pffESMatrESocial = NULL WHERE pffCodPessoa = 7201")
             End Try
         End Using
@@ -92,7 +88,7 @@ Public Class Eventos3Tests
                     TabelasESocialTests.Clica(f2299, "CmdSelTodasFolhas")
                 End Sub)
             Dim sGeracao As String = " WHERE CodEmpresa = '01' AND HoraGeracao = '" &
-                Mid(CType(f.Controls.Find("lstLista", True)(0), VBLibrary.VB6ListBox).Text, 14, 8) & "'"
+                TabelasESocialTests.Hora(f) & "'"
             Try
                 ' no API payment indicator and no alimony code recorded: the columns are null
                 Executa("UPDATE ESO_S2299_REMUN SET indPagtoAPI = NULL, idPensaoAlim = NULL" & sGeracao)

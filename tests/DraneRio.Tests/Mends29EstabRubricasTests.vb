@@ -18,29 +18,12 @@ Public Class Mends29EstabRubricasTests
         Return cmd.Execute(, pValores)
     End Function
 
-    ''' <summary>Time of the generation selected in the form's list ("dd/mm/yyyy - hh:mm:ss - 0001").</summary>
-    Private Shared Function Hora(f As Form) As String
-        Return Mid(CType(f.Controls.Find("lstLista", True)(0), VBLibrary.VB6ListBox).Text, 14, 8)
-    End Function
-
-    ''' <summary>Exports the selected generation with the certificate file missing, so no file is signed.</summary>
-    Private Shared Sub ExportaSemCertificado(d As Sessao, f As Form)
-        Dim sCertificado As String = CR77LibWS_eSocial.vCaminhoCertificado
-        CR77LibWS_eSocial.vCaminhoCertificado &= ".fora"
-        Try
-            TabelasESocialTests.Clica(f, "cmdExportacao")
-        Finally
-            CR77LibWS_eSocial.vCaminhoCertificado = sCertificado
-        End Try
-        Assert.Contains(d.Mensagens, Function(m) m.StartsWith("ATENÇÃO - Não houve geração de arquivos XML!"))
-    End Sub
-
     <Fact>
     Public Sub S1005_SemEntidadeEducativa_Exporta()
         Using d As New Sessao("SUPERVISOR", "super123")
             Dim f As Form = TabelasESocialTests.Atualiza(d, 1, "f77ESOS1005TabEstabelecimentos")
             ' an establishment without educational entities (Null inscription columns)
-            Executa("UPDATE ESO_S1005_TAB_ESTABELECIMENTO SET nrInscEntEduc0 = NULL WHERE CodEmpresa = ? AND HoraGeracao = ?", "01", Hora(f))
+            Executa("UPDATE ESO_S1005_TAB_ESTABELECIMENTO SET nrInscEntEduc0 = NULL WHERE CodEmpresa = ? AND HoraGeracao = ?", "01", TabelasESocialTests.Hora(f))
             TabelasESocialTests.Clica(f, "cmdExportacao")
             Assert.True(d.Mensagens.Any(Function(m) m.StartsWith("Arquivos XML gerados com sucesso")), String.Join(" | ", d.Mensagens))
         End Using
@@ -50,10 +33,10 @@ Public Class Mends29EstabRubricasTests
     Public Sub S1005_AssinaturaFalha_NaoMarcaExportado()
         Using d As New Sessao("SUPERVISOR", "super123")
             Dim f As Form = TabelasESocialTests.Atualiza(d, 1, "f77ESOS1005TabEstabelecimentos")
-            ExportaSemCertificado(d, f)
+            TabelasESocialTests.ExportaSemCertificado(d, f)
             ' the unsigned events stay to be exported again
             Assert.Equal(0, CInt(Executa("SELECT COUNT(*) FROM ESO_S1005_TAB_ESTABELECIMENTO WHERE CodEmpresa = ? AND HoraGeracao = ? AND Exportado = 'S'",
-                                         "01", Hora(f)).Fields(0).Value))
+                                         "01", TabelasESocialTests.Hora(f)).Fields(0).Value))
         End Using
     End Sub
 
@@ -71,9 +54,9 @@ Public Class Mends29EstabRubricasTests
                                 "VALUES (?, 3, 100, ?, ?)", "01", "Processo RAT", "12345678901234567")
                     End Sub)
                 Assert.Equal("1", "" & Executa("SELECT codSuspAdmJudRat FROM ESO_S1005_TAB_ESTABELECIMENTO WHERE CodEmpresa = ? AND HoraGeracao = ? AND NroFilial = 1",
-                                               "01", Hora(f)).Fields(0).Value)
+                                               "01", TabelasESocialTests.Hora(f)).Fields(0).Value)
                 Assert.Equal("", "" & Executa("SELECT codSuspAdmJudRat FROM ESO_S1005_TAB_ESTABELECIMENTO WHERE CodEmpresa = ? AND HoraGeracao = ? AND NroFilial = 2",
-                                              "01", Hora(f)).Fields(0).Value)
+                                              "01", TabelasESocialTests.Hora(f)).Fields(0).Value)
             Finally
                 Executa("DELETE FROM PARAMETRO_GRPS WHERE parGrpCodEmpresa = ? AND parGrpCodGrps = 3 AND parGrpNroSequencial = 100", "01")
             End Try
@@ -86,7 +69,7 @@ Public Class Mends29EstabRubricasTests
             Dim f As Form = TabelasESocialTests.Atualiza(d, 2, "f77ESOS1010TabRubricas")
             ' pay items without legal processes (Null process columns)
             Executa("UPDATE ESO_S1010_TAB_RUBRICA SET nrProcessoCP0 = NULL, nrProcessoIRRF0 = NULL, nrProcessoFGTS0 = NULL, nrProcessoSIND0 = NULL " &
-                    "WHERE CodEmpresa = ? AND HoraGeracao = ?", "01", Hora(f))
+                    "WHERE CodEmpresa = ? AND HoraGeracao = ?", "01", TabelasESocialTests.Hora(f))
             TabelasESocialTests.Clica(f, "cmdExportacao")
             Assert.True(d.Mensagens.Any(Function(m) m.StartsWith("Arquivos XML gerados com sucesso")), String.Join(" | ", d.Mensagens))
         End Using
@@ -96,9 +79,9 @@ Public Class Mends29EstabRubricasTests
     Public Sub S1010_AssinaturaFalha_NaoMarcaExportado()
         Using d As New Sessao("SUPERVISOR", "super123")
             Dim f As Form = TabelasESocialTests.Atualiza(d, 2, "f77ESOS1010TabRubricas")
-            ExportaSemCertificado(d, f)
+            TabelasESocialTests.ExportaSemCertificado(d, f)
             Assert.Equal(0, CInt(Executa("SELECT COUNT(*) FROM ESO_S1010_TAB_RUBRICA WHERE CodEmpresa = ? AND HoraGeracao = ? AND Exportado = 'S'",
-                                         "01", Hora(f)).Fields(0).Value))
+                                         "01", TabelasESocialTests.Hora(f)).Fields(0).Value))
         End Using
     End Sub
 
@@ -111,7 +94,7 @@ Public Class Mends29EstabRubricasTests
                     Sub(x) Executa("INSERT INTO RUBRICA_ESOCIAL_PROCESSOS (rubCodEmpresa, rubCodigoRubrica, rubCodEmpLocal, rubNroFilLocal, " &
                                    "rubESNroProcesso8INSS, rubESExtDecProcesso8INSS) VALUES (?, 101, ?, 1, ?, ?)", "01", "01", "98765432109876543", "2"))
                 Dim rs As ADODB.Recordset = Executa("SELECT nrProcessoCP8, extDecisaoCP8 FROM ESO_S1010_TAB_RUBRICA WHERE CodEmpresa = ? AND HoraGeracao = ? " &
-                                                    "AND NroFilial = 1 AND CodRubrica = 101 AND Operacao = 'I'", "01", Hora(f))
+                                                    "AND NroFilial = 1 AND CodRubrica = 101 AND Operacao = 'I'", "01", TabelasESocialTests.Hora(f))
                 Assert.Equal("98765432109876543", CStr(rs.Fields("nrProcessoCP8").Value))
                 Assert.Equal(2, CInt(rs.Fields("extDecisaoCP8").Value))
             Finally

@@ -1,4 +1,3 @@
-Imports System.IO
 Imports System.Xml
 Imports DraneRio
 Imports Xunit
@@ -10,15 +9,9 @@ Imports Xunit
 <Collection("DraneRio")>
 Public Class Mends29FuncaoHorarioTests
 
-    Private Const PASTA_XML As String = "/tmp/suite-sistema/eSocial/01/XML/"
-
     Public Sub New()
         TabelasESocialTests.CriaCertificado()
     End Sub
-
-    Private Shared Function Lista(f As Form) As VBLibrary.VB6ListBox
-        Return CType(f.Controls.Find("lstLista", True)(0), VBLibrary.VB6ListBox)
-    End Function
 
     Private Shared Sub Executa(pSql As String)
         CR77LibLogin.HSIS.BDConexao.Execute(pSql)
@@ -45,21 +38,11 @@ Public Class Mends29FuncaoHorarioTests
     <Fact>
     Public Sub S1040_AssinaturaFalha_NaoMarcaExportado()
         Using d As New Sessao("SUPERVISOR", "super123")
-            Dim sCertificado As String = ""
-            Try
-                ' the certificate file is not there: the file is written, not signed
-                Dim f As Form = TabelasESocialTests.Atualiza(d, 6, "f77ESOS1040TabFuncaoCC",
-                    pPrepara:=Sub(x)
-                                  sCertificado = CR77LibWS_eSocial.vCaminhoCertificado
-                                  CR77LibWS_eSocial.vCaminhoCertificado &= ".fora"
-                              End Sub)
-                TabelasESocialTests.Clica(f, "cmdExportacao")
-                Assert.Contains(d.Mensagens, Function(m) m.StartsWith("ATENÇÃO - Não houve geração de arquivos XML!"))
-                Assert.Equal(0, CInt(CR77LibLogin.HSIS.BDConexao.Execute("SELECT COUNT(*) FROM ESO_S1040_TAB_FUNCAOCC WHERE HoraGeracao = '" &
-                                                                         Mid(Lista(f).Text, 14, 8) & "' AND Exportado = 'S'").Fields(0).Value))
-            Finally
-                If sCertificado <> "" Then CR77LibWS_eSocial.vCaminhoCertificado = sCertificado
-            End Try
+            Dim f As Form = TabelasESocialTests.Atualiza(d, 6, "f77ESOS1040TabFuncaoCC")
+            ' the certificate file is not there: the file is written, not signed
+            TabelasESocialTests.ExportaSemCertificado(d, f)
+            Assert.Equal(0, CInt(CR77LibLogin.HSIS.BDConexao.Execute("SELECT COUNT(*) FROM ESO_S1040_TAB_FUNCAOCC WHERE HoraGeracao = '" &
+                                                                     TabelasESocialTests.Hora(f) & "' AND Exportado = 'S'").Fields(0).Value))
         End Using
     End Sub
 
@@ -67,7 +50,7 @@ Public Class Mends29FuncaoHorarioTests
     Public Sub S1060_DoisEventosDoMesmoAmbiente_ArquivoComTodosOsFatores()
         Using d As New Sessao("SUPERVISOR", "super123")
             Dim f As Form = TabelasESocialTests.Atualiza(d, 8, "f77ESOS1060AmbTrabalho")
-            Dim sHora As String = Mid(Lista(f).Text, 14, 8)
+            Dim sHora As String = TabelasESocialTests.Hora(f)
             Dim sId As String = CStr(CR77LibLogin.HSIS.BDConexao.Execute("SELECT idEvento FROM ESO_S1060_TAB_AMB_TRABALHO WHERE HoraGeracao = '" & sHora &
                                                                          "' AND CodAmbiente = '0002PRD'").Fields(0).Value)
             ' in the generation, environment 0002PRD's inclusion with two factors and an exclusion of
@@ -80,11 +63,7 @@ Public Class Mends29FuncaoHorarioTests
             Executa("UPDATE m29_amb SET idEvento = '" & sId & "', Operacao = 'I', codFatorRisco = '09.01.001'")
             Executa("INSERT INTO ESO_S1060_TAB_AMB_TRABALHO SELECT * FROM m29_amb")
             Executa("DROP TABLE m29_amb")
-            File.Delete(PASTA_XML & "S1060_" & sId & ".xml")
-            TabelasESocialTests.Clica(f, "cmdExportacao")
-            Assert.True(d.Mensagens.Any(Function(m) m.StartsWith("Arquivos XML gerados com sucesso")), String.Join(" | ", d.Mensagens))
-            Dim oDoc As New XmlDocument
-            oDoc.Load(PASTA_XML & "S1060_" & sId & ".xml")
+            Dim oDoc As XmlDocument = TabelasESocialTests.Exporta(d, f, "S1060").Single(Function(x) x.DocumentElement.FirstChild.Attributes("Id").Value = sId)
             Assert.Equal({"01.01.001", "09.01.001"}, oDoc.SelectNodes("//*[local-name()='fatorRisco']/*[local-name()='codFatRis']").Cast(Of XmlNode).Select(Function(n) n.InnerText).OrderBy(Function(s) s).ToArray())
         End Using
     End Sub

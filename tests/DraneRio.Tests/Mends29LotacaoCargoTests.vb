@@ -16,11 +16,6 @@ Public Class Mends29LotacaoCargoTests
         Return rs.Fields(0).Value
     End Function
 
-    Private Shared Function Geracao(f As Form) As String
-        ' the list line "dd/mm/yyyy - hh:mm:ss - 0001": its time
-        Return Mid(CType(f.Controls.Find("lstLista", True)(0), VBLibrary.VB6ListBox).Text, 14, 8)
-    End Function
-
     <Fact>
     Public Sub S1020_GpsDeRecolhimento15_NaoGeraLotacao()
         Using d As New Sessao("SUPERVISOR", "super123")
@@ -33,7 +28,7 @@ Public Class Mends29LotacaoCargoTests
             Executa("DROP TABLE gps97")
             Try
                 Dim f As Form = TabelasESocialTests.Atualiza(d, 3, "f77ESOS1020TabLotacoes")
-                Dim sGeracao As String = " FROM ESO_S1020_TAB_LOTACAO WHERE CodEmpresa = '01' AND HoraGeracao = '" & Geracao(f) & "' AND DataGeracao = CURRENT_DATE"
+                Dim sGeracao As String = " FROM ESO_S1020_TAB_LOTACAO WHERE CodEmpresa = '01' AND HoraGeracao = '" & TabelasESocialTests.Hora(f) & "' AND DataGeracao = CURRENT_DATE"
                 Assert.Equal("01", Executa("SELECT MAX(tpLotacao)" & sGeracao & " AND CodLotacao = '3'").ToString().PadLeft(2, "0"c))
                 Assert.Equal(0, CInt(Executa("SELECT COUNT(*)" & sGeracao & " AND CodLotacao = '97'")))
             Finally
@@ -82,18 +77,10 @@ Public Class Mends29LotacaoCargoTests
     Public Sub EventoNaoAssinado_FicaSemMarcaDeExportado(pItem As Short, pForm As String, pTabela As String)
         Using d As New Sessao("SUPERVISOR", "super123")
             Dim f As Form = TabelasESocialTests.Atualiza(d, pItem, pForm)
-            ' the A1 file that branch parameter 900 names is not there (as the main window read it)
-            Dim sCertificado As String = CR77LibWS_eSocial.vCaminhoCertificado
-            CR77LibWS_eSocial.vCaminhoCertificado = "/tmp/suite-sistema/Certificados/ausente.pfx"
-            Try
-                TabelasESocialTests.Clica(f, "cmdExportacao")
-                Assert.True(d.Mensagens.Any(Function(m) m.StartsWith("ATENÇÃO - Não houve geração de arquivos XML!")), String.Join(" | ", d.Mensagens))
-                ' the unsigned events are taken again by the next export
-                Assert.Equal(0, CInt(Executa("SELECT COUNT(*) FROM " & pTabela & " WHERE CodEmpresa = '01' AND DataGeracao = CURRENT_DATE " &
-                                             "AND HoraGeracao = '" & Geracao(f) & "' AND Exportado = 'S'")))
-            Finally
-                CR77LibWS_eSocial.vCaminhoCertificado = sCertificado
-            End Try
+            TabelasESocialTests.ExportaSemCertificado(d, f)
+            ' the unsigned events are taken again by the next export
+            Assert.Equal(0, CInt(Executa("SELECT COUNT(*) FROM " & pTabela & " WHERE CodEmpresa = '01' AND DataGeracao = CURRENT_DATE " &
+                                         "AND HoraGeracao = '" & TabelasESocialTests.Hora(f) & "' AND Exportado = 'S'")))
         End Using
     End Sub
 
@@ -109,7 +96,7 @@ Public Class Mends29LotacaoCargoTests
             Try
                 ' the generation chosen in the list, then one event's row in the grid, then Exclui answered Yes
                 Dim f As Form = TabelasESocialTests.Atualiza(d, 5, "f77ESOS1035CarrPub")
-                Dim sGeracao As String = " FROM ESO_S1035_CARR_PUB WHERE CodEmpresa = '01' AND DataGeracao = CURRENT_DATE AND HoraGeracao = '" & Geracao(f) & "'"
+                Dim sGeracao As String = " FROM ESO_S1035_CARR_PUB WHERE CodEmpresa = '01' AND DataGeracao = CURRENT_DATE AND HoraGeracao = '" & TabelasESocialTests.Hora(f) & "'"
                 Assert.Equal(2, CInt(Executa("SELECT COUNT(*)" & sGeracao)))
                 Dim gr = CType(f.Controls.Find("GridHeader", True)(0), VBLibrary.VB6MSFlexGrid)
                 gr.Row = 1

@@ -38,10 +38,9 @@ Public Class Mends29PainelTests
     Public Sub S1000_AssinaturaQueFalha_NaoMarcaExportado()
         Using d As New Sessao("SUPERVISOR", "super123")
             Dim f As Form = TabelasESocialTests.Atualiza(d, 0, "f77ESOS1000TabInfEmpregador")
-            Dim sHora As String = Mid(CType(f.Controls.Find("lstLista", True)(0), VBLibrary.VB6ListBox).Text, 14, 8)
+            Dim sHora As String = TabelasESocialTests.Hora(f)
             ' the certificate is not there: the file is written, not signed
-            CR77LibWS_eSocial.vCaminhoCertificado &= ".fora"
-            TabelasESocialTests.Clica(f, "cmdExportacao")
+            TabelasESocialTests.ExportaSemCertificado(d, f)
             Assert.Contains(d.Mensagens, Function(m) m.EndsWith(" - HASSINA 2"))
             Assert.Equal(0, CInt(Sql("SELECT COUNT(*) FROM ESO_S1000_TAB_EMPREGADOR WHERE CodEmpresa = '01' AND HoraGeracao = '" &
                                      sHora & "' AND Exportado = 'S'")))

@@ -20,27 +20,18 @@ Public Class Mends29PeriodicosTests
     Public Sub S1200_NaoAssinado_FicaSemMarcaDeExportado()
         Using d As New Sessao("SUPERVISOR", "super123")
             ' S-1200 of 2026/11 (monthly, every sheet marked) updated, its newest generation selected
-            Dim f As Form = TabelasESocialTests.Atualiza(d, 0, "f77ESOS1200RemunRGPS", pMenu:="mnueSocMensal",
-                pPrepara:=Sub(x)
-                              PeriodicosTests.Competencia(x, "txeCompetFiltro", "202611")
-                              CType(x.Controls.Find("opTpApur_000", True)(0), VBLibrary.VB6OptionButton).Value = True
-                              TabelasESocialTests.Clica(x, "CmdSelTodasFolhas")
-                          End Sub)
-            Dim sHora As String = Mid(CType(f.Controls.Find("lstLista", True)(0), VBLibrary.VB6ListBox).Text, 14, 8)
+            Dim f As Form = PeriodicosTests.Atualiza(d, 0, "f77ESOS1200RemunRGPS", "txeCompetFiltro", pFolhas:=True)
+            Dim sHora As String = TabelasESocialTests.Hora(f)
             ' when every worker's event already has a receipt the update writes nothing new and the
             ' newest generation is an exported one: its marks are lifted for the case and put back after
             Dim sOnde As String = " WHERE HoraGeracao = '" & sHora & "' AND Competencia = 202611"
             Dim sMarcados As String = "" & Executa("SELECT string_agg(quote_literal(idEvento), ',') FROM ESO_S1200_REMUN" & sOnde & " AND Exportado = 'S'")
             CR77LibLogin.HSIS.BDConexao.Execute("UPDATE ESO_S1200_REMUN SET Exportado = NULL" & sOnde)
-            Dim sCertificado As String = CR77LibWS_eSocial.vCaminhoCertificado
-            CR77LibWS_eSocial.vCaminhoCertificado = "/tmp/suite-sistema/Certificados/ausente.pfx"
             Try
-                TabelasESocialTests.Clica(f, "cmdExportacao")
-                Assert.True(d.Mensagens.Any(Function(m) m.StartsWith("ATENÇÃO - Não houve geração de arquivos XML!")), String.Join(" | ", d.Mensagens))
+                TabelasESocialTests.ExportaSemCertificado(d, f)
                 ' the unsigned events are taken again by the next export
                 Assert.Equal(0, CInt(Executa("SELECT COUNT(*) FROM ESO_S1200_REMUN" & sOnde & " AND Exportado = 'S'")))
             Finally
-                CR77LibWS_eSocial.vCaminhoCertificado = sCertificado
                 CR77LibLogin.HSIS.BDConexao.Execute("UPDATE ESO_S1200_REMUN SET Exportado = NULL" & sOnde)
                 If sMarcados <> "" Then CR77LibLogin.HSIS.BDConexao.Execute("UPDATE ESO_S1200_REMUN SET Exportado = 'S' WHERE idEvento IN (" & sMarcados & ")")
             End Try

@@ -36,12 +36,7 @@ Public Class Mends29RemuneracaoTests
 
     ' S-1202 of 2026/11 (monthly, every sheet of the competence marked), updated and exported.
     Private Shared Function GeraS1202(d As Sessao) As List(Of XmlDocument)
-        Return TabelasESocialTests.GeraEvento(d, 1, "f77ESOS1202RemunRPPS", "S1202", pMenu:="mnueSocMensal",
-            pPrepara:=Sub(f)
-                          PeriodicosTests.Competencia(f, "txeCompetFiltro", "202611")
-                          CType(f.Controls.Find("opTpApur_000", True)(0), VBLibrary.VB6OptionButton).Value = True
-                          TabelasESocialTests.Clica(f, "CmdSelTodasFolhas")
-                      End Sub)
+        Return PeriodicosTests.Gera(d, 1, "f77ESOS1202RemunRPPS", "S1202", "txeCompetFiltro", pFolhas:=True)
     End Function
 
     <Fact>

@@ -42,9 +42,15 @@ Public Class PeriodicosTests
     ''' Item pItem of Eventos eSocial › Periódicos (form pForm), competence pCompet in field pCampo; a payroll
     ''' event (pFolhas) monthly with every sheet of the competence marked; updated and exported: the signed files.
     ''' </summary>
-    Private Shared Function Gera(d As Sessao, pItem As Short, pForm As String, pEvento As String, Optional pCampo As String = "txeCompet",
-                                 Optional pCompet As String = "202611", Optional pFolhas As Boolean = False) As List(Of XmlDocument)
-        Return TabelasESocialTests.GeraEvento(d, pItem, pForm, pEvento, pMenu:="mnueSocMensal",
+    Friend Shared Function Gera(d As Sessao, pItem As Short, pForm As String, pEvento As String, Optional pCampo As String = "txeCompet",
+                                Optional pCompet As String = "202611", Optional pFolhas As Boolean = False) As List(Of XmlDocument)
+        Return TabelasESocialTests.Exporta(d, Atualiza(d, pItem, pForm, pCampo, pCompet, pFolhas), pEvento)
+    End Function
+
+    ''' <summary>The same item, updated; the form, its newest generation selected.</summary>
+    Friend Shared Function Atualiza(d As Sessao, pItem As Short, pForm As String, Optional pCampo As String = "txeCompet",
+                                    Optional pCompet As String = "202611", Optional pFolhas As Boolean = False) As Form
+        Return TabelasESocialTests.Atualiza(d, pItem, pForm, pMenu:="mnueSocMensal",
             pPrepara:=Sub(f)
                           Competencia(f, pCampo, pCompet)
                           If pFolhas Then

@@ -38,11 +38,15 @@ Public Class TabelasESocialTests
     ''' <summary>Opens item pItem of Eventos eSocial › Tabelas, updates from the seed and exports; returns the signed file.</summary>
     Friend Shared Function GeraEvento(d As Sessao, pItem As Short, pForm As String, pEvento As String, Optional pSql As String = "",
                                       Optional pMenu As String = "mnueSocTabelas", Optional pPrepara As Action(Of Form) = Nothing) As List(Of XmlDocument)
+        Return Exporta(d, Atualiza(d, pItem, pForm, pSql, pMenu, pPrepara), pEvento)
+    End Function
+
+    ''' <summary>EXPORTAÇÃO of form f (its generation selected): the signed files of event pEvento it wrote.</summary>
+    Friend Shared Function Exporta(d As Sessao, f As Form, pEvento As String) As List(Of XmlDocument)
         Directory.CreateDirectory(PASTA_XML)
         For Each s As String In Directory.GetFiles(PASTA_XML, pEvento & "_*.xml")
             File.Delete(s)
         Next
-        Dim f As Form = Atualiza(d, pItem, pForm, pSql, pMenu, pPrepara)
         Clica(f, "cmdExportacao")
         Assert.DoesNotContain(d.Mensagens, Function(m) m.StartsWith("Erro "))
         Assert.True(d.Mensagens.Any(Function(m) m.StartsWith("Arquivos XML gerados com sucesso")), String.Join(" | ", d.Mensagens))
@@ -57,6 +61,23 @@ Public Class TabelasESocialTests
         Next
         Assert.NotEmpty(oDocs)
         Return oDocs
+    End Function
+
+    ''' <summary>EXPORTAÇÃO of form f with the certificate file missing, so no file is signed.</summary>
+    Friend Shared Sub ExportaSemCertificado(d As Sessao, f As Form)
+        Dim sCertificado As String = CR77LibWS_eSocial.vCaminhoCertificado
+        CR77LibWS_eSocial.vCaminhoCertificado &= ".fora"
+        Try
+            Clica(f, "cmdExportacao")
+        Finally
+            CR77LibWS_eSocial.vCaminhoCertificado = sCertificado
+        End Try
+        Assert.Contains(d.Mensagens, Function(m) m.StartsWith("ATENÇÃO - Não houve geração de arquivos XML!"))
+    End Sub
+
+    ''' <summary>Time of the generation selected in the form's list ("dd/mm/yyyy - hh:mm:ss - 0001").</summary>
+    Friend Shared Function Hora(f As Form) As String
+        Return Mid(CType(f.Controls.Find("lstLista", True)(0), VBLibrary.VB6ListBox).Text, 14, 8)
     End Function
 
     ''' <summary>Opens item pItem of Eventos eSocial › Tabelas and updates from the seed; the newest generation is selected.</summary>
