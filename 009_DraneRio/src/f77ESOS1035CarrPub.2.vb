@@ -608,7 +608,6 @@ ErrorHandler:
 			cmdExportacao.Enabled = False
 			VB6Methods.MsgBox6("ATENÇÃO - Não existe retorno do EVENTO S-1000!", MsgBoxStyle.Information, Nothing)
 		End If
-		GridHeader.Redraw = True
 Saida: 
 		GridHeader.Redraw = True
 		MousePointer = VBRUN.MousePointerConstants.vbDefault
