@@ -12,12 +12,6 @@ Public Class Mends29VariosTests
         TabelasESocialTests.CriaCertificado()
     End Sub
 
-    ''' <summary>Runs pSql with the values pValores for its "?" markers.</summary>
-    Private Shared Function Executa(pSql As String, ParamArray pValores() As Object) As ADODB.Recordset
-        Dim cmd As New ADODB.Command With {.ActiveConnection = CR77LibLogin.HSIS.BDConexao, .CommandText = pSql}
-        Return cmd.Execute(, pValores)
-    End Function
-
     <Fact>
     Public Sub S2206_ColunasNulas_Exporta()
         Using d As New Sessao("SUPERVISOR", "super123")
@@ -26,7 +20,7 @@ Public Class Mends29VariosTests
                 Sessao.Menu(d.Mdi(), "mnueSocEventos", 4)
                 Dim f As Form = Application.OpenForms.Cast(Of Form).First(Function(x) x.GetType().Name = "f77ESOS2205AltCadVinc")
                 CType(f.Controls.Find("txeDataReferencia", True)(0), VBLibrary.VB6MaskEdBox).Text = "31032026"
-                Executa("UPDATE PESSOA_FIS_FUNC SET pffESMatrESocial = '721' WHERE pffCodPessoa = 7201")
+                Sessao.Executa("UPDATE PESSOA_FIS_FUNC SET pffESMatrESocial = '721' WHERE pffCodPessoa = 7201")
                 CType(f.Controls.Find("chkGerIncond", True)(0), VBLibrary.VB6CheckBox).Checked = True
                 TabelasESocialTests.Clica(f, "cmdAtualizacao")
                 CType(f.Controls.Find("opAlter_001", True)(0), VBLibrary.VB6OptionButton).Checked = True
@@ -35,12 +29,12 @@ Public Class Mends29VariosTests
                 lst.ListIndex = 0
                 Application.DoEvents()
                 ' Eduardo's S-2206 stored with no apprentice and no reason of alteration (Null columns)
-                Executa("UPDATE ESO_CAD_TRABALHADOR SET tpInscrAprend = NULL, mtvAlter = NULL WHERE CodEmpresa = ? AND HoraGeracao = ? AND Evento = 'S-2206'",
+                Sessao.Executa("UPDATE ESO_CAD_TRABALHADOR SET tpInscrAprend = NULL, mtvAlter = NULL WHERE CodEmpresa = ? AND HoraGeracao = ? AND Evento = 'S-2206'",
                         "01", Mid(lst.Text, 14, 8))
                 TabelasESocialTests.Clica(f, "cmdExportacao")
                 Assert.True(d.Mensagens.Any(Function(m) m.StartsWith("Arquivos XML gerados com sucesso")), String.Join(" | ", d.Mensagens))
             Finally
-                Executa("UPDATE PESSOA_FIS_FUNC SET pffESMatrESocial = NULL WHERE pffCodPessoa = 7201")
+                Sessao.Executa("UPDATE PESSOA_FIS_FUNC SET pffESMatrESocial = NULL WHERE pffCodPessoa = 7201")
             End Try
         End Using
     End Sub
@@ -68,9 +62,9 @@ Public Class Mends29VariosTests
                 d.Resposta = DialogResult.Yes
                 oBarra.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crSALVA)
                 Application.DoEvents()
-                Assert.Equal(sOper, CStr(Executa("SELECT IdentOperPortuario " & sNovo, sDia, sDesde, sOp).Fields(0).Value))
+                Assert.Equal(sOper, CStr(Sessao.Executa("SELECT IdentOperPortuario " & sNovo, sDia, sDesde, sOp).Fields(0).Value))
             Finally
-                Executa("DELETE " & sNovo, sDia, sDesde, sOp)
+                Sessao.Executa("DELETE " & sNovo, sDia, sDesde, sOp)
             End Try
         End Using
     End Sub

@@ -116,6 +116,12 @@ Friend Class Sessao
         Return f
     End Function
 
+    ''' <summary>Runs pSql on the session's database with the values pValores for its "?" markers.</summary>
+    Public Shared Function Executa(ByVal pSql As String, ByVal ParamArray pValores() As Object) As ADODB.Recordset
+        Dim cmd As New ADODB.Command With {.ActiveConnection = CR77LibLogin.HSIS.BDConexao, .CommandText = pSql}
+        Return cmd.Execute(, pValores)
+    End Function
+
     ''' <summary>Clicks item pIndex of the MDI's menu array pArray, as the user does.</summary>
     Public Shared Sub Menu(ByVal pMdi As MDIObteLorial, ByVal pArray As String, ByVal pIndex As Short)
         Dim oArray As Object = pMdi.GetType().GetField(pArray).GetValue(pMdi)
