@@ -359,31 +359,31 @@ Partial Friend Class f77ESOS1250MensalAqsProducao
             .Col = 44 : .FixedAlignment(.Col) = VBLibrary.MSFlexGridLib.AlignmentSettings.flexAlignCenterCenter
             .Col = 44 : .ColAlignment(.Col) = VBLibrary.MSFlexGridLib.AlignmentSettings.flexAlignCenterCenter
             .Col = 44 : .Text = "Cód.Susp.Processo"
-            .MergeCol(41) = False
+            .Col = 44 : .MergeCol(.Col) = False
 
             .Col = 45 : .ColWidth(.Col) = 1800
             .Col = 45 : .FixedAlignment(.Col) = VBLibrary.MSFlexGridLib.AlignmentSettings.flexAlignCenterCenter
             .Col = 45 : .ColAlignment(.Col) = VBLibrary.MSFlexGridLib.AlignmentSettings.flexAlignRightCenter
             .Col = 45 : .Text = "Vlr.Contr.Prev.N.Ret."
-            .MergeCol(44) = False
+            .Col = 45 : .MergeCol(.Col) = False
 
             .Col = 46 : .ColWidth(.Col) = 1800
             .Col = 46 : .FixedAlignment(.Col) = VBLibrary.MSFlexGridLib.AlignmentSettings.flexAlignCenterCenter
             .Col = 46 : .ColAlignment(.Col) = VBLibrary.MSFlexGridLib.AlignmentSettings.flexAlignRightCenter
             .Col = 46 : .Text = "Vlr.Gilrat Desc.N.Ret."
-            .MergeCol(45) = False
+            .Col = 46 : .MergeCol(.Col) = False
 
             .Col = 47 : .ColWidth(.Col) = 1800
             .Col = 47 : .FixedAlignment(.Col) = VBLibrary.MSFlexGridLib.AlignmentSettings.flexAlignCenterCenter
             .Col = 47 : .ColAlignment(.Col) = VBLibrary.MSFlexGridLib.AlignmentSettings.flexAlignRightCenter
             .Col = 47 : .Text = "VLr.Senar Desc.N.Ret."
-            .MergeCol(46) = False
+            .Col = 47 : .MergeCol(.Col) = False
 
             .Col = 48 : .ColWidth(.Col) = 4000
             .Col = 48 : .FixedAlignment(.Col) = VBLibrary.MSFlexGridLib.AlignmentSettings.flexAlignCenterCenter
             .Col = 48 : .ColAlignment(.Col) = VBLibrary.MSFlexGridLib.AlignmentSettings.flexAlignCenterCenter
             .Col = 48 : .Text = "Nro. Recibo"
-            .MergeCol(47) = False
+            .Col = 48 : .MergeCol(.Col) = False
 
 
             ' This must stay the last step. If it is skipped, the grid is left without repainting.
