@@ -17,6 +17,7 @@ Partial Friend Class f77ESOS1250MensalAqsProducao
         ' Waits just over one second before taking the time, so this run's HoraGeracao, kept to
         ' the second, cannot equal that of a run started in the same second.
         Do
+            System.Threading.Thread.Sleep(50)
         Loop Until Timer6() > dInicio + 1 OrElse Timer6() < dInicio
 
         dDataGeracao = Format6(Today, "dd/mm/yyyy")
@@ -366,7 +367,7 @@ Erro:
             GridHeader.Col = 1
             If GridHeader.Text = "" Then Exit Sub
 
-            If GridHeader.TextMatrix(GridHeader.RowSel, 8) <> "S" Or GridHeader.TextMatrix(GridHeader.RowSel, 48) = " " Then
+            If GridHeader.TextMatrix(GridHeader.RowSel, 8) <> "S" Or Trim(GridHeader.TextMatrix(GridHeader.RowSel, 48)) = "" Then
                 MsgBox6("Somente registros com Recibo de Retorno do ambiente do eSocial podem ser selecionados!", MsgBoxStyle.Critical, "Crítica")
                 GridHeader.Col = 0
                 GridHeader.CellPicture = LoadPicture6(Nothing)
@@ -486,7 +487,7 @@ Erro:
     Private Sub sCarregaLista()
 
         On Error GoTo Erro
-        Dim RsAux As ADODB.Recordset
+        Dim RsAux As ADODB.Recordset = Nothing
         Dim lsSql As String = ""
         Dim liCount As Short
         Dim sCompet As String = ""
@@ -552,12 +553,14 @@ Erro:
                         liCount = liCount + 1
                     Loop
                 End If
+                RsAux.Close()
             End If
         End If
 ErrorHandler:
         Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 Erro:
+        If Not RsAux Is Nothing AndAlso RsAux.State = ADODB.ObjectStateEnum.adStateOpen Then RsAux.Close()
         X = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "CarregaListaAdmissao")
         Resume ErrorHandler
 
