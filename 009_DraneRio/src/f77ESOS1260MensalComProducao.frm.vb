@@ -31,7 +31,7 @@ Partial Class f77ESOS1260MensalComProducao
 
             ' Only rows carrying the picOk picture count. Rows without the mark are skipped
             ' entirely, and ind stays zero if none are marked.
-            If GridHeader.CellPicture Is picOk.Picture Then
+            If GetPictureHandle6(GridHeader.CellPicture) = GetPictureHandle6(picOk.Picture) Then
                 ind = ind + 1
                 With oEsoS1260
                     .DataGeracao = GridHeader.TextMatrix(GridHeader.RowSel, 1)
@@ -530,6 +530,9 @@ GridHeader_Click_Err:
 
 CarregaListaAdmissao_Sai:
 
+        If Not oRec Is Nothing AndAlso oRec.State = ObjectStateEnum.adStateOpen Then
+            oRec.Close()
+        End If
         MousePointer = vbDefault
 Exit Sub
 
