@@ -405,6 +405,8 @@ Partial Friend Class f77ESOS1260MensalComProducao
                     Loop
                 End If
 
+                oRs.Close()
+
                 icount = icount + 1
                 oProgresso.CR_iTituloProcesso = "Processando ...Filial: " & CStr(oFilial.NroFilial)
                 ' The bar advances once per branch, including branches with no sales.
