@@ -186,6 +186,8 @@ Rotina_Erro:
 
 
 Rotina_Fim:
+        If Not oRs Is Nothing Then oRs.Close()
+        oRs = Nothing
         MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 
@@ -234,6 +236,8 @@ Rotina_Erro:
 
 
 Rotina_Fim:
+        If Not oRs Is Nothing Then oRs.Close()
+        oRs = Nothing
         MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 
