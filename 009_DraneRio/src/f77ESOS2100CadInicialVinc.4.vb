@@ -287,6 +287,8 @@ Partial Friend Class f77ESOS2100CadInicialVinc
             GoTo Trata_Sai
         End If
 
+        oRs.Close()
+
 
         sSql = "SELECT * FROM ESO_CAD_TRABALHADOR"
 
@@ -332,6 +334,7 @@ Partial Friend Class f77ESOS2100CadInicialVinc
 
 
 Trata_Sai:
+        If Not oRs Is Nothing AndAlso oRs.State = ADODB.ObjectStateEnum.adStateOpen Then oRs.Close()
         oRs = Nothing
         Exit Function
 
