@@ -437,6 +437,9 @@ TerminaBusca:
 ' Shows the error, then resumes at TerminaBusca so repainting and the mouse pointer are restored.
 TrataErro: 'BL-PRJ-489 - AP5 Melhoria Log no Sistema
         GridHeader.Redraw = True
+        If iContReg > 0 Then
+            CR77Lib.oProgresso.CR_Termina()
+        End If
         ' BL-PRJ-1262 - Alterar Tela de Erros 
 		X = CShort(oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CmdBusca_Click", 0))
 		Resume TerminaBusca
