@@ -62,8 +62,7 @@ Partial Friend Class f77ESOS2100CadInicialVinc
                     ' The tab switches back to 0 whether or not Salva succeeded.
                     SSTab1.Tab = 0
 
-                    ' Audit and refresh happen only when Retorno is 0. Type 8 has no branch here,
-                    ' so its edits are not written to the audit log. Types 1 and 2 share the S2200
+                    ' Audit and refresh happen only when Retorno is 0. Types 1 and 2 share the S2200
                     ' code and differ only in the text.
                     If .Retorno = 0 Then
                         If mTipoEvento = 1 Then
@@ -74,6 +73,8 @@ Partial Friend Class f77ESOS2100CadInicialVinc
                             oAudit.CR_Registra("S2300 Trabalhador Sem Vínculo/Edita/Data-Hora " & .DataGeracao & "-" & .HoraGeracao & " /Empresa " & .CodEmpresa & " /Filial " & .NroFilial & " /CPF: " & .cpfTrab & lsRec)
                         ElseIf mTipoEvento = 4 Then
                             oAudit.CR_Registra("S2190 Admissões Preliminares/Edita/Data-Hora " & .DataGeracao & "-" & .HoraGeracao & " /Empresa " & .CodEmpresa & " /Filial " & .NroFilial & " /CPF: " & .cpfTrab & lsRec)
+                        ElseIf mTipoEvento = 8 Then
+                            oAudit.CR_Registra("S2300 Cadastramento Inicial Sem Vínculo/Edita/Data-Hora " & .DataGeracao & "-" & .HoraGeracao & " /Empresa " & .CodEmpresa & " /Filial " & .NroFilial & " /CPF: " & .cpfTrab & lsRec)
                         End If
                         CmdBusca_Click()
                         CRTBAR1.CR_ClicaBotao(CR_Bt_Atualiza)
@@ -137,6 +138,8 @@ Partial Friend Class f77ESOS2100CadInicialVinc
                             oAudit.CR_Registra("S2300 Trabalhador Sem Vínculo/Exclui/Data-Hora " & .DataGeracao & "-" & .HoraGeracao & " /Empresa " & .CodEmpresa & " /Filial " & .NroFilial & " /CPF: " & .cpfTrab)
                         ElseIf mTipoEvento = 4 Then
                             oAudit.CR_Registra("S2190 Admissões Preliminares/Exclui/Data-Hora " & .DataGeracao & "-" & .HoraGeracao & " /Empresa " & .CodEmpresa & " /Filial " & .NroFilial & " /CPF: " & .cpfTrab)
+                        ElseIf mTipoEvento = 8 Then
+                            oAudit.CR_Registra("S2300 Cadastramento Inicial Sem Vínculo/Exclui/Data-Hora " & .DataGeracao & "-" & .HoraGeracao & " /Empresa " & .CodEmpresa & " /Filial " & .NroFilial & " /CPF: " & .cpfTrab)
                         End If
 
                         CRTBAR1.CR_ClicaBotao(CR_Bt_Atualiza)
