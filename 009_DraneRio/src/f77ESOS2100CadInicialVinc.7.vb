@@ -30,6 +30,7 @@ Partial Friend Class f77ESOS2100CadInicialVinc
             ' fields instead of loading a record.
             If .TextMatrix(.RowSel, 1) = "" Then
                 CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.CR_LimpaCampos)
+                GoTo Fim
             Else
                 ' Rows can be toggled for exclusion only while exclusion mode is on and the
                 ' exclude button is enabled.
