@@ -107,6 +107,8 @@ Partial Class f77ESOS2100CadInicialVinc
             sql = sql & " AND (sitDataFim >" & CR_FormatData(pDataI, BDClasse)
             sql = sql & " OR sitDataFim is Null)"
 
+            rsAux.Close()
+            rsAux = Nothing
             rsAux = BDConexao.Execute(sql)
 
             If Not rsAux.EOF Then
@@ -176,8 +178,12 @@ error_Renamed:
                 End With
 
             End If
+            rsAux1.Close()
+            rsAux1 = Nothing
 
         End If
+        rsAux.Close()
+        rsAux = Nothing
     End Sub
 
     <System.Diagnostics.DebuggerNonUserCode()> _
