@@ -135,6 +135,9 @@ Partial Friend Class f77ESOS2100CadInicialVinc
         End If
 ' Every path, including errors, ends here so the mouse pointer is always restored.
 Rotfim:
+        If Not lRst Is Nothing Then
+            If lRst.State <> ObjectStateEnum.adStateClosed Then lRst.Close()
+        End If
         MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 Roterro:
@@ -196,7 +199,7 @@ Roterro:
             End If
 
             ' This list filters on the admission date, while the admission list filters on
-            ' DtGeracao. The early exit below still compares DataGeracao.
+            ' DtGeracao. So every returned row is read, whatever its DataGeracao.
             lsSql = lsSql & " AND DtAdmissao  <= " & oLib.CR_FormatData(CStr(ldFimIntervalo), HSIS.BDClasse)
             lsSql = lsSql & " AND DtAdmissao  >= " & oLib.CR_FormatData(CStr(ldIniIntervalo), HSIS.BDClasse)
 
@@ -213,9 +216,6 @@ Roterro:
 
                     lstLista.AddItem(CStr(lRst.Fields("DataGeracao").Value & " - " & lRst.Fields("HoraGeracao").Value & " - " & VBLibrary.VB6Methods.Format6(lRst.Fields("NroFilial").Value, "000#", 0, 0)))
 
-                    If VBLibrary.VB6VariantMethods.DateDiff6("d", lRst.Fields("DataGeracao").Value, ldIniIntervalo, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) > 0 Then
-                        Exit Do
-                    End If
                     lRst.MoveNext()
                     iCtReg = iCtReg + 1
                 Loop
@@ -224,6 +224,9 @@ Roterro:
 
         End If
 Rotfim:
+        If Not lRst Is Nothing Then
+            If lRst.State <> ObjectStateEnum.adStateClosed Then lRst.Close()
+        End If
         MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 Rotina_Erro:
