@@ -100,6 +100,10 @@ Partial Class f77ESOS2205AltCadVinc
         End If
 
 SAIDA:
+        If Not Rst Is Nothing Then
+            Rst.Close()
+        End If
+        Rst = Nothing
         Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
 
         Exit Sub
