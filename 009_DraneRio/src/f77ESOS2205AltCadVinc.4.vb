@@ -3,7 +3,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
     '
     '
     '
-    Private Sub Dependentes(ByVal dset As ADODB.Recordset, ByVal bAlteracaoDep As Boolean, ByVal bNaoApagaDep As Boolean, ByVal bAlteracao As Boolean, ByVal vConcatSalva As String, ByVal dtRefComp As Date)
+    Private Sub Dependentes(ByVal dset As ADODB.Recordset, ByRef bAlteracaoDep As Boolean, ByRef bNaoApagaDep As Boolean, ByVal bAlteracao As Boolean, ByVal vConcatSalva As String, ByVal dtRefComp As Date)
         With oDep
             .CodPessoa = dset.Fields("mteCodPessoa").Value
             .TotalSet = True : .MontaSet()
