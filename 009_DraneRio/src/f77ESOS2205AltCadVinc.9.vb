@@ -53,6 +53,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
         Dim SQL As String = ""
         Dim RS As ADODB.Recordset
         Dim dataBusca As Object = Nothing
+        Dim excErro As Exception = Nothing
 
         'ESQUELETO PRA PEGAR DATA DE ULTIMA MOVIMENTACAO DE CARGO, SALARIO OU GRATIFICACAO
         '------------------------------------------------------------------------------------------------
@@ -114,15 +115,17 @@ Partial Friend Class f77ESOS2205AltCadVinc
         End If
 
 
-' Both the normal path and any error reach this point. An error is not raised to the caller, and
-' the outputs keep whatever had been set before the failure.
+' Both the normal path and any error reach this point. An error is raised again to the caller
+' after the recordset is closed.
 TrataErro:
+        If VB.Err.Number <> 0 Then excErro = VB.Err.GetException()
         ' RS is still Nothing if the failure happened before Execute returned.
         If Not RS Is Nothing Then
             RS.Close()
         End If
         RS = Nothing
         SQL = ""
+        If excErro IsNot Nothing Then Throw excErro
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
