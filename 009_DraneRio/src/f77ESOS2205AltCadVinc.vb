@@ -100,6 +100,8 @@ Partial Friend Class f77ESOS2205AltCadVinc
 
         End If
 
+        oRs.Close()
+
     End Sub
 
     ''' <summary>
@@ -197,6 +199,10 @@ Partial Friend Class f77ESOS2205AltCadVinc
 
 FIM_LOCAL:
 
+        If Not oRs Is Nothing Then
+            If oRs.State = ObjectStateEnum.adStateOpen Then oRs.Close()
+        End If
+
         ' Reached on both normal and error exit, so the pointer is always reset.
         MousePointer = VBRUN.MousePointerConstants.vbDefault
 		Exit Sub
@@ -289,6 +295,10 @@ ERRO_LOCAL:
         End If
 
 FIM_LOCAL:
+
+        If Not oRs Is Nothing Then
+            If oRs.State = ObjectStateEnum.adStateOpen Then oRs.Close()
+        End If
 
         MousePointer = VBRUN.MousePointerConstants.vbDefault
         Exit Sub
