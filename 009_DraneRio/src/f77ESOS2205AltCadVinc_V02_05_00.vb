@@ -116,6 +116,8 @@ Partial Class f77ESOS2205AltCadVinc
                     vESTipoVinculo = ""
                     vinfoOnusCedente = ""
                     vhipLeg = ""
+                    vEstadoCivilAlter = ""
+                    vgrauInstrucaoAlt = ""
                     xCont2 = 1
 
 
@@ -558,6 +560,10 @@ L1:
 ' Any error in loading is shown to the user and then handled like an empty result. Nothing after
 ' Resume L1 runs.
 L2:
+        If Not GridHeader.Redraw Then
+            GridHeader.Redraw = True
+            oProgresso.CR_Termina()
+        End If
         X = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "CmdBusca_Click", 0)
         Resume L1
         Resume
