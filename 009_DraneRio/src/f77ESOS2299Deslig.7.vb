@@ -169,6 +169,7 @@ Partial Friend Class f77ESOS2299Deslig
 			If CR77Lib.oLib.CR_fValidaCompetencia(sComp) <> CRLib80.crEnumValCompetencia.crValCompOk Then
 				X = CR77Lib.oErr.CR_Msg(535, 16, "Crítica")
 				txeCompetFiltro.SetFocus()
+				Exit Sub
 			End If
 
 			sBuscaFolhas()
