@@ -78,6 +78,8 @@ Partial Friend Class f77ESOS2299Deslig
             lstLista.Selected(0) = True
             Call CmdBusca_Click()
         End If
+        oRs.Close()
+        oRs = Nothing
     End Sub
 
     Private Function fBuscaVlrSubGrupo(ByVal pCodPessoa As Integer, ByVal pCompet As Integer, ByVal pGrupo As Integer, ByVal pSubGrupo As Integer, ByRef pVlrSG As Object) As Boolean
