@@ -167,7 +167,7 @@ Partial Friend Class f77ESOS2299Impressao
         sFiltro = "{ESO_S2299_REMUN.CodEmpresa} = '" & CR77LibLogin.HSIS.CodEmpresa & "'"
         sFiltro = sFiltro & " AND {ESO_S2299_REMUN.Competencia} = " & Me.txeCompet.ClipText
 
-        Report1.SetFormula("NomEmpr= '" & CR77LibLogin.HSIS.NomeEmpresa & "'", 0)
+        Report1.SetFormula("NomEmpr= '" & Replace(CR77LibLogin.HSIS.NomeEmpresa & "", "'", "''") & "'", 0)
 
         If Me.optOpc(0).Value = True Then
 
@@ -220,16 +220,18 @@ Trata_Erro:
     End Sub
 
     Private Sub CRMATR1_Resposta(ByVal Status As Boolean) Handles CRMATR1.Resposta
-        ' If the CPF lookup fails, the error is ignored and sCodCPF keeps its previous value.
+        ' If the CPF lookup fails, sCodCPF is left blank and the print option is not changed.
         On Error Resume Next
 
         VBLibrary.VB6Methods.DoEvents6()
 
         If Status = True Then
             With CRMATR1
+                sCodCPF = ""
+                Err.Clear()
                 sCodCPF = CR77Lib.oModObj.CR_fBuscaCPF(.CR_oCodPessoa)
                 ' Choosing a worker switches the screen to the individual print option.
-                Me.optOpc(2).Value = True
+                If Err.Number = 0 Then Me.optOpc(2).Value = True
             End With
         End If
     End Sub
