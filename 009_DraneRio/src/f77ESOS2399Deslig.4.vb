@@ -392,10 +392,10 @@ Partial Friend Class f77ESOS2399Deslig
             With Me.GridHeader
                 .Col = 1
                 If Me.GridHeader.Text = "" Then Exit Sub
-                .Col = 31
+                .Col = 32
                 sTpExportacao = .Text
                 .Col = 15
-                ' A row can be marked only when column 15 is "S" and column 31 is not empty. Any
+                ' A row can be marked only when column 15 is "S" and column 32 is not empty. Any
                 ' other row has its mark in column 0 cleared.
                 If .Text <> "S" Or sTpExportacao = "" Then
                     Call MsgBox6("Somente registros com Recibo de Retorno do ambiente do eSocial podem ser selecionados!", MsgBoxStyle.Critical, "Crítica")
@@ -429,9 +429,12 @@ Partial Friend Class f77ESOS2399Deslig
             .cpfTrab = GridHeader.TextMatrix(GridHeader.RowSel, 7)
             .TotalSet = False
             .MontaSet()
-            ' A nonzero Retorno leaves at once. The fields keep their cleared values and the
-            ' detail buttons stay disabled.
-            If .Retorno <> 0 Then Exit Sub
+            ' A nonzero Retorno clears the fields, disables the detail buttons and leaves through
+            ' L_Exit.
+            If .Retorno <> 0 Then
+                Call sLimpaCampos()
+                GoTo L_Exit
+            End If
             txCampo(0).Text = .IndExportacao
             txCampo(1).Text = .Exportado
             txCampo(8).Text = .indRetificacao
@@ -660,9 +663,10 @@ L_Erro:
             If oLib.CR_fValidaCompetencia(sCompet) <> 0 Then
                 X = oErr.CR_Msg(535, 16, "Crítica")
                 txeCompetFiltro.SetFocus()
+            Else
+                ' This runs only when validation passes.
+                Call sBuscaFolhas()
             End If
-            ' This runs even when validation fails, after the message has been shown.
-            Call sBuscaFolhas()
         End If
 
     End Sub
