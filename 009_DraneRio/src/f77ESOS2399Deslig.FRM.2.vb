@@ -12,8 +12,8 @@ Partial Friend Class f77ESOS2399Deslig
 		Dim dData As Date
 		Dim sHora As String
 		
-		' Busy-waits until Timer6 has advanced more than one past the starting value, so the date
-		' and time below are read after that pause.
+		' Busy-waits until Timer6 has advanced more than one past the starting value, or has wrapped
+		' back below it at midnight, so the date and time below are read after that pause.
 		vTime = VBLibrary.VB6Methods.Timer6()
 		sHora = ""
 		Do 
