@@ -106,6 +106,9 @@ Partial Friend Class f77ESOS2399Deslig ' XML S-2399
         End If
 		
 L1: 
+		If Not rsTMP Is Nothing Then
+			rsTMP.Close()
+		End If
 		Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
 		Exit Sub
 		
