@@ -89,6 +89,8 @@ Partial Friend Class f77ESOS2399Deslig
             lstLista.Selected(0) = True
             CmdBusca_Click()
         End If
+        lrRs.Close()
+        lrRs = Nothing
     End Sub
 
     ''' <summary>
