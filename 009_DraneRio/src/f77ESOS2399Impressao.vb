@@ -117,7 +117,7 @@ Friend Class f77ESOS2399Impressao
                         ' A receipt counts only when it is non-null and not blank after trimming.
                         ' The latest row is marked 2 with a receipt and 1 without one, and the
                         ' report filters on these values.
-                        If Not VBLibrary.VB6VariantMethods.IsNull6(Tabela.Fields("nrReciboRetorno").Value) And Trim(Tabela.Fields("nrReciboRetorno").Value) <> "" Then
+                        If Not VBLibrary.VB6VariantMethods.IsNull6(Tabela.Fields("nrReciboRetorno").Value) AndAlso Trim(Tabela.Fields("nrReciboRetorno").Value) <> "" Then
                             sSQL = "UPDATE ESO_S2399_REMUN SET "
                             sSQL = sSQL & "UltEvtCompet = 2"
                             sSQL = sSQL & " WHERE "
