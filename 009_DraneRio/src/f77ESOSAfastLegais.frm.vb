@@ -17,6 +17,7 @@ Partial Friend Class f77ESOSAfastLegais
 		nHora = VB6Methods.Timer6()
 		HoraX = ""
         Do 
+            System.Threading.Thread.Sleep(10)
         Loop While VB6Methods.Timer6() <= nHora + 1 AndAlso VB6Methods.Timer6() >= nHora
 		DataX = CDate(VB6Methods.Format6(Today, "dd/mm/yyyy", 0, 0))
 		HoraX = VB6Methods.Format6(TimeOfDay, "hh:mm:ss", 0, 0)
