@@ -65,6 +65,7 @@ Partial Class f77ESOSAfastLegais
 			' The single run found for this id is preselected.
 			lstLista.Selected(0) = True
 		End If
+		RdoES.Close()
 	End Sub
 
 	Private Sub sCarregaLista()
@@ -150,6 +151,7 @@ Partial Class f77ESOSAfastLegais
 				I = I + 1
 			End While
 		End If
+		RdoES.Close()
 
 ' Every path, including errors resumed from L1, ends here so the mouse pointer is always restored.
 L0:
