@@ -521,13 +521,13 @@ Partial Class f77ESOSaneamentoInfo
             sSQL = ""
             ' PARAMETRO_ESOCIAL_FIL_SHOUSE needs at least one row, and the row contents are not
             ' examined. The text goes through CR_Traduz and the translated CR_SQLGerado is
-            ' executed. If translation fails, the error is shown and the method ends at once.
+            ' executed. If translation fails, the error is shown and the method goes to its common exit.
             sSQL = sSQL & " SELECT * FROM PARAMETRO_ESOCIAL_FIL_SHOUSE "
             If CR77Lib.oSQL.CR_Traduz(sSQL, False) Then
                 rs2 = HSIS.BDConexao.Execute(CR77Lib.oSQL.CR_SQLGerado)
             Else
                 X = CR77Lib.oErr.CR_ExibeErros(1019, CR77Lib.oSQL.CR_MsgErro & vbNewLine & CR77Lib.oSQL.CR_SQLGerado, vbCritical, "Método: MontaSet", 0)
-                Exit Sub
+                GoTo GeraRelAuto
             End If
             If rs2.EOF = True Then
                 ' Tabela não possui registros
@@ -572,7 +572,7 @@ Partial Class f77ESOSaneamentoInfo
                 .MontaSet()
                 If .Retorno <> 0 Then
                     MousePointer = VBRUN.MousePointerConstants.vbDefault
-                    Exit Sub
+                    GoTo GeraRelAuto
 
                 Else
                     Do Until .Retorno <> 0
@@ -658,7 +658,7 @@ Partial Class f77ESOSaneamentoInfo
                 Next iCont
             Else ' Grava todos Tipos de Pessoas
                 ' With no type selected, every listed type is stored. The pesTipoPessoa IN filter
-                ' below is added unconditionally, and this makes it list all types instead of
+                ' below is added whenever a type is stored, and this makes it list all types instead of
                 ' narrowing the query.
                 iContL = 0
                 For iCont = 0 To (Me.lstDados(2).ListCount - 1)
@@ -758,7 +758,9 @@ Partial Class f77ESOSaneamentoInfo
                             sSQL = sSQL & ",'" & Replace(a_TpPessSel(iCont), "'", "''") & "'"
                         End If
                     Next iCont
-                    sSQL = sSQL & ")"
+                    If VB6ArrayMethods.UBound6(a_TpPessSel, 1) > 0 Then
+                        sSQL = sSQL & ")"
+                    End If
 
                     ' Matricula
                     If Me.lstDados(3).SelCount > 0 Then
@@ -782,11 +784,11 @@ Partial Class f77ESOSaneamentoInfo
 
                     Else
 
-                        ' This count uses only the branch and mteUltSituacao, not the list filters
+                        ' This count uses only the company, branch and mteUltSituacao, not the list filters
                         ' or mteCandidato, so it can exceed the rows read below. When it does, the
                         ' progress bar stops short of 100% and the section total covers every such
                         ' person of the branch.
-                        lTotGeral = fContaReg("MATRICULA_EXTERNA", "mteUltSituacao <> '3' AND mteNroFilial = " & oFilial.NroFilial)
+                        lTotGeral = fContaReg("MATRICULA_EXTERNA", "mteCodEmpresa = '" & Replace(oFilial.CodEmpresa, "'", "''") & "' AND mteUltSituacao <> '3' AND mteNroFilial = " & oFilial.NroFilial)
                         lTotGeralPess = lTotGeralPess + lTotGeral
 
                         lCont = 0
@@ -1476,6 +1478,8 @@ Partial Class f77ESOSaneamentoInfo
                         Loop
 
                     End If ' rsCols.EOF
+                    rsCols.Close()
+                    rsCols = Nothing
 
                     ' Moves to the next branch. Its people are queried again with the same list
                     ' filters.
@@ -1543,6 +1547,8 @@ Partial Class f77ESOSaneamentoInfo
                 rs = Nothing
             Else
                 Me.oResumo.CR_GravaTexto("       Não Foram Encontradas Inconsistências! ")
+                rs.Close()
+                rs = Nothing
             End If
 
         End If
@@ -1578,6 +1584,8 @@ Partial Class f77ESOSaneamentoInfo
                 rs = Nothing
             Else
                 Me.oResumo.CR_GravaTexto("       Não Foram Encontradas Inconsistências! ")
+                rs.Close()
+                rs = Nothing
             End If
 
         End If
@@ -1613,6 +1621,8 @@ Partial Class f77ESOSaneamentoInfo
                 rs = Nothing
             Else
                 Me.oResumo.CR_GravaTexto("       Não Foram Encontradas Inconsistências! ")
+                rs.Close()
+                rs = Nothing
 
             End If
 
@@ -1649,6 +1659,8 @@ Partial Class f77ESOSaneamentoInfo
                 rs = Nothing
             Else
                 Me.oResumo.CR_GravaTexto("       Não Foram Encontradas Inconsistências! ")
+                rs.Close()
+                rs = Nothing
             End If
 
         End If
@@ -1684,6 +1696,8 @@ Partial Class f77ESOSaneamentoInfo
                 rs = Nothing
             Else
                 Me.oResumo.CR_GravaTexto("       Não Foram Encontradas Inconsistências! ")
+                rs.Close()
+                rs = Nothing
             End If
         End If
         If Me.chkTipo(13).Value = VBRUN.CheckBoxConstants.vbChecked Then
@@ -1718,6 +1732,8 @@ Partial Class f77ESOSaneamentoInfo
                 rs = Nothing
             Else
                 Me.oResumo.CR_GravaTexto("       Não Foram Encontradas Inconsistências! ")
+                rs.Close()
+                rs = Nothing
             End If
         End If
 
@@ -1753,6 +1769,8 @@ Partial Class f77ESOSaneamentoInfo
                 rs = Nothing
             Else
                 Me.oResumo.CR_GravaTexto("       Não Foram Encontradas Inconsistências! ")
+                rs.Close()
+                rs = Nothing
             End If
         End If
 
@@ -1788,6 +1806,8 @@ Partial Class f77ESOSaneamentoInfo
                 rs = Nothing
             Else
                 Me.oResumo.CR_GravaTexto("       Não Foram Encontradas Inconsistências! ")
+                rs.Close()
+                rs = Nothing
             End If
 
         End If
@@ -1823,6 +1843,8 @@ Partial Class f77ESOSaneamentoInfo
                 rs = Nothing
             Else
                 Me.oResumo.CR_GravaTexto("       Não Foram Encontradas Inconsistências! ")
+                rs.Close()
+                rs = Nothing
             End If
         End If
         If Me.chkTipo(12).Value = VBRUN.CheckBoxConstants.vbChecked Then
@@ -1857,6 +1879,8 @@ Partial Class f77ESOSaneamentoInfo
                 rs = Nothing
             Else
                 Me.oResumo.CR_GravaTexto("       Não Foram Encontradas Inconsistências! ")
+                rs.Close()
+                rs = Nothing
             End If
         End If
 
@@ -1925,10 +1949,11 @@ Partial Class f77ESOSaneamentoInfo
                     sSQL = sSQL & " ORDER BY  GRUPAMENTO_RUBRICA.grrCodSubGrupo, RUBRICA.RubCodigoRubrica"
 
                     If CR77Lib.oSQL.CR_Traduz(sSQL, False) Then
+                        If rs IsNot Nothing Then rs.Close()
                         rs = HSIS.BDConexao.Execute(CR77Lib.oSQL.CR_SQLGerado)
                     Else
                         X = CR77Lib.oErr.CR_ExibeErros(1019, CR77Lib.oSQL.CR_MsgErro & vbNewLine & CR77Lib.oSQL.CR_SQLGerado, vbCritical, "Método: MontaSet", 0)
-                        Exit Sub
+                        GoTo GeraRelAuto
                     End If
 
                     ' The three flags are reset for each rubrica. iCont marks a link in subgroup 1
@@ -2068,6 +2093,8 @@ Partial Class f77ESOSaneamentoInfo
                 rs = Nothing
             Else
                 Me.oResumo.CR_GravaTexto("       Não Foram Encontradas Inconsistências! ")
+                rs.Close()
+                rs = Nothing
             End If
         End If
         If Me.chkTipo(15).Value = VBRUN.CheckBoxConstants.vbChecked Then
@@ -2102,6 +2129,8 @@ Partial Class f77ESOSaneamentoInfo
                 rs = Nothing
             Else
                 Me.oResumo.CR_GravaTexto("       Não Foram Encontradas Inconsistências! ")
+                rs.Close()
+                rs = Nothing
             End If
         End If
         If Me.chkTipo(16).Value = VBRUN.CheckBoxConstants.vbChecked Then
@@ -2136,6 +2165,8 @@ Partial Class f77ESOSaneamentoInfo
                 rs = Nothing
             Else
                 Me.oResumo.CR_GravaTexto("       Não Foram Encontradas Inconsistências! ")
+                rs.Close()
+                rs = Nothing
             End If
         End If
 
