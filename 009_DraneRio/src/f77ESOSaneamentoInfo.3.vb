@@ -43,8 +43,8 @@ Partial Friend Class f77ESOSaneamentoInfo
         vMsg3 = ""
         vMsg4 = ""
 
-        ' Any run-time error jumps to Err_Renamed and resumes at Fim. The file is closed and the
-        ' method returns without a message, so the log may hold only part of the rows.
+        ' Any run-time error jumps to Err_Renamed and resumes at Fim. The error is shown, the file
+        ' is closed and the method returns, so the log may hold only part of the rows.
         On Error GoTo Err_Renamed
 
 
@@ -778,15 +778,20 @@ Partial Friend Class f77ESOSaneamentoInfo
 
                 rs.MoveNext()
             Loop
+            rs.Close()
             oFilial.LeProximo()
         Loop
 
 ' Both the normal end and the error path pass through here, so the log file is always closed.
 Fim:
+        If Not rs Is Nothing Then
+            If rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
+        End If
         FileClose6(vAuxNro)
         Exit Sub
 
 Err_Renamed:
+        MsgBox(Err.Description, MsgBoxStyle.Critical)
         Resume Fim
 
     End Sub
