@@ -68,7 +68,7 @@ Partial Friend Class f77ESOSaneamentoInfo
 	Private Sub cmdPlst_Click(ByRef Index As Short)
 		
 		' PL1_Change puts the pointer back to default whether or not a group was chosen. The
-		' empty-description branch there returns before the reset.
+		' empty-description branch there resets it before returning.
 		Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbHourglass
 		
 		'Define o BD que será consultado
@@ -287,6 +287,7 @@ Trata_Erro:
 					If VB.Trim(txDenomGrupoES.Text) = "" Then
 						X = CR77Lib.oErr.CR_Msg(24, 16, "Crítica")
 						cmdPLst(1).SetFocus()
+						Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
 						Exit Sub
 					End If
 					
@@ -299,7 +300,7 @@ Trata_Erro:
 						vCr077 = "{RUBRICA.rubCodEmpresa} = '" & CR77Lib.P_EmpRubrica & "'"
 						
 						Report1.SelectionFormula = vCr077
-						Report1.SetFormula("NomEmpr= '" & CR77LibLogin.HSIS.NomeEmpresa & "'", 1)
+						Report1.SetFormula("NomEmpr= '" & VB.Replace(CR77LibLogin.HSIS.NomeEmpresa, "'", "''") & "'", 1)
 						Report1.ReportFileName = CR77Lib.CR_f76MontaNomeExterno("rrines", False, 0)
 						
 						' Action returns False on failure, and the code and message to show come
