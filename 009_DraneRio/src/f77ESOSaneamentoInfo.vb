@@ -36,6 +36,8 @@ Partial Friend Class f77ESOSaneamentoInfo
 		If Not rs1.EOF Then
 			iTotalReg = rs1.Fields("totalReg").Value
 		End If
+		rs1.Close()
+		rs1 = Nothing
 		fContaReg = iTotalReg
 	End Function
 	Public Sub sMarcaDesmarcaTodos(ByRef pList As VBLibrary.VB6CheckedListBox, ByRef pSel As Boolean)
