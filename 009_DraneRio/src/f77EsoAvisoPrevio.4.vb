@@ -144,7 +144,7 @@ Partial Class f77EsoAvisoPrevio
 							sMotCancAvisoPrevio = "2-Determinação Judicial"
 						Case 3
 							sMotCancAvisoPrevio = "3-Cumprimento de norma legal"
-						Case 4
+						Case 9
 							sMotCancAvisoPrevio = "9-Outros;"
 					End Select
 					
