@@ -12,13 +12,10 @@ Partial Friend Class f77EsoAvisoPrevio
 	''' </summary>
 	Private Sub cmdGeraExclEvento_Click() Handles cmdGeraExclEvento.Click
 		
-		Dim scaracter As Double
-		scaracter = VB6Methods.Timer6()
-		' Spins until Timer6 has moved more than one second past the click, and only then reads
-		' the date and time. Every exclusion row saved in this run shares that single
+		' Waits one second after the click, and only then reads the date and time. Every
+		' exclusion row saved in this run shares that single
 		' DataGeracao/HoraGeracao pair.
-		Do
-		Loop Until VB6Methods.Timer6() > scaracter + 1 OrElse VB6Methods.Timer6() < scaracter
+		System.Threading.Thread.Sleep(1000)
 		
 		Dim ldDatGeracao As Date
 		Dim lsHorGeracao As String = ""
