@@ -55,7 +55,7 @@ Partial Class f77EsoAvisoPrevio
 
             ' A non-empty cancellation date selects the cancellation option. Otherwise the
             ' event is shown as a notice.
-            If (Not VB6VariantMethods.IsNull6(rs.Fields("dtCancAvisoPrevio").Value) And (rs.Fields("dtCancAvisoPrevio").Value <> "")) Then
+            If (Not VB6VariantMethods.IsNull6(rs.Fields("dtCancAvisoPrevio").Value) AndAlso (CStr(rs.Fields("dtCancAvisoPrevio").Value) <> "")) Then
                 opTipoEvento.Item(1).Value = True
             Else
                 opTipoEvento.Item(0).Value = True
@@ -71,6 +71,7 @@ Partial Class f77EsoAvisoPrevio
             lstLista.Selected(0) = True
             CmdBusca_Click()
         End If
+        rs.Close()
 
     End Sub
 
@@ -185,6 +186,9 @@ Partial Class f77EsoAvisoPrevio
         End If
 
 FinalTratada:
+        If Not rs1 Is Nothing Then
+            If rs1.State = ADODB.ObjectStateEnum.adStateOpen Then rs1.Close()
+        End If
         MousePointer = VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 
