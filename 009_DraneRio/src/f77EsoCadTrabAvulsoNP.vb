@@ -334,7 +334,6 @@ TrataErro:
 
         Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbHourglass ' 11 'ampulheta
 
-        f77EsoContrSindPatronal = Nothing
 
         Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault 'vbNormal
 
@@ -464,9 +463,10 @@ TrataErro:
 
 TrataErro:
         lRcpi = oErr.CR_TrataErros(Err.Number, ErrorToString(), 0, "Exibição da Tela")
-        ' A return of 5 resumes at the next statement; otherwise the fill stops and Redraw is left
-        ' as it was.
+        ' A return of 5 resumes at the next statement; otherwise the fill stops and Redraw is
+        ' turned back on.
         If lRcpi = 5 Then Resume Next
+        grCot.Redraw = True
         Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault 'vbNormal
     End Sub
 
