@@ -286,9 +286,12 @@ Friend Class f77EsoCadTrabAvulsoNPEdita
                     .vrDescCP = CDbl(txvrDescCP.Text)
 
                     ' An existing key is saved with mode 2, a new one with mode 1.
+                    Dim lsOper As String
                     If .BuscaChave = True Then
+                        lsOper = "Edita"
                         .Salva(2)
                     Else
+                        lsOper = "Inclui"
                         .Salva(1)
                     End If
 
@@ -298,7 +301,7 @@ Friend Class f77EsoCadTrabAvulsoNPEdita
                         CR77Lib.oErr.CR_Msg(.Retorno, 16, "Salva")
                     Else
                         If .Retorno = 0 Then 'grava sucesso
-                            CR77Lib.oAudit.CR_Registra("Contratação de Trabalhadores Avulsos Não Portuários/Exclui/Filial: " & mNroFilial & " Compet.: " & P_grpCompet & " Nro.Seq. " & txNroSeq.Text)
+                            CR77Lib.oAudit.CR_Registra("Contratação de Trabalhadores Avulsos Não Portuários/" & lsOper & "/Filial: " & mNroFilial & " Compet.: " & P_grpCompet & " Nro.Seq. " & txNroSeq.Text)
                             CRTBAR1.CR_ClicaBotao(7)
                         End If
                     End If
