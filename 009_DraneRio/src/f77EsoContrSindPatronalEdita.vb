@@ -246,9 +246,12 @@ Friend Class f77EsoContrSindPatronalEdita
 
                     ' Whether the key already exists decides between Salva(2) and Salva(1), not
                     ' mModoOperacao.
+                    Dim lsOper As String
                     If .BuscaChave() Then
+                        lsOper = "Edita"
                         .Salva(2)
                     Else
+                        lsOper = "Inclui"
                         .Salva(1)
                     End If
                     ' Retorno above 2 is shown as an error message. Only 0 writes the audit entry;
@@ -256,7 +259,7 @@ Friend Class f77EsoContrSindPatronalEdita
                     If .Retorno > 2 Then
                         oErr.CR_Msg(.Retorno, 16, "Salva")
                     ElseIf .Retorno = 0 Then
-                        oAudit.CR_Registra("Contribuição Sindical Patronal-eSocial/Exclui/" & _
+                        oAudit.CR_Registra("Contribuição Sindical Patronal-eSocial/" & lsOper & "/" & _
                         "Filial: " & mNroFilial & " Compet.: " & L_LIB.P_grpCompet & " Data Pagto.: " & txedtRecolhCS.FormattedText & " Nro.Seq.:" & _
                         txNroSeq.Text)
                         CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crExclui)
