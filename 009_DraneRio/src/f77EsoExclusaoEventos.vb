@@ -129,6 +129,8 @@ Friend Class f77EsoExclusaoEventos
             End If
         End If
 Saida:
+		If Not (lsExc Is Nothing) AndAlso lsExc.State = ADODB.ObjectStateEnum.adStateOpen Then lsExc.Close()
+		lsExc = Nothing
 		MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
 		Exit Sub
 TrataErro: 
@@ -287,7 +289,7 @@ TrataErro:
         ' together identify a generation everywhere on this screen.
         iTempoMili = Timer
         Do
-        Loop Until Timer > iTempoMili + 1
+        Loop Until Timer > iTempoMili + 1 Or Timer < iTempoMili
         DataChave = VBLibrary.VB6Methods.Format6(Today, "dd/mm/yyyy")
         HoraChave = VBLibrary.VB6Methods.Format6(TimeOfDay, "hh:mm:ss")
         With oEmp
@@ -549,9 +551,9 @@ TrataErro:
                 sQuery = sQuery & " AND idEvento = $[" & rsLcp.Fields("idEvento").Value & "]"
 				If Not oSQL.CR_Traduz(sQuery, False) Then
                     iErro = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, oErr.eCritical, "Método: MontaSet", 0)
-                    Exit Sub
+                    GoTo Saida
                 End If
-                HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
+                sQuery = oSQL.CR_SQLGerado
                 oRegistro = New HGeraXML.NS_evtExclusao.eSocial
 				iCont = iCont + 1
 				oRegistro.EvtExclusao.Id = If(IsDBNull(rsLcp.Fields("idEvento").Value), "", rsLcp.Fields("idEvento").Value)
@@ -594,7 +596,7 @@ TrataErro:
                 End If
 				If CR77LibWS_eSocial.gCaminhoGeraXMLeSocial = "" Then
 					Call MsgBox("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information)
-					Exit Sub
+					GoTo Saida
 				End If
 				If Dir(CR77LibWS_eSocial.gCaminhoGeraXMLeSocial, vbDirectory) = "" Then
                     MkDir((CR77LibWS_eSocial.gCaminhoGeraXMLeSocial))
@@ -615,6 +617,8 @@ TrataErro:
 				ElseIf iAssinaoErro Then
 					bExportado = False
 					sMsg = sMsg & (" " & rsLcp.Fields("idEvento").Value & " - HASSINA " & iAssinaoErro)
+				Else
+					HSIS.BDConexao.Execute(sQuery)
 				End If
 				rsLcp.MoveNext()
 				oProgresso.CR_iTituloProcesso = "Processando... "
@@ -635,11 +639,14 @@ TrataErro:
 			Call MsgBox("ATENÇÃO - Não houve geração de arquivos XML!" & sMsg, MsgBoxStyle.Exclamation)
 		End If
 		
+Saida:
+		If Not (rsLcp Is Nothing) AndAlso rsLcp.State = ADODB.ObjectStateEnum.adStateOpen Then rsLcp.Close()
 		rsLcp = Nothing
 		
         Exit Sub
 TrataErro: 
 		iErro = oErr.CR_ExibeErros(Err.Number, Err.Description, oErr.eCritical, "Exportação XML ambiente eSocial Lin.: " & Erl, 0)
+		Resume Saida
 	End Sub
 
 	Private Function f77VerificaCategoriaPeloCPF(ByVal pCPFNumeroDigito As String) As Boolean
@@ -974,7 +981,6 @@ TrataErro:
         Me.txCampo.Item(0).MaxLength = 1 'Campo S/N
         Me.txCampo.Item(1).MaxLength = 1 'Campo S/N
         Me.txCampo.Item(2).MaxLength = 6 'Campo Evento
-        Me.txCampo.Item(2).MaxLength = 11
         Me.txCampo.Item(3).MaxLength = 36 'Campo Identificador Evento
         Me.txCampo.Item(4).MaxLength = 40 'Campo Recibo Evento
         Me.txCampo.Item(5).MaxLength = 11 'Campo Cpf Trabalhador
