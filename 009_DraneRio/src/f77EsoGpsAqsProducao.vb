@@ -463,12 +463,13 @@ Erro_Operacao:
         Exit Sub
 
 MostraGridErro:
-        ' A result of 5 resumes at the next statement. Any other result only resets the pointer
-        ' and leaves the sub.
+        ' A result of 5 resumes at the next statement. Any other result only turns grid redraw
+        ' back on, resets the pointer and leaves the sub.
         iResult = oErr.CR_TrataErros(Err.Number, ErrorToString, 0, "Exibição da Tela")
         If iResult = 5 Then
             Resume Next
         End If
+        grCot.Redraw = True
         Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
     End Sub
 
