@@ -348,10 +348,10 @@ Friend Class f77EsoGpsAqsProducaoEdita : Inherits VBLibrary.VB6Form
                     ' by opESTpEmpContr_Click.
                     If opESTpEmpContr(0).Value = True Then
                         .tpInscricao = 1
-                        .nrInscricao = txeNrInscricaoCNPJ.Text
+                        .nrInscricao = txeNrInscricaoCNPJ.ClipText
                     Else
                         .tpInscricao = 2
-                        .nrInscricao = txeNrInscricaoCPF.Text
+                        .nrInscricao = txeNrInscricaoCPF.ClipText
                     End If
                     ' Reset to display mode after reading Text, matching the state sMostraTela
                     ' leaves.
@@ -384,8 +384,9 @@ Friend Class f77EsoGpsAqsProducaoEdita : Inherits VBLibrary.VB6Form
                     .BuscaChave()
                     .Salva(mModoOperacao)
 
-                    ' A Retorno above 2 shows that message number. Only 0 writes the audit entry
-                    ' and cancels the edit; 1 and 2 do neither.
+                    ' A Retorno above 2 shows that message number. Only 0 writes the audit entry,
+                    ' cancels the edit, flags the competence altered and switches to mode 2; 1 and 2
+                    ' do none of these.
                     If .Retorno > 2 Then
                         oErr.CR_Msg(.Retorno, 16, "Salva")
 
@@ -397,16 +398,16 @@ Friend Class f77EsoGpsAqsProducaoEdita : Inherits VBLibrary.VB6Form
                                     " Inscr./Série/Nro.: " & .nrInscricao & _
                                     "/" & txSerie.Text & "/" & txNumDocto.Text)
                         CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.Ent_Cancela)
-                    End If
-                    ' Grava status de alteração para a competência atual.
-                    oModObj.CR_f77CtrGerEventoAlt("S-1250")
+                        ' Grava status de alteração para a competência atual.
+                        oModObj.CR_f77CtrGerEventoAlt("S-1250")
 
-                    ' Once saved, the form stays in mode 2 with the key fields locked, the same
-                    ' state sMostraTela leaves.
-                    mModoOperacao = 2
-                    frInfContratante.Enabled = False
-                    txSerie.Enabled = False
-                    txNumDocto.Enabled = False
+                        ' Once saved, the form stays in mode 2 with the key fields locked, the same
+                        ' state sMostraTela leaves.
+                        mModoOperacao = 2
+                        frInfContratante.Enabled = False
+                        txSerie.Enabled = False
+                        txNumDocto.Enabled = False
+                    End If
                 End With
 
             Case "CANCELA"
