@@ -132,6 +132,10 @@ Partial Friend Class f77EsoReintegracao
 ' Both the normal end and the error handler pass through here, so the pointer is reset either way.
 Saida: 
 		Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
+		If Not Rst Is Nothing Then
+			If Rst.State = ADODB.ObjectStateEnum.adStateOpen Then Rst.Close()
+			Rst = Nothing
+		End If
 		Exit Sub
 		
 TrataErro: 
