@@ -73,8 +73,10 @@ Partial Friend Class f77EsoS2260ConvTrabInterm
 			.TotalSet = True
 			.MontaSet()
 
-			' On a nonzero return, the grid and the export button keep their previous state.
+			' On a nonzero return, the grid is cleared and the export button is disabled.
 			If .Retorno <> 0 Then
+				GridHeader.Rows = 1
+				cmdExportacao.Enabled = False
                 GoTo Sair
             End If
 
