@@ -122,26 +122,6 @@ Partial Friend Class f77EsoS2260ConvTrabInterm
             iContador = 0
             Do While oRecDados.EOF = False
 
-                '------ MARCAR OS REGISTROS DO PROCESSADOR COMO EXPORTADO = S
-                sSQL = ""
-                ' Each record is marked exported before its file is built. A record whose
-                ' generation or signing fails below stays marked, and when sGeraTodos is "1" the
-                ' next run skips it.
-                sSQL = sSQL & " UPDATE ESO_S2260_CONVTRABINTERM SET "
-                sSQL = sSQL & " Exportado = $[S] "
-                sSQL = sSQL & " WHERE DataGeracao = @" & Strings.Left(CType(lstLista, ListBox).Text, 10)
-                sSQL = sSQL & " AND HoraGeracao = $[" & Mid(CType(lstLista, ListBox).Text, 14, 8) & "]"
-                sSQL = sSQL & " AND CodEmpresa = $[" & CR77LibLogin.HSIS.CodEmpresa & "]"
-                sSQL = sSQL & " AND Evento = $[" & sEvento & "]"
-                sSQL &= " AND idEvento = $[" & oRecDados.Fields("idEvento").Value & "]"
-
-                If oSQL.CR_Traduz(sSQL, False) = True Then
-                    CR77LibLogin.HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , -1)
-                Else
-                    iRetorno = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
-                    Exit Sub
-                End If
-
                 ' A fresh node is created for each record, so optional groups set to Nothing or
                 ' Empty6 never keep a previous record's values.
                 oNodoEvento = New HGeraXML.NS_evtConvInterm.eSocial
@@ -207,8 +187,8 @@ Partial Friend Class f77EsoS2260ConvTrabInterm
                     oNodoEvento.evtConvInterm.infoConvInterm.localTrab.localTrabInterm = Nothing
                 End If
 
-                ' The path is checked inside the loop. If it is missing, the method exits after
-                ' the current record was already marked, and the progress window is not closed.
+                ' The path is checked inside the loop. If it is missing, the method exits before
+                ' the current record is marked.
                 If gCaminhoGeraXMLeSocial = "" Then
                     MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information, Nothing)
                     Exit Sub
@@ -226,6 +206,26 @@ Partial Friend Class f77EsoS2260ConvTrabInterm
                     ' log checks iRetorno first, so a value left from an earlier record is not
                     ' reported.
                     iRetAssina = oAssinaCert.AssinarArquivo(gCaminhoGeraXMLeSocial & "S2260_" & If(IsNull6(oRecDados.Fields("idEvento").Value), "", oRecDados.Fields("idEvento").Value) & ".xml", vSerialCertificado, vCaminhoCertificado)
+                End If
+
+                If iRetorno = 0 AndAlso iRetAssina = 0 Then
+                    '------ MARCAR OS REGISTROS DO PROCESSADOR COMO EXPORTADO = S
+                    sSQL = ""
+                    ' Each record is marked exported only after its file was built and signed.
+                    sSQL = sSQL & " UPDATE ESO_S2260_CONVTRABINTERM SET "
+                    sSQL = sSQL & " Exportado = $[S] "
+                    sSQL = sSQL & " WHERE DataGeracao = @" & Strings.Left(CType(lstLista, ListBox).Text, 10)
+                    sSQL = sSQL & " AND HoraGeracao = $[" & Mid(CType(lstLista, ListBox).Text, 14, 8) & "]"
+                    sSQL = sSQL & " AND CodEmpresa = $[" & CR77LibLogin.HSIS.CodEmpresa & "]"
+                    sSQL = sSQL & " AND Evento = $[" & sEvento & "]"
+                    sSQL &= " AND idEvento = $[" & oRecDados.Fields("idEvento").Value & "]"
+
+                    If oSQL.CR_Traduz(sSQL, False) = True Then
+                        CR77LibLogin.HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , -1)
+                    Else
+                        iRetorno = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                        Exit Sub
+                    End If
                 End If
 
                 oProgresso.CR_iTituloProcesso = "Processando... "
@@ -259,7 +259,7 @@ Partial Friend Class f77EsoS2260ConvTrabInterm
             MsgBox6("Arquivos XML gerados com sucesso em " & gCaminhoGeraXMLeSocial & " ", MsgBoxStyle.Information, Nothing)
 
             '------ Atualizo o Controle de Geração dos Eventos que é exigido caso demita
-            oModObj.CR_f77CtrGerEventoSet("S-2250")
+            oModObj.CR_f77CtrGerEventoSet(sEvento)
         Else
             MsgBox6("ATENÇÃO - Não houve geração de arquivos XML!" & sMsgErros, MsgBoxStyle.Exclamation, Nothing)
         End If
@@ -271,6 +271,7 @@ Partial Friend Class f77EsoS2260ConvTrabInterm
 Trata_Erro:
         ' Any runtime error in the method ends up here. The error is shown, and processing stops
         ' at the record that failed.
+        oProgresso.CR_Termina()
         iRetorno = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Exportação XML ambiente eSocial Lin.: " & Erl, 0)
         Exit Sub
     End Sub
