@@ -157,8 +157,8 @@ Partial Friend Class f77EsoS2260ConvTrabInterm
                 lstDados(4).AddItem(PL1.Retorno1, -1)
 
         End Select
-        Me.MousePointer = VBRUN.MousePointerConstants.vbDefault
 ProximoCod:
+        Me.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
     End Sub
     Private Sub PL1_TrapError(ByVal Tipo As Short, ByVal CodErro As Integer, ByVal Descricao As String, ByVal OndeOcorreu As String)
