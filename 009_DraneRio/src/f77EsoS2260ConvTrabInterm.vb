@@ -90,6 +90,9 @@ Partial Friend Class f77EsoS2260ConvTrabInterm
             CmdBusca_Click()
         End If
 
+        rsE.Close()
+        rsE = Nothing
+
     End Sub
 
     Private Sub sCarregaLista()
@@ -177,6 +180,9 @@ Partial Friend Class f77EsoS2260ConvTrabInterm
         End If
 
 Sai_sCarregaLista:
+
+        If Not rs Is Nothing Then rs.Close()
+        rs = Nothing
 
         Me.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
