@@ -69,6 +69,8 @@ Partial Friend Class f77EsoS2400BenefPrevid
             Call CmdBusca_Click()
 
         End If
+        vReg.Close()
+        vReg = Nothing
 
     End Sub
     Private Sub sCarregaLista()
@@ -149,6 +151,8 @@ Partial Friend Class f77EsoS2400BenefPrevid
                 Loop
                 '---------------------------------------------
             End If
+            vReg.Close()
+            vReg = Nothing
 
         End If
 
