@@ -348,7 +348,7 @@ Function_Exit:
 
 TrataErro:
         oErr.CR_TrataErros(Err.Number, ErrorToString(), 0, "Busca Data Pagamento Resc. Compl.")
-        fBuscaPagResc = ""
+        fBuscaPagResc = -1
         Resume Function_Exit
 
     End Function
