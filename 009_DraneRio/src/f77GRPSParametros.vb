@@ -125,6 +125,7 @@ Friend Class f77GRPSParametros
                                 .GrpConteudoParametro = If(lrsProcesso.Fields("eprTpProcesso").Value = 2, "J", "A")
                                 .Salva(1)
                             End If
+                            lrsProcesso.Close()
                         End If
                         '---------------------------------------------------------------
                         'Grava automaticamente o parâmetro nº 90 em conformidade com o parâmetro nº 100.
@@ -144,12 +145,16 @@ Friend Class f77GRPSParametros
                                 .GrpConteudoParametro = If(lrsProcesso.Fields("eprTpProcesso").Value = 2, "J", "A")
                                 .Salva(1)
                             End If
+                            lrsProcesso.Close()
                         End If
                         '---------------------------------------------------------------------
                     End With
                 End If
                 Call sMostraGrid()
             Case "EDITA"
+                If CR_f76ChecaUsrPriv(P_Priv.CadGRPS, E_Privilegio.cadInclusao, 0) = False Then
+                    GoTo Saida
+                End If
                 P_ModoOperacao = 0
                 Me.MousePointer = VBRUN.MousePointerConstants.vbHourglass
 
@@ -222,6 +227,7 @@ Friend Class f77GRPSParametros
                                     .BuscaChave()
                                     .Salva(1)
                                 End If
+                                lrsProcesso.Close()
                             End If
                             '---------------------------------------------------------------
                             'Grava automaticamente o parâmetro nº 90 em conformidade com o parâmetro nº 100.
@@ -242,6 +248,7 @@ Friend Class f77GRPSParametros
                                     .BuscaChave()
                                     .Salva(1)
                                 End If
+                                lrsProcesso.Close()
                             End If
                             '---------------------------------------------------------------
                         End With
@@ -268,16 +275,13 @@ Friend Class f77GRPSParametros
                     If .GrpNroSequencial = 120 Then
                         .GrpNroSequencial = 110
                         .Exclui()
-                    End If
-                    If .GrpNroSequencial = 110 Then
+                    ElseIf .GrpNroSequencial = 110 Then
                         .GrpNroSequencial = 120
                         .Exclui()
-                    End If
-                    If .GrpNroSequencial = 100 Then
+                    ElseIf .GrpNroSequencial = 100 Then
                         .GrpNroSequencial = 90
                         .Exclui()
-                    End If
-                    If .GrpNroSequencial = 90 Then
+                    ElseIf .GrpNroSequencial = 90 Then
                         .GrpNroSequencial = 100
                         .Exclui()
                     End If
@@ -472,6 +476,7 @@ TrataErro:
         ' Only result 5 resumes at the statement after the failing one; any other result ends the
         ' load.
         If liLinha = 5 Then Resume Next
+        grCot.Redraw = True
         Me.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
     End Sub
