@@ -211,6 +211,8 @@ EventErr:
             .MontaSet()
             If .Retorno <> 0 Then
                 If IsNumeric6(txCodGRPS.Text) = False Then
+                    lfLoading = False
+                    Me.MousePointer = VBRUN.MousePointerConstants.vbDefault
                     Call oErr.CR_Msg(45, vbCritical, "Crítica")
                     txCodGRPS.SetFocus()
                     Exit Sub
