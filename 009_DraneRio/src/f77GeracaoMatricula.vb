@@ -199,6 +199,8 @@ Partial Friend Class f77GeracaoMatricula
 		
 		' The count and the row query share the same FROM/WHERE text, so the progress scale
 		' matches the rows processed.
+		If Not X Is Nothing Then X.Close()
+		X = Nothing
 		X = HSIS.BDConexao.Execute("SELECT COUNT(*) AS TotReg " & sSQL, , 0)
 		If X.EOF Then
 			MsgBox6("Nenhum Colaborador Selecionado!", vbCritical, "Geração Matrículas eSocial")
@@ -211,6 +213,8 @@ Partial Friend Class f77GeracaoMatricula
 			sSQL = Sql2 & sSQL
 			' A fixed order keeps option 0 numbering repeatable between runs.
 			sSQL = sSQL & " ORDER BY mteCodPessoa ASC"
+			If Not X Is Nothing Then X.Close()
+			X = Nothing
 			
 			X = HSIS.BDConexao.Execute(sSQL, , 0)
 			
@@ -403,6 +407,8 @@ Goto_Err:
 			
 		End If
 		
+		If Not X Is Nothing Then X.Close()
+		X = Nothing
 		sSQL = ""
 		sSQL = sSQL & " SELECT MATRICULA_EXTERNA.mteCodEmpresa, MATRICULA_EXTERNA.mteNroFilial,"
 		sSQL = sSQL & " MATRICULA_EXTERNA.mteNroMatrExterno, PESSOA_FIS_FUNC.pffESMatrESocial,"
@@ -446,13 +452,17 @@ Goto_Err:
 			
 		End If
 		
-' The footer is written and the summary shown even when an error jumped here.
+' The footer is written and the summary shown even when an error jumped here, once the summary exists.
 Sai: 
 		oProgresso.CR_Termina()
 		MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
-		oResumo.CR_GravaTexto(" ")
-		oResumo.CR_GravaTexto("FIM DA GERAÇÃO DO ARQUIVO " & Today & " - " & TimeOfDay)
-		oResumo.CR_ExibeResumo(True)
+		If Not X Is Nothing Then X.Close()
+		X = Nothing
+		If Not oResumo Is Nothing Then
+			oResumo.CR_GravaTexto(" ")
+			oResumo.CR_GravaTexto("FIM DA GERAÇÃO DO ARQUIVO " & Today & " - " & TimeOfDay)
+			oResumo.CR_ExibeResumo(True)
+		End If
 		If iCont <> 0 Then FileClose6(iCont)
 		oResumo = Nothing
 		Exit Sub
