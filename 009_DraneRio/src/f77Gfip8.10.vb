@@ -398,7 +398,7 @@ Partial Friend Class f77Gfip8
             ' A nonzero Retorno means the save failed. It is reported with the worker's
             ' external registration, and the function returns -1.
             If .Retorno <> 0 Then
-                i = CR77Lib.oErr.CR_TrataErros(Err.Number, ErrorToString(), 0, "Sefip-Reg30 - Matr: " & dsetrmo.Fields("pesMatrExterna").Value)
+                i = CR77Lib.oErr.CR_TrataErros(CInt(.Retorno), "Retorno: " & CStr(.Retorno), 0, "Sefip-Reg30 - Matr: " & dsetrmo.Fields("pesMatrExterna").Value)
                 fGeraReg30 = -1
                 Exit Function
             End If
