@@ -241,7 +241,7 @@ TrataErro:
         Reg21.sfp21CompValor = String6(15, "0")
         Reg21.sfp21CompPerIn = Space(6)
         Reg21.sfp21CompPerFim = Space(6)
-        Reg21.sfp21RecCompAntSeg = String6(17, "0")
+        Reg21.sfp21RecCompAntSeg = String6(15, "0")
         Reg21.sfp21RecCompAntOutr = String6(15, "0")
         Reg21.sfp21ParcelFGTSCatA = String6(15, "0")
         Reg21.sfp21ParcelFGTSCatB = String6(15, "0")
