@@ -213,6 +213,8 @@ Partial Friend Class f77Gfip8
 			sSql = "SELECT * FROM FILIAL WHERE filCodEmpresa = '" & Replace(sCodEmpFil, "'", "''") & "'"
 			sSql = sSql & " AND filNroFilial = " & pNroFilial
 			
+			If Not dsetpff Is Nothing Then dsetpff.close()
+			dsetpff = Nothing
 			dsetpff = HSIS.BDConexao.Execute(sSql)
 			
 			If dsetpff.eof Then
@@ -268,7 +270,7 @@ PulaLoop:
 				' Otherwise each branch decides for itself: a non-null, non-blank filCGCCompleto
 				' wins and sets tipoFilial "1", else filCEINumero is used and tipoFilial is "2".
 				' tipoFilial stays empty in the opTpProc(0) case.
-				If Not VB6VariantMethods.IsNull6(dsetpff.Fields("filCGCCompleto").Value) And Trim(dsetpff.Fields("filCGCCompleto").Value) <> "" Then
+				If Not VB6VariantMethods.IsNull6(dsetpff.Fields("filCGCCompleto").Value) AndAlso Trim(dsetpff.Fields("filCGCCompleto").Value) <> "" Then
 					If pTpFl = 1 Then
 						inscr_empr_resp = dsetpff.Fields("filCGCCompleto").Value
 					Else
@@ -400,6 +402,8 @@ TrataErro:
 		' Sorted so vtFilial lists the branches in ascending number order.
 		sSql = sSql & " ORDER BY parFilNroFilial"
 		
+		If Not dsetparfil Is Nothing Then dsetparfil.close()
+		dsetparfil = Nothing
 		dsetparfil = HSIS.BDConexao.Execute(sSql)
 		
 		iRec = 0
@@ -567,6 +571,8 @@ TrataErro:
 			sSql = "SELECT * FROM PARAMETRO_FILIAL WHERE parFilCodEmpresa = '" & Replace(sCodEmpFil, "'", "''") & "'"
 			sSql = sSql & " AND parFilNroFilial = " & pNroFilial
 			sSql = sSql & " AND parFilNroSequencial > 0 AND parFilNroSequencial < 9"
+			If Not dsetprf Is Nothing Then dsetprf.close()
+			dsetprf = Nothing
 			dsetprf = HSIS.BDConexao.Execute(sSql)
 			If dsetprf.eof Then
 				' Only unified processing moves on to the next company code. Otherwise an empty
