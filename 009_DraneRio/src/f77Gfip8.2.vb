@@ -144,7 +144,7 @@ Partial Friend Class f77Gfip8
 ' This label is reached on success as well as on error, so the recordset is closed on both paths.
 ' Resume TrataErro clears Err, so the second pass only cleans up and exits.
 TrataErro:
-        If Not dsetTmp Is Nothing Then
+        If Err.Number <= 0 AndAlso Not dsetTmp Is Nothing Then
             If dsetTmp.State = ADODB.ObjectStateEnum.adStateOpen Then
                 dsetTmp.Close()
             End If
@@ -281,7 +281,7 @@ TrataErro:
         fGetVlrCompl13 = 0
 
 TrataErro:
-        If Not dsetTmp Is Nothing Then
+        If Err.Number <= 0 AndAlso Not dsetTmp Is Nothing Then
             If dsetTmp.State = ADODB.ObjectStateEnum.adStateOpen Then
                 dsetTmp.Close()
             End If
