@@ -251,6 +251,8 @@ Partial Class f77Gfip8
                                 vpi = vpi & " Or hmvTipoMovimentacao ='IS' OR hmvTipoMovimentacao ='TS')"
 
                                 vpi = vpi & " ORDER BY hmvDataMovimentacao ASC"
+                                If Not rs Is Nothing Then rs.Close()
+                                rs = Nothing
                                 rs = CR77LibLogin.HSIS.BDConexao.Execute(vpi)
                                 ' Only the earliest exit movement in the period is used. Unlike
                                 ' entries, a missing code here is logged as an occurrence.
@@ -316,6 +318,8 @@ Hist_Afast:
                                         vpi = vpi & " ORDER BY hafDataInicioAfast ASC"
                                     End If
 
+                                    If Not rs Is Nothing Then rs.Close()
+                                    rs = Nothing
                                     rs = CR77LibLogin.HSIS.BDConexao.Execute(vpi)
                                     Do While Not rs.EOF
                                         ' Dates are compared as zero-padded yyyy/mm/dd strings, so
@@ -609,6 +613,8 @@ Hist_Afast:
                                                 End If
                                             End If
                                         End If
+                                        If Not rsAfast Is Nothing Then rsAfast.Close()
+                                        rsAfast = Nothing
                                         rs.MoveNext()
                                     Loop
 
@@ -627,6 +633,8 @@ Fim_Rotina:
         ' rs is Nothing on paths that return before any query runs, so it is closed only when set.
         If Not rs Is Nothing Then rs.Close()
         rs = Nothing
+        If Not rsAfast Is Nothing Then rsAfast.Close()
+        rsAfast = Nothing
         vpi = ""
         Exit Function
 
