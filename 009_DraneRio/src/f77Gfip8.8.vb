@@ -221,23 +221,22 @@ TrataErro:
 			If rs_Renamed.EOF Then
 				VB6Methods.MsgBox6("Parâmetros Global 77 inválido! Empresa/Filial inexistente (" & sParam & ")", MsgBoxStyle.Critical, "Crítica")
 				fGeraReg00 = -1
-				Exit Function
+				GoTo Sair
 			Else
 				' Only company type "1" is kept; every other type is written as "3".
 				sCodTpEmp = If(CR77Lib.oModObj.CR_fGetTipoEmpresa(EmpParam) = "1", "1", "3")
-				' Prefixing "" turns a null column into an empty string. The CStr calls below have
-				' no such guard and fail on null.
+				' Prefixing "" turns a null column into an empty string.
 				sInscr = "" & rs_Renamed.Fields("filCGCCompleto").Value
 				sNomeEmp = "" & rs_Renamed.Fields("filNomeFilial").Value
 				sLogradEmp = CR77Lib.oModObj.CR_fGetCodPteCarac("TPLOGRAD", "" & rs_Renamed.Fields("filCodTipoLogradouro").Value, 0)
 				sLogradEmp = sLogradEmp & " " & rs_Renamed.Fields("filEndRua").Value
-				nNumero = Trim(CStr(rs_Renamed.Fields("filEndNumero").Value))
-				sComplemEnd = Trim(CStr(rs_Renamed.Fields("filEndComplem").Value))
-				sBairroEmp = Trim(CStr(rs_Renamed.Fields("filEndBairro").Value))
-				sCidadeEmp = Trim(CStr(rs_Renamed.Fields("filEndCidade").Value))
+				nNumero = Trim("" & rs_Renamed.Fields("filEndNumero").Value)
+				sComplemEnd = Trim("" & rs_Renamed.Fields("filEndComplem").Value)
+				sBairroEmp = Trim("" & rs_Renamed.Fields("filEndBairro").Value)
+				sCidadeEmp = Trim("" & rs_Renamed.Fields("filEndCidade").Value)
 				
-				sEstadoEmp = Trim(CStr(rs_Renamed.Fields("filEndEstado").Value))
-				sCepEmp = Trim(CStr(rs_Renamed.Fields("filEndCEP").Value))
+				sEstadoEmp = Trim("" & rs_Renamed.Fields("filEndEstado").Value)
+				sCepEmp = Trim("" & rs_Renamed.Fields("filEndCEP").Value)
 			End If
 		End If
 		
@@ -374,13 +373,17 @@ TrataErro:
 				Reg00TxErr = Reg00Tx
 				lRetorno = CR77Lib.oErr.CR_TrataErros(Err.Number, ErrorToString(), 0, "Geração Sefip - Reg00")
 				fGeraReg00 = -1
-				Exit Function
+				GoTo Sair
 			End If
 		End With
 		
 		fGeraReg00 = 0
 		
 Sair: 
+		If Not rs_Renamed Is Nothing Then
+			rs_Renamed.Close()
+		End If
+		rs_Renamed = Nothing
 		
 		Exit Function
 		
@@ -394,6 +397,7 @@ TrataErro:
 		End Select
 		' Handler results other than 4 and 5 make the function return -1.
 		fGeraReg00 = -1
+		Resume Sair
 	End Function
 	
 	''' <summary>
