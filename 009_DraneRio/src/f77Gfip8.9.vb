@@ -176,7 +176,7 @@ Partial Friend Class f77Gfip8
                 ' stays as four spaces.
                 Case "115", "150", "211", "650"
                     '0508 - CÓDIGO DO GPS.
-                    If Not VB6VariantMethods.IsNull6(dsetrmo.Fields("grpCodPgGPS")) And Trim(dsetrmo.Fields("grpCodPgGPS").Value) <> "" Then
+                    If Not VB6VariantMethods.IsNull6(dsetrmo.Fields("grpCodPgGPS")) AndAlso Trim(dsetrmo.Fields("grpCodPgGPS").Value) <> "" Then
                         ' The code is right-aligned in 4 characters with leading spaces. A longer
                         ' code keeps only its last 4 characters.
                         .sfp10CodGPS = VB.Right("    " & Trim(dsetrmo.Fields("grpCodPgGPS").Value), 4)
