@@ -336,6 +336,8 @@ Trata_Erro:
             End If
 
             sSql = sSql & " AND grpCodGRPS = " & gpaCodGrps
+            rsGPA.Close()
+            rsGPA = Nothing
             rsGPA = HSIS.BDConexao.Execute(sSql)
 
             If rsGPA.EOF = False Then
@@ -438,6 +440,8 @@ Trata_Erro:
         'Carrega demais empresas do processamento unificado
         sSql = "SELECT * FROM PARAMETRO_EMPRESA WHERE parEmpNroSequencial = 30"
         sSql = sSql & " AND parEmpConteudoParam='" & Replace(sCodEmpUnif, "'", "''") & "'"
+        rsPEmp.Close()
+        rsPEmp = Nothing
         rsPEmp = HSIS.BDConexao.Execute(sSql)
 
         liCtl = 0
@@ -465,6 +469,8 @@ Trata_Erro:
             sSql = sSql & ")"
             sSql = sSql & " AND parFilNroSequencial = 39"
             sSql = sSql & " ORDER BY parFilCodEmpresa, parFilNroFilial"
+            rsPEmp.Close()
+            rsPEmp = Nothing
             rsPEmp = HSIS.BDConexao.Execute(sSql)
 
             ' Every parameter 39 row must hold a non-blank value and name an existing branch. The
