@@ -101,7 +101,7 @@ Partial Friend Class f77Gfip8Rateio
             Case "130", "135", "155", "608"
                 ' The row's own GPS code wins; the code typed on the form is used only when the
                 ' row's is Null or blank.
-                If Not IsNull6(dsetrmo.Fields("grpCodPgGPS").Value) And Trim(dsetrmo.Fields("grpCodPgGPS").Value) <> "" Then
+                If Not IsNull6(dsetrmo.Fields("grpCodPgGPS").Value) AndAlso Trim(dsetrmo.Fields("grpCodPgGPS").Value) <> "" Then
                     Reg20.sfp20CodGPS = VB.Right("    " & Trim(dsetrmo.Fields("grpCodPgGPS").Value), 4)
                 Else
                     Reg20.sfp20CodGPS = VB.Right("    " & txCodPagto.Text, 4)
