@@ -227,6 +227,10 @@ Partial Friend Class f77Gfip8Rateio
         strSql = strSql & " AND (hmvTipoMovimentacao ='CS' OR hmvTipoMovimentacao ='FS'"
         strSql = strSql & " Or hmvTipoMovimentacao ='IS' OR hmvTipoMovimentacao ='TS')"
         strSql = strSql & " ORDER BY hmvDataMovimentacao ASC"
+        If Not (rsLotacao Is Nothing) Then
+            rsLotacao.Close()
+            rsLotacao = Nothing
+        End If
         rsLotacao = HSIS.BDConexao.Execute(strSql)
 
         ' Exit movements, unlike entries, write the first row whatever its code. A null code logs
@@ -289,6 +293,10 @@ Partial Friend Class f77Gfip8Rateio
                 strSql = strSql & " ORDER BY hafDataInicioAfast ASC"
             End If
 
+            If Not (rsLotacao Is Nothing) Then
+                rsLotacao.Close()
+                rsLotacao = Nothing
+            End If
             rsLotacao = HSIS.BDConexao.Execute(strSql)
 
             While Not rsLotacao.EOF
@@ -332,6 +340,10 @@ Partial Friend Class f77Gfip8Rateio
                                 strSql = strSql & " AND hafDataInicioAfast < " & oLib.CR_FormatData(CStr(rsLotacao.Fields("hafDataInicioAfast").Value), HSIS.BDClasse)
                                 strSql = strSql & " AND hafDataRetorno =" & oLib.CR_FormatData(CStr(VB6VariantMethods.DateAdd6("d", -1, rsLotacao.Fields("hafDataInicioAfast").Value)), HSIS.BDClasse)
                                 strSql = strSql & " ORDER BY hafDataInicioAfast DESC"
+                                If Not (rsLotacao1 Is Nothing) Then
+                                    rsLotacao1.Close()
+                                    rsLotacao1 = Nothing
+                                End If
                                 rsLotacao1 = HSIS.BDConexao.Execute(strSql)
 
                                 If Not rsLotacao1.EOF Then
@@ -407,6 +419,10 @@ Partial Friend Class f77Gfip8Rateio
                             strSql = strSql & " AND hafDataInicioAfast < " & oLib.CR_FormatData(CStr(rsLotacao.Fields("hafDataInicioAfast").Value), HSIS.BDClasse)
                             strSql = strSql & " AND hafDataRetorno =" & oLib.CR_FormatData(CStr(VB6VariantMethods.DateAdd6("d", -1, rsLotacao.Fields("hafDataInicioAfast").Value)), HSIS.BDClasse)
                             strSql = strSql & " ORDER BY hafDataInicioAfast DESC"
+                            If Not (rsLotacao1 Is Nothing) Then
+                                rsLotacao1.Close()
+                                rsLotacao1 = Nothing
+                            End If
                             rsLotacao1 = HSIS.BDConexao.Execute(strSql)
 
                             If Not rsLotacao1.EOF Then
@@ -491,6 +507,10 @@ Partial Friend Class f77Gfip8Rateio
                             strSql = strSql & " AND hafDataInicioAfast < " & oLib.CR_FormatData(CStr(rsLotacao.Fields("hafDataInicioAfast").Value), HSIS.BDClasse)
                             strSql = strSql & " AND hafDataRetorno =" & oLib.CR_FormatData(CStr(VB6VariantMethods.DateAdd6("d", -1, rsLotacao.Fields("hafDataInicioAfast").Value)), HSIS.BDClasse)
                             strSql = strSql & " ORDER BY hafDataInicioAfast DESC"
+                            If Not (rsLotacao1 Is Nothing) Then
+                                rsLotacao1.Close()
+                                rsLotacao1 = Nothing
+                            End If
                             rsLotacao1 = HSIS.BDConexao.Execute(strSql)
 
                             If Not rsLotacao1.EOF Then
@@ -594,6 +614,10 @@ sai_fGeraReg32I:
             rsLotacao.Close()
         End If
         rsLotacao = Nothing
+        If Not (rsLotacao1 Is Nothing) Then
+            rsLotacao1.Close()
+        End If
+        rsLotacao1 = Nothing
         strSql = ""
         Exit Function
 
