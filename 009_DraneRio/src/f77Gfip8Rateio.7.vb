@@ -144,6 +144,11 @@ RotErro:
 			' Parameter 77 is read as "<empresa>-<filial>", split at the first hyphen; e.g.
 			' "001-2" gives empresa "001" and filial 2.
 			tmpRetorno = InStr(wvarSql, "-")
+			If tmpRetorno = 0 Then
+                Call MsgBox6("Parâmetros Global 77 inválido! (" & wvarSql & ")", MsgBoxStyle.Critical, "Crítica")
+				fGeraReg00 = True
+				Exit Function
+			End If
 			tmpCodEmpresa = Mid(wvarSql, 1, tmpRetorno - 1)
 			wintCodFilial = Val(Mid(wvarSql, tmpRetorno + 1))
 			
@@ -157,6 +162,8 @@ RotErro:
 			If tmpAdoRs.EOF Then
                 Call MsgBox6("Parâmetros Global 77 inválido! Empresa/Filial inexistente (" & wvarSql & ")", MsgBoxStyle.Critical, "Crítica")
 				' Returning True here means failure, and Reg00 is neither built nor saved.
+				tmpAdoRs.Close()
+				tmpAdoRs = Nothing
 				fGeraReg00 = True
 				Exit Function
 			End If
@@ -169,12 +176,14 @@ RotErro:
 			
 			wstrCodPaisPesFil = oModObj.CR_fGetCodPteCarac("TPLOGRAD", "" & tmpAdoRs.Fields("filCodTipoLogradouro").Value, 0)
 			wstrCodPaisPesFil = wstrCodPaisPesFil & " " & tmpAdoRs.Fields("filEndRua").Value
-			wstrNumeroFil = Trim(tmpAdoRs.Fields("filEndNumero").Value)
-			wstrComplFil = Trim(tmpAdoRs.Fields("filEndComplem").Value)
-			wstrNomeBairroFil = Trim(tmpAdoRs.Fields("filEndBairro").Value)
-			wstrNomeCidadeFil = Trim(tmpAdoRs.Fields("filEndCidade").Value)
-			wstrNomeEstadoFil = Trim(tmpAdoRs.Fields("filEndEstado").Value)
-			wstrNumCEPFil = Trim(tmpAdoRs.Fields("filEndCEP").Value)
+			wstrNumeroFil = Trim("" & tmpAdoRs.Fields("filEndNumero").Value)
+			wstrComplFil = Trim("" & tmpAdoRs.Fields("filEndComplem").Value)
+			wstrNomeBairroFil = Trim("" & tmpAdoRs.Fields("filEndBairro").Value)
+			wstrNomeCidadeFil = Trim("" & tmpAdoRs.Fields("filEndCidade").Value)
+			wstrNomeEstadoFil = Trim("" & tmpAdoRs.Fields("filEndEstado").Value)
+			wstrNumCEPFil = Trim("" & tmpAdoRs.Fields("filEndCEP").Value)
+			tmpAdoRs.Close()
+			tmpAdoRs = Nothing
 			
 		End If
 		
@@ -315,6 +324,10 @@ TrataErro:
 			Case 4 : Resume 
 			Case 5 : Resume Next
 		End Select
+		If Not tmpAdoRs Is Nothing Then
+			If tmpAdoRs.State = ADODB.ObjectStateEnum.adStateOpen Then tmpAdoRs.Close()
+		End If
+		tmpAdoRs = Nothing
 		fGeraReg00 = True
 		
 	End Function
