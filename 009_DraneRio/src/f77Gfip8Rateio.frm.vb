@@ -202,7 +202,7 @@ Partial Friend Class f77Gfip8Rateio
 						End If
 					End If
 				Else ''Recolhimento
-					If Not VBLibrary.VB6VariantMethods.IsNull6(shdlSQL.Fields("filCGCCompleto").Value) And Trim(shdlSQL.Fields("filCGCCompleto").Value) <> "" Then
+					If Not VBLibrary.VB6VariantMethods.IsNull6(shdlSQL.Fields("filCGCCompleto").Value) AndAlso Trim(shdlSQL.Fields("filCGCCompleto").Value) <> "" Then
 						If (pTpFl = 1) Then
 							inscr_empr_resp = shdlSQL.Fields("filCGCCompleto").Value
 						Else
@@ -288,6 +288,8 @@ Trata_Erro:
 		sSQL = sSQL & " AND parFilNroSequencial = 6"
 		sSQL = sSQL & " AND parFilConteudoParam ='" & Replace("" & pGrpFil, "'", "''") & "'"
 		sSQL = sSQL & " ORDER BY parFilNroFilial"
+		If Not shdlSQL Is Nothing Then shdlSQL.Close()
+		shdlSQL = Nothing
 		
 		shdlSQL = CR77LibLogin.HSIS.BDConexao.Execute(sSQL)
 		ix = 0
