@@ -620,7 +620,7 @@ TrataErro:
 
             If Not Report1.Exporta(False) Then
                 iNumPag = CR77Lib.oErr.CR_ExibeErros(Report1.CodErro, Report1.MsgErro, 16, "Exportação", 0)
-                Exit Sub
+                GoTo NosTorveDor
             Else
                 CMDialog1.DialogTitle = "Salva arquivo GPS como"
                 CMDialog1.Filter = "*.txt | *.TXT"
@@ -638,7 +638,7 @@ TrataErro:
 
                 ' An empty file name stops here without writing the output file.
                 If vConteudoArquivo = "" Then
-                    Exit Sub
+                    GoTo NosTorveDor
                 End If
 
                 VordGPS = VB6FileMethods.FreeFile6(0)
@@ -708,6 +708,8 @@ TrataErro:
                 Case Else
                     Call CR77Lib.oErr.CR_TrataErros(Err.Number, ErrorToString(), 0, "Impressão")
             End Select
+            If VordImp <> 0 Then VB6FileMethods.FileClose6(VordImp)
+            If VordGPS <> 0 Then VB6FileMethods.FileClose6(VordGPS)
             Resume NosTorveDor
         End If
 
