@@ -147,7 +147,7 @@ Partial Friend Class f77Grrf
                 Case 28
                     SGrupo50V = SGrupo50V + vlrAux1
                 Case 50
-                    SGrupo50V = vlrAux1
+                    SGrupo50V = SGrupo50V + vlrAux1
                 Case 51
                     SGrupo51R = vlrRefe
                     SGrupo51V = vlrAux1
@@ -177,7 +177,7 @@ Partial Friend Class f77Grrf
                     SGrupo61R = vlrRefe
                     SGrupo61V = vlrAux1
                 Case 62
-                    SGrupo58V = vlrAux1
+                    SGrupo62V = vlrAux1
                 Case 63
                     SGrupo63V = vlrAux1
                 Case 64
