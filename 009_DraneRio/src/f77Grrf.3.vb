@@ -298,6 +298,7 @@ TrataErro:
             ' A parameter that points to no existing branch stops generation with -1.
             If rsFilial.EOF Then
                 VBLibrary.VB6Methods.MsgBox6("Parâmetros Global 77 inválido! Empresa/Filial inexistente (" & sConteudo & ")", MsgBoxStyle.Critical, "Crítica")
+                rsFilial.Close()
                 fGeraReg00 = -1
                 Exit Function
             End If
@@ -309,13 +310,14 @@ TrataErro:
 
             codLograd = CR77Lib.oModObj.CR_fGetCodPteCarac("TPLOGRAD", "" & rsFilial.Fields.Item("filCodTipoLogradouro").Value, 0)
             Lograd = codLograd & " " & rsFilial.Fields.Item("filEndRua").Value
-            sNumero = Trim(rsFilial.Fields.Item("filEndNumero").Value)
-            sComplem = Trim(rsFilial.Fields.Item("filEndComplem").Value)
+            sNumero = Trim("" & rsFilial.Fields.Item("filEndNumero").Value)
+            sComplem = Trim("" & rsFilial.Fields.Item("filEndComplem").Value)
 
-            sBairro = Trim(rsFilial.Fields.Item("filEndBairro").Value)
-            sCidade = Trim(rsFilial.Fields.Item("filEndCidade").Value)
-            sEstado = Trim(rsFilial.Fields.Item("filEndEstado").Value)
-            sCep = Trim(rsFilial.Fields.Item("filEndCEP").Value)
+            sBairro = Trim("" & rsFilial.Fields.Item("filEndBairro").Value)
+            sCidade = Trim("" & rsFilial.Fields.Item("filEndCidade").Value)
+            sEstado = Trim("" & rsFilial.Fields.Item("filEndEstado").Value)
+            sCep = Trim("" & rsFilial.Fields.Item("filEndCEP").Value)
+            rsFilial.Close()
         End If
 
         Reg00.grr00TpReg = "00"
