@@ -363,6 +363,7 @@ sAjustaRegFixo(Reg40)
 
 464:    iRet = fGravaOccor()
 466:    If iRet = -1 Then
+            fGeraReg40 = -1
 470:        Exit Function
         End If
 
