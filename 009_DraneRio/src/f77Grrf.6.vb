@@ -278,6 +278,7 @@ L1: iResp = CR77Lib.oErr.CR_TrataErros(Err.Number, ErrorToString, 0, "grrf" & " 
 			rSis.MoveNext()
 		Loop 
 		
+		rSis.Close()
 		' The same query runs again because the first pass left the recordset at EOF.
 		rSis = CR77LibLogin.HSIS.BDConexao.Execute(sSql, , 0)
 		
@@ -291,11 +292,12 @@ L1: iResp = CR77Lib.oErr.CR_TrataErros(Err.Number, ErrorToString, 0, "grrf" & " 
 				pLstArea.AddItem(Strings.Left(Trim(CStr(rSis.Fields("CodArea").Value)) & Space(CInt(iMLen)), CInt(iMLen)) & " - " & rSis.Fields("Denominacao").Value)
 			End If
 			
-			pLstArea.ListIndex = IL
+			pLstArea.ListIndex = IL - 1
 			
 			rSis.MoveNext()
 		Loop 
 		
+		rSis.Close()
 	End Sub
 
 	<System.Diagnostics.DebuggerNonUserCode()> Public Sub New()
