@@ -419,6 +419,7 @@ Retorno1:
         fGeraEmpregadoDetalheMovimentacao = True
 
 Exit_:
+        If Not TBAfast Is Nothing AndAlso TBAfast.State = ObjectStateEnum.adStateOpen Then TBAfast.Close()
         Exit Function
 TrataErro:
         cod_erro = oErr.CR_TrataErros(Err.Number, ErrorToString(), 0, "GeraEmprDetalheMovimentação - Matr: " & dsetgro!pesMatrExterna)
@@ -462,6 +463,7 @@ CarregaMovimentos:
             TbHomTmp2(qtTMovim).Sit = 0
             TBAfast.MoveNext()
         Loop
+        TBAfast.Close()
 
         StrSQL = "SELECT * FROM HIST_AFASTAMENTO"
         StrSQL = StrSQL & " WHERE hafCodPessoa=" & dsetgro!grtCodPessoa
@@ -510,6 +512,7 @@ CarregaMovimentos:
             End If
             TBAfast.MoveNext()
         Loop
+        TBAfast.Close()
 
         If qtTMovim > 0 Then
             '
