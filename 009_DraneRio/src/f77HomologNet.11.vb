@@ -346,7 +346,7 @@ ErrorHandler:
     Private Function fGeraXmlCodigos() As Boolean
         '
         Dim iRetorno As Short
-        Dim dset As ADODB.Recordset
+        Dim dset As ADODB.Recordset = Nothing
         Dim SQL As String
         '
         SQL = ""
@@ -374,14 +374,14 @@ ErrorHandler:
             Buffer = Buffer1 & Buffer3
             VB6FileMethods.FilePrintLine6(iArquivo, Buffer)
             fGeraXmlCodigos = True
-            Exit Function
+            GoTo SaiFuncao
         End If
         '
         Do While Not dset.EOF
             ' Putting "" in front turns a Null column into empty text instead of failing the
             ' concatenation.
             Buffer1 = "" & dset.Fields("TagInicio").Value
-            Buffer2 = "" & dset.Fields("Informacao").Value
+            Buffer2 = System.Security.SecurityElement.Escape("" & dset.Fields("Informacao").Value)
             Buffer3 = "" & dset.Fields("TagFim").Value
             '
             Buffer = Buffer1 & Buffer2 & Buffer3
@@ -398,6 +398,8 @@ ErrorHandler:
         fGeraXmlCodigos = True
         '
 SaiFuncao:
+        On Error Resume Next
+        If Not dset Is Nothing Then If (dset.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then dset.Close()
         Exit Function
         '
 ErrorHandler:
