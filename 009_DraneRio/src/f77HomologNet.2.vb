@@ -516,10 +516,10 @@ L1:
         sFil = False
         ' Each company whose restriction fragment is non-empty adds an OR group; companies
         ' with an empty fragment add nothing.
-        For iCont = 1 To lstEmpresa.ListCount - 1
+        For iCont = 0 To lstEmpresa.ListCount - 1
             sRestricao = CR_GetSqlAplRestricao(Trim(Mid(lstEmpresa.List(iCont), 1, InStr(lstEmpresa.List(iCont), "-") - 1)), "fihNroFilial", "fihCodLotacao", oSegMgr.CR_TipoRestricao(Trim(Mid(lstEmpresa.List(iCont), 1, InStr(lstEmpresa.List(iCont), "-") - 1))))
             If Trim(sRestricao) <> "" Then
-                If iCont = 1 Then
+                If Not sFil Then
                     sSqlTp = sSqlTp & " AND ((fihCodEmpresa = '" & Trim(Mid(lstEmpresa.List(iCont), 1, InStr(lstEmpresa.List(iCont), "-") - 1)) & "'" & sRestricao & ")"
                 Else
                     sSqlTp = sSqlTp & " OR (fihCodEmpresa = '" & Trim(Mid(lstEmpresa.List(iCont), 1, InStr(lstEmpresa.List(iCont), "-") - 1)) & "'" & sRestricao & ")"
