@@ -233,7 +233,7 @@ L1:
 		End If
 		wsql = wsql & " FROM FICHAFINANC_HEADER, FICHAFINANC_DETALHE,GRUPAMENTO_RUBRICA"
 		wsql = wsql & " WHERE fihCodPessoa=" & dsetgro.Fields("grtCodPessoa").Value
-		wsql = wsql & " AND (fihDataCompet >=" & CStr(pCompetIni) & " Or fihDataCompet <= " & CStr(pCompetFim) & ")"
+		wsql = wsql & " AND (fihDataCompet >=" & CStr(pCompetIni) & " AND fihDataCompet <= " & CStr(pCompetFim) & ")"
 		wsql = wsql & " AND fihCodPessoa=finCodPessoa"
 		wsql = wsql & " AND fihDataCompet=finDataCompet"
 		wsql = wsql & " AND fihTipoFolha=finTipoFolha"
@@ -336,6 +336,9 @@ L1:
 			Dim ANome(ll) As String
 		End If
 L0: 
+		If Not dSet Is Nothing Then
+			dSet.Close()
+		End If
 		dSet = Nothing
 		wsql = ""
 		Exit Sub
