@@ -69,9 +69,13 @@ Inicio:
         GoTo BuscaRubricas
 
 1:
-        ' An empty TbRub here means the rows read so far produced no entry; BuscaRubricas is
-        ' entered again with 2 as the return point.
+        ' An empty TbRub here means every row left was skipped and lR is at EOF: with no month
+        ' written nothing is written, else only the closing tags follow.
         If VB6ArrayMethods.UBound6(TbRub, 1) = 0 Then
+            If lR.EOF Then
+                If liTfFG = 0 Then Return True
+                GoTo FechaTags
+            End If
             stk.Push(2)
             GoTo BuscaRubricas
         End If
@@ -460,6 +464,7 @@ Inicio:
 
         End If
 
+FechaTags:
         'Tag 3.2.1 - Quantidade de DSR do mês menos última semana
         oHmlgDet.TagInicio = TbHmlg(97).TagInicio
         oHmlgDet.TagFim = TbHmlg(97).TagFim
