@@ -109,6 +109,15 @@ Partial Friend Class f77HomologNet
 		
 		iCod515_899 = 0
 		
+		With oHmlgDet
+			.CodEmpresa = sCodEmp
+			.DataGeracao = DataChave
+			.HoraGeracao = HoraChave
+			.NroFilial = CShort(dsetgro.Fields("grtNroFilial").Value)
+			.CodPessoa = CInt(dsetgro.Fields("grtCodPessoa").Value)
+			.Competencia = llCompetencia
+			.TipoRescisao = iTipoRescisao
+		End With
 		' The file header tag 101 is written before the first row is read. Push 1 returns to L1,
 		' which starts the row loop.
 		oHmlgDet.TagInicio = TbHmlg(101).TagInicio
@@ -221,12 +230,14 @@ L11:
 						GoTo GeraCod500
 					End If
 L13: 
+					If iCod501 = 0 Then
 					oHmlgDet.TagInicio = TbHmlg(103).TagInicio
 					oHmlgDet.TagFim = TbHmlg(103).TagFim
 					oHmlgDet.Informacao = VB6Methods.Format6(lVlrGrupamento, "0.00", 0, 0)
 					oHmlgDet.Informacao = Replace(oHmlgDet.Informacao, ",", ".")
 					vbStack.Push(14)
 					GoTo GravaLinha
+					End If
 					
 L14: 
 					iCod501 = 1
@@ -930,6 +941,7 @@ L122:
 L123: 
 		fGeraEmpregadoDetalheDescontos = True
 SaiFuncao: 
+		If rsGrupamento IsNot Nothing AndAlso rsGrupamento.State = ADODB.ObjectStateEnum.adStateOpen Then rsGrupamento.Close()
 		Exit Function
 ErrTrata: 
 		vbErro = CR77Lib.oErr.CR_TrataErros(Err.Number, ErrorToString(), 0, "GeraEmprDetalheDescontos - Matr: " & dsetgro.Fields("pesMatrExterna").Value)
@@ -958,7 +970,7 @@ GravaLinha:
 			If .Retorno <> 0 Then
 				vbErro = CR77Lib.oErr.CR_TrataErros(Err.Number, ErrorToString(), 0, "GeraEmprDetalheDescontos - Matr: " & dsetgro.Fields("pesMatrExterna").Value)
 				fGeraEmpregadoDetalheDescontos = False
-				Exit Function
+				GoTo SaiFuncao
 			End If
 		End With
 		GoTo Retorno
