@@ -118,9 +118,8 @@ Friend Class f77ImportaAquisProd
 
                 TxtTexto = Split6(str_log, ";")
 
-                ' Eighteen fields give an upper bound of 17. A line with more fields is logged and
-                ' skipped without field checks. A line with fewer is logged here and then
-                ' continues to the field reads below.
+                ' Eighteen fields give an upper bound of 17. A line with more or fewer fields is
+                ' logged and skipped without field checks.
                 If UBound6(TxtTexto) <> 17 Then
                     If Not flg_Erro Then
                         log.CR_GravaTexto("Linha Processada: " & num)
@@ -129,9 +128,7 @@ Friend Class f77ImportaAquisProd
                     log.CR_GravaTexto("Erro: Estrutura do arquivo incorreta")
                     flg_GravaLinha = True
 
-                    If UBound6(TxtTexto) > 17 Then
-                        Continue Do
-                    End If
+                    Continue Do
                 End If
 
 
@@ -161,6 +158,8 @@ Friend Class f77ImportaAquisProd
 
                 ' Each check runs its own query, and an empty recordset (EOF) means no matching
                 ' row.
+                If Not rs Is Nothing Then rs.Close()
+                rs = Nothing
                 rs = CR77LibLogin.HSIS.BDConexao.Execute(sSQL, , 0)
 
                 If Not rs.EOF Then
@@ -188,6 +187,8 @@ Friend Class f77ImportaAquisProd
                 sSQL = "SELECT * FROM GPRS WHERE grpCodEmpresa = '" & sTextoSQL(reg.C001) & "'"
                 sSQL = sSQL & "AND grpCodGRPS = " & sNumeroSQL(reg.C002)
 
+                If Not rs Is Nothing Then rs.Close()
+                rs = Nothing
                 rs = CR77LibLogin.HSIS.BDConexao.Execute(sSQL, , 0)
 
                 If Not rs.EOF Then
@@ -211,7 +212,7 @@ Friend Class f77ImportaAquisProd
                 End If
 
                 ' Competência  
-                If Len6(reg.C003) = 6 Then
+                If Len6(reg.C003) = 6 And Not (reg.C003 Like "*[!0-9]*") Then
                     If Trim(reg.C003) = "" Then
                         flag = 3
                         If Not flg_Erro Then
@@ -342,7 +343,7 @@ Friend Class f77ImportaAquisProd
                 End If
 
                 ' Indicador da Aquisição
-                If Val(reg.C010) <= 3 Then
+                If Val(reg.C010) <= 3 And Not (reg.C010 Like "*[!0-9]*") Then
                     If Trim(reg.C010) = "" Then
                         flag = 10
                         If Not flg_Erro Then
@@ -659,6 +660,8 @@ TrataErro:
                 sSQL = sSQL & " AND espSerie = '" & sTextoSQL(reg.C007) & "'"
                 sSQL = sSQL & " AND espNumDocto = '" & sTextoSQL(reg.C008) & "'"
 
+                If Not rs Is Nothing Then rs.Close()
+                rs = Nothing
                 rs = CR77LibLogin.HSIS.BDConexao.Execute(sSQL, , 0)
 
                 If rs.EOF Then
@@ -873,7 +876,7 @@ LinhaErro:
 
             CR77Lib.oProgresso.CR_Termina()
 
-            MsgBox6("Importação Realizada Com Sucesso!")
+            If Not flg_GravaLinha Then MsgBox6("Importação Realizada Com Sucesso!")
         Else
             log.CR_GravaTexto("Nenhum registro no arquivo")
             flg_GravaLinha = True
