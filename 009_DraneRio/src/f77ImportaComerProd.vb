@@ -144,6 +144,8 @@ Friend Class f77ImportaComerProd
 
                     ' + Validação campo empresa/cliente
                     sSQL = "SELECT * FROM EMPRESA WHERE empCodEmpresa = '" & fSqlTexto(.C001) & "'"
+                    If Not rRec Is Nothing Then rRec.Close()
+                    rRec = Nothing
                     rRec = CR77LibLogin.HSIS.BDConexao.Execute(sSQL, , 0)
                     If Not rRec.EOF Then
                         ' Reached only when the company exists. The code must also be exactly 3
@@ -173,6 +175,8 @@ Friend Class f77ImportaComerProd
                     ' The GPS code must exist for the same company. fSqlNumero leaves a numeric
                     ' code bare and quotes anything else.
                     sSQL = sSQL & "AND grpCodGRPS = " & fSqlNumero(.C002)
+                    If Not rRec Is Nothing Then rRec.Close()
+                    rRec = Nothing
                     rRec = CR77LibLogin.HSIS.BDConexao.Execute(sSQL, , 0)
                     If Not rRec.EOF Then
                         If VB.Trim(.C002) = "" Then
@@ -429,9 +433,9 @@ Friend Class f77ImportaComerProd
                     End If
 
                     ' + Validação Tipo de Processo
-                    If Val(.C016) <= 2 Then
+                    If Val(.C016) <= 2 And (VB.Trim(.C016) = "" Or VB6Methods.IsNumeric6(.C016)) Then
                         ' Process type must have Val at most 2, and blank is reported as required.
-                        ' Non-numeric text gives Val 0 and is accepted.
+                        ' Non-numeric text is reported as an invalid value.
                         If VB.Trim(.C016) = "" Then
                             iCampo = 16
                             If Not bCriterio Then
@@ -670,6 +674,8 @@ TrataErro:
                     sSQL = sSQL & " AND espNrInscricao = '" & fSqlTexto(.C005) & "'"
                     sSQL = sSQL & " AND espSerie = '" & fSqlTexto(.C007) & "'"
                     sSQL = sSQL & " AND espNumDocto = '" & fSqlTexto(.C008) & "'"
+                    If Not rAquis Is Nothing Then rAquis.Close()
+                    rAquis = Nothing
                     rAquis = CR77LibLogin.HSIS.BDConexao.Execute(sSQL, , 0)
 
                     ' With no matching row a new one is inserted. Otherwise the existing row is
