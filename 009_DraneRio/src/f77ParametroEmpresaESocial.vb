@@ -111,9 +111,9 @@ Partial Friend Class f77ParametroEmpresaESocial
                         If .Retorno = 0 Then
                             CR77Lib.oAudit.CR_Registra("Parametros Empresa eSocial/Exclui/Nro:" & CStr(P_EmpESNroSeql))
                             CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crTBBConsTodos)
+                            CR77Lib.oModObj.CR_f77CtrGerEventoAlt("S-1000")
                         End If
                     End With
-                    CR77Lib.oModObj.CR_f77CtrGerEventoAlt("S-1000")
                     Me.MousePointer = VBRUN.MousePointerConstants.vbDefault
                 End If
             Case "CANCELA"
