@@ -79,7 +79,7 @@ Partial Friend Class f77ParametroEmpresaESocialEdita
 				
 				' For parameter 1 the content must be a branch number whose name lookup is not
 				' blank. Val turns text like "abc" into 0.
-				If txNroParam.Text = "1" Then
+				If CDbl(txNroParam.Text) = 1 Then
 					If (Trim(oModObj.CR_fGetNomeFilial(Val(txContParam.Text))) = "") Then
 						Call oErr.CR_Msg(24, vbInformation, "Crítica")
 						txContParam.SetFocus()
@@ -89,7 +89,7 @@ Partial Friend Class f77ParametroEmpresaESocialEdita
 				
 				' Folder paths must end in a backslash. Empty content was already rejected above,
 				' so this only checks the last character.
-				If txNroParam.Text = "4" Then
+				If CDbl(txNroParam.Text) = 4 Then
 					If Microsoft.VisualBasic.Right(txContParam.Text, 1) <> "\" Then
 						Call VB6Methods.MsgBox6("Finalize o caminho da pasta com uma 'contra-barra', conforme o exemplo!", vbInformation, "Crítica")
 						txContParam.SetFocus()
@@ -97,7 +97,7 @@ Partial Friend Class f77ParametroEmpresaESocialEdita
 					End If
 				End If
 				
-				If txNroParam.Text = "5" Then
+				If CDbl(txNroParam.Text) = 5 Then
 					If Microsoft.VisualBasic.Right(txContParam.Text, 1) <> "\" Then
 						Call VB6Methods.MsgBox6("Finalize o caminho da pasta com uma 'contra-barra', conforme o exemplo!", vbInformation, "Crítica")
 						txContParam.SetFocus()
