@@ -54,7 +54,7 @@ Private Sub CRTBAR1_Clicado(ByVal button As VBLibrary.VB6Button) Handles CRTBAR1
         For cc = 1 To grCot.Rows - 1
           grCot.Row = cc
           grCot.Col = 0
-          If Trim(grCot.Text) = Trim(cboPublico.Text) Then
+          If Trim(grCot.Text) <> "" And Trim(grCot.Text) = Trim(cboPublico.Text) Then
             VB6Methods.MsgBox6("ATENÇÃO - Já Existe Registro Cadastrado!" _
                    , vbInformation, Nothing)
             cboPublico.SetFocus()
@@ -363,6 +363,8 @@ Private Sub sMostraGrid()
         
         CC = CC + 1
 
+      Else
+        .LeProximo()
       End If
       
       ' The grid grows one line at a time once more records arrive than lines exist.
@@ -488,6 +490,7 @@ Private Function f77BuscaSequencia(ByRef pCodEmpresa As String, ByRef pCodFilial
   f77BuscaSequencia = If(Not VB6VariantMethods.IsNull6(rs.Fields("MaxCod").Value), rs.Fields("MaxCod").Value + 1, 1)
   
 L0:
+  If Not rs Is Nothing AndAlso rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
   rs = Nothing
   Exit Function
 L1:
