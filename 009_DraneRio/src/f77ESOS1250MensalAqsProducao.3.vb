@@ -113,6 +113,7 @@ Partial Friend Class f77ESOS1250MensalAqsProducao
 				Else
 					iNumEventos = 0
 				End If
+				oRs.Close()
 				
 				lsSQL = ""
 				lsSQL = lsSQL & " SELECT DISTINCT idEvento, indRetificacao , nrRecibo, "
@@ -277,6 +278,7 @@ Partial Friend Class f77ESOS1250MensalAqsProducao
 											Loop 
 											aIdeProdutor(UBound(aIdeProdutor)).nfs = VB6Support.CloneArray6(aNFs, False)
 										End If
+										oRsNF.Close()
 										
 										lsSQL = ""
 										lsSQL = lsSQL & " SELECT DISTINCT nrProcJud, codSuspProcJud, SUM(vrCPNRet) AS totvrCPNRet, "
@@ -286,7 +288,7 @@ Partial Friend Class f77ESOS1250MensalAqsProducao
 										lsSQL = lsSQL & " AND indAquisicao = %" & oRsTpAquis.Fields("indAquisicao").Value
 										lsSQL = lsSQL & " AND tpInscProdutor = %" & oRsProdutor.Fields("tpInscProdutor").Value
 										lsSQL = lsSQL & " AND nrInscProdutor = $[" & oRsProdutor.Fields("nrInscProdutor").Value & "]"
-										lsSQL = lsSQL & " GROUP BY nrProcJud, codSuspProcJud, vrCPNRet, vrRatNRet, vrRatNRet"
+										lsSQL = lsSQL & " GROUP BY nrProcJud, codSuspProcJud"
 										
 										If oSQL.CR_Traduz(lsSQL, False) Then
 											oRsInfoProcJud = HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , 0)
@@ -304,7 +306,7 @@ Partial Friend Class f77ESOS1250MensalAqsProducao
 												' Only rows with a non-empty nrProcJud become
 												' infoProcJud entries. Rows without a process number
 												' are skipped.
-												If Not VB6VariantMethods.IsNull6(oRsInfoProcJud.Fields("nrProcJud").Value) And oRsInfoProcJud.Fields("nrProcJud").Value <> "" Then
+												If Not VB6VariantMethods.IsNull6(oRsInfoProcJud.Fields("nrProcJud").Value) AndAlso oRsInfoProcJud.Fields("nrProcJud").Value <> "" Then
 													VB6ArrayMethods.RedimPreserve6(aInfoProcJud, 0, UBound(aInfoProcJud) + 1)
 													aInfoProcJud(UBound(aInfoProcJud)).nrProcJud = If(VB6VariantMethods.IsNull6(oRsInfoProcJud.Fields("nrProcJud").Value), "", oRsInfoProcJud.Fields("nrProcJud").Value)
 													aInfoProcJud(UBound(aInfoProcJud)).codSusp = If(VB6VariantMethods.IsNull6(oRsInfoProcJud.Fields("codSuspProcJud").Value), 0, If(oRsInfoProcJud.Fields("codSuspProcJud").Value = 0, 0, oRsInfoProcJud.Fields("codSuspProcJud").Value))
@@ -316,12 +318,14 @@ Partial Friend Class f77ESOS1250MensalAqsProducao
 											Loop 
 											aIdeProdutor(UBound(aIdeProdutor)).infoProcJud = VB6Support.CloneArray6(aInfoProcJud, False)
 										End If
+										oRsInfoProcJud.Close()
 										
 										oRsProdutor.MoveNext()
 										
 									Loop 
 									aTpAquis(UBound(aTpAquis)).ideProdutor = VB6Support.CloneArray6(aIdeProdutor, False)
 								End If
+								oRsProdutor.Close()
 								oRsTpAquis.MoveNext()
 							Loop 
 							oeSocial.evtAqProd.infoAquisProd.ideEstabAdquir.tpAquis = aTpAquis
@@ -415,6 +419,7 @@ Partial Friend Class f77ESOS1250MensalAqsProducao
 					MsgBox6("ATENÇÃO - Não houve geração de arquivos XML!" & sMsgErro, vbExclamation, Nothing)
 				End If
 				
+				oRsFil.Close()
 				oRsFil = Nothing
 				
 				
