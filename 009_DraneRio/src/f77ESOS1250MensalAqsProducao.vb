@@ -145,10 +145,11 @@ Partial Friend Class f77ESOS1250MensalAqsProducao
         sPerApu = VB.Left(txeCompet.ClipText, 4) & "-" & VB.Right(txeCompet.ClipText, 2)
         iCompet = CInt(sCompet)
 
-        ' Busy-waits until the clock is more than one second past the click, so the hh:mm:ss stamp
+        ' Waits until the clock is more than one second past the click, so the hh:mm:ss stamp
         ' taken below differs from that of a run started in the same second.
         dCompet = Timer6()
         Do While Timer6() <= dCompet + 1 AndAlso Timer6() >= dCompet
+            System.Threading.Thread.Sleep(50)
         Loop
 
         ' Date and time are fixed once for the whole run, because every row saved below and the
@@ -404,6 +405,7 @@ Partial Friend Class f77ESOS1250MensalAqsProducao
                             rRS.MoveNext()
                         Loop
                     End If
+                    rRS.Close()
 
                     ' The step advances for every branch, including those with no GPS groups, so
                     ' the bar can reach 100.
