@@ -113,6 +113,7 @@ Partial Class f77ESOS1260MensalComProducao
         '/************************************************************************************
         '* Evento - S-1260
         '************************************************************************************/
+        rs1260.Close()
         sSQL = ""
         sSQL = sSQL & " SELECT DISTINCT idEvento, indRetificacao , nrRecibo, "
         sSQL = sSQL & " indApuracao, perApuracao, tpAmb, procEmi, verProc, "
@@ -272,6 +273,8 @@ Partial Class f77ESOS1260MensalComProducao
 
                                 End If
 
+                                rs1260_ComProd_Adquir_NFS.Close()
+
                                 rs1260_ComProd_Adquir.MoveNext()
 
                             Loop
@@ -281,20 +284,21 @@ Partial Class f77ESOS1260MensalComProducao
                             aTabela1260_ComProd(VB6ArrayMethods.UBound6(aTabela1260_ComProd, 1)).ideAdquir = VB6.CloneArray6(aTabela1260_ComProd_Adquir, False)
 
                         End If
+                        rs1260_ComProd_Adquir.Close()
                         '*************************************************************************************************************
                         '*                      Procedimento Judicial da Evento S-1260
                         '*************************************************************************************************************
 
                         sSQL = ""
-                        ' The sums are grouped by the value columns too, so only identical values
-                        ' add up. Two rows of 10 for one process give one row of 20, while rows of
-                        ' 10 and 15 give two rows, 10 and 15.
+                        ' The sums are grouped by process, so all values of one process add up.
+                        ' Two rows of 10 for one process give one row of 20, and rows of 10 and
+                        ' 15 give one row of 25.
                         sSQL = sSQL & " SELECT DISTINCT tpProc, nrProcJud, codSuspProcJud, SUM(vrCPSusp) AS totvrCPSusp, "
                         sSQL = sSQL & " SUM(vrRatSusp) AS totvrRatSusp, SUM(vrSenarSusp) AS totvrSenarSusp "
                         sSQL = sSQL & " FROM ESO_S1260_MENSAL_COM_PRODUCAO "
                         sSQL = sSQL & " WHERE idevento = $[" & rs1260.Fields("idEvento").Value & "]"
                         sSQL = sSQL & " AND indComercializacao = %" & rs1260_ComProd.Fields("indComercializacao").Value
-                        sSQL = sSQL & " GROUP BY tpProc, nrProcJud, codSuspProcJud, vrCPSusp, vrRatSusp, vrSenarSusp "
+                        sSQL = sSQL & " GROUP BY tpProc, nrProcJud, codSuspProcJud "
 
                         If oSQL.CR_Traduz(sSQL, False) Then
                             rs1260_ComProd_Proc = HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , 0)
@@ -334,6 +338,8 @@ Partial Class f77ESOS1260MensalComProducao
                             aTabela1260_ComProd(VB6ArrayMethods.UBound6(aTabela1260_ComProd, 1)).infoProcJud = VB6.CloneArray6(aTabela1260_ComProd_Proc, False)
 
                         End If
+
+                        rs1260_ComProd_Proc.Close()
 
                         rs1260_ComProd.MoveNext()
 
@@ -426,6 +432,7 @@ Partial Class f77ESOS1260MensalComProducao
         End If
 
         'Fechando Recordset
+        rs1260.Close()
         rs1260 = Nothing
 
         Exit Sub
