@@ -194,11 +194,13 @@ Partial Class f77ESOS1270CadTrabAvulNP
 
         iRefRes = CInt(iCompet)
 
-        ' Busy-waits for more than one second before reading the clock. A generation is identified
+        ' Waits for more than one second before reading the clock. A generation is identified
         ' by DataGeracao plus HoraGeracao to the second, so a run started right after another
         ' would otherwise share its time and merge with it in the list and in keyed lookups.
+        ' If the clock passes midnight the wait ends, since the date already differs.
         X = Timer6()
         Do While Timer6() <= X + 1 AndAlso Timer6() >= X
+            System.Threading.Thread.Sleep(10)
         Loop
 
         dData = CDate(Format6(Today, "dd/mm/yyyy"))
@@ -732,6 +734,7 @@ Trata_Erro:
         Dim sMensGeraXML As String = ""
         Dim iqdeRegs As Integer
         Dim Jx As Short
+        Dim iQtdRemun As Integer
         Dim sAmbAtu As String = ""
 
         On Error GoTo Trata_Erro
@@ -780,7 +783,7 @@ Trata_Erro:
         If sAmbAtu = "1" Then
             sSql = sSql & " AND (Exportado Is Null OR Exportado <> $[S]) "
         End If
-        sSql = sSql & " ORDER BY nrInscContr"
+        sSql = sSql & " ORDER BY idEvento, nrInscContr"
         If oSQL.CR_Traduz(sSql) Then
             oRs = HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
         Else
@@ -788,12 +791,12 @@ Trata_Erro:
             Exit Sub
         End If
 
-        ' Every row read goes into a single S-1270 event. The header (id, rectification, period,
-        ' environment, employer) is taken from the first row only, and the rows, ordered by
-        ' nrInscContr, fill remunAvNP.
-        If Not oRs.EOF Then
-            gravaXML = True
-            Jx = 0
+        ' Rows are grouped by idEvento, one S-1270 event per group. The header (id, rectification,
+        ' period, environment, employer) is taken from the group's first row, and its rows,
+        ' ordered by nrInscContr, fill remunAvNP.
+        Jx = 0
+        gravaXML = Not oRs.EOF
+        Do Until oRs.EOF
             s1270 = New HGeraXML.NS_evtContratAvNP.eSocial
             s1270.evtContratAvNP.id = If(IsNull6(oRs.Fields("idEvento").Value), "", oRs.Fields("idEvento").Value)
             s1270.evtContratAvNP.ideEvento.indRetif = If(IsNull6(oRs.Fields("indRetificacao").Value), 0, oRs.Fields("indRetificacao").Value)
@@ -817,10 +820,15 @@ Trata_Erro:
             s1270.evtContratAvNP.ideEmpregador.nrInsc = If(IsNull6(oRs.Fields("nrInscricao").Value), "", oRs.Fields("nrInscricao").Value)
 
             Redim6(aRemunAvNP, 0, 0)
-            Do Until oRs.EOF
+            iQtdRemun = 0
+            Do Until oRs.EOF OrElse ("" & oRs.Fields("idEvento").Value) <> s1270.evtContratAvNP.id
                 Jx = Jx + 1
-                ' Each row appends one element at the end, so after n rows the upper bound is n.
-                RedimPreserve6(aRemunAvNP, 0, UBound6(aRemunAvNP, 1) + 1)
+                ' The first row fills element 0 and each further row appends one element at the
+                ' end, so after n rows the upper bound is n - 1.
+                If iQtdRemun > 0 Then
+                    RedimPreserve6(aRemunAvNP, 0, UBound6(aRemunAvNP, 1) + 1)
+                End If
+                iQtdRemun = iQtdRemun + 1
                 aRemunAvNP(UBound6(aRemunAvNP, 1)).tpInsc = If(IsNull6(oRs.Fields("tpInscContr").Value), 0, oRs.Fields("tpInscContr").Value)
                 aRemunAvNP(UBound6(aRemunAvNP, 1)).nrInsc = If(IsNull6(oRs.Fields("nrInscContr").Value), "", oRs.Fields("nrInscContr").Value)
                 aRemunAvNP(UBound6(aRemunAvNP, 1)).codLotacao = If(IsNull6(oRs.Fields("codLotacaoContr").Value), "", oRs.Fields("codLotacaoContr").Value)
@@ -846,6 +854,7 @@ Trata_Erro:
             ' disk.
             If gCaminhoGeraXMLeSocial = "" Then
                 MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information)
+                oProgresso.CR_Termina()
                 Exit Sub
             End If
 
@@ -864,8 +873,8 @@ Trata_Erro:
                 iRcAssina = oAssinaXML.AssinarArquivo(gCaminhoGeraXMLeSocial & "S1270_" & s1270.evtContratAvNP.id & ".xml", vSerialCertificado, vCaminhoCertificado)
             End If
 
-            ' gravaXML stays True only when both generation and signing return 0. The message
-            ' collects the event id with the HGERA or HASSINA return code.
+            ' gravaXML stays True only when both generation and signing return 0 for every event.
+            ' The message collects the event id with the HGERA or HASSINA return code.
             If iRc <> 0 Then
                 gravaXML = False
                 sMensGeraXML = sMensGeraXML & " " & s1270.evtContratAvNP.id & " - HGERA " & iRc
@@ -881,7 +890,7 @@ Trata_Erro:
                 sSql = sSql & " AND HoraGeracao = $[" & Mid(lstLista.Text, 13 + 1, 8) & "]"
                 sSql = sSql & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
                 sSql = sSql & " AND Evento = $[S-1270]"
-                ' Only rows carrying the first row's idEvento are marked 'S'.
+                ' Only rows carrying this event's idEvento are marked 'S'.
                 sSql = sSql & " AND idEvento = $[" & s1270.evtContratAvNP.id & "]"
 
                 If oSQL.CR_Traduz(sSql) Then
@@ -892,7 +901,7 @@ Trata_Erro:
                 End If
             End If
 
-        End If
+        Loop
 
         oProgresso.CR_SetProgresso("Gerando envio do Evento ao Ambiente do eSocial...", 100)
         oProgresso.CR_Termina()
