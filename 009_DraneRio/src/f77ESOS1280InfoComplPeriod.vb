@@ -301,6 +301,7 @@ Partial Friend Class f77ESOS1280InfoComplPeriod
         ' uses it to mark the whole generation.
         oEsoS1280.idEvento = oModObj.CR_f77GetIdEvento(Val(sTipoEmpresa), oEsoS1280.nrInscricao, "S-1280")
         Do While oFilial.Retorno = crOK
+            iTipoRecolhimento = False
             'busca grps ativos
             ssql = "SELECT * FROM GPRS WHERE grpCodEmpresa = '" & Replace(oFilial.CodEmpresa, "'", "''") & "'"
             ' Only active GRPS rows are read, meaning grpHabilitado 0 or NULL, ordered by code.
@@ -645,6 +646,7 @@ TrataErro:
         Dim iAssinaXML As Short
         Dim bXMLGerado As Boolean
         Dim sFilial As String = ""
+        Dim iQtdOp As Short = 0
 
         ' Classe informações Complementares aos eventos periódicos
         '--------------------------------------------------------
@@ -738,8 +740,8 @@ TrataErro:
                 Objeto1280.evtInfoComplPer.infoAtivConcom = Nothing
             End If
 
-            ' The array starts with one element at index 0. Each accepted CNPJ is appended at a
-            ' new upper bound, and index 0 stays as created here.
+            ' The array starts with one element at index 0. The first accepted CNPJ fills index 0
+            ' and each further one is appended at a new upper bound.
             VB6ArrayMethods.Redim6(vtOpPort, 0, 0)
             '#################################################################################################################
             Do While Not rsDados.EOF
@@ -747,8 +749,9 @@ TrataErro:
                 ' Skips NULL, the fourteen-9 filler written at generation, and empty values.
                 If Not VB6VariantMethods.IsNull6(rsDados!cnpjOpPortuario.Value) And rsDados!cnpjOpPortuario.Value <> "99999999999999" Then
                     If Not VB6VariantMethods.IsNull6(rsDados!cnpjOpPortuario.Value) And rsDados!cnpjOpPortuario.Value <> "" Then
-                        VB6ArrayMethods.RedimPreserve6(vtOpPort, 0, VB6ArrayMethods.UBound6(vtOpPort, 1) + 1)
+                        If iQtdOp > 0 Then VB6ArrayMethods.RedimPreserve6(vtOpPort, 0, VB6ArrayMethods.UBound6(vtOpPort, 1) + 1)
                         vtOpPort(VB6ArrayMethods.UBound6(vtOpPort, 1)).cnpjOpPortuario = If(VB6VariantMethods.IsNull6(rsDados!cnpjOpPortuario.Value), "", rsDados!cnpjOpPortuario.Value)
+                        iQtdOp = iQtdOp + 1
                     End If
                 End If
                 oProgresso.CR_iTituloProcesso = "Processando... "
@@ -756,11 +759,16 @@ TrataErro:
                 oProgresso.CR_SetProgresso("Gerando envio do Evento ao Ambiente do eSocial...", viCont * PctRegs)
                 rsDados.MoveNext()
             Loop
-            Objeto1280.evtInfoComplPer.infoSubstPatrOpPort = vtOpPort
+            If iQtdOp > 0 Then
+                Objeto1280.evtInfoComplPer.infoSubstPatrOpPort = vtOpPort
+            Else
+                Objeto1280.evtInfoComplPer.infoSubstPatrOpPort = Nothing
+            End If
             '########################################################
 
             If gCaminhoGeraXMLeSocial = "" Then
                 VB6Methods.MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information, Nothing)
+                oProgresso.CR_Termina()
                 Exit Sub
             ElseIf VB6Methods.Dir6(gCaminhoGeraXMLeSocial, FileAttribute.Directory) = "" Then
                 MkDir(gCaminhoGeraXMLeSocial)
@@ -828,6 +836,7 @@ TrataErro:
         Exit Sub
 TrataErro:
         iErro = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Exportação XML ambiente eSocial Lin.: " & Erl(), 0)
+        oProgresso.CR_Termina()
     End Sub
     '-------------------------------------------------------------------------
     ' [ cmdGeraExclEvento_Click ]
@@ -1104,8 +1113,8 @@ TrataErro:
         vtESIndCom(3).DenTipo = "3-Com. da Produção por PF/Seg.Especial - Vendas a PJ ou a Intermediário PF"
         vtESIndCom(4).CodTipo = 8
         vtESIndCom(4).DenTipo = "8-Com. da Produção da PF/Seg.Especial - Vendas a ent. do Prog.Aquis.Alim. PAA"
-        vtESIndCom(4).CodTipo = 9
-        vtESIndCom(4).DenTipo = "9-Comercialização da Produção no Mercado Externo"
+        vtESIndCom(5).CodTipo = 9
+        vtESIndCom(5).DenTipo = "9-Comercialização da Produção no Mercado Externo"
         '-----------------------------------------------------------------
         Call sMontaGrid()
         Call sBloqueiaCampos(True)
