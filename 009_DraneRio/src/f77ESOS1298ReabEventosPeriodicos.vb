@@ -164,7 +164,7 @@ Partial Friend Class f77ESOS1298ReabEventosPeriodicos
 
         iValComp = CInt(sPerApuracao)
 
-        ' Waits at least one second before stamping the generation. Records are told apart by
+        ' Waits at least one second, or until midnight, before stamping the generation. Records are told apart by
         ' DataGeracao and HoraGeracao at one-second resolution, so a run started right after
         ' another still gets a distinct time.
         Dim lTiPValDtApur As Double
@@ -278,6 +278,7 @@ Partial Friend Class f77ESOS1298ReabEventosPeriodicos
         sSQL = " DELETE FROM ESO_S1298_REABERTURA_EVENTO "
         sSQL = sSQL & " WHERE (exportado <> 'S' AND exportado <> 'E') "
         sSQL = sSQL & " AND competencia = " & txeCompet.ClipText
+        sSQL = sSQL & " AND CodEmpresa = '" & Replace(HSIS.CodEmpresa, "'", "''") & "'"
         HSIS.BDConexao.Execute(sSQL, , 0)
 
         With oEsoS1298
@@ -628,6 +629,7 @@ Erro:
 
             If gCaminhoGeraXMLeSocial = "" Then
                 VB6Methods.MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information)
+                oProgresso.CR_Termina()
                 Exit Sub
             Else
                 ' Creates the output folder when it is missing. The signing path below is built by
