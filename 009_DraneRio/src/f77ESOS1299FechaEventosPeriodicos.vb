@@ -278,6 +278,7 @@ Friend Class f77ESOS1299FechaEventosPeriodicos
         ' such rows are kept as well.
         lsSQL = lsSQL & " WHERE (exportado <> 'S' AND exportado <> 'E') "
         lsSQL = lsSQL & " AND competencia = " & txeCompet.ClipText
+        lsSQL = lsSQL & " AND CodEmpresa = '" & Replace(HSIS.CodEmpresa, "'", "''") & "'"
 
         HSIS.BDConexao.Execute(lsSQL)
 
@@ -709,6 +710,7 @@ TrataErro:
 
             If gCaminhoGeraXMLeSocial = "" Then
                 VB6Methods.MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information)
+                oProgresso.CR_Termina()
                 Exit Sub
             End If
 
@@ -787,6 +789,7 @@ TrataErro:
         Exit Sub
 
 TrataErro:
+        oProgresso.CR_Termina()
         iRet = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Exportação XML ambiente eSocial Lin.: " & Erl, 0)
 
 
@@ -934,9 +937,11 @@ sair:
 
             'Não pode selecionar para os registros ja exportados.
 
-            If GridHeader.get_TextMatrix(GridHeader.Row, 8) <> "S" Or
-                GridHeader.get_TextMatrix(GridHeader.Row, 22) = "" Then
-                ' A row is marked only when column 8 (Exportado) is "S" and column 22 is not
+            If GridHeader.get_TextMatrix(GridHeader.Row, 1) = "" Then
+                ' Filler rows are skipped.
+            ElseIf GridHeader.get_TextMatrix(GridHeader.Row, 8) <> "S" Or
+                GridHeader.get_TextMatrix(GridHeader.Row, 36) = "" Then
+                ' A row is marked only when column 8 (Exportado) is "S" and column 36 is not
                 ' empty. The warning appears once per click, however many rows fail.
                 If Not bPrimeiro Then
                     VB6Methods.MsgBox6("Somente registros com Recibo de Retorno do ambiente do eSocial podem ser selecionados!", MsgBoxStyle.Critical, "Crítica")
@@ -1672,6 +1677,7 @@ TrataErro:
             fGetEventoMovtoCompetencia = "N"
 
         End If
+        rRst.Close()
 
         Exit Function
 
@@ -1679,7 +1685,7 @@ sair:
         Exit Function
 
 TrataErro:
-        fGetEventoMovtoCompetencia = False
+        fGetEventoMovtoCompetencia = "N"
         oErr.CR_TrataErros(Err.Number, ErrorToString(), 0, "Parâmetro de Filial eSocial")
         Resume sair
 
