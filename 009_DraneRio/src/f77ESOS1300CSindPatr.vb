@@ -162,9 +162,9 @@ Friend Class f77ESOS1300CSindPatr
             Exit Sub
         End If
 
-        ' Skips straight to the summary without generating.
+        ' Stops without generating.
         If oModObj.CR_f77CtrGerEventoPrevio("S-1300") Then
-            GoTo Prox
+            Exit Sub
         End If
 
         If lvNarquivoLog <> 0 Then
@@ -210,12 +210,10 @@ Friend Class f77ESOS1300CSindPatr
         ' Holds the whole competence as a number, e.g. 202405, not only the year. It is compared
         ' with the numeric Competencia column below.
         liAnoAux = lsCompetAux
-        ' Waits a little over one second before the generation time is read to the second.
+        ' Waits one second before the generation time is read to the second.
         ' DataGeracao plus HoraGeracao identify a generation, so a run started right after another
         ' one still gets its own timestamp.
-        lDblTempo = Timer
-        Do While Timer <= lDblTempo + 1
-        Loop
+        System.Threading.Thread.Sleep(1000)
 
         ldtDataGer = CDate(VB6Methods.Format6(Today, "dd/mm/yyyy"))
         lhorGer = VB6Methods.Format6(TimeOfDay, "hh:mm:ss")
@@ -346,7 +344,7 @@ Friend Class f77ESOS1300CSindPatr
                                 oEsoS1300.nrInscricao = lsCNPJFil
                             Case Else
                                 '--- PADRAO
-                                oEsoS1300.nrInscricao = Left(lsCNPJFil, 8)
+                                oEsoS1300.nrInscricao = VB.Left(lsCNPJFil, 8)
                         End Select
                     Else
                         oEsoS1300.nrInscricao = lsCNPJFil
@@ -397,7 +395,7 @@ Friend Class f77ESOS1300CSindPatr
                                         .nrInscricao = lsCNPJFil
                                     Case Else
                                         '--- PADRAO
-                                        .nrInscricao = Left(lsCNPJFil, 8)
+                                        .nrInscricao = VB.Left(lsCNPJFil, 8)
                                 End Select
 
                             Else
@@ -788,7 +786,7 @@ ErrorHandler:
             loEvt.EvtContrSindPatr.ideEmpregador.nrInsc = If(IsNull(lrSql!nrInscricao), "", lrSql!nrInscricao)
 
             'EvtContrSindPatr.ContribSind
-            ReDim lisAmb12(0)
+            ReDim lisAmb12(-1)
 
             Do While Not lrSql.EOF
                 liCont = liCont + 1
@@ -889,11 +887,13 @@ TrataErro:
         Dim lhorGer As String
         Dim liCodEmp As Short
 
+        If Not (CR_f76ChecaUsrPriv(lsUsrPrivInd, CRSegMgr80.crEnumPrivilegios.crPrivInclui, 0)) Then
+            Exit Sub
+        End If
+
         ' Same one-second wait as in generation, so this exclusion batch gets a timestamp distinct
         ' from a batch made just before.
-        lDblTempo = Timer
-        Do While Timer <= lDblTempo + 1
-        Loop
+        System.Threading.Thread.Sleep(1000)
 
         ldtDataGer = CDate(VB6Methods.Format6(Today, "dd/mm/yyyy"))
         lhorGer = VB6Methods.Format6(TimeOfDay, "hh:mm:ss")
