@@ -295,14 +295,15 @@ Partial Friend Class f77ESOS2205AltCadVinc
             ContRegAAlterar = 0
             mTipoAlteracao = i
 
-            ' Spins until more than one second has passed since this pass began. HoraChave has
-            ' one-second resolution, so each event type's pass gets a generation time distinct
-            ' from the previous pass.
+            ' Waits until more than one second has passed since this pass began, or the clock
+            ' passes midnight. HoraChave has one-second resolution, so each event type's pass gets
+            ' a generation time distinct from the previous pass.
             dTimerBarra = VB6Methods.Timer6()
             Do While True
                 If VB6Methods.Timer6() > dTimerBarra + 1 OrElse VB6Methods.Timer6() < dTimerBarra Then
                     Exit Do
                 End If
+                System.Threading.Thread.Sleep(50)
             Loop
             ' DataChave and HoraChave stamp every record saved in this pass and appear in the
             ' summary header. They are taken after the wait so each pass has its own values.
@@ -1076,7 +1077,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
                                 End If
                                 'ALTERADO DE CR_PESCelular PARA CR_PESTelCelular
                                 .foneAlternativoContato = CR77Lib.ESO_Valida_Texto((oCadPes.CR_PESTelCelular), 13)
-                                If .fonePrincipalContato <> .HfonePrincipalContato Then
+                                If .foneAlternativoContato <> .HfoneAlternativoContato Then
                                     mResultados(94) = 1
                                     bMudouDadIni = True
                                 End If
@@ -2307,7 +2308,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
                                     aContrTrab = "_3"
                                     Dependentes(rsListaVinc, afilhoNCalculo, afilhoCalculo, bMudouDadIni, aContrTrab, CDate(dDataOrig))
                                     .ChaveAlteracao = ""
-                                    For iLin = 1 To 194
+                                    For iLin = 1 To 204
                                         If Not bMudouDadIni Then
                                             .ChaveAlteracao = .ChaveAlteracao & 0
                                         Else
@@ -2402,6 +2403,8 @@ PulaLeitura:
                     Loop
 
                 End If
+
+                rsListaVinc.Close()
 
                 ' Cont counts branches visited, not workers, so the bar moves once per branch
                 ' whatever its size.
