@@ -102,6 +102,13 @@ Partial Friend Class f77ESOS2205AltCadVinc
 			vSucesso = True
 			nCnt = 0
 
+			' The folder parameter is checked once, before any row is flagged.
+			If gCaminhoGeraXMLeSocial = "" Then
+				MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information, Nothing)
+				rdoQ = Nothing
+				Exit Sub
+			End If
+
 			Do While Not rdoQ.EOF
 
 				'-------------------------------------------------------------------------------
@@ -644,13 +651,6 @@ Partial Friend Class f77ESOS2205AltCadVinc
 																		Empty6, rdoQ.Fields("mtvAlter").Value))
 				Else
 					vVersaoeSocial.EvtAltContratual.altContratual.infoContrato.servPubl = Nothing
-				End If
-
-				' This check runs inside the loop. Leaving here skips the progress shutdown and the
-				' summary message.
-				If gCaminhoGeraXMLeSocial = "" Then
-					MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information, Nothing)
-					Exit Sub
 				End If
 
 				' Dir6 with the Directory attribute returns "" when the folder is missing, and
