@@ -72,6 +72,7 @@ Partial Friend Class f77EsoS2260ConvTrabInterm
         Dim iQtdeTotalRegistros As Integer
         Dim iQtdeRegistros As Integer
         Dim iSeqHist As Integer
+        Dim iUltPessoa As Integer
         Dim nFator As Double
         Dim iFechamento As Short
         Dim dtTimer As Double
@@ -356,6 +357,7 @@ Partial Friend Class f77EsoS2260ConvTrabInterm
             End If
 
             iSeqHist = 0
+            iUltPessoa = -1
 
             oFilial.CodEmpresa = HSIS.CodEmpresa
             oFilial.Habilitado = 9
@@ -438,9 +440,12 @@ Partial Friend Class f77EsoS2260ConvTrabInterm
 
                     Do While Not rs.EOF
 
-                        ' Counts every row read across all branches, including rows skipped
-                        ' below; the early stop after the branch loop compares against it.
-                        iSeqHist = iSeqHist + 1
+                        ' Counts every distinct person read across all branches, including rows
+                        ' skipped below; the early stop after the branch loop compares against it.
+                        If CInt(rs.Fields("mteCodPessoa").Value) <> iUltPessoa Then
+                            iSeqHist = iSeqHist + 1
+                            iUltPessoa = CInt(rs.Fields("mteCodPessoa").Value)
+                        End If
 
                         With F_LEGAIS.oCadPes
                             .CR_iPessoaFisica = True
@@ -581,13 +586,15 @@ Partial Friend Class f77EsoS2260ConvTrabInterm
 
                 End If
 
+                rs.Close()
+
                 ' Progress advances once per branch: with 4 branches nFator is 25, so the bar
                 ' reaches 25, 50, 75 and 100.
                 iQtdeRegistros = iQtdeRegistros + 1
                 oProgresso.CR_iTituloProcesso = "Processando ...Filial: " & oFilial.NroFilial
                 oProgresso.CR_iTituloJanela = "Convoc. Trab. Intermitente (S-2260)"
                 iFechamento = oProgresso.CR_SetProgresso("Convoc. Trab. Intermitente (S-2260)...", iQtdeRegistros * nFator)
-                ' Ends the branch loop early once the rows read equal the number of selected
+                ' Ends the branch loop early once the persons read equal the number of selected
                 ' persons. With no persons selected UBound6 is 0, which a non-zero iSeqHist
                 ' never equals, so every branch is processed.
                 If iSeqHist And iSeqHist = UBound6(iCodPessoa) Then
@@ -618,6 +625,9 @@ TrataErro:
 
         ' After an error is shown, the summary is skipped and only the exit cleanup runs.
         iFechamento = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, Me.Text, 0)
+
+        cmdAtualizacao.Enabled = True
+        oProgresso.CR_Termina()
 
         GoTo SaidaExecucao
 
@@ -650,6 +660,8 @@ SaidaExecucao:
         If lngArquivoSaida Then
             FileClose6(lngArquivoSaida)
         End If
+
+        If Not rs Is Nothing AndAlso rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
 
         oResumo = Nothing
 
