@@ -49,6 +49,7 @@ Partial Class f77ESOS2399Deslig
 
                     lsCodTipo = ""
                     lsDesTipo = ""
+                    lsDesDeslig = ""
 
                     ' The lookup tables are read at indexes 1 to 10. When no code matches, the
                     ' description stays empty.
@@ -219,11 +220,11 @@ L1:
         lSelec = False
         lsLote = ""
 
-        ' Row 0 is the header. Only rows with Exportado "S" in column 15 and a non-empty column 31
+        ' Row 0 is the header. Only rows with Exportado "S" in column 15 and a non-empty column 32
         ' get the check picture in column 0.
         For lLin = 1 To (GridHeader.Rows - 1)
             GridHeader.Row = lLin
-            GridHeader.Col = 31
+            GridHeader.Col = 32
             lsLote = GridHeader.Text
             GridHeader.Col = 15
             If GridHeader.Text = "S" And lsLote <> "" Then
