@@ -169,6 +169,9 @@ Partial Friend Class f77ESOSAfastLegais
                 sSql = sSql & " WHERE DataGeracao = @" & lRst0.Fields("DataGeracao").Value
                 sSql = sSql & " AND HoraGeracao = $[" & lRst0.Fields("HoraGeracao").Value & "]"
                 sSql = sSql & " AND CodEmpresa = $[" & lRst0.Fields("CodEmpresa").Value & "]"
+                sSql = sSql & " AND NroFilial = %" & lRst0.Fields("NroFilial").Value
+                sSql = sSql & " AND chvIdentificacao = $[" & lRst0.Fields("chvIdentificacao").Value & "]"
+                sSql = sSql & " AND DtOcorrencia = @" & lRst0.Fields("DtOcorrencia").Value
                 If oSQL.CR_Traduz(sSql, False) Then
                     lRst1 = HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
                 Else
@@ -180,14 +183,16 @@ Partial Friend Class f77ESOSAfastLegais
                 ' When no rows exist, the body-part list is left as the fresh object has it.
                 If Not lRst1.EOF Then
                     Do While lRst1.EOF = False
-                        RedimPreserve6(aParteAtingida, 0, UBound6(aParteAtingida, 1) + 1)
                         aParteAtingida(UBound6(aParteAtingida, 1)).codParteAting = If(IsNull6(lRst1.Fields("codParteAtingida").Value), 0, lRst1.Fields("codParteAtingida").Value)
                         ' Laterality is forced to Short, and a null becomes 0.
                         aParteAtingida(UBound6(aParteAtingida, 1)).lateralidade = CShort(If(IsNull6(lRst1.Fields("lateralidade").Value), 0, lRst1.Fields("lateralidade").Value))
+                        RedimPreserve6(aParteAtingida, 0, UBound6(aParteAtingida, 1) + 1)
                         lRst1.MoveNext()
                     Loop
+                    RedimPreserve6(aParteAtingida, 0, UBound6(aParteAtingida, 1) - 1)
                     lX.EvtCAT.cat.parteAtingida = aParteAtingida
                 End If
+                lRst1.Close()
 
                 ' Informações do agente causador
                 sSql = ""
@@ -195,6 +200,9 @@ Partial Friend Class f77ESOSAfastLegais
                 sSql = sSql & " WHERE DataGeracao = @" & lRst0.Fields("DataGeracao").Value
                 sSql = sSql & " AND HoraGeracao = $[" & lRst0.Fields("HoraGeracao").Value & "]"
                 sSql = sSql & " AND CodEmpresa = $[" & lRst0.Fields("CodEmpresa").Value & "]"
+                sSql = sSql & " AND NroFilial = %" & lRst0.Fields("NroFilial").Value
+                sSql = sSql & " AND chvIdentificacao = $[" & lRst0.Fields("chvIdentificacao").Value & "]"
+                sSql = sSql & " AND DtOcorrencia = @" & lRst0.Fields("DtOcorrencia").Value
                 If oSQL.CR_Traduz(sSql, False) Then
                     lRst2 = HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
                 Else
@@ -206,12 +214,14 @@ Partial Friend Class f77ESOSAfastLegais
                 ' When no rows exist, the causing-agent list is left as the fresh object has it.
                 If Not lRst2.EOF Then
                     Do While lRst2.EOF = False
-                        RedimPreserve6(aAgenteCausador, 0, UBound6(aAgenteCausador, 1) + 1)
                         aAgenteCausador(UBound6(aAgenteCausador, 1)).codAgntCausador = If(IsNull6(lRst2.Fields("codAgenteCausador").Value), 0, lRst2.Fields("codAgenteCausador").Value)
+                        RedimPreserve6(aAgenteCausador, 0, UBound6(aAgenteCausador, 1) + 1)
                         lRst2.MoveNext()
                     Loop
+                    RedimPreserve6(aAgenteCausador, 0, UBound6(aAgenteCausador, 1) - 1)
                     lX.EvtCAT.cat.agenteCausador = aAgenteCausador
                 End If
+                lRst2.Close()
 
                 ' Informações do atestado médico
                 If Not IsNull6(lRst0.Fields("dtAtendimento").Value) AndAlso lRst0.Fields("dtAtendimento").Value & "" <> "" Then
@@ -249,7 +259,7 @@ Partial Friend Class f77ESOSAfastLegais
                         lX.evtCAT.cat.Atestado.emitente.ufOCspecified = True
                         lX.evtCAT.cat.Atestado.emitente.ufOC = If(IsNull6(lRst0.Fields("ufCRM").Value), Empty6, If(lRst0.Fields("ufCRM").Value = "", Empty6, CR_f77GetUFeSocial("" & lRst0.Fields("ufCRM").Value)))
                     Else
-                        lX.evtCAT.cat.Atestado.emitente.ufOCspecified = True
+                        lX.evtCAT.cat.Atestado.emitente.ufOCspecified = False
                     End If
                 Else
                     lX.evtCAT.cat.Atestado = Nothing
@@ -342,6 +352,8 @@ Partial Friend Class f77ESOSAfastLegais
         lRst2 = Nothing
         Exit Sub
 Err_:
+        If lRst1 IsNot Nothing AndAlso lRst1.State = ADODB.ObjectStateEnum.adStateOpen Then lRst1.Close()
+        If lRst2 IsNot Nothing AndAlso lRst2.State = ADODB.ObjectStateEnum.adStateOpen Then lRst2.Close()
         iRetorno = oErr.CR_ExibeErros(Err.Number, Err.Description, vbOKOnly Or vbCritical, "Exportação XML ambiente eSocial Lin.: " & Erl, (0))
 
     End Sub
