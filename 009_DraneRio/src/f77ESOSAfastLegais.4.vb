@@ -115,7 +115,7 @@ Partial Friend Class f77ESOSAfastLegais
 
                     ' The receipt number is sent only when indRetificacao is 2. A Null
                     ' indRetificacao is written as 0.
-                    If Not VB6VariantMethods.IsNull6(rsRetorno.Fields("indRetificacao").Value) And rsRetorno.Fields("indRetificacao").Value = 2 Then
+                    If Not VB6VariantMethods.IsNull6(rsRetorno.Fields("indRetificacao").Value) AndAlso rsRetorno.Fields("indRetificacao").Value = 2 Then
                         objEsocial.evtAfastTemp.ideEvento.nrRecibo = If(VB6VariantMethods.IsNull6(rsRetorno.Fields("nrRecibo").Value), "", rsRetorno.Fields("nrRecibo").Value)
                     Else
                         objEsocial.evtAfastTemp.ideEvento.nrRecibo = VB6VariantMethods.Empty6
@@ -136,7 +136,7 @@ Partial Friend Class f77ESOSAfastLegais
                     objEsocial.EvtAfastTemp.ideVinculo.matricula = If(VB6VariantMethods.IsNull6(rsRetorno.Fields("matricula").Value), VB6VariantMethods.Empty6, If(rsRetorno.Fields("matricula").Value = "", VB6VariantMethods.Empty6, rsRetorno.Fields("matricula").Value))
 
                     ' codCateg is sent only when ESTipoVinculo is 2.
-                    If Not VB6VariantMethods.IsNull6(rsRetorno.Fields("ESTipoVinculo").Value) And rsRetorno.Fields("ESTipoVinculo").Value = 2 Then
+                    If Not VB6VariantMethods.IsNull6(rsRetorno.Fields("ESTipoVinculo").Value) AndAlso rsRetorno.Fields("ESTipoVinculo").Value = 2 Then
                         objEsocial.EvtAfastTemp.ideVinculo.codCateg = If(VB6VariantMethods.IsNull6(rsRetorno.Fields("codCateg").Value), "", rsRetorno.Fields("codCateg").Value)
                     Else
                         objEsocial.EvtAfastTemp.ideVinculo.codCateg = VB6VariantMethods.Empty6
@@ -151,16 +151,16 @@ Partial Friend Class f77ESOSAfastLegais
 
                         ' infoMesmoMtv is kept only for reason codes 01 and 03. Empty text and
                         ' Null both become Empty6.
-                        If Not VB6VariantMethods.IsNull6(rsRetorno.Fields("codMotAfastamento").Value) And (rsRetorno.Fields("codMotAfastamento").Value = "01" Or rsRetorno.Fields("codMotAfastamento").Value = "03") Then
+                        If Not VB6VariantMethods.IsNull6(rsRetorno.Fields("codMotAfastamento").Value) AndAlso (rsRetorno.Fields("codMotAfastamento").Value = "01" Or rsRetorno.Fields("codMotAfastamento").Value = "03") Then
                             objEsocial.EvtAfastTemp.infoAfastamento.iniAfastamento.infoMesmoMtv = If(VB6VariantMethods.IsNull6(rsRetorno.Fields("infoMesmoMtv").Value), VB6VariantMethods.Empty6, If(rsRetorno.Fields("infoMesmoMtv").Value = "", VB6VariantMethods.Empty6, rsRetorno.Fields("infoMesmoMtv").Value))
                         Else
                             objEsocial.EvtAfastTemp.infoAfastamento.iniAfastamento.infoMesmoMtv = VB6VariantMethods.Empty6
                         End If
 
-                        ' This tests the stored infoMesmoMtv field directly, not the value
-                        ' filtered by reason code above. A Null tpAcidenteTransito gives 0.
-                        If (Not VB6VariantMethods.IsNull6(rsRetorno.Fields("infoMesmoMtv").Value) And rsRetorno.Fields("infoMesmoMtv").Value = "01") Or (Not VB6VariantMethods.IsNull6(rsRetorno.Fields("infoMesmoMtv").Value) And rsRetorno.Fields("infoMesmoMtv").Value = "03") Then
-                            objEsocial.EvtAfastTemp.infoAfastamento.iniAfastamento.tpAcidTransito = If(VB6VariantMethods.IsNull6(rsRetorno.Fields("tpAcidenteTransito").Value), 0, rsRetorno.Fields("tpAcidenteTransito").Value)
+                        ' This tests the reason code, as above. A Null or 0 tpAcidenteTransito
+                        ' (no traffic accident) is not sent.
+                        If Not VB6VariantMethods.IsNull6(rsRetorno.Fields("codMotAfastamento").Value) AndAlso (rsRetorno.Fields("codMotAfastamento").Value = "01" Or rsRetorno.Fields("codMotAfastamento").Value = "03") AndAlso Not VB6VariantMethods.IsNull6(rsRetorno.Fields("tpAcidenteTransito").Value) AndAlso rsRetorno.Fields("tpAcidenteTransito").Value <> 0 Then
+                            objEsocial.EvtAfastTemp.infoAfastamento.iniAfastamento.tpAcidTransito = rsRetorno.Fields("tpAcidenteTransito").Value
                         Else
                             objEsocial.EvtAfastTemp.infoAfastamento.iniAfastamento.tpAcidTransito = VB6VariantMethods.Empty6
                         End If
@@ -205,7 +205,7 @@ Partial Friend Class f77ESOSAfastLegais
 
                         'caso a classificação do tipo de afastamento for por cessão ou mandato sindical
 
-                        If Not VB6VariantMethods.IsNull6(rsRetorno.Fields("codMotAfastamento").Value) And rsRetorno.Fields("codMotAfastamento").Value = "14" Then
+                        If Not VB6VariantMethods.IsNull6(rsRetorno.Fields("codMotAfastamento").Value) AndAlso rsRetorno.Fields("codMotAfastamento").Value = "14" Then
                             ' Reason code 14 fills the cession group. Every other code removes it.
                             objEsocial.EvtAfastTemp.infoAfastamento.iniAfastamento.infoCessao.cnpjCess = If(VB6VariantMethods.IsNull6(rsRetorno.Fields("cnpjCessionario").Value), "", rsRetorno.Fields("cnpjCessionario").Value)
                             objEsocial.EvtAfastTemp.infoAfastamento.iniAfastamento.infoCessao.infOnus = If(VB6VariantMethods.IsNull6(rsRetorno.Fields("infoOnus").Value), 0, rsRetorno.Fields("infoOnus").Value)
@@ -213,7 +213,7 @@ Partial Friend Class f77ESOSAfastLegais
                             objEsocial.EvtAfastTemp.infoAfastamento.iniAfastamento.infoCessao = Nothing
                         End If
 
-                        If Not VB6VariantMethods.IsNull6(rsRetorno.Fields("codMotAfastamento").Value) And rsRetorno.Fields("codMotAfastamento").Value = "24" Then
+                        If Not VB6VariantMethods.IsNull6(rsRetorno.Fields("codMotAfastamento").Value) AndAlso rsRetorno.Fields("codMotAfastamento").Value = "24" Then
                             ' Reason code 24 fills the union mandate group. Every other code
                             ' removes it.
                             objEsocial.EvtAfastTemp.infoAfastamento.iniAfastamento.infoMandSind.cnpjSind = If(VB6VariantMethods.IsNull6(rsRetorno.Fields("cnpjSindicato").Value), "", rsRetorno.Fields("cnpjSindicato").Value)
@@ -225,11 +225,11 @@ Partial Friend Class f77ESOSAfastLegais
 
                         ' The correction group is sent only when RetifOrigRetif is nonzero.
                         ' tpProcspecified then follows whether RetifTpProc is nonzero.
-                        If Not VB6VariantMethods.IsNull6(rsRetorno.Fields("RetifOrigRetif").Value) And rsRetorno.Fields("RetifOrigRetif").Value <> 0 Then
+                        If Not VB6VariantMethods.IsNull6(rsRetorno.Fields("RetifOrigRetif").Value) AndAlso rsRetorno.Fields("RetifOrigRetif").Value <> 0 Then
 
                             objEsocial.EvtAfastTemp.infoAfastamento.infoRetif.origRetif = rsRetorno.Fields("RetifOrigRetif").Value
 
-                            If Not VB6VariantMethods.IsNull6(rsRetorno.Fields("RetifTpProc").Value) And rsRetorno.Fields("RetifTpProc").Value <> 0 Then
+                            If Not VB6VariantMethods.IsNull6(rsRetorno.Fields("RetifTpProc").Value) AndAlso rsRetorno.Fields("RetifTpProc").Value <> 0 Then
                                 objEsocial.EvtAfastTemp.infoAfastamento.infoRetif.tpProcspecified = True
                             Else
                                 objEsocial.EvtAfastTemp.infoAfastamento.infoRetif.tpProcspecified = False
