@@ -5,9 +5,8 @@ Partial Friend Class f77ESOSAfastLegais
     Inherits VBLibrary.VB6Form
 
 Private Sub cmdagentecausador_Click() Handles cmdAgenteCausador.Click
-    ' With Resume Next, a failed CShort/CInt or a missing selection skips only that assignment.
-    ' The form still opens with whatever value that property already held.
-    On Error Resume Next
+    ' A failed CShort/CInt or a missing selection shows the error, and the form does not open.
+    On Error GoTo MyErrorHandler
     f77ESOSAfastLegaisAgCausador.CR_DataGeracao = GridHeader.TextMatrix(GridHeader.RowSel, 1)
     f77ESOSAfastLegaisAgCausador.CR_HoraGeracao = GridHeader.TextMatrix(GridHeader.RowSel, 2)
     f77ESOSAfastLegaisAgCausador.CR_CodEmpresa = GridHeader.TextMatrix(GridHeader.RowSel, 3)
@@ -18,6 +17,10 @@ Private Sub cmdagentecausador_Click() Handles cmdAgenteCausador.Click
     f77ESOSAfastLegaisAgCausador.CR_NomeTrabalhador = GridHeader.TextMatrix(GridHeader.RowSel, 32)
     ' Show(1) opens the form modally, so this handler waits until it closes.
     f77ESOSAfastLegaisAgCausador.Show(1)
+    Exit Sub
+
+MyErrorHandler:
+    X = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Operação", 0)
 End Sub
 
 Private Sub cmdSelecionaTodos_Click() Handles cmdSelecionaTodos.Click
