@@ -98,24 +98,6 @@ Partial Friend Class f77EsoReintegracao
 
 			Do While Not oRs.EOF
 
-                ' The row is marked Exportado = S before its XML is generated or signed. It stays
-                ' marked even if that record fails further down.
-                lsSQL = ""
-                lsSQL = lsSQL & " UPDATE ESO_REINTEGRACAO SET "
-                lsSQL = lsSQL & " Exportado = $[S] "
-                lsSQL = lsSQL & " WHERE DataGeracao = @" & Left(lstLista.Text, 10)
-                lsSQL = lsSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-                lsSQL = lsSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-                lsSQL = lsSQL & " AND Evento = $[S-2298]"
-                lsSQL = lsSQL & " AND idEvento = $[" & oRs("idEvento").Value & "]"
-
-                If Not oSQL.CR_Traduz(lsSQL, False) Then
-                    iRetGeraXML = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, vbCritical, "Método: MontaSet", 0)
-                    Exit Sub
-                Else
-                    HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
-                End If
-
                 oTrab = New HGeraXML.NS_evtReintegr.eSocial
                 iTemAmbiente = iTemAmbiente + 1
 
@@ -186,6 +168,25 @@ Partial Friend Class f77EsoReintegracao
                     ' The signed file is found by name: path & "S2298_" & idEvento & ".xml". No
                     ' separator is added between the path and the name.
                     iRetAssinaXML = oAssinaXML.AssinarArquivo(CR77LibWS_eSocial.gCaminhoGeraXMLeSocial & "S2298_" & If(IsNull6(oRs("idEvento").Value), "", oRs("idEvento").Value) & ".xml", CR77LibWS_eSocial.vSerialCertificado, CR77LibWS_eSocial.vCaminhoCertificado)
+                End If
+
+                ' The row is marked Exportado = S only after its XML was generated and signed.
+                If iRetGeraXML = 0 AndAlso iRetAssinaXML = 0 Then
+                    lsSQL = ""
+                    lsSQL = lsSQL & " UPDATE ESO_REINTEGRACAO SET "
+                    lsSQL = lsSQL & " Exportado = $[S] "
+                    lsSQL = lsSQL & " WHERE DataGeracao = @" & Left(lstLista.Text, 10)
+                    lsSQL = lsSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
+                    lsSQL = lsSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+                    lsSQL = lsSQL & " AND Evento = $[S-2298]"
+                    lsSQL = lsSQL & " AND idEvento = $[" & oRs("idEvento").Value & "]"
+
+                    If Not oSQL.CR_Traduz(lsSQL, False) Then
+                        iRetGeraXML = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, vbCritical, "Método: MontaSet", 0)
+                        Exit Sub
+                    Else
+                        HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
+                    End If
                 End If
 
                 'BARRA DE PROGRESSO
