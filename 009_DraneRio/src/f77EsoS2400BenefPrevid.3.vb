@@ -150,13 +150,13 @@ Partial Friend Class f77EsoS2400BenefPrevid
                                         & .tpBenefIni & vbTab _
                                         & .nrBenefIni & vbTab _
                                         & If(VB6Methods.IsDate6(.dtBenefIni) = True, VB6Methods.Format6(.dtBenefIni, "dd/mm/yyyy", 0, 0), "") & vbTab _
-                                        & If(Trim(.tpBenefIni) <> "", VB6Methods.Format6(.vrBenefIni, "#.##0,00", 0, 0), "") & vbTab _
+                                        & If(Trim(.tpBenefIni) <> "", VB6Methods.Format6(.vrBenefIni, "#,##0.00", 0, 0), "") & vbTab _
                                         & .idQuotaIni & vbTab _
                                         & .cpfInstIni & vbTab _
                                         & .tpBenefAlt & vbTab _
                                         & .nrBenefAlt & vbTab _
                                         & If(VB6Methods.IsDate6(.dtIniBenefAlt) = True, VB6Methods.Format6(.dtIniBenefAlt, "dd/mm/yyyy", 0, 0), "") & vbTab _
-                                        & If(Trim(.tpBenefAlt) <> "", VB6Methods.Format6(.vrBenefAlt, "#.##0,00", 0, 0), "") & vbTab _
+                                        & If(Trim(.tpBenefAlt) <> "", VB6Methods.Format6(.vrBenefAlt, "#,##0.00", 0, 0), "") & vbTab _
                                         & .idQuotaAlt & vbTab _
                                         & .cpfInstAlt & vbTab _
                                         & .tpBenefFim & vbTab _
@@ -436,7 +436,7 @@ TrataErro:
 
         Dim i As Short
 
-        On Error Resume Next
+        On Error GoTo TrataErro
 
         ' Lets pending window messages run before the control's output properties are read.
         VB6Methods.DoEvents6()
@@ -470,6 +470,12 @@ TrataErro:
             End With
 
         End If
+
+        Exit Sub
+
+TrataErro:
+
+        X = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "CRMATR1_Resposta", 0)
 
     End Sub
 End Class
