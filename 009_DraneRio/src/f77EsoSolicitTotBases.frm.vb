@@ -210,6 +210,7 @@ Partial Friend Class f77EsoSolicitTotBases
             If VB6Methods.Timer6() > ldTempo + 1 OrElse VB6Methods.Timer6() < ldTempo Then
                 Exit Do
             End If
+            System.Threading.Thread.Sleep(50)
         Loop
 
         'Obtem Data e Hora Base Para Geração
@@ -242,7 +243,7 @@ Partial Friend Class f77EsoSolicitTotBases
         ' is not set.
         If iFilialResp = 0 Then
             VB6Methods.MsgBox6("Defina a filial matriz/empregador em Parâmetros de Empresa eSocial (parâmetro nro. 1)!", MsgBoxStyle.Critical, "Crítica")
-            Exit Sub
+            GoTo Fim
         End If
         With oFilial
             .CodEmpresa = HSIS.CodEmpresa
@@ -672,6 +673,9 @@ TrataErro:
         End If
 
 FimFuncao:
+        If Not los Is Nothing Then
+            los.Close()
+        End If
         MousePointer = VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 
@@ -748,6 +752,7 @@ Trata_Erro:
 
             If Not oSQL.CR_Traduz(lsSQL, False) Then
                 X = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 0 + 16, "Método: MontaSet", 0)
+                lois.Close()
                 Exit Sub
             End If
             HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , -1)
@@ -765,6 +770,7 @@ Trata_Erro:
 
             If gCaminhoGeraXMLeSocial = "" Then
                 VB6Methods.MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information, Nothing)
+                lois.Close()
                 Exit Sub
             End If
             If VB6Methods.Dir6(gCaminhoGeraXMLeSocial, FileAttribute.Directory) = "" Then
@@ -780,6 +786,7 @@ Trata_Erro:
             oModObj.CR_f77CtrGerEventoSet("S-4000")
         End If
 
+        lois.Close()
         lois = Nothing
 
     End Sub
@@ -999,6 +1006,13 @@ Trata_Erro:
         Call sDefineTamCampo()
         'Iniciar com parâmetro de empresa 'LSSJ-1383
         iFilialResp = Val(oModObj.CR_f77GetParamEmpESocial(HSIS.CodEmpresa, 1)) 'filial Matriz / Empregador
+        With oParFil
+            .FilCodEmpresa = HSIS.CodEmpresa
+            .FilNroFilial = iFilialResp
+            .FilNroSequencial = 630
+            .MontaSet()
+            If .Retorno = croOK Then iIdentifAmbiente = .FilConteudoParam
+        End With
         ' Setting txeCompet fires txeCompet_Change, which runs sCarregaLista and sLimpaCampos. The
         ' connections, CRMATR1 and the grid must already be set up before this line.
         txeCompet.Text = Year(Today) & VB6Methods.Format6(Month(Today), "0#", 0, 0)
@@ -1030,8 +1044,8 @@ Trata_Erro:
             'LSSJ-1383
             lsvalor = ""
             lsvalor &= "Inscrição: " & lojaux.Fields("tpInscEstab").Value
-            If lojaux.Fields("nrInscEstab").Value <> "" And Not VB6VariantMethods.IsNull6(lojaux.Fields("nrInscEstab").Value) Then lsvalor &= " - " & lojaux.Fields("nrInscEstab").Value
-            If lojaux.Fields("DenominacaoGPS").Value <> "" And Not VB6VariantMethods.IsNull6(lojaux.Fields("DenominacaoGPS").Value) Then lsvalor &= " - " & UCase(lojaux.Fields("DenominacaoGPS").Value)
+            If Not VB6VariantMethods.IsNull6(lojaux.Fields("nrInscEstab").Value) AndAlso lojaux.Fields("nrInscEstab").Value <> "" Then lsvalor &= " - " & lojaux.Fields("nrInscEstab").Value
+            If Not VB6VariantMethods.IsNull6(lojaux.Fields("DenominacaoGPS").Value) AndAlso lojaux.Fields("DenominacaoGPS").Value <> "" Then lsvalor &= " - " & UCase(lojaux.Fields("DenominacaoGPS").Value)
             ' The display part is padded to exactly 300 characters so cmdAtualizacao_Click can
             ' read IdentEstabelecimento from position 301 onward. The display text must stay
             ' shorter than 300 characters, because Space rejects a negative count.
@@ -1042,6 +1056,9 @@ Trata_Erro:
         End While
 
 FimFuncao:
+        If Not lojaux Is Nothing Then
+            lojaux.Close()
+        End If
         lojaux = Nothing
         Exit Sub
 
@@ -1178,9 +1195,9 @@ Trata_Erro:
     End Sub
 
     Private Sub txeCampo_GotFocus(ByRef Index As Short)
-        If txCampo(7).Text = "1" Then
+        If VB.Left(txCampo(7).Text, 1) = "1" Then
             txeCampo(0).Mask = "####\-##"
-        ElseIf txCampo(7).Text = "2" Then
+        ElseIf VB.Left(txCampo(7).Text, 1) = "2" Then
             txeCampo(0).Mask = "####"
         Else
             VB6Methods.MsgBox6("Informe o Indicativo de período de apuração!", MsgBoxStyle.Critical, "Crítica")
