@@ -330,6 +330,7 @@ Partial Friend Class f77ESOS1250MensalAqsProducao
 							Loop 
 							oeSocial.evtAqProd.infoAquisProd.ideEstabAdquir.tpAquis = aTpAquis
 						End If
+						oRsTpAquis.Close()
 						
 						' The output path is checked for each event, before that event's rows are
 						' marked. An empty path stops the export with no summary message.
