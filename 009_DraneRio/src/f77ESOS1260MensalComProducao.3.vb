@@ -143,7 +143,7 @@ Partial Class f77ESOS1260MensalComProducao
 
             Do While Not rs1260.EOF
 
-                qtdReg = 0
+                qtdReg = qtdReg + 1
 
                 ' A new event object is built for each idEvento. It is late bound, so member names
                 ' are resolved only when the code runs.
@@ -350,6 +350,7 @@ Partial Class f77ESOS1260MensalComProducao
                     Evento.evtComProd.infoComProd.ideEstabel.tpComerc = aTabela1260_ComProd
 
                 End If
+                rs1260_ComProd.Close()
 
                 ' The output path is checked for each event, before that event's rows are updated.
                 ' When it is empty, the export stops at this event, and the message names company
