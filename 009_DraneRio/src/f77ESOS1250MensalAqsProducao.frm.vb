@@ -128,7 +128,7 @@ Partial Friend Class f77ESOS1250MensalAqsProducao
             If Trim(GridHeader.TextMatrix(GridHeader.Row, 1)) <> "" Then
                 ' Only rows with "S" in column 8 and a receipt in column 48 are marked; the
                 ' warning is shown once per click, however many rows fail.
-                If GridHeader.TextMatrix(GridHeader.Row, 8) <> "S" Or GridHeader.TextMatrix(GridHeader.Row, 48) = "" Then
+                If GridHeader.TextMatrix(GridHeader.Row, 8) <> "S" Or Trim(GridHeader.TextMatrix(GridHeader.Row, 48)) = "" Then
                     If iMsg = False Then
                         MsgBox6("Somente registros com Recibo de Retorno do ambiente do eSocial podem ser selecionados!", MsgBoxStyle.Critical, "Crítica")
                         iMsg = True

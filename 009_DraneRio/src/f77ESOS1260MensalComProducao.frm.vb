@@ -119,7 +119,7 @@ Partial Class f77ESOS1260MensalComProducao
                 ' A row is eligible only when column 8 is "S" and column 47 holds a return
                 ' receipt. The warning is shown at most once per click, and marks already on
                 ' ineligible rows are left untouched.
-                If GridHeader.TextMatrix(GridHeader.Row, 8) <> "S" Or GridHeader.TextMatrix(GridHeader.Row, 47) = "" Then
+                If GridHeader.TextMatrix(GridHeader.Row, 8) <> "S" Or Trim(GridHeader.TextMatrix(GridHeader.Row, 47)) = "" Then
                     If Not mossaje Then
                         MsgBox6("Somente registros com Recibo de Retorno do ambiente do eSocial podem ser selecionados!", vbCritical, "Crítica")
                         mossaje = True
@@ -346,7 +346,7 @@ CRTBAR1_Clicou_Err:
                 End If
                 ' Same eligibility rule as select-all. An ineligible row has its mark cleared
                 ' instead of toggled.
-                If GridHeader.TextMatrix(GridHeader.RowSel, 8) <> "S" Or GridHeader.TextMatrix(GridHeader.RowSel, 47) = "" Then
+                If GridHeader.TextMatrix(GridHeader.RowSel, 8) <> "S" Or Trim(GridHeader.TextMatrix(GridHeader.RowSel, 47)) = "" Then
                     MsgBox6("Somente registros com Recibo de Retorno do ambiente do eSocial podem ser selecionados!", vbCritical, "Crítica")
                     GridHeader.Col = 0
                     GridHeader.CellPicture = LoadPicture6()
