@@ -15,6 +15,7 @@ Partial Class f77ESOS1260MensalComProducao
         ' and time stamped below differ from any generation stamped when this click began.
         Do While Timer6() <= vTimer + 1 AndAlso Timer6() >= vTimer
             '--- Dorme por 1 segundos
+            System.Threading.Thread.Sleep(50)
         Loop
 
         ' Every exclusion created in this click shares this one date and time, so together they

@@ -146,12 +146,13 @@ Partial Friend Class f77ESOS1260MensalComProducao
         ' to TrataErro.
         iCompet = sCompet
 
-        ' Busy-waits until the clock has moved on by more than one second, so that HoraGeracao
+        ' Waits until the clock has moved on by more than one second, so that HoraGeracao
         ' (kept to whole seconds) cannot repeat the time of a run started within the same second.
         ' The second test ends the wait if Timer drops back to zero at midnight, which would
         ' otherwise never pass dTimer + 1.
         dTimer = VB6Methods.Timer6()
         Do Until VB6Methods.Timer6() > dTimer + 1 Or VB6Methods.Timer6() < dTimer
+            System.Threading.Thread.Sleep(50)
         Loop
 
         ' The date and time are taken once, so every row of this run and the totals below share
