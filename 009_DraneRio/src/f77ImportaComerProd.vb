@@ -106,10 +106,8 @@ Friend Class f77ImportaComerProd
                 With typ_ComerProd
 
                     ' Split on ";" gives UBound 18 for a well-formed line of 19 values (fields 001
-                    ' to 019). A trailing semicolon adds an empty twentieth value, so UBound
-                    ' becomes 19 and the line jumps to Proximo. A line with fewer values is not
-                    ' skipped: the reads of Row below go past the end and raise an error handled
-                    ' at TrataErro.
+                    ' to 019). A line with more or fewer values (a trailing semicolon adds an
+                    ' empty twentieth) is logged and jumps to Proximo without field checks.
                     If VB6ArrayMethods.UBound6(Row, 1) <> 18 Then
                         If Not bCriterio Then
                             wreg.CR_GravaTexto("Linha Processada: " & CStr(iNumLinha))
@@ -117,9 +115,7 @@ Friend Class f77ImportaComerProd
                         End If
                         wreg.CR_GravaTexto("Erro: Estrutura do arquivo incorreta")
                         pRetorno = True
-                        If VB6ArrayMethods.UBound6(Row, 1) > 18 Then
-                            GoTo Proximo
-                        End If
+                        GoTo Proximo
                     End If
 
                     .C001 = VB.Trim(Row(0)) & ""
@@ -200,9 +196,9 @@ Friend Class f77ImportaComerProd
                     End If
 
                     ' + Validação Competencia (ano + mes)
-                    If VB6Methods.Len6(.C003) = 6 Then
-                        ' Competence (year and month) must be exactly 6 characters. Any other
-                        ' length, blank included, is reported as an invalid code.
+                    If VB6Methods.Len6(.C003) = 6 And Not (.C003 Like "*[!0-9]*") Then
+                        ' Competence (year and month) must be exactly 6 digits. Any other length,
+                        ' blank included, or a non-digit is reported as an invalid code.
                         If VB.Trim(.C003) = "" Then
                             iCampo = 3
                             If Not bCriterio Then
@@ -340,8 +336,8 @@ Friend Class f77ImportaComerProd
                     End If
 
                     ' + Validação Indicativo de Comercialização
-                    If Val(.C010) <= 3 Or Val(.C010) = 8 Or Val(.C010) = 9 Then
-                        ' Accepted values are those with Val up to 3, or exactly 8 or 9. Blank
+                    If (Val(.C010) <= 3 Or Val(.C010) = 8 Or Val(.C010) = 9) And Not (.C010 Like "*[!0-9]*") Then
+                        ' Accepted values are digits with Val up to 3, or exactly 8 or 9. Blank
                         ' gives Val 0, falls into this branch and is reported as required.
                         If VB.Trim(.C010) = "" Then
                             iCampo = 10
@@ -868,9 +864,8 @@ ProximaLinha:
 
             CR77Lib.oProgresso.CR_Termina()
 
-            ' Shown whenever the file had lines, even if some lines failed. In that case the error
-            ' message below follows it.
-            VB6Methods.MsgBox6("Importação Realizada Com Sucesso!", MsgBoxStyle.OkOnly, Nothing)
+            ' Shown only when no line failed. Otherwise the error message below is shown alone.
+            If Not pRetorno Then VB6Methods.MsgBox6("Importação Realizada Com Sucesso!", MsgBoxStyle.OkOnly, Nothing)
         Else
             ' For an empty file nothing is imported, and the error message below is shown.
             wreg.CR_GravaTexto("Nenhum registro no arquivo")
