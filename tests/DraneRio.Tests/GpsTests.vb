@@ -65,7 +65,7 @@ Public Class GpsTests
 
     ' The register showing a guide picked from the guides' list (guide 3, of eSocial type 1, has
     ' its production buttons enabled).
-    Private Shared Function CadastroGuia(ByVal d As Sessao, Optional ByVal pGuia As String = "3") As f77GRPSCadastro
+    Friend Shared Function CadastroGuia(ByVal d As Sessao, Optional ByVal pGuia As String = "3") As f77GRPSCadastro
         Dim f As f77GRPSCadastro = Cadastro(d)
         d.Dialogo = Responde(New Dictionary(Of String, Action(Of Form)) From {{"Grps", Sub(dlg) Escolhe(dlg, pGuia)}})
         f.SSTab1.SelectedIndex = 0
