@@ -162,20 +162,22 @@ Partial Friend Class f77ESOSAfastLegais
 	
 	Private Sub cmdParteAtingida_Click() Handles cmdParteAtingida.Click
 		
-        ' Any failing cell read is skipped, so the window still opens with whatever fields were
-        ' set.
-        On Error Resume Next
+        ' A failing cell read shows the error, and the window does not open.
+        On Error GoTo MyErrorHandler
         f77ESOSAfastLegaisParteAting.CR_DataGeracao = GridHeader.TextMatrix(GridHeader.RowSel, 1)
         f77ESOSAfastLegaisParteAting.CR_HoraGeracao = GridHeader.TextMatrix(GridHeader.RowSel, 2)
         f77ESOSAfastLegaisParteAting.CR_CodEmpresa = GridHeader.TextMatrix(GridHeader.RowSel, 3)
         f77ESOSAfastLegaisParteAting.CR_NroFilial = GridHeader.TextMatrix(GridHeader.RowSel, 4)
         f77ESOSAfastLegaisParteAting.CR_chvIdentificacao = GridHeader.TextMatrix(GridHeader.RowSel, 9)
         f77ESOSAfastLegaisParteAting.CR_DtOcorrencia = GridHeader.TextMatrix(GridHeader.RowSel, 10)
-        ' The worker name is read from column 32. With fewer columns, that field stays unset
-        ' rather than raising an error.
+        ' The worker name is read from column 32.
         f77ESOSAfastLegaisParteAting.CR_NroMatricula = GridHeader.TextMatrix(GridHeader.RowSel, 8)
         f77ESOSAfastLegaisParteAting.CR_NomeTrabalhador = GridHeader.TextMatrix(GridHeader.RowSel, 32)
         ' Shown modally, so this handler returns only after the body-part window closes.
         f77ESOSAfastLegaisParteAting.Show(1, Nothing)
+        Exit Sub
+
+MyErrorHandler:
+        X = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Operação", 0)
 	End Sub
 End Class
