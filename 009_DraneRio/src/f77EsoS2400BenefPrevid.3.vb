@@ -266,6 +266,7 @@ TrataErro:
         dSeg = VB6Methods.Timer6()
         Do While VB6Methods.Timer6() <= dSeg + 1 AndAlso VB6Methods.Timer6() >= dSeg
             'Aguarda
+            System.Threading.Thread.Sleep(10)
         Loop
 
         dtDtGer = VB6Methods.Format6(Today, "dd/mm/yyyy", 0, 0)
