@@ -292,12 +292,12 @@ PulaLoop:
 			' field (not trimmed).
 			rua = oModObj.CR_fGetCodPteCarac("TPLOGRAD", "" & dsetpff.Fields("filCodTipoLogradouro").Value, 0)
 			rua &= " " & dsetpff.Fields("filEndRua").Value
-			numero = Trim(dsetpff.Fields("filEndNumero").Value)
-			complem = Trim(dsetpff.Fields("filEndComplem").Value)
-			bairro = Trim(dsetpff.Fields("filEndBairro").Value)
-			cidade = Trim(dsetpff.Fields("filEndCidade").Value)
-			estado = Trim(dsetpff.Fields("filEndEstado").Value)
-			cep = Trim(dsetpff.Fields("filEndCEP").Value)
+			numero = Trim("" & dsetpff.Fields("filEndNumero").Value)
+			complem = Trim("" & dsetpff.Fields("filEndComplem").Value)
+			bairro = Trim("" & dsetpff.Fields("filEndBairro").Value)
+			cidade = Trim("" & dsetpff.Fields("filEndCidade").Value)
+			estado = Trim("" & dsetpff.Fields("filEndEstado").Value)
+			cep = Trim("" & dsetpff.Fields("filEndCEP").Value)
 		End If
 		
 		fPesqFil = 0
