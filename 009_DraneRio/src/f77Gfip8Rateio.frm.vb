@@ -224,12 +224,12 @@ Partial Friend Class f77Gfip8Rateio
 				' street name.
 				rua = CR77Lib.oModObj.CR_fGetCodPteCarac("TPLOGRAD", "" & shdlSQL.Fields("filCodTipoLogradouro").Value, 0)
 				rua = rua & " " & shdlSQL.Fields("filEndRua").Value
-				numero = Trim(shdlSQL.Fields("filEndNumero").Value)
-				complem = Trim(shdlSQL.Fields("filEndComplem").Value)
-				bairro = Trim(shdlSQL.Fields("filEndBairro").Value)
-				cidade = Trim(shdlSQL.Fields("filEndCidade").Value)
-				estado = Trim(shdlSQL.Fields("filEndEstado").Value)
-				cep = Trim(shdlSQL.Fields("filEndCEP").Value)
+				numero = Trim("" & shdlSQL.Fields("filEndNumero").Value)
+				complem = Trim("" & shdlSQL.Fields("filEndComplem").Value)
+				bairro = Trim("" & shdlSQL.Fields("filEndBairro").Value)
+				cidade = Trim("" & shdlSQL.Fields("filEndCidade").Value)
+				estado = Trim("" & shdlSQL.Fields("filEndEstado").Value)
+				cep = Trim("" & shdlSQL.Fields("filEndCEP").Value)
 			End If
 			
 			fPesqFil = 0
