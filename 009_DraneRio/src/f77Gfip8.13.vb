@@ -102,7 +102,7 @@ Partial Friend Class f77Gfip8
         ' Codes are matched as exact text, so a value with surrounding spaces matches no case.
         Select Case vrCodRec
             Case "130", "135", "155", "608"
-                If Not IsNull6(dsetrmo!grpCodPgGPS) And Trim(dsetrmo!grpCodPgGPS) <> "" Then
+                If Not IsNull6(dsetrmo!grpCodPgGPS) AndAlso Trim(dsetrmo!grpCodPgGPS) <> "" Then
                     ' Right-4 over four spaces left-pads with spaces: "21" becomes "  21". For
                     ' receipt codes outside this list, the field keeps the 4 blanks set at the
                     ' top.
