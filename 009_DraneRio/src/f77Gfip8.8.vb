@@ -207,9 +207,13 @@ TrataErro:
 		
 		If sParam <> "" Then
 			' sParam is split at the first hyphen, so "0001-2" gives EmpParam "0001" and FilParam
-			' 2. Without a hyphen, InStr gives 0, the Mid length becomes -1, and the runtime error
-			' goes to TrataErro.
+			' 2. A value without a hyphen is refused as invalid.
 			lRetorno = InStr(sParam, "-")
+			If lRetorno = 0 Then
+				VB6Methods.MsgBox6("Parâmetros Global 77 inválido! (" & sParam & ")", MsgBoxStyle.Critical, "Crítica")
+				fGeraReg00 = -1
+				GoTo Sair
+			End If
 			EmpParam = Mid(sParam, 1, lRetorno - 1)
 			FilParam = Val(Mid(sParam, lRetorno + 1))
 			CadData = True
