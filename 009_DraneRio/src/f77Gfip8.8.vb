@@ -375,7 +375,7 @@ TrataErro:
 			' A nonzero Retorno from Salva makes the function return -1.
 			If .Retorno <> 0 Then
 				Reg00TxErr = Reg00Tx
-				lRetorno = CR77Lib.oErr.CR_TrataErros(Err.Number, ErrorToString(), 0, "Geração Sefip - Reg00")
+				lRetorno = CR77Lib.oErr.CR_TrataErros(CInt(.Retorno), "Retorno: " & CStr(.Retorno), 0, "Geração Sefip - Reg00")
 				fGeraReg00 = -1
 				GoTo Sair
 			End If
