@@ -309,7 +309,7 @@ RotErro:
 			' A non-zero Retorno from Salva counts as failure; the function then returns True
 			' (-1), and it returns 0 only when it reaches the plain Exit Function.
 			If .Retorno <> 0 Then
-				tmpRetorno = oErr.CR_TrataErros(Err.Number, ErrorToString(), , "Geração Sefip - Reg00")
+				tmpRetorno = oErr.CR_TrataErros(CInt(.Retorno), "Retorno: " & CStr(.Retorno), , "Geração Sefip - Reg00")
 				fGeraReg00 = True
 				Exit Function
 			End If
