@@ -137,7 +137,7 @@ Public Class OperacaoTests
 
     ' SEFIP and SEFIP Rateio: competence, collection code 115, the March payroll marked on the
     ' Folhas tab; Gera without a branch marked (refused), then with all branches of the Filiais tab.
-    Private Shared Function GeraSefip(ByVal d As Sessao, ByVal f As Object) As String()
+    Friend Shared Function GeraSefip(ByVal d As Sessao, ByVal f As Object) As String()
         Competencia(f.txeCompet, "202403")
         f.txCodRec.Text = "115"
         f.SSTab1.Tab = 2
