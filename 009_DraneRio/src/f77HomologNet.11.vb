@@ -461,7 +461,7 @@ ErrorHandler:
                     '
                 Case 172
                     '
-                    Buffer2 = oModObj.CR_fBuscaEmpNome(dsetHea.Fields("CodEmpresa").Value)
+                    Buffer2 = System.Security.SecurityElement.Escape(oModObj.CR_fBuscaEmpNome(dsetHea.Fields("CodEmpresa").Value))
                     Buffer = Buffer1 & Buffer2 & Buffer3
                     VB6FileMethods.FilePrintLine6(iArquivo, Buffer)
                     '
@@ -536,7 +536,7 @@ ErrorHandler:
                     '
                 Case 180
                     '
-                    Buffer2 = rua
+                    Buffer2 = System.Security.SecurityElement.Escape(rua)
                     Buffer = Buffer1 & Buffer2 & Buffer3
                     VB6FileMethods.FilePrintLine6(iArquivo, Buffer)
                     '
@@ -551,20 +551,20 @@ ErrorHandler:
                     If Trim(complem) <> "" Then
                         ' Complem is skipped when it is blank after trimming, but when present it
                         ' is written untrimmed.
-                        Buffer2 = complem
+                        Buffer2 = System.Security.SecurityElement.Escape(complem)
                         Buffer = Buffer1 & Buffer2 & Buffer3
                         VB6FileMethods.FilePrintLine6(iArquivo, Buffer)
                     End If
                     '
                 Case 183
                     '
-                    Buffer2 = bairro
+                    Buffer2 = System.Security.SecurityElement.Escape(bairro)
                     Buffer = Buffer1 & Buffer2 & Buffer3
                     VB6FileMethods.FilePrintLine6(iArquivo, Buffer)
                     '
                 Case 184
                     '
-                    Buffer2 = cidade
+                    Buffer2 = System.Security.SecurityElement.Escape(cidade)
                     Buffer = Buffer1 & Buffer2 & Buffer3
                     VB6FileMethods.FilePrintLine6(iArquivo, Buffer)
                     '
