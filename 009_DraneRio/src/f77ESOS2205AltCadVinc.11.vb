@@ -69,11 +69,14 @@ Partial Friend Class f77ESOS2205AltCadVinc
 			vSucesso = True
 			nCnt = 0
 
-			Do While Not rdoQ.EOF
+			' The folder parameter is checked once, before any row is flagged.
+			If gCaminhoGeraXMLeSocial = "" Then
+				MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information, Nothing)
+				rdoQ = Nothing
+				Exit Sub
+			End If
 
-				'MARCA COMO EXPORTADO
-				fConsulta("UPDATE ESO_CAD_TRABALHADOR SET Exportado = 'S' WHERE DataGeracao = ? AND HoraGeracao = ? AND CodEmpresa = ? AND Evento = ? AND idEvento = ?",
-													   dGeracao, Mid(lstLista.Text, 14, 8), HSIS.CodEmpresa, pEvento, rdoQ.Fields("idEvento").Value)
+			Do While Not rdoQ.EOF
 
 				nCnt = nCnt + 1
 				If pEvento = "S-2205" Then
@@ -82,10 +85,6 @@ Partial Friend Class f77ESOS2205AltCadVinc
 					vVersaoeSocial = fMontaS2306(rdoQ)
 				End If
 
-				If gCaminhoGeraXMLeSocial = "" Then
-					MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information, Nothing)
-					Exit Sub
-				End If
 				If Dir6(gCaminhoGeraXMLeSocial, FileAttribute.Directory) = "" Then
 					MkDir(gCaminhoGeraXMLeSocial)
 				End If
@@ -113,6 +112,10 @@ Partial Friend Class f77ESOS2205AltCadVinc
 				ElseIf vRetAssina <> 0 Then
 					vSucesso = False
 					vTodosRetornos = vTodosRetornos & " " & rdoQ.Fields("idEvento").Value & " - HASSINA " & vRetAssina
+				Else
+					'MARCA COMO EXPORTADO
+					fConsulta("UPDATE ESO_CAD_TRABALHADOR SET Exportado = 'S' WHERE DataGeracao = ? AND HoraGeracao = ? AND CodEmpresa = ? AND Evento = ? AND idEvento = ?",
+														   dGeracao, Mid(lstLista.Text, 14, 8), HSIS.CodEmpresa, pEvento, rdoQ.Fields("idEvento").Value)
 				End If
 
 				rdoQ.MoveNext()
