@@ -107,8 +107,6 @@ Partial Friend Class f77ESOS2100CadInicialVinc
             ' the other environment never mix in.
             lsSql = lsSql & " AND tpAmb = " & CStr(gTipoAmbAtualeSocial)
 
-            ' The descending order is what makes the early exit in the loop valid. Changing it
-            ' would let older rows cut the list short.
             lsSql = lsSql & " ORDER BY DataGeracao DESC, HoraGeracao DESC"
 
             lRst = HSIS.BDConexao.Execute(lsSql)
@@ -120,12 +118,6 @@ Partial Friend Class f77ESOS2100CadInicialVinc
 
                     lstLista.AddItem(CStr(lRst.Fields("DataGeracao").Value & " - " & lRst.Fields("HoraGeracao").Value & " - " & VBLibrary.VB6Methods.Format6(lRst.Fields("NroFilial").Value, "000#", 0, 0)))
 
-                    ' Rows arrive newest first, so the first row generated before the first day of
-                    ' the month ends the scan, since every later row is older still. That row has
-                    ' already been added to the list above.
-                    If VBLibrary.VB6VariantMethods.DateDiff6("d", lRst.Fields("DataGeracao").Value, ldIniIntervalo, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) > 0 Then
-                        Exit Do
-                    End If
                     lRst.MoveNext()
                     iCtReg = iCtReg + 1
                 Loop
