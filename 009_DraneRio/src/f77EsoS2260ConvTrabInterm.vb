@@ -161,13 +161,6 @@ Partial Friend Class f77EsoS2260ConvTrabInterm
 
                         lstLista.AddItem(rs.Fields("DataGeracao").Value & " - " & rs.Fields("HoraGeracao").Value & " - " & VB6Methods.Format6(rs.Fields("NroFilial").Value, "000#"))
 
-                        ' Rows arrive newest first, so the first batch generated before the
-                        ' month's first day ends the loop; that batch is added before the check
-                        ' and so still appears.
-                        If VB6VariantMethods.DateDiff6("d", rs.Fields("DataGeracao").Value, dDataInicial) > 0 Then
-                            Exit Do
-                        End If
-
                         rs.MoveNext()
 
                         i = i + 1
