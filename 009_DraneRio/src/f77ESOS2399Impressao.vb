@@ -173,7 +173,7 @@ Friend Class f77ESOS2399Impressao
         sSelFormula = "{ESO_S2399_REMUN.CodEmpresa} = '" & HSIS.CodEmpresa & "'"
         sSelFormula = sSelFormula & " AND {ESO_S2399_REMUN.Competencia} = " & txeCompet.ClipText
 
-        Report1.SetFormula("NomEmpr= '" & HSIS.NomeEmpresa & "'", 0)
+        Report1.SetFormula("NomEmpr= '" & Replace(HSIS.NomeEmpresa & "", "'", "''") & "'", 0)
 
         If optOpc(0).Value = True Then
 
@@ -232,16 +232,18 @@ Erro:
 	End Sub
 	Private Sub CRMATR1_Resposta(ByVal Status As Boolean) Handles CRMATR1.Resposta
 		
-		' If the CPF lookup fails, sCodCPF keeps its previous value.
+		' If the CPF lookup fails, sCodCPF is left blank and the print option is not changed.
 		On Error Resume Next
 		
 		DoEvents6()
 		
 		If Status Then
 			With CRMATR1
+                sCodCPF = ""
+                Err.Clear()
                 sCodCPF = oModObj.CR_fBuscaCPF(.CR_oCodPessoa)
                 ' Choosing a worker switches the report to individual output.
-                optOpc(2).Value = True
+                If Err.Number = 0 Then optOpc(2).Value = True
             End With
 		End If
 	End Sub
