@@ -897,6 +897,7 @@ Trata_Erro:
                     HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , -1)
                 Else
                     iRc = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet")
+                    oProgresso.CR_Termina()
                     Exit Sub
                 End If
             End If
@@ -934,6 +935,7 @@ Trata_Erro:
         ' Same one-second wait as in generation, so this batch of S-3000 records gets a time
         ' different from any earlier batch.
         Do While Timer6() <= X + 1 AndAlso Timer6() >= X
+            System.Threading.Thread.Sleep(10)
         Loop
         dData = CDate(Format6(Today, "dd/mm/yyyy"))
         sHora = Format6(TimeOfDay, "hh:mm:ss")
