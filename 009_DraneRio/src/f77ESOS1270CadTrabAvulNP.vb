@@ -922,6 +922,7 @@ Trata_Erro:
 
 Trata_Erro:
         iRc = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Exportação XML ambiente eSocial Lin.: " & Erl())
+        oProgresso.CR_Termina()
 
     End Sub
 

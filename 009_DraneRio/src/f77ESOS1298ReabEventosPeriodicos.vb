@@ -703,6 +703,7 @@ Erro:
 
 Erro:
         i = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Exportação XML ambiente eSocial Lin.: " & Erl(), 0)
+        oProgresso.CR_Termina()
     End Sub
 
     Private Sub cmdGeraExclEvento_Click()

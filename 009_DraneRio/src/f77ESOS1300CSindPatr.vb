@@ -807,6 +807,7 @@ ErrorHandler:
 
             If gCaminhoGeraXMLeSocial = "" Then
                 MsgBox("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information)
+                oProgresso.CR_Termina()
                 Exit Sub
             End If
 
@@ -871,6 +872,7 @@ ErrorHandler:
 
 TrataErro:
         liCodErro12 = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Exportação XML ambiente eSocial Lin.: " & CStr(Erl()), 0)
+        oProgresso.CR_Termina()
 
 
     End Sub
