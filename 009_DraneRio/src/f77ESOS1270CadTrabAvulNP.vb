@@ -930,6 +930,9 @@ Trata_Erro:
 
         Dim i As Short
         Dim X As Double
+        If Not CR_f76ChecaUsrPriv(lsUsrPrivInd, gAtualiza) Then
+            Exit Sub
+        End If
         X = Timer6()
         Dim dData As Date
         Dim sHora As String = ""

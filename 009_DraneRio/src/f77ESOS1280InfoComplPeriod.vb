@@ -852,6 +852,8 @@ TrataErro:
         Dim bln As Boolean = False
         Dim viCont As Short = 0
 
+        If Not CR_f76ChecaUsrPriv(lsUsrPrivInd, CRSegMgr80.crEnumPrivilegios.crPrvATUALIZAR, 0) Then Exit Sub
+
         ' Same one-second wait as in cmdAtualizacao_Click, so the exclusion records get a date and
         ' time key of their own.
         PCT = VB6Methods.Timer6()
