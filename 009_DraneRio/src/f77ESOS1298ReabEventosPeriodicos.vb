@@ -826,8 +826,9 @@ chk0:
             GridHeader.Row = i
 
             ' Only rows exported as 'S' that have a return receipt in column 22 can be marked. The
-            ' warning is shown once per click.
-            If GridHeader.get_TextMatrix(GridHeader.Row, 8) <> "S" _
+            ' warning is shown once per click; filler rows are skipped.
+            If GridHeader.get_TextMatrix(GridHeader.Row, 1) = "" Then
+            ElseIf GridHeader.get_TextMatrix(GridHeader.Row, 8) <> "S" _
             Or GridHeader.get_TextMatrix(GridHeader.Row, 22) = "" Then
                 If Not mRetInvalido Then
                     VB6Methods.MsgBox6("Somente registros com Recibo de Retorno do ambiente do eSocial podem ser selecionados!", MsgBoxStyle.Critical, "Crítica")
