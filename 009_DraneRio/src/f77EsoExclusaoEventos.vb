@@ -646,6 +646,7 @@ Saida:
         Exit Sub
 TrataErro: 
 		iErro = oErr.CR_ExibeErros(Err.Number, Err.Description, oErr.eCritical, "Exportação XML ambiente eSocial Lin.: " & Erl, 0)
+		Call oProgresso.CR_Termina()
 		Resume Saida
 	End Sub
 
