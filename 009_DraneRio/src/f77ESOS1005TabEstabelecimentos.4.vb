@@ -261,7 +261,7 @@ Partial Class f77ESOS1005TabEstabelecimentos
 
                         voInclusao.dadosEstab.infoTrab.infoPCD.contPCD = If(IsNull6(rs.Fields("contPCD").Value), 0, rs.Fields("contPCD").Value)
 
-                        If Not IsNull6(rs.Fields("contPCD").Value) And rs.Fields("contPCD").Value = 1 Then
+                        If Not IsNull6(rs.Fields("contPCD").Value) AndAlso rs.Fields("contPCD").Value = 1 Then
                             voInclusao.dadosEstab.infoTrab.infoPCD.nrProcJud = If(IsNull6(rs.Fields("nrProcJudPCD").Value), "", rs.Fields("nrProcJudPCD").Value)
                         Else
                             voInclusao.dadosEstab.infoTrab.infoPCD.nrProcJud = Empty6
@@ -345,7 +345,7 @@ Partial Class f77ESOS1005TabEstabelecimentos
                     If Not IsNull6(rs.Fields("contPCD").Value) Then
                         voAlteracao.dadosEstab.infoTrab.infoPCD.contPCD = If(IsNull6(rs.Fields("contPCD").Value), 0, rs.Fields("contPCD").Value)
 
-                        If Not IsNull6(rs.Fields("contPCD").Value) And rs.Fields("contPCD").Value = 1 Then
+                        If Not IsNull6(rs.Fields("contPCD").Value) AndAlso rs.Fields("contPCD").Value = 1 Then
                             voAlteracao.dadosEstab.infoTrab.infoPCD.nrProcJud = If(IsNull6(rs.Fields("nrProcJudPCD").Value), "", rs.Fields("nrProcJudPCD").Value)
                         Else
                             voAlteracao.dadosEstab.infoTrab.infoPCD.nrProcJud = Empty6

@@ -733,7 +733,7 @@ TrataErro:
             Objeto1280.evtInfoComplPer.infoSubstPatr.percRedContrib = If(VB6VariantMethods.IsNull6(rsDados!percRedContrib.Value), 0, ESO_Valida_Valor(rsDados!percRedContrib.Value, 2))
             ' infoAtivConcom is sent only when fator13 is non-zero. Otherwise the group is set to
             ' Nothing, even if fatorMes has a value.
-            If Not VB6VariantMethods.IsNull6(rsDados!fator13.Value) And rsDados!fator13.Value <> 0 Then
+            If Not VB6VariantMethods.IsNull6(rsDados!fator13.Value) AndAlso rsDados!fator13.Value <> 0 Then
                 Objeto1280.evtInfoComplPer.infoAtivConcom.fator13 = If(VB6VariantMethods.IsNull6(rsDados!fator13.Value), 0, ESO_Valida_Valor(rsDados!fator13.Value, 2))
                 Objeto1280.evtInfoComplPer.infoAtivConcom.fatorMes = If(VB6VariantMethods.IsNull6(rsDados!fatorMes.Value), 0, ESO_Valida_Valor(rsDados!fatorMes.Value, 2))
             Else
@@ -747,8 +747,8 @@ TrataErro:
             Do While Not rsDados.EOF
                 viCont = viCont + 1
                 ' Skips NULL, the fourteen-9 filler written at generation, and empty values.
-                If Not VB6VariantMethods.IsNull6(rsDados!cnpjOpPortuario.Value) And rsDados!cnpjOpPortuario.Value <> "99999999999999" Then
-                    If Not VB6VariantMethods.IsNull6(rsDados!cnpjOpPortuario.Value) And rsDados!cnpjOpPortuario.Value <> "" Then
+                If Not VB6VariantMethods.IsNull6(rsDados!cnpjOpPortuario.Value) AndAlso rsDados!cnpjOpPortuario.Value <> "99999999999999" Then
+                    If Not VB6VariantMethods.IsNull6(rsDados!cnpjOpPortuario.Value) AndAlso rsDados!cnpjOpPortuario.Value <> "" Then
                         If iQtdOp > 0 Then VB6ArrayMethods.RedimPreserve6(vtOpPort, 0, VB6ArrayMethods.UBound6(vtOpPort, 1) + 1)
                         vtOpPort(VB6ArrayMethods.UBound6(vtOpPort, 1)).cnpjOpPortuario = If(VB6VariantMethods.IsNull6(rsDados!cnpjOpPortuario.Value), "", rsDados!cnpjOpPortuario.Value)
                         iQtdOp = iQtdOp + 1

@@ -690,12 +690,12 @@ TrataErro:
 
             ' compSemMovto is sent only when all six flags are stored as non-null "N". If any flag
             ' is "S" or Null, the field is sent as Empty.
-            If Not VB6VariantMethods.IsNull6(rRst.Fields("evtRemun").Value) And rRst.Fields("evtRemun").Value = "N" And
-                Not VB6VariantMethods.IsNull6(rRst.Fields("evtPgtos").Value) And rRst.Fields("evtPgtos").Value = "N" And
-                Not VB6VariantMethods.IsNull6(rRst.Fields("evtAqProd").Value) And rRst.Fields("evtAqProd").Value = "N" And
-                Not VB6VariantMethods.IsNull6(rRst.Fields("evtComProd").Value) And rRst.Fields("evtComProd").Value = "N" And
-                Not VB6VariantMethods.IsNull6(rRst.Fields("evtContratAvNP").Value) And rRst.Fields("evtContratAvNP").Value = "N" And
-                Not VB6VariantMethods.IsNull6(rRst.Fields("evtInfoComplPer").Value) And rRst.Fields("evtInfoComplPer").Value = "N" Then
+            If Not VB6VariantMethods.IsNull6(rRst.Fields("evtRemun").Value) AndAlso rRst.Fields("evtRemun").Value = "N" AndAlso
+                Not VB6VariantMethods.IsNull6(rRst.Fields("evtPgtos").Value) AndAlso rRst.Fields("evtPgtos").Value = "N" AndAlso
+                Not VB6VariantMethods.IsNull6(rRst.Fields("evtAqProd").Value) AndAlso rRst.Fields("evtAqProd").Value = "N" AndAlso
+                Not VB6VariantMethods.IsNull6(rRst.Fields("evtComProd").Value) AndAlso rRst.Fields("evtComProd").Value = "N" AndAlso
+                Not VB6VariantMethods.IsNull6(rRst.Fields("evtContratAvNP").Value) AndAlso rRst.Fields("evtContratAvNP").Value = "N" AndAlso
+                Not VB6VariantMethods.IsNull6(rRst.Fields("evtInfoComplPer").Value) AndAlso rRst.Fields("evtInfoComplPer").Value = "N" Then
 
                 rsCab.evtFechaEvPer.infoFech.compSemMovto = If(VB6VariantMethods.IsNull6(rRst.Fields("compSemMovto").Value), VB6VariantMethods.Empty6, If(rRst.Fields("compSemMovto").Value = "", VB6VariantMethods.Empty6, rRst.Fields("compSemMovto").Value))
             Else

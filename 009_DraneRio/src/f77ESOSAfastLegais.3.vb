@@ -141,7 +141,7 @@ Partial Friend Class f77ESOSAfastLegais
                 ' Any stored value other than "S" is sent as "N".
                 lX.EvtCAT.cat.indCatObito = If(lRst0.Fields("indCatObito").Value = "S", "S", "N")
                 ' The date of death is only sent when the report is marked as a death.
-                If Not IsNull6(lRst0.Fields("indCatObito").Value) And lRst0.Fields("indCatObito").Value = "S" Then
+                If Not IsNull6(lRst0.Fields("indCatObito").Value) AndAlso lRst0.Fields("indCatObito").Value = "S" Then
                     lX.evtCAT.cat.DtObito = If(IsNull6(lRst0.Fields("DtObito").Value), Empty6, ESO_Valida_Data(lRst0.Fields("DtObito").Value))
                 Else
                     lX.evtCAT.cat.DtObito = Empty6

@@ -127,7 +127,7 @@ Partial Class f77ESOS1070TabProcessos
                 Redim6(vInfoSusp, 0, 0)
 
                 'Jutoar a qtd de suspensoes
-                If Not IsNull6(rsEvento.Fields("CodSusp").Value) And rsEvento.Fields("CodSusp").Value <> "" Then
+                If Not IsNull6(rsEvento.Fields("CodSusp").Value) AndAlso rsEvento.Fields("CodSusp").Value <> "" Then
                     RedimPreserve6(vInfoSusp, 0, UBound6(vInfoSusp, 1) + 1)
                     vInfoSusp(UBound6(vInfoSusp, 1)).codSusp = If(IsNull6(rsEvento.Fields("CodSusp").Value), "0", If(rsEvento.Fields("CodSusp").Value = 0, "0", rsEvento.Fields("CodSusp").Value))
                     ' Pads to two digits: 3 becomes "03" and 12 stays "12".
@@ -142,7 +142,7 @@ Partial Class f77ESOS1070TabProcessos
                 If rsEvento.Fields("Operacao").Value = "I" Then
                     ' indAutoria is serialized only when the Specified flag is set, and that
                     ' happens only for process type "2".
-                    If Not IsNull6(rsEvento.Fields("tpProcesso").Value) And rsEvento.Fields("tpProcesso").Value = "2" Then
+                    If Not IsNull6(rsEvento.Fields("tpProcesso").Value) AndAlso rsEvento.Fields("tpProcesso").Value = "2" Then
                         oEvtTabProcesso.dadosProc.indAutoriaSpecified = True
                     Else
                         oEvtTabProcesso.dadosProc.indAutoriaSpecified = False
@@ -159,7 +159,7 @@ Partial Class f77ESOS1070TabProcessos
                     oEvtTabProcesso.dadosProc.indMatProc = If(IsNull6(rsEvento.Fields("IndMatProc").Value), 0, rsEvento.Fields("IndMatProc").Value)
                     ' The judicial block is filled only when idVara has a value. Otherwise it is
                     ' set to Nothing so the element is left out.
-                    If Not IsNull6(rsEvento.Fields("idVara").Value) And rsEvento.Fields("idVara").Value <> "" Then
+                    If Not IsNull6(rsEvento.Fields("idVara").Value) AndAlso rsEvento.Fields("idVara").Value <> "" Then
                         oEvtTabProcesso.dadosProc.dadosProcJud.ufVara = If(IsNull6(rsEvento.Fields("ufVara").Value), "", CR_f77GetUFeSocial("" & rsEvento.Fields("ufVara").Value))
                         oEvtTabProcesso.dadosProc.dadosProcJud.codMunic = If(IsNull6(rsEvento.Fields("CodMunicipio").Value), 0, rsEvento.Fields("CodMunicipio").Value)
                         oEvtTabProcesso.dadosProc.dadosProcJud.idVara = If(IsNull6(rsEvento.Fields("idVara").Value), "", rsEvento.Fields("idVara").Value)
@@ -173,7 +173,7 @@ Partial Class f77ESOS1070TabProcessos
                     oXMLEvento.EvtTabProcesso.infoProcesso.Item = oEvtTabProcesso
                 ElseIf rsEvento.Fields("Operacao").Value = "A" Then 'Inf alteração
 
-                    If Not IsNull6(rsEvento.Fields("tpProcesso").Value) And rsEvento.Fields("tpProcesso").Value = "2" Then
+                    If Not IsNull6(rsEvento.Fields("tpProcesso").Value) AndAlso rsEvento.Fields("tpProcesso").Value = "2" Then
                         oEvtTabProcessoA.dadosProc.indAutoriaSpecified = True
                     Else
                         oEvtTabProcessoA.dadosProc.indAutoriaSpecified = False
@@ -185,7 +185,7 @@ Partial Class f77ESOS1070TabProcessos
                     oEvtTabProcessoA.ideProcesso.fimValid = If(IsNull6(rsEvento.Fields("dtFimValidade").Value), Empty6, If(rsEvento.Fields("dtFimValidade").Value = "", Empty6, rsEvento.Fields("dtFimValidade").Value))
                     oEvtTabProcessoA.dadosProc.indAutoria = If(IsNull6(rsEvento.Fields("indAuditoria").Value), Empty6, If(rsEvento.Fields("indAuditoria").Value = 0, Empty6, rsEvento.Fields("indAuditoria").Value))
                     oEvtTabProcessoA.dadosProc.indMatProc = If(IsNull6(rsEvento.Fields("IndMatProc").Value), 0, rsEvento.Fields("IndMatProc").Value)
-                    If Not IsNull6(rsEvento.Fields("idVara").Value) And rsEvento.Fields("idVara").Value <> "" Then
+                    If Not IsNull6(rsEvento.Fields("idVara").Value) AndAlso rsEvento.Fields("idVara").Value <> "" Then
                         oEvtTabProcessoA.dadosProc.dadosProcJud.ufVara = If(IsNull6(rsEvento.Fields("ufVara").Value), "", CR_f77GetUFeSocial("" & rsEvento.Fields("ufVara").Value))
                         oEvtTabProcessoA.dadosProc.dadosProcJud.codMunic = If(IsNull6(rsEvento.Fields("CodMunicipio").Value), 0, rsEvento.Fields("CodMunicipio").Value)
                         oEvtTabProcessoA.dadosProc.dadosProcJud.idVara = If(IsNull6(rsEvento.Fields("idVara").Value), "", rsEvento.Fields("idVara").Value)

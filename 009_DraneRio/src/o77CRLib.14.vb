@@ -303,7 +303,7 @@ Trata_Erro:
             ' A situation that has an end date on or before pDtFim counts as worked normally
             ' ("01"), unless it is code "3". pSitReal still gets the real code. Example: period
             ' 1st–31st with situation "2" ending on the 15th returns "01" and pSitReal "02".
-            If (Not IsNull6(oTab.Fields("sitDataFim").Value) And DateDiff6("d", oTab.Fields("sitDataFim").Value, pDtFim) >= 0) And oTab.Fields("sitCodSituacao").Value <> "3" Then
+            If (Not IsNull6(oTab.Fields("sitDataFim").Value) AndAlso DateDiff6("d", oTab.Fields("sitDataFim").Value, pDtFim) >= 0) And oTab.Fields("sitCodSituacao").Value <> "3" Then
                 CR_f77GetSitPessoa = "01"
             Else
                 ' One-character codes are padded to two, so "5" becomes "05", matching the "01"
