@@ -115,10 +115,11 @@ Private Sub cmdAtualizacao_Click() Handles cmdAtualizacao.Click
         .CR_GravaTexto(" ")
     End With
 
-    ' Busy-waits until Timer6 passes the start value plus one second. The generation stamps below
+    ' Waits until Timer6 passes the start value plus one second. The generation stamps below
     ' are therefore taken at least one second after the log header.
     lmet = VB6Methods.Timer6()
     Do Until VB6Methods.Timer6() > (lmet + 1) OrElse VB6Methods.Timer6() < lmet
+        System.Threading.Thread.Sleep(50)
     Loop
 
 

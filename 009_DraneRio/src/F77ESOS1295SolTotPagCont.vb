@@ -117,6 +117,7 @@ Partial Friend Class F77ESOS1295SolTotPagCont
         Dim lTiPValDtApur As Double
         lTiPValDtApur = VB6Methods.Timer6()
         While VB6Methods.Timer6() <= lTiPValDtApur + 1 AndAlso VB6Methods.Timer6() >= lTiPValDtApur
+            System.Threading.Thread.Sleep(50)
         End While
 
         dDataGeracao = VB6Methods.Format6(Today, "dd/mm/yyyy")

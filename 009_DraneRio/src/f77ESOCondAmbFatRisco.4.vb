@@ -97,13 +97,14 @@ Dim DataGeracao As Date
 Dim HoraGeracao As String
 Dim exc As Boolean
 
-	' The busy wait gives this click's generation time at least a one-second gap from the moment
+	' The wait gives this click's generation time at least a one-second gap from the moment
 	' the handler started.
 	StartTimer = Timer6()
 	HoraGeracao = ""
 
 	'Espera de 1 segundo para trocar a data/hora de geracao do evento
 	Do 
+		System.Threading.Thread.Sleep(50)
 	Loop Until Timer6() > StartTimer + 1 OrElse Timer6() < StartTimer
 	
 	

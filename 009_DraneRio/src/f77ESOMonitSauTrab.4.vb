@@ -16,11 +16,12 @@ Partial Class f77ESOMonitSauTrab
         Dim DeuErro As Boolean
         Dim lcQtdeSel As Short
 
-        ' Spins for more than one second before the generation date and time are read, blocking
+        ' Waits for more than one second before the generation date and time are read, blocking
         ' the window meanwhile.
         liTempo = VBLibrary.VB6Methods.Timer6()
         lHoraGeracao = ""
         Do While VBLibrary.VB6Methods.Timer6() <= liTempo + 1 AndAlso VBLibrary.VB6Methods.Timer6() >= liTempo
+            System.Threading.Thread.Sleep(50)
         Loop
         ' The date goes through a dd/mm/yyyy string and back, so CDate depends on the system
         ' culture reading that order.

@@ -104,9 +104,10 @@ Partial Friend Class f77ESOS1035CarrPub
 		Divisor = 0
 
 		TL = VB6Methods.Timer6()
-		' Busy-waits at least one second before the generation date and time are taken, since they
+		' Waits at least one second before the generation date and time are taken, since they
 		' form part of each record's key.
 		While VB6Methods.Timer6() <= TL + 1 AndAlso VB6Methods.Timer6() >= TL  'Espera pelo menos 1 Segundos
+			System.Threading.Thread.Sleep(50)
 		End While
 
 		dtDataGeracao = VB6Methods.Format6(Today(), "dd/mm/yyyy", 0, 0)

@@ -171,6 +171,7 @@ Termina:
         ' Waits about one second. The second test ends the wait if Timer6 drops back, as the
         ' seconds-since-midnight count does at midnight.
         Do Until Timer6() > oTimer + 1 OrElse Timer6() < oTimer
+            System.Threading.Thread.Sleep(50)
         Loop
         '----------
 

@@ -11,10 +11,11 @@ Partial Class f77ESOS1200RemunRGPS
         Dim lGerou As Boolean
         Dim nQtdeEventos As Short
 
-        ' Busy-waits on the UI thread until Timer6 has advanced by more than 1 (or wrapped at
+        ' Waits on the UI thread until Timer6 has advanced by more than 1 (or wrapped at
         ' midnight) before the generation stamp is taken.
         nTaskTime = Timer6()
         Do
+            System.Threading.Thread.Sleep(50)
         Loop Until Timer6() > nTaskTime + 1 OrElse Timer6() < nTaskTime
 
         ' Date and time are taken once, so every exclusion event created by one click shares the

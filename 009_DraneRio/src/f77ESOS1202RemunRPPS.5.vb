@@ -341,6 +341,7 @@ Partial Class f77ESOS1202RemunRPPS
 
         ltime = VB6Methods.Timer6()
         While VB6Methods.Timer6() <= ltime + 1 AndAlso VB6Methods.Timer6() >= ltime
+            System.Threading.Thread.Sleep(50)
         End While
 
         dDataRef = VB6Methods.Format6(Today, "dd/mm/yyyy", 0, 0)

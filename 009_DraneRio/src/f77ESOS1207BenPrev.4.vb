@@ -16,9 +16,10 @@ Partial Class f77ESOS1207BenPrev
 
         Inicio = VB6Methods.Timer6()
 
-        ' Spins until Timer6 reaches at least one second past Inicio, so one second always passes
+        ' Waits until Timer6 reaches at least one second past Inicio, so one second always passes
         ' before the generation date and time are taken.
         Do While VB6Methods.Timer6() <= Inicio + 1 AndAlso VB6Methods.Timer6() >= Inicio
+            System.Threading.Thread.Sleep(50)
         Loop
 
         dataGeracao = VB6Methods.Format6(Today, "dd/mm/yyyy", 0, 0)

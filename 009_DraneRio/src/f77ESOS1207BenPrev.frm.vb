@@ -364,10 +364,11 @@ ProcessaGeracao:
             Exit Sub
         End If
 
-        ' Busy-waits just over one second. dData and sHora, taken next, form part of the key of
+        ' Waits just over one second. dData and sHora, taken next, form part of the key of
         ' every record saved in this run.
         dAux = Timer6()
         Do While Timer6() <= dAux + 1 AndAlso Timer6() >= dAux
+            System.Threading.Thread.Sleep(50)
         Loop
 
         '-- Marca a data de inicio do processamento

@@ -17,9 +17,10 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
 
         lTimer = Timer6()
         sHoraGeracao = ""
-        ' Spin until Timer6 has moved more than one unit past its start, so the generation time
+        ' Wait until Timer6 has moved more than one unit past its start, so the generation time
         ' below is taken only after that wait.
         Do While Not (Timer6() > lTimer + 1 OrElse Timer6() < lTimer)
+            System.Threading.Thread.Sleep(50)
         Loop
 
         ' Date and time are captured once, so every deletion event made in this run gets the same

@@ -161,6 +161,7 @@ Partial Friend Class f77ESOS1280InfoComplPeriod
         ' by a generation that ended moments earlier. Date and time form the key of a generation.
         PctRegs = VB6Methods.Timer6()
         Do While VB6Methods.Timer6() <= PctRegs + 1 AndAlso VB6Methods.Timer6() >= PctRegs
+            System.Threading.Thread.Sleep(50)
         Loop
         ' Formatting to dd/mm/yyyy and parsing back leaves the date without a time part.
         vsDatasegdiag = CDate(VB6Methods.Format6(VB.Today, "dd/mm/yyyy", 0, 0))
@@ -858,6 +859,7 @@ TrataErro:
         ' time key of their own.
         PCT = VB6Methods.Timer6()
         Do
+            System.Threading.Thread.Sleep(50)
         Loop Until VB6Methods.Timer6() > PCT + 1 OrElse VB6Methods.Timer6() < PCT
         vdata = CDate(VB6Methods.Format6(VB.Today, "dd/mm/yyyy", 0, 0))
         vhora = VB6Methods.Format6(VB.TimeOfDay, "hh:mm:ss", 0, 0)

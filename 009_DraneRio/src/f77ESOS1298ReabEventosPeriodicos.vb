@@ -170,6 +170,7 @@ Partial Friend Class f77ESOS1298ReabEventosPeriodicos
         Dim lTiPValDtApur As Double
         lTiPValDtApur = VB6Methods.Timer6()
         While VB6Methods.Timer6() <= lTiPValDtApur + 1 AndAlso VB6Methods.Timer6() >= lTiPValDtApur
+            System.Threading.Thread.Sleep(50)
         End While
 
         dDataGeracao = VB6Methods.Format6(Today, "dd/mm/yyyy")
@@ -717,6 +718,7 @@ Erro:
         ' Same one-second wait as in cmdAtualizacao_Click, so the S-3000 records get a generation
         ' time distinct from the previous run.
         Do
+            System.Threading.Thread.Sleep(50)
         Loop Until VB6Methods.Timer6() > dExec0 + 1 OrElse VB6Methods.Timer6() < dExec0
 
         dDataGeracao = VB6Methods.Format6(Today, "dd/mm/yyyy")

@@ -162,6 +162,7 @@ Friend Class f77ESOS1299FechaEventosPeriodicos
         dTimer = VB6Methods.Timer6()
         'aguardar 1 segundo
         Do While VB6Methods.Timer6() <= dTimer + 1 AndAlso VB6Methods.Timer6() >= dTimer
+            System.Threading.Thread.Sleep(50)
         Loop
 
         ' Formatting the date and converting it back drops any time part, so DataGeracao holds
@@ -809,6 +810,7 @@ TrataErro:
         ' Same one-second wait as in cmdAtualizacao_Click, so the exclusion record cannot reuse a
         ' date and time stamp taken in the same second.
         Do
+            System.Threading.Thread.Sleep(50)
         Loop Until VB6Methods.Timer6() > dTimer + 1 OrElse VB6Methods.Timer6() < dTimer
 
         dtAtualExc = CDate(VB6Methods.Format6(Today, "dd/mm/yyyy"))

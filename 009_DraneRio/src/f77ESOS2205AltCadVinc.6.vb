@@ -27,6 +27,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
         ' Waits until Timer6 is more than one second past tp, or has wrapped at midnight, so the
         ' hh:mm:ss stamp taken next cannot equal one taken by an earlier click in the same second.
         Do
+            System.Threading.Thread.Sleep(50)
         Loop Until VB6Methods.Timer6() > tp + 1 OrElse VB6Methods.Timer6() < tp
         ' dtGer and hrGer are taken once, so every exclusion event saved by this click shares the
         ' same generation date and time.

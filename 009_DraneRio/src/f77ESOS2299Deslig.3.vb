@@ -8,6 +8,7 @@ Partial Friend Class f77ESOS2299Deslig
 		Dim wTimerValue As Double
 		wTimerValue = VB6Methods.Timer6()
 		Do
+			System.Threading.Thread.Sleep(50)
 		Loop Until VB6Methods.Timer6() > wTimerValue + 1 OrElse VB6Methods.Timer6() < wTimerValue
 		Dim wdata As Date
 		Dim whora As String = ""

@@ -12,11 +12,12 @@ Partial Friend Class f77ESOS2399Deslig
 		Dim dData As Date
 		Dim sHora As String
 		
-		' Busy-waits until Timer6 has advanced more than one past the starting value, or has wrapped
+		' Waits until Timer6 has advanced more than one past the starting value, or has wrapped
 		' back below it at midnight, so the date and time below are read after that pause.
 		vTime = VBLibrary.VB6Methods.Timer6()
 		sHora = ""
 		Do 
+			System.Threading.Thread.Sleep(50)
 		Loop Until VBLibrary.VB6Methods.Timer6() > vTime + 1 OrElse VBLibrary.VB6Methods.Timer6() < vTime
 		
 		' Keeps the date only. dData and sHora are taken once, so every exclusion queued by this

@@ -236,10 +236,11 @@ Partial Friend Class f77ESOSAfastLegais
         'Pequeno delay para acertar data e hora da geração
         '---------------------------------
         dTimer = VB6Methods.Timer6()
-        ' Busy-waits until more than one second has passed. The generation time is kept to the
+        ' Waits until more than one second has passed. The generation time is kept to the
         ' second (hh:mm:ss), so the wait puts this run's stamp in a later second than a
         ' generation that has just finished.
         Do Until VB6Methods.Timer6() > dTimer + 1 OrElse VB6Methods.Timer6() < dTimer
+            System.Threading.Thread.Sleep(50)
         Loop
         '---------------------------------
 

@@ -238,9 +238,10 @@ Erro_Rotina:
         Dim dt As Double
 
         dt = Timer6()
-        ' Spins for just over one second before the exclusion time is taken, and the UI thread is
+        ' Waits for just over one second before the exclusion time is taken, and the UI thread is
         ' blocked while it waits.
         Do While Not (Timer6() > dt + 1 OrElse Timer6() < dt)
+            System.Threading.Thread.Sleep(50)
         Loop
 
         ' The format round trip keeps only the day. All exclusion events from one click share this

@@ -14,10 +14,11 @@ Partial Friend Class f77EsoS2260ConvTrabInterm
 		Dim iCont As Short
 		Dim flag As Boolean
 		
-		' Busy-waits for more than one second on the UI thread before the date and time are
+		' Waits for more than one second on the UI thread before the date and time are
 		' captured. The generation time is stored only to the second (hh:mm:ss).
 		inExp = VB6Methods.Timer6()
 		Do 
+			System.Threading.Thread.Sleep(50)
 		Loop Until VB6Methods.Timer6() > inExp + 1 OrElse VB6Methods.Timer6() < inExp
 		
 		vData = VB6Methods.Format6(Today, "dd/mm/yyyy")

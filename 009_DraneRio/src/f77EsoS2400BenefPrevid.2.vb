@@ -155,6 +155,7 @@ Partial Class f77EsoS2400BenefPrevid
         ' respond during the wait.
         dTime = Timer6()
         Do Until Timer6() > dTime + 1 OrElse Timer6() < dTime
+            System.Threading.Thread.Sleep(50)
         Loop
 
         ' Date and time are taken once, so every record of this run shares the same generation
