@@ -354,9 +354,6 @@ Erro:
 
         Do While Not rs.EOF
 
-            fConsulta("UPDATE ESO_S1295_SOL_TOT_PAG SET Exportado = 'S' WHERE DataGeracao = ? AND HoraGeracao = ? AND CodEmpresa = ? AND Evento = 'S-1295' AND idEvento = ?",
-                                                  dGeracao, Mid(lstLista.Text, 14, 8), HSIS.CodEmpresa, rs.Fields("idEvento").Value)
-
             xmlEnvioESocial = New HGeraXML.NS_evtTotConting.eSocial
             xmlEnvioESocial.evtTotConting.Id = If(VB6VariantMethods.IsNull6(rs.Fields("idEvento").Value), "", rs.Fields("idEvento").Value)
             xmlEnvioESocial.evtTotConting.ideEvento.indApuracao = If(VB6VariantMethods.IsNull6(rs.Fields("indApuracao").Value), 0, rs.Fields("indApuracao").Value)
@@ -402,6 +399,9 @@ Erro:
             ElseIf j <> 0 Then
                 bSalvoOK = False
                 sMsgGeraXML = sMsgGeraXML & " " & rs.Fields("idEvento").Value & " - HASSINA " & j
+            Else
+                fConsulta("UPDATE ESO_S1295_SOL_TOT_PAG SET Exportado = 'S' WHERE DataGeracao = ? AND HoraGeracao = ? AND CodEmpresa = ? AND Evento = 'S-1295' AND idEvento = ?",
+                                                      dGeracao, Mid(lstLista.Text, 14, 8), HSIS.CodEmpresa, rs.Fields("idEvento").Value)
             End If
 
             rs.MoveNext()
