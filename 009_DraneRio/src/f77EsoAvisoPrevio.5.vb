@@ -85,22 +85,6 @@ Partial Friend Class f77EsoAvisoPrevio
             bRetorno = True
             iq = 0
             Do Until rs.EOF
-                lsSql = ""
-                ' The WHERE clause has no per-record key, so every pass marks the whole batch as
-                ' exported. The marking happens before the XML for the record is built.
-                lsSql &= " UPDATE ESO_AVISO_PREVIO SET "
-                lsSql &= " Exportado = $[S] "
-                lsSql &= " WHERE DataGeracao = @" & Left(lstLista.Text, 10)
-                lsSql &= " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-                lsSql &= " AND CodEmpresa = $[" & CR77LibLogin.HSIS.CodEmpresa & "]"
-                lsSql &= " AND Evento = $[S-2250]"
-                If CR77Lib.oSQL.CR_Traduz(lsSql, False) Then
-                    CR77LibLogin.HSIS.BDConexao.Execute(CR77Lib.oSQL.CR_SQLGerado, , ADODB.CommandTypeEnum.adCmdUnspecified)
-                Else
-                    iRetornoGeracao = CR77Lib.oErr.CR_ExibeErros(1019, CR77Lib.oSQL.CR_MsgErro & vbNewLine & CR77Lib.oSQL.CR_SQLGerado, vbCritical + vbOKOnly, "Método: MontaSet", 0)
-                    GoTo Final
-                End If
-
                 ' A new root object per record keeps header fields of the previous record from
                 ' carrying over.
                 Ret = New HGeraXML.NS_evtAvPrevio.eSocial()
@@ -186,6 +170,22 @@ Partial Friend Class f77EsoAvisoPrevio
                     ElseIf iRetornoAssinatura <> 0 Then
                         bRetorno = False
                         sMemsgGeracao &= " " & rs.Fields("idEvento").Value & " - HASSINA " & iRetornoAssinatura
+                    Else
+                        lsSql = ""
+                        ' Only this record is marked exported, once its XML was built and signed.
+                        lsSql &= " UPDATE ESO_AVISO_PREVIO SET "
+                        lsSql &= " Exportado = $[S] "
+                        lsSql &= " WHERE DataGeracao = @" & Left(lstLista.Text, 10)
+                        lsSql &= " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
+                        lsSql &= " AND CodEmpresa = $[" & CR77LibLogin.HSIS.CodEmpresa & "]"
+                        lsSql &= " AND Evento = $[S-2250]"
+                        lsSql &= " AND idEvento = ?"
+                        If CR77Lib.oSQL.CR_Traduz(lsSql, False) Then
+                            CR77Lib.fConsulta(CR77Lib.oSQL.CR_SQLGerado, rs.Fields("idEvento").Value)
+                        Else
+                            iRetornoGeracao = CR77Lib.oErr.CR_ExibeErros(1019, CR77Lib.oSQL.CR_MsgErro & vbNewLine & CR77Lib.oSQL.CR_SQLGerado, vbCritical + vbOKOnly, "Método: MontaSet", 0)
+                            GoTo Final
+                        End If
                     End If
 
                 End If
