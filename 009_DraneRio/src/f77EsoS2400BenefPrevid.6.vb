@@ -107,8 +107,8 @@ Partial Friend Class f77EsoS2400BenefPrevid
 
             iContReg = 0
 
-            ' Each record is marked exported before its XML is built. A record whose generation or
-            ' signing fails keeps Exportado = "S". With parameter 630 = "1", a rerun will skip it.
+            ' Each record is marked exported only after its XML was built and signed, so with
+            ' parameter 630 = "1" a rerun reads again a record whose generation or signing failed.
             While Not rrArqS2400.EOF
                 ' atualizar o mr.exportado
                 sSQL = ""
@@ -123,18 +123,6 @@ Partial Friend Class f77EsoS2400BenefPrevid
 
                 ' idEvento narrows the update to the current record within the batch keys.
                 sSQL = sSQL & " AND idEvento = $[" & rrArqS2400.Fields("idEvento").Value & "]"
-
-                If oSQL.CR_Traduz(sSQL, False) = True Then
-
-                    HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
-
-                Else
-
-                    lErro = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
-
-                    Exit Sub
-
-                End If
 
                 'criar o namespace de eventos
                 Evt2400 = New HGeraXML.NS_evtCdBenPrRP.eSocial
@@ -251,8 +239,8 @@ Partial Friend Class f77EsoS2400BenefPrevid
                 End If
 
                 ' The output folder is checked on every record. If it is empty, the method ends at
-                ' once, after the current record was already marked exported. A folder that does
-                ' not exist is created.
+                ' once, before the current record is marked exported. A folder that does not exist
+                ' is created.
                 If CR77LibWS_eSocial.gCaminhoGeraXMLeSocial = "" Then
                     Call MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information, Nothing)
                     Exit Sub
@@ -297,6 +285,19 @@ Partial Friend Class f77EsoS2400BenefPrevid
                     'Gerou o xml , mas não conseguiu assinar
                     bgeraEvento = False
                     stxtErros = stxtErros & " " & rrArqS2400.Fields("idEvento").Value & " - HASSINA " & CStr(miContReg)
+
+                Else
+                    If oSQL.CR_Traduz(sSQL, False) = True Then
+
+                        HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
+
+                    Else
+
+                        lErro = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+
+                        Exit Sub
+
+                    End If
 
                 End If
 
