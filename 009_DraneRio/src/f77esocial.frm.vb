@@ -92,9 +92,8 @@ Partial Class f77ESOS1070TabProcessos
             While Not rsEvento.EOF
 
                 sDesError = ""
-                ' The row is marked "S" before its XML is built, so a row whose generation or
-                ' signing fails stays marked and, when parameter 630 is "1", is skipped by later
-                ' exports.
+                ' The row is marked "S" only after its XML was built and signed, so a row whose
+                ' generation or signing fails is read again by later exports.
                 sDesError = sDesError & " UPDATE ESO_S1070_TAB_PROCESSO SET "
                 sDesError = sDesError & " Exportado = $[S] "
                 sDesError = sDesError & " WHERE DataGeracao = @" & VB.Left(lstLista.Text, 10)
@@ -106,7 +105,7 @@ Partial Class f77ESOS1070TabProcessos
                     ' Leaving here keeps the earlier rows marked and their files written.
                     Exit Sub
                 End If
-                HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
+                sDesError = oSQL.CR_SQLGerado
 
                 ' New objects are created for each row so no field carries over from the previous
                 ' record.
@@ -210,8 +209,8 @@ Partial Class f77ESOS1070TabProcessos
                     oXMLEvento.EvtTabProcesso.infoProcesso.Item = oEvtTabProcessoE
                 End If
 
-                ' This check runs inside the loop, so an empty path ends the export after the
-                ' current row has already been marked.
+                ' This check runs inside the loop, so an empty path ends the export before the
+                ' current row is marked.
                 If gCaminhoGeraXMLeSocial = "" Then
                     MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information, Nothing)
                     Exit Sub
@@ -244,6 +243,8 @@ Partial Class f77ESOS1070TabProcessos
                 ElseIf iRet <> 0 Then
                     bPrimeiraVez = False
                     sErros = sErros & (" " & rsEvento.Fields("idEvento").Value & " - HASSINA " & iRet)
+                Else
+                    HSIS.BDConexao.Execute(sDesError)
                 End If
 
                 rsEvento.MoveNext()
