@@ -251,12 +251,13 @@ Partial Friend Class f77ESOCondAmbFatRisco
 
         'Aguarda por 1 seg.
         p = Timer6()
-        ' Busy-waits until Timer6 exceeds the start value by more than 1. No events are processed
+        ' Waits until Timer6 exceeds the start value by more than 1. No events are processed
         ' during the wait.
         Do
             If Timer6() > p + 1 OrElse Timer6() < p Then
                 Exit Do
             End If
+            System.Threading.Thread.Sleep(50)
         Loop
 
         ' One date and time stamp is taken for the whole run. Every record written by both passes

@@ -404,6 +404,7 @@ Partial Class f77ESOS2399Deslig
 			If Timer6 > lTempo + 1 OrElse Timer6 < lTempo Then
 				Exit Do
 			End If
+			System.Threading.Thread.Sleep(50)
 		Loop 
 		dtData = CDate(Format6(Today, "dd/mm/yyyy"))
 		sHora = Format6(TimeOfDay, "hh:mm:ss")

@@ -150,9 +150,10 @@ Partial Friend Class f77ESOMonitSauTrab
         Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbHourglass
         '
         dSegInicial = Timer6
-        ' Spins until more than one second has passed before taking the time stamp. The date and
+        ' Waits until more than one second has passed before taking the time stamp. The date and
         ' time taken next are written to every record of this run and to the summary.
         Do Until Timer6 > dSegInicial + 1 OrElse Timer6 < dSegInicial
+            System.Threading.Thread.Sleep(50)
         Loop
         sDataCorrente = Format6(Today, "dd/mm/yyyy")
         sHoraCorrente = Format6(TimeOfDay, "hh:mm:ss")

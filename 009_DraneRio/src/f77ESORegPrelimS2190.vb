@@ -691,6 +691,7 @@ Trata_Erro:
     Dim t As Double = Timer6()
     Do Until Timer6() > t + 1 OrElse Timer6() < t
       'espera um tempinho =]
+      System.Threading.Thread.Sleep(50)
     Loop
 
     Ok = 0

@@ -84,12 +84,13 @@ Partial Class f77ESOS1020TabLotacoes
         ' Verifica se o relógio está ok
         '-----------------------------------
         wSequencial = VB6Methods.Timer6()
-        ' This spins until the timer reports more than one second past the first reading, and the
+        ' This waits until the timer reports more than one second past the first reading, and the
         ' form does not respond meanwhile.
         Do
             If VB6Methods.Timer6() > wSequencial + 1 OrElse VB6Methods.Timer6() < wSequencial Then
                 Exit Do
             End If
+            System.Threading.Thread.Sleep(50)
         Loop
 
         '------------------------------------------------------

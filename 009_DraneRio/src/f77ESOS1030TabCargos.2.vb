@@ -136,6 +136,7 @@ Trata_Erro:
             If Timer6() > dTime + 1 OrElse Timer6() < dTime Then
                 Exit Do
             End If
+            System.Threading.Thread.Sleep(50)
         Loop
 
         dtGeracao = Format6(Today, "dd/mm/yyyy")

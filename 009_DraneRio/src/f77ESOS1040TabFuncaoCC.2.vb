@@ -66,11 +66,12 @@ Partial Friend Class f77ESOS1040TabFuncaoCC
 
         ' esperar 1 segundos (clock de hardware - timer)
         sTimer = VBLibrary.VB6Methods.Timer6()
-        ' Spins for more than one second before the hh:mm:ss stamp is taken. A run started right
+        ' Waits for more than one second before the hh:mm:ss stamp is taken. A run started right
         ' after a previous one therefore gets a later stamp, and CmdBusca_Click finds a run's
         ' records by that date and time.
         Do While True
             If VBLibrary.VB6Methods.Timer6() > sTimer + 1 OrElse VBLibrary.VB6Methods.Timer6() < sTimer Then Exit Do
+            System.Threading.Thread.Sleep(50)
         Loop
 
         ' Keeps only the date part of the generation stamp.

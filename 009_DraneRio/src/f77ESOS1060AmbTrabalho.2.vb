@@ -96,10 +96,11 @@ Partial Friend Class f77ESOS1060AmbTrabalho
         End If
         'Para forçar tela de progressso aparecer com tempo pré-definido em 1 segundo
         dTempo = Timer6()
-        ' The loop spins for just over one second without calling DoEvents6, so the form does not
+        ' The loop waits for just over one second without calling DoEvents6, so the form does not
         ' respond during that time.
         Do
             If Timer6() > dTempo + 1 OrElse Timer6() < dTempo Then Exit Do
+            System.Threading.Thread.Sleep(50)
         Loop
         'Define data e hora vigente antes de iniciar loop no conjunto de ambiente de trabalho
         dDataAtual = Format6(Today, "dd/mm/yyyy")

@@ -17,10 +17,10 @@ Private Sub cmdGeraExclEvento_Click() Handles cmdGeraExclEvento.Click
 
         HoraIni = VB6Methods.Timer6()
 
-        ' Busy-waits until Timer6 has moved more than one second past its starting value, or has
+        ' Waits until Timer6 has moved more than one second past its starting value, or has
         ' reset at midnight, before the generation date and time are taken.
         Do While Not (VB6Methods.Timer6() > HoraIni + 1 OrElse VB6Methods.Timer6() < HoraIni)
-
+            System.Threading.Thread.Sleep(50)
         Loop
 
         ' Date and time are taken once, so every exclusion event saved in this run shares the same

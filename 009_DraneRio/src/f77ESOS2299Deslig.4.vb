@@ -300,11 +300,12 @@ Partial Friend Class f77ESOS2299Deslig
         CR77Lib.oFAD.CR_fGetOpcaoModulo(6, 38, sParam)
         iCmpUsrMVinc = CShort(Val(Trim(sParam)))
 
-        ' Spins until Timer6 is more than one second past the start. The generation time taken
+        ' Waits until Timer6 is more than one second past the start. The generation time taken
         ' below with second precision is therefore read at least one second after this point.
         Temp = Timer6()
         Do
             If (Timer6() > (Temp + 1)) OrElse (Timer6() < Temp) Then Exit Do
+            System.Threading.Thread.Sleep(50)
         Loop
 
         ' Date and time of this run. Every record written below carries them, so they must be

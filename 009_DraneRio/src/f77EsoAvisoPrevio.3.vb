@@ -195,11 +195,12 @@ Partial Class f77EsoAvisoPrevio
 
         Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbHourglass
 
-        ' This spins for just over one second of Timer6 before any work starts.
+        ' This waits for just over one second of Timer6 before any work starts.
         Dim dInicio As Double = Timer6()
 
         Do
             If Timer6() > dInicio + 1 OrElse Timer6() < dInicio Then Exit Do
+            System.Threading.Thread.Sleep(50)
         Loop
 
         ' One date and time stamp is taken per run and written on every event and in the summary.
