@@ -1053,6 +1053,13 @@ TrataErro:
         Return oCmd.Execute(, pValores)
     End Function
 
+    ''' <summary>Closes pRs when it is set and open.</summary>
+    Friend Sub FechaRecordset(ByVal pRs As ADODB.Recordset)
+        If Not pRs Is Nothing Then
+            If pRs.State <> ADODB.ObjectStateEnum.adStateClosed Then pRs.Close()
+        End If
+    End Sub
+
     ''' <summary>
     ''' Reads PARAMETRO_INSTALACAO: tables 1-10, 12, 13 shared by every company ("1" = "000")
     ''' or kept per company, where EMPRESA_DESCRITOR tells which company's tables pCodEmp uses

@@ -233,9 +233,7 @@ Trata_Erro:
     End Sub
 
     Private Sub FechaExportacao(ByVal rs As ADODB.Recordset)
-        If Not rs Is Nothing Then
-            If rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
-        End If
+        FechaRecordset(rs)
         oProgresso.CR_Termina()
     End Sub
 

@@ -8,9 +8,7 @@ Partial Friend Class f77ESOS1050TabHorarios
     Private Sub FechaExportacao(ByRef oRs As ADODB.Recordset)
         On Error Resume Next
         CR77Lib.oProgresso.CR_Termina()
-        If Not oRs Is Nothing Then
-            If oRs.State <> 0 Then oRs.Close()
-        End If
+        FechaRecordset(oRs)
         oRs = Nothing
     End Sub
 

@@ -1824,10 +1824,4 @@ Erro_cmdAtualizacao_Click:
 
     End Sub
 
-    Private Sub FechaRecordset(ByRef rs As ADODB.Recordset)
-        If Not rs Is Nothing Then
-            If rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
-        End If
-    End Sub
-
 End Class

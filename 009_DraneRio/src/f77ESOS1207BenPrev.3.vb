@@ -315,7 +315,7 @@ Trata_Erro:
 
     Private Sub pFechaRecordsets(ByRef rs0 As ADODB.Recordset, ByRef rs1 As ADODB.Recordset, ByRef rs2 As ADODB.Recordset)
         For Each rs As ADODB.Recordset In New ADODB.Recordset() {rs0, rs1, rs2}
-            If rs IsNot Nothing AndAlso rs.State <> 0 Then rs.Close()
+            FechaRecordset(rs)
         Next
         rs0 = Nothing
         rs1 = Nothing
