@@ -14,10 +14,6 @@ Public Class Mends29DesligamentoTests
         TabelasESocialTests.CriaCertificado()
     End Sub
 
-    Private Shared Sub Executa(pSql As String)
-        CR77LibLogin.HSIS.BDConexao.Execute(pSql)
-    End Sub
-
     Private Shared Function Valor(pSql As String) As String
         Return CStr(CR77LibLogin.HSIS.BDConexao.Execute(pSql).Fields(0).Value)
     End Function
@@ -45,7 +41,7 @@ Public Class Mends29DesligamentoTests
             d.Mdi()
             Dim sAntes As String = UltimaGeracao("S2299_REMUN")
             ' Elias's dismissal pay (code 101, 3000.00) split 1800.00 ADM / 1200.00 PRD, with branch 1 reading the split
-            Executa("UPDATE PARAMETRO_ESOCIAL_FILIAL SET parFilConteudoParam = '2' WHERE parFilCodEmpresa = '01' AND parFilNroFilial = 1 AND parFilNroSequencial = 650;" &
+            Sessao.Executa("UPDATE PARAMETRO_ESOCIAL_FILIAL SET parFilConteudoParam = '2' WHERE parFilCodEmpresa = '01' AND parFilNroFilial = 1 AND parFilNroSequencial = 650;" &
                     "INSERT INTO RATEIO_LOTAC (rtlCodEmpresa, rtlNroFilial, rtlCodLotacao, rtlCodPessoa, rtlDataCompet, rtlTipoFolha, rtlTipoFolhaSecund, " &
                     "rtlDtInicVigencia, rtlDtFimVigencia, rtlCaracFolha, rtlCodigoRubrica, rtlValorReferencia, rtlValorMonetario) VALUES " &
                     "('01', 1, 'ADM', 1051, 202604, '03', '0302', DATE '2026-04-01', DATE '2026-04-30', 0, 101, 18, 1800.00)," &
@@ -63,7 +59,7 @@ Public Class Mends29DesligamentoTests
                 Assert.Equal("1800", Verba(oDoc, "ADM", "101"))
                 Assert.Equal("1200", Verba(oDoc, "PRD", "101"))
             Finally
-                Executa("DELETE FROM RATEIO_LOTAC WHERE rtlCodPessoa = 1051;" &
+                Sessao.Executa("DELETE FROM RATEIO_LOTAC WHERE rtlCodPessoa = 1051;" &
                         "UPDATE PARAMETRO_ESOCIAL_FILIAL SET parFilConteudoParam = '1' WHERE parFilCodEmpresa = '01' AND parFilNroFilial = 1 AND parFilNroSequencial = 650")
                 Mends29RemuneracaoTests.ApagaGeracoes("S2299", sAntes)
             End Try
@@ -79,8 +75,8 @@ Public Class Mends29DesligamentoTests
             ' lotação, Ana's code 101 (4800.00) split 3000.00 ADM / 1800.00 PRD; branch 2's ADM gets a GPS map row.
             ' (Only PRD is checked: the ADM items are stored but the export leaves that ideEstabLot without them.)
             Dim bMapa As Boolean = Valor("SELECT count(*) FROM GPS_MAPA WHERE CodEmpresa = '01' AND NroFilial = 2 AND CodLotacao = 'ADM'") = "0"
-            If bMapa Then Executa("INSERT INTO GPS_MAPA (CodEmpresa, NroFilial, CodLotacao, CodGps) VALUES ('01', 2, 'ADM', 1)")
-            Executa("UPDATE PARAMETRO_ESOCIAL_FILIAL SET parFilConteudoParam = '2' WHERE parFilCodEmpresa = '01' AND parFilNroSequencial = 650;" &
+            If bMapa Then Sessao.Executa("INSERT INTO GPS_MAPA (CodEmpresa, NroFilial, CodLotacao, CodGps) VALUES ('01', 2, 'ADM', 1)")
+            Sessao.Executa("UPDATE PARAMETRO_ESOCIAL_FILIAL SET parFilConteudoParam = '2' WHERE parFilCodEmpresa = '01' AND parFilNroSequencial = 650;" &
                     "INSERT INTO RATEIO_LOTAC (rtlCodEmpresa, rtlNroFilial, rtlCodLotacao, rtlCodPessoa, rtlDataCompet, rtlTipoFolha, rtlTipoFolhaSecund, " &
                     "rtlDtInicVigencia, rtlDtFimVigencia, rtlCaracFolha, rtlCodigoRubrica, rtlValorReferencia, rtlValorMonetario) " &
                     "SELECT fihCodEmpresa, fihNroFilial, fihCodLotacao, fihCodPessoa, fihDataCompet, fihTipoFolha, fihTipoFolhaSecund, fihDtInicVigencia, " &
@@ -95,9 +91,9 @@ Public Class Mends29DesligamentoTests
                 Dim oAna As XmlDocument = PeriodicosTests.GeraS1200(d).Single(Function(x) TabelasESocialTests.Valor(x, "ideTrabalhador/cpfTrab") = "12345678909")
                 Assert.Equal("1800", Item(oAna, "PRD", "101"))
             Finally
-                Executa("DELETE FROM RATEIO_LOTAC WHERE rtlDataCompet = 202611;" &
+                Sessao.Executa("DELETE FROM RATEIO_LOTAC WHERE rtlDataCompet = 202611;" &
                         "UPDATE PARAMETRO_ESOCIAL_FILIAL SET parFilConteudoParam = '1' WHERE parFilCodEmpresa = '01' AND parFilNroSequencial = 650")
-                If bMapa Then Executa("DELETE FROM GPS_MAPA WHERE CodEmpresa = '01' AND NroFilial = 2 AND CodLotacao = 'ADM'")
+                If bMapa Then Sessao.Executa("DELETE FROM GPS_MAPA WHERE CodEmpresa = '01' AND NroFilial = 2 AND CodLotacao = 'ADM'")
                 Mends29RemuneracaoTests.ApagaGeracoes("S1200", sAntes)
             End Try
         End Using

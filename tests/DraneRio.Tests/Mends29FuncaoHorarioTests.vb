@@ -13,24 +13,20 @@ Public Class Mends29FuncaoHorarioTests
         TabelasESocialTests.CriaCertificado()
     End Sub
 
-    Private Shared Sub Executa(pSql As String)
-        CR77LibLogin.HSIS.BDConexao.Execute(pSql)
-    End Sub
-
     <Fact>
     Public Sub S1040_SemFilialDoEmpregador_FechaAJanelaDeProgresso()
         Using d As New Sessao("SUPERVISOR", "super123")
             Dim mdi As MDIObteLorial = d.Mdi()
             Try
                 ' company parameter 1 (the employer's branch) not given: the update stops with its message
-                Executa("UPDATE PARAMETRO_ESOCIAL_EMPRESA SET parEmpConteudoParam = '0' WHERE parEmpCodEmpresa = '01' AND parEmpNroSequencial = 1")
+                Sessao.Executa("UPDATE PARAMETRO_ESOCIAL_EMPRESA SET parEmpConteudoParam = '0' WHERE parEmpCodEmpresa = '01' AND parEmpNroSequencial = 1")
                 Sessao.Menu(mdi, "mnueSocTabelas", 6)
                 Dim f As Form = Application.OpenForms.Cast(Of Form).First(Function(x) x.GetType().Name = "f77ESOS1040TabFuncaoCC")
                 TabelasESocialTests.Clica(f, "cmdAtualizacao")
                 Assert.Contains(d.Mensagens, Function(m) m.StartsWith("Defina a filial matriz/empregador"))
                 Assert.DoesNotContain(Application.OpenForms.Cast(Of Form), Function(x) x.GetType().Name = "FrmProgresso")
             Finally
-                Executa("UPDATE PARAMETRO_ESOCIAL_EMPRESA SET parEmpConteudoParam = '1' WHERE parEmpCodEmpresa = '01' AND parEmpNroSequencial = 1")
+                Sessao.Executa("UPDATE PARAMETRO_ESOCIAL_EMPRESA SET parEmpConteudoParam = '1' WHERE parEmpCodEmpresa = '01' AND parEmpNroSequencial = 1")
             End Try
         End Using
     End Sub
@@ -55,14 +51,14 @@ Public Class Mends29FuncaoHorarioTests
                                                                          "' AND CodAmbiente = '0002PRD'").Fields(0).Value)
             ' in the generation, environment 0002PRD's inclusion with two factors and an exclusion of
             ' the same environment, its rows stored between the two factors
-            Executa("CREATE TEMP TABLE m29_amb AS SELECT * FROM ESO_S1060_TAB_AMB_TRABALHO WHERE idEvento = '" & sId & "'")
-            Executa("DELETE FROM ESO_S1060_TAB_AMB_TRABALHO WHERE HoraGeracao = '" & sHora & "'")
-            Executa("INSERT INTO ESO_S1060_TAB_AMB_TRABALHO SELECT * FROM m29_amb")
-            Executa("UPDATE m29_amb SET idEvento = LEFT(idEvento, 35) || '9', Operacao = 'E'")
-            Executa("INSERT INTO ESO_S1060_TAB_AMB_TRABALHO SELECT * FROM m29_amb")
-            Executa("UPDATE m29_amb SET idEvento = '" & sId & "', Operacao = 'I', codFatorRisco = '09.01.001'")
-            Executa("INSERT INTO ESO_S1060_TAB_AMB_TRABALHO SELECT * FROM m29_amb")
-            Executa("DROP TABLE m29_amb")
+            Sessao.Executa("CREATE TEMP TABLE m29_amb AS SELECT * FROM ESO_S1060_TAB_AMB_TRABALHO WHERE idEvento = '" & sId & "'")
+            Sessao.Executa("DELETE FROM ESO_S1060_TAB_AMB_TRABALHO WHERE HoraGeracao = '" & sHora & "'")
+            Sessao.Executa("INSERT INTO ESO_S1060_TAB_AMB_TRABALHO SELECT * FROM m29_amb")
+            Sessao.Executa("UPDATE m29_amb SET idEvento = LEFT(idEvento, 35) || '9', Operacao = 'E'")
+            Sessao.Executa("INSERT INTO ESO_S1060_TAB_AMB_TRABALHO SELECT * FROM m29_amb")
+            Sessao.Executa("UPDATE m29_amb SET idEvento = '" & sId & "', Operacao = 'I', codFatorRisco = '09.01.001'")
+            Sessao.Executa("INSERT INTO ESO_S1060_TAB_AMB_TRABALHO SELECT * FROM m29_amb")
+            Sessao.Executa("DROP TABLE m29_amb")
             Dim oDoc As XmlDocument = TabelasESocialTests.Exporta(d, f, "S1060").Single(Function(x) x.DocumentElement.FirstChild.Attributes("Id").Value = sId)
             Assert.Equal({"01.01.001", "09.01.001"}, oDoc.SelectNodes("//*[local-name()='fatorRisco']/*[local-name()='codFatRis']").Cast(Of XmlNode).Select(Function(n) n.InnerText).OrderBy(Function(s) s).ToArray())
         End Using

@@ -21,10 +21,6 @@ Public Class Mends29PainelTests
         Return If(rs.EOF, Nothing, rs.Fields(0).Value)
     End Function
 
-    Private Shared Sub Executa(pSql As String)
-        CR77LibLogin.HSIS.BDConexao.Execute(pSql)
-    End Sub
-
     Private Shared Function Ctl(Of T As Control)(f As Form, pNome As String) As T
         Return CType(f.Controls.Find(pNome, True)(0), T)
     End Function
@@ -52,11 +48,11 @@ Public Class Mends29PainelTests
         Using d As New Sessao("SUPERVISOR", "super123")
             Dim f As f77ESOPainelComunicacaoeSocial = Painel(d)
             ' an S-1000 exported in November whose batch failed: no receipt
-            Executa("INSERT INTO ESO_S1000_TAB_EMPREGADOR (CodEmpresa, NroFilial, DataGeracao, HoraGeracao, Evento, IndExportacao, Exportado, idEvento, " &
+            Sessao.Executa("INSERT INTO ESO_S1000_TAB_EMPREGADOR (CodEmpresa, NroFilial, DataGeracao, HoraGeracao, Evento, IndExportacao, Exportado, idEvento, " &
                     "tpInscricao, nrInscricao, nomeRazao, Operacao) VALUES ('01', 1, DATE '2026-11-12', '15:00:00', 'S-1000', 'S', 'S', '" & ID_FALHA & "', " &
                     "1, '11222333', 'EMPRESA MODELO', 'I')")
-            Executa("INSERT INTO ESO_PROT_CONT_EVT (CodProtControle, Evento, IdEvento) VALUES ('" & LOTE_FALHA & "', 'S-1000', '" & ID_FALHA & "')")
-            Executa("INSERT INTO ESO_EVENTO_CONTROLE (IdEvento, TpInscr, NrInscr, Evento, GrupoEvento, IdChave) VALUES ('ID', 1, '11222333', 'S-1000', 1, '" & ID_FALHA & "')")
+            Sessao.Executa("INSERT INTO ESO_PROT_CONT_EVT (CodProtControle, Evento, IdEvento) VALUES ('" & LOTE_FALHA & "', 'S-1000', '" & ID_FALHA & "')")
+            Sessao.Executa("INSERT INTO ESO_EVENTO_CONTROLE (IdEvento, TpInscr, NrInscr, Evento, GrupoEvento, IdChave) VALUES ('ID', 1, '11222333', 'S-1000', 1, '" & ID_FALHA & "')")
             Try
                 Ctl(Of Control)(f, "txeDataInicialHist").Text = "01/11/2026"
                 Ctl(Of Control)(f, "txeDataFinalHist").Text = "30/11/2026"
@@ -71,9 +67,9 @@ Public Class Mends29PainelTests
                 Assert.Equal("Evento com FALHA", grd.TextMatrix(iLinha, 4))
                 Assert.Equal("Total de Eventos com Falha: 1", Ctl(Of Control)(f, "lblErrado").Text)
             Finally
-                Executa("DELETE FROM ESO_S1000_TAB_EMPREGADOR WHERE idEvento = '" & ID_FALHA & "'")
-                Executa("DELETE FROM ESO_PROT_CONT_EVT WHERE IdEvento = '" & ID_FALHA & "'")
-                Executa("DELETE FROM ESO_EVENTO_CONTROLE WHERE IdChave = '" & ID_FALHA & "'")
+                Sessao.Executa("DELETE FROM ESO_S1000_TAB_EMPREGADOR WHERE idEvento = '" & ID_FALHA & "'")
+                Sessao.Executa("DELETE FROM ESO_PROT_CONT_EVT WHERE IdEvento = '" & ID_FALHA & "'")
+                Sessao.Executa("DELETE FROM ESO_EVENTO_CONTROLE WHERE IdChave = '" & ID_FALHA & "'")
             End Try
         End Using
     End Sub
@@ -84,7 +80,7 @@ Public Class Mends29PainelTests
         Using d As New Sessao("SUPERVISOR", "super123")
             Dim f As f77ESOPainelComunicacaoeSocial = Painel(d)
             ' 60 occurrences of the failed batch's event
-            Executa("INSERT INTO ESO_PROT_CONT_OCR_EVT (CodProtControle, IdEvento, Tipo, CodOcorrencia, DescOcrEvtA) " &
+            Sessao.Executa("INSERT INTO ESO_PROT_CONT_OCR_EVT (CodProtControle, IdEvento, Tipo, CodOcorrencia, DescOcrEvtA) " &
                     "SELECT '" & LOTE_FALHA & "', '" & sEvento & "', 1, 'M29-' || lpad(n::text, 2, '0'), 'Ocorrencia ' || n FROM generate_series(1, 60) AS n")
             Try
                 f.CarregaGridOcorrEvento(LOTE_FALHA, sEvento)
@@ -92,7 +88,7 @@ Public Class Mends29PainelTests
                 Assert.Equal("Total de Ocorrências no Evento:  60", Ctl(Of Control)(f, "lblOcrEvt").Text)
                 Assert.Equal(60, Enumerable.Range(1, grd.Rows - 1).Count(Function(i) grd.TextMatrix(i, 1).StartsWith("M29-")))
             Finally
-                Executa("DELETE FROM ESO_PROT_CONT_OCR_EVT WHERE CodOcorrencia LIKE 'M29-%'")
+                Sessao.Executa("DELETE FROM ESO_PROT_CONT_OCR_EVT WHERE CodOcorrencia LIKE 'M29-%'")
             End Try
         End Using
     End Sub

@@ -13,10 +13,6 @@ Public Class Mends29RemuneracaoTests
         TabelasESocialTests.CriaCertificado()
     End Sub
 
-    Private Shared Sub Executa(pSql As String)
-        CR77LibLogin.HSIS.BDConexao.Execute(pSql)
-    End Sub
-
     ' The newest generation (date and time) of the event tables ESO_pEvento*, so that a test removes the generations it made.
     Private Shared Function UltimaGeracao(pEvento As String) As String
         Return CStr(CR77LibLogin.HSIS.BDConexao.Execute("SELECT COALESCE(max(DataGeracao + HoraGeracao::time), TIMESTAMP '2000-01-01')::text FROM ESO_" & pEvento &
@@ -24,7 +20,7 @@ Public Class Mends29RemuneracaoTests
     End Function
 
     Friend Shared Sub ApagaGeracoes(pEvento As String, pDesde As String)
-        Executa("DO $$ DECLARE t text; BEGIN FOR t IN SELECT table_name FROM information_schema.columns WHERE table_schema = current_schema() " &
+        Sessao.Executa("DO $$ DECLARE t text; BEGIN FOR t IN SELECT table_name FROM information_schema.columns WHERE table_schema = current_schema() " &
                 "AND table_name LIKE 'eso_" & pEvento.ToLower() & "%' AND column_name = 'horageracao' LOOP " &
                 "EXECUTE format('DELETE FROM %I WHERE HoraGeracao ~ ''^[0-9]{2}:[0-9]{2}:[0-9]{2}$'' AND DataGeracao + HoraGeracao::time > %L', t, '" & pDesde & "'); END LOOP; END $$")
     End Sub
@@ -45,7 +41,7 @@ Public Class Mends29RemuneracaoTests
             d.Mdi()
             Dim sAntes As String = UltimaGeracao("S1202")
             ' Elisa also gets a holiday sheet 04.03 of 2026/11 (paid on 10/12/2026), with no complementary law
-            Executa("INSERT INTO TIPOFOLHA (tflCodEmpresa, tflCodFolha, tflDenominFolha, tflTipoFolha, tflHabilitado, tflFolhaConsolidadora, " &
+            Sessao.Executa("INSERT INTO TIPOFOLHA (tflCodEmpresa, tflCodFolha, tflDenominFolha, tflTipoFolha, tflHabilitado, tflFolhaConsolidadora, " &
                     "tflESTpFolhaESocial, tflRegPrev) VALUES ('01', '0403', 'Ferias RPPS (eSocial)', 0, 1, 1, 1, 2);" &
                     "INSERT INTO PARAMCALC (pclCodEmpresa, pclCodFolha, pclDataCompetencia, pclDtInicVigencia, pclDtFimVigencia, pclCaracFolha, " &
                     "pclValidFolha, pclDataPagto, pclReserva) VALUES ('01', '0403', 202611, DATE '2026-11-01', DATE '2026-11-30', 0, 0, DATE '2026-12-10', '1');" &
@@ -61,7 +57,7 @@ Public Class Mends29RemuneracaoTests
                 Assert.Equal(2, sDemonst.Count)
                 Assert.Contains(sDemonst, Function(s) s.StartsWith("0403_"))
             Finally
-                Executa("DELETE FROM FICHAFINANC_DETALHE WHERE finTipoFolhaSecund = '0403'; DELETE FROM FICHAFINANC_HEADER WHERE fihTipoFolhaSecund = '0403';" &
+                Sessao.Executa("DELETE FROM FICHAFINANC_DETALHE WHERE finTipoFolhaSecund = '0403'; DELETE FROM FICHAFINANC_HEADER WHERE fihTipoFolhaSecund = '0403';" &
                         "DELETE FROM PARAMCALC WHERE pclCodFolha = '0403'; DELETE FROM TIPOFOLHA WHERE tflCodFolha = '0403';")
                 ApagaGeracoes("S1202", sAntes)
             End Try
@@ -74,13 +70,13 @@ Public Class Mends29RemuneracaoTests
             d.Mdi()
             Dim sAntes As String = UltimaGeracao("S1202")
             ' Elisa's son, her pension dependant until 21, died on 05/12/2026: alive all through 2026/11
-            Executa("INSERT INTO DEPENDENTE (depCodPessoa, depNroDepend, depNomeDepend, depDataNascDep, depDtFalecimento, depESDepPrevid, " &
+            Sessao.Executa("INSERT INTO DEPENDENTE (depCodPessoa, depNroDepend, depNomeDepend, depDataNascDep, depDtFalecimento, depESDepPrevid, " &
                     "depESDepPrevidpermanente, depESDepPrevidIdadeLim) VALUES (1005, 1, 'Rui Prates', DATE '2012-03-10', DATE '2026-12-05', '1', '0', 21)")
             Try
                 Dim oDoc As XmlDocument = GeraS1202(d).Single()
                 Assert.Equal("1", TabelasESocialTests.Valor(oDoc, "ideTrabalhador/qtdDepFP"))
             Finally
-                Executa("DELETE FROM DEPENDENTE WHERE depCodPessoa = 1005")
+                Sessao.Executa("DELETE FROM DEPENDENTE WHERE depCodPessoa = 1005")
                 ApagaGeracoes("S1202", sAntes)
             End Try
         End Using
@@ -115,7 +111,7 @@ Public Class Mends29RemuneracaoTests
             Dim sAntes As String = UltimaGeracao("S1200")
             PeriodicosTests.GeraS1200(d)
             ' a generation of 28 workers of branch 2 (more rows than the grid's height shows, fewer than 30)
-            Executa("CREATE TEMP TABLE m29r AS SELECT r.* FROM (SELECT * FROM ESO_S1200_REMUN WHERE cpfTrab = '34567891228' AND Competencia = 202611 LIMIT 1) r, " &
+            Sessao.Executa("CREATE TEMP TABLE m29r AS SELECT r.* FROM (SELECT * FROM ESO_S1200_REMUN WHERE cpfTrab = '34567891228' AND Competencia = 202611 LIMIT 1) r, " &
                     "generate_series(1, 28);" &
                     "UPDATE m29r SET DataGeracao = DATE '2026-11-20', HoraGeracao = '10:00:00', idEvento = NULL;" &
                     "UPDATE m29r m SET cpfTrab = lpad(x.n::text, 11, '0') FROM (SELECT ctid AS c, row_number() OVER () AS n FROM m29r) x WHERE m.ctid = x.c;" &
@@ -132,7 +128,7 @@ Public Class Mends29RemuneracaoTests
                 Dim iLinhas As Integer = Enumerable.Range(1, f.GridHeader.Rows - 1).Count(Function(i) f.GridHeader.TextMatrix(i, 7) <> "")
                 Assert.Equal(28, iLinhas)
             Finally
-                Executa("DELETE FROM ESO_S1200_REMUN WHERE DataGeracao = DATE '2026-11-20' AND HoraGeracao = '10:00:00'")
+                Sessao.Executa("DELETE FROM ESO_S1200_REMUN WHERE DataGeracao = DATE '2026-11-20' AND HoraGeracao = '10:00:00'")
                 ApagaGeracoes("S1200", sAntes)
             End Try
         End Using

@@ -15,10 +15,6 @@ Public Class Mends29SstTests
         TabelasESocialTests.CriaCertificado()
     End Sub
 
-    Private Shared Sub Executa(ByVal pSql As String)
-        CR77LibLogin.HSIS.BDConexao.Execute(pSql)
-    End Sub
-
     ' Item pItem of Eventos Trabalhistas over December 2026, pPrepara ticking the filters; the signed files.
     Private Shared Function Gera(d As Sessao, pItem As Short, pForm As String, pEvento As String,
                                  Optional pPrepara As Action(Of Form) = Nothing) As List(Of XmlDocument)
@@ -33,23 +29,23 @@ Public Class Mends29SstTests
     ' Carla's clinical exam (with its ASO record) of pData, kind of exam pTipo, and an audiometry of
     ' the same day as its complementary exam when pAudio.
     Private Shared Sub Exame(pData As String, pTipo As Short, pAudio As Boolean)
-        Executa("INSERT INTO EXAME_MEDICO_PESSOA (expCodEmpresa, expCodPessoa, expCodExameMedico, expDataExame, expDataVecto, " &
+        Sessao.Executa("INSERT INTO EXAME_MEDICO_PESSOA (expCodEmpresa, expCodPessoa, expCodExameMedico, expDataExame, expDataVecto, " &
                 "expNroFilial, expNroMatrExterno, expCodLotacao, expTipoExameOcup, expParecer, expESProcRealizado, expExameRefSeq) " &
                 "VALUES ('01', 9003, 'CLIN', DATE '" & pData & "', DATE '" & pData & "' + 365, 2, 903, 'PRD', " & pTipo & ", '1', '0295', 1)")
-        Executa("INSERT INTO SAU_ASO (asoCodPessoa, asoCodExameMedico, asoDataExame, asoCodExameMedicoCompl, asoDataExameCompl, asoTipoReg) " &
+        Sessao.Executa("INSERT INTO SAU_ASO (asoCodPessoa, asoCodExameMedico, asoDataExame, asoCodExameMedicoCompl, asoDataExameCompl, asoTipoReg) " &
                 "VALUES (9003, 'CLIN', DATE '" & pData & "', 'CLIN', DATE '" & pData & "', 1)")
         If pAudio Then
-            Executa("INSERT INTO EXAME_MEDICO_PESSOA (expCodEmpresa, expCodPessoa, expCodExameMedico, expDataExame, expDataVecto, " &
+            Sessao.Executa("INSERT INTO EXAME_MEDICO_PESSOA (expCodEmpresa, expCodPessoa, expCodExameMedico, expDataExame, expDataVecto, " &
                     "expNroFilial, expNroMatrExterno, expCodLotacao, expTipoExameOcup, expParecer, expESProcRealizado, expExameRefSeq) " &
                     "VALUES ('01', 9003, 'AUDI', DATE '" & pData & "', DATE '" & pData & "' + 365, 2, 903, 'PRD', " & pTipo & ", '1', '0281', 1)")
-            Executa("INSERT INTO SAU_ASO (asoCodPessoa, asoCodExameMedico, asoDataExame, asoCodExameMedicoCompl, asoDataExameCompl, asoTipoReg) " &
+            Sessao.Executa("INSERT INTO SAU_ASO (asoCodPessoa, asoCodExameMedico, asoDataExame, asoCodExameMedicoCompl, asoDataExameCompl, asoTipoReg) " &
                     "VALUES (9003, 'CLIN', DATE '" & pData & "', 'AUDI', DATE '" & pData & "', 3)")
         End If
     End Sub
 
     Private Shared Sub RemoveExame(pData As String)
-        Executa("DELETE FROM EXAME_MEDICO_PESSOA WHERE expCodPessoa = 9003 AND expDataExame = DATE '" & pData & "'")
-        Executa("DELETE FROM SAU_ASO WHERE asoCodPessoa = 9003 AND asoDataExame = DATE '" & pData & "'")
+        Sessao.Executa("DELETE FROM EXAME_MEDICO_PESSOA WHERE expCodPessoa = 9003 AND expDataExame = DATE '" & pData & "'")
+        Sessao.Executa("DELETE FROM SAU_ASO WHERE asoCodPessoa = 9003 AND asoDataExame = DATE '" & pData & "'")
     End Sub
 
     ' An exam of November falls outside the interval of December: no S-2220 is made of it.
@@ -110,7 +106,7 @@ Public Class Mends29SstTests
     Public Sub Caged_FilialSemCnpj_UsaOCei()
         Using d As New Sessao("SUPERVISOR", "super123")
             Dim mdi As MDIObteLorial = d.Mdi()
-            Executa("UPDATE FILIAL SET filCGCCompleto = NULL, filCEINumero = '510123456789' WHERE filCodEmpresa = '01' AND filNroFilial = 2")
+            Sessao.Executa("UPDATE FILIAL SET filCGCCompleto = NULL, filCEINumero = '510123456789' WHERE filCodEmpresa = '01' AND filNroFilial = 2")
             Try
                 Sessao.Menu(mdi, "mnuOperOpc", 0)
                 Dim f As f77Caged40Port768 = OperacaoTests.Aberta(Of f77Caged40Port768)()
@@ -127,7 +123,7 @@ Public Class Mends29SstTests
                 Assert.DoesNotContain(d.Mensagens, Function(m) m.StartsWith("Erro "))
                 Assert.Contains("510123456789", s)
             Finally
-                Executa("UPDATE FILIAL SET filCGCCompleto = '11222333000262', filCEINumero = NULL WHERE filCodEmpresa = '01' AND filNroFilial = 2")
+                Sessao.Executa("UPDATE FILIAL SET filCGCCompleto = '11222333000262', filCEINumero = NULL WHERE filCodEmpresa = '01' AND filNroFilial = 2")
             End Try
         End Using
     End Sub

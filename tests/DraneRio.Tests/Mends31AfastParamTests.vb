@@ -14,10 +14,6 @@ Public Class Mends31AfastParamTests
         TabelasESocialTests.CriaCertificado()
     End Sub
 
-    Private Shared Sub Executa(ByVal pSql As String)
-        CR77LibLogin.HSIS.BDConexao.Execute(pSql)
-    End Sub
-
     ' Item 6 of Eventos Trabalhistas over December 2026, S-2210 and S-2230 ticked; the signed S-2210 files.
     Private Shared Function GeraCat(d As Sessao) As List(Of XmlDocument)
         Return TabelasESocialTests.GeraEvento(d, 6, "f77ESOSAfastLegais", "S2210", "", "mnueSocEventos",
@@ -38,9 +34,9 @@ Public Class Mends31AfastParamTests
     Public Sub S2210_DoisAcidentesNaGeracao_CadaCatLevaSoSuaParteESeuAgente()
         Using d As New Sessao("SUPERVISOR", "super123")
             d.Mdi()
-            Executa("INSERT INTO HIST_AFASTAMENTO (hafCodPessoa, hafCodEmpresa, hafNroFilial, hafTipoAfastamento, hafDataInicioAfast, " &
+            Sessao.Executa("INSERT INTO HIST_AFASTAMENTO (hafCodPessoa, hafCodEmpresa, hafNroFilial, hafTipoAfastamento, hafDataInicioAfast, " &
                     "hafDataRetorno, hafESIntegraESocial, hafObservacao) VALUES (9003, '01', 2, '15', DATE '2026-12-20', DATE '2026-12-22', 1, 'Queda')")
-            Executa("INSERT INTO HIST_ACIDTRAB_DOENCA_OCUP (hacCodPessoa, hacTipoAfastamento, hacDataInicioAfast, hacAcidDoenca, hacTipoCAT, " &
+            Sessao.Executa("INSERT INTO HIST_ACIDTRAB_DOENCA_OCUP (hacCodPessoa, hacTipoAfastamento, hacDataInicioAfast, hacAcidDoenca, hacTipoCAT, " &
                     "hacHoraAcidente, hacNroHorasTrab, hacESIniciativaCAT, hacESTpRegistrador, hacESCodSitGeradora, hacCodLocalAcid, " &
                     "hacESDescLogradouro, hacESNrLogradouro, hacCodMunicipio, hacEstadoAcid, hacLocalAtingido, hacAgCauAcid, hacRegPolicial) " &
                     "VALUES (9003, '15', DATE '2026-12-20', 1, 1, '14:00', '05:00', 1, 1, '200004300', '1', 'XV de Novembro', '300', " &
@@ -58,8 +54,8 @@ Public Class Mends31AfastParamTests
                     Assert.Equal(If(bPrimeiro, "302010600", "303005000"), TabelasESocialTests.Valor(oDoc, "agenteCausador/codAgntCausador"))
                 Next
             Finally
-                Executa("DELETE FROM HIST_ACIDTRAB_DOENCA_OCUP WHERE hacCodPessoa = 9003 AND hacDataInicioAfast = DATE '2026-12-20'")
-                Executa("DELETE FROM HIST_AFASTAMENTO WHERE hafCodPessoa = 9003 AND hafDataInicioAfast = DATE '2026-12-20'")
+                Sessao.Executa("DELETE FROM HIST_ACIDTRAB_DOENCA_OCUP WHERE hacCodPessoa = 9003 AND hacDataInicioAfast = DATE '2026-12-20'")
+                Sessao.Executa("DELETE FROM HIST_AFASTAMENTO WHERE hafCodPessoa = 9003 AND hafDataInicioAfast = DATE '2026-12-20'")
             End Try
         End Using
     End Sub
@@ -69,7 +65,7 @@ Public Class Mends31AfastParamTests
     Public Sub S2230_AcidenteDeTrabalhoDeTransito_LevaTpAcidTransito()
         Using d As New Sessao("SUPERVISOR", "super123")
             d.Mdi()
-            Executa("UPDATE HIST_AFASTAMENTO SET hafESTpAcidenteTransito = 2 WHERE hafCodPessoa = 9003 AND hafDataInicioAfast = DATE '2026-12-07'")
+            Sessao.Executa("UPDATE HIST_AFASTAMENTO SET hafESTpAcidenteTransito = 2 WHERE hafCodPessoa = 9003 AND hafDataInicioAfast = DATE '2026-12-07'")
             Try
                 GeraCat(d)
                 Dim fAf As Form = Application.OpenForms.Cast(Of Form).First(Function(x) x.GetType().Name = "f77ESOSAfastLegais")
@@ -83,7 +79,7 @@ Public Class Mends31AfastParamTests
                 Assert.Equal("01", TabelasESocialTests.Valor(oDoc, "iniAfastamento/codMotAfast"))
                 Assert.Equal("2", TabelasESocialTests.Valor(oDoc, "iniAfastamento/tpAcidTransito"))
             Finally
-                Executa("UPDATE HIST_AFASTAMENTO SET hafESTpAcidenteTransito = NULL WHERE hafCodPessoa = 9003 AND hafDataInicioAfast = DATE '2026-12-07'")
+                Sessao.Executa("UPDATE HIST_AFASTAMENTO SET hafESTpAcidenteTransito = NULL WHERE hafCodPessoa = 9003 AND hafDataInicioAfast = DATE '2026-12-07'")
             End Try
         End Using
     End Sub

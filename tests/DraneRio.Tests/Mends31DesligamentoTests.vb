@@ -14,10 +14,6 @@ Public Class Mends31DesligamentoTests
         TabelasESocialTests.CriaCertificado()
     End Sub
 
-    Private Shared Sub Executa(pSql As String)
-        CR77LibLogin.HSIS.BDConexao.Execute(pSql)
-    End Sub
-
     Private Shared Function Valor(pSql As String) As Object
         Return CR77LibLogin.HSIS.BDConexao.Execute(pSql).Fields(0).Value
     End Function
@@ -56,7 +52,7 @@ Public Class Mends31DesligamentoTests
             Try
                 Dim f As f77ESOS2399Deslig = GeraS2399(d)
                 ' sent and received by the government, with no quarantine: it can be excluded
-                Executa("UPDATE ESO_S2399_REMUN SET nrReciboRetorno = '1.2.0000000000000002399', dtFimQuar = NULL WHERE cpfTrab = '65432198746'")
+                Sessao.Executa("UPDATE ESO_S2399_REMUN SET nrReciboRetorno = '1.2.0000000000000002399', dtFimQuar = NULL WHERE cpfTrab = '65432198746'")
                 TabelasESocialTests.Clica(f, "CmdBusca")
                 TabelasESocialTests.Clica(f, "cmdExcluiEvento")
                 TabelasESocialTests.Clica(f, "cmdSelecionaTodos")
@@ -65,7 +61,7 @@ Public Class Mends31DesligamentoTests
                 Assert.Contains(d.Mensagens, Function(m) m.StartsWith("Foi gerado o evento de exclusão"))
                 Assert.Equal("S-2399", Valor("SELECT Evento FROM ESO_EXCLUSAO_EVENTOS WHERE nrReciboEvento = '1.2.0000000000000002399'"))
             Finally
-                Executa("DELETE FROM ESO_EXCLUSAO_EVENTOS WHERE nrReciboEvento = '1.2.0000000000000002399'")
+                Sessao.Executa("DELETE FROM ESO_EXCLUSAO_EVENTOS WHERE nrReciboEvento = '1.2.0000000000000002399'")
                 Mends29RemuneracaoTests.ApagaGeracoes("S2399", sAntes)
             End Try
         End Using
@@ -78,7 +74,7 @@ Public Class Mends31DesligamentoTests
             Try
                 Dim f As f77ESOS2399Deslig = GeraS2399(d)
                 ' sent, the government's receipt not back yet
-                Executa("UPDATE ESO_S2399_REMUN SET nrReciboRetorno = NULL WHERE cpfTrab = '65432198746'")
+                Sessao.Executa("UPDATE ESO_S2399_REMUN SET nrReciboRetorno = NULL WHERE cpfTrab = '65432198746'")
                 Dim sRel As String = Path.Combine(Path.GetTempPath(), "rr2399.txt")
                 File.Delete(sRel)
                 f.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crIMPRIME)
@@ -134,7 +130,7 @@ Public Class Mends31DesligamentoTests
             Try
                 Dim f As f77EsoAvisoPrevio = AtualizaS2250(d)
                 ' the notice cancelled on 10/12/2026 for other reasons (code 9)
-                Executa("UPDATE ESO_AVISO_PREVIO SET dtCancAvisoPrevio = DATE '2026-12-10', motivoCancAvisoPrevio = 9 " &
+                Sessao.Executa("UPDATE ESO_AVISO_PREVIO SET dtCancAvisoPrevio = DATE '2026-12-10', motivoCancAvisoPrevio = 9 " &
                         "WHERE cpfTrab = '52998224725' AND DataGeracao + HoraGeracao::time > TIMESTAMP '" & sAntes & "'")
                 f.opTipoEvento(1).Value = True
                 f.lstLista.ListIndex = 0
