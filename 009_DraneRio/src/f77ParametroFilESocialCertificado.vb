@@ -55,6 +55,7 @@ Friend Class f77ParametroFilESocialCertificado
             vSerialCert = Mid(vs_SerialCertificado, (InStr(vs_SerialCertificado, "NS=")) + 3, 32)
             ' Today has no time part, so a certificate is still accepted on its expiry day.
             If VBLibrary.VB6Methods.CDate6(vs_ValidadeCert) < Today Then
+                vSerialCert = ""
                 VBLibrary.VB6Methods.MsgBox6("Validade do Certificado Digital inválida!", MsgBoxStyle.Exclamation, Nothing)
                 Exit Sub
             End If
@@ -124,10 +125,9 @@ Trata_Erro:
                 Exit Sub
 
             Case "CANCELA"
-                CRTBAR1.CR_SetBarra("1222200")
-
                 L_LIB.P_ModoOperacao = 0
                 LimpaTela()
+                CRTBAR1.CR_SetBarra("1222200")
                 Exit Sub
 
         End Select
@@ -158,8 +158,7 @@ TrataErro:
 
 
     ''' <summary>
-    ''' Removes every row for the company and branch. Errors end the sub silently, so the caller
-    ''' cannot tell whether anything was deleted.
+    ''' Removes every row for the company and branch. Errors are raised again to the caller.
     ''' </summary>
     Public Sub ExcluiCertificado(ByRef pEmpresa As String, ByRef pFilial As Integer)
 
@@ -174,14 +173,17 @@ TrataErro:
 
         CR77LibLogin.HSIS.BDConexao.Execute(lsSQL)
 
+        Exit Sub
+
 Trata_Erro:
+        Err.Raise(Err.Number, Err.Source, Err.Description)
 
     End Sub
 
 
     ''' <summary>
     ''' Matches the row by company and branch only. It updates when a row exists and inserts
-    ''' otherwise. Any error ends the sub silently.
+    ''' otherwise. Any error is raised again to the caller.
     ''' </summary>
     Public Sub SalvaCertificado(ByRef pEmpresa As String, ByRef pFilial As Integer, ByRef pRazaoSoc As String, ByRef pCNPJ As String, ByRef pValidade As Object, ByRef pSerial As String)
 
@@ -224,7 +226,10 @@ Trata_Erro:
 
         CR77LibLogin.HSIS.BDConexao.Execute(lsSQL)
 
+        Exit Sub
+
 Trata_Erro:
+        Err.Raise(Err.Number, Err.Source, Err.Description)
 
     End Sub
 
