@@ -394,6 +394,8 @@ L7:
 
                     linA = linA + 1
 
+                Else
+                    .LeProximo()
                 End If
 
                 ' When the loop passes the last allocated row, the grid grows by one row so the
@@ -527,6 +529,7 @@ L0:
         Else
             f77BuscaSequencia = 1
         End If
+        rsBusca.Close()
 
 L0:
         rsBusca = Nothing
