@@ -346,6 +346,8 @@ TrataErro:
                         .LeProximo()
                     Next
                     lLinha = lLinha + 1
+                Else
+                    .LeProximo()
                 End If
 
                 ' This grows the grid by one row whenever filling reaches the last row, so one
@@ -461,6 +463,7 @@ TrataErro:
         f77BuscaSequencia = If(IsNull6(rs("MaxCod").Value) = False, rs("MaxCod").Value + 1, 1)
 
 Fim:
+        If Not rs Is Nothing AndAlso rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
         rs = Nothing
         Exit Function
 
