@@ -71,6 +71,7 @@ Friend Class f77ParametroFilialESocial
                 If Trim(txEmpresaOrigem.Text) = "" Then
                     oErr.CR_Msg(24, 16, "Crítica")
                     cmdPList(3).SetFocus()
+                    MousePointer = 0
                     Exit Sub
                 End If
                 PL1.Tipo = CRPLst80.crEnumTipoPickList.crPLstSimples
@@ -218,6 +219,7 @@ Erro_Cmd_Transporte:
                                 .FilConteudoParam = If(oRs.Fields("eprTpProcesso").Value = 2, "J", "A")
                                 .Salva(1)
                             End If
+                            oRs.Close()
                         End If
                     End With
                     ' The S-1000 event is flagged as changed after every confirmed include or
@@ -270,6 +272,7 @@ Erro_Cmd_Transporte:
                                 .FilConteudoParam = If(oRs.Fields("eprTpProcesso").Value = 2, "J", "A")
                                 .Salva(1)
                             End If
+                            oRs.Close()
                         End If
                     End With
                     oModObj.CR_f77CtrGerEventoAlt("S-1000")
@@ -313,8 +316,7 @@ Erro_Cmd_Transporte:
                     If .FilNroSequencial = 120 Then
                         .FilNroSequencial = 110
                         .Exclui()
-                    End If
-                    If .FilNroSequencial = 110 Then
+                    ElseIf .FilNroSequencial = 110 Then
                         .FilNroSequencial = 120
                         .Exclui()
                     End If
@@ -534,6 +536,7 @@ Erro_Grid:
         If liReturn = vbIgnore Then
             Resume Next
         End If
+        grCot.Redraw = True
         MousePointer = 0
 
     End Sub
