@@ -86,9 +86,9 @@ Partial Class f77ParametroGlobalESocial
                         If .Retorno = 0 Then
                             oAudit.CR_Registra("Parametros Globais eSocial/Exclui/Nro:" & P_GloESNroSeql)
                             CRTBAR1.CR_ClicaBotao(crTBNovo)
+                            oModObj.CR_f77CtrGerEventoAlt("S-1000")
                         End If
                     End With
-                    oModObj.CR_f77CtrGerEventoAlt("S-1000")
                     Me.MousePointer = 0
                 End If
             Case "CANCELA"
