@@ -157,10 +157,10 @@ TrataErro:
 
     Private Sub Form_Unload(ByRef Cancel As Short) Handles MyBase.Unload
 
-        If lfCancela Then
-            ' On cancel the P_GloES globals are left as they were and the caller gets ecrNenhuma.
+        If lfCancela Or Not VBLibrary.VB6Methods.IsNumeric6(txNroParam.Text) Then
+            ' On cancel, or with no numeric number, the P_GloES globals are left as they were and
+            ' the caller gets ecrNenhuma.
             P_CodRetorno = eCodRetorno.ecrNenhuma
-            f77ParametroEmpresaESocialEdita = Nothing
             Exit Sub
         End If
 
@@ -258,7 +258,7 @@ TrataErro:
             ' Setting KeyAscii to 0 discards the Enter key once it has triggered the lookup.
             KeyAscii = 0
 
-            If VBLibrary.VB6Methods.IsNumeric6(Me.txNroParam.Text) Then
+            If VBLibrary.VB6Methods.IsNumeric6(Me.txNroParam.Text) AndAlso Math.Abs(Val(Me.txNroParam.Text)) <= Short.MaxValue Then
                 Call sDescrParam(CShort(Val(Me.txNroParam.Text)))
                 Call sDescrPnl(CShort(Val(Me.txNroParam.Text)))
                 ' Numbers 1 and 29 leave focus on the number; any other moves it to the content.
@@ -278,7 +278,7 @@ TrataErro:
     Private Sub txNroParam_LostFocus() Handles txNroParam.LostFocus
 
         With Me
-            If VBLibrary.VB6Methods.IsNumeric6(.txNroParam.Text) Then
+            If VBLibrary.VB6Methods.IsNumeric6(.txNroParam.Text) AndAlso Math.Abs(Val(.txNroParam.Text)) <= Short.MaxValue Then
                 Call sDescrParam(CShort(Val(.txNroParam.Text)))
                 Call sDescrPnl(CShort(Val(.txNroParam.Text)))
                 If (CDbl(.txNroParam.Text) <> 1) And (CDbl(.txNroParam.Text) <> 29) Then
