@@ -156,9 +156,13 @@ Partial Class f77ProcessoCadastro
                 Me.CRTBAR1.CR_SetBotao(crGravaGrid, crBotaoHabil)
                 Me.CRTBAR1.CR_SetBotao(crOpcoes, crBotaoSuprimido)
 
+                Me.grProgPC.Col = 0
+                If Trim$(Me.grProgPC.Text) = "" Then
+                    Exit Sub
+                End If
+                P_eprNrProcesso = Me.grProgPC.Text
                 P_eprNroFilial = Me.iNroFilial
-                ' The delete acts on P_eprNrProcesso, which is set by the last grid click or edit,
-                ' not by re-reading the current row.
+                ' The delete acts on P_eprNrProcesso, which is read from the current row just above.
                 If oErr.CR_Msg(12, 292, "Exclusão") = vbYes Then
                     Me.MousePointer = VBRUN.MousePointerConstants.vbHourglass
                     With oProcESoc
@@ -510,6 +514,7 @@ TrataErro:
 
                 grProgPC.Col = 11
                 grProgPC.CellAlignment = 5
+                ' Habilitado holds the edit form's "Processo Desabilitado" box, so 1 shows as not enabled.
                 grProgPC.Text = If(.Habilitado = 1, "Não", "Sim")
 
                 grProgPC.Col = 12
