@@ -58,7 +58,8 @@ Friend Class f77SelDiretorio
         Me.Icon = FMDI.Icon
         Call CR_s76CenterForm(Me)
 
-        ' Reopens at the folder saved by an earlier use.
+        ' Reopens at the folder saved by an earlier use, when that folder is still available.
+        On Error Resume Next
         Me.Dir1.Path = gsDiretorio
 
     End Sub
