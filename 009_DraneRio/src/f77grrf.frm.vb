@@ -444,6 +444,8 @@ L1:
 		' branches in the group give vtFilial(0..3), with branch numbers in ascending order at
 		' 1..3.
 		ReDim vtFilial(iQuant)
+		dsetaux.Close()
+		dsetaux = Nothing
 		
 		SqlTmp = "SELECT parFilNroFilial FROM PARAMETRO_FILIAL WHERE"
 		SqlTmp = SqlTmp & " parFilCodEmpresa = '" & Replace(sCodEmp, "'", "''") & "'"
