@@ -90,6 +90,10 @@ Friend Class o76CargaHoraria
         End If
 
 SAI_BUSCA:
+        On Error Resume Next
+        If Not pDset Is Nothing Then
+            If pDset.State = ADODB.ObjectStateEnum.adStateOpen Then pDset.Close()
+        End If
 
         pDset = Nothing
         Exit Function
