@@ -846,7 +846,7 @@ Err_BuscaDados:
         If rs.EOF = True Then
             If pModo = CR77Lib.CR_MOA_ALTERACAO Then
                 mvarRetorno = CR77Lib.CR_ERR_NOEXISTIR
-                Exit Sub
+                GoTo Saida
             Else
                 pModo = CR77Lib.CR_MOA_INCLUSAO
             End If
@@ -855,7 +855,7 @@ Err_BuscaDados:
                 pModo = CR77Lib.CR_MOA_ALTERACAO
             Else
                 mvarRetorno = CR77Lib.CR_ERR_EXISTIR
-                Exit Sub
+                GoTo Saida
             End If
         End If
 
@@ -980,7 +980,7 @@ Err_Salva:
             End If
 
             'mvarNomeExtenso
-            mvarNomePessoa = .Fields("mteNomeExtenso").Value
+            mvarNomePessoa = "" & .Fields("mteNomeExtenso").Value
 
             'prfCodPessoa
             If VB6VariantMethods.IsNull6(.Fields("prfCodPessoa").Value) Then
