@@ -319,6 +319,7 @@ LeTrataErro:
             mChaveExiste = True
             BuscaChave = True
         End If
+        rs.Close()
 
         mBuscaChave = True
 
@@ -404,6 +405,7 @@ LeTrataErro:
             mCnx.Execute(mSQLGer.CR_SQLGerado)
         Else
             Call oErr.CR_ExibeErros(1019, mSQLGer.CR_MsgErro & vbNewLine & mSQLGer.CR_SQLGerado, 16, "Método: Salva", 0)
+            mRetorno = 2
             Exit Sub
         End If
 
