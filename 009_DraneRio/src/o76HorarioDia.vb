@@ -171,6 +171,7 @@ Friend Class o76HorarioDia
 		' not 0, never reach the grouping.
 		If mCtrFaseGer = 0 Then
 			mCodJorESocial = ""
+			Call sFechaDset()
 			mDset = Nothing
 			
 			mDset = New ADODB.Recordset
@@ -750,6 +751,7 @@ L0:
 		End If
 		
 		
+        Call sFechaDset()
         mDset = Nothing
 		
 		mDset = New ADODB.Recordset
@@ -1231,6 +1233,7 @@ L0:
 		End If
 		
 		
+        Call sFechaDset()
         mDset = Nothing
 		
 		mDset = New ADODB.Recordset
@@ -1293,6 +1296,7 @@ L0:
         End If
 
 
+        Call sFechaDset()
         mDset = Nothing
 
         mDset = New ADODB.Recordset
@@ -1386,6 +1390,7 @@ L0:
 		mBuscaChave = True
 L1: 
 		
+		If rBC IsNot Nothing AndAlso rBC.State <> 0 Then rBC.Close()
 		rBC = Nothing
 		Exit Function
 L2: 
@@ -1537,6 +1542,7 @@ L1:
 						mCnx.Execute(.CR_SQLGerado,  , -1)
 					Else
 						Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva")
+						mRetorno = 2
 						Exit Sub
 					End If
 				End With
@@ -1644,6 +1650,7 @@ L1:
                             mCnx.Execute(.CR_SQLGerado, , -1)
                         Else
                             Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva")
+                            mRetorno = 2
                             Exit Sub
                         End If
                     End With
@@ -1707,6 +1714,7 @@ L1:
                     mCnx.Execute(.CR_SQLGerado, , -1)
                 Else
                     Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva")
+                    mRetorno = 2
                     Exit Sub
                 End If
             End With
@@ -1717,10 +1725,10 @@ L2:
 		Exit Sub
 L3: 
 		
-		' When the error display returns 4, execution resumes at L1, and the statement is built
-		' and run again from the start. In the five-day mode this restarts at DiaSemana 2. Any
+		' When the error display returns 4, the statement that failed runs again. In the
+		' five-day mode the days already written are not inserted again. Any
 		' other answer ends with Retorno 2.
-		If CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Salva") = 4 Then Resume L1
+		If CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Salva") = 4 Then Resume
 		
 		mRetorno = 2
 		Resume L2
@@ -2093,15 +2101,20 @@ L0:
 			End If
 		End If
 	End Sub
+	Private Sub sFechaDset()
+		On Error Resume Next
+		If mDset IsNot Nothing AndAlso mDset.State <> 0 Then mDset.Close()
+	End Sub
 	' cria os metodos de inicializacao e terminacao da classe
 	Private Sub Class_Initialize_VB6()
     End Sub
 
     ''' <summary>
-    ''' Only drops the recordset reference. The connection passed in BDConexao is not closed here.
+    ''' Closes and drops the recordset. The connection passed in BDConexao is not closed here.
     ''' </summary>
     Private Sub Class_Terminate_VB6()
         On Error Resume Next
+        Call sFechaDset()
         mDset = Nothing
     End Sub
 
