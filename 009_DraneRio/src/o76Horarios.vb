@@ -67,6 +67,9 @@ Friend Class o76Horarios
             Exit Sub
         End If
 
+        If Not mDset Is Nothing Then
+            If (mDset.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then mDset.Close()
+        End If
         mDset = Nothing
         mDset = New ADODB.Recordset
 
@@ -443,6 +446,8 @@ TrataErro:
         mBuscaChave = True
 
 Sair:
+        On Error Resume Next
+        If Not mDset Is Nothing Then mDset.Close()
         mDset = Nothing
 
         Exit Function
@@ -563,6 +568,7 @@ MontaSQL:
                 mCnx.Execute(.CR_SQLGerado)
             Else
                 Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
@@ -821,6 +827,9 @@ TrataErro:
     ''' </summary>
     Private Sub Class_Terminate_VB6()
         On Error Resume Next
+        If Not mDset Is Nothing Then
+            If (mDset.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then mDset.Close()
+        End If
         mDset = Nothing
     End Sub
 
