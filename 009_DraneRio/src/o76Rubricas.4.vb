@@ -415,9 +415,9 @@ Err_MoveDados:
 Err_BuscaDados:
         Call oErr.CR_TrataErros(Err.Number, Err.Description, 0, "Busca Dados")
 
-        ' On error this routine reports 1, the same code as end of data. The Tfr and Prior
-        ' routines report 2 in the same case.
-        mvarRetorno = 1
+        ' On error this routine reports 2, as opposed to 1, which means end of data. The Tfr and
+        ' Prior routines report 2 in the same case.
+        mvarRetorno = 2
 
     End Sub
 
