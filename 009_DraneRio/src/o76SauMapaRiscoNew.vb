@@ -1891,8 +1891,8 @@ Salva_error:
         mvarSQLp = mvarSQLp & " OR slrGerDataEliminacaoRisco is Null)"
 
         ' The count runs on exactly the same FROM and WHERE text as the data query, so NrRegistros
-        ' matches the rows returned. mvarDset holds the one-row count result until the data query
-        ' replaces it.
+        ' matches the rows returned. mvarDset holds the one-row count result until it is closed
+        ' before the data query.
         mvarDset = mvarCn.Execute("SELECT Count(*) AS NrReg" & mvarSQLp, , 0)
 
         If Not mvarDset.EOF Then
@@ -1901,6 +1901,9 @@ Salva_error:
         Else
             mvarNrRegistros = 0
         End If
+
+        mvarDset.Close()
+        mvarDset = Nothing
 
         mvarSQLp = "SELECT * " & mvarSQLp
 
