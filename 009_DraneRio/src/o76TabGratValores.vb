@@ -149,6 +149,7 @@ Friend Class o76TabGratValores
         ' it.
         If Not mvarDset Is Nothing Then
             mvarDset.Close()
+            mvarDset = Nothing
         End If
         WSQL = "SELECT * FROM GRATIF_VALOR "
         WSQL = WSQL & " WHERE gvlCodEmpresa = '" & Replace(mgvlCodEmpresa, "'", "''") & "'"
@@ -424,12 +425,15 @@ Trata_Erro:
 
     Private Sub Class_Terminate_VB6()
         On Error Resume Next
+        If Not mvarDset Is Nothing Then
+            mvarDset.Close()
+        End If
         mvarDset = Nothing
         mvarCn = Nothing
     End Sub
 
     ''' <summary>
-    ''' Drops the references to the recordset and the connection without closing either one.
+    ''' Closes the recordset and drops the references to it and the connection, without closing the connection.
     ''' Closing the connection assigned through BD is left to whoever assigned it.
     ''' </summary>
     Public Sub Dispose() Implements IDisposable.Dispose
