@@ -110,6 +110,9 @@ Friend Class o76VersaoPrograma
         End If
 
         'Cria o recordset
+        If Not IsNothing(mvarDset) Then
+            If mvarDset.State = ObjectStateEnum.adStateOpen Then mvarDset.Close()
+        End If
         mvarDset = Nothing
         mvarDset = New Recordset
 
