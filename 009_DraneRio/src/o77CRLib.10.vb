@@ -87,6 +87,8 @@ TrataERR0:
                 SQL = SQL & " AND DataPrevista < " & CR77Lib.oLib.CR_FormatData((vData), mvarTipoBanco)
                 SQL = SQL & " AND AtivRealizada = 0"
 
+                rs.Close()
+                rs = Nothing
                 rs = CR77LibLogin.HSIS.BDConexao.Execute(SQL, , 0)
 
                 If Not rs.EOF Then
@@ -516,6 +518,8 @@ TrataErr0:
                 pCodProcSel = RS.Fields("pcaCodProcSeletivo").Value
                 SQL = "SELECT * FROM RES_PROC_SELETIVO"
                 SQL = SQL & " WHERE pslCodProcSeletivo = '" & Replace(pCodProcSel, "'", "''") & "'"
+                RS.Close()
+                RS = Nothing
                 RS = CR77LibLogin.HSIS.BDConexao.Execute(SQL, , 0)
                 If Not RS.EOF Then
                     pCodcargo = RS.Fields("pslCodCargo").Value
