@@ -136,7 +136,7 @@ LbErro:
 
     On Error GoTo vLbTrataErro
 
-    vSql = "SELECT CES_TABSAL_VIGENCIA.CodTabela"
+    vSql = "SELECT CES_TABSAL_VIGENCIA.CodTabela, CES_TABSAL_VIGENCIA.CodGrupo, CES_TABSAL_VIGENCIA.DataVigencia"
     CR_f77GetInfoTabelaSalarial = ""
 
     vSql = vSql & " FROM "
