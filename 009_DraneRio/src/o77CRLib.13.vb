@@ -163,6 +163,8 @@ L2:
 
             End If
 
+            CR_f77CtrGerEventoSet = True
+
 CR_f77CtrGerEventoSet_Fim:
 
             If Not mvarRs Is Nothing Then
