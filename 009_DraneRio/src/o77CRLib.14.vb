@@ -198,7 +198,7 @@ Trata_Erro:
         ' dismissal.
         If pTipo = 1 Or pTipo = 2 Then
             sSql = "SELECT * FROM GRATIF_PESSOA where gpsCodPessoa = " & pCodPessoa
-            sSql = sSql & " and (gpsDataIniFuncConf <= " & oLib.CR_FormatData(pDtIni, HSIS.BDClasse) & " and gpsDataFimFuncConf is null)"
+            sSql = sSql & " and ((gpsDataIniFuncConf <= " & oLib.CR_FormatData(pDtIni, HSIS.BDClasse) & " and gpsDataFimFuncConf is null)"
             If Not IsDate6(pDtFim) Then
                 sSql = sSql & " or gpsDataFimFuncConf >= " & oLib.CR_FormatData(pDtIni, HSIS.BDClasse)
             Else
@@ -209,6 +209,7 @@ Trata_Erro:
                 sSql = sSql & " or (gpsDataIniFuncConf <= " & oLib.CR_FormatData(pDtIni, HSIS.BDClasse) & " and gpsDataFimFuncConf >= " & oLib.CR_FormatData(pDtFim, HSIS.BDClasse) & ")"
                 sSql = sSql & " or (gpsDataIniFuncConf <= " & oLib.CR_FormatData(pDtIni, HSIS.BDClasse) & " and gpsDataFimFuncConf <= " & oLib.CR_FormatData(pDtFim, HSIS.BDClasse) & " and gpsDataFimFuncConf >= " & oLib.CR_FormatData(pDtIni, HSIS.BDClasse) & ")"
             End If
+            sSql = sSql & ")"
             oTabGrat = HSIS.BDConexao.Execute(sSql, , 0)
             If Not oTabGrat.EOF Then
                 CR_f77GetRestricaoFuncConf = True
@@ -228,8 +229,8 @@ Trata_Erro:
         ' Only substitutions with no dismissal date count.
         sSql = sSql & " and DataDispensa is null"
         If IsDate6(pDtFim) Then
-            sSql = sSql & " AND DataDesignacao <= " & oLib.CR_FormatData(pDtFim, HSIS.BDClasse)
-            sSql = sSql & " or (DataDesignacao >= " & oLib.CR_FormatData(pDtIni, HSIS.BDClasse) & " and DataDesignacao <= " & oLib.CR_FormatData(pDtFim, HSIS.BDClasse) & ")"
+            sSql = sSql & " AND (DataDesignacao <= " & oLib.CR_FormatData(pDtFim, HSIS.BDClasse)
+            sSql = sSql & " or (DataDesignacao >= " & oLib.CR_FormatData(pDtIni, HSIS.BDClasse) & " and DataDesignacao <= " & oLib.CR_FormatData(pDtFim, HSIS.BDClasse) & "))"
         End If
 
         oTabGrat = HSIS.BDConexao.Execute(sSql, , 0)
@@ -329,6 +330,8 @@ Trata_Erro:
                 'Se o vínculo foi extinto segundo a REGEX do empregado, então não avalia data de fim do período.
                 sSql = "SELECT  * FROM SELECAO_RESCISAO WHERE "
                 sSql = sSql & " rscCodPessoa=" & pCodPessoa
+                If Not oTab2 Is Nothing Then oTab2.Close()
+                oTab2 = Nothing
                 oTab2 = HSIS.BDConexao.Execute(sSql, , 0)
                 If oTab2.EOF Then
                     pDtIniReal = ""
@@ -508,6 +511,8 @@ Trata_Erro:
                 sSql = "SELECT cadCodTipoContrTRCT FROM TIPCONTR "
                 sSql = sSql & " WHERE cadCodDetAssunto = '" & Replace(oTab.Fields("pfuTipoContrato").Value, "'", "''") & "'"
                 ' The TRCT lookup replaces oTab, so the exit block closes this second recordset.
+                oTab.Close()
+                oTab = Nothing
                 oTab = HSIS.BDConexao.Execute(sSql, , 0)
                 ' If TIPCONTR has no row for the contract type, reading the field fails and the
                 ' handler returns an empty string.
