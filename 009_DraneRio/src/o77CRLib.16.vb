@@ -179,6 +179,7 @@ CR_Erro:
             CR_f77GetGenerica = ""
             pObjeto = ""
         End If
+        mrRst.Close()
         mrRst = Nothing
         Exit Function
 
@@ -270,6 +271,7 @@ CR_Erro:
             mrRst.MoveNext()
 
         End While
+        mrRst.Close()
         mrRst = Nothing
         Exit Sub
 
@@ -447,7 +449,7 @@ CR_Erro:
             End If
         End With
 
-        CR_f77SalvaEntradaModulo = False
+        CR_f77SalvaEntradaModulo = True
 
 CR_Sai:
         If Not oRst Is Nothing Then
@@ -584,6 +586,8 @@ CR_Erro:
 
             msSql = msSql & " ORDER BY DataOcupacao DESC"
 
+            mrRst.Close()
+            mrRst = Nothing
             mrRst = HSIS.BDConexao.Execute(msSql)
             If Not mrRst.EOF Then
                 ' A later occupant of the same vacancy means the person no longer holds it, so 0
