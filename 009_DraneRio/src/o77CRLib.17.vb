@@ -556,9 +556,11 @@ TrataErro:
                 lokMaiorPeriodoAfast = lokDiasAfast
                 pTipoRetorno = 0
 
-                ' This runs the same query again, but this loop adds every earlier record with no
-                ' CID-prefix match and no check of hafDataRetorno, unlike the first loop, so
+                ' This runs the same query again, but this loop adds every earlier record that has
+                ' a return date, with no CID-prefix match, unlike the first loop, so
                 ' records skipped there are counted here.
+                rsConsult.Close()
+                rsConsult = Nothing
                 rsConsult = HSIS.BDConexao.Execute(lokSql, , 0)
                 If rsConsult.EOF Then
                     CR_f77VerifAtestados = False
@@ -567,8 +569,10 @@ TrataErro:
 
                 Do Until rsConsult.EOF
                     lokReserva = "" & rsConsult.Fields("hafReserva").Value
-                    lokDiasAfast = VB6VariantMethods.DateDiff6("d", rsConsult.Fields("hafDataInicioAfast").Value, rsConsult.Fields("hafDataRetorno").Value) + 1
-                    lokMaiorPeriodoAfast = lokMaiorPeriodoAfast + lokDiasAfast
+                    If VB6Methods.IsDate6(rsConsult.Fields("hafDataRetorno").Value) Then
+                        lokDiasAfast = VB6VariantMethods.DateDiff6("d", rsConsult.Fields("hafDataInicioAfast").Value, rsConsult.Fields("hafDataRetorno").Value) + 1
+                        lokMaiorPeriodoAfast = lokMaiorPeriodoAfast + lokDiasAfast
+                    End If
                     rsConsult.MoveNext()
                 Loop
 
@@ -667,6 +671,8 @@ TrataErro:
 
             With oSQL
                 If .CR_Traduz(lokSql, False) Then
+                    Tabela.Close()
+                    Tabela = Nothing
                     Tabela = HSIS.BDConexao.Execute(.CR_SQLGerado, , 0)
                 Else
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "VerificaEntradaEstação", 0)
@@ -769,6 +775,7 @@ TrataErro:
         '                   pEmpCargo : Empresa do cargo
         '                   pCodcargo : Código do cargo
         Dim lokSql As String
+        Dim rsConsult As ADODB.Recordset
 
         On Error GoTo TrataErro
 
@@ -786,11 +793,16 @@ TrataErro:
         lokSql = lokSql & " AND SAU_EXM_GHE_CARGOS.sgcCodGHE = GHE_LOTACAO_CARGO.CodGHE"
         lokSql = lokSql & " AND GHE_LOTACAO_CARGO.CodCargo = '" & Replace(pCodcargo, "'", "''") & "'"
 
-        If Not HSIS.BDConexao.Execute(lokSql, , 0).EOF Then
+        rsConsult = HSIS.BDConexao.Execute(lokSql, , 0)
+        If Not rsConsult.EOF Then
             CR_f77VerifExameGHECargosLot = True
         End If
 
 TrataSaida:
+        If Not rsConsult Is Nothing Then
+            rsConsult.Close()
+        End If
+        rsConsult = Nothing
         Exit Function
 TrataErro:
         ' Errors are not shown here. Any failure returns False.
