@@ -28,7 +28,7 @@ Partial Friend Class o77CRLib
         Dim rs As ADODB.Recordset
 
         strSQL = "SELECT * FROM " _
-                & " SAU_EXM_GHE_CARGOS, ESO_REG_PRELIMINAR"
+                & " ESO_REG_PRELIMINAR"
 
         CR_f77VerifAdmPendentes = False
 
@@ -199,6 +199,7 @@ Trata_Erro:
         Dim eDiaSemana, eLimp As Short
         Dim eHora, eMinuto As Short
         Dim vHorAtu As String
+        Dim vHorIni As String
 
 
         On Error GoTo Trata_Erro
@@ -214,6 +215,7 @@ Trata_Erro:
         ' checks compare strings, so InicioRestricao and FimRestricao must be four zero-padded
         ' digits.
         vHorAtu = VB.Left(vHorAtu, 2) & Mid(vHorAtu, 4, 2)
+        vHorIni = vHorAtu
 
 
         CR_f77VerificaRestrHorario = False
@@ -275,6 +277,8 @@ Trata_Erro:
 
 
                     Loop
+
+                    vHorAtu = vHorIni
 
                     ' The warning is skipped while a generation process is active, so that run is
                     ' not interrupted by a message box.
