@@ -542,9 +542,7 @@ Erro_Renamed:
         sSql = sSql & " AND rubCodigoRubrica = " & pRubCod
 
         rs = CR77LibLogin.ZENTATRA.BDConexao.Execute(sSql, , 0)
-        If Not rs.EOF Then
-            CR_fExisteRubrica = True
-        End If
+        CR_fExisteRubrica = Not rs.EOF
 
         If Not rs Is Nothing Then
             rs.Close()
