@@ -40,7 +40,7 @@ Partial Friend Class o77CRLib
         iMaxVersao = Val(Mid(("" & prRegSys.Fields("dbvVersao").Value), 7))
         Do While Not prRegSys.EOF
             iNumVersao = Val(Mid(("" & prRegSys.Fields("dbvVersao").Value), 7))
-            If iNumVersao > iMaxVersao Then
+            If iNumVersao > iMaxVersao And Left(("" & prRegSys.Fields("dbvVersao").Value), 4) = Left(sVersao, 4) Then
                 sVersao = "" & prRegSys.Fields("dbvVersao").Value
                 sDtGeracao = VB6Methods.Format6("" & prRegSys.Fields("dbvDataGeracao").Value, "dd/mm/yyyy", 0, 0)
                 iMaxVersao = iNumVersao
@@ -55,12 +55,18 @@ Partial Friend Class o77CRLib
             If iPosSP > 4 Then
                 CR_f76GetDBVersao = Left(sVersao, 1) & "." & Mid(sVersao, 2, 1) & "." & Mid(sVersao, 3, 2)
             End If
-            CR_f76GetDBVersao = CR_f76GetDBVersao & "(" & Mid(sVersao, iPosSP) _
-            & ") - " & sDtGeracao
+            If iPosSP > 0 Then
+                CR_f76GetDBVersao = CR_f76GetDBVersao & "(" & Mid(sVersao, iPosSP) _
+                & ") - " & sDtGeracao
+            Else
+                CR_f76GetDBVersao = sVersao & " - " & sDtGeracao
+            End If
         End If
 
 Exit_Function:
-        prRegSys.Close()
+        If Not prRegSys Is Nothing Then
+            prRegSys.Close()
+        End If
         prRegSys = Nothing
         Exit Function
 GetDBVersao_Error:
