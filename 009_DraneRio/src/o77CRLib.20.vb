@@ -330,6 +330,7 @@ GeraErro:
 		Dim sSql As String = ""
 		Dim nPos As Short
 		Dim dInicio, dLimite As Object
+		Dim nMes As Short
 
 		CR_fGetAvosPessoa = 0
 
@@ -369,12 +370,14 @@ GeraErro:
 						'REGRA 3
 						'Avos calculados igual a zero
 						nPos = 0
+						nMes = 0
 
 						' The loop ends only when dLimite reaches pData. Rule 1 has already
 						' ensured the start is before pData, so dLimite passes the start first and
 						' the exit is always reached.
 						While True
-							dLimite = VB6VariantMethods.DateAdd6("m", 1, dLimite)
+							nMes = nMes + 1
+							dLimite = VB6VariantMethods.DateAdd6("m", nMes - 12, pData)
 							' Dates are compared as yyyy/mm/dd text so that string order matches
 							' date order.
 							If VB6Methods.Format6(dLimite, "yyyy/mm/dd", 0, 0) > VB6Methods.Format6(dInicio, "yyyy/mm/dd", 0, 0) Then
@@ -485,7 +488,7 @@ GeraErro:
 				TipoDeficiencia = rs.Fields("pfiTipoDeficiencia").Value
 			End If
 
-			CR_fGetCamFumTpDef = False
+			CR_fGetCamFumTpDef = True
 		End If
 
 GeraSai:
@@ -513,6 +516,7 @@ GeraErro:
 		pConteudo = ""
 
 		If oModObj.CR_fGetTipoCmpUsr(pNroSeql, pTipoCmp, pTamCmp) = -1 Then
+			CR_fGetCampoUsuario = -1
 			Exit Function
 		Else
 
@@ -621,6 +625,7 @@ GeraErro:
 		If Not rs.EOF Then
 			pCodAssuntoRet = "" & rs.Fields("cadCodDetAssunto").Value
 			pDenominacaoRet = "" & rs.Fields("cadDenominacao").Value
+			CR_fGetCausaESocial = True
 		End If
 
 GeraSaida:
@@ -653,6 +658,7 @@ GeraErro:
 		If Not rs.EOF Then
 			pCodAssuntoRet = "" & rs.Fields("cadCodDetAssunto").Value
 			pDenominacaoRet = "" & rs.Fields("cadDenominacao").Value
+			CR_fGetCausaHomologNet = True
 		End If
 
 GeraSaida:
