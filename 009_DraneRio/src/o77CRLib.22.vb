@@ -278,6 +278,7 @@ TrataErro:
         If Not RsTemp.EOF Then
             pCodAssuntoRet = RsTemp.Fields("cadCodDetAssunto").Value
             pDenominacaoRet = RsTemp.Fields("cadDenominacao").Value
+            CR_fGetDescrCaracPadrao = True
         End If
 FimPrc:
         If Not RsTemp Is Nothing Then
