@@ -159,6 +159,7 @@ Erro:
                     xSQL = xSQL & " WHERE masNroCampo=" & CStr(pNMasc)
                     xSQL = xSQL & " AND masCampoDesemp ='" & Replace(Trim(ADORs_Bco.Fields("bcoCodBancoAgencia").Value), "'", "''") & "'"
 
+                    If Not ADORs Is Nothing Then ADORs.Close()
                     ADORs = HSIS.BDConexao.Execute(xSQL)
 
                     If Not ADORs.EOF Then
@@ -222,6 +223,7 @@ TrataFim:
             xSQL = xSQL & " WHERE masNroCampo=" & CStr(pNMasc)
             xSQL = xSQL & " AND masCampoDesemp ='" & Replace(Trim(ADORs_Bco.Fields("bcoCodBancoAgencia").Value), "'", "''") & "'"
 
+            If Not ADORs Is Nothing Then ADORs.Close()
             ADORs = HSIS.BDConexao.Execute(xSQL)
 
             If Not ADORs.EOF Then
@@ -517,7 +519,7 @@ Erro:
         xSQL = xSQL & " WHERE lmoCodEmpresa = '" & Replace(pEmp, "'", "''") & "'"
         xSQL = xSQL & " AND lmoCodLotacao = '" & Replace(pCodLot, "'", "''") & "'"
         xSQL = xSQL & " AND lmoCodMaoObra = '" & Replace(pCodMDO, "'", "''") & "'"
-        xSQL = xSQL & " AND lmoCodTime = cadCodDetAssunto"
+        xSQL = xSQL & " AND lmoCodMaoObra = cadCodDetAssunto"
 
         ADORs = HSIS.BDConexao.Execute(xSQL)
 
