@@ -69,6 +69,8 @@ Err_Rotina:
         sSql = sSql & " SELECT craTextoAta "
         sSql = sSql & " FROM SAU_CIPA_REUNIAO_ORD_ATA, SAU_CIPA_REUNIAO_ORD "
         sSql = sSql & " WHERE craDataReuniao = croDataReuniao "
+        sSql = sSql & " AND craCodEmpresa = croCodEmpresa "
+        sSql = sSql & " AND craCodCIPA = croCodCipa "
         sSql = sSql & " AND croDataReuniaoEfetiva = " & CR77Lib.oLib.CR_FormatData(CStr(pDataReu), mvarTipoBanco)
         sSql = sSql & " AND craCodEmpresa = '" & Replace(pCodEmp, "'", "''") & "' "
         sSql = sSql & " AND craCodCIPA = '" & Replace(pCodCipa, "'", "''") & "' "
@@ -159,6 +161,9 @@ Err_Rotina:
             CR_fGetCpfMedico = p_oRs.Fields("smdCPFNumeroDigito").Value
         End If
 Fim_Rotina:
+        If Not p_oRs Is Nothing Then
+            p_oRs.Close()
+        End If
         p_oRs = Nothing
         Exit Function
 Err_Rotina:
@@ -178,6 +183,9 @@ Err_Rotina:
             CR_fGetNisMedico = p_oRs.Fields("smdNIS").Value
         End If
 Fim_Rotina:
+        If Not p_oRs Is Nothing Then
+            p_oRs.Close()
+        End If
         p_oRs = Nothing
         Exit Function
 Err_Rotina:
