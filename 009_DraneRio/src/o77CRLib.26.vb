@@ -259,6 +259,9 @@ Err_TrataErros:
          End If
       End If
 
+      oRs.Close()
+      oRs = Nothing
+
       mSql = "SELECT * FROM CONTROLE_GLOBAL"
 
       oRs = CR77LibLogin.HSIS.BDConexao.Execute(mSql, , 0)
