@@ -42,7 +42,7 @@ Partial Friend Class o77CRLib
 
 ' Shared cleanup for both the success path and the error path.
 L0:
-        rs.Close()
+        If Not rs Is Nothing Then rs.Close()
         rs = Nothing
 
         Exit Function
@@ -81,6 +81,7 @@ L1:
                     CR_fGetTipoContrESocial = .Fields("cadCodTipoContrESocial").Value
                 End If
             End If
+            .Close()
 
         End With
 
