@@ -220,6 +220,8 @@ L1:
             
             'Verifica se a Pessoa está dentro da Rescisão FP.
             
+            ssqlWK.Close()
+            ssqlWK = Nothing
             sSql = "SELECT rscCodPessoa FROM SELECAO_RESCISAO WHERE"
             sSql = sSql & " rscCodPessoa=" & pCPess
             
@@ -309,7 +311,7 @@ L2:
                 sSql = sSql & " AND plpInicPerAquisitivo <> " & CR77Lib.oLib.CR_FormatData(VB6Methods.CDate6(pDataIniAqs), mvarTipoBanco)
             End If
             'Testa se há varios periodos aquisitivos
-            If VB6ArrayMethods.UBound6(mvetDatas, 1) > 0 Then
+            If mvetDatas IsNot Nothing AndAlso VB6ArrayMethods.UBound6(mvetDatas, 1) > 0 Then
                 For j = 0 To VB6ArrayMethods.UBound6(mvetDatas, 1)
                     sSql = sSql & " AND plpInicPerAquisitivo <> " & CR77Lib.oLib.CR_FormatData(VB6Methods.CDate6(mvetDatas(j)), mvarTipoBanco)
                 Next
@@ -401,6 +403,8 @@ L1:
         ' to the plain number when assigned to the Short.
         nTotPessoaFilDest = 0 & ssqlWK.Fields("TotReg").Value
 
+        ssqlWK.Close()
+        ssqlWK = Nothing
         'Testar se existe Licença Médica
         sSql = "SELECT COUNT(hafCodPessoa) as TotReg "
         sSql = sSql & " FROM HIST_AFASTAMENTO WHERE "
@@ -418,6 +422,8 @@ L1:
         nTotPessoaComLicMed = 0 & ssqlWK.Fields("TotReg").Value
 
 
+        ssqlWK.Close()
+        ssqlWK = Nothing
         'Testar se existe Lic. Prêmio
         sSql = "SELECT COUNT(plpCodPessoa) as TotReg "
         sSql = sSql & " FROM PROGRAMACAO_LIC_PREMIO WHERE "
