@@ -249,7 +249,7 @@ CR_f76GetEmpresaDefault_pulaErro:
         pVlrInicial = 0
         pVlrFinal = 0
         If pCodGrupo <> "" Then
-            If Not CR_fGetTabSalVigente(1, pCodGrupo, lCodTabSal, lDataVigencia, 0, "") OrElse lCodTabSal <> "" Then
+            If CR_fGetTabSalVigente(1, pCodGrupo, lCodTabSal, lDataVigencia, 0, "") AndAlso lCodTabSal <> "" Then
                 lSQL = "SELECT T.ValorNivel"
                 lSQL = lSQL & " FROM CES_TABREF_NIVEL T,EMPRESA_DESCRITOR D"
                 lSQL = lSQL & " WHERE T.CodEmpresa=D.dcrCodEmpCargo"
@@ -260,6 +260,7 @@ CR_f76GetEmpresaDefault_pulaErro:
                 ' quoted here.
                 lSQL = lSQL & " AND T.DataVigencia=" & CR77Lib.oLib.CR_fFormatData(lDataVigencia, mvarTipoBanco)
                 lSQL = lSQL & " AND T.CodClasse='" & Replace(PCodClasse, "'", "''") & "'"
+                lSQL = lSQL & " ORDER BY T.ValorNivel"
                 rsDados = CR77LibLogin.ZENTATRA.BDConexao.Execute(lSQL, , 0)
                 If Not rsDados.EOF Then
                     ' pVlrInicial takes the first row read and pVlrFinal the last. With a single
