@@ -78,6 +78,8 @@ Partial Friend Class o77CRLib
 		sSQL = "SELECT cipCodPessoa, cipDataFimEstabilidade "
 		sSQL = sSQL & " FROM SAU_CIPA_MEMBRO " & " WHERE cipCodPessoa = " & pCodPessoa
 		sSQL = sSQL & " ORDER BY cipDataFimEstabilidade DESC "
+		aRS.Close()
+		aRS = Nothing
 		With HSIS.BDConexao
 			aRS = .Execute(sSQL, , 0)
 		End With
@@ -93,6 +95,8 @@ Partial Friend Class o77CRLib
 		sSQL = "SELECT * FROM HIST_AFASTAMENTO "
 		sSQL = sSQL & " WHERE hafCodPessoa = " & pCodPessoa
 		sSQL = sSQL & " ORDER BY hafDataInicioAfast DESC "
+		aRS.Close()
+		aRS = Nothing
 		With HSIS.BDConexao
 			aRS = .Execute(sSQL, , 0)
 		End With
@@ -145,6 +149,8 @@ NaoTemAfast:
 				If liTemProrrog = 0 Then
 					'verifica a estadilidade PCD da tabela PESSOA_FISICA
 					sSQL = "SELECT pfiEstabilidadePCD FROM PESSOA_FISICA WHERE pfiCodPessoa = " & pCodPessoa
+					aRS.Close()
+					aRS = Nothing
 					With HSIS.BDConexao
 						aRS = .Execute(sSQL, , 0)
 					End With
