@@ -129,10 +129,11 @@ TrataErro:
         rsRs = ZENTATRA.BDConexao.Execute(sSql, , 0)
         If Not rsRs.EOF Then
             Do While Not rsRs.EOF
-                ' A record counts when pData is earlier than its return date. The start of use is
-                ' not compared, so any record whose return date is still ahead gives 1. The sort
+                ' A record counts when pData is on or after its start of use and earlier than its
+                ' return date. The sort
                 ' order only changes which record stops the loop, not the result.
-                If VB6VariantMethods.DateDiff6("d", rsRs.Fields("hfgDataRetorno").Value, pData, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) < 0 Then
+                If VB6VariantMethods.DateDiff6("d", rsRs.Fields("hfgDataRetorno").Value, pData, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) < 0 _
+                   And VB6VariantMethods.DateDiff6("d", rsRs.Fields("hfgInicUsofruicao").Value, pData, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) >= 0 Then
                     cRet = 1
                     Exit Do
                 End If
