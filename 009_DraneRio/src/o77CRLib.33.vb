@@ -19,10 +19,9 @@ Partial Friend Class o77CRLib
 		
 		lSqlTemp = "UPDATE PESSOA_FUNC"
 		lSqlTemp = lSqlTemp & " SET "
-		' Both slots are set to 0 on every matching row, so a row that named the person only
-		' in slot 2 also loses its slot 1 value.
-		lSqlTemp = lSqlTemp & " pfuCodSecretaria1 = 0"
-		lSqlTemp = lSqlTemp & ",pfuCodSecretaria2 = 0"
+		' Only a slot that holds the person is set to 0; the other slot keeps its value.
+		lSqlTemp = lSqlTemp & " pfuCodSecretaria1 = CASE WHEN pfuCodSecretaria1 = " & CLng(pCodPessoa) & " THEN 0 ELSE pfuCodSecretaria1 END"
+		lSqlTemp = lSqlTemp & ",pfuCodSecretaria2 = CASE WHEN pfuCodSecretaria2 = " & CLng(pCodPessoa) & " THEN 0 ELSE pfuCodSecretaria2 END"
 		' The code is converted with CLng and written as a number. A value CLng cannot convert
 		' raises an error, so no update runs and False is returned.
 		lSqlTemp = lSqlTemp & " WHERE (pfuCodSecretaria1 = " & CLng(pCodPessoa)
@@ -605,6 +604,8 @@ Err_Inic:
 			Loop 
 		End If
 		
+		lRsTemp.Close()
+		lRsTemp = Nothing
 		lSqlTemp = "SELECT * FROM SOLIC_ALTERACAO_SALARIO "
 		lSqlTemp = lSqlTemp & " WHERE sasSituacao = 0"
 		'UPGRADE_WARNING: Acesso à configuração padrão da propriedade não foi detectado. Clique aqui para obter mais informações: 'ms-help://MS.VSCC.v100/dv_FirstChance/local/redirect.htm?keyword="6BA9B8D2-2A32-4B6E-8D36-44949974A5B4"'
@@ -633,9 +634,8 @@ Err_Inic:
 		End If
 		
 Desc_Inic: 
-		' The result is assigned here, after the error handler has resumed to this label. So
-		' on an error the function returns whatever lRet had reached (0, 1 or 2), not the 0
-		' set in Err_Inic.
+		' The result is assigned here from lRet, which the error handler sets to 0 before it
+		' resumes to this label.
 		CR_fVerifSolicAltSalarial = lRet
 		'UPGRADE_NOTE: O objeto lRsTemp não foi definido para Nothing. Clique aqui para obter mais informações: 'ms-help://MS.VSCC.v100/dv_commoner/local/redirect.htm?keyword="6E35BFF6-CD74-4B09-9689-3E1A43DF8969"'
 		If Not lRsTemp Is Nothing Then
@@ -646,6 +646,7 @@ Desc_Inic:
 		Exit Function
 		
 Err_Inic: 
+		lRet = 0
 		CR_fVerifSolicAltSalarial = 0
 		CR77Lib.oErr.CR_TrataErros(Err.Number, Err.Description, 0, "Verifica Solicitações de Alt. Salariais")
 		Resume Desc_Inic
