@@ -261,6 +261,8 @@ NotPoolFinally:
 		sSQL = sSQL & " WHERE ttpCodEmpresa='" & Replace(pEmpTpFolha, "'", "''") & "'"
 		sSQL = sSQL & " AND ttpTipoFolha='" & Replace(pTpFolha, "'", "''") & "'"
 		sSQL = sSQL & " AND ttpTipoPessoa='" & Replace(sTpPessoa, "'", "''") & "'"
+		rs.Close()
+		rs = Nothing
 		rs = CR77LibLogin.HSIS.BDConexao.Execute(sSQL)
 
 		If Not rs.EOF Then
@@ -331,9 +333,9 @@ NotPoolFinally:
 		' matches no rows.
 		dtPrazo = VB6VariantMethods.DateAdd6("d", pDiasPrazo, dtPrazo)
 
-		' Mode 1 only reports whether any hearing is due. The other branch also lists each hearing
+		' Modes other than 2 only report whether any hearing is due. The other branch also lists each hearing
 		' in the summary, which is created above only for mode 2.
-		If pTipoPesquisa = 1 Then
+		If pTipoPesquisa <> 2 Then
 			sSQL = "SELECT "
 			sSQL = sSQL & " CPJ_PROCESSO.CodEmpresa, CPJ_PROCESSO.Reclamacao1, CPJ_PROCESSO.Reclamacao2, CPJ_PROCESSO.Reclamacao3, CPJ_PROCESSO.Reclamacao4, "
 			sSQL = sSQL & " CPJ_FASE_AUDIENCIA.DataAudiencia , CPJ_FASE_AUDIENCIA.HoraAudiencia, "
@@ -387,6 +389,8 @@ NotPoolFinally:
 				CR_fVerifVctoAudiencias = 1
 			End If
 
+			rs.Close()
+			rs = Nothing
 			rs = CR77LibLogin.HSIS.BDConexao.Execute(sSQL)
 
 			If rs.EOF Then GoTo NotPoolFinally
