@@ -218,12 +218,12 @@ Rotina_Erro:
             vSQL = vSQL & " AND CodCurso = eveCodCurso"
             vSQL = vSQL & " AND CodEvento = eveCodEvento"
             vSQL = vSQL & " AND Situacao = 1"
-            ' This correlated subquery keeps only the person's latest expiration across all of
-            ' their training events. A person is listed only when that latest date falls in the
+            ' This correlated subquery keeps only the person's latest expiration across their
+            ' completed training events. A person is listed only when that latest date falls in the
             ' window, so an older course expiring soon is not reported if a later expiration
             ' exists.
             vSQL = vSQL & " AND eveDataVencimento = (SELECT MAX(eveDataVencimento) FROM CRL_TREINAMENTO, TRN_EVENTO "
-            vSQL = vSQL & " WHERE CodEmpresa = eveCodEmpresa"
+            vSQL = vSQL & " WHERE Situacao = 1 AND CodEmpresa = eveCodEmpresa"
             vSQL = vSQL & " AND CodCurso = eveCodCurso"
             vSQL = vSQL & " AND CodEvento = eveCodEvento"
             vSQL = vSQL & " AND mteCodPessoa = CodPessoa)"
@@ -253,7 +253,7 @@ Rotina_Erro:
             vSQL = vSQL & " AND CodEvento = eveCodEvento"
             vSQL = vSQL & " AND Situacao = 1"
             vSQL = vSQL & " AND eveDataVencimento = (SELECT MAX(eveDataVencimento) FROM CRL_TREINAMENTO, TRN_EVENTO "
-            vSQL = vSQL & " WHERE CodEmpresa = eveCodEmpresa"
+            vSQL = vSQL & " WHERE Situacao = 1 AND CodEmpresa = eveCodEmpresa"
             vSQL = vSQL & " AND CodCurso = eveCodCurso"
             vSQL = vSQL & " AND CodEvento = eveCodEvento"
             vSQL = vSQL & " AND mteCodPessoa = CodPessoa)"
