@@ -482,7 +482,12 @@ Trata_Erro:
 
         SQL = SQL & " ORDER BY filNroFilial ASC"
 
+        Err.Clear()
         RsFil = HSIS.BDConexao.Execute(SQL, , 0)
+        If Err.Number <> 0 Then
+            Call oErr.CR_TrataErros(Err.Number, Err.Description, 0, "Carrega Filiais")
+            Exit Sub
+        End If
 
         If RsFil.EOF Then
             ' With no branches, message 149 is shown and the list is left unchanged, including its
