@@ -809,6 +809,9 @@ EXCEP:
             ' and reaches the caller.
             CR_fBuscaLotPonto = ""
         End If
+
+        Rds.Close()
+        Rds = Nothing
     End Function
 
 End Class
