@@ -170,6 +170,9 @@ CR_fVerifSolicitacaoAltSalarial_Fim:
             CR_fGetDadosPessoa = -1
         End If
 
+        oRs.Close()
+        oRs = Nothing
+
     End Function
 
 
