@@ -36,7 +36,7 @@ Partial Friend Class o77CRLib
 
         'OBTER COD. TABELA DE SALARIOS
         If (pCodGrupo <> "") Then
-            If Not CR_fGetTabSalVigente(1, pCodGrupo, vCodTab, vDtVig, 0, "") OrElse vCodTab <> "" Then
+            If CR_fGetTabSalVigente(1, pCodGrupo, vCodTab, vDtVig, 0, "") AndAlso vCodTab <> "" Then
                 'OBTER NIVEIS DE MESMO VALOR
                 vSql = "SELECT T.NroNiveisPorClasse"
                 vSql = vSql & " FROM CES_TABREF_HEADER T,EMPRESA_DESCRITOR D"
@@ -69,6 +69,8 @@ Partial Friend Class o77CRLib
                     ' Only the single midpoint level row of the class is read. If that level is
                     ' missing, the index stays 0.
                     vSql = vSql & " AND T.NroNivel=" & vNro_NvsPorClasse_Cfg
+                    rc.Close()
+                    rc = Nothing
                     rc = CR77LibLogin.HSIS.BDConexao.Execute(vSql, , 0)
                     If Not rc.EOF Then
                         vSalMedio = CR77Lib.oLib.CR_fFormataValor(rc.Fields("ValorNivel").Value)
@@ -763,6 +765,8 @@ CR_Erro:
         vSql = vSql & " AND CodMotivo = '" & Replace(pCodHistAdmissao, "'", "''") & "'"
         vSql = vSql & " ORDER BY DataAlteracao ASC"
 
+        rc.Close()
+        rc = Nothing
         rc = CR77LibLogin.HSIS.BDConexao.Execute(vSql, , 0)
 
         ' Falls back to the earliest admission-reason record from the agreement date up to, but
