@@ -730,7 +730,7 @@ Trata_Erro:
         End If
 
         ' The old link is removed only after the new one is in place, and only when the group
-        ' really changed. This function returns 0 on every path.
+        ' really changed. This function returns 0 on success and -1 on error.
         If pGrupoBancoAnt <> 0 And pGrupoBancoAnt <> pGrupoBanco Then
             Sql = "DELETE FROM BANCO_GRUPO"
             Sql = Sql & " WHERE "
@@ -750,7 +750,8 @@ Trata_Sair:
 
 Trata_Erro:
 
-        CR_f76SalvaCodGrupoBanco = 0
+        Call oErr.CR_TrataErros(Err.Number, Err.Description, 16, "Bancos: Grupo de Banco")
+        CR_f76SalvaCodGrupoBanco = -1
         Resume Trata_Sair
     End Function
 
