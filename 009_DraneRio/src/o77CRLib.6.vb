@@ -94,7 +94,7 @@ CR_f76SetNroPontosBeneficio_Error:
 
         LSQL = ""
 
-        On Error Resume Next
+        On Error GoTo CR_f76SomaVlrGPSTomador_Error
 
         ' pValorRet is reset first so the caller gets 0 when no row matches.
         pValorRet = 0
