@@ -75,6 +75,10 @@ Partial Friend Class o77CRLib
             mSql = mSql & " AND hciDataFinal >= " & oLib.CR_FormatData(mdDtIniMes, ZENTATRA.BDClasse)
             mSql = mSql & " ORDER BY hciCodConv ASC"
 
+            If Not (mTotReg Is Nothing) Then
+                mTotReg.Close()
+                mTotReg = Nothing
+            End If
             mTotReg = ZENTATRA.BDConexao.Execute(mSql)
 
             If Not mTotReg.EOF Then
@@ -172,6 +176,8 @@ Erro_Verifica_dias:
 
             mSqlAux = "SELECT DISTINCT pfiCodPessoa" & mFROM
             mSqlAux = mSqlAux & " ORDER BY pfiCodPessoa ASC"
+            mTotReg.Close()
+            mTotReg = Nothing
             mTotReg = ZENTATRA.BDConexao.Execute(mSqlAux)
 
             If Not mTotReg.EOF Then
@@ -195,6 +201,8 @@ Erro_Verifica_dias:
             End If
         Else
             mSqlAux = "SELECT pfiCodPessoa" & mFROM
+            mTotReg.Close()
+            mTotReg = Nothing
             mTotReg = ZENTATRA.BDConexao.Execute(mSqlAux)
             If Not mTotReg.EOF Then
                 CR_f77BuscaCodPessoaAtivaFFPeloCPF = 1
@@ -254,12 +262,16 @@ Erro_Basico:
             mSqlAux = "SELECT pfiCodPessoa" & mFROM
             mSqlAux = mSqlAux & " ORDER BY pfuDtInicioContrato DESC, pfiCodPessoa DESC"
 
+            mTotReg.Close()
+            mTotReg = Nothing
             mTotReg = ZENTATRA.BDConexao.Execute(mSqlAux)
             If Not mTotReg.EOF Then
                 pCodPessoa = mTotReg.Fields("pfiCodPessoa").Value
             End If
         Else
             mSqlAux = "SELECT pfiCodPessoa" & mFROM
+            mTotReg.Close()
+            mTotReg = Nothing
             mTotReg = ZENTATRA.BDConexao.Execute(mSqlAux)
             If Not mTotReg.EOF Then
                 CR_f77BuscaCodPessoaAtivaPeloCPFAdmissao = 1
