@@ -359,6 +359,7 @@ TrataErro:
         If Not rs.EOF Then
             pCodMedico = 0 & rs.Fields("scrCodMedico").Value
             pCodNIS = "" & rs.Fields("scrNIT").Value
+            CR_f77BuscaMedicoRespMonitBio = True
         End If
 
 TrataSaida:
@@ -486,6 +487,9 @@ NaoAchou:
         End If
 
 Fim:
+        If (Not vRs Is Nothing) Then
+            vRs.Close()
+        End If
         vRs = Nothing
 
         Exit Function
@@ -522,6 +526,7 @@ NaoAchou:
             ' Prefixing "" turns a null column into an empty string.
             pNomeUsr = "" & rs.Fields("Nome").Value
             pEmailUsr = "" & rs.Fields("Email").Value
+            CR_f77BuscaNomeUsr = Not rs.EOF
         End If
 
         If Not (rs Is Nothing) Then rs.Close()
