@@ -323,6 +323,8 @@ Output_Err:
                 vSQL = "SELECT * FROM RES_PROC_SELETIVO"
                 vSQL = vSQL & " WHERE pslCodProcSeletivo = '" & Replace(vcProcSel, "'", "''") & "'"
 
+                VRst.Close()
+                VRst = Nothing
                 VRst = HSIS.BDConexao.Execute(vSQL, , 0)
 
                 If Not VRst.EOF Then
@@ -612,6 +614,9 @@ TrataErros:
         End If
 
 TrataErro:
+        If Not pvRst Is Nothing Then
+            pvRst.Close()
+        End If
         pvRst = Nothing
 
         Exit Function
