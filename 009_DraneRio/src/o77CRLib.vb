@@ -425,6 +425,8 @@ L4:
                 GoTo L1
             End If
         End If
+        oRs.Close()
+        oRs = Nothing
 
         ' Every GPRS row in scope is zeroed first. A GPS with no values in the chosen period then
         ' ends at 0 instead of keeping an older total.
@@ -453,12 +455,15 @@ L4:
         ' competence when given.
         If pCompetFim = 0 Then
             If pCompetIni <> 0 Then
-                sSQL = sSQL & " WHERE gpsCompet = " & pCompetIni
+                sSQL = sSQL & " WHERE (gpsCompet = " & pCompetIni
                 If pCompet13S <> 0 Then
                     sSQL = sSQL & " OR gpsCompet = " & pCompet13S
                 End If
+                sSQL = sSQL & ")"
             ElseIf pCompet13S <> 0 Then
                 sSQL = sSQL & " WHERE gpsCompet = " & pCompet13S
+            Else
+                sSQL = sSQL & " WHERE 1 = 1"
             End If
         Else
             If pCompet13S <> 0 Then
