@@ -265,6 +265,7 @@ Friend Class o77CadBenefPrevid
         End If
 
 Sai:
+        If Not RdoAux Is Nothing AndAlso RdoAux.State <> ADODB.ObjectStateEnum.adStateClosed Then RdoAux.Close()
         RdoAux = Nothing
         Exit Function
 
@@ -441,6 +442,7 @@ Trata_Erro:
         mBuscaChave = True
 
 Sai:
+        If Not RdoAux Is Nothing AndAlso RdoAux.State <> ADODB.ObjectStateEnum.adStateClosed Then RdoAux.Close()
         RdoAux = Nothing
         Exit Function
 
@@ -586,6 +588,7 @@ MontaSQL:
         Else
             mErro = oErr.CR_ExibeErros(1019, ocSQL.CR_MsgErro & vbCrLf & ocSQL.CR_SQLGerado, _
                                        16, "Método: Salva", 0)
+            mRetorno = 2
             Exit Sub
         End If
 
@@ -770,6 +773,7 @@ Trata_Erro:
 
     Private Sub Class_Terminate_VB6()
         On Error Resume Next
+        If Not mDset Is Nothing AndAlso mDset.State <> ADODB.ObjectStateEnum.adStateClosed Then mDset.Close()
         mDset = Nothing
         mCnx = Nothing
     End Sub
