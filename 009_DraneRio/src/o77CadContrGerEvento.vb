@@ -251,6 +251,7 @@ Friend Class o77CadContrGerEvento
             BuscaChave = True
         End If
 
+        mRsAux.Close()
         mRsAux = Nothing
     End Function
     ''' <summary>
