@@ -234,6 +234,7 @@ Friend Class o77CadContrGerEventoLog
 			BuscaChave = True
 		End If
 		
+		mDset.Close()
 		mDset = Nothing
 	End Function
 	
