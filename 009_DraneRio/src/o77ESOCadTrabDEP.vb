@@ -383,6 +383,9 @@ Erro_Comando:
         End If
         mBuscaChave = True
 Erro_Retorno:
+        If Not vSet Is Nothing Then
+            If vSet.State <> ADODB.ObjectStateEnum.adStateClosed Then vSet.Close()
+        End If
         vSet = Nothing
         Exit Function
 Erro_Comando:
@@ -505,6 +508,7 @@ Monta_Comando:
                 mCnx.Execute(.CR_SQLGerado, , -1)
             Else
                 CR77Lib.oErr.CR_ExibeErros(1019,.CR_MsgErro & Chr(13)& Chr(10)& .CR_SQLGerado,16,"Método: Salva",0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
