@@ -36,6 +36,9 @@ Partial Friend Class o77ESOCadTrabalhador
 
         ' If the translation fails below, mDset stays this new, unopened Recordset rather than the
         ' previous result. On success it is replaced by the recordset returned from oCmd.Execute.
+        If mDset IsNot Nothing AndAlso (mDset.State And ObjectStateEnum.adStateOpen) <> 0 Then
+            mDset.Close()
+        End If
         mDset = Nothing
         mDset = New Recordset
 
