@@ -852,6 +852,7 @@ TrataErro:
                 rsgrava = mCnx.Execute(.CR_SQLGerado, , 0)
             Else
                 oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
@@ -864,14 +865,14 @@ TrataErro:
             SQL = SQL + " AND HoraGeracao =$[" & rsgrava.Fields("HoraGeracao").Value & "]"
             SQL = SQL & " AND CodEmpresa =$[" & mCodEmpresa & "]"
             SQL = SQL & " AND NroFilial = %" & mNroFilial
-            SQL = SQL & " AND chvIdentificacao =$[" & mChvIdentificacao & "]"
+            SQL = SQL & " AND chvIdentificacao =$[" & rsgrava.Fields("chvIdentificacao").Value & "]"
             With oSQL
                 If .CR_Traduz(SQL, False) Then
                     mCnx.Execute(.CR_SQLGerado)
                 Else
                     oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
                     mRetorno = 2
-                    Exit Sub
+                    GoTo Saida
                 End If
             End With
 
@@ -881,25 +882,30 @@ TrataErro:
             SQL = SQL + " AND HoraGeracao =$[" & rsgrava.Fields("HoraGeracao").Value & "]"
             SQL = SQL & " AND CodEmpresa =$[" & mCodEmpresa & "]"
             SQL = SQL & " AND NroFilial = %" & mNroFilial
-            SQL = SQL & " AND chvIdentificacao =$[" & mChvIdentificacao & "]"
+            SQL = SQL & " AND chvIdentificacao =$[" & rsgrava.Fields("chvIdentificacao").Value & "]"
             With oSQL
                 If .CR_Traduz(SQL, False) Then
                     mCnx.Execute(.CR_SQLGerado)
                 Else
                     oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
                     mRetorno = 2
-                    Exit Sub
+                    GoTo Saida
                 End If
             End With
 
             rsgrava.MoveNext()
         Loop
         mRetorno = 0
+Saida:
+        On Error Resume Next
+        If Not rsgrava Is Nothing Then rsgrava.Close()
+        rsgrava = Nothing
         Exit Sub
 
 TrataErro:
         oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: ExcluiVinc", 0)
         mRetorno = 2
+        Resume Saida
     End Sub
 
     Public Property nrReciboRetorno() As String
