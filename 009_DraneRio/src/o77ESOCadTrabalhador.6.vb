@@ -70,6 +70,9 @@ Partial Friend Class o77ESOCadTrabalhador : Implements IDisposable
 
 TerminarPonto:
 
+    If Not rsSelect Is Nothing Then
+      If rsSelect.State = ADODB.ObjectStateEnum.adStateOpen Then rsSelect.Close()
+    End If
     rsSelect = Nothing
 
     Exit Function
@@ -146,6 +149,9 @@ TratarErro:
 
 TerminarPonto:
 
+    If Not rsSelect Is Nothing Then
+      If rsSelect.State = ADODB.ObjectStateEnum.adStateOpen Then rsSelect.Close()
+    End If
     rsSelect = Nothing
 
     Exit Function
