@@ -15,9 +15,9 @@ Partial Class o77ESOCadTrabalhador
     ''' <summary>
     ''' Saves the worker record held in the members to ESO_CAD_TRABALHADOR. pModo = 1 asks for an
     ''' insert; any other value asks for an update of an existing row. mRetorno ends as 0 when the
-    ''' last statement has run, and is set to 2 when the key checks fail or when a runtime error is
-    ''' not retried. The caller reads mRetorno afterwards, because the method returns nothing
-    ''' itself.
+    ''' last statement has run, and is set to 2 when the key checks fail, when a statement cannot be
+    ''' translated, or when a runtime error is not retried. The caller reads mRetorno afterwards,
+    ''' because the method returns nothing itself.
     ''' </summary>
     Public Sub Salva(ByVal pModo As Short)
         ' Every runtime error below, including those raised by mCnx.Execute, jumps to L3. There
@@ -999,6 +999,7 @@ L1:
                     mCnx.Execute(.CR_SQLGerado)
                 Else
                     vErr = CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+                    mRetorno = 2
                     Exit Sub
                 End If
             End With
@@ -1046,6 +1047,7 @@ L1:
                     mCnx.Execute(.CR_SQLGerado)
                 Else
                     vErr = CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+                    mRetorno = 2
                     Exit Sub
                 End If
             End With
@@ -1172,12 +1174,13 @@ L1:
                 mCnx.Execute(.CR_SQLGerado)
             Else
                 vErr = CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
 
         ' Success is recorded only after the last statement has executed. Every earlier exit
-        ' leaves mRetorno as 2 or as the value it held before the call.
+        ' leaves mRetorno as 2.
         mRetorno = 0
 ' Normal exit point. The error handler also resumes here once a retry has been declined.
 L2:
