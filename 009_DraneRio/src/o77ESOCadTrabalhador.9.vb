@@ -57,6 +57,7 @@ Erro_Verifica:
             Else
                 CR77Lib.oErr.CR_ExibeErros(1019, "" & .CR_MsgErro & vbNewLine & .CR_SQLGerado, _
                 16, "Método: Exclui", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
@@ -79,6 +80,7 @@ Erro_Verifica:
                     CR77Lib.oErr.CR_ExibeErros(1019, "" & .CR_MsgErro & vbNewLine & .CR_SQLGerado, _
                     16, "Método: Exclui", 0)
                     mRetorno = 2
+                    RdoIn.Close()
                     Exit Sub
                 End If
             End With
@@ -99,12 +101,14 @@ Erro_Verifica:
                     CR77Lib.oErr.CR_ExibeErros(1019, "" & .CR_MsgErro & vbNewLine & .CR_SQLGerado, _
                     16, "Método: Exclui", 0)
                     mRetorno = 2
+                    RdoIn.Close()
                     Exit Sub
                 End If
             End With
 
             RdoIn.MoveNext()
         End While
+        RdoIn.Close()
         mRetorno = ADODB.ErrorValueEnum.adErrNoError
         Exit Sub
 
@@ -112,6 +116,7 @@ Erro_Verifica:
 
         CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Exclui", 0)
         mRetorno = 2
+        If RdoIn IsNot Nothing AndAlso RdoIn.State <> ADODB.ObjectStateEnum.adStateClosed Then RdoIn.Close()
     End Sub
     Public Sub LeProximo()
 
