@@ -33,6 +33,7 @@ Partial Friend Class o77ESOCadTrabalhador20
             Exit Sub
         End If
 
+        If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
         mDset = Nothing
         mDset = New ADODB.Recordset
         ' This runs before the query. So when no row matches, or when the SQL text cannot be
@@ -103,6 +104,7 @@ Partial Friend Class o77ESOCadTrabalhador20
         ' company, branch, key, exported flag and event filter.
         If mDset.EOF Then
             mRetorno = 1
+            mDset.Close()
             Exit Sub
         End If
 
@@ -1055,6 +1057,8 @@ Partial Friend Class o77ESOCadTrabalhador20
         Else
             HmdtDeslig = mDset.Fields("dtDeslig").Value
         End If
+
+        mDset.Close()
 
         ' Leaving here keeps a successful load at mRetorno 0 instead of falling through to the
         ' handler, which sets 2.
