@@ -211,6 +211,7 @@ Erro_BuscaRetificacao:
                 mDissociated = mCnx.Execute(.CR_SQLGerado, , 0)
             Else
                 Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
