@@ -813,6 +813,7 @@ GravaRegistro:
 				mCnx.Execute(vTradutor.CR_SQLGerado)
 			Else
 				RetornoMsg = oErr.CR_ExibeErros(1019, vTradutor.CR_MsgErro & vbCrLf & vTradutor.CR_SQLGerado, vbCritical, "Método: Salva", 0)
+				mRetorno = 2
 				Exit Sub
 			End If
 			' The translator reference is released and then taken from oSQL again for the second
@@ -939,6 +940,7 @@ GravaRegistro:
 			mCnx.Execute(vTradutor.CR_SQLGerado)
 		Else
 			RetornoMsg = oErr.CR_ExibeErros(1019, vTradutor.CR_MsgErro & vbCrLf & vTradutor.CR_SQLGerado, vbCritical, "Método: Salva", 0)
+			mRetorno = 2
 			Exit Sub
 		End If
 		' mRetorno is set to 0 below only after every statement has executed without raising an
