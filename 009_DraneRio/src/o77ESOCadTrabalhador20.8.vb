@@ -352,6 +352,7 @@ TrataErro:
                 mDset = mCnx.Execute(.CR_SQLGerado, , 0)
             Else
                 ErrC = oErr.CR_ExibeErros(1019, .CR_MsgErro & Chr(13) & Chr(10) & .CR_SQLGerado, 16, "Método: Exclui", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
@@ -385,6 +386,7 @@ TrataErro:
                 Else
                     ErrC = oErr.CR_ExibeErros(1019, .CR_MsgErro & Chr(13) & Chr(10) & .CR_SQLGerado, 16, "Método: Exclui", 0)
                     mRetorno = 2
+                    mDset.Close()
                     Exit Sub
                 End If
             End With
@@ -415,6 +417,7 @@ TrataErro:
                 Else
                     ErrC = oErr.CR_ExibeErros(1019, .CR_MsgErro & Chr(13) & Chr(10) & .CR_SQLGerado, 16, "Método: Exclui", 0)
                     mRetorno = 2
+                    mDset.Close()
                     Exit Sub
                 End If
             End With
@@ -422,6 +425,7 @@ TrataErro:
             mDset.MoveNext()
         End While
 
+        mDset.Close()
 
         mRetorno = 0
         Exit Sub
@@ -429,6 +433,7 @@ TrataErro:
 
 TrataErro:
         ErrC = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Exclui", 0)
+        If mDset IsNot Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
         mRetorno = 2
 
     End Sub
