@@ -662,6 +662,7 @@ Friend Class o77ESOS1000EMPRESA
 
         ' Each call replaces the recordset, so LeProximo afterwards walks the new result, not the
         ' earlier one.
+        If Not mDset Is Nothing AndAlso mDset.State <> ADODB.ObjectStateEnum.adStateClosed Then mDset.Close()
         mDset = Nothing
 
         mDset = New ADODB.Recordset
@@ -778,7 +779,9 @@ TrataErro:
 
 SaidaFuncao:
         ' Reached after the query attempt on every path, including the translation failure and the
-        ' error handler, so the local recordset reference is released each time.
+        ' error handler, so the local recordset is closed and its reference released each time.
+        On Error Resume Next
+        If Not lRs Is Nothing AndAlso lRs.State <> ADODB.ObjectStateEnum.adStateClosed Then lRs.Close()
         lRs = Nothing
 
         Exit Function
@@ -1068,6 +1071,7 @@ MontaSQL:
                 mCnx.Execute(.CR_SQLGerado, , -1)
             Else
                 laRetorno = oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, MsgBoxStyle.Critical, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
@@ -1484,12 +1488,13 @@ TrataErro:
     Private Sub Class_Initialize_VB6()
     End Sub
     ''' <summary>
-    ''' Close is not called on either object; only the references are dropped. Afterwards mCnx is
+    ''' The recordset is closed; the connection is not closed, only its reference is dropped. Afterwards mCnx is
     ''' Nothing, so MontaSet and BuscaChave report the missing connection until BDConexao is set
     ''' again.
     ''' </summary>
     Private Sub Class_Terminate_VB6()
         On Error Resume Next
+        If Not mDset Is Nothing AndAlso mDset.State <> ADODB.ObjectStateEnum.adStateClosed Then mDset.Close()
         mDset = Nothing
         mCnx = Nothing
 
