@@ -353,6 +353,9 @@ Friend Class o77ESOS1000EmpAlEnt
 		End If
 		
 		'    Começa sempre com uma re-inicialização do conjunto de registros
+		If Not mDset Is Nothing Then
+			If mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+		End If
 		mDset = Nothing
 		mDset = New ADODB.Recordset
 		sSql = "SELECT * FROM ESO_S1000_TAB_EMPR_ALIQENT"
@@ -462,6 +465,9 @@ Trata_Erro:
 		
 Saida: 
 		
+		If Not oDset Is Nothing Then
+			If oDset.State = ADODB.ObjectStateEnum.adStateOpen Then oDset.Close()
+		End If
 		oDset = Nothing
 		BuscaChave = bRetorno
 		
@@ -596,6 +602,7 @@ Monta_Comando:
 			mCnx.Execute(oSQL.CR_SQLGerado, , - 1)
 		Else
 			oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, MsgBoxStyle.Critical, "Método: Salva", 0)
+			mRetorno = 2
 			Exit Sub
 		End If
 		
