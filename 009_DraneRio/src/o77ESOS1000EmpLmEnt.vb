@@ -196,6 +196,9 @@ Friend Class o77ESOS1000EmpLmEnt
             mRetorno = 2 : Exit Sub
         End If
 
+        If Not mDset Is Nothing Then
+            If (mDset.State And ObjectStateEnum.adStateOpen) <> 0 Then mDset.Close()
+        End If
         mDset = Nothing
         mDset = New ADODB.Recordset
 
@@ -294,6 +297,9 @@ MontaErr:
         mBuscaChave = True
 		
 BuscaSai: 
+        If Not Dset Is Nothing Then
+            If (Dset.State And ObjectStateEnum.adStateOpen) <> 0 Then Dset.Close()
+        End If
         Dset = Nothing
 		
 		Exit Function
@@ -395,7 +401,7 @@ BuscaErr:
             mCnx.Execute(oSQL.CR_SQLGerado, , -1)
         Else
             oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: Salva", 0)
-            Exit Sub
+            mRetorno = 2 : Exit Sub
         End If
 
         oSQL = Nothing
@@ -572,12 +578,15 @@ ExcluiErr:
 
 
     ''' <summary>
-    ''' Only drops the references. The connection belongs to the caller and is not closed here.
+    ''' Closes the recordset and drops the references. The connection belongs to the caller and is not closed here.
     ''' </summary>
     Private Sub Class_Terminate_VB6()
 
         On Error Resume Next
 
+        If Not mDset Is Nothing Then
+            If (mDset.State And ObjectStateEnum.adStateOpen) <> 0 Then mDset.Close()
+        End If
         mDset = Nothing
         mCnx = Nothing
 
