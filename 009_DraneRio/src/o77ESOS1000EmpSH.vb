@@ -200,6 +200,7 @@ Public Sub MontaSet()
     End If
 
     'Destroi o antigo Dset
+    If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
     mDset = Nothing
 
     'Cria um novo Dset
@@ -304,6 +305,7 @@ Public Function BuscaChave() As Boolean
     mBuscaChave = True
 
     Trata_Err2:
+    If Not tmpDset Is Nothing AndAlso tmpDset.State = ADODB.ObjectStateEnum.adStateOpen Then tmpDset.Close()
     tmpDset = Nothing
 
     Exit Function
@@ -411,6 +413,7 @@ Monta_SQL:
         mCnx.Execute(Cx.CR_SQLGerado, , -1)
     Else
         Call CR77Lib.oErr.CR_ExibeErros(1019, Cx.CR_MsgErro & vbNewLine & Cx.CR_SQLGerado, 16, "Método: Salva", 0)
+        mRetorno = 2
         Exit Sub
     End If
     Cx = Nothing
@@ -597,6 +600,7 @@ End Sub
 
   Private Sub Class_Terminate_VB6()
     on error resume Next
+    If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
     mDset = Nothing
     mCnx = Nothing
 
