@@ -172,7 +172,8 @@ Friend Class o77ESOS1005EstabSST
 			Exit Sub
 		End If
 		
-		' Dropping the old recordset means LeProximo steps through this new result only.
+		' Closing and dropping the old recordset means LeProximo steps through this new result only.
+		If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
 		mDset = Nothing
 		mDset = New ADODB.Recordset
 		
@@ -283,6 +284,7 @@ L0:
 		mBuscaChave = True
 		
 L1: 
+		If Not mRsChave Is Nothing AndAlso mRsChave.State = ADODB.ObjectStateEnum.adStateOpen Then mRsChave.Close()
 		mRsChave = Nothing
 		Exit Function
 		
@@ -392,6 +394,7 @@ L1:
 			Else
 				Dim tmpErr4 As Short
 				tmpErr4 = CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: Salva", 0)
+				mRetorno = 2
 				Exit Sub
 			End If
 		End With
