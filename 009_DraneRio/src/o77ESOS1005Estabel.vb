@@ -1265,6 +1265,7 @@ SetBack01:
 				'Se ocorreu erro
 				CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
 				'  Erro ao executar a Stored Procedure. Descrição:
+				mRetorno = 2
 				Exit Sub
 			End If
 		End With
@@ -1788,6 +1789,7 @@ TrataErro:
 			mChaveExiste = True
 			mRetorno = 1
 		Else
+			' False on purpose: the screens' collective save copies the found row as a new event with Salva(1).
 			mChaveExiste = False
 			' A found row lets Salva run without calling BuscaChave, and Salva follows the
 			' mChaveExiste value set just above.
