@@ -120,6 +120,7 @@ TrataErro:
 			Exit Sub
 		End If
 		
+		' False on purpose: the screens' collective save copies the found row as a new event with Salva(1).
 		mChaveExiste = False
 		mBuscaChave = True
 		Call sMoveDados()
@@ -181,6 +182,9 @@ TrataErro:
 		mBuscaChave = True
 		
 L_Out: 
+		If Not wSet Is Nothing Then
+			If wSet.State = ADODB.ObjectStateEnum.adStateOpen Then wSet.Close()
+		End If
 		wSet = Nothing
 		
 		Exit Function
