@@ -577,6 +577,7 @@ Partial Class o77ESOS1010Rubrica
 			Else
 				' A failed translation shows the generated text with the message and runs nothing.
 				Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+				mRetorno = 2
 				Exit Sub
 			End If
 		End With
