@@ -497,6 +497,7 @@ Reinicia:
                     ' A translation failure reports error 1019 with the message and the
                     ' generated SQL and returns without executing anything.
                     oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: Salva", 0)
+                    mRetorno = cCR_ERRO
                     Exit Sub
                 End If
 
@@ -511,6 +512,7 @@ Reinicia:
                 'Traduz o comando SQL
                 If Not .CR_Traduz(Insert, False) Then
                     oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: Salva", 0)
+                    mRetorno = cCR_ERRO
                     Exit Sub
                 Else
                     'Armazena bind na linha de comando oracle
@@ -549,10 +551,14 @@ Sair:
 
 TrataErro:
 
-        ' A result of 4 from the error display resumes at Reinicia and runs the whole save
-        ' again; any other result sets cCR_ERRO and leaves through Sair.
+        ' A result of 4 from the error display retries the failed batch execute, or otherwise
+        ' resumes at Reinicia and runs the whole save again; any other result sets cCR_ERRO
+        ' and leaves through Sair.
         Select Case oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Salva", 0)
             Case 4
+                If pModo = 9 Or mControleQuebra >= 20 Then
+                    Resume
+                End If
                 Resume Reinicia
             Case Else
                 mRetorno = cCR_ERRO
