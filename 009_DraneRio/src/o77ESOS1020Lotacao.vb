@@ -646,6 +646,9 @@ RefazSet:
 		End If
 Sai: 
 
+		If Not rNew Is Nothing Then
+			If rNew.State = ADODB.ObjectStateEnum.adStateOpen Then rNew.Close()
+		End If
         rNew = Nothing
 
 		Exit Function
@@ -1320,6 +1323,9 @@ RefazSet:
 
 Sai: 
 
+		If Not rNew Is Nothing Then
+			If rNew.State = ADODB.ObjectStateEnum.adStateOpen Then rNew.Close()
+		End If
 		rNew = Nothing
 
 		Exit Function
@@ -1577,6 +1583,7 @@ Grava:
 		With oSQL
 			If Not .CR_Traduz(sSQL, False) Then
 				Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "Método: Salva")
+				mRetorno = 2
 				Exit Sub
 			End If
 
@@ -2058,6 +2065,7 @@ RefazExclui:
 			mChaveExiste = True
 			mRetorno = 1
 		Else
+			' False on purpose: the screens' collective save copies the found row as a new event with Salva(1).
 			mChaveExiste = False
 			mBuscaChave = True
 			Call sMoveDados()
