@@ -624,6 +624,7 @@ Trata_Erro:
         mBuscaChave = True
 
 TrataEOF:
+        If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
         mDset = Nothing
 
         Exit Function
@@ -802,9 +803,11 @@ MontaSql:
             On Error Resume Next
 
             If .CR_Traduz(sSql, False) Then
+                On Error GoTo Trata_Erro
                 mCnx.Execute(.CR_SQLGerado, , ADODB.ExecuteOptionEnum.adOptionUnspecified)
             Else
                 Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+                mRetorno = 2
                 GoTo TrataEOF
             End If
 
@@ -837,6 +840,7 @@ Trata_Erro:
 
         Dim sSql As String = ""
         Dim Inclusao As Short
+        Dim Lote As Boolean
 
         If pModo = 9 Then
             If mTipoBanco = 1 Or mTipoBanco = 2 Then
@@ -957,6 +961,7 @@ MontaSql:
                     mCnx.Execute(.CR_SQLGerado, , ADODB.ExecuteOptionEnum.adOptionUnspecified)
                 Else
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+                    mRetorno = 2
                     Exit Sub
                 End If
             End With
@@ -971,6 +976,7 @@ MontaSql:
                 SqlDr = SqlDr & .CR_SQLGerado
             Else
                 Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
@@ -992,7 +998,10 @@ MontaSql:
             SqlDr = SqlDr & "End;"
         End If
 
+        Lote = True
+ExecutaLote:
         mCnx.Execute(SqlDr, , ADODB.ExecuteOptionEnum.adOptionUnspecified)
+        Lote = False
 
         SqlDr = ""
         If mTipoBanco = 1 Then
@@ -1007,9 +1016,20 @@ TrataEOF:
 
 Trata_Erro:
         If oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Salva", 0) = 4 Then
+            If Lote Then
+                Resume ExecutaLote
+            End If
             Resume MontaSql
         End If
 
+        If Lote Then
+            Lote = False
+            SqlDr = ""
+            If mTipoBanco = 1 Then
+                SqlDr = "Begin "
+            End If
+            mControleQuebra = 0
+        End If
         mRetorno = 2
         Resume TrataEOF
 
@@ -1232,6 +1252,7 @@ Trata_Erro:
             On Error Resume Next
 
             If .CR_Traduz(sSql, False) Then
+                On Error GoTo Trata_Erro
                 mCnx.Execute(.CR_SQLGerado, , ADODB.ExecuteOptionEnum.adOptionUnspecified)
             Else
                 Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Exclui", 0)
@@ -1349,6 +1370,7 @@ Trata_Erro:
         ' Only the first row is read. The descending order on DataGeracao then HoraGeracao makes
         ' it the newest.
         If mDset.EOF = False Then
+            BuscaChaveHistorico = True
             '**********************************************************
             If IsNull6(mDset.Fields("DataGeracao").Value) Then
                 HmDataGeracao = ""
@@ -1475,6 +1497,7 @@ Trata_Erro:
             mChaveExiste = True
             mRetorno = 1
         Else
+            ' False on purpose: the screens' collective save copies the found row as a new event with Salva(1).
             mChaveExiste = False
             mBuscaChave = True
             Call sMoveDados()
