@@ -472,11 +472,14 @@ TrataErro:
 			BuscaChave = False
 		Else
 			mChaveExiste = True
+			BuscaChave = True
 		End If
 		
 		mBuscaChave = True
 		
 SaiDaFuncao: 
+		On Error Resume Next
+		If Not rsChave Is Nothing Then rsChave.Close()
 		rsChave = Nothing
 		Exit Function
 		
@@ -932,6 +935,9 @@ TrataErro:
 		
 		SQL = ""
 		
+		Dim SqlAnterior As String = SqlDr
+		Dim QuebraAnterior As Integer = mControleQuebra
+		Dim SqlBloco As String
 		If pModo = 9 Then
 			If mTipoBanco = 1 Or mTipoBanco = 2 Then
 				If (Trim(SqlDr) <> "") And (UCase(Trim(SqlDr)) <> "BEGIN") Then
@@ -1064,7 +1070,10 @@ MontaSQL:
 				SqlDr = SqlDr & "End;"
 			End If
 			
-			mCnx.Execute(SqlDr, , -1)
+			SqlBloco = SqlDr
+			SqlDr = SqlAnterior
+			mControleQuebra = QuebraAnterior
+			mCnx.Execute(SqlBloco, , -1)
 			
 			SqlDr = ""
 			
@@ -1202,6 +1211,8 @@ TrataErro:
         End If
 
 SaiDaFuncao: 
+        On Error Resume Next
+        If Not rsHistorico Is Nothing Then rsHistorico.Close()
         rsHistorico = Nothing
         Exit Function
 TrataErro: 
@@ -1252,6 +1263,8 @@ TrataErro:
         End If
 
 SaiDaFuncao: 
+        On Error Resume Next
+        If Not mDset Is Nothing Then mDset.Close()
         mDset = Nothing
         Exit Function
 TrataErro: 
