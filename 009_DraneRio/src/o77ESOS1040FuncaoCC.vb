@@ -226,6 +226,7 @@ Trata_Erro:
 		End If
 		
 SaiFunction: 
+		If wDset IsNot Nothing AndAlso wDset.State = ADODB.ObjectStateEnum.adStateOpen Then wDset.Close()
 		wDset = Nothing
 		Exit Function
 Trata_Erro: 
@@ -578,6 +579,7 @@ Trata_Erro:
 		mBuscaChave = True
 		
 SaiFunction: 
+		If wDset IsNot Nothing AndAlso wDset.State = ADODB.ObjectStateEnum.adStateOpen Then wDset.Close()
 		wDset = Nothing
 		Exit Function
 Trata_Erro: 
@@ -717,6 +719,7 @@ MontaComando:
 				mCnx.Execute(.CR_SQLGerado, , ADODB.CommandTypeEnum.adCmdUnspecified)
 			Else
 				Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+				mRetorno = 2
 				Exit Sub
 			End If
 		End With
@@ -990,6 +993,7 @@ Trata_Erro:
 			mChaveExiste = True
 			mRetorno = 1
 		Else
+			' False on purpose: the screens' collective save copies the found row as a new event with Salva(1).
 			mChaveExiste = False
 			mBuscaChave = True
 			Call sMoveDados()
