@@ -1113,6 +1113,7 @@ L_Reentra:
 			mCnx.Execute(.CR_SQLGerado)
 		Else
 			x = CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: Salva", RTErro.CR_TRAPAVISO)
+			mRetorno = RTErro.CR_NAOOK
 			Exit Sub
 		End If
 	End With
@@ -1311,6 +1312,7 @@ L_Reentra:
 				mCnx.Execute(.CR_SQLGerado)
 			Else
 				x = CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: Salva", RTErro.CR_TRAPAVISO)
+				mRetorno = RTErro.CR_NAOOK
 				Exit Sub
 			End If
 			mRetorno = RTErro.CR_OK
@@ -1320,6 +1322,7 @@ L_Reentra:
 				SqlDr = SqlDr & .CR_SQLGerado
 			Else
 				x = CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: Salva", RTErro.CR_TRAPAVISO)
+				mRetorno = RTErro.CR_NAOOK
 				Exit Sub
 			End If
 		End If
