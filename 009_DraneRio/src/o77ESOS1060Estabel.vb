@@ -437,6 +437,9 @@ Friend Class o77ESOS1060Estabel
 		
 		' Any earlier set is dropped first, so a failure below leaves no stale rows for LeProximo
 		' to walk.
+		If Not mDset Is Nothing Then
+			If mDset.State <> ObjectStateEnum.adStateClosed Then mDset.Close()
+		End If
 		mDset = Nothing
 		mDset = New Recordset
 		
@@ -552,6 +555,8 @@ Erro_MontaSet:
 			mChaveExiste = True
 			BuscaChave = True
 		End If 
+		
+		If mDsetBusca.State <> ObjectStateEnum.adStateClosed Then mDsetBusca.Close()
 		
 		' Set only after the query ran. A translation failure or runtime error leaves it False, so
 		' Salva stays blocked.
@@ -877,6 +882,7 @@ Salva_Grava:
 		
 		If Not oSQL.CR_Traduz(sSql, False) Then
 			Call oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: Salva", 0)
+			mRetorno = 2
 			Exit Sub
 		End If 
 		mCnx.Execute(oSQL.CR_SQLGerado)
