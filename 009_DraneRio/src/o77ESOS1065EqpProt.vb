@@ -469,6 +469,8 @@ TrataErro:
             End If
         End With
 
+        ' Inverted on purpose: the table screens' collective save loads a stored event here and
+        ' saves it again as a new event with Salva(1), so a found row counts as not existing.
         If mDset.EOF Then
             mChaveExiste = True
             mRetorno = 1
@@ -549,6 +551,9 @@ TrataErro:
         mBuscaChave = True
 
 exit_function:
+        If Not bReg Is Nothing Then
+            If bReg.State <> ADODB.ObjectStateEnum.adStateClosed Then bReg.Close()
+        End If
         bReg = Nothing
         Exit Function
 
@@ -696,6 +701,9 @@ TrataErro:
         End If
 
 exit_function:
+        If Not bReg Is Nothing Then
+            If bReg.State <> ADODB.ObjectStateEnum.adStateClosed Then bReg.Close()
+        End If
         bReg = Nothing
         Exit Function
 
@@ -860,6 +868,7 @@ monta_sql:
                 mCnx.Execute(.CR_SQLGerado, , -1)
             Else
                 Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
