@@ -562,6 +562,9 @@ ErrorHandler:
 
 SaidaDaFuncao:
         ' Releases the recordset on every exit path, including after an error.
+        If Not oRs Is Nothing Then
+            If oRs.State = ObjectStateEnum.adStateOpen Then oRs.Close()
+        End If
         oRs = Nothing
 
         Exit Function
@@ -764,6 +767,9 @@ ErrorHandler:
 
 SaidaDaFuncao:
 
+        If Not oRs Is Nothing Then
+            If oRs.State = ObjectStateEnum.adStateOpen Then oRs.Close()
+        End If
         oRs = Nothing
 
         Exit Function
@@ -973,6 +979,7 @@ MontaComando:
                 mCnx.Execute(.CR_SQLGerado, , -1)
             Else
                 Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
@@ -1423,6 +1430,8 @@ ErrorHandler:
             End If
         End With
 
+        ' Inverted on purpose: the table screens' collective save loads a stored event here and
+        ' saves it again as a new event with Salva(1), so a found row counts as not existing.
         If mDset.EOF Then
             mChaveExiste = True
             mRetorno = 1
