@@ -444,6 +444,8 @@ MontaSet_Error:
 		
 BuscaChave_Exit: 
 		
+		On Error Resume Next
+		If Not mRst Is Nothing Then mRst.Close()
 		mRst = Nothing
 		Exit Function
 		
@@ -596,6 +598,7 @@ Salva_Retry:
 				mCnx.Execute(.CR_SQLGerado, , -1)
 			Else
 				Call oErr.CR_ExibeErros(eEnum.CR_ADO_FALHA_EXECUCAO, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "Método: " & "Salva", 0)
+				mRetorno = eRet.Erro
 				Exit Sub
 			End If
 			
@@ -927,6 +930,7 @@ Exclui_Error:
 		End With
 		
 		If Not mDset.EOF Then
+			BuscaRegHistorico = True
 			Call sMoveDados()
 		End If
 		
@@ -992,6 +996,7 @@ BuscaChave_Error:
 		HmOperacao = "" '-> $Operacao:=Char[1]
 		
 		If Not mRst.EOF Then
+			BuscaChaveHistorico = True
 			If VB6VariantMethods.IsNull6(mRst.Fields("DataGeracao").Value) Then
 				HmDataGeracao = "" '-> @DataGeracao:=Date/Time
 			Else
