@@ -673,6 +673,7 @@ L0:
                 mCnx.Execute(Sql.CR_SQLGerado, Options:=ADODB.ExecuteOptionEnum.adOptionUnspecified)
             Else
                 Dim RetBox As Short = CR77Lib.oErr.CR_ExibeErros(1019, Sql.CR_MsgErro & vbNewLine & Sql.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                mRetorno = 2
                 Exit Sub
             End If
             Sql = Nothing
@@ -680,6 +681,7 @@ L0:
             mDset.MoveNext()
         Loop
 
+        mRetorno = 0
         Exit Sub
 
 L2:
@@ -810,6 +812,7 @@ L0:
                 mCnx.Execute(Sql.CR_SQLGerado, Options:=ADODB.ExecuteOptionEnum.adOptionUnspecified)
             Else
                 Dim RetBox As Short = CR77Lib.oErr.CR_ExibeErros(1019, Sql.CR_MsgErro & vbNewLine & Sql.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                mRetorno = 2
                 Exit Sub
             End If
             Sql = Nothing
@@ -958,7 +961,8 @@ L4:
 
         mBuscaChave = True
 
-L1:     rSet = Nothing
+L1:     If Not rSet Is Nothing AndAlso rSet.State = ADODB.ObjectStateEnum.adStateOpen Then rSet.Close()
+        rSet = Nothing
 
         Exit Function
 
@@ -1177,6 +1181,7 @@ L1:
             mCnx.Execute(Sql.CR_SQLGerado, Options:=ADODB.ExecuteOptionEnum.adOptionUnspecified)
         Else
             Dim RetBox As Short = CR77Lib.oErr.CR_ExibeErros(1019, Sql.CR_MsgErro & vbNewLine & Sql.CR_SQLGerado, 16, "Método: Salva", 0)
+            mRetorno = 2
             Exit Sub
         End If
         Sql = Nothing
