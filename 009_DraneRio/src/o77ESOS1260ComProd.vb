@@ -586,6 +586,7 @@ Trata_erro:
         mCnx.Execute(TmpSet.CR_SQLGerado, , -1)
       Else
         Call oErr.CR_ExibeErros(1019, TmpSet.CR_MsgErro & vbCrLf & TmpSet.CR_SQLGerado, 16, "Método: MontaSet", 0)
+        mRetorno = 2
         Exit Sub
       End If
       TmpSet = Nothing
@@ -753,6 +754,8 @@ Trata_erro:
       Strson = Strson & " AND NroFilial = " & "%" & mDset.Fields("NroFilial").Value
 
       Strson = Strson & " AND InscricaoEmp =$[" & mDset.Fields("InscricaoEmp").Value & "]"
+
+      Strson = Strson & " AND perApuracao =$[" & mDset.Fields("perApuracao").Value & "]"
 
       Strson = Strson & " AND indComercializacao = " & "%" & mDset.Fields("indComercializacao").Value
 
@@ -1174,6 +1177,7 @@ Monta_SQL:
       mCnx.Execute(TmpSet.CR_SQLGerado, , -1)
     Else
       Call oErr.CR_ExibeErros(1019, TmpSet.CR_MsgErro & vbCrLf & TmpSet.CR_SQLGerado, 16, "Método: Salva", 0)
+      mRetorno = 2
       Exit Sub
     End If
 
@@ -1616,6 +1620,9 @@ Trata_Erro:
 
   Private Sub Class_Terminate_VB6()
     On Error Resume Next
+    If Not mDset Is Nothing Then
+      If mDset.State <> 0 Then mDset.Close()
+    End If
     mDset = Nothing
     mCnx = Nothing
   End Sub
