@@ -587,6 +587,7 @@ Trata_Erro:
             With oSQL
                 If Not .CR_Traduz(wSQL, False) Then
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & Chr(13) & Chr(10) & .CR_SQLGerado, 16, "Método: MontaSet", 0)
+                    mRetorno = 2
                     Exit Sub
                 End If
                 mCnx.Execute(.CR_SQLGerado)
@@ -917,6 +918,7 @@ Trata_Repete:
         With oSQL
             If Not .CR_Traduz(wSQL, False) Then
                 Call oErr.CR_ExibeErros(1019, .CR_MsgErro & Chr(13) & Chr(10) & .CR_SQLGerado, 16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
             mCnx.Execute(.CR_SQLGerado)
