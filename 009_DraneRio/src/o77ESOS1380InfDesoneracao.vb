@@ -452,15 +452,13 @@ RotErro:
         Else
             mChaveExiste = True : BuscaChave = True
 
-            ' Adds the first matching row's revenue figures onto whatever the fields already hold
-            ' instead of replacing them. With recBrutaExp12m = 100 set by the caller and 50 in the
-            ' row, the field becomes 150. A second call on the same key adds 50 again. Only the
-            ' first row of rBC is read.
-            mrecBrutaExp12m += CR77Lib.oLib.CR_fFormataValor(rBC.Fields("recBrutaExp12m").Value)
-            mrecBrutaTot12m += CR77Lib.oLib.CR_fFormataValor(rBC.Fields("recBrutaTot12m").Value)
-            mvlrTribRecBruta += CR77Lib.oLib.CR_fFormataValor(rBC.Fields("vlrTribRecBruta").Value)
-            mqtdMesesAtiv += rBC.Fields("qtdMesesAtiv").Value
-            mpercReducaoLei11774 += CR77Lib.oLib.CR_fFormataValor(rBC.Fields("percReducaoLei11774").Value)
+            ' Loads the first matching row's revenue figures into the fields, replacing whatever
+            ' they already hold. Only the first row of rBC is read.
+            mrecBrutaExp12m = CR77Lib.oLib.CR_fFormataValor(rBC.Fields("recBrutaExp12m").Value)
+            mrecBrutaTot12m = CR77Lib.oLib.CR_fFormataValor(rBC.Fields("recBrutaTot12m").Value)
+            mvlrTribRecBruta = CR77Lib.oLib.CR_fFormataValor(rBC.Fields("vlrTribRecBruta").Value)
+            mqtdMesesAtiv = rBC.Fields("qtdMesesAtiv").Value
+            mpercReducaoLei11774 = CR77Lib.oLib.CR_fFormataValor(rBC.Fields("percReducaoLei11774").Value)
         End If
 
         ' Set only after the query ran, whether or not a row was found. A missing key is still a
@@ -618,9 +616,9 @@ RotSQL:
 
         With CR77Lib.oSQL
             If Not .CR_Traduz(sSQL, False) Then
-                ' A translation failure leaves the method before Retorno is assigned.
+                ' A translation failure leaves the method with Retorno = 2.
                 CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "Método: Salva", 0)
-                Exit Sub
+                mRetorno = 2 : Exit Sub
             Else
                 ' Run without a recordset. INSERT and UPDATE return no rows.
                 mCnx.Execute(.CR_SQLGerado)
