@@ -681,6 +681,7 @@ L1:
                 CR77Lib.oErr.CR_ExibeErros(1019, _
                      .CR_MsgErro & vbCrLf & .CR_SQLGerado, _
                      16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
