@@ -624,6 +624,7 @@ GravaDados:
                 Call mCnx.Execute(.CR_SQLGerado)
             Else
                 Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
@@ -978,6 +979,7 @@ TrataErro:
                 lRs = mCnx.Execute(.CR_SQLGerado, , 0)
             Else
                 Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
@@ -998,6 +1000,8 @@ TrataErro:
                     Call mCnx.Execute(.CR_SQLGerado)
                 Else
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+                    lRs.Close()
+                    mRetorno = 2
                     Exit Sub
                 End If
             End With
@@ -1016,6 +1020,8 @@ TrataErro:
                     Call mCnx.Execute(.CR_SQLGerado)
                 Else
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+                    lRs.Close()
+                    mRetorno = 2
                     Exit Sub
                 End If
             End With
@@ -1023,10 +1029,12 @@ TrataErro:
             lRs.MoveNext()
         Loop
 
+        lRs.Close()
         mRetorno = 0
         Exit Sub
 TrataErro:
         Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: ExcluiVinc", 0)
+        If Not lRs Is Nothing AndAlso lRs.State <> 0 Then lRs.Close()
         mRetorno = 2
     End Sub
 
