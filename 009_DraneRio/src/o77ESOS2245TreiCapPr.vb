@@ -323,6 +323,9 @@ TrataErro:
 		mBuscaChave = True
 		
 Bye: 
+		If Not oRegistro Is Nothing Then
+			If oRegistro.State = ADODB.ObjectStateEnum.adStateOpen Then oRegistro.Close()
+		End If
 		oRegistro = Nothing
 		
 		Exit Function
@@ -448,6 +451,7 @@ TrataInsert:
 				mCnx.Execute(.CR_SQLGerado, , -1)
 			Else
 				Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: Salva", 0)
+				mRetorno = 2
 				Exit Sub
 			End If
 		End With
