@@ -582,6 +582,7 @@ Friend Class o77ESOS2260CvTrInt
 
 ASSINCRONIZADO:
         '-------------------------------------------------
+        If Not rs Is Nothing AndAlso (rs.State And ObjectStateEnum.adStateOpen) <> 0 Then rs.Close()
         rs = Nothing
         '-------------------------------------------------
         Exit Function
@@ -674,6 +675,7 @@ NOT_OK:
         '--- fim da verificação
 
         '--- montagem do statement
+        If Not mDset Is Nothing AndAlso (mDset.State And ObjectStateEnum.adStateOpen) <> 0 Then mDset.Close()
         mDset = Nothing
         mDset = New Recordset
 
@@ -799,6 +801,7 @@ NOT_OK:
 
 ASSINCRONIZADO:
         '-------------------------------------------------
+        If Not rs Is Nothing AndAlso (rs.State And ObjectStateEnum.adStateOpen) <> 0 Then rs.Close()
         rs = Nothing
         '-------------------------------------------------
 
@@ -865,6 +868,7 @@ NOT_OK:
 
 ASSINCRONIZADO:
         '-------------------------------------------------
+        If Not rs Is Nothing AndAlso (rs.State And ObjectStateEnum.adStateOpen) <> 0 Then rs.Close()
         rs = Nothing
         '-------------------------------------------------
 
@@ -1297,6 +1301,7 @@ MONTAGEM:
 
                 Dim iret As Short
                 iret = softCtrl.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
@@ -1751,6 +1756,7 @@ NOT_OK:
     Private Sub Class_Terminate_VB6()
         'fecha todos os sets abertos.
         On Error Resume Next
+        If Not mDset Is Nothing AndAlso (mDset.State And ObjectStateEnum.adStateOpen) <> 0 Then mDset.Close()
         mDset = Nothing
         mCnx = Nothing
     End Sub
