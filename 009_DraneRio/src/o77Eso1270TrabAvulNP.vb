@@ -753,6 +753,7 @@ Monta_Comando_Salva:
 		Else
 			'Se houve erro de tradução
 			Retorno = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: Salva", 0)
+			mRetorno = 2
 			'Erro sugerido pelo assistente
 			Exit Sub
 		End If
