@@ -899,6 +899,7 @@ Friend Class o77EsoAcidTrab
             Exit Sub
         End If
 
+        If Not mDset Is Nothing AndAlso mDset.State <> ADODB.ObjectStateEnum.adStateClosed Then mDset.Close()
         mDset = Nothing
         mDset = New ADODB.Recordset
 
@@ -1107,6 +1108,7 @@ BuscaChave_Err:
         With oSQL
             If Not .CR_Traduz(vSQL) Then
                 oErr.CR_ExibeErros(1019, .CR_MsgErro + vbCrLf + .CR_SQLGerado, 16, "Método: ExcluiVinc")
+                mRetorno = 2
                 Exit Sub
             Else
                 mvDset = mCnx.Execute(.CR_SQLGerado)
@@ -1129,6 +1131,8 @@ BuscaChave_Err:
             With oSQL
                 If Not .CR_Traduz(vSQL) Then
                     oErr.CR_ExibeErros(1019, .CR_MsgErro + vbCrLf + .CR_SQLGerado, 16, "Método: ExcluiVinc")
+                    mRetorno = 2
+                    mvDset.Close()
                     Exit Sub
                 Else
                     mCnx.Execute(.CR_SQLGerado, , 129)
@@ -1147,6 +1151,8 @@ BuscaChave_Err:
             With oSQL
                 If Not .CR_Traduz(vSQL) Then
                     oErr.CR_ExibeErros(1019, .CR_MsgErro + vbCrLf + .CR_SQLGerado, 16, "Método: ExcluiVinc")
+                    mRetorno = 2
+                    mvDset.Close()
                     Exit Sub
                 Else
                     mCnx.Execute(.CR_SQLGerado, , 129)
@@ -1164,6 +1170,8 @@ BuscaChave_Err:
             With oSQL
                 If Not .CR_Traduz(vSQL) Then
                     oErr.CR_ExibeErros(1019, .CR_MsgErro + vbCrLf + .CR_SQLGerado, 16, "Método: ExcluiVinc")
+                    mRetorno = 2
+                    mvDset.Close()
                     Exit Sub
                 Else
                     mCnx.Execute(.CR_SQLGerado, , 129)
@@ -1173,6 +1181,7 @@ BuscaChave_Err:
             mvDset.MoveNext()
         End While
 
+        mvDset.Close()
         mRetorno = 0
 
         Exit Sub
@@ -1181,6 +1190,7 @@ ExcluiVinc_Err:
 
         oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: ExcluiVinc")
 
+        If Not mvDset Is Nothing AndAlso mvDset.State <> ADODB.ObjectStateEnum.adStateClosed Then mvDset.Close()
         mRetorno = 2
 
     End Sub
@@ -1555,6 +1565,7 @@ ExcluiVinc_Err:
         With oSQL
             If Not .CR_Traduz(vSQL) Then
                 rtn = oErr.CR_ExibeErros(1019, .CR_MsgErro + vbCrLf + .CR_SQLGerado, 16, "Método: Salva")
+                mRetorno = 2
                 Exit Sub
             Else
                 mCnx.Execute(.CR_SQLGerado, , 129)
@@ -2066,6 +2077,7 @@ MovDados_Err:
                 If Not .CR_Traduz(vSQL) Then
                     oErr.CR_ExibeErros(1019, .CR_MsgErro + vbCrLf + .CR_SQLGerado, 16, "Método: Exclui")
                     mRetorno = 2
+                    vDset.Close()
                     Exit Sub
                 Else
                     mCnx.Execute(.CR_SQLGerado, , 129)
@@ -2085,6 +2097,7 @@ MovDados_Err:
                 If Not .CR_Traduz(vSQL) Then
                     oErr.CR_ExibeErros(1019, .CR_MsgErro + vbCrLf + .CR_SQLGerado, 16, "Método: Exclui")
                     mRetorno = 2
+                    vDset.Close()
                     Exit Sub
                 Else
                     mCnx.Execute(.CR_SQLGerado, , 129)
@@ -2104,6 +2117,7 @@ MovDados_Err:
                 If Not .CR_Traduz(vSQL) Then
                     oErr.CR_ExibeErros(1019, .CR_MsgErro + vbCrLf + .CR_SQLGerado, 16, "Método: Exclui")
                     mRetorno = 2
+                    vDset.Close()
                     Exit Sub
                 Else
                     mCnx.Execute(.CR_SQLGerado, , 129)
@@ -2113,6 +2127,7 @@ MovDados_Err:
             vDset.MoveNext()
         End While
 
+        vDset.Close()
         mRetorno = 0
 
         Exit Sub
@@ -2121,6 +2136,7 @@ Exclui_Err:
 
         oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Exclui")
 
+        If Not vDset Is Nothing AndAlso vDset.State <> ADODB.ObjectStateEnum.adStateClosed Then vDset.Close()
         mRetorno = 2
 
     End Sub
@@ -2274,6 +2290,7 @@ Exclui_Err:
 
         On Error Resume Next
 
+        If Not mDset Is Nothing AndAlso mDset.State <> ADODB.ObjectStateEnum.adStateClosed Then mDset.Close()
         mDset = Nothing
         mCnx = Nothing
 
