@@ -222,6 +222,7 @@ Friend Class o77EsoAcidTrabAgCaus
             Exit Sub
         End If
 
+        If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
         mDset = Nothing
         mDset = New ADODB.Recordset
 
@@ -328,6 +329,7 @@ TrataErro:
 SaiProc:
         ' Reached on success and, through Resume, on error, so the auxiliary recordset reference
         ' is always released.
+        If Not rsAux Is Nothing AndAlso rsAux.State = ADODB.ObjectStateEnum.adStateOpen Then rsAux.Close()
         rsAux = Nothing
         Exit Function
 TrataErro:
@@ -449,6 +451,7 @@ MontaSQL:
             Else
                 'mensagem de erro 1019 = erro no comando sql
                 Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
@@ -659,6 +662,7 @@ TrataErro:
     Private Sub Class_Terminate_VB6()
         'destrói recordset
         On Error Resume Next
+        If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
         mDset = Nothing
         'destroi objetos externos
         mCnx = Nothing
