@@ -228,6 +228,7 @@ Public Sub MontaSet()
 		Exit Sub
 	End If
 
+	If mDset IsNot Nothing AndAlso (mDset.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then mDset.Close()
 	mDset = Nothing
 	mDset = New ADODB.Recordset
 	mSSQL = "SELECT * FROM ESO_ACID_TRAB_PART_ATINGIDA"
@@ -321,6 +322,8 @@ Public Function BuscaChave() As Boolean
 	mBuscaChave = True
 
 Sair: 
+	On Error Resume Next
+	If mRst IsNot Nothing AndAlso (mRst.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then mRst.Close()
 	mRst = Nothing
 
 	Exit Function
@@ -436,6 +439,7 @@ MontaComando:
 			mCnx.Execute(.CR_SQLGerado)
 		Else
 			CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+			mRetorno = 2
 			Exit Sub
 		End If
 	End With
@@ -598,7 +602,7 @@ End Sub
 
 Public Sub LeProximo() 
 
-	On Error Resume Next
+	On Error GoTo TrataErro
 
 	If mDset Is Nothing Then
 		mRetorno = 1
@@ -611,6 +615,12 @@ Public Sub LeProximo()
 	Else
 		sMoveDados()
 	End If
+
+	Exit Sub
+TrataErro: 
+	CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: LeProximo", 0)
+	mRetorno = 2
+	Exit Sub
 
 End Sub
 
