@@ -1175,6 +1175,7 @@ trata:
         End If
 
         'Cria o objeto Dataset
+        If Not mDset Is Nothing AndAlso mDset.State <> ObjectStateEnum.adStateClosed Then mDset.Close()
         mDset = Nothing
         mDset = New Recordset
 
@@ -1299,6 +1300,7 @@ trata:
         mBuscaChave = True
 
 Fim:
+        If Not lTabelaOriginal Is Nothing Then lTabelaOriginal.Close()
         lTabelaOriginal = Nothing
         Exit Function
 trata:
@@ -1710,6 +1712,7 @@ MontaComando:
                 mCnx.Execute(.CR_SQLGerado)
             Else
                 Call oErr.CR_ExibeErros(1019, .CR_MsgErro + vbCrLf + .CR_SQLGerado, 16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
@@ -2567,6 +2570,7 @@ trata:
 
         On Error Resume Next
 
+        If Not mDset Is Nothing AndAlso mDset.State <> ObjectStateEnum.adStateClosed Then mDset.Close()
         mDset = Nothing
         mCnx = Nothing
 
