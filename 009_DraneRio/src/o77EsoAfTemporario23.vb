@@ -625,6 +625,7 @@ Friend Class o77EsoAfTemporario23
 				Exit Sub
 		End Select
 
+		If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
 		mDset = Nothing
 		mDset = New ADODB.Recordset
 
@@ -730,6 +731,7 @@ Erro_Renamed:
 		mBuscaChave = True
 
 Exit_Renamed: 
+		If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
 		mDset = Nothing
 		Exit Function
 
@@ -789,6 +791,7 @@ Erro_Renamed:
 		End If
 
 Exit_Renamed: 
+		If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
 		mDset = Nothing
 		Exit Function
 
@@ -842,6 +845,7 @@ Erro_Renamed:
 		End If
 
 Exit_Renamed: 
+		If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
 		mDset = Nothing
 		Exit Function
 
@@ -1146,6 +1150,7 @@ Salva_Continuacao:
 				mCnx.Execute(.CR_SQLGerado)
 			Else
 				oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+				mRetorno = 2
 				Exit Sub
 			End If
 		End With
