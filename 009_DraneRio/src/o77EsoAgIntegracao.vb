@@ -293,6 +293,9 @@ Erro_Renamed:
 ' Both the normal path and the error path pass through here, so the temporary recordset is always
 ' released.
 SairBc: 
+		If Not RdoTmp Is Nothing Then
+			If RdoTmp.State = ADODB.ObjectStateEnum.adStateOpen Then RdoTmp.Close()
+		End If
 		RdoTmp = Nothing
 
 		Exit Function
@@ -423,6 +426,7 @@ MontaComando:
 			mCnx.Execute(lSql.CR_SQLGerado, , -1)
 		Else
 			CR77Lib.oErr.CR_ExibeErros(1019, lSql.CR_MsgErro & vbNewLine & lSql.CR_SQLGerado, 16, "Método: " & "Salva", 0)
+			mRetorno = 2
 			Exit Sub
 		End If
 		lSql = Nothing
