@@ -351,6 +351,7 @@ MontaSet_Err:
 		mBuscaChave = True
 		
 BuscaChave_Exit: 
+		If Not wDset Is Nothing AndAlso wDset.State = ObjectStateEnum.adStateOpen Then wDset.Close()
 		wDset = Nothing
 		Exit Function
 		
@@ -492,6 +493,7 @@ wSQL = wSQL & "elcCodFuncao)"
 				mCnx.Execute((.CR_SQLGerado))
 			Else
 				Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & Chr(13) & Chr(10) & .CR_SQLGerado, 16, "Método: Salva", 0)
+				mRetorno = 2
 				Exit Sub
 			End If
 		End With
