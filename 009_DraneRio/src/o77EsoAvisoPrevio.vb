@@ -674,7 +674,8 @@ L_Erro:
 				mCnx.Execute(.CR_SQLGerado, , 0)
 			Else
 				lRetorno = oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
-				GoTo L_Fim
+				mRetorno = 2
+				Exit Sub
 			End If
 		End With
 
@@ -903,6 +904,7 @@ L_Monta:
 				mCnx.Execute(.CR_SQLGerado)
 			Else
 				lRetorno = oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: Salva", 0)
+				mRetorno = 2
 				Exit Sub
 			End If
 		End With
