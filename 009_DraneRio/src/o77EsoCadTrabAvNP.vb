@@ -140,6 +140,9 @@ Friend Class o77EsoCadTrabAvNP
         End If
 
 Final:
+        If Not lDSet Is Nothing Then
+            If lDSet.State = ADODB.ObjectStateEnum.adStateOpen Then lDSet.Close()
+        End If
         lDSet = Nothing
 
         Exit Function
@@ -331,6 +334,9 @@ TrataErro:
         End If
 
         'Monta SQL
+        If Not mDset Is Nothing Then
+            If mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+        End If
         mDset = Nothing
         mDset = New ADODB.Recordset
 
@@ -435,6 +441,9 @@ TrataErro:
         mBuscaChave = True
 Final:
 
+        If Not lDSet Is Nothing Then
+            If lDSet.State = ADODB.ObjectStateEnum.adStateOpen Then lDSet.Close()
+        End If
         lDSet = Nothing
 
         Exit Function
@@ -545,6 +554,7 @@ DefineSql:
                 mCnx.Execute(.CR_SQLGerado)
             Else
                 lErro = oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: Salva")
+                mRetorno = 2
                 Exit Sub
             End If
         End With
