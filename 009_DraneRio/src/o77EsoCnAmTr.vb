@@ -671,7 +671,8 @@ Erro_Err:
 			rsLocal = mCnx.Execute(CR77Lib.oSQL.CR_SQLGerado, , 0)
 		Else
 			Call CR77Lib.oErr.CR_ExibeErros(1019, CR77Lib.oSQL.CR_MsgErro & vbNewLine & CR77Lib.oSQL.CR_SQLGerado, vbCritical, "Método: Exclui", 0)
-			GoTo Erro_Exclui
+			mRetorno = 2
+			Exit Sub
 		End If
 
 		Do While Not rsLocal.EOF
@@ -1185,6 +1186,7 @@ Salva_Grava:
 			Call mCnx.Execute(CR77Lib.oSQL.CR_SQLGerado)
 		Else
 			Call CR77Lib.oErr.CR_ExibeErros(1019, CR77Lib.oSQL.CR_MsgErro & vbNewLine & CR77Lib.oSQL.CR_SQLGerado, vbCritical, "Método: Salva", 0)
+			mRetorno = 2
 			Exit Sub
 		End If
 
@@ -1489,6 +1491,22 @@ Erro_MoveDados:
 			ssql = ssql & " AND HoraGeracao =$[" & rsLocal.Fields("HoraGeracao").Value & "]"
 			ssql = ssql & " AND CodEmpresa =$[" & rsLocal.Fields("CodEmpresa").Value & "]"
 			ssql = ssql & " AND NroFilial = %" & rsLocal.Fields("NroFilial").Value
+			ssql = ssql & " AND NroFilial = %" & rsLocal.Fields("NroFilial").Value
+			ssql = ssql & " AND chvIdentificacao =$[" & rsLocal.Fields("chvIdentificacao").Value & "]"
+			ssql = ssql & " AND CodAmbiente =$[" & rsLocal.Fields("CodAmbiente").Value & "]"
+			If CR77Lib.oSQL.CR_Traduz(ssql) Then
+				Call mCnx.Execute(CR77Lib.oSQL.CR_SQLGerado)
+			Else
+				Call CR77Lib.oErr.CR_ExibeErros(1019, CR77Lib.oSQL.CR_MsgErro & vbNewLine & CR77Lib.oSQL.CR_SQLGerado, vbCritical, "Método: Exclui", 0)
+				mRetorno = 2
+				Exit Sub
+			End If
+
+			ssql = "DELETE FROM ESO_COND_AMB_TRAB_RESP"
+			ssql = ssql & " WHERE "
+			ssql = ssql & " DataGeracao = @" & rsLocal.Fields("DataGeracao").Value
+			ssql = ssql & " AND HoraGeracao =$[" & rsLocal.Fields("HoraGeracao").Value & "]"
+			ssql = ssql & " AND CodEmpresa =$[" & rsLocal.Fields("CodEmpresa").Value & "]"
 			ssql = ssql & " AND NroFilial = %" & rsLocal.Fields("NroFilial").Value
 			ssql = ssql & " AND chvIdentificacao =$[" & rsLocal.Fields("chvIdentificacao").Value & "]"
 			ssql = ssql & " AND CodAmbiente =$[" & rsLocal.Fields("CodAmbiente").Value & "]"
