@@ -357,6 +357,7 @@ Err_Renamed:
 		mBuscaChave = True
 		
 Err_Close: 
+		If Not mDsetChave Is Nothing AndAlso mDsetChave.State = ADODB.ObjectStateEnum.adStateOpen Then mDsetChave.Close()
 		mDsetChave = Nothing
 		
 		Exit Function
@@ -492,6 +493,7 @@ Err_Renamed:
 				mCnx.Execute(.CR_SQLGerado,  ,  )
 			Else
 				xRetorno = oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+				mRetorno = 2
 				Exit Sub
 			End If
 		End With
