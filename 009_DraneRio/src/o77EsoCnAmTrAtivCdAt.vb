@@ -351,6 +351,7 @@ MontaSQL:
                 mCnx.Execute(.CR_SQLGerado)
             Else
                 vResp = oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, MsgBoxStyle.Critical, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
