@@ -376,6 +376,9 @@ Friend Class o77EsoCnAmTrRisco
 		End If
 
 		'Cria o Recordset
+		If Not mDset Is Nothing Then
+			If mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+		End If
 		mDset = Nothing
 		' Each call replaces the previous set, so a LeProximo loop over an earlier MontaSet cannot
 		' continue after this.
@@ -497,6 +500,7 @@ MontaSet_Err:
 			mChaveExiste = True
 			BuscaChave = True
 		End If
+		aux.Close()
 
 		' Set even when no row matched: "searched, not found" is what allows an insert.
 		mBuscaChave = True
@@ -714,6 +718,7 @@ Salva_Retry:
                 mCnx.Execute(.CR_SQLGerado)
             Else
                 giEXK2_ErrorNum = CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
@@ -871,6 +876,12 @@ Salva_Err:
 		Else
 			mChaveAlteracao = mDset.Fields("ChaveAlteracao").Value
         End If
+        'tpAval
+        If VBLibrary.VB6VariantMethods.IsNull6(mDset.Fields("tpAval").Value) Then
+            mtpAval = 0
+        Else
+            mtpAval = mDset.Fields("tpAval").Value
+        End If
         'unMed
         If VBLibrary.VB6VariantMethods.IsNull6(mDset.Fields("unMed").Value) Then
             munMed = 0
@@ -1022,7 +1033,10 @@ Exclui_Err:
 	End Sub
 	Private Sub Class_Terminate_VB6()
 		On Error Resume Next
-		' Only drops the references. The recordset and the connection are not closed here.
+		' Closes the recordset and drops the references. The connection is not closed here.
+		If Not mDset Is Nothing Then
+			If mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+		End If
 		mDset = Nothing
 		mCnx = Nothing
 	End Sub
