@@ -518,6 +518,7 @@ MontaSql:
 			Call mCnx.Execute(lSql.CR_SQLGerado)
 		Else
 			Call oErr.CR_ExibeErros(1019, lSql.CR_MsgErro & vbNewLine & lSql.CR_SQLGerado, vbCritical, "Método: Salva", 0)
+			mRetorno = 2
 			Exit Sub
 		End If
 		
