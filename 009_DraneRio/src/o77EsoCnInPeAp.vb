@@ -435,6 +435,7 @@ Trata_Erro:
                     pRiscosInPe = pRiscosInPe & vBuscaRisco.Fields("codAgente").value
                     vBuscaRisco.MoveNext()
                 Loop
+                vBuscaRisco.Close()
 
                 'Verificar se já existe alguma Inscrição de Período para X Agente nocivo 
                 xSQL = ""
@@ -476,6 +477,8 @@ Trata_Erro:
 
 
 Sair:
+        If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+        If Not vBuscaRisco Is Nothing AndAlso vBuscaRisco.State = ADODB.ObjectStateEnum.adStateOpen Then vBuscaRisco.Close()
         mDset = Nothing
         vBuscaRisco = Nothing
         Exit Function
@@ -797,7 +800,8 @@ Trata_Erro:
                 mDset = mCnx.Execute(.CR_SQLGerado, , 0)
             Else
                 w = oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: Exclui", 0)
-                GoTo Trata_Sair
+                mRetorno = 2
+                Exit Sub
             End If
         End With
 
@@ -1129,6 +1133,7 @@ Monta_Comando:
                 mCnx.Execute(.CR_SQLGerado)
             Else
                 w = oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
@@ -1435,6 +1440,7 @@ Trata_Erro:
                 Else
                     w = oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: Exclui", 0)
                     mRetorno = 2
+                    mDset.Close()
                     Exit Sub
                 End If
             End With
@@ -1455,6 +1461,7 @@ Trata_Erro:
                 Else
                     w = oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: Exclui", 0)
                     mRetorno = 2
+                    mDset.Close()
                     Exit Sub
                 End If
             End With
@@ -1476,6 +1483,7 @@ Trata_Erro:
                 Else
                     w = oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: Exclui", 0)
                     mRetorno = 2
+                    mDset.Close()
                     Exit Sub
                 End If
             End With
@@ -1483,12 +1491,14 @@ Trata_Erro:
             mDset.MoveNext()
         Loop
 
+        mDset.Close()
         mRetorno = 0
         Exit Sub
         '----------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------
 Trata_Erro:
         w = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Exclui", 0)
         mRetorno = 2
+        If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
         '----------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------
     End Sub
     '---------------------------------------------------------------------------------------------------
