@@ -326,6 +326,10 @@ Erro_MontaSet:
 Fim_BuscaChave:
 		' Reached on every exit, including the translation failure and the error path through
 		' Resume.
+		On Error Resume Next
+		If Not rSet Is Nothing Then
+			If rSet.State = ADODB.ObjectStateEnum.adStateOpen Then rSet.Close()
+		End If
 		rSet = Nothing
 		Exit Function
 Erro_BuscaChave:
@@ -445,6 +449,7 @@ Grava_Salva:
 				mCnx.Execute(.CR_SQLGerado)
 			Else
 				Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+				mRetorno = 2
 				Exit Sub
 			End If
 		End With
