@@ -376,6 +376,7 @@ Friend Class o77EsoCondDifIniEpi
         End If
         
         ' A previous set, and any position reached with LeProximo, is discarded here.
+        If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
         mDset = Nothing
         mDset = New ADODB.Recordset
         
@@ -520,6 +521,7 @@ Sair:
         On Error GoTo 0
         
         ' The lookup recordset is local and is released on every exit path.
+        If Not lDset Is Nothing AndAlso lDset.State = ADODB.ObjectStateEnum.adStateOpen Then lDset.Close()
         lDset = Nothing
         
         Exit Function
@@ -773,6 +775,7 @@ TrataErro:
                 mCnx.Execute(.CR_SQLGerado, , -1)
             Else
                 Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
@@ -1035,11 +1038,12 @@ TrataErro:
 	End Sub
 	
     ''' <summary>
-    ''' Only drops references. The connection stays open for its owner.
+    ''' Closes the recordset and drops references. The connection stays open for its owner.
     ''' </summary>
     Private Sub Class_Terminate_VB6()
 
         On Error Resume Next
+        If Not mDset Is Nothing Then mDset.Close()
         mDset = Nothing
         mCnx = Nothing
 
@@ -1072,7 +1076,8 @@ TrataErro:
 		GC.SuppressFinalize(Me)
 	End Sub
 	''' <summary>
-	''' The disposing flag is not consulted. Both Dispose paths just release the references.
+	''' The disposing flag is not consulted. Both Dispose paths close the recordset and release
+	''' the references.
 	''' </summary>
 	Protected Overridable Sub Dispose(ByVal disposing As Boolean)
 		Class_Terminate_VB6()
