@@ -505,6 +505,7 @@ Friend Class o77EsoCondDifTer
         End If
 
         ' Replaces any open list, so a LeProximo walk in progress restarts on the new result.
+        If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
         mDset = Nothing
         mDset = New ADODB.Recordset
 
@@ -665,6 +666,7 @@ Trata_Erro:
 
 sai:
         ' Released on every exit, including the error path through Resume sai.
+        If Not vCN Is Nothing AndAlso vCN.State = ADODB.ObjectStateEnum.adStateOpen Then vCN.Close()
         vCN = Nothing
 
         Exit Function
@@ -753,6 +755,7 @@ Trata_Erro:
 
 sai:
         ' Released on every exit, including after an error.
+        If Not vCN Is Nothing AndAlso vCN.State = ADODB.ObjectStateEnum.adStateOpen Then vCN.Close()
         vCN = Nothing
 
         Exit Function
@@ -1007,8 +1010,9 @@ MontaSQL:
                 lResposta = oErr.CR_ExibeErros(1019, _
                     .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: Salva", 0)
 
-                ' A translation failure returns here without setting Retorno. The value from
-                ' before the call remains.
+                ' A translation failure returns here with Retorno 2.
+                mRetorno = 2
+
                 Exit Sub
             End If
         End With
@@ -1441,13 +1445,14 @@ Trata_Erro:
     End Sub
 
     ''' <summary>
-    ''' Only drops the references and closes neither the recordset nor the connection. The
+    ''' Closes the recordset and drops the references, but does not close the connection. The
     ''' connection stays the caller's to close.
     ''' </summary>
     Private Sub Class_Terminate_VB6()
 
         On Error Resume Next
 
+        If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
         mDset = Nothing
         mCnx = Nothing
 
@@ -1465,8 +1470,8 @@ Trata_Erro:
     End Sub
 
     ''' <summary>
-    ''' Ignores the disposing flag. Running it more than once is harmless because it only sets
-    ''' references to Nothing.
+    ''' Ignores the disposing flag. Running it more than once is harmless because a closed recordset
+    ''' is not closed again and the references are only set to Nothing.
     ''' </summary>
     Protected Overridable Overloads Sub Dispose(ByVal disposing As Boolean)
         Class_Terminate_VB6()
