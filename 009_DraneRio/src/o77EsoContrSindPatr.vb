@@ -192,6 +192,9 @@ Friend Class o77EsoContrSindPatr
             Exit Sub
         End If
 
+        If Not mDset Is Nothing Then
+            If mDset.State = ObjectStateEnum.adStateOpen Then mDset.Close()
+        End If
         mDset = Nothing
 
         mDset = New ADODB.Recordset
@@ -444,6 +447,7 @@ Salva_Grava:
                 mCnx.Execute(.CR_SQLGerado, , ExecuteOptionEnum.adOptionUnspecified)
             Else
                 Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+                mRetorno = 2
                 GoTo Salva_Exit
             End If
         End With
