@@ -909,6 +909,7 @@ TrataErro:
 				mCnx.Execute(.CR_SQLGerado)
 			Else
 				StatusCriaErr = oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: Salva", 0)
+				mRetorno = 2
 				Exit Sub
 			End If
 		End With
