@@ -399,6 +399,7 @@ Friend Class o77EsoEstabTermino
 			Exit Sub
 		End If
 		
+		If Not mDset Is Nothing AndAlso mDset.State <> ADODB.ObjectStateEnum.adStateClosed Then mDset.Close()
 		mDset = Nothing
 		mDset = New ADODB.Recordset
 		
@@ -494,6 +495,7 @@ TrataErro:
 		
 		mBuscaChave = True
 L1: 
+		If Not rRecordset Is Nothing AndAlso rRecordset.State <> ADODB.ObjectStateEnum.adStateClosed Then rRecordset.Close()
 		rRecordset = Nothing
 		Exit Function
 		
@@ -552,6 +554,7 @@ TrataErro:
 		
 		mBuscaChave = True
 L1: 
+		If Not rRecordset Is Nothing AndAlso rRecordset.State <> ADODB.ObjectStateEnum.adStateClosed Then rRecordset.Close()
 		rRecordset = Nothing
 		Exit Function
 		
@@ -753,6 +756,7 @@ L1:
 				mCnx.Execute(.CR_SQLGerado, , ADODB.ExecuteOptionEnum.adOptionUnspecified)
 			Else
 				Call oErr.CR_ExibeErros(1019, .CR_MsgErro & Chr(13) & Chr(10) & .CR_SQLGerado, 16, "Método: Salva", 0)
+				mRetorno = 2
 				Exit Sub
 			End If
 		End With
@@ -1097,6 +1101,7 @@ TrataErro:
 	Private Sub Class_Terminate_VB6()
 		On Error Resume Next
 		
+		If Not mDset Is Nothing AndAlso mDset.State <> ADODB.ObjectStateEnum.adStateClosed Then mDset.Close()
 		mDset = Nothing
 		mCnx = Nothing
 	End Sub
