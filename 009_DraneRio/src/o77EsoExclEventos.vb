@@ -278,6 +278,7 @@ Class o77EsoExclEventos
         End If
 
 
+        If mDset IsNot Nothing AndAlso mDset.State <> ADODB.ObjectStateEnum.adStateClosed Then mDset.Close()
         mDset = Nothing
         mDset = New ADODB.Recordset
 
@@ -383,7 +384,9 @@ L0:
 
         '
         mBuscaChave = True
-L1:     vTabGeral = Nothing
+L1:     On Error Resume Next
+        If vTabGeral IsNot Nothing AndAlso vTabGeral.State <> ADODB.ObjectStateEnum.adStateClosed Then vTabGeral.Close()
+        vTabGeral = Nothing
         Exit Function
 
 L2:
@@ -511,6 +514,7 @@ L1:
                 mCnx.Execute(.CR_SQLGerado)
             Else
                 Dim status As Short = CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
@@ -713,6 +717,7 @@ L0:
     End Sub
     Private Sub Class_Terminate_VB6()
         On Error Resume Next
+        If mDset IsNot Nothing AndAlso mDset.State <> ADODB.ObjectStateEnum.adStateClosed Then mDset.Close()
         mDset = Nothing
         mCnx = Nothing
     End Sub
