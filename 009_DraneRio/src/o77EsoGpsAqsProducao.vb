@@ -274,6 +274,9 @@ Friend Class o77EsoGpsAqsProducao
             Exit Sub
         End If
 
+        If Not mDset Is Nothing Then
+            If mDset.State <> ADODB.ObjectStateEnum.adStateClosed Then mDset.Close()
+        End If
         mDset = Nothing
         mDset = New ADODB.Recordset
 
@@ -548,6 +551,7 @@ Monta_Comando:
                 mCnx.Execute(.CR_SQLGerado)
             Else
                 Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
@@ -805,6 +809,9 @@ TrataErro:
         On Error Resume Next
 
 
+        If Not mDset Is Nothing Then
+            If mDset.State <> ADODB.ObjectStateEnum.adStateClosed Then mDset.Close()
+        End If
         mDset = Nothing
         mCnx = Nothing
 
@@ -815,8 +822,8 @@ TrataErro:
 
     ' IDisposable
     Protected Overridable Sub Dispose(disposing As Boolean)
-        ' This only releases the references. The connection is not closed here and stays with
-        ' whoever assigned it.
+        ' This closes the recordset and releases the references. The connection is not closed
+        ' here and stays with whoever assigned it.
         Me.Class_Terminate_VB6()
     End Sub
 
