@@ -328,6 +328,9 @@ Friend Class o77EsoGpsComProducao
 			Exit Sub
 		End If
 		
+		If Not mDset Is Nothing Then
+			If mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+		End If
 		mDset = Nothing
 		mDset = New ADODB.Recordset
 		
@@ -439,6 +442,9 @@ trata_erro:
 		
 sai_funcao: 
 		
+		If Not RD Is Nothing Then
+			If RD.State = ADODB.ObjectStateEnum.adStateOpen Then RD.Close()
+		End If
 		RD = Nothing
 		Exit Function
 		
@@ -584,6 +590,7 @@ monta_sql:
 				mCnx.Execute(oSQL.CR_SQLGerado)
 			Else
 				passou = oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Método: Salva", 0)
+				mRetorno = 2
 				Exit Sub
 			End If
 		End With
@@ -825,6 +832,7 @@ trata_erro:
 	
 	Private Sub Class_Terminate_VB6()
 		On Error Resume Next
+		If mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
 		mDset = Nothing
 		mCnx = Nothing
 	End Sub
@@ -841,7 +849,7 @@ trata_erro:
         GC.SuppressFinalize(Me)
     End Sub
 	''' <summary>
-	''' Only drops the references to the recordset and connection. Neither one is closed here.
+	''' Closes the recordset and drops the references to it and the connection. The connection is not closed here.
 	''' </summary>
 	Protected Overridable Overloads Sub Dispose(disposing As Boolean)
 		Class_Terminate_VB6()
