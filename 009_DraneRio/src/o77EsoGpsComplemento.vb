@@ -409,6 +409,9 @@ Friend Class o77EsoGpsComplemento : Implements IDisposable
         mBuscaChave = True
 
       L1:
+        If Not dSet Is Nothing Then
+            If dSet.State <> ADODB.ObjectStateEnum.adStateClosed Then dSet.Close()
+        End If
         dSet = Nothing
         Exit Function
 
@@ -511,6 +514,7 @@ Friend Class o77EsoGpsComplemento : Implements IDisposable
             mCnx.Execute(oSQL.CR_SQLGerado)
         Else
             CR77Lib.oErr.CR_ExibeErros(eErroBasico.SQL_ERRO_FINANCEIRO, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, eTipoMsg.msgErro, "Método: Salva", eTipoBasico.tpAlerta)
+            mRetorno = eRetorno.Erro
             Exit Sub
         End If
 
