@@ -103,6 +103,8 @@ Partial Class f77ESOS1070TabProcessos
                 If Not oSQL.CR_Traduz(sDesError, False) Then
                     iErro = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
                     ' Leaving here keeps the earlier rows marked and their files written.
+                    rsEvento.Close()
+                    rsEvento = Nothing
                     Exit Sub
                 End If
                 sDesError = oSQL.CR_SQLGerado
@@ -213,6 +215,8 @@ Partial Class f77ESOS1070TabProcessos
                 ' current row is marked.
                 If gCaminhoGeraXMLeSocial = "" Then
                     MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information, Nothing)
+                    rsEvento.Close()
+                    rsEvento = Nothing
                     Exit Sub
                 Else
                     If Dir6(gCaminhoGeraXMLeSocial, vbDirectory) = "" Then
@@ -269,6 +273,11 @@ Partial Class f77ESOS1070TabProcessos
         Exit Sub
 Trata_Erro:
         iErro = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Exportação XML ambiente eSocial Lin.: " & Erl(), 0)
+        If Not rsEvento Is Nothing Then
+            If rsEvento.State <> ADODB.ObjectStateEnum.adStateClosed Then rsEvento.Close()
+            rsEvento = Nothing
+        End If
+        oProgresso.CR_Termina()
         Exit Sub
 
 
