@@ -598,6 +598,7 @@ TrataRepete:
                 mCnx.Execute(.CR_SQLGerado, , -1)
             Else
                 lRetorno = CR77Lib.oErr.CR_ExibeErros(1019, (.CR_MsgErro & vbNewLine & .CR_SQLGerado), 16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With

@@ -1392,6 +1392,7 @@ Aviso:
                 rsColecao = mCnx.Execute(.CR_SQLGerado, , 0)
             Else
                 Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
@@ -1413,6 +1414,7 @@ Aviso:
                     mCnx.Execute(.CR_SQLGerado)
                 Else
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+                    mRetorno = 2
                     Exit Sub
                 End If
             End With
@@ -1433,6 +1435,7 @@ Aviso:
                     mCnx.Execute(.CR_SQLGerado)
                 Else
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+                    mRetorno = 2
                     Exit Sub
                 End If
             End With

@@ -437,6 +437,7 @@ Gera_Sql:
 
             If Not .CR_Traduz(lSql) Then
                 intResposta = oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
 

@@ -474,6 +474,7 @@ MontaInstrucao:
             mCnx.Execute(oSQL.CR_SQLGerado, , CommandTypeEnum.adCmdUnspecified)
         Else
             Call oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: Salva", 0)
+            mRetorno = 2
             Exit Sub
         End If
 

@@ -796,6 +796,7 @@ Grava:
                 mCnx.Execute(.CR_SQLGerado, , ExecuteOptionEnum.adOptionUnspecified)
             Else
                 w = oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "Método: Salva")
+                mRetorno = 2
                 Exit Sub
             End If
         End With

@@ -1244,6 +1244,7 @@ Refaz:
             mCnx.Execute(oSqlLocal.CR_SQLGerado)
         Else
             Call oErr.CR_ExibeErros(1019, oSqlLocal.CR_MsgErro & vbCrLf & oSqlLocal.CR_SQLGerado, 16, "Método: Salva")
+            mRetorno = 2
             Exit Sub
         End If
         oSqlLocal = Nothing

@@ -470,6 +470,7 @@ MontaSql:
         With oSQL
             If .CR_Traduz(vSql, False) = False Then
                 Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
 

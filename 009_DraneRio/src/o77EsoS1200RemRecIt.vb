@@ -732,6 +732,7 @@ Grava:
 				mCnx.Execute(.CR_SQLGerado)
 			Else
 				Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+				mRetorno = 2
 				Exit Sub
 			End If
 		End With
@@ -880,6 +881,7 @@ Grava:
 					mCnx.Execute(.CR_SQLGerado)
 				Else
 					lResp = oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+					mRetorno = 2
 					Exit Sub
 				End If
 			End With
@@ -894,6 +896,7 @@ Grava:
 				SqlDr = SqlDr & .CR_SQLGerado & ";"
 			Else
 				lResp = oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+				mRetorno = 2
 				Exit Sub
 			End If
 		End With

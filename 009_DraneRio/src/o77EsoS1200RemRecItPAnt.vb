@@ -700,6 +700,7 @@ SalvaRepete:
                 mCnx.Execute(.CR_SQLGerado)
             Else
                 retErr = oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
@@ -843,6 +844,7 @@ SalvaDiretoRepete:
                     mCnx.Execute(.CR_SQLGerado)
                 Else
                     retErr = oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: Salva", 0)
+                    mRetorno = 2
                     Exit Sub
                 End If
             End With
@@ -854,6 +856,7 @@ SalvaDiretoRepete:
                     SqlDr += .CR_SQLGerado & ";"
                 Else
                     retErr = oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: Salva", 0)
+                    mRetorno = 2
                     Exit Sub
                 End If
             End With

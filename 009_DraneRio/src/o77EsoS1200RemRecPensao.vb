@@ -471,6 +471,7 @@ Salva_Monta:
 				mCnx.Execute(.CR_SQLGerado)
 			Else
 				xRetorno = CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+				mRetorno = 2
 				Exit Sub
 			End If
 		End With

@@ -431,6 +431,7 @@ ReExecuta:
             mCnx.Execute(xlTb.CR_SQLGerado)
         Else
             CR77Lib.oErr.CR_ExibeErros(1019, xlTb.CR_MsgErro & vbNewLine & xlTb.CR_SQLGerado, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Método: Salva", 0)
+            mRetorno = 2
             Exit Sub
         End If
         xlTb = Nothing

@@ -570,6 +570,7 @@ Salva_MontaSQL:
             Else
 
                 vErro = CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: Salva", 0)
+                mRetorno = 2
 
                 Exit Sub
             End If

@@ -538,6 +538,7 @@ Monta_Salva:
 			mCnx.Execute(CR77Lib.oSQL.CR_SQLGerado)
 		Else
 			Call CR77Lib.oErr.CR_ExibeErros(1019, CR77Lib.oSQL.CR_MsgErro & vbCrLf & CR77Lib.oSQL.CR_SQLGerado, 16, "Método: Salva", False)
+			mRetorno = 2
 			Exit Sub
 		End If
 		

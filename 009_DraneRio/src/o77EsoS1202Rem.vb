@@ -674,6 +674,7 @@ MontaComando:
                 mCnx.Execute(.CR_SQLGerado, , -1)
             Else
                 Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
@@ -921,6 +922,7 @@ ErrorHandler:
                 rsAux = mCnx.Execute(.CR_SQLGerado, , 0)
             Else
                 Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "Método: ExcluiVinc", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
@@ -939,6 +941,7 @@ ErrorHandler:
                     mCnx.Execute(.CR_SQLGerado, , -1)
                 Else
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "Método: ExcluiVinc", 0)
+                    mRetorno = 2
                     Exit Sub
                 End If
             End With
@@ -955,6 +958,7 @@ ErrorHandler:
                     mCnx.Execute(.CR_SQLGerado, , -1)
                 Else
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "Método: ExcluiVinc", 0)
+                    mRetorno = 2
                     Exit Sub
                 End If
             End With
@@ -971,6 +975,7 @@ ErrorHandler:
                     mCnx.Execute(.CR_SQLGerado, , -1)
                 Else
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "Método: ExcluiVinc", 0)
+                    mRetorno = 2
                     Exit Sub
                 End If
             End With
@@ -987,6 +992,7 @@ ErrorHandler:
                     mCnx.Execute(.CR_SQLGerado, , -1)
                 Else
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "Método: ExcluiVinc", 0)
+                    mRetorno = 2
                     Exit Sub
                 End If
             End With
@@ -1003,6 +1009,7 @@ ErrorHandler:
                     mCnx.Execute(.CR_SQLGerado, , -1)
                 Else
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "Método: ExcluiVinc", 0)
+                    mRetorno = 2
                     Exit Sub
                 End If
             End With
@@ -1019,6 +1026,7 @@ ErrorHandler:
                     mCnx.Execute(.CR_SQLGerado, , -1)
                 Else
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "Método: ExcluiVinc", 0)
+                    mRetorno = 2
                     Exit Sub
                 End If
             End With
@@ -1035,6 +1043,7 @@ ErrorHandler:
                     mCnx.Execute(.CR_SQLGerado, , -1)
                 Else
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "Método: ExcluiVinc", 0)
+                    mRetorno = 2
                     Exit Sub
                 End If
             End With
@@ -1051,6 +1060,7 @@ ErrorHandler:
                     mCnx.Execute(.CR_SQLGerado, , -1)
                 Else
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "Método: ExcluiVinc", 0)
+                    mRetorno = 2
                     Exit Sub
                 End If
             End With
@@ -1096,6 +1106,7 @@ ErrorHandler:
                 rsAux = mCnx.Execute(.CR_SQLGerado, , 0)
             Else
                 Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "Método: ExcluiVinc", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
@@ -1114,6 +1125,7 @@ ErrorHandler:
                     mCnx.Execute(.CR_SQLGerado, , -1)
                 Else
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "Método: ExcluiVinc", 0)
+                    mRetorno = 2
                     Exit Sub
                 End If
             End With
@@ -1130,6 +1142,7 @@ ErrorHandler:
                     mCnx.Execute(.CR_SQLGerado, , -1)
                 Else
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "Método: ExcluiVinc", 0)
+                    mRetorno = 2
                     Exit Sub
                 End If
             End With
@@ -1146,6 +1159,7 @@ ErrorHandler:
                     mCnx.Execute(.CR_SQLGerado, , -1)
                 Else
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "Método: ExcluiVinc", 0)
+                    mRetorno = 2
                     Exit Sub
                 End If
             End With
@@ -1162,6 +1176,7 @@ ErrorHandler:
                     mCnx.Execute(.CR_SQLGerado, , -1)
                 Else
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "Método: ExcluiVinc", 0)
+                    mRetorno = 2
                     Exit Sub
                 End If
             End With
@@ -1178,6 +1193,7 @@ ErrorHandler:
                     mCnx.Execute(.CR_SQLGerado, , -1)
                 Else
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "Método: ExcluiVinc", 0)
+                    mRetorno = 2
                     Exit Sub
                 End If
             End With
@@ -1194,6 +1210,7 @@ ErrorHandler:
                     mCnx.Execute(.CR_SQLGerado, , -1)
                 Else
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "Método: ExcluiVinc", 0)
+                    mRetorno = 2
                     Exit Sub
                 End If
             End With

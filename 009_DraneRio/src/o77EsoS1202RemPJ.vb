@@ -331,6 +331,7 @@ Monta_Sql:
 				mCnx.Execute(.CR_SQLGerado)
 			Else
 				Dim tmpErr3 As Short = oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: Salva", 0)
+				mRetorno = 2
 				Exit Sub
 			End If
 		End With 

@@ -319,6 +319,7 @@ Repete:
                         mCnx.Execute(.CR_SQLGerado, vAffected, ADODB.CommandTypeEnum.adCmdUnspecified)
                     Else
                         intret = CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & Chr(13) & Chr(10) & .CR_SQLGerado, TipoMensagem.Erro, "Método: Salva", TipoMsgOpcao.MsgPadrao)
+                        mRetorno = 2
                         Exit Sub
                     End If
                 End With
@@ -328,6 +329,7 @@ Repete:
                         SqlDr = SqlDr & .CR_SQLGerado & ";"
                     Else
                         intret = CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & Chr(13) & Chr(10) & .CR_SQLGerado, TipoMensagem.Erro, "Método: Salva", TipoMsgOpcao.MsgPadrao)
+                        mRetorno = 2
                         Exit Sub
                     End If
                 End With

@@ -582,6 +582,7 @@ Salva_pul_1:
                 mCnx.Execute(.CR_SQLGerado)
             Else
                 Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
@@ -716,6 +717,7 @@ SalvaDireto_pul_1:
                     mCnx.Execute(.CR_SQLGerado)
                 Else
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+                    mRetorno = 2
                     Exit Sub
                 End If
             End With
@@ -737,6 +739,7 @@ SalvaDireto_pul_1:
                     SqlDr += .CR_SQLGerado & ";"
                 Else
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+                    mRetorno = 2
                     Exit Sub
                 End If
             End With

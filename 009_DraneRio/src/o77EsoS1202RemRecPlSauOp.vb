@@ -448,6 +448,7 @@ MONTA_SQL:
 			mCnx.Execute(k.CR_SQLGerado)
 		Else
 			j = oErr.CR_ExibeErros(1019, k.CR_MsgErro & vbNewLine & k.CR_SQLGerado, 16, "Método: Salva", 0)
+			mRetorno = 2
 			Exit Sub
 		End If
 		k = Nothing

@@ -589,6 +589,7 @@ MontaSql:
                 mCnx.Execute(.CR_SQLGerado)
             Else
                 lRes = CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
 

@@ -495,6 +495,7 @@ Monta_Comando:
                 mCnx.Execute(.CR_SQLGerado)
             Else
                 Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical + vbOKOnly, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With

@@ -605,6 +605,7 @@ ErrorHandler:
 			mDset = mCnx.Execute(oSqlTrad.CR_SQLGerado, , 0)
 		Else
 			r = oErr.CR_ExibeErros(1019, oSqlTrad.CR_MsgErro & vbCrLf & oSqlTrad.CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+			mRetorno = 2
 			Exit Sub
 		End If
 		oSqlTrad = Nothing
@@ -623,6 +624,7 @@ ErrorHandler:
 				mCnx.Execute(oSqlTrad.CR_SQLGerado, , -1)
 			Else
 				r = oErr.CR_ExibeErros(1019, oSqlTrad.CR_MsgErro & vbCrLf & oSqlTrad.CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+				mRetorno = 2
 				Exit Sub
 			End If
 			oSqlTrad = Nothing
@@ -639,6 +641,7 @@ ErrorHandler:
 				mCnx.Execute(oSqlTrad.CR_SQLGerado, , -1)
 			Else
 				r = oErr.CR_ExibeErros(1019, oSqlTrad.CR_MsgErro & vbCrLf & oSqlTrad.CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+				mRetorno = 2
 				Exit Sub
 			End If
 			oSqlTrad = Nothing
@@ -655,6 +658,7 @@ ErrorHandler:
 				mCnx.Execute(oSqlTrad.CR_SQLGerado, , -1)
 			Else
 				r = oErr.CR_ExibeErros(1019, oSqlTrad.CR_MsgErro & vbCrLf & oSqlTrad.CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+				mRetorno = 2
 				Exit Sub
 			End If
 			oSqlTrad = Nothing
@@ -671,6 +675,7 @@ ErrorHandler:
 				mCnx.Execute(oSqlTrad.CR_SQLGerado, , -1)
 			Else
 				r = oErr.CR_ExibeErros(1019, oSqlTrad.CR_MsgErro & vbCrLf & oSqlTrad.CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+				mRetorno = 2
 				Exit Sub
 			End If
 			oSqlTrad = Nothing
@@ -687,6 +692,7 @@ ErrorHandler:
 				mCnx.Execute(oSqlTrad.CR_SQLGerado, , -1)
 			Else
 				r = oErr.CR_ExibeErros(1019, oSqlTrad.CR_MsgErro & vbCrLf & oSqlTrad.CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+				mRetorno = 2
 				Exit Sub
 			End If
 			oSqlTrad = Nothing
@@ -727,6 +733,7 @@ ErrorHandler:
 			mDset = mCnx.Execute(oSqlTrad.CR_SQLGerado, , 0)
 		Else
 			r = oErr.CR_ExibeErros(1019, oSqlTrad.CR_MsgErro & vbCrLf & oSqlTrad.CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+			mRetorno = 2
 			Exit Sub
 		End If
 		oSqlTrad = Nothing
@@ -745,6 +752,7 @@ ErrorHandler:
 				mCnx.Execute(oSqlTrad.CR_SQLGerado, , -1)
 			Else
 				r = oErr.CR_ExibeErros(1019, oSqlTrad.CR_MsgErro & vbCrLf & oSqlTrad.CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+				mRetorno = 2
 				Exit Sub
 			End If
 			oSqlTrad = Nothing
@@ -761,6 +769,7 @@ ErrorHandler:
 				mCnx.Execute(oSqlTrad.CR_SQLGerado, , -1)
 			Else
 				r = oErr.CR_ExibeErros(1019, oSqlTrad.CR_MsgErro & vbCrLf & oSqlTrad.CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+				mRetorno = 2
 				Exit Sub
 			End If
 			oSqlTrad = Nothing
@@ -913,6 +922,7 @@ L_MontaSQL:
 			mCnx.Execute(oSqlTrad.CR_SQLGerado, , -1)
 		Else
 			r = oErr.CR_ExibeErros(1019, oSqlTrad.CR_MsgErro & vbCrLf & oSqlTrad.CR_SQLGerado, 16, "Método: Salva", 0)
+			mRetorno = 2
 			Exit Sub
 		End If
 		oSqlTrad = Nothing

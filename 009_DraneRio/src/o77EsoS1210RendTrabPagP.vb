@@ -441,6 +441,7 @@ ErroBuscaChave: CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Mé
                 mCnx.Execute(.CR_SQLGerado, , -1)
             Else
                 CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With

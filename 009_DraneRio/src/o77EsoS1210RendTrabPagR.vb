@@ -458,6 +458,7 @@ Salva_Grava:
             Else
                 'Falha na tradução do comando
                 CR77Lib.oErr.CR_ExibeErros(1019, "" & .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
 
             End If

@@ -631,6 +631,7 @@ L1:
 			Call mCnx.Execute(oSQL.CR_SQLGerado,  , ADODB.CommandTypeEnum.adCmdUnspecified)
 		Else
 			Call oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: Salva", 0)
+			mRetorno = 2
 			Exit Sub
 		End If
 

@@ -755,6 +755,7 @@ Salva_Monta:
             mCnx.Execute(oSql.CR_SQLGerado)
         Else
             oErr.CR_ExibeErros(1019, oSql.CR_MsgErro & vbNewLine & oSql.CR_SQLGerado, vbCritical, "Método: Salva", 0)
+            mRetorno = 2
             Exit Sub
         End If
 

@@ -614,6 +614,7 @@ SalvaMontaSql:
         With oSQL
                 If Not .CR_Traduz(sSql, False) Then
                         oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: Salva", 0)
+                        mRetorno = 2
                         Exit Sub
                 End If
         

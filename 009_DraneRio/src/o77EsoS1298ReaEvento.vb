@@ -535,6 +535,7 @@ Formata:
         With CR77Lib.oSQL
             If Not .CR_Traduz(sSql, False) Then
                 Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
             ' Retorno is set to 0 only after the statement executes. A translation failure leaves

@@ -705,6 +705,7 @@ oSalva_Monta:
 				mCnx.Execute(oSQL.CR_SQLGerado, , -1)
 			Else
                 u = CR77Lib.oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & Chr(13) & Chr(10) & oSQL.CR_SQLGerado, ERROR_Renamed.CR_EXCLAMACAO, "Método: Salva", 0)
+				mRetorno = 2
 				Exit Sub
 			End If
 		End With

@@ -1105,6 +1105,7 @@ Salva_Grava:
 		mCnx.Execute(oSQL.CR_SQLGerado, , -1)
 	Else
 		Call oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: Salva", 0)
+		mRetorno = 2
 		Exit Sub
 	End If
 
@@ -1558,6 +1559,7 @@ Public Sub ExcluiVinc()
 		rs = mCnx.Execute(oSQL.CR_SQLGerado)
 	Else
 		Call oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+		mRetorno = 2
 		Exit Sub
 	End If
 
@@ -1575,6 +1577,7 @@ Public Sub ExcluiVinc()
 			mCnx.Execute(oSQL.CR_SQLGerado, , -1)
 		Else
 			Call oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+			mRetorno = 2
 			Exit Sub
 		End If
 
@@ -1589,6 +1592,7 @@ Public Sub ExcluiVinc()
 			mCnx.Execute(oSQL.CR_SQLGerado, , -1)
 		Else
 			Call oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+			mRetorno = 2
 			Exit Sub
 		End If
 
@@ -1603,6 +1607,7 @@ Public Sub ExcluiVinc()
 			mCnx.Execute(oSQL.CR_SQLGerado, , -1)
 		Else
 			Call oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+			mRetorno = 2
 			Exit Sub
 		End If
 
@@ -1617,6 +1622,7 @@ Public Sub ExcluiVinc()
 			mCnx.Execute(oSQL.CR_SQLGerado, , -1)
 		Else
 			Call oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+			mRetorno = 2
 			Exit Sub
 		End If
 
@@ -1631,6 +1637,7 @@ Public Sub ExcluiVinc()
 			mCnx.Execute(oSQL.CR_SQLGerado, , -1)
 		Else
 			Call oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+			mRetorno = 2
 			Exit Sub
 		End If
 
@@ -1645,6 +1652,7 @@ Public Sub ExcluiVinc()
 			mCnx.Execute(oSQL.CR_SQLGerado, , -1)
 		Else
 			Call oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+			mRetorno = 2
 			Exit Sub
 		End If
 
@@ -1659,6 +1667,7 @@ Public Sub ExcluiVinc()
 			mCnx.Execute(oSQL.CR_SQLGerado, , -1)
 		Else
 			Call oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+			mRetorno = 2
 			Exit Sub
 		End If
 
@@ -1673,6 +1682,7 @@ Public Sub ExcluiVinc()
 			mCnx.Execute(oSQL.CR_SQLGerado, , -1)
 		Else
 			Call oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+			mRetorno = 2
 			Exit Sub
 		End If
 
@@ -1687,6 +1697,7 @@ Public Sub ExcluiVinc()
 			mCnx.Execute(oSQL.CR_SQLGerado, , -1)
 		Else
 			Call oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+			mRetorno = 2
 			Exit Sub
 		End If
 
@@ -1743,6 +1754,7 @@ Public Sub Exclui()
 		rs = mCnx.Execute(oSQL.CR_SQLGerado)
 	Else
 		Call oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+		mRetorno = 2
 		Exit Sub
 	End If
 	
@@ -1760,6 +1772,7 @@ Public Sub Exclui()
 			mCnx.Execute(oSQL.CR_SQLGerado, , -1)
 		Else
 			Call oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+			mRetorno = 2
 			Exit Sub
 		End If
 		
@@ -1774,6 +1787,7 @@ Public Sub Exclui()
 			mCnx.Execute(oSQL.CR_SQLGerado, , -1)
 		Else
 			Call oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+			mRetorno = 2
 			Exit Sub
 		End If
 		
@@ -1788,6 +1802,7 @@ Public Sub Exclui()
 			mCnx.Execute(oSQL.CR_SQLGerado, , -1)
 		Else
 			Call oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+			mRetorno = 2
 			Exit Sub
 		End If
 		
@@ -1802,6 +1817,7 @@ Public Sub Exclui()
 			mCnx.Execute(oSQL.CR_SQLGerado, , -1)
 		Else
 			Call oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+			mRetorno = 2
 			Exit Sub
 		End If
 		rs.MoveNext()

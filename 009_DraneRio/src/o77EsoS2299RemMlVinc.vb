@@ -384,6 +384,7 @@ Salva_Monta:
                 mCnx.Execute(.CR_SQLGerado)
             Else
                 Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", False)
+                mRetorno = 2
                 Exit Sub
             End If
         End With

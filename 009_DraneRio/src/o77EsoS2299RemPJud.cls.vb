@@ -409,6 +409,7 @@ Tenta_Novamente:
             mCnx.Execute(d_Sql.CR_SQLGerado)
         Else
             Call oErr.CR_ExibeErros(1019, d_Sql.CR_MsgErro & vbNewLine & d_Sql.CR_SQLGerado, 16, "Método: Salva", 0)
+            mRetorno = 2
             Exit Sub
         End If
 

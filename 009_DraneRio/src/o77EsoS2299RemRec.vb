@@ -684,6 +684,7 @@ Monta_Sql:
 
         If oSql.CR_Traduz(mSql, False) = False Then
             CR77Lib.oErr.CR_ExibeErros(1019, oSql.CR_MsgErro & vbNewLine & oSql.CR_SQLGerado, vbCritical + vbOKOnly + vbApplicationModal, "Método: " & "Salva", 0)
+            mRetorno = 2
 
             Exit Sub
 

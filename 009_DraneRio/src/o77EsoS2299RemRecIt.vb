@@ -500,6 +500,7 @@ Retry:
                     Call Me.BDConexao.Execute(.CR_SQLGerado, , -1)
                 Else
                     CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+                    mRetorno = 2
                     Exit Sub
                 End If
             End With
@@ -516,6 +517,7 @@ Retry:
                     SqlDr = SqlDr & .CR_SQLGerado & ";"
                 Else
                     CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+                    mRetorno = 2
                     Exit Sub
                 End If
             End With
@@ -660,6 +662,7 @@ Retry:
                 Call Me.BDConexao.Execute(.CR_SQLGerado, , -1)
             Else
                 CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With

@@ -499,6 +499,7 @@ Trata_Erro:
                         SqlDr = SqlDr & .CR_SQLGerado & ";"
                     Else
                         Error_Renamed = oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+                        mRetorno = 2
                         Exit Sub
                     End If
                 End With

@@ -485,6 +485,7 @@ SalvaValor:
             mCnx.Execute(.CR_SQLGerado)
          Else
             iResp = CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+            mRetorno = 2
             Exit Sub
          End If
       End With

@@ -693,6 +693,7 @@ MontaSQL:
                 Call mCnx.Execute(.CR_SQLGerado)
             Else
                 Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
@@ -935,6 +936,7 @@ TrataErro:
                 rset = mCnx.Execute(.CR_SQLGerado, , 0)
             Else
                 Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
@@ -953,6 +955,7 @@ TrataErro:
                     Call mCnx.Execute(.CR_SQLGerado)
                 Else
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+                    mRetorno = 2
                     Exit Sub
                 End If
             End With
@@ -970,6 +973,7 @@ TrataErro:
                     Call mCnx.Execute(.CR_SQLGerado)
                 Else
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+                    mRetorno = 2
                     Exit Sub
                 End If
             End With
@@ -987,6 +991,7 @@ TrataErro:
                     Call mCnx.Execute(.CR_SQLGerado)
                 Else
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+                    mRetorno = 2
                     Exit Sub
                 End If
             End With
@@ -1024,6 +1029,7 @@ TrataErro:
 				rset = mCnx.Execute(.CR_SQLGerado, , 0)
 			Else
                 Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
@@ -1042,6 +1048,7 @@ TrataErro:
                     Call mCnx.Execute(.CR_SQLGerado)
                 Else
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+                    mRetorno = 2
                     Exit Sub
                 End If
             End With
@@ -1059,6 +1066,7 @@ TrataErro:
 					Call mCnx.Execute(.CR_SQLGerado)
 				Else
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+                    mRetorno = 2
                     Exit Sub
                 End If
             End With
@@ -1076,6 +1084,7 @@ TrataErro:
 					Call mCnx.Execute(.CR_SQLGerado)
 				Else
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+                    mRetorno = 2
                     Exit Sub
                 End If
             End With
@@ -1093,6 +1102,7 @@ TrataErro:
 					Call mCnx.Execute(.CR_SQLGerado)
 				Else
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+                    mRetorno = 2
                     Exit Sub
                 End If
 			End With
@@ -1110,6 +1120,7 @@ TrataErro:
 					Call mCnx.Execute(.CR_SQLGerado)
 				Else
 					Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+					mRetorno = 2
 					Exit Sub
 				End If
 			End With
@@ -1127,6 +1138,7 @@ TrataErro:
 					Call mCnx.Execute(.CR_SQLGerado)
 				Else
 					Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+					mRetorno = 2
 					Exit Sub
 				End If
 			End With
@@ -1144,6 +1156,7 @@ TrataErro:
 					Call mCnx.Execute(.CR_SQLGerado)
 				Else
 					Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+					mRetorno = 2
 					Exit Sub
 				End If
 			End With

@@ -362,6 +362,7 @@ Monta_:
     With oSQL
       If Not .CR_Traduz(lSQL, False) Then
         Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+        mRetorno = 2
         Exit Sub
       End If
       mCnx.Execute(.CR_SQLGerado)

@@ -390,6 +390,7 @@ MontaComando:
             If Not .CR_Traduz(sSQL, False) Then
 
                 Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
 
             Else

@@ -408,6 +408,7 @@ MontaSQL:
     With oSQL
         If Not .CR_Traduz(vSQL, False) Then
             Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+            mRetorno = 2
             Exit Sub
         Else
             mCnx.Execute(.CR_SQLGerado)

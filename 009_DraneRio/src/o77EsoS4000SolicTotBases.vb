@@ -633,6 +633,7 @@ MONTACOMANDO:
             mCnx.Execute(oSQL.CR_SQLGerado, , -1)
         Else
             oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: Salva", 0) '' erro
+            mRetorno = 2
             Exit Sub
         End If
 

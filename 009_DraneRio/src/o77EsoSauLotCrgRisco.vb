@@ -1126,6 +1126,7 @@ L1:
 
         If Not oSQL.CR_Traduz(sSQL, False) Then
             Call oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: Salva", 0)
+            mRetorno = 2
             Exit Sub
         End If
         ' The rows-affected count is not read. An update whose WHERE matches nothing still ends

@@ -306,6 +306,7 @@ MontaSQL:
                 mCnx.Execute(.CR_SQLGerado)
             Else
                 Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With

@@ -705,6 +705,7 @@ Gera_Instrucao:
                 mCnx.Execute(.CR_SQLGerado, , -1)
             Else
                 oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With

@@ -751,6 +751,7 @@ Monta_SQL:
         With oSQL
             If Not .CR_Traduz(sSQL, False) Then
                 Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, MsgBoxStyle.Critical, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             Else
                 'Executa o SQL

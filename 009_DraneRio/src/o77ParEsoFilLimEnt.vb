@@ -430,6 +430,7 @@ Salva_MontaSQL:
         Else
 
             Call CR77Lib.oErr.CR_ExibeErros(1019, CR77Lib.oSQL.CR_MsgErro & Chr(13) & Chr(10) & CR77Lib.oSQL.CR_SQLGerado, 16, "Método: Salva", 0)
+            mRetorno = 2
             Exit Sub
 
         End If

@@ -483,6 +483,7 @@ MontaComando:
 			Else
 				'exibir mensagem de erro
 				Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical + vbOKOnly, "Método: Salva", 0)
+				mRetorno = 2
 				Exit Sub
 			End If
 		End With

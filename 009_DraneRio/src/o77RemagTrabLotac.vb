@@ -343,6 +343,7 @@ L1:
             mCnx.Execute(lClasseOQL.CR_SQLGerado, System.Reflection.Missing.Value, -1)
         Else
             lErro = oErr.CR_ExibeErros(1019, lClasseOQL.CR_MsgErro & vbCrLf & lClasseOQL.CR_SQLGerado, 16, "Método: Salva", 0)
+            mRetorno = 2
             Exit Sub
         End If
 

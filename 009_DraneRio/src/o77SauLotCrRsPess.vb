@@ -833,6 +833,7 @@ Salva_Retry:
                 mCnx.Execute(.CR_SQLGerado, , -1)
             Else
                 Dim tmpPRG As Short = CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
