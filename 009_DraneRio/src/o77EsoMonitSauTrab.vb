@@ -589,6 +589,7 @@ Aviso:
         End If
 
 
+        If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
         mDset = Nothing
         mDset = New Recordset
 

@@ -175,6 +175,7 @@ Friend Class o77EsoPgNaoIdent
             Exit Sub
         End If
 
+        If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
         mDset = Nothing
         mDset = New ADODB.Recordset
 

@@ -274,6 +274,7 @@ Friend Class o77EsoS2399RemRecIt
 			Exit Sub
 		End If
 		
+		If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
 		mDset = Nothing
 		
 		mDset = New ADODB.Recordset

@@ -166,6 +166,7 @@ Friend Class o77ParEsoFilAliqEnt
 			Exit Sub
 		End If
 		
+		If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
 		mDset = Nothing
 		mDset = New ADODB.Recordset
 		
