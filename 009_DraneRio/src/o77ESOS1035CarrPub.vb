@@ -640,6 +640,7 @@ MontaSQL:
 				mCnx.Execute(.CR_SQLGerado, , -1)
 			Else
 				i = oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+				mRetorno = 2
 				Exit Sub
 			End If
 		End With
@@ -1039,6 +1040,7 @@ MontaSQL:
 					mCnx.Execute(.CR_SQLGerado, , -1)
 				Else
 					i = oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+					mRetorno = 2
 					Exit Sub
 				End If
 			End With
@@ -1052,6 +1054,7 @@ MontaSQL:
 					SqlDr = SqlDr & .CR_SQLGerado
 				Else
 					i = oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+					mRetorno = 2
 					Exit Sub
 				End If
 			End With

@@ -881,6 +881,7 @@ L0:
                 mCnx.Execute(Sql.CR_SQLGerado, Options:=ADODB.ExecuteOptionEnum.adOptionUnspecified)
             Else
                 Dim RetBox As Short = CR77Lib.oErr.CR_ExibeErros(1019, Sql.CR_MsgErro & vbNewLine & Sql.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                mRetorno = 2
                 Exit Sub
             End If
             Sql = Nothing

@@ -659,6 +659,7 @@ Trata_erro:
         mCnx.Execute(TmpSet.CR_SQLGerado, , -1)
       Else
         Call oErr.CR_ExibeErros(1019, TmpSet.CR_MsgErro & vbCrLf & TmpSet.CR_SQLGerado, 16, "Método: MontaSet", 0)
+        mRetorno = 2
         Exit Sub
       End If
       TmpSet = Nothing
@@ -768,6 +769,7 @@ Trata_erro:
         mCnx.Execute(TmpSet.CR_SQLGerado, , -1)
       Else
         Call oErr.CR_ExibeErros(1019, TmpSet.CR_MsgErro & vbCrLf & TmpSet.CR_SQLGerado, 16, "Método: MontaSet", 0)
+        mRetorno = 2
         Exit Sub
       End If
       TmpSet = Nothing

@@ -2057,6 +2057,7 @@ MovDados_Err:
         With oSQL
             If Not .CR_Traduz(vSQL) Then
                 oErr.CR_ExibeErros(1019, .CR_MsgErro + vbCrLf + .CR_SQLGerado, 16, "Método: Exclui")
+                mRetorno = 2
                 Exit Sub
             Else
                 vDset = mCnx.Execute(.CR_SQLGerado)

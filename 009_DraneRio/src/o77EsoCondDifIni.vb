@@ -996,6 +996,7 @@ LeanSalvaErr:
         With CR77Lib.oSQL
             If Not .CR_Traduz(wSQL, False) Then
                 CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & Chr(13) & Chr(10) & .CR_SQLGerado, 16, "Método: SalvaGeral", 0)
+                mRetorno = 2
                 Exit Sub
             End If
             mCnx.Execute(.CR_SQLGerado)

@@ -982,6 +982,7 @@ Grava:
             Else
 
                 Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+                mRetorno = 2
 
                 Exit Sub
             End If
