@@ -356,7 +356,7 @@ Friend Class o77EsoCnAmTrEpi
 
         ' Any earlier result set is dropped, so a LeProximo loop in progress cannot continue after
         ' this call.
-        If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+        FechaRecordset(mDset)
         mDset = Nothing
         mDset = New ADODB.Recordset
 

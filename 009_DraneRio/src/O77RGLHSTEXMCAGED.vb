@@ -185,7 +185,7 @@ Friend Class o77RglHstExmCaged
 			Exit Sub
 		End If
 		
-		If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mDset = New ADODB.Recordset
 		
@@ -252,7 +252,7 @@ MontaSet_Err:
 			Exit Sub
 		End If
 		
-		If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mDset = New ADODB.Recordset
 		

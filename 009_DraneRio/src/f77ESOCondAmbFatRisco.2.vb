@@ -413,10 +413,10 @@ Partial Friend Class f77ESOCondAmbFatRisco
 
 TrataErro:
     fiRet = oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Exportação XML ambiente eSocial " & "Lin.: " & Erl, 0)
-    If Not rssC Is Nothing AndAlso rssC.State = ObjectStateEnum.adStateOpen Then rssC.Close()
-    If Not rssF Is Nothing AndAlso rssF.State = ObjectStateEnum.adStateOpen Then rssF.Close()
-    If Not rssFT Is Nothing AndAlso rssFT.State = ObjectStateEnum.adStateOpen Then rssFT.Close()
-    If Not rssT Is Nothing AndAlso rssT.State = ObjectStateEnum.adStateOpen Then rssT.Close()
+    FechaRecordset(rssC)
+    FechaRecordset(rssF)
+    FechaRecordset(rssFT)
+    FechaRecordset(rssT)
     Exit Sub
   End Sub
 #End Region

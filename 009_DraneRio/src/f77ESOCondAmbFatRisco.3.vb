@@ -392,7 +392,7 @@ Partial Friend Class f77ESOCondAmbFatRisco
                 Exit Sub
 ErrorHandler: 
                 iRet = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Exportação XML ambiente eSocial Lin.: " & Erl, 0)
-                If Not oOrigemRs1 Is Nothing AndAlso oOrigemRs1.State = ObjectStateEnum.adStateOpen Then oOrigemRs1.Close()
-                If Not oOrigemRs2 Is Nothing AndAlso oOrigemRs2.State = ObjectStateEnum.adStateOpen Then oOrigemRs2.Close()
+                FechaRecordset(oOrigemRs1)
+                FechaRecordset(oOrigemRs2)
 	End Sub
 End Class

@@ -231,7 +231,7 @@ Partial Friend Class f77ESOCondAmbFatRisco
 
 ' Every exit, including the error path, passes here and resets the mouse pointer.
 sLeitura_Fim:
-           If Not Rst Is Nothing AndAlso Rst.State = ObjectStateEnum.adStateOpen Then Rst.Close()
+           FechaRecordset(Rst)
            Me.MousePointer = 0
            Exit Sub
 

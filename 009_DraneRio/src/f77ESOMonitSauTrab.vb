@@ -137,9 +137,7 @@ Partial Friend Class f77ESOMonitSauTrab
             End If
         End If
 L0:
-        If Not rs Is Nothing Then
-            If rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
-        End If
+        FechaRecordset(rs)
         MyBase.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 L1:

@@ -475,9 +475,7 @@ Trata_Erro:
         ' The Erl() value is added to the message, and the return of CR_ExibeErros is discarded
         ' into iRetGeraXML.
         iRetGeraXML = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Exportação XML ambiente eSocial Lin.: " & Erl(), 0)
-        If Not rs Is Nothing Then
-            If rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
-        End If
+        FechaRecordset(rs)
         oProgresso.CR_Termina()
 
     End Sub

@@ -642,9 +642,7 @@ TrataErro:
         ' the export here. Rows already marked stay marked, and files already written stay in
         ' place.
         iRetGeraXML = oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Exportação XML ambiente eSocial Lin.: " & Erl, 0)
-        If Not tRst Is Nothing Then
-            If tRst.State = ADODB.ObjectStateEnum.adStateOpen Then tRst.Close()
-        End If
+        FechaRecordset(tRst)
         oProgresso.CR_Termina()
         Exit Sub
 

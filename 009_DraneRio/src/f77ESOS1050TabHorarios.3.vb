@@ -165,9 +165,7 @@ Partial Friend Class f77ESOS1050TabHorarios
 Sair:
 
         On Error Resume Next
-        If Not dRs Is Nothing Then
-            If dRs.State = ADODB.ObjectStateEnum.adStateOpen Then dRs.Close()
-        End If
+        FechaRecordset(dRs)
         dRs = Nothing
 
         ' Reached on every exit, including after an error through Resume Sair, so the pointer is

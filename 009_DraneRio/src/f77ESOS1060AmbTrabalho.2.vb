@@ -624,9 +624,7 @@ Partial Friend Class f77ESOS1060AmbTrabalho
 ' Reached on normal completion, on the early jumps and after an error. It closes the progress
 ' window and restores the cursor.
 Erro_Subrotina:
-        If Not rs Is Nothing Then
-            If rs.State = ObjectStateEnum.adStateOpen Then rs.Close()
-        End If
+        FechaRecordset(rs)
         oProgresso.CR_Termina()
         'Define a posição do cursor
         MyBase.MousePointer = VBRUN.MousePointerConstants.vbDefault

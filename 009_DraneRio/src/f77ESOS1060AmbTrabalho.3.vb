@@ -285,8 +285,6 @@ Partial Class f77ESOS1060AmbTrabalho
 RotErro:
         iRetorno = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Exportação XML ambiente eSocial Lin.: " & Erl(), 0)
         oProgresso.CR_Termina()
-        If Not rsDados Is Nothing Then
-            If rsDados.State = ADODB.ObjectStateEnum.adStateOpen Then rsDados.Close()
-        End If
+        FechaRecordset(rsDados)
     End Sub
 End Class

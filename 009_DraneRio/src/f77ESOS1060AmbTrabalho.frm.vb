@@ -217,7 +217,7 @@ Partial Class f77ESOS1060AmbTrabalho
 		Loop 
 		
 LimpaRSHistorico: 
-		If Not rs Is Nothing AndAlso rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
+		FechaRecordset(rs)
 		rs = Nothing
 		Exit Sub
 		

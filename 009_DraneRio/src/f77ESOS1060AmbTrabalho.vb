@@ -76,7 +76,7 @@ Partial Class f77ESOS1060AmbTrabalho
 		End If
 
 Sai:
-		If Not T Is Nothing AndAlso T.State = ADODB.ObjectStateEnum.adStateOpen Then T.Close()
+		FechaRecordset(T)
 		MousePointer = 0
 		Exit Sub
 

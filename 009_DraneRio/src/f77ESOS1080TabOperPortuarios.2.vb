@@ -79,9 +79,7 @@ sCarregaLista_Erro:
         Resume sCarregaLista_Sair
 
 sCarregaLista_Sair:
-        If Not rs Is Nothing Then
-            If rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
-        End If
+        FechaRecordset(rs)
         Me.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
     End Sub
@@ -534,9 +532,7 @@ cmdAtualizacao_Click_Erro:
 cmdAtualizacao_Click_Sair:
 
             ' Every path through this label closes the progress window and restores the cursor.
-            If Not rs Is Nothing Then
-                If rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
-            End If
+            FechaRecordset(rs)
             CR77Lib.oProgresso.CR_Termina()
             Me.MousePointer = VBRUN.MousePointerConstants.vbDefault
 

@@ -560,7 +560,7 @@ ErrorHandler:
         Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 Erro:
-        If Not RsAux Is Nothing AndAlso RsAux.State = ADODB.ObjectStateEnum.adStateOpen Then RsAux.Close()
+        FechaRecordset(RsAux)
         X = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "CarregaListaAdmissao")
         Resume ErrorHandler
 

@@ -334,7 +334,7 @@ Partial Friend Class f77ESOS2100CadInicialVinc
 
 
 Trata_Sai:
-        If Not oRs Is Nothing AndAlso oRs.State = ADODB.ObjectStateEnum.adStateOpen Then oRs.Close()
+        FechaRecordset(oRs)
         oRs = Nothing
         Exit Function
 

@@ -199,9 +199,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
 
 FIM_LOCAL:
 
-        If Not oRs Is Nothing Then
-            If oRs.State = ObjectStateEnum.adStateOpen Then oRs.Close()
-        End If
+        FechaRecordset(oRs)
 
         ' Reached on both normal and error exit, so the pointer is always reset.
         MousePointer = VBRUN.MousePointerConstants.vbDefault
@@ -296,9 +294,7 @@ ERRO_LOCAL:
 
 FIM_LOCAL:
 
-        If Not oRs Is Nothing Then
-            If oRs.State = ObjectStateEnum.adStateOpen Then oRs.Close()
-        End If
+        FechaRecordset(oRs)
 
         MousePointer = VBRUN.MousePointerConstants.vbDefault
         Exit Sub

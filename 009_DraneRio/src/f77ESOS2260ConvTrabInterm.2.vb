@@ -661,7 +661,7 @@ SaidaExecucao:
             FileClose6(lngArquivoSaida)
         End If
 
-        If Not rs Is Nothing AndAlso rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
+        FechaRecordset(rs)
 
         oResumo = Nothing
 

@@ -784,9 +784,7 @@ Partial Friend Class f77ESOSaneamentoInfo
 
 ' Both the normal end and the error path pass through here, so the log file is always closed.
 Fim:
-        If Not rs Is Nothing Then
-            If rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
-        End If
+        FechaRecordset(rs)
         FileClose6(vAuxNro)
         Exit Sub
 

@@ -186,9 +186,7 @@ Partial Class f77EsoAvisoPrevio
         End If
 
 FinalTratada:
-        If Not rs1 Is Nothing Then
-            If rs1.State = ADODB.ObjectStateEnum.adStateOpen Then rs1.Close()
-        End If
+        FechaRecordset(rs1)
         MousePointer = VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 

@@ -324,9 +324,7 @@ TrataErro:
 			Case 4 : Resume 
 			Case 5 : Resume Next
 		End Select
-		If Not tmpAdoRs Is Nothing Then
-			If tmpAdoRs.State = ADODB.ObjectStateEnum.adStateOpen Then tmpAdoRs.Close()
-		End If
+		FechaRecordset(tmpAdoRs)
 		tmpAdoRs = Nothing
 		fGeraReg00 = True
 		

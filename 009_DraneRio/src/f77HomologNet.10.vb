@@ -419,7 +419,7 @@ Retorno1:
         fGeraEmpregadoDetalheMovimentacao = True
 
 Exit_:
-        If Not TBAfast Is Nothing AndAlso TBAfast.State = ObjectStateEnum.adStateOpen Then TBAfast.Close()
+        FechaRecordset(TBAfast)
         Exit Function
 TrataErro:
         cod_erro = oErr.CR_TrataErros(Err.Number, ErrorToString(), 0, "GeraEmprDetalheMovimentação - Matr: " & dsetgro!pesMatrExterna)

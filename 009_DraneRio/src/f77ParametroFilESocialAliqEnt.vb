@@ -490,7 +490,7 @@ Private Function f77BuscaSequencia(ByRef pCodEmpresa As String, ByRef pCodFilial
   f77BuscaSequencia = If(Not VB6VariantMethods.IsNull6(rs.Fields("MaxCod").Value), rs.Fields("MaxCod").Value + 1, 1)
   
 L0:
-  If Not rs Is Nothing AndAlso rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
+  FechaRecordset(rs)
   rs = Nothing
   Exit Function
 L1:

@@ -463,7 +463,7 @@ TrataErro:
         f77BuscaSequencia = If(IsNull6(rs("MaxCod").Value) = False, rs("MaxCod").Value + 1, 1)
 
 Fim:
-        If Not rs Is Nothing AndAlso rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
+        FechaRecordset(rs)
         rs = Nothing
         Exit Function
 

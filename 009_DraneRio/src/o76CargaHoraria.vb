@@ -91,9 +91,7 @@ Friend Class o76CargaHoraria
 
 SAI_BUSCA:
         On Error Resume Next
-        If Not pDset Is Nothing Then
-            If pDset.State = ADODB.ObjectStateEnum.adStateOpen Then pDset.Close()
-        End If
+        FechaRecordset(pDset)
 
         pDset = Nothing
         Exit Function

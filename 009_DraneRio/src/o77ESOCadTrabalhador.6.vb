@@ -70,9 +70,7 @@ Partial Friend Class o77ESOCadTrabalhador : Implements IDisposable
 
 TerminarPonto:
 
-    If Not rsSelect Is Nothing Then
-      If rsSelect.State = ADODB.ObjectStateEnum.adStateOpen Then rsSelect.Close()
-    End If
+    FechaRecordset(rsSelect)
     rsSelect = Nothing
 
     Exit Function
@@ -149,9 +147,7 @@ TratarErro:
 
 TerminarPonto:
 
-    If Not rsSelect Is Nothing Then
-      If rsSelect.State = ADODB.ObjectStateEnum.adStateOpen Then rsSelect.Close()
-    End If
+    FechaRecordset(rsSelect)
     rsSelect = Nothing
 
     Exit Function

@@ -33,7 +33,7 @@ Partial Friend Class o77ESOCadTrabalhador20
             Exit Sub
         End If
 
-        If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+        FechaRecordset(mDset)
         mDset = Nothing
         mDset = New ADODB.Recordset
         ' This runs before the query. So when no row matches, or when the SQL text cannot be

@@ -353,9 +353,7 @@ Friend Class o77ESOS1000EmpAlEnt
 		End If
 		
 		'    Começa sempre com uma re-inicialização do conjunto de registros
-		If Not mDset Is Nothing Then
-			If mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
-		End If
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mDset = New ADODB.Recordset
 		sSql = "SELECT * FROM ESO_S1000_TAB_EMPR_ALIQENT"
@@ -465,9 +463,7 @@ Trata_Erro:
 		
 Saida: 
 		
-		If Not oDset Is Nothing Then
-			If oDset.State = ADODB.ObjectStateEnum.adStateOpen Then oDset.Close()
-		End If
+		FechaRecordset(oDset)
 		oDset = Nothing
 		BuscaChave = bRetorno
 		

@@ -200,7 +200,7 @@ Public Sub MontaSet()
     End If
 
     'Destroi o antigo Dset
-    If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+    FechaRecordset(mDset)
     mDset = Nothing
 
     'Cria um novo Dset
@@ -305,7 +305,7 @@ Public Function BuscaChave() As Boolean
     mBuscaChave = True
 
     Trata_Err2:
-    If Not tmpDset Is Nothing AndAlso tmpDset.State = ADODB.ObjectStateEnum.adStateOpen Then tmpDset.Close()
+    FechaRecordset(tmpDset)
     tmpDset = Nothing
 
     Exit Function
@@ -600,7 +600,7 @@ End Sub
 
   Private Sub Class_Terminate_VB6()
     on error resume Next
-    If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+    FechaRecordset(mDset)
     mDset = Nothing
     mCnx = Nothing
 

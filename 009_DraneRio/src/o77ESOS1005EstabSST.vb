@@ -173,7 +173,7 @@ Friend Class o77ESOS1005EstabSST
 		End If
 		
 		' Closing and dropping the old recordset means LeProximo steps through this new result only.
-		If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mDset = New ADODB.Recordset
 		
@@ -284,7 +284,7 @@ L0:
 		mBuscaChave = True
 		
 L1: 
-		If Not mRsChave Is Nothing AndAlso mRsChave.State = ADODB.ObjectStateEnum.adStateOpen Then mRsChave.Close()
+		FechaRecordset(mRsChave)
 		mRsChave = Nothing
 		Exit Function
 		

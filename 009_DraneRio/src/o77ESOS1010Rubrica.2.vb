@@ -182,9 +182,7 @@ TrataErro:
 		mBuscaChave = True
 		
 L_Out: 
-		If Not wSet Is Nothing Then
-			If wSet.State = ADODB.ObjectStateEnum.adStateOpen Then wSet.Close()
-		End If
+		FechaRecordset(wSet)
 		wSet = Nothing
 		
 		Exit Function

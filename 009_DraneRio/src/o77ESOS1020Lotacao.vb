@@ -646,9 +646,7 @@ RefazSet:
 		End If
 Sai: 
 
-		If Not rNew Is Nothing Then
-			If rNew.State = ADODB.ObjectStateEnum.adStateOpen Then rNew.Close()
-		End If
+		FechaRecordset(rNew)
         rNew = Nothing
 
 		Exit Function
@@ -1323,9 +1321,7 @@ RefazSet:
 
 Sai: 
 
-		If Not rNew Is Nothing Then
-			If rNew.State = ADODB.ObjectStateEnum.adStateOpen Then rNew.Close()
-		End If
+		FechaRecordset(rNew)
 		rNew = Nothing
 
 		Exit Function

@@ -624,7 +624,7 @@ Trata_Erro:
         mBuscaChave = True
 
 TrataEOF:
-        If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+        FechaRecordset(mDset)
         mDset = Nothing
 
         Exit Function

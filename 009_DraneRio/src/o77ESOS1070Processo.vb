@@ -562,9 +562,7 @@ ErrorHandler:
 
 SaidaDaFuncao:
         ' Releases the recordset on every exit path, including after an error.
-        If Not oRs Is Nothing Then
-            If oRs.State = ObjectStateEnum.adStateOpen Then oRs.Close()
-        End If
+        FechaRecordset(oRs)
         oRs = Nothing
 
         Exit Function
@@ -767,9 +765,7 @@ ErrorHandler:
 
 SaidaDaFuncao:
 
-        If Not oRs Is Nothing Then
-            If oRs.State = ObjectStateEnum.adStateOpen Then oRs.Close()
-        End If
+        FechaRecordset(oRs)
         oRs = Nothing
 
         Exit Function

@@ -323,9 +323,7 @@ TrataErro:
 		mBuscaChave = True
 		
 Bye: 
-		If Not oRegistro Is Nothing Then
-			If oRegistro.State = ADODB.ObjectStateEnum.adStateOpen Then oRegistro.Close()
-		End If
+		FechaRecordset(oRegistro)
 		oRegistro = Nothing
 		
 		Exit Function

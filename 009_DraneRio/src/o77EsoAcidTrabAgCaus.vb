@@ -222,7 +222,7 @@ Friend Class o77EsoAcidTrabAgCaus
             Exit Sub
         End If
 
-        If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+        FechaRecordset(mDset)
         mDset = Nothing
         mDset = New ADODB.Recordset
 
@@ -329,7 +329,7 @@ TrataErro:
 SaiProc:
         ' Reached on success and, through Resume, on error, so the auxiliary recordset reference
         ' is always released.
-        If Not rsAux Is Nothing AndAlso rsAux.State = ADODB.ObjectStateEnum.adStateOpen Then rsAux.Close()
+        FechaRecordset(rsAux)
         rsAux = Nothing
         Exit Function
 TrataErro:
@@ -662,7 +662,7 @@ TrataErro:
     Private Sub Class_Terminate_VB6()
         'destrói recordset
         On Error Resume Next
-        If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+        FechaRecordset(mDset)
         mDset = Nothing
         'destroi objetos externos
         mCnx = Nothing

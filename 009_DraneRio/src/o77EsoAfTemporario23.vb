@@ -625,7 +625,7 @@ Friend Class o77EsoAfTemporario23
 				Exit Sub
 		End Select
 
-		If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mDset = New ADODB.Recordset
 
@@ -731,7 +731,7 @@ Erro_Renamed:
 		mBuscaChave = True
 
 Exit_Renamed: 
-		If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+		FechaRecordset(mDset)
 		mDset = Nothing
 		Exit Function
 
@@ -791,7 +791,7 @@ Erro_Renamed:
 		End If
 
 Exit_Renamed: 
-		If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+		FechaRecordset(mDset)
 		mDset = Nothing
 		Exit Function
 
@@ -845,7 +845,7 @@ Erro_Renamed:
 		End If
 
 Exit_Renamed: 
-		If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+		FechaRecordset(mDset)
 		mDset = Nothing
 		Exit Function
 

@@ -293,9 +293,7 @@ Erro_Renamed:
 ' Both the normal path and the error path pass through here, so the temporary recordset is always
 ' released.
 SairBc: 
-		If Not RdoTmp Is Nothing Then
-			If RdoTmp.State = ADODB.ObjectStateEnum.adStateOpen Then RdoTmp.Close()
-		End If
+		FechaRecordset(RdoTmp)
 		RdoTmp = Nothing
 
 		Exit Function

@@ -351,7 +351,7 @@ MontaSet_Err:
 		mBuscaChave = True
 		
 BuscaChave_Exit: 
-		If Not wDset Is Nothing AndAlso wDset.State = ObjectStateEnum.adStateOpen Then wDset.Close()
+		FechaRecordset(wDset)
 		wDset = Nothing
 		Exit Function
 		

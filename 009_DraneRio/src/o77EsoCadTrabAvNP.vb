@@ -140,9 +140,7 @@ Friend Class o77EsoCadTrabAvNP
         End If
 
 Final:
-        If Not lDSet Is Nothing Then
-            If lDSet.State = ADODB.ObjectStateEnum.adStateOpen Then lDSet.Close()
-        End If
+        FechaRecordset(lDSet)
         lDSet = Nothing
 
         Exit Function
@@ -334,9 +332,7 @@ TrataErro:
         End If
 
         'Monta SQL
-        If Not mDset Is Nothing Then
-            If mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
-        End If
+        FechaRecordset(mDset)
         mDset = Nothing
         mDset = New ADODB.Recordset
 
@@ -441,9 +437,7 @@ TrataErro:
         mBuscaChave = True
 Final:
 
-        If Not lDSet Is Nothing Then
-            If lDSet.State = ADODB.ObjectStateEnum.adStateOpen Then lDSet.Close()
-        End If
+        FechaRecordset(lDSet)
         lDSet = Nothing
 
         Exit Function

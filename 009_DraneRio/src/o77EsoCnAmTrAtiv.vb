@@ -357,7 +357,7 @@ Err_Renamed:
 		mBuscaChave = True
 		
 Err_Close: 
-		If Not mDsetChave Is Nothing AndAlso mDsetChave.State = ADODB.ObjectStateEnum.adStateOpen Then mDsetChave.Close()
+		FechaRecordset(mDsetChave)
 		mDsetChave = Nothing
 		
 		Exit Function

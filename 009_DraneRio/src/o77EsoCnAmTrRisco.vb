@@ -376,9 +376,7 @@ Friend Class o77EsoCnAmTrRisco
 		End If
 
 		'Cria o Recordset
-		If Not mDset Is Nothing Then
-			If mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
-		End If
+		FechaRecordset(mDset)
 		mDset = Nothing
 		' Each call replaces the previous set, so a LeProximo loop over an earlier MontaSet cannot
 		' continue after this.
@@ -1034,9 +1032,7 @@ Exclui_Err:
 	Private Sub Class_Terminate_VB6()
 		On Error Resume Next
 		' Closes the recordset and drops the references. The connection is not closed here.
-		If Not mDset Is Nothing Then
-			If mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
-		End If
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mCnx = Nothing
 	End Sub

@@ -477,8 +477,8 @@ Trata_Erro:
 
 
 Sair:
-        If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
-        If Not vBuscaRisco Is Nothing AndAlso vBuscaRisco.State = ADODB.ObjectStateEnum.adStateOpen Then vBuscaRisco.Close()
+        FechaRecordset(mDset)
+        FechaRecordset(vBuscaRisco)
         mDset = Nothing
         vBuscaRisco = Nothing
         Exit Function
@@ -1498,7 +1498,7 @@ Trata_Erro:
 Trata_Erro:
         w = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Exclui", 0)
         mRetorno = 2
-        If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+        FechaRecordset(mDset)
         '----------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------
     End Sub
     '---------------------------------------------------------------------------------------------------

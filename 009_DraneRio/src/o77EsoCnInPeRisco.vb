@@ -327,9 +327,7 @@ Fim_BuscaChave:
 		' Reached on every exit, including the translation failure and the error path through
 		' Resume.
 		On Error Resume Next
-		If Not rSet Is Nothing Then
-			If rSet.State = ADODB.ObjectStateEnum.adStateOpen Then rSet.Close()
-		End If
+		FechaRecordset(rSet)
 		rSet = Nothing
 		Exit Function
 Erro_BuscaChave:

@@ -376,7 +376,7 @@ Friend Class o77EsoCondDifIniEpi
         End If
         
         ' A previous set, and any position reached with LeProximo, is discarded here.
-        If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+        FechaRecordset(mDset)
         mDset = Nothing
         mDset = New ADODB.Recordset
         
@@ -521,7 +521,7 @@ Sair:
         On Error GoTo 0
         
         ' The lookup recordset is local and is released on every exit path.
-        If Not lDset Is Nothing AndAlso lDset.State = ADODB.ObjectStateEnum.adStateOpen Then lDset.Close()
+        FechaRecordset(lDset)
         lDset = Nothing
         
         Exit Function

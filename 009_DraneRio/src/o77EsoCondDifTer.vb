@@ -505,7 +505,7 @@ Friend Class o77EsoCondDifTer
         End If
 
         ' Replaces any open list, so a LeProximo walk in progress restarts on the new result.
-        If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+        FechaRecordset(mDset)
         mDset = Nothing
         mDset = New ADODB.Recordset
 
@@ -666,7 +666,7 @@ Trata_Erro:
 
 sai:
         ' Released on every exit, including the error path through Resume sai.
-        If Not vCN Is Nothing AndAlso vCN.State = ADODB.ObjectStateEnum.adStateOpen Then vCN.Close()
+        FechaRecordset(vCN)
         vCN = Nothing
 
         Exit Function
@@ -755,7 +755,7 @@ Trata_Erro:
 
 sai:
         ' Released on every exit, including after an error.
-        If Not vCN Is Nothing AndAlso vCN.State = ADODB.ObjectStateEnum.adStateOpen Then vCN.Close()
+        FechaRecordset(vCN)
         vCN = Nothing
 
         Exit Function
@@ -1452,7 +1452,7 @@ Trata_Erro:
 
         On Error Resume Next
 
-        If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
 

@@ -192,9 +192,7 @@ Friend Class o77EsoContrSindPatr
             Exit Sub
         End If
 
-        If Not mDset Is Nothing Then
-            If mDset.State = ObjectStateEnum.adStateOpen Then mDset.Close()
-        End If
+        FechaRecordset(mDset)
         mDset = Nothing
 
         mDset = New ADODB.Recordset

@@ -328,9 +328,7 @@ Friend Class o77EsoGpsComProducao
 			Exit Sub
 		End If
 		
-		If Not mDset Is Nothing Then
-			If mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
-		End If
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mDset = New ADODB.Recordset
 		
@@ -442,9 +440,7 @@ trata_erro:
 		
 sai_funcao: 
 		
-		If Not RD Is Nothing Then
-			If RD.State = ADODB.ObjectStateEnum.adStateOpen Then RD.Close()
-		End If
+		FechaRecordset(RD)
 		RD = Nothing
 		Exit Function
 		

@@ -301,7 +301,7 @@ Friend Class o77EsoMonitSauExames
             End If
 
             ' Any previous result set is dropped, so LeProximo afterwards walks only this query.
-            If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+            FechaRecordset(mDset)
             mDset = Nothing
             mDset = New ADODB.Recordset
 

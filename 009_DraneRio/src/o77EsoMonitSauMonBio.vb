@@ -330,7 +330,7 @@ Friend Class o77EsoMonitSauMonBio
         End If
 
         'Define objeto DSet''
-        If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+        FechaRecordset(mDset)
         mDset = Nothing
         mDset = New ADODB.Recordset
 

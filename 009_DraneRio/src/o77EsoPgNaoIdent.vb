@@ -175,7 +175,7 @@ Friend Class o77EsoPgNaoIdent
             Exit Sub
         End If
 
-        If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+        FechaRecordset(mDset)
         mDset = Nothing
         mDset = New ADODB.Recordset
 

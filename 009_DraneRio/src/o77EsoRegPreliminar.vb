@@ -227,7 +227,7 @@ Friend Class o77EsoRegPreliminar
             Exit Sub
         End If
 
-        If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+        FechaRecordset(mDset)
         mDset = Nothing
         mDset = New Recordset
 

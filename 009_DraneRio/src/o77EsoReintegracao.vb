@@ -507,7 +507,7 @@ Err_Function:
 
         ' Drops the previous recordset, so an earlier MontaSet cursor cannot be continued with
         ' LeProximo after this call.
-        If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+        FechaRecordset(mDset)
         mDset = Nothing
         mDset = New ADODB.Recordset
 

@@ -206,7 +206,7 @@ Friend Class o77EsoS1200RemMV
 		End If
 		' Fim 001
 		
-		If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mDset = New ADODB.Recordset
 		

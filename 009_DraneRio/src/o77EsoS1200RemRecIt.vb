@@ -428,7 +428,7 @@ Class o77EsoS1200RemRecIt
 		'-----------------------------------------------------------
 		'MONTA SELECT PARA CARREGAR O RECORDSET
 		'-----------------------------------------------------------
-		If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mDset = New ADODB.Recordset
 		

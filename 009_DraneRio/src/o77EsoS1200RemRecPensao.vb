@@ -244,7 +244,7 @@ Friend Class o77EsoS1200RemRecPensao
 		End If
 
 		' *** Define o Recordset
-		If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mDset = New ADODB.Recordset
 

@@ -242,7 +242,7 @@ Partial Friend Class o77EsoS1200RemRecPensaoPAnt
             Exit Sub
         End If
 
-        If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+        FechaRecordset(mDset)
         mDset = Nothing
         mDset = New Recordset
         zSQL = "SELECT * FROM ESO_S1200_REMUN_REC_PENSAO_PA"

@@ -362,7 +362,7 @@ Friend Class o77EsoS1202Rem
         End If
 
         ' Criação dos objetos
-        If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+        FechaRecordset(mDset)
         mDset = Nothing
         mDset = New ADODB.Recordset
         vSQL = "SELECT * FROM ESO_S1202_RMRPPS"

@@ -331,7 +331,7 @@ Friend Class o77EsoS1202RemRecItPAnt
 
         ' Any earlier set and its position are discarded, so LeProximo continues from the new
         ' result only.
-        If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+        FechaRecordset(mDset)
         mDset = Nothing
         mDset = New ADODB.Recordset
 

@@ -253,7 +253,7 @@ Friend Class o77EsoS1202RemRecPAnt
 		
 		' The previous recordset is dropped before the query runs, so a failed query leaves
 		' LeProximo with nothing to read.
-		If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mDset = New ADODB.Recordset
 		

@@ -221,7 +221,7 @@ Friend Class o77EsoS1202RemRecPlSauOp
 		End If
 
 		' Cria recordset com os dados do banco de dados
-		If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mDset = New ADODB.Recordset
 

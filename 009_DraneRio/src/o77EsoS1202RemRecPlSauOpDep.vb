@@ -261,7 +261,7 @@ Friend Class o77EsoS1202RemRecPlSauOpDep
         End If
 
         ' Any earlier result is replaced, so LeProximo then steps through this new one.
-        If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+        FechaRecordset(mDset)
         mDset = Nothing
         mDset = New ADODB.Recordset
 

@@ -243,7 +243,7 @@ Friend Class o77EsoS1207BnPrvRec
         End If
 
         ' Drops any earlier set, so a new MontaSet restarts the cursor at the first row.
-        If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+        FechaRecordset(mDset)
         mDset = Nothing
         mDset = New ADODB.Recordset
 

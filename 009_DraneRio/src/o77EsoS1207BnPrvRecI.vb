@@ -259,7 +259,7 @@ Class o77EsoS1207BnPrvRecI
         End If
 
         'Monta SQL
-        If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+        FechaRecordset(mDset)
         mDset = Nothing
         mDset = New RecordsetClass
 

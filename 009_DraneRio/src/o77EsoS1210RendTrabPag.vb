@@ -395,7 +395,7 @@ Friend Class o77EsoS1210RendTrabPag
 
 		' Any earlier result set is dropped here. After a new MontaSet, LeProximo continues from
 		' the new query, not the old one.
-		If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mDset = New ADODB.Recordset
 

@@ -238,7 +238,7 @@ Friend Class o77EsoS1210RendTrabPagI
       End If
 
       ' Any earlier set and its reading position are dropped here.
-      If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+      FechaRecordset(mDset)
       mDset = Nothing
       mDset = New ADODB.Recordset
 

@@ -223,7 +223,7 @@ Friend Class o77EsoS1210RendTrabPagP
 			Exit Sub
 		End If
 		
-		If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+		FechaRecordset(mDset)
 		mDset = Nothing
 		
 		mDset = New Recordset

@@ -406,7 +406,7 @@ ErrorHandler:
 		End If
 
 		' The previous set is dropped first, so LeProximo always walks the latest query.
-		If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mDset = New ADODB.Recordset
 

@@ -326,7 +326,7 @@ Dim sSql As String
                 Exit Sub
         End If
         
-        If Not mDSet Is Nothing AndAlso mDSet.State = ADODB.ObjectStateEnum.adStateOpen Then mDSet.Close()
+        FechaRecordset(mDSet)
         mDSet = Nothing
         mDSet = New ADODB.Recordset
         

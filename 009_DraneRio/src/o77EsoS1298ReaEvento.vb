@@ -295,7 +295,7 @@ Friend Class o77EsoS1298ReaEvento
         End If
 
         ' Any earlier recordset is replaced, so its current position is lost.
-        If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+        FechaRecordset(mDset)
         mDset = Nothing
         mDset = New ADODB.Recordset
 

@@ -370,7 +370,7 @@ Friend Class o77EsoS2299RemRec
 
         ' Any previous set is dropped, so a set opened earlier can no longer be read with
         ' LeProximo.
-        If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+        FechaRecordset(mDset)
         mDset = Nothing
 
         mDset = New ADODB.Recordset

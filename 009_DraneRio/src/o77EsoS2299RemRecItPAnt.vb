@@ -297,7 +297,7 @@ Friend Class o77EsoS2299RemRecItPAnt
 		' //-
 		
 		' //+ Monta estrutura de SQL dinamico
-		If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mDset = New ADODB.Recordset
 		SqlSet = "SELECT * FROM ESO_S2299_REMUN_REC_ITENS_PA"

@@ -246,7 +246,7 @@ Friend Class o77EsoS2299RemRecPAnt
          Exit Sub
       End If
       'Inicializa o Resultset.
-      If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+      FechaRecordset(mDset)
       mDset = Nothing
       mDset = New ADODB.Recordset
       'Monta a string de consulta ao BD.

@@ -366,7 +366,7 @@ Friend Class o77EsoS2299RemRecPlSauOpDep
 
         ' The previous recordset is dropped, so LeProximo always walks the result of the latest
         ' call.
-        If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+        FechaRecordset(mDset)
         mDset = Nothing
         mDset = New Recordset
         vSQL = "SELECT * FROM ESO_S2299_REMUN_REC_PLSAUOPDP"

@@ -169,7 +169,7 @@ Friend Class o77EsoS2399RemMlVinc
       Exit Sub
     End If
 
-    If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+    FechaRecordset(mDset)
     mDset = Nothing
     mDset = New ADODB.Recordset
 

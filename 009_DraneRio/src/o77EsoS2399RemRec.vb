@@ -177,7 +177,7 @@ Dim mdtPgto As String
         Exit Sub
     End If
 
-    If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+    FechaRecordset(mDset)
     mDset = Nothing
     mDset = New ADODB.Recordset
 

@@ -285,7 +285,7 @@ Class o77EsoS2399RemRecPlSauOpDep
 
         End If
 
-        If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+        FechaRecordset(mDset)
         mDset = Nothing
         mDset = New ADODB.Recordset
         sSQL = "SELECT *" & " FROM ESO_S2399_REMUN_REC_PLSAUOPDP"

@@ -941,7 +941,7 @@ VB6_ErrorHandler:
 		
 		' The previous recordset is dropped before the new query, so LeProximo always continues
 		' over the latest set.
-		If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mDset = New ADODB.Recordset
 

@@ -668,7 +668,7 @@ Friend Class o77EsoSauLotCrgRisco
         End If
 
         ' The previous result set is released before each query.
-        If Not mDSet Is Nothing AndAlso mDSet.State = ADODB.ObjectStateEnum.adStateOpen Then mDSet.Close()
+        FechaRecordset(mDSet)
         mDSet = Nothing
         mDSet = New ADODB.Recordset
 

@@ -133,7 +133,7 @@ Friend Class o77GpsProgPlnDoc
 		End If
 		
 		' A new recordset replaces the previous one, so calling MontaSet again restarts the walk.
-		If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mDset = New ADODB.Recordset
 		sSQL = "SELECT * FROM GPS_PROGPLNDOC"

@@ -139,7 +139,7 @@ Friend Class o77GpsMapa
             Exit Sub
         End If
 
-        If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+        FechaRecordset(mDset)
         mDset = Nothing
         mDset = New ADODB.Recordset
         mSQL = "SELECT * FROM GPS_MAPA, LOTACAO, GPRS, EMPRESA_DESCRITOR"

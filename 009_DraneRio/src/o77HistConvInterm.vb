@@ -369,7 +369,7 @@ Friend Class o77HistConvInterm
         End If
 
         '@ inicializacoes de buffers
-        If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+        FechaRecordset(mDset)
         mDset = Nothing
         mDset = New Recordset
 

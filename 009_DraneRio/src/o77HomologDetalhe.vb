@@ -209,7 +209,7 @@ Friend Class o77HomologDetalhe
 			Exit Sub
 		End If
 		'Libera o Recordset
-		If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mDset = New ADODB.Recordset
 		

@@ -441,7 +441,7 @@ Friend Class o77HomologHeader
         End If
 
         'Cria novo objeto recordset
-        If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+        FechaRecordset(mDset)
         mDset = Nothing
         mDset = New ADODB.Recordset
 

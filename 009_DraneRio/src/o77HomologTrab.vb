@@ -197,7 +197,7 @@ Friend Class o77HomologTrab
 			Exit Sub
 		End If
 
-		If Not mvarDset Is Nothing AndAlso mvarDset.State = ADODB.ObjectStateEnum.adStateOpen Then mvarDset.Close()
+		FechaRecordset(mvarDset)
 		mvarDset = Nothing
 		mvarDset = New ADODB.Recordset
 

@@ -156,7 +156,7 @@ Friend Class o77RemagTrabLotac
         End If
 
         '//--- Monta o SET de dados
-        If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+        FechaRecordset(mDset)
         mDset = Nothing
         mDset = New ADODB.Recordset
 

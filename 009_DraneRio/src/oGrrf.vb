@@ -239,7 +239,7 @@ Friend Class oGrrf
 		
 		' The previous recordset is dropped here, so a LeProximo loop over an earlier query cannot
 		' continue after this call.
-		If Not mvarDset Is Nothing AndAlso mvarDset.State = ADODB.ObjectStateEnum.adStateOpen Then mvarDset.Close()
+		FechaRecordset(mvarDset)
 		mvarDset = Nothing
 		mvarDset = New ADODB.Recordset
 

@@ -194,7 +194,7 @@ Friend Class oGrrfOcorr
         End If
 
         ' Dropping the old recordset ends any LeProximo loop over a previous key.
-        If Not mvarDset Is Nothing AndAlso mvarDset.State = ADODB.ObjectStateEnum.adStateOpen Then mvarDset.Close()
+        FechaRecordset(mvarDset)
         mvarDset = Nothing
         mvarDset = New ADODB.Recordset
 

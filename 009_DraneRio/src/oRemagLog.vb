@@ -314,7 +314,7 @@ Friend Class oRemagLog
 		End If
 		
 		' Any earlier recordset is dropped, so a later LeProximo browses only this query's result.
-		If Not mvarDset Is Nothing AndAlso mvarDset.State = ADODB.ObjectStateEnum.adStateOpen Then mvarDset.Close()
+		FechaRecordset(mvarDset)
 		mvarDset = Nothing
 		mvarDset = New ADODB.Recordset
 		

@@ -170,7 +170,7 @@ Friend Class oRemagOcorr
         End If
 
         '---- Inicializa o Recordset ----
-        If Not mvarDset Is Nothing AndAlso mvarDset.State = ADODB.ObjectStateEnum.adStateOpen Then mvarDset.Close()
+        FechaRecordset(mvarDset)
         mvarDset = Nothing
         mvarDset = New ADODB.Recordset
 

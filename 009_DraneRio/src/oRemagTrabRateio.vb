@@ -193,7 +193,7 @@ Friend Class oRemagTrabRateio
 		End If
 
 		' The previous set is dropped, so LeProximo afterwards walks only this result.
-		If Not mvarDset Is Nothing AndAlso mvarDset.State = ADODB.ObjectStateEnum.adStateOpen Then mvarDset.Close()
+		FechaRecordset(mvarDset)
 		mvarDset = Nothing
 		mvarDset = New ADODB.Recordset
 	

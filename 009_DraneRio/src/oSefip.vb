@@ -196,7 +196,7 @@ Friend Class oSefip
       Exit Sub
     End If
 
-    If Not mvarDset Is Nothing AndAlso mvarDset.State = ADODB.ObjectStateEnum.adStateOpen Then mvarDset.Close()
+    FechaRecordset(mvarDset)
     mvarDset = Nothing
     mvarDset = New Recordset
 
