@@ -176,6 +176,34 @@ Public Class MDIObteLorialTests
         End Try
     End Sub
 
+    ' Two restriction windows of the operator's profile that both begin in two minutes: the
+    ' countdown to the first one only warns, and must not carry the current time into the second
+    ' one, which would lock the module before its restricted hours.
+    <Fact>
+    Public Sub RestricaoDeHorario_DuasJanelasQueAindaNaoComecaram_NaoBloqueia()
+        Dim sDia As String = CStr(Weekday(Today, FirstDayOfWeek.Sunday))
+        Executa("INSERT INTO SIS_PERFIL (Codigo, Descricao, Supervisor) VALUES ('TURNO', 'Turno', 1)")
+        Executa("INSERT INTO SIS_USUARIO_PERFIL (CodUsuario, CodPerfil) VALUES ('OPERADOR', 'TURNO')")
+        Executa("INSERT INTO SIS_PERFIL_RESTRICAO (CodPerfil, DiaSemana, InicioRestricao, FimRestricao) VALUES " &
+                "('TURNO', " & sDia & ", '2400', '2359'), ('TURNO', " & sDia & ", '2400', '2400')")
+        Try
+            Using d As New Sessao("OPERADOR", "oper123")
+                Dim mdi As MDIObteLorial = d.Mdi()
+                Executa("UPDATE SIS_PERFIL_RESTRICAO SET InicioRestricao = '" & Now.AddMinutes(2).ToString("HHmm") & "' WHERE CodPerfil = 'TURNO'")
+                ' a lock would ask for the password again: a wrong one keeps it locked
+                d.Senha = "errada"
+                Tique(mdi)
+                Assert.Equal("ATIVO", mdi.stBar_Panel3.Text)
+                Assert.True(mdi.mnuArqOpc(0).Enabled)
+                Assert.Equal(60000, mdi.Timer1.Interval)
+            End Using
+        Finally
+            Executa("DELETE FROM SIS_PERFIL_RESTRICAO")
+            Executa("DELETE FROM SIS_USUARIO_PERFIL WHERE CodPerfil = 'TURNO'")
+            Executa("DELETE FROM SIS_PERFIL WHERE Codigo = 'TURNO'")
+        End Try
+    End Sub
+
     <Fact>
     Public Sub MostraTituloToolbar_AlternaAMarcaEHSIS()
         Using d As New Sessao("SUPERVISOR", "super123")

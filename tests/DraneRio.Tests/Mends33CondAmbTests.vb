@@ -9,10 +9,6 @@ Imports Xunit
 <Collection("DraneRio")>
 Public Class Mends33CondAmbTests
 
-    Private Shared Function Valor(pSql As String) As Object
-        Return CR77LibLogin.HSIS.BDConexao.Execute(pSql).Fields(0).Value
-    End Function
-
     ' Carla's S-2240 of branch 2 with the branch's responsible for the environmental records,
     ' deleted again: its responsible rows go with it, as ExcluiVinc's do.
     <Fact>
@@ -30,7 +26,7 @@ Public Class Mends33CondAmbTests
                         l.ListIndex = 1
                     End Sub), f77ESOCondAmbFatRisco)
                 Dim sOnde As String = " WHERE HoraGeracao = '" & TabelasESocialTests.Hora(f) & "' AND chvIdentificacao = '9003'"
-                Assert.True(CInt(Valor("SELECT COUNT(*) FROM ESO_COND_AMB_TRAB_RESP" & sOnde)) > 0)
+                Assert.True(CInt(Painel2Tests.Sql("SELECT COUNT(*) FROM ESO_COND_AMB_TRAB_RESP" & sOnde)) > 0)
                 ' the row chosen, edited, deleted with the question answered Yes
                 Dim gr = CType(f.Controls.Find("GridHeader", True)(0), VBLibrary.VB6MSFlexGrid)
                 gr.Row = 1
@@ -39,8 +35,8 @@ Public Class Mends33CondAmbTests
                 f.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crEDITA)
                 d.Resposta = DialogResult.Yes
                 f.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crEXCLUI)
-                Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM ESO_COND_AMB_TRAB" & sOnde)))
-                Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM ESO_COND_AMB_TRAB_RESP" & sOnde)))
+                Assert.Equal(0, CInt(Painel2Tests.Sql("SELECT COUNT(*) FROM ESO_COND_AMB_TRAB" & sOnde)))
+                Assert.Equal(0, CInt(Painel2Tests.Sql("SELECT COUNT(*) FROM ESO_COND_AMB_TRAB_RESP" & sOnde)))
             Finally
                 If CR77LibLogin.HSIS.BDConexao IsNot Nothing Then
                     CR77LibLogin.HSIS.BDConexao.Execute("DELETE FROM SAU_PERFIL_PROF_RESP WHERE scrNIT = '10987654333'")

@@ -13,7 +13,7 @@ Public Class Painel2Tests
         TabelasESocialTests.CriaCertificado()
     End Sub
 
-    Private Shared Function Sql(pSql As String) As Object
+    Friend Shared Function Sql(pSql As String) As Object
         Dim rs As ADODB.Recordset = CR77LibLogin.HSIS.BDConexao.Execute(pSql)
         Return If(rs.EOF, Nothing, rs.Fields(0).Value)
     End Function
@@ -26,7 +26,7 @@ Public Class Painel2Tests
         CR77LibLogin.HSIS.BDConexao.Execute(pSql)
     End Sub
 
-    Private Shared Sub Barra(f As Form, pBotao As CRToolBar80.crEnumTBBotoes)
+    Friend Shared Sub Barra(f As Form, pBotao As CRToolBar80.crEnumTBBotoes)
         Ctl(Of CRToolBar80.CRTBAR)(f, "CRTBAR1").CR_ClicaBotao(pBotao)
         Application.DoEvents()
     End Sub
@@ -36,7 +36,7 @@ Public Class Painel2Tests
     End Function
 
     ' The user's click (or double-click) on row pLinha of grid pGrid, in its first data column shown, at the point the grid's layout gives.
-    Private Shared Sub Clique(f As Form, pGrid As String, pLinha As Integer, Optional pDuplo As Boolean = False)
+    Friend Shared Sub Clique(f As Form, pGrid As String, pLinha As Integer, Optional pDuplo As Boolean = False)
         Dim g As VBLibrary.VB6MSFlexGrid = Ctl(Of VBLibrary.VB6MSFlexGrid)(f, pGrid)
         Dim bf As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
         Dim Pos = Function(m As String, i As Integer) CType(g.GetType().GetMethod(m, bf).Invoke(g, Nothing), List(Of KeyValuePair(Of Integer, Integer))).First(Function(kv) kv.Key = i OrElse (i < 0 AndAlso kv.Key >= g.FixedCols)).Value
