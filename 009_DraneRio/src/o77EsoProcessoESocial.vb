@@ -684,6 +684,7 @@ TrataErro:
         Exit Sub
 TrataErro:
         CR77Lib.oErr.CR_TrataErros(Err.Number, Err.Description, 0, "Método: Exclui")
+        mvarRetorno = 2
 
     End Sub
 
