@@ -643,12 +643,13 @@ Err_Function:
                 mCnx.Execute(.CR_SQLGerado, , 0)
             Else
                 Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
-                GoTo Error_Function
+                mRetorno = 2
+                Exit Sub
             End If
         End With
 Error_Function:
-        ' Reached also after a translation failure, so Retorno is 0 then too. Only a runtime error
-        ' leaves 2.
+        ' Reached only after the delete ran, so Retorno is 0. A translation failure or a runtime
+        ' error leaves 2.
         mRetorno = 0
         Exit Sub
 Err_Function:
@@ -857,7 +858,8 @@ Monta_SQL:
                 mCnx.Execute(.CR_SQLGerado, , -1)
             Else
                 Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: Salva", 0)
-                ' Retorno keeps its previous value on this path.
+                ' Retorno is set to 2 on this path.
+                mRetorno = 2
                 Exit Sub
             End If
         End With
