@@ -470,6 +470,7 @@ Friend Class o77EsoS1200RemRecPAnt
 		'--------------------------------------------------
 		'Limpar Dataset
 		'--------------------------------------------------
+		FechaRecordset(mDset)
 		mDset = Nothing
 		
 		'--------------------------------------------------
@@ -628,7 +629,8 @@ TrataErro:
 		'--------------------------------------------------
 Sair:
 		' Both the normal path and the error handler reach this point, so the local recordset
-		' reference is dropped either way.
+		' is closed and its reference dropped either way.
+		FechaRecordset(rsBusca)
 		rsBusca = Nothing
 		Exit Function
 		
@@ -834,6 +836,7 @@ MontaSQL:
 				oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: Salva", 0)
 				'%%VERSION (2.2)
 
+				mRetorno = 2
 				Exit Sub
 			End If
 		End With
@@ -1075,12 +1078,13 @@ TrataErro:
     
     
 	''' <summary>
-	''' Only the references are dropped. Neither the recordset nor the connection is closed here, so
+	''' The recordset is closed and the references are dropped. The connection is not closed here, so
 	''' the caller stays in charge of the connection it assigned.
 	''' </summary>
 	Private Sub Class_Terminate_VB6()
 		On Error Resume Next
 
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
 
