@@ -885,6 +885,7 @@ MoveDados_Err:
 
     Public Sub Exclui()
         On Error GoTo Exclui_Err
+        mRetorno = ER_Erros
 
         Dim sSQL As String
         Dim oRs As ADODB.Recordset
@@ -923,7 +924,7 @@ MoveDados_Err:
             With CR77Lib.oSQL
                 If Not .CR_Traduz(sSQL, False) Then
                     Call CR77Lib.oErr.CR_ExibeErros(ER_TraduzSQL, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: Exclui", ER_Critico)
-                    Exit Sub
+                    GoTo Exclui_Fim
                 End If
                 mCnx.Execute(.CR_SQLGerado)
             End With
@@ -939,12 +940,12 @@ MoveDados_Err:
             With CR77Lib.oSQL
                 If Not .CR_Traduz(sSQL, False) Then
                     Call CR77Lib.oErr.CR_ExibeErros(ER_TraduzSQL, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: Exclui", ER_Critico)
-                    Exit Sub
+                    GoTo Exclui_Fim
                 End If
                 mCnx.Execute(.CR_SQLGerado)
             End With
 
-            sSQL = "DELETE FROM ESO_S1202_RMRPPS_REC_ITENS"
+            sSQL = "DELETE FROM ESO_S1207_BEN_PREV_REC_ITENS"
             sSQL = sSQL & " WHERE "
             sSQL = sSQL & " DataGeracao = @" & oRs.Fields("DataGeracao").Value
             sSQL = sSQL & " AND HoraGeracao =$[" & oRs.Fields("HoraGeracao").Value & "]"
@@ -955,7 +956,55 @@ MoveDados_Err:
             With CR77Lib.oSQL
                 If Not .CR_Traduz(sSQL, False) Then
                     Call CR77Lib.oErr.CR_ExibeErros(ER_TraduzSQL, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: Exclui", ER_Critico)
-                    Exit Sub
+                    GoTo Exclui_Fim
+                End If
+                mCnx.Execute(.CR_SQLGerado)
+            End With
+
+            sSQL = "DELETE FROM ESO_S1207_BEN_PREV_PROC_JUDIC"
+            sSQL = sSQL & " WHERE "
+            sSQL = sSQL & " DataGeracao = @" & oRs.Fields("DataGeracao").Value
+            sSQL = sSQL & " AND HoraGeracao =$[" & oRs.Fields("HoraGeracao").Value & "]"
+            sSQL = sSQL & " AND CodEmpresa =$[" & oRs.Fields("CodEmpresa").Value & "]"
+            sSQL = sSQL & " AND Competencia = %" & oRs.Fields("Competencia").Value
+            sSQL = sSQL & " AND cpfTrab =$[" & oRs.Fields("cpfTrab").Value & "]"
+
+            With CR77Lib.oSQL
+                If Not .CR_Traduz(sSQL, False) Then
+                    Call CR77Lib.oErr.CR_ExibeErros(ER_TraduzSQL, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: Exclui", ER_Critico)
+                    GoTo Exclui_Fim
+                End If
+                mCnx.Execute(.CR_SQLGerado)
+            End With
+
+            sSQL = "DELETE FROM ESO_S1207_BEN_PREV_REC_PA"
+            sSQL = sSQL & " WHERE "
+            sSQL = sSQL & " DataGeracao = @" & oRs.Fields("DataGeracao").Value
+            sSQL = sSQL & " AND HoraGeracao =$[" & oRs.Fields("HoraGeracao").Value & "]"
+            sSQL = sSQL & " AND CodEmpresa =$[" & oRs.Fields("CodEmpresa").Value & "]"
+            sSQL = sSQL & " AND Competencia = %" & oRs.Fields("Competencia").Value
+            sSQL = sSQL & " AND cpfTrab =$[" & oRs.Fields("cpfTrab").Value & "]"
+
+            With CR77Lib.oSQL
+                If Not .CR_Traduz(sSQL, False) Then
+                    Call CR77Lib.oErr.CR_ExibeErros(ER_TraduzSQL, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: Exclui", ER_Critico)
+                    GoTo Exclui_Fim
+                End If
+                mCnx.Execute(.CR_SQLGerado)
+            End With
+
+            sSQL = "DELETE FROM ESO_S1207_BEN_PREV_REC_ITENS_P"
+            sSQL = sSQL & " WHERE "
+            sSQL = sSQL & " DataGeracao = @" & oRs.Fields("DataGeracao").Value
+            sSQL = sSQL & " AND HoraGeracao =$[" & oRs.Fields("HoraGeracao").Value & "]"
+            sSQL = sSQL & " AND CodEmpresa =$[" & oRs.Fields("CodEmpresa").Value & "]"
+            sSQL = sSQL & " AND Competencia = %" & oRs.Fields("Competencia").Value
+            sSQL = sSQL & " AND cpfTrab =$[" & oRs.Fields("cpfTrab").Value & "]"
+
+            With CR77Lib.oSQL
+                If Not .CR_Traduz(sSQL, False) Then
+                    Call CR77Lib.oErr.CR_ExibeErros(ER_TraduzSQL, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: Exclui", ER_Critico)
+                    GoTo Exclui_Fim
                 End If
                 mCnx.Execute(.CR_SQLGerado)
             End With
@@ -965,15 +1014,20 @@ MoveDados_Err:
 
         mRetorno = ER_Sucesso
 
+Exclui_Fim:
+        FechaRecordset(oRs)
+        oRs = Nothing
         Exit Sub
 
 Exclui_Err:
         Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Exclui", ER_Critico)
         mRetorno = ER_Erros
+        Resume Exclui_Fim
     End Sub
 
     Public Sub ExcluiVinc()
         On Error GoTo ExcluiVinc_Err
+        mRetorno = ER_Erros
 
         Dim sSQL As String
         Dim oRs As ADODB.Recordset
@@ -1007,7 +1061,7 @@ Exclui_Err:
             With CR77Lib.oSQL
                 If Not .CR_Traduz(sSQL, False) Then
                     Call CR77Lib.oErr.CR_ExibeErros(ER_TraduzSQL, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: ExcluiVinc", ER_Critico)
-                    Exit Sub
+                    GoTo ExcluiVinc_Fim
                 End If
                 mCnx.Execute(.CR_SQLGerado)
             End With
@@ -1023,7 +1077,7 @@ Exclui_Err:
             With CR77Lib.oSQL
                 If Not .CR_Traduz(sSQL, False) Then
                     Call CR77Lib.oErr.CR_ExibeErros(ER_TraduzSQL, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: ExcluiVinc", ER_Critico)
-                    Exit Sub
+                    GoTo ExcluiVinc_Fim
                 End If
                 mCnx.Execute(.CR_SQLGerado)
             End With
@@ -1039,7 +1093,7 @@ Exclui_Err:
             With CR77Lib.oSQL
                 If Not .CR_Traduz(sSQL, False) Then
                     Call CR77Lib.oErr.CR_ExibeErros(ER_TraduzSQL, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: ExcluiVinc", ER_Critico)
-                    Exit Sub
+                    GoTo ExcluiVinc_Fim
                 End If
                 mCnx.Execute(.CR_SQLGerado)
             End With
@@ -1055,7 +1109,7 @@ Exclui_Err:
             With CR77Lib.oSQL
                 If Not .CR_Traduz(sSQL, False) Then
                     Call CR77Lib.oErr.CR_ExibeErros(ER_TraduzSQL, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: ExcluiVinc", ER_Critico)
-                    Exit Sub
+                    GoTo ExcluiVinc_Fim
                 End If
                 mCnx.Execute(.CR_SQLGerado)
             End With
@@ -1071,7 +1125,7 @@ Exclui_Err:
             With CR77Lib.oSQL
                 If Not .CR_Traduz(sSQL, False) Then
                     Call CR77Lib.oErr.CR_ExibeErros(ER_TraduzSQL, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: ExcluiVinc", ER_Critico)
-                    Exit Sub
+                    GoTo ExcluiVinc_Fim
                 End If
                 mCnx.Execute(.CR_SQLGerado)
             End With
@@ -1087,7 +1141,7 @@ Exclui_Err:
             With CR77Lib.oSQL
                 If Not .CR_Traduz(sSQL, False) Then
                     Call CR77Lib.oErr.CR_ExibeErros(ER_TraduzSQL, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: ExcluiVinc", ER_Critico)
-                    Exit Sub
+                    GoTo ExcluiVinc_Fim
                 End If
                 mCnx.Execute(.CR_SQLGerado)
             End With
@@ -1097,11 +1151,15 @@ Exclui_Err:
 
         mRetorno = ER_Sucesso
 
+ExcluiVinc_Fim:
+        FechaRecordset(oRs)
+        oRs = Nothing
         Exit Sub
 
 ExcluiVinc_Err:
         Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: ExcluiVinc", ER_Critico)
         mRetorno = ER_Erros
+        Resume ExcluiVinc_Fim
     End Sub
 
     Public Sub LeProximo()
