@@ -278,6 +278,7 @@ Friend Class o77EsoS1300CSindPatr
             mRetorno = 2 : GoTo L1
         End If
         '11111111111111111111111111111111111111111111111111111111111111111111
+        FechaRecordset(mDset)
         mDset = Nothing : mDset = New ADODB.Recordset
         ' Reads by DataGeracao, HoraGeracao, CodEmpresa and Competencia. Prefixes tell CR_Traduz
         ' the value type: @ for the date, $[...] for text, % for whole numbers, # for Double.
@@ -364,6 +365,7 @@ L0:     '--
         End If
         mBuscaChave = True
 L1:     '------------
+        FechaRecordset(oDset)
         oDset = Nothing
         Exit Function
 L2:     '--
