@@ -508,6 +508,7 @@ Erro_MontaSet:
 
 Fecha_Recordset: 
 
+        FechaRecordset(mDset)
         mDset = Nothing
 
         Exit Function
