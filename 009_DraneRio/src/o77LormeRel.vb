@@ -186,6 +186,8 @@ L_CR_f77RegraOIT_Err:
         sSql = sSql & " AND " & oLib.CR_FormatData(pDtFinal, HSIS.BDClasse)
         sSql = sSql & " AND HC.TipoOcorrencia=2"
 
+        rs.Close()
+        rs = Nothing
         rs = HSIS.BDConexao.Execute(sSql)
 
         If Not rs.EOF Then
@@ -254,6 +256,8 @@ L_CR_f77RegraOITFeriados_Err:
         sSql = sSql & " AND Dia = " & oLib.CR_FormatData(pData, HSIS.BDClasse)
         sSql = sSql & " AND (TipoOcorrencia = 2)"
 
+        rs.Close()
+        rs = Nothing
         qOc = 1
 
         rs = HSIS.BDConexao.Execute(sSql)
@@ -279,6 +283,8 @@ L2:     qOc = 0
         ' calendar above counts only type 2.
         sSql = sSql & " AND (HC.TipoOcorrencia=1 OR HC.TipoOcorrencia=2)"
 
+        FechaRecordset(rs)
+        rs = Nothing
         rs = HSIS.BDConexao.Execute(sSql)
 
         If Not rs.EOF Then CR_f77VerifDiaNaoTrab = True
