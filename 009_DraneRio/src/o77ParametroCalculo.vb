@@ -319,7 +319,7 @@ Erro_MontaSet:
 
         lSQL = lSQL & " FROM PARAMCALC WHERE "
         lSQL = lSQL & " pclCodEmpresa ='" & Replace(mpclCodEmpresa, "'", "''") & "'"
-        lSQL = lSQL & " AND pclDtInicVigencia BETWEEN  " & oLib.CR_FormatData(mpclDtRefIni, mvarTipoBanco)
+        lSQL = lSQL & " AND pclDtInicVigencia BETWEEN  " & oLib.CR_FormatData(mpclDtRefIni, HSIS.BDClasse)
         lSQL = lSQL & " AND " & oLib.CR_FormatData(mpclDtRefFim, HSIS.BDClasse)
 
         lSQL = lSQL & " AND pclValidFolha =" & mpclValidFolha
@@ -383,6 +383,7 @@ Erro_MontaSetS2299:
 		
 		BuscaFolha = True
 Final: 
+		FechaRecordset(Dset)
 		Dset = Nothing
 		Exit Function
 Erro_BuscaFolha: 
