@@ -103,7 +103,7 @@ Friend Class o77ParametroFilialEsocial
 		End If
 		On Error GoTo TrataErro
 		' An earlier set is closed before a new one replaces it.
-		If (Not mvarDset Is Nothing) Then mvarDset.Close()
+		If (Not mvarDset Is Nothing) Then mvarDset.Close() : mvarDset = Nothing
 		
 		mvarSql = "SELECT * FROM PARAMETRO_ESOCIAL_FILIAL"
         ' Single quotes are doubled so the company code stays inside the SQL literal.
@@ -269,13 +269,14 @@ TrataErro:
 	End Sub
 	
 	Public Sub LeProximo()
-		' A failing MoveNext raises nothing here. Retorno then depends on EOF.
+		' A failing MoveNext raises nothing here. Retorno is then 2.
 		On Error Resume Next
 		If mvarDset Is Nothing Then
 			mvarRetorno = 1
 			Exit Sub
 		End If
 		mvarDset.MoveNext()
+		If Err().Number <> 0 Then mvarRetorno = 2 : Exit Sub
 		If mvarDset.EOF Then
 			mvarRetorno = 1
 		Else
@@ -304,6 +305,7 @@ TrataErro:
             CR_f77GetParamFilESocial = ""
         End If
 ReturnPoint:
+        FechaRecordset(vDset)
         vDset = Nothing
         Exit Function
 TrataErro:
