@@ -501,6 +501,7 @@ Friend Class o77SelecRescisaoNew
 		mvarPartFolEsp = 0
 		mvarDtIniCalcDesligado = ""
 		mvarDtFimCalcDesligado = ""
+		mvarRetorno = 0
 		
 		mSql = mSql & " FROM PESSOA_FUNC"
 		mSql = mSql & " WHERE pfuCodPessoa = " & CStr(mrscCodPessoa)
@@ -540,6 +541,7 @@ L0:
 		
 L1: 
 		oErr.CR_TrataErros(Err.Number, Err.Description, 0, "Método: BuscaInfFolhaResc")
+		mvarRetorno = 2
 		Resume L0
 		
 	End Sub
@@ -666,7 +668,7 @@ L0:
 			mSql = mSql & " WHERE mtecodPessoa = pfuCodPessoa"
 			mSql = mSql & " AND mtecodPessoa = pffCodPessoa"
 
-            If mvarCodArea <> "" Then
+            If Trim(mvarCodArea) <> "" Then
                 mSql = mSql & " AND CAD_AREA_LOTACAO.CodLotacao = pfuCodLotacao"
                 ' The area join uses company P_EmpLotac, not pEmp.
                 mSql = mSql & " AND CAD_AREA_LOTACAO.CodEmpresa ='" & Replace(P_EmpLotac, "'", "''") & "'"
@@ -778,7 +780,7 @@ L0:
 			mSql = mSql & " WHERE mtecodPessoa = pfuCodPessoa"
 			mSql = mSql & " AND mtecodPessoa = pffCodPessoa"
 			mSql = mSql & " AND mteCodPessoa=rscCodPessoa"
-            If mvarCodArea <> "" Then
+            If Trim(mvarCodArea) <> "" Then
                 mSql = mSql & " AND CAD_AREA_LOTACAO.CodLotacao = pfuCodLotacao"
                 mSql = mSql & " AND CAD_AREA_LOTACAO.CodEmpresa ='" & Replace(P_EmpLotac, "'", "''") & "'"
                 mSql = mSql & " AND CAD_AREA_LOTACAO.CodArea = '" & Replace(mvarCodArea, "'", "''") & "'"
@@ -1608,9 +1610,7 @@ L0:
             On Error GoTo L0
             ' MontaSet and the collective listings share mvarDset. Opening one closes the other,
             ' which ends any walk in progress over it.
-            If Not (mvarDset Is Nothing) Then
-                mvarDset.Close()
-            End If
+            FechaRecordset(mvarDset)
 
             ' SELECT * returns the columns of both tables. sMoveDados reads them by name, relying
             ' on the rsc and mte prefixes to keep the names apart.
@@ -2097,7 +2097,11 @@ L1:
                 Exit Sub
             End If
         End If
-        mvarNomeExtenso = mvarDset.Fields("mteNomeExtenso").Value
+        If VB6VariantMethods.IsNull6(mvarDset.Fields("mteNomeExtenso").Value) Then
+            mvarNomeExtenso = ""
+        Else
+            mvarNomeExtenso = mvarDset.Fields("mteNomeExtenso").Value
+        End If
         If VB6VariantMethods.IsNull6(mvarDset.Fields("rscCodPessoa").Value) Then
             mrscCodPessoa = 0
         Else
