@@ -591,9 +591,10 @@ Erro_Exclui_Tipo_Pessoa:
 	''' </summary>
 	Public Function VerificaAgrupamentoDV() As Boolean
 		
-		Dim vRAux As ADODB.Recordset
+		Dim vRAux As ADODB.Recordset = Nothing
 		Dim vSql As String = ""
 		Dim vUltimoAgrupamento As String = ""
+		Dim vPrimeiro As Boolean = True
 		
 		On Error GoTo Erro_Exclui_Tipo_Pessoa
 		VerificaAgrupamentoDV = True
@@ -609,15 +610,18 @@ Erro_Exclui_Tipo_Pessoa:
 			
 			vUltimoAgrupamento = ""
 			While Not vRAux.EOF 
-				If vUltimoAgrupamento = vRAux.Fields("tppCodAgrupMatr").Value Then
+				If Not vPrimeiro AndAlso vUltimoAgrupamento = vRAux.Fields("tppCodAgrupMatr").Value Then
 					VerificaAgrupamentoDV = False
 					Exit While
 				Else
 					vUltimoAgrupamento = vRAux.Fields("tppCodAgrupMatr").Value
+					vPrimeiro = False
 				End If
 				
 				vRAux.MoveNext()
 			End While
+			vRAux.Close()
+			vRAux = Nothing
 		End If
 		
 		mvarRetorno = 0
@@ -626,6 +630,8 @@ Erro_Exclui_Tipo_Pessoa:
 Erro_Exclui_Tipo_Pessoa: 
 		VerificaAgrupamentoDV = False
 		CR77Lib.oErr.CR_TrataErros(Err.Number, Err.Description, 0, "Método: Exclui")
+		FechaRecordset(vRAux)
+		vRAux = Nothing
 		mvarRetorno = 2
 		Exit Function
 	End Function
