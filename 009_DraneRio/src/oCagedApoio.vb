@@ -165,6 +165,7 @@ Friend Class oCagedApoio
 		
 		' The previous recordset is dropped first, so if the query fails, LeProximo finds
 		' Nothing and returns 1 instead of stepping through old rows.
+		FechaRecordset(mvarDset)
 		mvarDset = Nothing
 		
 		mvarSQL = "SELECT * FROM CAGED_APOIO"
@@ -209,6 +210,7 @@ vbErrorHandler:
 		On Error GoTo vbErrorHandler
 		
            Dim mvarSQL As String = ""
+           Dim rsBusca As ADODB.Recordset = Nothing
 		
 		'Verifica a existencia do Tipo de Banco de Dados
 		If mvarTipoBanco = -1 Then
@@ -228,13 +230,15 @@ vbErrorHandler:
 		'A consulta é realizada no BD: se o BOF/EOF for verdadeiro,
 		'significa que o registro não existe no BD, caso contrário o
 		'registro exite no BD
-		If mvarCn.Execute(mvarSQL, , 0).EOF Then
+		rsBusca = mvarCn.Execute(mvarSQL, , 0)
+		If rsBusca.EOF Then
 			mvarChaveExiste = False
 			BuscaChave = False
 		Else
 			mvarChaveExiste = True
 			BuscaChave = True
 		End If
+		rsBusca.Close()
 		
 		' mvarBuscaChave tells whether the last lookup ran without error, and mvarChaveExiste
 		' holds its result.
@@ -316,7 +320,9 @@ vbErrorHandler:
 		End If
 		
 		' ADO looks up field names without regard to case, so "c" finds the alias C.
-		CalcNroRegs = CInt(mvarCn.Execute(mvarSQL, , 0).Fields("c").Value)
+		Dim rsConta As ADODB.Recordset = mvarCn.Execute(mvarSQL, , 0)
+		CalcNroRegs = CInt(rsConta.Fields("c").Value)
+		rsConta.Close()
 		
 Sair: 
 		
@@ -459,8 +465,9 @@ vbErrorHandler:
        Private Sub Class_Terminate_VB6()
            'Atribui Nothing no recordset 'mvarDset'
            On Error Resume Next
-           ' Dispose releases only the recordset reference. The connection set through BD is not
+           ' Dispose closes and releases only the recordset. The connection set through BD is not
            ' closed here and is left to its owner.
+           FechaRecordset(mvarDset)
            mvarDset = Nothing
        End Sub
 
