@@ -751,6 +751,7 @@ TrataErro:
     ' Retorno: Se sollelor, retorna TRUE, senao, FALSE.
 
     Dim sSql As String
+    Dim rsBusca As ADODB.Recordset
 
     On Error GoTo TrataErro
 
@@ -771,7 +772,8 @@ TrataErro:
     sSql = sSql & " AND cgeNumSeq = " & mcgeNumSeq
 
     ' Retorna False se nao encontrar
-    If mvarCn.Execute(sSql, , 0).EOF Then
+    rsBusca = mvarCn.Execute(sSql, , 0)
+    If rsBusca.EOF Then
       mvarChaveExiste = False
       BuscaChave = False
     Else
@@ -779,6 +781,8 @@ TrataErro:
       mvarChaveExiste = True
       BuscaChave = True
     End If
+    rsBusca.Close()
+    rsBusca = Nothing
 
     ' Set only after a lookup completed, whether or not the key was found. The handler clears it
     ' on failure.
@@ -882,12 +886,16 @@ TrataErro:
     Else
       sSql = sSql & CR77Lib.oLib.CR_FormatDataEdit(mcgeDataNasc, mvarTipoBanco) & ","
     End If
-    ' Only the second character of Instrucao is stored, and only when the first is "0". Any other
-    ' value, including an empty one, is written as a single space. For example "05" is saved as
-    ' "5", while "12" and "" are both saved as " ". A value read back by sMoveDados is therefore
-    ' one character, not the two it was set with.
+    ' Only the second character of Instrucao is stored when the first is "0". An empty value is
+    ' written as a single space, and any other value is stored as it is. For example "05" is saved
+    ' as "5", "12" as "12" and "" as " ". A value with a leading "0" is therefore read back by
+    ' sMoveDados as one character, not the two it was set with.
     If Left(mcgeInstrucao, 1) <> "0" Then
-      sSql = sSql & "' '" & ","
+      If Trim(mcgeInstrucao) = "" Then
+        sSql = sSql & "' '" & ","
+      Else
+        sSql = sSql & "'" & Replace(mcgeInstrucao, "'", "''") & "',"
+      End If
     Else
       sSql = sSql & "'" & Replace(Right(mcgeInstrucao, 1), "'", "''") & "',"
     End If
