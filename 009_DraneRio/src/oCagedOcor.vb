@@ -312,6 +312,7 @@ SrvErr:
       BuscaChave = True
     End If
 
+    vRs.Close()
     mvarBuscaChave = True
 SrvExit:
     Exit Function
