@@ -213,6 +213,7 @@ SrvErr:
       mvarChaveExiste = True
       BuscaChave = True
     End If
+    vRs.Close()
 
     mvarBuscaChave = True
 SrvExit:
@@ -288,6 +289,7 @@ SrvErr:
     vRs = mvarCn.Execute(vSql)
 
     CalcNroRegs = vRs.Fields("c").Value
+    vRs.Close()
 SrvExit:
     Exit Function
 
@@ -405,7 +407,8 @@ SrvErr:
   '##ModelId=45EEDEB00159
   Private Sub Class_Terminate_VB6()
     On Error Resume Next
-    ' Only the recordset reference is dropped; the caller's connection is not closed.
+    ' The recordset is closed and its reference dropped; the caller's connection is not closed.
+    FechaRecordset(mvarDset)
     mvarDset = Nothing
   End Sub
 
