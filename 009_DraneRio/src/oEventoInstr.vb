@@ -208,6 +208,7 @@ Trata_Erro:
         Else
             'update
             ssql = "UPDATE TRN_EVENTO_INSTRUTOR SET "
+            ssql = ssql & " ievCodInstrutor ='" & SqlTexto(mievCodInstrutor) & "'"
             ssql = ssql & " WHERE "
             ssql = ssql & " ievCodEmpresa ='" & SqlTexto(mievCodEmpresa) & "'"
             ssql = ssql & " AND ievCodCurso ='" & SqlTexto(mievCodCurso) & "'"
