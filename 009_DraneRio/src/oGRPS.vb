@@ -97,7 +97,7 @@ Public Sub SalvaRet()
 	' for that.
 	If mvarDset.EOF Then
 		mvarRetorno = 45
-		Exit Sub
+		GoTo L_Final
 	End If
 	
 	'Monta o comando Update
