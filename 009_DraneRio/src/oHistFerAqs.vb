@@ -183,6 +183,7 @@ Friend Class oHistFerAqs
         ' recordset open.
         If Not (mvarDset Is Nothing) Then
             mvarDset.Close()
+            mvarDset = Nothing
         End If
 
         vSQL = "SELECT * FROM HIST_FERIAS_AQS WHERE"
