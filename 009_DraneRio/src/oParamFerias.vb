@@ -290,6 +290,8 @@ trata:
         Else
             fBuscaChave = True
         End If
+        rs.Close()
+        rs = Nothing
 
     End Function
 	
