@@ -125,6 +125,8 @@ Friend Class oParamGrp
 	
 	Public WriteOnly Property BDEsquema() As String
 		Set(ByVal Value As String)
+			' Ignored: Salva's INSERT and UPDATE name PARAMETRO_GRPS without a schema, so MontaSet,
+			' BuscaChave and Exclui stay on the table that Salva writes.
 			mvarBDEsquema = ""
 		End Set
 	End Property
