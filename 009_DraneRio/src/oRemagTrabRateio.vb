@@ -252,6 +252,7 @@ L0:
 			BuscaChave = True
 		End If
 			
+		rs.Close()
 		mvarBuscaChave = True
 		
 L0: 
