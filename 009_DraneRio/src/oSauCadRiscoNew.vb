@@ -405,7 +405,7 @@ Err_Rotina:
             ElseIf pTpRisco = 2 Then
                 If Not IsNull6(wDset.Fields("srsIdCalor").Value) Then
                     fBuscaRscFisico = wDset.Fields("srsIdCalor").Value
-                    pIdCalorFrio = wDset.Fields("srsIdCalorFrio").Value
+                    If Not IsNull6(wDset.Fields("srsIdCalorFrio").Value) Then pIdCalorFrio = wDset.Fields("srsIdCalorFrio").Value
                 Else
                     fBuscaRscFisico = 0
                 End If
