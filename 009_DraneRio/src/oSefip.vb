@@ -498,6 +498,7 @@ TrataErro:
     'Finaliza os objetos usados
     '------------------------------------------------------------------------------------
     On Error Resume Next
+    FechaRecordset(mvarDset)
     mvarDset = Nothing
   End Sub
 
