@@ -282,6 +282,7 @@ Friend Class oSindicato
 		' without leaking an open recordset.
 		If Not mvarDset Is Nothing Then
 			mvarDset.Close()
+			mvarDset = Nothing
 		End If
 		
 		sSql = "SELECT * FROM SINDICATO"
