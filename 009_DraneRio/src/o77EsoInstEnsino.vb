@@ -309,6 +309,7 @@ Err_Renamed:
 		mBuscaChave = True
 		
 Final: 
+		FechaRecordset(mDsetTemp)
 		mDsetTemp = Nothing
 		
 		Exit Function
@@ -600,7 +601,8 @@ Err_Renamed:
 	Private Sub Class_Terminate_VB6()
 		On Error Resume Next
 		
-		' Only the references are dropped. The recordset and connection are not closed here.
+		' The recordset is closed if open. The connection is only dropped, not closed here.
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mCnx = Nothing
 	End Sub
@@ -636,7 +638,7 @@ Err_Renamed:
 	End Sub
 	
 	''' <summary>
-	''' The disposing flag is ignored, so both paths only release the references.
+	''' The disposing flag is ignored, so both paths run the same cleanup.
 	''' </summary>
 	Protected Overridable Overloads Sub Dispose(ByVal disposing As Boolean)
 		Class_Terminate_VB6()
