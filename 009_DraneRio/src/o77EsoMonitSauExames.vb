@@ -300,7 +300,7 @@ Friend Class o77EsoMonitSauExames
                 Exit Sub
             End If
 
-            ' Any previous result set is dropped, so LeProximo afterwards walks only this query.
+            ' Any previous result set is closed and dropped, so LeProximo afterwards walks only this query.
             FechaRecordset(mDset)
             mDset = Nothing
             mDset = New ADODB.Recordset
@@ -409,6 +409,7 @@ Trata_Erro:
         mBuscaChave = True
 TrataSaida:
 
+        FechaRecordset(rs)
         rs = Nothing
 
         Exit Function
@@ -800,9 +801,10 @@ Trata_Erro:
     ''' Advances the set opened by MontaSet and loads the next row. Retorno 1 marks the end.
     ''' </summary>
     Public Sub LeProximo()
-        ' Errors here are ignored, so a failed MoveNext leaves Retorno as it was. sMoveDados
+        ' A failed MoveNext is reported and sets Retorno to 2. sMoveDados
         ' reports its own errors.
         On Error Resume Next
+        Dim lRetorno As Short
 
 
         If mDset Is Nothing Then
@@ -811,6 +813,12 @@ Trata_Erro:
         End If
 
         mDset.MoveNext()
+
+        If Err.Number <> 0 Then
+            lRetorno = CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: LeProximo", 0)
+            mRetorno = 2
+            Exit Sub
+        End If
 
         If mDset.EOF Then
             mRetorno = 1
@@ -852,11 +860,12 @@ Trata_Erro:
         MyBase.Finalize()
     End Sub
     ''' <summary>
-    ''' Only drops the references. The recordset and the connection are not closed here, and the
+    ''' Closes the recordset and drops the references. The connection is not closed here, and the
     ''' connection stays usable by whoever supplied it.
     ''' </summary>
     Private Sub Class_Terminate_VB6()
         On Error Resume Next
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
     End Sub
