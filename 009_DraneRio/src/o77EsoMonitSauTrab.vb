@@ -689,6 +689,7 @@ Aviso:
 
         mBuscaChave = True
 Limpeza:
+        FechaRecordset(rssd)
         rssd = Nothing
         Exit Function
 Aviso:
@@ -1317,6 +1318,7 @@ Aviso:
                 Else
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Exclui", 0)
                     mRetorno = 2
+                    rsColecao.Close()
                     Exit Sub
                 End If
             End With
@@ -1338,6 +1340,7 @@ Aviso:
                 Else
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Exclui", 0)
                     mRetorno = 2
+                    rsColecao.Close()
                     Exit Sub
                 End If
             End With
@@ -1358,12 +1361,14 @@ Aviso:
                 Else
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Exclui", 0)
                     mRetorno = 2
+                    rsColecao.Close()
                     Exit Sub
                 End If
             End With
 
             rsColecao.MoveNext()
         Loop
+        rsColecao.Close()
 
         mRetorno = 0
         Exit Sub
@@ -1372,6 +1377,7 @@ Aviso:
         Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Exclui", 0)
 
         mRetorno = 2
+        FechaRecordset(rsColecao)
     End Sub
     '====================================================================
     Public Sub ExcluiVinc()
@@ -1422,6 +1428,26 @@ Aviso:
             End With
 
             'DELETANDO OS FILHOS
+            sSQL = "DELETE FROM ESO_MONIT_SAU_TRAB_MONITBIO"
+            sSQL = sSQL & " WHERE "
+            sSQL = sSQL & " DataGeracao = @" & rsColecao.Fields("DataGeracao").Value
+            sSQL = sSQL & " AND HoraGeracao =$[" & rsColecao.Fields("HoraGeracao").Value & "]"
+            sSQL = sSQL & " AND CodEmpresa =$[" & rsColecao.Fields("CodEmpresa").Value & "]"
+            sSQL = sSQL & " AND NroFilial = %" & rsColecao.Fields("NroFilial").Value
+            sSQL = sSQL & " AND chvIdentificacao =$[" & rsColecao.Fields("chvIdentificacao").Value & "]"
+            sSQL = sSQL & " AND dtASO = @" & rsColecao.Fields("dtASO").Value
+            sSQL = sSQL & " AND tpASO = %" & rsColecao.Fields("tpASO").Value
+
+            With oSQL
+                If .CR_Traduz(sSQL, False) Then
+                    mCnx.Execute(.CR_SQLGerado)
+                Else
+                    Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+                    mRetorno = 2
+                    Exit Sub
+                End If
+            End With
+
             sSQL = "DELETE FROM ESO_MONIT_SAU_TRAB_EXAMES"
             sSQL = sSQL & " WHERE "
             sSQL = sSQL & " DataGeracao = @" & rsColecao.Fields("DataGeracao").Value
