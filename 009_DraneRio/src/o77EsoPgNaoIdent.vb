@@ -284,6 +284,7 @@ MontaSet_Err:
 		mBuscaChave = True
 
 Sai_Busca: 
+		FechaRecordset(fCursor)
 		fCursor = Nothing
 		Exit Function
 
@@ -339,6 +340,7 @@ BuscaChave_Err:
         End If
 
 Sai_Prox:
+        FechaRecordset(fCursor)
         fCursor = Nothing
         Exit Function
 
@@ -622,6 +624,7 @@ Exclui_Err:
 		On Error Resume Next
 
 		'libera o recordset
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mCnx = Nothing
 
