@@ -374,8 +374,10 @@ Friend Class o77EsoS1060AmbTrab
             If VB6VariantMethods.IsNull6(rsHistorico.Fields("CodAmbiente").Value) Then HmCodAmbiente = "" Else HmCodAmbiente = rsHistorico.Fields("CodAmbiente").Value
             If VB6VariantMethods.IsNull6(rsHistorico.Fields("IdentAmbiente").Value) Then HmIdentAmbiente = "" Else HmIdentAmbiente = rsHistorico.Fields("IdentAmbiente").Value
             If VB6VariantMethods.IsNull6(rsHistorico.Fields("Operacao").Value) Then HmOperacao = "" Else HmOperacao = rsHistorico.Fields("Operacao").Value
+            BuscaChaveHistorico = True
         End If
 Fim:
+        FechaRecordset(rsHistorico)
         rsHistorico = Nothing
         Exit Function
 Erro_Renamed:
@@ -424,6 +426,7 @@ Erro_Renamed:
             Exit Function
         Else
             Call sMoveDados()
+            BuscaRegHistorico = True
         End If
         Exit Function
 
@@ -528,6 +531,7 @@ Erro_Renamed:
         End If
 
         'Limpa a propriedade mDset
+        FechaRecordset(mDset)
         mDset = Nothing
 
         'Instancia a propriedade mDset para rotinas subsequentes
@@ -630,6 +634,7 @@ Erro_Renamed:
         End If
         mBuscaChave = True
 Fim:
+        FechaRecordset(rsChave)
         rsChave = Nothing
         Exit Function
 Erro_Renamed:
@@ -934,6 +939,7 @@ Erro_Renamed:
 
     Private Sub Class_Terminate_VB6()
         On Error Resume Next
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
     End Sub
@@ -959,6 +965,7 @@ Erro_Renamed:
         End If
 
         'Limpa a propriedade mDset
+        FechaRecordset(mDset)
         mDset = Nothing
 
         'Instancia a propriedade mDset para rotinas subsequentes
@@ -987,6 +994,7 @@ Erro_Renamed:
             Exit Sub
         End If
 
+        ' False on purpose: the screens' collective save copies the found row as a new event with Salva(1).
         mChaveExiste = False
         mBuscaChave = True
         'Atribui as propriedades a partir dos campos da tabela
