@@ -289,6 +289,7 @@ Friend Class o77EsoS1200Rem
         End If
 
 Saída:
+        FechaRecordset(RdoAux)
         RdoAux = Nothing
         Exit Function
 
@@ -310,6 +311,7 @@ TrataErro:
 
     Public Sub ExcluiVinc()
         On Error GoTo TrataErro
+        mRetorno = 2
 
         Dim sSQL As String = ""
         Dim rdoLocal As ADODB.Recordset = Nothing
@@ -513,17 +515,20 @@ TrataErro:
         mRetorno = 0
 
 Saída:
+        FechaRecordset(rdoLocal)
         Exit Sub
 
 TrataErro:
         Call oErr.CR_ExibeErros(Err().Number, Err().Description, 16, "Método: ExcluiVinc")
         mRetorno = 2
+        FechaRecordset(rdoLocal)
 
     End Sub
 
 
     Public Sub Exclui()
         On Error GoTo TrataErro
+        mRetorno = 2
 
         Dim sSQL As String = ""
         Dim rdoLocal As ADODB.Recordset = Nothing
@@ -731,11 +736,13 @@ TrataErro:
         mRetorno = 0
 
 Saída:
+        FechaRecordset(rdoLocal)
         Exit Sub
 
 TrataErro:
         Call oErr.CR_ExibeErros(Err().Number, Err().Description, 16, "Método: ExcluiVinc")
         mRetorno = 2
+        FechaRecordset(rdoLocal)
 
     End Sub
 
@@ -1041,6 +1048,7 @@ TrataErro:
         mBuscaChave = True
 
 Saída:
+        FechaRecordset(rdoLocal)
         rdoLocal = Nothing
         Exit Function
 
@@ -1547,6 +1555,7 @@ TrataErro:
     Private Sub Class_Terminate_VB6()
         On Error Resume Next
 
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
 
