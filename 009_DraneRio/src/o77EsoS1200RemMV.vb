@@ -326,6 +326,7 @@ MontaSet_Err:
 		
 BuscaChaveFim: 
 		'UPGRADE_NOTE: Object mDsetLocal may not be destroyed until it is garbage collected. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6E35BFF6-CD74-4B09-9689-3E1A43DF8969"'
+		FechaRecordset(mDsetLocal)
 		mDsetLocal = Nothing
 		Exit Function
 		
@@ -624,11 +625,12 @@ Exclui_Err:
 		
 	End Sub
 	''' <summary>
-	''' Only drops the references. Neither the recordset nor the connection is closed here, and the
+	''' Closes the recordset if open and drops the references. The connection is not closed here, and the
 	''' connection stays usable by whoever passed it in.
 	''' </summary>
 	Private Sub Class_Terminate_VB6()
 		On Error Resume Next
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mCnx = Nothing
 		
