@@ -266,6 +266,7 @@ Trata_Erro:
 Sai_Funcao:
 
         '.. Final da funcao
+        FechaRecordset(oDset)
         oDset = Nothing
         Exit Function
 
@@ -515,6 +516,11 @@ Trata_Erro:
         End If
 
         mDset.MoveNext()
+        If Err.Number <> 0 Then
+            Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: LeProximo", 0)
+            mRetorno = 2
+            Exit Sub
+        End If
         If mDset.EOF Then
             mRetorno = 1
             Exit Sub
@@ -531,6 +537,7 @@ Trata_Erro:
     Private Sub Class_Terminate_VB6()
         On Error Resume Next
         'coloca os objetos em nothing
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
     End Sub
