@@ -341,6 +341,7 @@ Trata_erro:
         mBuscaChave = True
 
 Fim:
+        FechaRecordset(vSet)
         vSet = Nothing
         Exit Function
 
