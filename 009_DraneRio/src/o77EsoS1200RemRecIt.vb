@@ -558,6 +558,7 @@ Erro_Segurado:
 		mBuscaChave = True
 		
 Saida: 
+		FechaRecordset(rdoTmp)
 		rdoTmp = Nothing
 		Exit Function
 		
@@ -821,6 +822,7 @@ Grava:
 			lSql = lSql & "vrUnit,"
 			lSql = lSql & "indSimples,"
 			lSql = lSql & "grauExp,"
+			lSqlConv = ""
 			lSqlConv = lSqlConv & "codConv0,"
 			lSqlConv = lSqlConv & "codConv1,"
 			lSqlConv = lSqlConv & "codConv2,"
@@ -831,6 +833,8 @@ Grava:
 			lSqlConv = lSqlConv & "codConv7,"
 			lSqlConv = lSqlConv & "codConv8,"
 			lSqlConv = lSqlConv & "codConv9,"
+			lSql = lSql & lSqlConv
+			lSqlConv = ""
 			lSql = lSql & "vrRubr, qtdDiasAv)"
 			lSql = lSql & " VALUES ("
 			
@@ -867,6 +871,7 @@ Grava:
 			lSqlConv = lSqlConv & "$[" & mcodConv7 & "],"
 			lSqlConv = lSqlConv & "$[" & mcodConv8 & "],"
 			lSqlConv = lSqlConv & "$[" & mcodConv9 & "],"
+			lSql = lSql & lSqlConv
 			lSql = lSql & "#" & mvrRubr & ","
 			lSql = lSql & "%" & mqtdDiasAv & ")"
 		End If
@@ -908,8 +913,11 @@ Saida:
 		Exit Sub
 Erro_Segurado: 
 		lResp = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Salva", 0)
-		' A reply of 4 rebuilds the insert from the current fields and tries again. Any other
-		' reply gives Retorno 2.
+		' A reply of 4 runs the failed flush again (pModo 9), or rebuilds the insert from the
+		' current fields and tries again. Any other reply gives Retorno 2.
+		If lResp = 4 And pModo = 9 Then
+			Resume
+		End If
 		If lResp = 4 Then
 			Resume Grava
 		End If
