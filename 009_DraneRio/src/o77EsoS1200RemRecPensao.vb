@@ -351,6 +351,7 @@ MontaSet_Err:
 		' *** Indica que a chave foi buscada com sucesso
 		mBuscaChave = True
 BuscaChave_SAI: 
+		FechaRecordset(xDset)
 		xDset = Nothing
 		Exit Function
 
