@@ -322,6 +322,7 @@ SubErro:
 
         mBuscaChave = True
 SaidaErro:
+        FechaRecordset(zbseChaveExiste)
         zbseChaveExiste = Nothing
         Exit Function
 
