@@ -287,6 +287,7 @@ Friend Class o77EsoS1200RemRecPlSauOp
 
 
         ' ---
+        FechaRecordset(mDset)
         mDset = Nothing
         ' The earlier set is dropped before querying, so a failed query leaves an empty Recordset
         ' and not stale rows.
@@ -424,6 +425,8 @@ MontaSet_Err:
             mChaveExiste = True
             BuscaChave = True
         End If
+
+        Rst.Close()
 
         mBuscaChave = True
 
@@ -802,14 +805,15 @@ Exclui_Err:
 
 
     ''' <summary>
-    ''' Only the references are dropped. Close is not called on either object, so the caller that
-    ''' supplied the connection still owns it.
+    ''' The set is closed and both references are dropped. Close is not called on the connection,
+    ''' so the caller that supplied the connection still owns it.
     ''' </summary>
     Private Sub Class_Terminate_VB6()
         ' ---
         On Error Resume Next
 
 
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
 
