@@ -396,6 +396,7 @@ Erro_MontaSet:
 		
 Libera_BuscaChave: 
 		'Libera os objetos
+		FechaRecordset(aDSet)
 		aDSet = Nothing
 		
 		Exit Function
@@ -749,6 +750,7 @@ Erro_Exclui:
 	Private Sub Class_Terminate_VB6()
 		On Error Resume Next
 
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mCnx = Nothing
 		
