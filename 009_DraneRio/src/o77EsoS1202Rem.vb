@@ -1215,6 +1215,40 @@ ErrorHandler:
                     Exit Sub
                 End If
             End With
+            vSQL = "DELETE FROM ESO_S1202_RMRPPS_REC_PLSAUOP"
+            vSQL = vSQL & " WHERE "
+            vSQL = vSQL & " DataGeracao = @" & rsAux("DataGeracao").Value
+            vSQL = vSQL & " AND HoraGeracao =$[" & rsAux("HoraGeracao").Value & "]"
+            vSQL = vSQL & " AND CodEmpresa =$[" & rsAux("CodEmpresa").Value & "]"
+            vSQL = vSQL & " AND Competencia = %" & rsAux("Competencia").Value
+            ' Itens além do PK
+            vSQL = vSQL & " AND cpfTrab =$[" & rsAux("cpfTrab").Value & "]"
+            With oSQL
+                If .CR_Traduz(vSQL, False) = True Then
+                    mCnx.Execute(.CR_SQLGerado, , -1)
+                Else
+                    Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "Método: ExcluiVinc", 0)
+                    mRetorno = 2
+                    Exit Sub
+                End If
+            End With
+            vSQL = "DELETE FROM ESO_S1202_RMRPPS_REC_PLSAUOPDP"
+            vSQL = vSQL & " WHERE "
+            vSQL = vSQL & " DataGeracao = @" & rsAux("DataGeracao").Value
+            vSQL = vSQL & " AND HoraGeracao =$[" & rsAux("HoraGeracao").Value & "]"
+            vSQL = vSQL & " AND CodEmpresa =$[" & rsAux("CodEmpresa").Value & "]"
+            vSQL = vSQL & " AND Competencia = %" & rsAux("Competencia").Value
+            ' Itens além do PK
+            vSQL = vSQL & " AND cpfTrab =$[" & rsAux("cpfTrab").Value & "]"
+            With oSQL
+                If .CR_Traduz(vSQL, False) = True Then
+                    mCnx.Execute(.CR_SQLGerado, , -1)
+                Else
+                    Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "Método: ExcluiVinc", 0)
+                    mRetorno = 2
+                    Exit Sub
+                End If
+            End With
 
             rsAux.MoveNext()
         End While
@@ -1266,6 +1300,7 @@ ErrorHandler:
 
         ' Destruição do objeto Recordset
         On Error Resume Next
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
 
