@@ -248,6 +248,7 @@ Trata_Erro:
 		mBuscaChave = True
 		
 Trata_Fim: 
+		FechaRecordset(mDataSet)
 		mDataSet = Nothing
 		Exit Function
 Trata_Erro: 
