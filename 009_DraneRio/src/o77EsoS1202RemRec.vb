@@ -305,6 +305,7 @@ MontaSet_Err:
 
         Me.mBuscaChave = True
 SaidaTratada:
+        FechaRecordset(mDLocal)
         mDLocal = Nothing
         Exit Function
 
@@ -524,6 +525,7 @@ Exclui_Err:
 	
     Private Sub Class_Terminate_VB6()
         On Error Resume Next
+        FechaRecordset(Me.mDset)
         Me.mDset = Nothing
         Me.mCnx = Nothing
     End Sub
