@@ -339,9 +339,13 @@ Repete:
 Trata_Saida:
 	Exit Sub
 Trata_Erro:
-	' An answer of 4 jumps back to Repete and retries. Any other answer ends with RetFunc.Erro.
+	' An answer of 4 retries: mode 9 sends the batch again, other modes jump back to Repete.
+	' Any other answer ends with RetFunc.Erro.
 	intret = CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, TipoMensagem.Erro, "Método: Salva", TipoMsgOpcao.MsgPadrao)
 	If intret = 4 Then
+		If pModo = 9 Then
+			Resume
+		End If
 		Resume Repete
 	End If
 	mRetorno = RetFunc.Erro
@@ -483,6 +487,7 @@ Trata_Erro:
 Trata_Saida:
         ' Reached on every exit path, including a failed translation and the error handler, so the
         ' key-check recordset is always released.
+        FechaRecordset(rsChave)
         rsChave = Nothing
         Exit Function
 Trata_Erro:
@@ -603,6 +608,7 @@ Repete:
             Else
                 intret = CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & Chr(13) & Chr(10) & .CR_SQLGerado, TipoMensagem.Erro, _
                                                     "Método: Salva", TipoMsgOpcao.MsgPadrao)
+                mRetorno = RetFunc.Erro
                 Exit Sub
             End If
         End With
