@@ -449,6 +449,7 @@ MontaSet_erro:
         mBuscaChave = True
 
 BuscaChave_exit:
+        FechaRecordset(rc)
         rc = Nothing
         Exit Function
 
@@ -623,6 +624,8 @@ Salva_erro:
         Dim Sql As String
         Dim Tp As Short
 
+SalvaDireto_flush:
+
         'Descarregar o buffer do bloco annimo
         If pModo = 9 Then
             If mTipoBanco = 1 Or mTipoBanco = 2 Then
@@ -633,9 +636,10 @@ Salva_erro:
                         ' Oracle needs the anonymous block closed, so "End;" is added only for
                         ' type 1. For type 2 the buffer is a plain list of statements, each ending
                         ' in ";", sent in one call.
-                        SqlDr += "End;"
+                        mCnx.Execute(SqlDr & "End;")
+                    Else
+                        mCnx.Execute(SqlDr)
                     End If
-                    mCnx.Execute(SqlDr)
                 End If
                 mRetorno = 0
                 SqlDr = ""
@@ -756,13 +760,22 @@ SalvaDireto_exit:
 
 SalvaDireto_erro:
 
-        ' Retry rebuilds the INSERT from the current property values and executes or queues it
-        ' again. Any other answer sets mRetorno = 2.
+        ' For pModo = 9 Retry runs the flush again; otherwise it rebuilds the INSERT from the
+        ' current property values and executes or queues it again. Any other answer sets mRetorno = 2.
         If oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Salva", 0) = vbRetry Then
+            If pModo = 9 Then
+                Resume SalvaDireto_flush
+            End If
             Resume SalvaDireto_pul_1
         End If
 
         mRetorno = 2
+        If pModo = 9 Then
+            SqlDr = ""
+            If mTipoBanco = 1 Then
+                SqlDr = "Begin "
+            End If
+        End If
         Resume SalvaDireto_exit
 
     End Sub
