@@ -366,6 +366,7 @@ TrataErro:
 		
 SaidaFunc: 
 		
+		FechaRecordset(RSBusca)
 		RSBusca = Nothing
 		Exit Function
 		' --------------------------------------------------------------
@@ -517,6 +518,7 @@ MontaComando:
                 mCnx.Execute(.CR_SQLGerado)
             Else
                 Call oErr.CR_ExibeErros((1019), .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
@@ -744,6 +746,7 @@ TrataErro:
         GC.SuppressFinalize(Me)
 	End Sub
 	Protected Overridable Overloads Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then FechaRecordset(mDset)
         Class_Terminate_VB6()
     End Sub
 #End Region
