@@ -313,6 +313,7 @@ Trata_Erro:
 		mBuscaChave = True
 		
 TrataSai: 
+		FechaRecordset(rsTemp)
 		rsTemp = Nothing
 		Exit Function
 		
@@ -663,9 +664,11 @@ Trata_Erro:
     End Sub
 
     ''' <summary>
-    ''' Releases the recordset and connection references whether or not disposing is True.
+    ''' Closes the recordset when disposing is True, and releases the recordset and connection
+    ''' references whether or not it is.
     ''' </summary>
     Protected Overridable Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then FechaRecordset(mDset)
         Class_Terminate_VB6()
 		
     End Sub
