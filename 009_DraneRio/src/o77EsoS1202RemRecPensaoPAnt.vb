@@ -351,6 +351,7 @@ Trata_Erro:
         mBuscaChave = True
 
 Sai:
+        FechaRecordset(Rst)
         Rst = Nothing
 
         Exit Function
@@ -488,6 +489,7 @@ Monta_SQL:
                 Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, _
                             16, "Método: Salva", 0)
                 '---------------------------------------------------------------
+                mRetorno = 2
                 Exit Sub
             End If
         End With
@@ -699,13 +701,14 @@ Trata_Erro:
     End Sub
 
     ''' <summary>
-    ''' Only drops the references to the recordset and the connection. It does not call Close on
-    ''' either.
+    ''' Closes the recordset if it is open and drops the references to it and the connection. It
+    ''' does not call Close on the connection.
     ''' </summary>
     Private Sub Class_Terminate_VB6()
 
         On Error Resume Next
 
+        FechaRecordset(mDset)
         mDset = Nothing
 
         mCnx = Nothing
