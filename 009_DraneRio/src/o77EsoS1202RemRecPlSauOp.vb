@@ -336,6 +336,7 @@ MontaSet_Err:
 		mBuscaChave = True
 
 SAI_FUNCAO:
+		FechaRecordset(rTmp)
 		rTmp = Nothing
 		Exit Function
 
@@ -672,9 +673,10 @@ Exclui_Err:
 	End Sub
 
 	Private Sub Class_Terminate_VB6()
-		' This only drops the references and never calls Close on the recordset or the connection.
+		' This closes the recordset and drops the references, and never calls Close on the connection.
 		On Error Resume Next
 
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mCnx = Nothing
 
