@@ -579,6 +579,7 @@ MontaSql:
             lSql = lSql + " AND cpfTrab =$[" & mcpfTrab & "]"
             lSql = lSql + " AND CodPessoa = %" & mCodPessoa
             lSql = lSql + " AND ideRecPgto = $[" & mideRecPgto & "]"
+            lSql = lSql + " AND ideChaveLocal =$[" & mideChaveLocal & "]"
             lSql = lSql + " AND cnpjOper =$[" & mcnpjOper & "]"
             lSql = lSql + " AND NroSeq = %" & mNroSeq
 
