@@ -355,6 +355,7 @@ Trata_Erro:
 
 Sai_Funcao:
 
+        FechaRecordset(RDsetBK)
         RDsetBK = Nothing
 
         Exit Function
