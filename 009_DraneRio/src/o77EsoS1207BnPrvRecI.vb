@@ -358,6 +358,7 @@ Trata_Erro:
         mBuscaChave = True
 
 Fim:
+        FechaRecordset(RR)
         RR = Nothing
         Exit Function
 
@@ -553,7 +554,7 @@ Trata_Erro:
     End Sub
 
     Sub LeProximo()
-        On Error Resume Next
+        On Error GoTo Trata_Erro
 
         'Se Não tem dataset montado avisa e abandona
         If mDset Is Nothing Then
@@ -571,7 +572,11 @@ Trata_Erro:
 
         'Atualiza propriedades
         sMoveDados()
+        Exit Sub
 
+Trata_Erro:
+        oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: LeProximo", 0)
+        mRetorno = 2
     End Sub
 
     Private Sub Class_Initialize_VB6()
