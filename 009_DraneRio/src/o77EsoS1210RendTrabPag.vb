@@ -514,6 +514,7 @@ MontaSet_Erro:
 		mBuscaChave = True
 
 BC_Sair:
+		FechaRecordset(mDsetC)
 		mDsetC = Nothing
 
 		Exit Function
