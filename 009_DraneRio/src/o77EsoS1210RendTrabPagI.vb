@@ -345,7 +345,8 @@ Erro_MontaSet:
       mBuscaChave = True
 
 FimBusca:
-      ' The recordset reference is released on every exit path, including after an error.
+      ' The recordset is closed and released on every exit path, including after an error.
+      FechaRecordset(vrs)
       vrs = Nothing
       Exit Function
 ErroBusca:
@@ -650,6 +651,7 @@ ErroExclusao:
    End Sub
    Private Sub Class_Terminate_VB6()
       On Error Resume Next
+      FechaRecordset(mDset)
       mDset = Nothing
       mCnx = Nothing
    End Sub
@@ -674,7 +676,7 @@ ErroExclusao:
       Class_Initialize_VB6()
    End Sub
    ''' <summary>
-   ''' Dispose only drops the references to the recordset and the connection.
+   ''' Dispose closes the recordset and drops the references to it and to the connection.
    ''' </summary>
    Public Overloads Sub Dispose() Implements IDisposable.Dispose
       Dispose(True)
