@@ -326,7 +326,9 @@ ErroMontaSet:
         ' Set only after the query ran. Every failure path leaves it False, which blocks Salva.
         mBuscaChave = True
 
-sai_BuscaChave: vRSet = Nothing
+sai_BuscaChave:
+        FechaRecordset(vRSet)
+        vRSet = Nothing
 
         Exit Function
 
