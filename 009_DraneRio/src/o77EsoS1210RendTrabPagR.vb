@@ -604,8 +604,8 @@ sMoveDados_Err:
         Comando = Comando & " AND cpfTrab =$[" & mcpfTrab & "]"
         Comando = Comando & " AND chvIdentificacao =$[" & mchvIdentificacao & "]"
         Comando = Comando & " AND chvSegmento =$[" & mchvSegmento & "]"
-        ' perRef is not part of this filter, so rows for every reference period that match the
-        ' other fields and tpBcIRRF are deleted together.
+        ' perRef and tpBcIRRF complete the key, so only the matching record is deleted.
+        Comando = Comando & " AND perRef =$[" & mperRef & "]"
         Comando = Comando & " AND tpBcIRRF = %" & mtpBcIRRF
 
         With CR77Lib.oSQL
