@@ -444,6 +444,7 @@ Friend Class o77EsoS1270TrabAvlNP
 
 Sai:
 
+        FechaRecordset(rsADO)
         rsADO = Nothing
 
         Exit Function
@@ -618,6 +619,7 @@ ErrorHandler:
 
 Sai:
 
+        FechaRecordset(rsADO)
         rsADO = Nothing
 
         Exit Function
@@ -1033,6 +1035,7 @@ ErrorHandler:
 
     Private Sub Class_Terminate_VB6()
         On Error Resume Next
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
     End Sub
