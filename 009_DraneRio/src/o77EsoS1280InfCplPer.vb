@@ -442,6 +442,7 @@ Dim RS   As ADODB.Recordset
         
         mBuscaChave = True
 BuscaChaveFim:
+        FechaRecordset(RS)
         RS = Nothing
         Exit Function
 TrataErro:
