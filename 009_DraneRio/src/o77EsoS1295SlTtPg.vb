@@ -385,16 +385,23 @@ TrataErro:
         ' the higher receipt number comes first.
         vSql = vSql & " ORDER BY DataGeracao DESC, HoraGeracao DESC, nrReciboRetorno DESC"
 
+        Dim vDset As Recordset
         With CR77Lib.oSQL
 
             If .CR_Traduz(vSql, False) Then
-                mCnx.Execute(.CR_SQLGerado, , 0)
+                vDset = mCnx.Execute(.CR_SQLGerado, , 0)
             Else
                 Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: VerifExistenciaRecAnteerior", 0)
                 Exit Function
             End If
 
         End With
+
+        If Not vDset.EOF Then
+            pnrReciboRetorno = vDset.Fields("nrReciboRetorno").Value
+            VerifExistenciaRecAnterior = True
+        End If
+        vDset.Close()
 
 L0:
 
