@@ -400,6 +400,7 @@ Trata_Erro:
 
 
 Termina:
+        FechaRecordset(oSet)
         oSet = Nothing
         Exit Function
 
@@ -539,8 +540,8 @@ Formata:
                 mRetorno = 2
                 Exit Sub
             End If
-            ' Retorno is set to 0 only after the statement executes. A translation failure leaves
-            ' the earlier value.
+            ' Retorno is set to 0 only after the statement executes. A translation failure sets
+            ' it to 2.
             mCnx.Execute(.CR_SQLGerado)
         End With
 
@@ -754,10 +755,11 @@ Trata_Erro:
     End Sub
 
     ''' <summary>
-    ''' Only drops the references. Neither the recordset nor the connection is closed here.
+    ''' Closes the recordset and drops the references. The connection is not closed here.
     ''' </summary>
     Private Sub Class_Terminate_VB6()
         On Error Resume Next
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
     End Sub
