@@ -528,6 +528,7 @@ oMontaSet_Error:
 ' before leaving.
 oBuscaChave_Exit: 
 		
+		FechaRecordset(rst)
 		rst = Nothing
         Exit Function
 		
