@@ -1073,6 +1073,7 @@ Salva_Grava:
         Else
             lSQL = lSQL & "dtFimQuar = @" & mdtFimQuar & ","
         End If
+        lSQL = lSQL & "idConsig =$[" & midConsig & "],"
         lSQL = lSQL & "insConsig =$[" & minsConsig & "],"
         lSQL = lSQL & "nrContr =$[" & mnrContr & "],"
         lSQL = lSQL & "insConsig0 =$[" & minsConsig0 & "],"
@@ -1461,6 +1462,11 @@ Private Sub sMoveDados()
 	Else
 		mnrContr7 = mDset.Fields("nrContr7").Value
 	End If
+    If IsNull6(mDset.Fields("infQtdDiasTrabInterm").Value) Then
+        minfQtdDiasTrabInterm = 0
+    Else
+        minfQtdDiasTrabInterm = mDset.Fields("infQtdDiasTrabInterm").Value
+    End If
     If IsNull6(mDset.Fields("nrReciboRetorno").Value) Then
         mnrReciboRetorno = ""
     Else
@@ -1578,7 +1584,7 @@ Public Sub ExcluiVinc()
 		Else
 			Call oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
 			mRetorno = 2
-			Exit Sub
+			GoTo ExcluiVinc_Fim
 		End If
 
 		lSQL = "DELETE FROM ESO_S2299_REMUN_PROC_JUDICIAL"
@@ -1593,7 +1599,7 @@ Public Sub ExcluiVinc()
 		Else
 			Call oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
 			mRetorno = 2
-			Exit Sub
+			GoTo ExcluiVinc_Fim
 		End If
 
 		lSQL = "DELETE FROM ESO_S2299_REMUN_REC"
@@ -1608,7 +1614,7 @@ Public Sub ExcluiVinc()
 		Else
 			Call oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
 			mRetorno = 2
-			Exit Sub
+			GoTo ExcluiVinc_Fim
 		End If
 
 		lSQL = "DELETE FROM ESO_S2299_REMUN_REC_ITENS"
@@ -1623,7 +1629,7 @@ Public Sub ExcluiVinc()
 		Else
 			Call oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
 			mRetorno = 2
-			Exit Sub
+			GoTo ExcluiVinc_Fim
 		End If
 
 		lSQL = "DELETE FROM ESO_S2299_REMUN_OUTR_REM_MV"
@@ -1638,7 +1644,7 @@ Public Sub ExcluiVinc()
 		Else
 			Call oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
 			mRetorno = 2
-			Exit Sub
+			GoTo ExcluiVinc_Fim
 		End If
 
 		lSQL = "DELETE FROM ESO_S2299_REMUN_REC_PA"
@@ -1653,7 +1659,7 @@ Public Sub ExcluiVinc()
 		Else
 			Call oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
 			mRetorno = 2
-			Exit Sub
+			GoTo ExcluiVinc_Fim
 		End If
 
 		lSQL = "DELETE FROM ESO_S2299_REMUN_REC_ITENS_PA"
@@ -1668,7 +1674,7 @@ Public Sub ExcluiVinc()
 		Else
 			Call oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
 			mRetorno = 2
-			Exit Sub
+			GoTo ExcluiVinc_Fim
 		End If
 
 		lSQL = "DELETE FROM ESO_S2299_REMUN_REC_PLSAUOP"
@@ -1683,7 +1689,7 @@ Public Sub ExcluiVinc()
 		Else
 			Call oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
 			mRetorno = 2
-			Exit Sub
+			GoTo ExcluiVinc_Fim
 		End If
 
 		lSQL = "DELETE FROM ESO_S2299_REMUN_REC_PLSAUOPDP"
@@ -1698,19 +1704,22 @@ Public Sub ExcluiVinc()
 		Else
 			Call oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
 			mRetorno = 2
-			Exit Sub
+			GoTo ExcluiVinc_Fim
 		End If
 
 		rs.MoveNext()
 	Loop
 	mRetorno = 0
 
+ExcluiVinc_Fim:
+	FechaRecordset(rs)
+	rs = Nothing
 	Exit Sub
 
 ExcluiVinc_Err:
 	Call oErr.CR_ExibeErros(VB.Err.Number, VB.Err.Description, 16, "Método: ExcluiVinc", 0)
 	mRetorno = 2
-	Exit Sub
+	Resume ExcluiVinc_Fim
 
 
 End Sub
@@ -1773,7 +1782,7 @@ Public Sub Exclui()
 		Else
 			Call oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
 			mRetorno = 2
-			Exit Sub
+			GoTo Exclui_Fim
 		End If
 		
 		lSQL = "DELETE FROM ESO_S2299_REMUN_PROC_JUDICIAL"
@@ -1788,7 +1797,7 @@ Public Sub Exclui()
 		Else
 			Call oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
 			mRetorno = 2
-			Exit Sub
+			GoTo Exclui_Fim
 		End If
 		
 		lSQL = "DELETE FROM ESO_S2299_REMUN_REC"
@@ -1803,7 +1812,7 @@ Public Sub Exclui()
 		Else
 			Call oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
 			mRetorno = 2
-			Exit Sub
+			GoTo Exclui_Fim
 		End If
 		
 		lSQL = "DELETE FROM ESO_S2299_REMUN_REC_ITENS"
@@ -1818,18 +1827,21 @@ Public Sub Exclui()
 		Else
 			Call oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
 			mRetorno = 2
-			Exit Sub
+			GoTo Exclui_Fim
 		End If
 		rs.MoveNext()
 	Loop
 	mRetorno = 0
 	
+Exclui_Fim:
+	FechaRecordset(rs)
+	rs = Nothing
 	Exit Sub
-	
+
 Exclui_Err: 
 	Call oErr.CR_ExibeErros(VB.Err.Number, VB.Err.Description, 16, "Método: ExcluiVinc", 0)
 	mRetorno = 2
-	Exit Sub
+	Resume Exclui_Fim
 	
 End Sub
 Public Sub LeProximo()
