@@ -285,6 +285,7 @@ MontaSet_Err:
 
 BuscaChave_Fim:
 
+        FechaRecordset(mDset)
         mDset = Nothing
 
         Exit Function
