@@ -304,6 +304,7 @@ Err_Rotina:
         '- Sinaliza que já tentou a Leitura
         mBuscaChave = True
 Exit_Function:
+        FechaRecordset(d_Set)
         d_Set = Nothing
         Exit Function
 Err_Rotina:
