@@ -389,6 +389,7 @@ ErrorHandler:
         mBuscaChave = True
 
 final:
+        FechaRecordset(rsDt)
         rsDt = Nothing
 
         Exit Function
