@@ -385,6 +385,7 @@ Trata_Erro:
 
         ' //+ Se esta sendo chamado por um objeto Saveset, nao executa o CommitTrans
 
+LBL_FLUSH:
         If pModo = 9 Then
             ' Engine types 1 and 2 queue INSERTs in SqlDr instead of running them, and mode 9
             ' flushes that queue in one Execute. For type 1 the batch is closed with "End;" so it
@@ -397,7 +398,7 @@ Trata_Erro:
                 ' engine.
                 If Trim(SqlDr) <> "" And UCase(Trim(SqlDr)) <> "BEGIN" Then
 
-                    If mTipoBanco = 1 Then
+                    If mTipoBanco = 1 And Not SqlDr.EndsWith("End;") Then
                         SqlDr = SqlDr & "End;"
                     End If
 
@@ -485,6 +486,7 @@ Trata_Erro:
                         Error_Renamed = oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
                         ' //-
 
+                        mRetorno = 2
                         Exit Sub
 
                     End If
@@ -512,9 +514,10 @@ Trata_Erro:
 Trata_Erro:
             Error_Renamed = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Salva", 0)
             ' A return of 4 from CR_ExibeErros resets Tentativa to 1 and resumes at the end of the
-            ' loop body. The Do While then rebuilds the INSERT and tries it again. Any other
-            ' return sets mRetorno = 2 and leaves the routine.
+            ' loop body. The Do While then rebuilds the INSERT and tries it again. In mode 9 it
+            ' runs the flush again instead. Any other return sets mRetorno = 2 and leaves the routine.
             If Error_Renamed = 4 Then
+                If pModo = 9 Then Resume LBL_FLUSH
                 Tentativa = 1
                 ' //+ [RESUME] DE ROTINA, QUANDO ERRO LEVAR PARA RESUME NEXT
                 Resume LBL_MONTA_SQL
@@ -625,6 +628,7 @@ Exit_mBuscaChave:
 
         ' Reached on success, on translation failure and, through Resume, after a runtime error,
         ' so the lookup recordset is always released.
+        FechaRecordset(Total)
         Total = Nothing
 
         Exit Function
@@ -776,6 +780,7 @@ LBL_MONTA_SQL:
                 ' //- Se nao conseguiu traduzir o camando SQL
                 Error_Renamed = oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
                 ' //-
+                mRetorno = 2
                 Exit Sub
             End If
         End With
@@ -1038,12 +1043,13 @@ Trata_Erro:
     End Sub
 
     ''' <summary>
-    ''' Only drops the references. The connection is not closed here and remains the caller's to
-    ''' close.
+    ''' Closes the recordset and drops the references. The connection is not closed here and
+    ''' remains the caller's to close.
     ''' </summary>
     Private Sub Class_Terminate_VB6()
         On Error Resume Next
 
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
     End Sub
