@@ -339,6 +339,7 @@ TrataErro:
       End With
       mBuscaChave = True
 FimT:
+      FechaRecordset(mDsetLoc)
       mDsetLoc = Nothing
       Exit Function
 TrataErro:
@@ -681,6 +682,7 @@ TrataErro:
       'Libera memória
       On Error Resume Next
       'FECHA CONEXÃo COM BANCO DE DADOS.
+      FechaRecordset(mDset)
       mDset = Nothing
       mCnx = Nothing
    End Sub
