@@ -389,6 +389,7 @@ Fim:
 Fim: 
 		' Every exit path reaches this line, including the error path through Resume Fim, so the
 		' check recordset is always released.
+		FechaRecordset(wSet)
 		wSet = Nothing
 		Exit Function
 		
@@ -701,6 +702,7 @@ L0:
 	Private Sub Class_Terminate_VB6() 
 		On Error Resume Next
 		
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mCnx = Nothing
 		
@@ -734,8 +736,8 @@ L0:
 		GC.SuppressFinalize(Me)
 	End Sub
 	''' <summary>
-	''' This only drops the references to the recordset and the connection. Neither one is closed
-	''' here.
+	''' This closes the recordset and drops the references to it and the connection. The connection
+	''' is not closed here.
 	''' </summary>
 	Protected Overridable Overloads Sub Dispose(disposing As Boolean)
 		Class_Terminate_VB6()
