@@ -957,7 +957,7 @@ TrataErro:
                 Else
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
                     mRetorno = 2
-                    Exit Sub
+                    GoTo Final
                 End If
             End With
             '
@@ -975,7 +975,7 @@ TrataErro:
                 Else
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
                     mRetorno = 2
-                    Exit Sub
+                    GoTo Final
                 End If
             End With
             '
@@ -993,9 +993,29 @@ TrataErro:
                 Else
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
                     mRetorno = 2
-                    Exit Sub
+                    GoTo Final
                 End If
             End With
+            '
+            'Exclui os demais registros filhos, como ExcluiVinc
+            For Each vTabela As String In New String() {"ESO_S2399_REMUN_PROC_JUDICIAL", "ESO_S2399_REMUN_OUTR_REM_MV", "ESO_S2399_REMUN_REC_PLSAUOP", "ESO_S2399_REMUN_REC_PLSAUOPDP"}
+                vSQL = "DELETE FROM " & vTabela
+                vSQL = vSQL & " WHERE "
+                vSQL = vSQL & " DataGeracao = @" & rset.Fields("DataGeracao").Value & ""
+                vSQL = vSQL & " AND HoraGeracao =$[" & rset.Fields("HoraGeracao").Value & "]"
+                vSQL = vSQL & " AND CodEmpresa =$[" & rset.Fields("CodEmpresa").Value & "]"
+                vSQL = vSQL & " AND Competencia = %" & rset.Fields("Competencia").Value & ""
+                vSQL = vSQL & " AND chvIdentificacao =$[" & rset.Fields("chvIdentificacao").Value & "]"
+                With oSQL
+                    If (.CR_Traduz(vSQL, False)) Then
+                        Call mCnx.Execute(.CR_SQLGerado)
+                    Else
+                        Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Exclui", 0)
+                        mRetorno = 2
+                        GoTo Final
+                    End If
+                End With
+            Next
             '
             rset.MoveNext()
             '
@@ -1003,11 +1023,14 @@ TrataErro:
         '
         mRetorno = 0
         '
+Final:
+        FechaRecordset(rset)
+        rset = Nothing
         Exit Sub
 TrataErro:
         Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: ExcluiVinc", 0)
         mRetorno = 2
-        Exit Sub
+        Resume Final
         '
     End Sub
 	'
@@ -1050,7 +1073,7 @@ TrataErro:
                 Else
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
                     mRetorno = 2
-                    Exit Sub
+                    GoTo Final
                 End If
             End With
             '
@@ -1068,7 +1091,7 @@ TrataErro:
 				Else
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
                     mRetorno = 2
-                    Exit Sub
+                    GoTo Final
                 End If
             End With
             '
@@ -1086,7 +1109,7 @@ TrataErro:
 				Else
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
                     mRetorno = 2
-                    Exit Sub
+                    GoTo Final
                 End If
             End With
             '
@@ -1104,7 +1127,7 @@ TrataErro:
 				Else
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
                     mRetorno = 2
-                    Exit Sub
+                    GoTo Final
                 End If
 			End With
 			'
@@ -1122,7 +1145,7 @@ TrataErro:
 				Else
 					Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
 					mRetorno = 2
-					Exit Sub
+					GoTo Final
 				End If
 			End With
 			'
@@ -1140,7 +1163,7 @@ TrataErro:
 				Else
 					Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
 					mRetorno = 2
-					Exit Sub
+					GoTo Final
 				End If
 			End With
 			'
@@ -1158,7 +1181,7 @@ TrataErro:
 				Else
 					Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
 					mRetorno = 2
-					Exit Sub
+					GoTo Final
 				End If
 			End With
 			'
@@ -1168,11 +1191,14 @@ TrataErro:
 		'
 		mRetorno = 0
 		'
+Final:
+		FechaRecordset(rset)
+		rset = Nothing
 		Exit Sub
 TrataErro:
 		Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: ExcluiVinc", 0)
 		mRetorno = 2
-		Exit Sub
+		Resume Final
 		'
 	End Sub
     '
@@ -1201,6 +1227,7 @@ TrataErro:
 
     Private Sub Class_Terminate_VB6()
         On Error Resume Next
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
     End Sub
