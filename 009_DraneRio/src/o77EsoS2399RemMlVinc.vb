@@ -266,6 +266,7 @@ Err_:
     mBuscaChave = True
 
 Sai_:
+    FechaRecordset(lDset)
     lDset = Nothing
     Exit Function
 
