@@ -283,6 +283,7 @@ TrataErro:
         mBuscaChave = True
 
 SaiDaFuncao:
+        FechaRecordset(Set1)
         Set1 = Nothing
         Exit Function
 
