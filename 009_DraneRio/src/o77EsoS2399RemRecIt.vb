@@ -400,6 +400,7 @@ ErrorHandler:
 		
 Done: 
 		
+		FechaRecordset(Dset)
 		Dset = Nothing
 		
 		Exit Function
@@ -571,6 +572,7 @@ MontaSql:
 				'UPGRADE_WARNING: Não é possível resolver o valor padrão da propriedade 'Execute.Options'. Clique aqui para obter mais informações: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 				mCnx.Execute(.CR_SQLGerado,  , -1)
 			Else
+				mRetorno = 2 'erro de dados
 				Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
 				
 				GoTo Done
@@ -622,11 +624,11 @@ ErrorHandler:
 						' Oracle runs the queue as one anonymous block. With two items the block
 						' reads "Begin INSERT ...;INSERT ...;End;". For type 2 the same two items
 						' are sent as "INSERT ...;INSERT ...;" with no wrapper.
-						SqlDr = SqlDr & "End;"
+						Sql = "End;"
 					End If
 					
 					'UPGRADE_WARNING: Não é possível resolver o valor padrão da propriedade 'Execute.Options'. Clique aqui para obter mais informações: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-					mCnx.Execute(SqlDr,  , -1)
+					mCnx.Execute(SqlDr & Sql,  , -1)
 				End If
 			End If
 			mRetorno = 0
@@ -730,6 +732,7 @@ MontaSql:
 					' pModo 9.
 					SqlDr = SqlDr & .CR_SQLGerado & ";"
 				Else
+					mRetorno = 2 'erro de dados
 					Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
 					
 					GoTo Done
@@ -741,6 +744,7 @@ MontaSql:
 					'UPGRADE_WARNING: Não é possível resolver o valor padrão da propriedade 'Execute.Options'. Clique aqui para obter mais informações: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 					mCnx.Execute(.CR_SQLGerado,  , -1)
 				Else
+					mRetorno = 2 'erro de dados
 					Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
 					
 					GoTo Done
@@ -755,6 +759,9 @@ Done:
 		
 ErrorHandler: 
 		If CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Salva", 0) = 4 Then
+			If pModo = 9 Then
+				Resume
+			End If
 			Resume MontaSql
 		End If
 		
