@@ -331,6 +331,8 @@ Trata_Erro:
 			BuscaChave = True
 		End If
 		
+		oRS.Close()
+		
 		mBuscaChave = True
 		
 Bail: 
