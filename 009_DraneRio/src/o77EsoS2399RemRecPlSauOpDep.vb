@@ -414,6 +414,7 @@ Rotina_Erro:
 
 Trata_Saida:
 
+        FechaRecordset(rsBuscaChave)
         rsBuscaChave = Nothing
 
         Exit Function
