@@ -799,7 +799,8 @@ VB6_ErrorHandler:
                 mCnx.Execute(.CR_SQLGerado, , 0)
             Else
                 Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
-                GoTo VB6_Finally
+                mRetorno = 2
+                Exit Sub
             End If
         End With
 
