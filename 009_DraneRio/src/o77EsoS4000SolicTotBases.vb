@@ -616,6 +616,10 @@ MONTACOMANDO:
             mComSQL = mComSQL & "tpInscricao = %" & mtpInscricao & ","
             mComSQL = mComSQL & "nrInscricao =$[" & mnrInscricao & "],"
             mComSQL = mComSQL & "indSolicit = %" & mindSolicit & ","
+            mComSQL = mComSQL & "perSolicit =$[" & mperSolicit & "],"
+            mComSQL = mComSQL & "cpfTrab =$[" & mcpfTrab & "],"
+            mComSQL = mComSQL & "CodPessoa = %" & mCodPessoa & ","
+            mComSQL = mComSQL & "matricula =$[" & mmatricula & "],"
             mComSQL = mComSQL & "OpcConsult = %" & mOpcConsult & ","
             mComSQL = mComSQL & "estabs = %" & mestabs & ","
             mComSQL = mComSQL & "tpInsc = %" & mtpInsc & ","
@@ -894,6 +898,7 @@ TrataErro:
     Private Sub Class_Terminate_VB6()
         On Error Resume Next
 
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
 
