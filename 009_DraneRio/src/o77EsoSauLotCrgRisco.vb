@@ -762,6 +762,7 @@ L0:
         Else
             mChaveExiste = True
             BuscaChave = True
+            If Not VB6VariantMethods.IsNull6(rsTMP.Fields("emrDataRegistro").Value) Then mHemrDataRegistro = rsTMP.Fields("emrDataRegistro").Value
         End If
 
         mBuscaChave = True
@@ -1025,7 +1026,7 @@ L1:
             ' string comparison follows calendar order: year first, then zero-padded month and
             ' day, so month 02 sorts before month 10. A day-first format would compare wrongly.
             ' BuscaChave sets the held date to "" before each lookup.
-            If VB6Methods.Format6(mHemrDataRegistro, "yyyy/mm/dd", 0, 0) < VB6Methods.Format6(memrDataRegistro, "yyyy/mm/dd", 0, 0) Then
+            If VB6Methods.IsDate6(mHemrDataRegistro) AndAlso VB6Methods.Format6(mHemrDataRegistro, "yyyy/mm/dd", 0, 0) < VB6Methods.Format6(memrDataRegistro, "yyyy/mm/dd", 0, 0) Then
                 memrDataRegistro = mHemrDataRegistro
             End If
 
