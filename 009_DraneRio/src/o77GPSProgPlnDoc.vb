@@ -216,6 +216,7 @@ ErrorHandler:
 		mBuscaChave = True
 		
 Exit_Function: 
+		FechaRecordset(rBD)
 		rBD = Nothing
 		Exit Function
 		
@@ -424,6 +425,7 @@ ErrorHandler:
 	
 	Private Sub Class_Terminate_VB6()
 		On Error Resume Next
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mCnx = Nothing
 	End Sub
@@ -450,7 +452,8 @@ ErrorHandler:
 	End Sub
 	
 	''' <summary>
-	''' Only drops the recordset and connection references. The disposing flag is not used.
+	''' Closes the recordset and drops the recordset and connection references (the connection stays
+	''' open). The disposing flag is not used.
 	''' </summary>
 	Protected Overridable Sub Dispose(ByVal disposing As Boolean)
 		Class_Terminate_VB6()
