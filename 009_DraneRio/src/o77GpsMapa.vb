@@ -236,6 +236,7 @@ TrataErro:
 
 Final:
 
+        FechaRecordset(rs)
         rs = Nothing
         Exit Function
 
@@ -453,6 +454,7 @@ TrataErro:
     'Terminacao da classe
     Private Sub Class_Terminate_VB6()
         On Error Resume Next
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
     End Sub
