@@ -480,6 +480,7 @@ Erro_MontaSet:
         mBuscaChave = True
 Fim_Busca:
         '+ Libera recursos
+        FechaRecordset(mDset1)
         mDset1 = Nothing
 
         Exit Function
@@ -990,6 +991,7 @@ Erro_Exclui:
 
         On Error Resume Next
 
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
 
@@ -1035,7 +1037,7 @@ Erro_Exclui:
     End Sub
 
     ''' <summary>
-    ''' Only drops the references; neither the recordset nor the connection is closed here.
+    ''' Closes the recordset and drops the references; the connection is not closed here.
     ''' </summary>
     Protected Overridable Sub Dispose(disposing As Boolean)
         Class_Terminate_VB6()
