@@ -307,6 +307,7 @@ Erro_MontaSet:
 		
 ' Also reached after a failed translation, with mBuscaChave still False.
 Fim_BuscaChave: 
+		FechaRecordset(mDsetLocal)
 		mDsetLocal = Nothing
 		Exit Function
 		
