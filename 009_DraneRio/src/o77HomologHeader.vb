@@ -546,6 +546,7 @@ Trata_Erro:
             BuscaChave = True
         End If
 
+        rsAux.Close()
         mBuscaChave = True
 
 Sai_Funcao:
@@ -941,6 +942,26 @@ Trata_Erro:
                 mDataRescisao = CStr(mDset.Fields("DataRescisao").Value)
             Else
                 mDataRescisao = ""
+            End If
+            If Not VB6VariantMethods.IsNull6(mDset.Fields("TpInscrEmpr").Value) Then
+                mTpInscrEmpr = CShort(mDset.Fields("TpInscrEmpr").Value)
+            Else
+                mTpInscrEmpr = 0
+            End If
+            If Not VB6VariantMethods.IsNull6(mDset.Fields("InscrEmpr").Value) Then
+                mInscrEmpr = CStr(mDset.Fields("InscrEmpr").Value)
+            Else
+                mInscrEmpr = ""
+            End If
+            If Not VB6VariantMethods.IsNull6(mDset.Fields("TpInscrTom").Value) Then
+                mTpInscrTom = CShort(mDset.Fields("TpInscrTom").Value)
+            Else
+                mTpInscrTom = 0
+            End If
+            If Not VB6VariantMethods.IsNull6(mDset.Fields("InscrTom").Value) Then
+                mInscrTom = CStr(mDset.Fields("InscrTom").Value)
+            Else
+                mInscrTom = ""
             End If
             If Not VB6VariantMethods.IsNull6(mDset.Fields("NroDiasAviso").Value) Then
                 ' Read as Double, so any fraction survives here and is only rounded when read
