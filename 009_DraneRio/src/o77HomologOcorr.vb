@@ -406,6 +406,7 @@ Erro_Exclui:
 	Private Sub Class_Terminate_VB6()
 		On Error Resume Next
 
+		FechaRecordset(mvarDset)
 		mvarDset = Nothing
 
 	End Sub
@@ -418,7 +419,7 @@ Erro_Exclui:
 		GC.SuppressFinalize(Me)
 	End Sub
 	''' <summary>
-	''' Only the recordset reference is dropped. The connection given through BD stays open and
+	''' Only the recordset is closed and dropped. The connection given through BD stays open and
 	''' belongs to the caller.
 	''' </summary>
 	Protected Overridable Overloads Sub Dispose(ByVal disposing As Boolean)
