@@ -235,6 +235,7 @@ Erro_MontaSet:
 	''' </summary>
 	Public Function BuscaChave() As Boolean
 		Dim mvarSelectSQL As String
+		Dim rsChave As ADODB.Recordset
 		On Error GoTo Erro_BuscaChave
 
 		mvarSelectSQL = ""
@@ -255,13 +256,15 @@ Erro_MontaSet:
 
 		' This recordset is used only for its EOF flag and is not kept in mvarDset, so a set
 		' opened by MontaSet stays where it was.
-		If mvarCn.Execute(mvarSelectSQL, , 0).EOF Then
+		rsChave = mvarCn.Execute(mvarSelectSQL, , 0)
+		If rsChave.EOF Then
 			mvarChaveExiste = False
 			BuscaChave = False
 		Else
 			mvarChaveExiste = True
 			BuscaChave = True
 		End If
+		rsChave.Close()
 		' Set only when the query completes. The error path clears it, so a False caused by a
 		' failure can be told apart from a missing key.
 		mvarBuscaChave = True
@@ -497,6 +500,7 @@ Erro_Exclui:
 	Private Sub Class_Terminate_VB6()
 		On Error Resume Next
 
+		FechaRecordset(mvarDset)
 		mvarDset = Nothing
 
 	End Sub
@@ -509,7 +513,7 @@ Erro_Exclui:
 		GC.SuppressFinalize(Me)
 	End Sub
 	''' <summary>
-	''' Only the recordset reference is dropped. The connection given through BD stays open and
+	''' Only the recordset is closed and dropped. The connection given through BD stays open and
 	''' belongs to the caller.
 	''' </summary>
 	Protected Overridable Overloads Sub Dispose(ByVal disposing As Boolean)
