@@ -270,6 +270,7 @@ MontaSetErr:
 		mBuscaChave = True
 		
 BuscaChaveFim: 
+		FechaRecordset(rs)
 		rs = Nothing
 		Exit Function
 		
@@ -532,6 +533,7 @@ ExcluiErr:
 	
 	Private Sub Class_Terminate_VB6()
 		On Error Resume Next
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mCnx = Nothing
 	End Sub
@@ -542,7 +544,7 @@ ExcluiErr:
 	End Sub
 	
 	''' <summary>
-	''' Drops the references to the recordset and the connection without calling Close on either.
+	''' Closes the recordset and drops the references to it and the connection; the connection is not closed.
 	''' </summary>
 	Public Sub Dispose() Implements IDisposable.Dispose
 		Dispose(True)
