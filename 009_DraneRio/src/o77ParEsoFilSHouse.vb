@@ -357,6 +357,7 @@ TrataErro:
         mBuscaChave = True
 
 Termina:
+        FechaRecordset(rsTemp)
         rsTemp = Nothing
 
         Exit Function
