@@ -42,8 +42,7 @@ Friend Class o77RemagTrabLotac
     Private mrtlNroFilial As Short
     Private mrtlCodLotacao As String
     ''' <summary>
-    ''' Written by Salva on insert but never read back by sMoveDados, so after a read it keeps
-    ''' whatever value it held before.
+    ''' Written by Salva on insert and update, and read back by sMoveDados.
     ''' </summary>
     Private mrtlInscrTom As String
 
@@ -266,6 +265,7 @@ L0:
 L1:
         '//--- Elimina os objetos de controle caso o fim seja devido a erro
         '//--- Destroi objeto de retorno (caso nao seja via RESUME NEXT)
+        FechaRecordset(lRs)
         lRs = Nothing
         Exit Function
 
@@ -335,6 +335,14 @@ L1:
             sSql = sSql & "%" & CStr(mrtlNroFilial) & ","
             sSql = sSql & "$[" & mrtlCodLotacao & "],"
             sSql = sSql & "$[" & mrtlInscrTom & "])"
+        Else
+            sSql = "UPDATE REMAG_TRAB_LOTAC SET"
+            sSql = sSql & " rtlInscrTom =" & "$[" & mrtlInscrTom & "]"
+            sSql = sSql & " WHERE "
+            sSql = sSql & " rtlCodEmpresa =" & "$[" & mrtlCodEmpresa & "]"
+            sSql = sSql & " AND rtlCodPessoa = " & "%" & CStr(mrtlCodPessoa)
+            sSql = sSql & " AND rtlNroFilial = " & "%" & CStr(mrtlNroFilial)
+            sSql = sSql & " AND rtlCodLotacao =" & "$[" & mrtlCodLotacao & "]"
         End If
 
         Dim lClasseOQL As CRSql
@@ -419,6 +427,12 @@ L3:
             mrtlCodLotacao = ""
         Else
             mrtlCodLotacao = mDset.Fields("rtlCodLotacao").Value
+        End If
+
+        If VBLibrary.VB6VariantMethods.IsNull6(mDset.Fields("rtlInscrTom").Value) Then
+            mrtlInscrTom = ""
+        Else
+            mrtlInscrTom = mDset.Fields("rtlInscrTom").Value
         End If
 
         mRetorno = 0
