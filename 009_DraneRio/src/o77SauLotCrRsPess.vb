@@ -503,6 +503,7 @@ Friend Class o77SauLotCrRsPess
         End If
 
         'UPGRADE_NOTE: Object mDSet may not be destroyed until it is garbage collected. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6E35BFF6-CD74-4B09-9689-3E1A43DF8969"'
+        FechaRecordset(mDSet)
         mDSet = Nothing
         ' Each MontaSet call replaces the previous result set, so a LeProximo loop running on this
         ' object cannot continue past it.
@@ -633,7 +634,7 @@ MontaSet_Error:
         ' mChaveExiste records which.
         mBuscaChave = True
 BuscaChave_CleanUp:
-        
+        FechaRecordset(rDSet)
         'UPGRADE_NOTE: Object rDSet may not be destroyed until it is garbage collected. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6E35BFF6-CD74-4B09-9689-3E1A43DF8969"'
         rDSet = Nothing
         Exit Function
