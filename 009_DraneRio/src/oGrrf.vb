@@ -237,7 +237,7 @@ Friend Class oGrrf
 			Exit Sub
 		End If
 		
-		' The previous recordset is dropped here, so a LeProximo loop over an earlier query cannot
+		' The previous recordset is closed and dropped here, so a LeProximo loop over an earlier query cannot
 		' continue after this call.
 		FechaRecordset(mvarDset)
 		mvarDset = Nothing
@@ -343,7 +343,9 @@ TrataErro:
         End If
 
         ' ADO finds fields by name regardless of case, so "c" matches the alias C.
-        CalcNroRegs = mvarCn.Execute(Sql, , 0).Fields("c").Value
+        Dim RsCont As ADODB.Recordset = mvarCn.Execute(Sql, , 0)
+        CalcNroRegs = RsCont.Fields("c").Value
+        RsCont.Close()
 		
 Sair: 
 		Exit Function
@@ -529,6 +531,7 @@ TrataErro:
 
         'Destrói o objeto
 
+        FechaRecordset(mvarDset)
         mvarDset = Nothing
 
     End Sub
