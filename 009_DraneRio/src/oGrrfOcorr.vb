@@ -443,6 +443,7 @@ TrataErro:
 
         'Destrói o objeto
 
+        FechaRecordset(mvarDset)
         mvarDset = Nothing
 
     End Sub
