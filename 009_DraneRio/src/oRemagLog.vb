@@ -250,7 +250,7 @@ Friend Class oRemagLog
 	
 	''' <summary>
 	''' Assigning a connection also sets mvarTotalSet. The connection stays owned by the caller;
-	''' Dispose only drops the recordset.
+	''' Dispose only closes and drops the recordset.
 	''' </summary>
 	Public Property BD() As ADODB.Connection
 		Get
@@ -369,6 +369,7 @@ MontaSetErro:
 			End If
 		End If
 RetVal: 
+		FechaRecordset(wDset)
 		wDset = Nothing
 		Exit Function
 		
@@ -381,13 +382,18 @@ vGetLogColab:
 	
 	''' <summary>
 	''' Replaces the record for the current CodPessoa and DataCompet: delete first, then insert, so
-	''' the key never ends up with two rows. BD and TipoBanco must already be set. Unlike MontaSet,
-	''' this method does not check them.
+	''' the key never ends up with two rows. Both run in one transaction on BD, so a failed insert
+	''' keeps the old row. BD and TipoBanco must already be set. Unlike MontaSet, this method does
+	''' not check them.
 	''' </summary>
 	Public Sub Salva()
 		Dim sSql As String
+		Dim bTrans As Boolean
 		
 		On Error GoTo DeuErro
+		
+		mvarCn.BeginTrans()
+		bTrans = True
 		
 		sSql = "DELETE FROM REMAG_LOG WHERE rmlCodPessoa = " & mrmlCodPessoa
 		sSql = sSql & " AND rmlDataCompet = " & mrmlDataCompet
@@ -472,6 +478,8 @@ vGetLogColab:
 		sSql = sSql & "'" & Replace(mrmlCodCBO, "'", "''") & "')"
 		
 		mvarCn.Execute(sSql)
+		mvarCn.CommitTrans()
+		bTrans = False
 		
 		mvarRetorno = 0
 		
@@ -480,6 +488,10 @@ VemDeh:
 		
 DeuErro: 
         ' The SQL text is appended to the error message so the failing statement can be seen.
+        If bTrans Then
+            bTrans = False
+            mvarCn.RollbackTrans()
+        End If
         oErr.CR_TrataErros(Err.Number, Err.Description & "Sql.: " & sSql, , "Método: Salva")
         mvarRetorno = 2
 		Resume VemDeh
@@ -677,6 +689,7 @@ ExcluiErro:
 	
 	Private Sub Class_Terminate_VB6()
         On Error Resume Next
+        FechaRecordset(mvarDset)
         mvarDset = Nothing
 	End Sub
 	
