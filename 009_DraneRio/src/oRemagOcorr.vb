@@ -401,6 +401,7 @@ TrataErro:
         On Error Resume Next
         ' Only the recordset is released. The connection given through BD is not closed here and
         ' stays with the caller.
+        FechaRecordset(mvarDset)
         mvarDset = Nothing
 
     End Sub
