@@ -531,6 +531,7 @@ MontaSetErro:
         ' Salva blocked.
         mBuscaChave = True
 BuscaChaveOut:
+        FechaRecordset(mDsetBuscaChave)
         mDsetBuscaChave = Nothing
         Exit Function
 BuscaChaveErro:
