@@ -868,10 +868,13 @@ SalvaDiretoRepete:
 SalvaDiretoOut:
         Exit Sub
 SalvaDiretoErro:
-        ' Error messages from this method carry the label "Método: Salva". A return of 4 rebuilds
-        ' and retries the insert. For queued types, a retry after a failure inside the append
-        ' could queue the statement twice.
-        If oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Salva", 0) = 4 Then Resume SalvaDiretoRepete
+        ' Error messages from this method carry the label "Método: Salva". A return of 4 runs the
+        ' failed flush again (pModo 9), or rebuilds and retries the insert. For queued types, a
+        ' retry after a failure inside the append could queue the statement twice.
+        If oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Salva", 0) = 4 Then
+            If pModo = 9 Then Resume
+            Resume SalvaDiretoRepete
+        End If
 
         mRetorno = 2
         Resume SalvaDiretoOut
