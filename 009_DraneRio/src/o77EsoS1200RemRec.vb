@@ -697,6 +697,7 @@ Trata_erro:
         'Limpar tratamento de erro
         On Error Resume Next
 
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
 

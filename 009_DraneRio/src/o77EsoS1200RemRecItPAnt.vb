@@ -1135,12 +1135,13 @@ ExcluiErro:
     End Sub
 
     ''' <summary>
-    ''' Only drops the references. Neither the recordset nor the connection is closed, so the
-    ''' connection stays usable by whoever supplied it.
+    ''' Closes the recordset if open and drops the references. The connection is not closed, so
+    ''' it stays usable by whoever supplied it.
     ''' </summary>
     Private Sub Class_Terminate_VB6()
 
         On Error Resume Next
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
 

@@ -621,6 +621,7 @@ SubErro:
 	End Sub
 	Private Sub Class_Terminate_VB6()
         On Error Resume Next
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
     End Sub
