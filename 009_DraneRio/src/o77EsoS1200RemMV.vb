@@ -600,8 +600,8 @@ Exclui_Err:
 	
 	
 	''' <summary>
-	''' Errors are suppressed here, so reaching the end of the set and a failed MoveNext both come
-	''' back as Retorno 1 when EOF is reached.
+	''' A failed MoveNext is reported and gives Retorno 2; reaching the end of the set gives
+	''' Retorno 1.
 	''' </summary>
 	Public Sub LeProximo()
 		On Error Resume Next
@@ -612,6 +612,11 @@ Exclui_Err:
 		End If
 		
 		mDset.MoveNext()
+		If Err.Number <> 0 Then
+			Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: LeProximo", 0)
+			mRetorno = 2
+			Exit Sub
+		End If
 		If mDset.EOF Then
 			mRetorno = 1
 			Exit Sub

@@ -1145,7 +1145,7 @@ Erro_Segurado:
 	
 	''' <summary>
 	''' Advances mDset and loads the next row. Retorno 1 marks the end of the set or that no set was
-	''' loaded. Errors are swallowed here, so Retorno is the only signal.
+	''' loaded. A failed move is reported and gives Retorno 2.
 	''' </summary>
 	Public Sub LeProximo()
 		On Error Resume Next
@@ -1155,6 +1155,11 @@ Erro_Segurado:
 		End If
 		With mDset
 			.MoveNext()
+			If Err.Number <> 0 Then
+				Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: LeProximo", 0)
+				mRetorno = 2
+				Exit Sub
+			End If
 			If .EOF Then
 				mRetorno = 1
 				Exit Sub

@@ -1116,14 +1116,19 @@ ExcluiErro:
     ''' </summary>
     Public Sub LeProximo()
 
-        ' Errors from the move are ignored here. sMoveDados has its own handler and sets Retorno 2
-        ' on a failed load.
+        ' A failed move is reported and gives Retorno 2. sMoveDados has its own handler and sets
+        ' Retorno 2 on a failed load.
         On Error Resume Next
         If mDset Is Nothing Then
             mRetorno = 1
             Exit Sub
         End If
         mDset.MoveNext()
+        If Err.Number <> 0 Then
+            Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: LeProximo", 0)
+            mRetorno = 2
+            Exit Sub
+        End If
         If mDset.EOF Then
             mRetorno = 1
             Exit Sub

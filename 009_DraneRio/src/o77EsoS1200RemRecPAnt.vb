@@ -1047,8 +1047,8 @@ TrataErro:
     End Sub
 
     Public Sub LeProximo()
-        ' Errors here are not reported. A failed MoveNext simply falls through to the EOF test,
-        ' and sMoveDados reports its own errors.
+        ' A failed MoveNext is reported and gives Retorno 2, and sMoveDados reports its own
+        ' errors.
         On Error Resume Next
 
         'Se nao esta instanciado o Recordset entao houve um erro anterior...
@@ -1063,6 +1063,11 @@ TrataErro:
         'se ele estiver no EOF, houve erro anteriormente
         '-------------------------------------------
         mDset.MoveNext()
+        If Err.Number <> 0 Then
+            Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: LeProximo", 0)
+            mRetorno = 2
+            Exit Sub
+        End If
 
         ' Reaching EOF sets Retorno to 1 and leaves the properties holding the last row read.
         If mDset.EOF Then

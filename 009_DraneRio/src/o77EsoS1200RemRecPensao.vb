@@ -666,6 +666,11 @@ Exclui_Err:
 
 		' *** Move para o proximo
 		mDset.MoveNext()
+		If Err.Number <> 0 Then
+			Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: LeProximo", 0)
+			mRetorno = 2
+			Exit Sub
+		End If
 
 		' *** Fim do arquivo?
 		If mDset.EOF Then

@@ -607,6 +607,11 @@ SubErro:
             Exit Sub
         Else
             mDset.MoveNext()
+            If Err.Number <> 0 Then
+                Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Método: LeProximo", 0)
+                mRetorno = vb6.enumRetorno.ctErro
+                Exit Sub
+            End If
             If mDset.EOF Then
                 mRetorno = vb6.enumRetorno.ctVazio
             Else

@@ -770,8 +770,8 @@ Exclui_Err:
     End Sub
 
     ''' <summary>
-    ''' Errors are skipped here. Retorno becomes 1 at the end of the set or with no set; otherwise
-    ''' sMoveDados sets it to 0 or 2.
+    ''' A failed move is reported and gives Retorno 2. Retorno becomes 1 at the end of the set or
+    ''' with no set; otherwise sMoveDados sets it to 0 or 2.
     ''' </summary>
     Public Sub LeProximo()
         ' Move para o próximo registro do Set, se existir
@@ -789,6 +789,11 @@ Exclui_Err:
         End If
 
         mDset.MoveNext()
+        If Err.Number <> 0 Then
+            Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: LeProximo", 0)
+            mRetorno = 2
+            Exit Sub
+        End If
 
         If mDset.EOF Then
             mRetorno = 1
