@@ -250,8 +250,8 @@ Friend Class o77EsoS1202RemRecIt
                     If mTipoBanco = 1 Then
                         SqlDr &= "End;"
                     End If
-                    ' If this Execute raises, the reset below is skipped and SqlDr keeps every
-                    ' queued statement.
+                    ' If this Execute raises, the reset below is skipped; Trata_Erro primes the
+                    ' buffer again unless the user retries.
                     mCnx.Execute(SqlDr, vAffected, ADODB.CommandTypeEnum.adCmdUnspecified)
                 End If
             End If
@@ -347,6 +347,10 @@ Trata_Erro:
 			Resume
 		End If
 		Resume Repete
+	End If
+	If pModo = 9 Then
+		SqlDr = ""
+		If mTipoBanco = 1 Then SqlDr = "Begin "
 	End If
 	mRetorno = RetFunc.Erro
 	Resume Trata_Saida
