@@ -523,6 +523,7 @@ ErrorHandler:
         mBuscaChave = True
 
 Sair:
+        FechaRecordset(rsAux)
         rsAux = Nothing
         Exit Function
 

@@ -385,6 +385,7 @@ TrataErro:
 
 SaiFuncao:
 
+        FechaRecordset(lRst)
         lRst = Nothing
 
         Exit Function
