@@ -493,6 +493,7 @@ Public Overloads Sub Dispose() Implements IDisposable.Dispose
 	GC.SuppressFinalize(Me)
 End Sub
 Protected Overridable Overloads Sub Dispose(ByVal disposing As Boolean)
+	If disposing Then FechaRecordset(mDset)
 	Class_Terminate_VB6
 End Sub
 End Class 

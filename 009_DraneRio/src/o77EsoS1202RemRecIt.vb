@@ -837,6 +837,7 @@ Trata_Erro:
 		GC.SuppressFinalize(Me)
 	End Sub
 	Protected Overridable Sub Dispose(ByVal disposing As Boolean)
+		If disposing Then FechaRecordset(mDset)
 		Class_Terminate_VB6()
 	End Sub
 	

@@ -986,8 +986,8 @@ Exclui_erro:
     End Sub
 
     ''' <summary>
-    ''' This only drops the references: the recordset is not closed and the caller's connection is
-    ''' left open. It runs from both Dispose and the finalizer, and errors are ignored so a second
+    ''' This only drops the references: the recordset is closed only by Dispose and the caller's
+    ''' connection is left open. It runs from both Dispose and the finalizer, and errors are ignored so a second
     ''' run is harmless.
     ''' </summary>
     Private Sub Class_Terminate_VB6()
@@ -1038,6 +1038,7 @@ Exclui_erro:
         GC.SuppressFinalize(Me)
     End Sub
     Protected Overridable Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then FechaRecordset(mDset)
         Class_Terminate_VB6()
     End Sub
 #End Region

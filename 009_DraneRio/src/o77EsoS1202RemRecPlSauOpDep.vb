@@ -855,7 +855,8 @@ TrataErro:
         System.GC.SuppressFinalize(Me)
     End Sub
     Protected Overridable Sub Dispose(ByVal disposing As Boolean)
-        ' Only drops the references to the recordset and connection; neither is closed here.
+        ' Closes the recordset when disposing; the connection is not closed here.
+        If disposing Then FechaRecordset(mDset)
         Class_Terminate_VB6()
     End Sub
 End Class
