@@ -758,22 +758,25 @@ ErrorHandler:
 			End If
 			oSqlTrad = Nothing
 			
-			mSQL = "DELETE FROM ESO_S1210_PAGTO_REND_TRAB_PAG"
-			mSQL = mSQL & " WHERE "
-			mSQL = mSQL & " DataGeracao = @" & mDset("DataGeracao").Value
-			mSQL = mSQL & " AND HoraGeracao =$[" & mDset("HoraGeracao").Value & "]"
-			mSQL = mSQL & " AND CodEmpresa =$[" & mDset("CodEmpresa").Value & "]"
-			mSQL = mSQL & " AND Competencia = %" & mDset("Competencia").Value
-			mSQL = mSQL & " AND cpfTrab =$[" & mDset("cpfTrab").Value & "]"
-			oSqlTrad = oSQL
-			If oSqlTrad.CR_Traduz(mSQL, False) Then
-				mCnx.Execute(oSqlTrad.CR_SQLGerado, , -1)
-			Else
-				r = oErr.CR_ExibeErros(1019, oSqlTrad.CR_MsgErro & vbCrLf & oSqlTrad.CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
-				mRetorno = 2
-				Exit Sub
-			End If
-			oSqlTrad = Nothing
+			' The payment and its item, pension and previous-period rows go with the worker.
+			For Each sTab As String In New String() {"_PAG", "_PAGI", "_PAGP", "_PAGR"}
+				mSQL = "DELETE FROM ESO_S1210_PAGTO_REND_TRAB" & sTab
+				mSQL = mSQL & " WHERE "
+				mSQL = mSQL & " DataGeracao = @" & mDset("DataGeracao").Value
+				mSQL = mSQL & " AND HoraGeracao =$[" & mDset("HoraGeracao").Value & "]"
+				mSQL = mSQL & " AND CodEmpresa =$[" & mDset("CodEmpresa").Value & "]"
+				mSQL = mSQL & " AND Competencia = %" & mDset("Competencia").Value
+				mSQL = mSQL & " AND cpfTrab =$[" & mDset("cpfTrab").Value & "]"
+				oSqlTrad = oSQL
+				If oSqlTrad.CR_Traduz(mSQL, False) Then
+					mCnx.Execute(oSqlTrad.CR_SQLGerado, , -1)
+				Else
+					r = oErr.CR_ExibeErros(1019, oSqlTrad.CR_MsgErro & vbCrLf & oSqlTrad.CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+					mRetorno = 2
+					Exit Sub
+				End If
+				oSqlTrad = Nothing
+			Next
 			
 			mDset.MoveNext()
 		Loop 
