@@ -1164,7 +1164,7 @@ ExcluiVinc_Err:
 
     Public Sub LeProximo()
 
-        On Error Resume Next
+        On Error GoTo LeProximo_Err
 
         If mDset Is Nothing Then
             mRetorno = ER_SemRegs
@@ -1179,7 +1179,11 @@ ExcluiVinc_Err:
         End If
 
         Call sMoveDados()
+        Exit Sub
 
+LeProximo_Err:
+        Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: LeProximo", ER_Critico)
+        mRetorno = ER_Erros
     End Sub
 
     Private Sub Class_Initialize_VB6()

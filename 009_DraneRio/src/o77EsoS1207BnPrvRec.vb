@@ -685,11 +685,11 @@ Trata_Erro:
 
     ''' <summary>
     ''' Moves to the next row of the set opened by MontaSet. Retorno 1 marks the end or that no set
-    ''' was opened. With On Error Resume Next, a failing MoveNext raises no error dialog.
+    ''' was opened. A failing MoveNext is shown and gives Retorno 2.
     ''' </summary>
     Public Sub LeProximo()
 
-        On Error Resume Next
+        On Error GoTo Trata_Erro
 
         If mDset Is Nothing Then
             mRetorno = 1
@@ -701,7 +701,11 @@ Trata_Erro:
                 Call sMoveDados()
             End If
         End If
+        Exit Sub
 
+Trata_Erro:
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical + vbOKOnly, "Método: LeProximo", 0)
+        mRetorno = 2
     End Sub
 
     Private Sub Class_Initialize_VB6()
