@@ -689,6 +689,7 @@ Public Sub MontaSet()
 	End If
 
 	'--- Libera a consulta anterior
+	FechaRecordset(mDset)
 	mDset = Nothing
 
 	'--- Monta o objeto de recordset em memória

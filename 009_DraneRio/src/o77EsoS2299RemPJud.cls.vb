@@ -185,6 +185,7 @@ Partial Friend Class o77EsoS2299RemPJud
         End If
 
         '- Descarrega o recordset
+        FechaRecordset(mDset)
         mDset = Nothing
 
         '- Cria Objeto Recordset
