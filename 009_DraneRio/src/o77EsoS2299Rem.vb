@@ -788,6 +788,7 @@ Public Function BuscaChave() As Boolean
 	mBuscaChave = True
 
 BuscaChave_Fim:
+	FechaRecordset(rs)
 	rs = Nothing
 	Exit Function
 
@@ -1535,6 +1536,7 @@ Public Function VerifExistenciaRecAnterior(ByRef pnrReciboRetorno As String) As 
 	End If
 
 VerifExistenciaRecAnteerior_Fim:
+	FechaRecordset(rs)
 	rs = Nothing
 	Exit Function
 

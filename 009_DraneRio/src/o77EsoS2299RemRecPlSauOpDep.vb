@@ -483,6 +483,7 @@ LeSetErro:
         mBuscaChave = True
 
 BuscaChaveSair:
+        FechaRecordset(vDset)
         vDset = Nothing
 
         Exit Function
