@@ -547,11 +547,12 @@ Exclui_Err:
     End Sub
 
     ''' <summary>
-    ''' Only the references are dropped. The connection is not closed here, so whoever supplied it
-    ''' still owns it.
+    ''' The recordset is closed and the references are dropped. The connection is not closed here,
+    ''' so whoever supplied it still owns it.
     ''' </summary>
     Private Sub Class_Terminate_VB6()
         On Error Resume Next
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
     End Sub

@@ -608,6 +608,7 @@ Err_Rotina:
     Private Sub Class_Terminate_VB6()
         '- Destroi os Objetos
         On Error Resume Next
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
     End Sub
@@ -618,8 +619,8 @@ Err_Rotina:
         GC.SuppressFinalize(Me)
     End Sub
     ''' <summary>
-    ''' The disposing flag is not used. Disposing only clears the two references and does not call
-    ''' Close on the connection or recordset.
+    ''' The disposing flag is not used. Disposing closes the recordset, clears the two references
+    ''' and does not call Close on the connection.
     ''' </summary>
     Protected Overridable Sub Dispose(ByVal disposing As Boolean)
         Class_Terminate_VB6()

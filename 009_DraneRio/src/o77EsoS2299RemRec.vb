@@ -940,10 +940,11 @@ Erro_Exclui:
     '=========================================================
     Private Sub Class_Terminate_VB6()
 
-        ' Only clears the references. The connection is never closed here, so the caller that
-        ' supplied it must close it.
+        ' Closes the recordset and clears the references. The connection is never closed here, so
+        ' the caller that supplied it must close it.
         On Error Resume Next
 
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
 

@@ -908,6 +908,7 @@ ErrorHandler:
     Private Sub Class_Terminate_VB6()
         '--- idem ao Class_Terminate do VB6 - nao apagar essa linha ---
         On Error Resume Next
+        FechaRecordset(mDset)
         mDset = Nothing
         ' Only the reference is dropped. The connection is neither closed here nor in Dispose.
         mCnx = Nothing

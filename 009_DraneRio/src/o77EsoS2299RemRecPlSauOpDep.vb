@@ -875,6 +875,7 @@ TrataErro:
 
         On Error Resume Next
 
+        FechaRecordset(mDset)
         mDset = Nothing
         ' Only the reference is dropped; the connection is not closed here, so its owner must
         ' close it.
@@ -890,7 +891,8 @@ TrataErro:
         GC.SuppressFinalize(Me)
     End Sub
     ''' <summary>
-    ''' The disposing flag is not used; both paths just release the two ADO references.
+    ''' The disposing flag is not used; both paths close the recordset and release the two ADO
+    ''' references.
     ''' </summary>
     Protected Overridable Overloads Sub Dispose(ByVal disposing As Boolean)
         Class_Terminate_VB6()
