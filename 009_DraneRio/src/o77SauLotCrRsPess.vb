@@ -1239,7 +1239,7 @@ Exclui_Error:
             ElseIf pTpRisco = 2 Then
                 If Not IsNull6(rDSet.Fields("srsIdCalor").Value) Then
                     fBuscaRscFisico = CShort(rDSet.Fields("srsIdCalor").Value)
-                    pIdCalorFrio = CShort(rDSet.Fields("srsIdCalorFrio").Value)
+                    If Not IsNull6(rDSet.Fields("srsIdCalorFrio").Value) Then pIdCalorFrio = CShort(rDSet.Fields("srsIdCalorFrio").Value)
                 Else
                     fBuscaRscFisico = 0
                 End If
