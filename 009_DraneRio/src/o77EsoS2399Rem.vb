@@ -457,6 +457,7 @@ TrataErro:
 		mBuscaChave = True
 		'
 Final:
+        FechaRecordset(vTBChave)
         vTBChave = Nothing
         Exit Function
         '
@@ -530,6 +531,7 @@ TrataErro:
 		End If
 		'
 Final:
+        FechaRecordset(vTBChave)
         vTBChave = Nothing
         Exit Function
         '

@@ -284,6 +284,7 @@ Function BuscaChave() As Boolean
     mBuscaChave = True
 
 Fim:
+    FechaRecordset(vDset)
     vDset = Nothing
     Exit Function
 
