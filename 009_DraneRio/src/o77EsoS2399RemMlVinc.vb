@@ -449,6 +449,7 @@ Err_:
   End Sub
   Private Sub Class_Terminate_VB6()
     On Error Resume Next
+    FechaRecordset(mDset)
     mDset = Nothing
     mCnx = Nothing
   End Sub

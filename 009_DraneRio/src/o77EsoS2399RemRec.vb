@@ -595,6 +595,7 @@ End Sub
 ''' </summary>
 Private Sub Class_Terminate_VB6() 
   On Error Resume Next
+  FechaRecordset(mDset)
   mDset = Nothing
   mCnx = Nothing
 End Sub

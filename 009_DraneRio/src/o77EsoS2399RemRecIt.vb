@@ -973,9 +973,10 @@ ErrorHandler:
 		On Error Resume Next
 		
 		
-		' Only the references are dropped. Close is never called on the recordset or the
+		' The recordset is closed and the references are dropped. Close is never called on the
 		' connection, so the caller who supplied the connection keeps it open and remains
 		' responsible for it.
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mCnx = Nothing
 		

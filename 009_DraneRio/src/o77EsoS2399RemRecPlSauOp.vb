@@ -585,6 +585,7 @@ Trata_Erro:
 		
 		'É recomendável encerrar qualquer conjunto de registros do gênero antes
 		'de terminar a classe que o integra
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mCnx = Nothing
 	End Sub
@@ -618,7 +619,8 @@ Trata_Erro:
 	
 #Region "IDisposable Support"
 	''' <summary>
-	''' Dispose only drops the recordset and connection references held by this object.
+	''' Dispose closes the open recordset and drops the recordset and connection references held
+	''' by this object.
 	''' </summary>
 	Public Sub Dispose() Implements IDisposable.Dispose
 		Dispose(True)

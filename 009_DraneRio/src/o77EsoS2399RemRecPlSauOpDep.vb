@@ -857,8 +857,9 @@ Trata_Erro:
 
         On Error Resume Next 'Nao gera erro porque pode nao ter sido aberto
 
-        ' Only the references are dropped. The connection is not closed here, so the caller that
-        ' supplied it keeps it open or closes it.
+        ' The recordset is closed and the references are dropped. The connection is not closed
+        ' here, so the caller that supplied it keeps it open or closes it.
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
 
