@@ -653,9 +653,7 @@ L0:
 		
 		If Not mvarCn Is Nothing Then
 			On Error GoTo L0
-			If Not (mvarDset Is Nothing) Then
-				mvarDset.Close()
-			End If
+			FechaRecordset(mvarDset)
 			
 			mSql = "SELECT MATRICULA_EXTERNA.* "
 			mSql = mSql & " FROM MATRICULA_EXTERNA, PESSOA_FUNC, PESSOA_FIS_FUNC "
@@ -768,9 +766,7 @@ L0:
 		
 		If Not mvarCn Is Nothing Then
 			On Error GoTo L0
-			If Not (mvarDset Is Nothing) Then
-				mvarDset.Close()
-			End If
+			FechaRecordset(mvarDset)
 			
 			mSql = "SELECT MATRICULA_EXTERNA.* "
 			mSql = mSql & " FROM MATRICULA_EXTERNA, PESSOA_FUNC, PESSOA_FIS_FUNC, SELECAO_RESCISAO"
