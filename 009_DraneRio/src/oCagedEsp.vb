@@ -648,6 +648,7 @@ Friend Class oCagedEsp
     On Error GoTo TrataErro
 
     'ZERA O RECORDSET
+    FechaRecordset(mvarDset)
     mvarDset = Nothing
 
     ' Montagem da SQL
@@ -710,6 +711,7 @@ TrataErro:
     On Error GoTo TrataErro
 
     'ZERA O RECORDSET
+    FechaRecordset(mvarDset)
     mvarDset = Nothing
 
     ' Montagem da SQL
@@ -1318,10 +1320,11 @@ TrataErro:
   End Sub
 
   Private Sub Class_Terminate_VB6()
-    ' Errors are ignored so teardown cannot raise. Only the recordset reference is released.
+    ' Errors are ignored so teardown cannot raise. Only the recordset is closed and released.
     On Error Resume Next
 
     'Ao terminar a classe, o Recordset recebe Nothing
+    FechaRecordset(mvarDset)
     mvarDset = Nothing
 
 

@@ -219,6 +219,7 @@ Class oCagedOcor
 
     On Error GoTo SrvErr
 
+    FechaRecordset(mvarDset)
     mvarDset = Nothing
     vSql = "SELECT * FROM CAGED_OCORR"
     ' A pModo of 0 limits the set to CodEmpresa, and any other value reads the whole table.
@@ -469,8 +470,9 @@ SrvErr:
   '##ModelId=458D7B0C02D9
   Private Sub Class_Terminate_VB6()
     On Error Resume Next
-    ' Only the recordset reference is dropped. The connection passed through BD belongs to the
+    ' Only the recordset is closed and dropped. The connection passed through BD belongs to the
     ' caller and is not closed here.
+    FechaRecordset(mvarDset)
     mvarDset = Nothing
   End Sub
 
