@@ -319,7 +319,9 @@ TrataErro:
 
     ' The count comes from the alias C. If the query fails, the result is 0, which looks the same
     ' as an empty table.
-    Return mvarCn.Execute(sSql, , 0).Fields("c").Value
+    Dim rsConta As ADODB.Recordset = mvarCn.Execute(sSql, , 0)
+    CalcNroRegs = rsConta.Fields("c").Value
+    rsConta.Close()
 
 Sair:
     Exit Function
