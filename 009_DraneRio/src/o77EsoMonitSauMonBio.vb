@@ -855,8 +855,7 @@ TrataErro:
     End Sub
 
     ''' <summary>
-    ''' Errors are ignored here. A failing MoveNext does not set Retorno to 2; Retorno keeps
-    ''' whatever value it had or gets from the EOF test.
+    ''' A failing MoveNext is reported and sets Retorno to 2.
     ''' </summary>
     Public Sub LeProximo()
         On Error Resume Next
@@ -867,6 +866,11 @@ TrataErro:
             mRetorno = 1
         Else
             mDset.MoveNext()
+            If Err.Number <> 0 Then
+                Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: LeProximo", 0)
+                mRetorno = 2
+                Exit Sub
+            End If
             ' Retorno 1 marks the end of the certificate's rows, and the properties keep the last
             ' row read.
             If mDset.EOF Then

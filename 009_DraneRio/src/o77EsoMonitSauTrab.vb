@@ -1490,6 +1490,11 @@ Aviso:
             Exit Sub
         End If
         mDset.MoveNext()
+        If Err.Number <> 0 Then
+            Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: LeProximo", 0)
+            mRetorno = 2
+            Exit Sub
+        End If
         If mDset.EOF Then
             mRetorno = 1
         Else
