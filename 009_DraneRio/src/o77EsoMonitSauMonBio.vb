@@ -446,6 +446,7 @@ TrataErro:
 
 EncerraFuncao:
         ' Also reached from the error handler through Resume.
+        FechaRecordset(xRSet)
         xRSet = Nothing
 
         Exit Function
@@ -888,6 +889,7 @@ TrataErro:
     Private Sub Class_Terminate_VB6()
         On Error Resume Next
 
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
     End Sub

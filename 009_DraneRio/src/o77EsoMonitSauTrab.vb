@@ -296,6 +296,7 @@ Friend Class o77EsoMonitSauTrab
             BuscaRetificacao = False
         End If
 Limpeza:
+        FechaRecordset(rssd)
         rssd = Nothing
         Exit Function
 Aviso:
@@ -1509,6 +1510,7 @@ Aviso:
     Private Sub Class_Terminate_VB6()
         On Error Resume Next
 
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
     End Sub
