@@ -1424,6 +1424,7 @@ Aviso:
                 Else
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
                     mRetorno = 2
+                    rsColecao.Close()
                     Exit Sub
                 End If
             End With
@@ -1445,6 +1446,7 @@ Aviso:
                 Else
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
                     mRetorno = 2
+                    rsColecao.Close()
                     Exit Sub
                 End If
             End With
@@ -1465,18 +1467,21 @@ Aviso:
                 Else
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
                     mRetorno = 2
+                    rsColecao.Close()
                     Exit Sub
                 End If
             End With
 
             rsColecao.MoveNext()
         Loop
+        rsColecao.Close()
 
         mRetorno = 0
         Exit Sub
 Aviso:
         Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: ExcluiVinc", 0)
         mRetorno = 2
+        FechaRecordset(rsColecao)
         Exit Sub
 
     End Sub
