@@ -413,6 +413,7 @@ Erro_Renamed:
         sSQL = sSQL & " AND IdentAmbiente =$[" & mIdentAmbiente & "]"
         sSQL = sSQL & " AND Operacao =$[" & HmOperacao & "]"
 
+        FechaRecordset(mDset)
         With oSQL
             If .CR_Traduz(sSQL) Then
                 mDset = mCnx.Execute(.CR_SQLGerado, , 0)
