@@ -1187,13 +1187,14 @@ Erro_Exclui:
 	
 	
 	''' <summary>
-	''' Drops the references to the set and the connection held by this object. It is reached only
+	''' Closes the set, then drops the references to it and to the connection. It is reached only
 	''' through Dispose.
 	''' </summary>
 	Private Sub Class_Terminate_VB6()
 		
 		On Error Resume Next
 		
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mCnx = Nothing
 		
