@@ -2,10 +2,10 @@ Imports DraneRio
 Imports Xunit
 
 ''' <summary>
-''' Issue 33's mends of the eSocial table classes (S-1005 … S-1040, S-1070): the collective
-''' alteration of a generation (option "Coletiva" of each table screen) loads every event with
-''' MontaSetID and saves it again as a new event with Salva(1), so MontaSetID must leave the found
-''' row's key as absent.
+''' Issues 33's and 35's mends of the eSocial table classes (S-1005 … S-1040, S-1060, S-1070):
+''' the collective alteration of a generation (option "Coletiva" of each table screen) loads every
+''' event with MontaSetID and saves it again as a new event with Salva(1), so MontaSetID must leave
+''' the found row's key as absent.
 ''' </summary>
 <Collection("DraneRio")>
 Public Class Mends33TabelasColetivaTests
@@ -22,6 +22,7 @@ Public Class Mends33TabelasColetivaTests
     <InlineData(3, "f77ESOS1020TabLotacoes", "ESO_S1020_TAB_LOTACAO")>
     <InlineData(4, "f77ESOS1030TabCargos", "ESO_S1030_TAB_CARGO")>
     <InlineData(6, "f77ESOS1040TabFuncaoCC", "ESO_S1040_TAB_FUNCAOCC")>
+    <InlineData(8, "f77ESOS1060AmbTrabalho", "ESO_S1060_TAB_AMB_TRABALHO")>
     <InlineData(9, "f77ESOS1070TabProcessos", "ESO_S1070_TAB_PROCESSO")>
     Public Sub AlteracaoColetiva_CopiaCadaEventoDaGeracao(pItem As Short, pForm As String, pTabela As String)
         Using d As New Sessao("SUPERVISOR", "super123")
