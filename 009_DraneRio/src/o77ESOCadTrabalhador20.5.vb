@@ -594,6 +594,7 @@ Erro_BuscaChaveInteira:
         mBuscaChave = True
 
 Erro_BuscaChave_Resume:
+        FechaRecordset(mDissociated)
         mDissociated = Nothing
         Exit Function
 

@@ -1010,6 +1010,7 @@ TrataErro:
 		mBuscaChave = True
 		
 ExitProperty: 
+		FechaRecordset(dSet)
 		dSet = Nothing
 		Exit Function
 		

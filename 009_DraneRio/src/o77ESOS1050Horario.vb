@@ -851,6 +851,7 @@ Function BuscaChave() As Boolean
 
 	mBuscaChave = True
 L_Final:
+	FechaRecordset(t_rs)
 	t_rs = Nothing
 	Exit Function
 

@@ -852,6 +852,7 @@ Trata_erro:
     End If
     mBuscaChave = True
 Saida:
+    FechaRecordset(mySet)
     mySet = Nothing
     Exit Function
 

@@ -672,6 +672,7 @@ Trata_Erro:
 
 Sai_Funcao:
 
+        FechaRecordset(wDset)
         wDset = Nothing
         Exit Function
 

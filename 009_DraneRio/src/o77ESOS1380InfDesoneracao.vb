@@ -468,6 +468,7 @@ RotErro:
 RotEnd:
         ' Reached on success, on a translation failure and through Resume RotEnd after an error,
         ' so the lookup recordset is always released.
+        FechaRecordset(rBC)
         rBC = Nothing
 
         Exit Function

@@ -516,6 +516,7 @@ L0:
         ' past this to L1, so Salva stays blocked.
         mBuscaChave = True
 L1:
+        FechaRecordset(vRs)
         vRs = Nothing
         Exit Function
 

@@ -466,6 +466,7 @@ TrataErro:
         mBuscaChave = True
 
 SaiProc:
+        FechaRecordset(lRs)
         lRs = Nothing
         Exit Function
 TrataErro:

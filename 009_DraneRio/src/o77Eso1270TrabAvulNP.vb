@@ -602,6 +602,7 @@ Erro_MontaSet:
 Sai_BuscaChave: 
 		
 		'Destrói os objetos
+		FechaRecordset(oDset)
 		oDset = Nothing
 		
 		Exit Function

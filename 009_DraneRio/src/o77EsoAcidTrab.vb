@@ -1071,6 +1071,7 @@ BuscaChave_Err:
 
 BuscaChave_Fim:
 
+        FechaRecordset(vDset)
         vDset = Nothing
 
         Exit Function

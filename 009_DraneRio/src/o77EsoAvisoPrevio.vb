@@ -635,6 +635,7 @@ L_Erro:
 		mBuscaChave = True
 
 L_Fim:
+		FechaRecordset(RSet)
 		RSet = Nothing
 		Exit Function
 

@@ -638,6 +638,7 @@ Erro_MontaSet:
 
 Erro_BuscaChave:
 		If Not rsLocal Is Nothing Then
+			FechaRecordset(rsLocal)
 			rsLocal = Nothing
 		End If
 

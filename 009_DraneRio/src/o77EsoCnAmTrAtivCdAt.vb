@@ -257,6 +257,7 @@ TrataErro:
 
         mBuscaChave = True
 SaiFunction:
+        FechaRecordset(vDset)
         vDset = Nothing
         Exit Function
 

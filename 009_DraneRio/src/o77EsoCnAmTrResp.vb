@@ -364,6 +364,7 @@ ErrorHandler:
 ExitHandler:
 
         ' The lookup recordset is local and released here on both the normal and the error path.
+        FechaRecordset(oDset)
         oDset = Nothing
 
         Exit Function

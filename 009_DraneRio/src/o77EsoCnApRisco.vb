@@ -385,6 +385,7 @@ ErrorHandler:
 		mBuscaChave = True
 		
 Sair: 
+		FechaRecordset(lDset)
 		lDset = Nothing
 		Exit Function
 		

@@ -642,6 +642,7 @@ LeanMontaSetErr:
 LeanBuscaChaveErr2:
         ' Also reached after a translation failure, which returns False with the lookup marked as
         ' not done.
+        FechaRecordset(rsTemp)
         rsTemp = Nothing
         Exit Function
 

@@ -344,6 +344,7 @@ ProximoRegistro_Error:
         ' mBuscaChave stays False and Salva refuses to write.
         mBuscaChave = True
 BuscaChave_Exit:
+        FechaRecordset(wRdst)
         wRdst = Nothing
         Exit Function
 

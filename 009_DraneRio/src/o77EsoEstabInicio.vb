@@ -598,6 +598,7 @@ TrataErro:
 
 		' Reached on the normal path and, through Resume 8, on the error path, so the
 		' recordset is released in both cases.
+		FechaRecordset(tDset)
 		tDset = Nothing
 
 		Exit Function

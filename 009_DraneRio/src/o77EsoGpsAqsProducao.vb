@@ -404,6 +404,7 @@ TrataErro:
 
 Sai_Sub:
 
+        FechaRecordset(mDset)
         mDset = Nothing
 
         Exit Function
