@@ -321,6 +321,7 @@ TrataErro:
         mBuscaChave = True
 
 SaiMetodo:
+        FechaRecordset(rst)
         rst = Nothing
         Exit Function
 

@@ -610,6 +610,7 @@ Err_Function:
         mBuscaChave = True
 
 Error_Function:
+        FechaRecordset(vDset)
         vDset = Nothing
         Exit Function
 Err_Function:

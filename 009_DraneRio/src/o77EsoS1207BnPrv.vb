@@ -504,6 +504,7 @@ VerifExistenciaRecAnteerior_Err:
         mBuscaChave = True
 
 BuscaChave_Fim:
+        FechaRecordset(oRs)
         oRs = Nothing
         Exit Function
 

@@ -573,6 +573,7 @@ ErrorHandler:
 		mBuscaChave = True
 		
 L_Exit: 
+		FechaRecordset(mDset)
 		mDset = Nothing
 		Exit Function
 		

@@ -330,6 +330,7 @@ MontaSet_Err:
 BuscaChave_Cls:
         ' The recordset is released on both the normal path and the error path, because the error
         ' handler resumes here.
+        FechaRecordset(voSet)
         voSet = Nothing
 
 BuscaChave_End:

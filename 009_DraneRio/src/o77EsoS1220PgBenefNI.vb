@@ -496,6 +496,7 @@ ErrorHandler:
 		mBuscaChave = True
 
 L1: 
+		FechaRecordset(lRst)
 		lRst = Nothing
 
 		Exit Function

@@ -473,6 +473,7 @@ TrataErro:
 
 ' The local recordset is released on every path, including after an error.
 L1:
+        FechaRecordset(vDset_1)
         vDset_1 = Nothing
 
         Exit Function

@@ -1053,6 +1053,7 @@ VB6_ErrorHandler:
 		mBuscaChave = True
 		
 VB6_Finally: 
+		FechaRecordset(pDSet)
 		pDSet = Nothing
 		Exit Function
 VB6_ErrorHandler: 

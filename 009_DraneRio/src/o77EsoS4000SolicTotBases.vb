@@ -463,6 +463,7 @@ TrataErro:
         mBuscaChave = True
 
 FIMBUSCACHAVE:
+        FechaRecordset(mDset)
         mDset = Nothing
 
         Exit Function

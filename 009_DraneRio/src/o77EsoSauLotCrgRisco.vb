@@ -769,6 +769,7 @@ L0:
 L1:
         ' Reached on success and after every handled error, so the temporary recordset is always
         ' dropped.
+        FechaRecordset(rsTMP)
         rsTMP = Nothing
         Exit Function
 L2:

@@ -318,6 +318,7 @@ MontaSet_Erro:
 BuscaChave_Saida:
 
         '--- libera objeto local ---
+        FechaRecordset(rstChave)
         rstChave = Nothing
 
         Exit Function
