@@ -419,11 +419,11 @@ ErrorHandler:
                 ' flush with no buffered inserts would otherwise run "Begin End;".
                 If VB.Trim(SqlDr) <> "" And UCase(VB.Trim(SqlDr)) <> "BEGIN" Then
 
-                    If mTipoBanco = 1 Then SqlDr = SqlDr & "End;"
+                    If mTipoBanco = 1 Then sql = "End;"
 
                     ' The batch goes straight to the connection without CR_Traduz, because each
                     ' statement was already translated when it was appended.
-                    Call Me.BDConexao.Execute(SqlDr, , -1)
+                    Call Me.BDConexao.Execute(SqlDr & sql, , -1)
 
                 End If
 
@@ -539,9 +539,11 @@ ErrorHandler:
         ResErr = CShort(CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Salva", 0))
 
         Select Case ResErr
-            ' When the error dialog answers 4, the statement is rebuilt from the current fields
-            ' and sent again. Any other answer sets Retorno to 2.
-            Case 4 : Resume Retry ' VBRUN_RETRY 4
+            ' When the error dialog answers 4, a flush (pModo 9) is sent again, and an insert is
+            ' rebuilt from the current fields and sent again. Any other answer sets Retorno to 2.
+            Case 4
+                If pModo = 9 Then Resume
+                Resume Retry ' VBRUN_RETRY 4
         End Select
 
         mRetorno = 2
