@@ -244,6 +244,7 @@ Friend Class o77ParametroCalculo
         If Not (mvarDset Is Nothing) Then
             mvarDset.Close()
         End If
+        mvarDset = Nothing
 
         lSQL = "SELECT * "
 
@@ -314,6 +315,7 @@ Erro_MontaSet:
         If Not (mvarDset Is Nothing) Then
             mvarDset.Close()
         End If
+        mvarDset = Nothing
 
         lSQL = "SELECT * "
 
