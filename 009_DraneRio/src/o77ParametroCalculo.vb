@@ -509,6 +509,7 @@ Erro_MoveDados:
 		End If
 		
 		mvarDset.MoveNext()
+		If Err().Number <> 0 Then mvarRetorno = 2 : Exit Sub
 		
 		If mvarDset.EOF Then
 			mvarRetorno = 1

@@ -321,6 +321,7 @@ Erro_Exclui:
         End If
 
         mvarDset.MoveNext()
+        If Err().Number <> 0 Then mvarRetorno = 2 : Exit Sub
 
         If mvarDset.EOF Then
             mvarRetorno = 1

@@ -236,13 +236,14 @@ TrataErro:
     End Sub
 
 	Public Sub LeProximo()
-		' A failing MoveNext raises nothing. Retorno then follows EOF.
+		' A failing MoveNext raises nothing. Retorno is then 2.
 		On Error Resume Next
 		If mvarDset Is Nothing Then
 			mvarRetorno = 1
 			Exit Sub
 		End If
 		mvarDset.MoveNext()
+		If Err().Number <> 0 Then mvarRetorno = 2 : Exit Sub
 		If mvarDset.EOF Then
 			mvarRetorno = 1
 		Else
