@@ -637,12 +637,13 @@ Exclui_Err:
 	End Sub
 	
 	''' <summary>
-	''' Only drops the references; the connection is not closed, because it is passed in through
+	''' Closes the recordset and drops the references; the connection is not closed, because it is passed in through
 	''' BDConexao.
 	''' </summary>
 	Private Sub Class_Terminate_VB6()
 		
 		On Error Resume Next
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mCnx = Nothing
 		

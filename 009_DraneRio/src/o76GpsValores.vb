@@ -591,8 +591,9 @@ LeTrataErro:
     Private Sub Class_Terminate_VB6()
         On Error Resume Next
 
-        ' Only the references are dropped. The connection received through BDConexao is not closed
+        ' The recordset is closed and the references dropped. The connection received through BDConexao is not closed
         ' here.
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
 

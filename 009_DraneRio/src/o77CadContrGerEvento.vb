@@ -287,9 +287,10 @@ Friend Class o77CadContrGerEvento
     Private Sub Class_Initialize_VB6()
     End Sub
     Private Sub Class_Terminate_VB6()
-        ' Drops the references without closing the connection, which remains the caller's to
+        ' Closes the recordset and drops the references without closing the connection, which remains the caller's to
         ' close.
         On Error Resume Next
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
     End Sub

@@ -275,6 +275,7 @@ Friend Class o77CadContrGerEventoLog
 	Private Sub Class_Terminate_VB6()		 ' Destribui o objeto
 		On Error Resume Next
 		
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mCnx = Nothing
 	End Sub

@@ -962,6 +962,7 @@ Erro_Delete:
     End Sub
     Private Sub Class_Terminate_VB6()
         On Error Resume Next
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
     End Sub

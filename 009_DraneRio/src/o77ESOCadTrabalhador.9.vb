@@ -137,6 +137,7 @@ Erro_Verifica:
     End Sub
     Private Sub Class_Terminate_VB6()
         On Error Resume Next
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
     End Sub

@@ -812,6 +812,7 @@ Trata_Erro:
 		On Error Resume Next
 		
 		'Destroi recordset
+		FechaRecordset(mDset)
 		mDset = Nothing
 		
 		'Encerra conexões

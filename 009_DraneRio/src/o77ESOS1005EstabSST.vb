@@ -559,6 +559,7 @@ L0:
 	
 	Private Sub Class_Terminate_VB6()
 		On Error Resume Next
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mCnx = Nothing
 	End Sub

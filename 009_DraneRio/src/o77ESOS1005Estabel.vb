@@ -1731,6 +1731,7 @@ TrataErro:
 	Private Sub Class_Terminate_VB6()
 		On Error Resume Next
 		'Removendo instâncias
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mCnx = Nothing
 	End Sub

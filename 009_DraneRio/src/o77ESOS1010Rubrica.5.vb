@@ -91,6 +91,7 @@ TrataErro:
         On Error Resume Next
 
         'Libera e desaloca os objetos globais
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
 

@@ -2010,6 +2010,7 @@ RefazExclui:
 	Private Sub Class_Terminate_VB6()
 		On Error Resume Next
 
+		FechaRecordset(mDset)
 		mDset = Nothing
 
         mCnx = Nothing

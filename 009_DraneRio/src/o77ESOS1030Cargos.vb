@@ -1301,6 +1301,7 @@ Trata_Erro:
         On Error Resume Next
         '####################################################
         '# Libera variaveis e destroi os objetos
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
         '####################################################

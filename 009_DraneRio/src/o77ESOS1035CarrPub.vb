@@ -917,6 +917,7 @@ TrataErro:
 		
 		On Error Resume Next
 		
+		FechaRecordset(mDset)
 		mDset = Nothing
 		
 		mCnx = Nothing

@@ -941,10 +941,11 @@ Trata_Erro:
 	Private Sub Class_Initialize_VB6()
 	End Sub
 	''' <summary>
-	''' Releases only this object's references to the set and the connection. Dispose calls this.
+	''' Closes the set and releases this object's references to it and the connection. Dispose calls this.
 	''' </summary>
 	Private Sub Class_Terminate_VB6()
 		On Error Resume Next
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mCnx = Nothing
 	End Sub

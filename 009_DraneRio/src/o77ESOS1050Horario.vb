@@ -1920,6 +1920,7 @@ End Sub
 	Private Sub Class_Terminate_VB6()
 		On Error Resume Next
 
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mCnx = Nothing
 

@@ -1320,12 +1320,13 @@ ErrorHandler:
     End Sub
 
     ''' <summary>
-    ''' Only references are dropped here. The connection received through BDConexao is not closed,
+    ''' The recordset is closed and the references dropped here. The connection received through BDConexao is not closed,
     ''' so its owner keeps control of it.
     ''' </summary>
     Private Sub Class_Terminate_VB6()
 
         On Error Resume Next
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
 

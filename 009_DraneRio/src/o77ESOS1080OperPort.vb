@@ -886,6 +886,7 @@ Exclui_Error:
 		
 		On Error Resume Next
 		
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mCnx = Nothing
 		

@@ -1573,6 +1573,7 @@ L0:
 
         On Error Resume Next
 
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
 

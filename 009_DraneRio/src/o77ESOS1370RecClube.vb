@@ -1245,8 +1245,9 @@ Trata_Erro:
 
     Private Sub Class_Terminate_VB6()
         On Error Resume Next
-        ' Only the references are dropped. Nothing here calls Close on the recordset or the
+        ' The recordset is closed and the references dropped. Nothing here calls Close on the
         ' connection, so the caller that supplied the connection still owns it.
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
     End Sub

@@ -817,6 +817,7 @@ RotErro:
     Private Sub Class_Terminate_VB6()
         On Error Resume Next
 
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
 

@@ -994,8 +994,9 @@ L0:
     Private Sub Class_Terminate_VB6()
         '------------------------------------------------------------------------------ 
         On Error Resume Next
-        ' Only references are dropped. The connection is the object the caller assigned through
+        ' The recordset is closed and the references dropped. The connection is the object the caller assigned through
         ' BDConexao, and this class never closes it.
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
     End Sub

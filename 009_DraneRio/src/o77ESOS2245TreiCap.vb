@@ -903,6 +903,7 @@ TrataErro:
 
     Private Sub Class_Terminate_VB6()
         On Error Resume Next
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
     End Sub

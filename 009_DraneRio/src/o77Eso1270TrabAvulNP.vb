@@ -1052,6 +1052,7 @@ Erro_Exclui:
 	
 	Private Sub Class_Terminate_VB6()
 		On Error Resume Next
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mCnx = Nothing
 		

@@ -1651,6 +1651,7 @@ Erro_Renamed:
 
 		On Error Resume Next
 
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mCnx = Nothing
 

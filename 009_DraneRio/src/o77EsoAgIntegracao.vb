@@ -592,11 +592,12 @@ Erro_Renamed:
 	Private Sub Class_Initialize_VB6()
 	End Sub
 	''' <summary>
-	''' This only drops the references and never calls Close, so the caller still owns the
-	''' connection.
+	''' This closes the recordset and drops the references. The connection is never closed, so the
+	''' caller still owns it.
 	''' </summary>
 	Private Sub Class_Terminate_VB6()
 		On Error Resume Next
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mCnx = Nothing
 	End Sub

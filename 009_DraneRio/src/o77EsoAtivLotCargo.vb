@@ -692,13 +692,14 @@ Exclui_Err:
 	
 	
 	''' <summary>
-	''' This only drops the references. No Close is called on the connection, so whoever passed it
+	''' This closes the recordset and drops the references. No Close is called on the connection, so whoever passed it
 	''' in through BDConexao still has to close it.
 	''' </summary>
 	Private Sub Class_Terminate_VB6()
 		
 		On Error Resume Next
 		
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mCnx = Nothing
 		

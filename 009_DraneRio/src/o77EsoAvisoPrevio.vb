@@ -1234,12 +1234,13 @@ L_Erro:
 	End Sub
 
 	''' <summary>
-	''' Only drops the references to the recordset and the connection. Both Dispose and Finalize
+	''' Closes the recordset and drops the references to it and the connection. Both Dispose and Finalize
 	''' call it.
 	''' </summary>
 	Private Sub Class_Terminate_VB6()
 
 		On Error Resume Next
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mCnx = Nothing
 

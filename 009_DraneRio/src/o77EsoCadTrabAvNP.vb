@@ -761,8 +761,9 @@ TrataErro:
         '------------------------------------------------
         On Error Resume Next
 
-        ' Setting these to Nothing only drops this object's references. Close is not called on the
-        ' recordset or on the caller's connection.
+        ' The recordset is closed and this object's references dropped. Close is not called on the
+        ' caller's connection.
+        FechaRecordset(mDset)
         mDset = Nothing
 
         mCnx = Nothing

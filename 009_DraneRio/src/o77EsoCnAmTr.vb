@@ -1556,6 +1556,7 @@ Erro_Exclui_Err:
 
 	Private Sub Class_Terminate_VB6()
 		On Error Resume Next
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mCnx = Nothing
 	End Sub

@@ -723,6 +723,7 @@ Err_Renamed:
 		On Error Resume Next
 		
 		'-- Destroi cursor se já estiver setado
+		FechaRecordset(mDset)
 		mDset = Nothing
 		
 		mCnx = Nothing

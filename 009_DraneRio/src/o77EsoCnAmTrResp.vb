@@ -741,13 +741,14 @@ ErrorHandler:
     End Sub
 
     ''' <summary>
-    ''' This only drops the references to the recordset and connection. The connection is assigned
+    ''' This closes the recordset and drops the references to it and the connection. The connection is assigned
     ''' from outside and is not closed here.
     ''' </summary>
     Private Sub Class_Terminate_VB6()
 
         On Error Resume Next
 
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
 

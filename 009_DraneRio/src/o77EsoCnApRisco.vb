@@ -740,13 +740,14 @@ ErrorHandler:
 	End Sub
 	
 	''' <summary>
-	''' Only the references are dropped. The connection is never closed here, because the caller
+	''' The recordset is closed and the references dropped. The connection is never closed here, because the caller
 	''' owns it.
 	''' </summary>
 	Private Sub Class_Terminate_VB6()
 		
 		On Error Resume Next
 		
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mCnx = Nothing
 		

@@ -1392,10 +1392,11 @@ LeanExcluiErr:
 	Private Sub Class_Initialize_VB6()
 	End Sub
 	''' <summary>
-	''' Only the references are dropped. The caller's connection is not closed here.
+	''' The recordset is closed and the references dropped. The caller's connection is not closed here.
 	''' </summary>
 	Private Sub Class_Terminate_VB6()
 		On Error Resume Next
+        FechaRecordset(mDset)
         mDset = Nothing
 		mCnx = Nothing
 	End Sub

@@ -609,6 +609,7 @@ Exclui_Error:
     End Sub
     Private Sub Class_Terminate_VB6()
         On Error Resume Next
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
     End Sub

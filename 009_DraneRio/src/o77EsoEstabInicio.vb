@@ -1396,6 +1396,7 @@ TrataErro:
 		'UPGRADE_NOTE: Object mDset não pode ser destruído até que a coletada de lixo o remova. Clique aqui para obter mais informações: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6E35BFF6-CD74-4B09-9689-3E1A43DF8969"'
 		On Error Resume Next
 		' Errors while releasing are ignored, so disposal does not throw from here.
+		FechaRecordset(mDset)
 		mDset = Nothing
 
 		'UPGRADE_NOTE: Object mCnx não pode ser destruído até que a coletada de lixo o remova. Clique aqui para obter mais informações: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6E35BFF6-CD74-4B09-9689-3E1A43DF8969"'
@@ -1404,8 +1405,8 @@ TrataErro:
 	End Sub
 
 	''' <summary>
-	''' disposing is not tested, and both paths only release the recordset and connection
-	''' references. The connection is not closed here, so the code that supplied it through
+	''' disposing is not tested, and both paths close the recordset and release the recordset and
+	''' connection references. The connection is not closed here, so the code that supplied it through
 	''' BDConexao still owns it.
 	''' </summary>
 	Protected Overridable Overloads Sub Dispose(ByVal disposing As Boolean)

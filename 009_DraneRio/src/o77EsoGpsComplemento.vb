@@ -728,13 +728,14 @@ Friend Class o77EsoGpsComplemento : Implements IDisposable
     End Sub
 
     ''' <summary>
-    ''' This only drops the references. Close is not called, so the connection stays open for the
+    ''' This closes the recordset and drops the references. The connection is not closed, so it stays open for the
     ''' code that passed it in.
     ''' </summary>
     Private Sub Class_Terminate_VB6()
 
         On Error Resume Next
 
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
 

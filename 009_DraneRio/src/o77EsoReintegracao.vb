@@ -1129,11 +1129,12 @@ Err_Function:
     End Sub
 
     ''' <summary>
-    ''' Only drops the references. No Close is called on the recordset or on the connection, which
+    ''' Closes the recordset and drops the references. No Close is called on the connection, which
     ''' belongs to whoever set BDConexao.
     ''' </summary>
     Private Sub Class_Terminate_VB6()
         On Error Resume Next
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
     End Sub

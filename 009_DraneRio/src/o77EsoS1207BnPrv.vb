@@ -1195,6 +1195,7 @@ LeProximo_Err:
 
         On Error Resume Next
 
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
 

@@ -713,12 +713,13 @@ Trata_Erro:
     End Sub
 
     ''' <summary>
-    ''' Only drops references. The connection belongs to the caller and is not closed here.
+    ''' Closes the recordset and drops references. The connection belongs to the caller and is not closed here.
     ''' </summary>
     Private Sub Class_Terminate_VB6()
 
         On Error Resume Next
 
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
 

@@ -585,6 +585,7 @@ Trata_Erro:
     Private Sub Class_Terminate_VB6()
         'Destroi variaveis
         On Error Resume Next
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
     End Sub

@@ -1168,6 +1168,7 @@ ErrorHandler:
 	Private Sub Class_Terminate_VB6()
 		On Error Resume Next
 		
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mCnx = Nothing
 		

@@ -1146,7 +1146,7 @@ Exclui_Erro:
 		'--------------------------------------------------------------------------------
 	End Sub
 	''' <summary>
-	''' Only the references are dropped here. The connection came in through BDConexao and is not
+	''' The recordset is closed and the references dropped here. The connection came in through BDConexao and is not
 	''' closed by this class.
 	''' </summary>
 	Private Sub Class_Terminate_VB6()
@@ -1156,6 +1156,7 @@ Exclui_Erro:
 		'--------------------------------------------------------------------------------
 		On Error Resume Next
 
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mCnx = Nothing
 	End Sub

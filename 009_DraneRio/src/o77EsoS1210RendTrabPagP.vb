@@ -631,6 +631,7 @@ ErroExclui:
     Private Sub Class_Terminate_VB6()
         On Error Resume Next
 
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
 

@@ -669,6 +669,7 @@ Exclui_Err:
     Private Sub Class_Terminate_VB6()
         On Error Resume Next
 
+        FechaRecordset(mDset)
         mDset = Nothing
 
         mCnx = Nothing

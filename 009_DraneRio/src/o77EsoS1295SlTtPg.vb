@@ -904,8 +904,9 @@ TrataErro:
 
         On Error Resume Next
 
-        ' Only the references are dropped here. The connection belongs to the caller and is not
+        ' The recordset is closed and the references dropped here. The connection belongs to the caller and is not
         ' closed.
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
 

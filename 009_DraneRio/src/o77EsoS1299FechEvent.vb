@@ -1019,12 +1019,13 @@ oExclui_Error:
 	End Sub
 	
 	''' <summary>
-	''' Only drops the references. The connection is never closed here, so a connection passed in
+	''' Closes the recordset and drops the references. The connection is never closed here, so a connection passed in
 	''' through BDConexao stays open for its owner.
 	''' </summary>
 	Private Sub Class_Terminate_VB6()
 		
 		On Error Resume Next
+		FechaRecordset(mDset)
 		mDset = Nothing
 		
 		mCnx = Nothing

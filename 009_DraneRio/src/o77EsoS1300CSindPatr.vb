@@ -681,7 +681,8 @@ L0:     '--
 
     Private Sub Class_Terminate_VB6()
         On Error Resume Next
-        ' Only the references are dropped; nothing is closed here.
+        ' The recordset is closed and the references dropped; the connection is not closed here.
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
     End Sub

@@ -1833,6 +1833,7 @@ VB6_ErrorHandler:
     ''' </summary>
     Private Sub Class_Terminate_VB6()
         On Error Resume Next
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
     End Sub

@@ -1050,13 +1050,14 @@ Trata_Erro:
 	End Sub
 
     ''' <summary>
-    ''' Only the references are dropped here. The caller's connection stays open.
+    ''' The recordset is closed and the references dropped here. The caller's connection stays open.
     ''' </summary>
     Private Sub Class_Terminate_VB6()
         'Encerra todos os objetos instanciados para o objeto
 
         On Error Resume Next
 
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
 

@@ -611,8 +611,8 @@ Exclui_Erro:
     End Sub
 
     ''' <summary>
-    ''' Only the references are dropped here. The connection passed in through BDConexao is not
-    ''' closed.
+    ''' The recordset is closed and the references dropped here. The connection passed in through
+    ''' BDConexao is not closed.
     ''' </summary>
     Private Sub Class_Terminate_VB6()
 
@@ -620,6 +620,7 @@ Exclui_Erro:
 
         '--- libera objetos do recordset ---
 
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
 

@@ -667,9 +667,10 @@ TrataErro:
         On Error Resume Next
 
         'fecha os objetos
+        FechaRecordset(mDset)
         mDset = Nothing
-        ' Only the references are dropped and Close is never called, so the connection given
-        ' through BDConexao stays open for its owner.
+        ' Close is never called on the connection, so the one given through BDConexao stays open for
+        ' its owner.
         mCnx = Nothing
 
     End Sub

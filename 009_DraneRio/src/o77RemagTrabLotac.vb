@@ -524,6 +524,7 @@ L0:
         On Error Resume Next
         ' Drops this object's references. Dispose(True) and Dispose(False) both end here, since
         ' disposing is not checked.
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
     End Sub

@@ -500,12 +500,13 @@ L0:
     End Sub
 
     ''' <summary>
-    ''' Only the recordset reference is released; the connection given through BD is never closed by
+    ''' The recordset is closed and its reference released; the connection given through BD is never closed by
     ''' this class.
     ''' </summary>
     Private Sub Class_Terminate_VB6()
         'Termino
         On Error Resume Next
+		FechaRecordset(mvarDset)
 		mvarDset = Nothing
 	End Sub
 	
