@@ -183,6 +183,7 @@ Friend Class o77ESOS1005Estabel
 		End With
 		'Movendo conteúdo do banco para o objeto
 		If Not mDset.EOF Then sMoveDados()
+		If Not mDset.EOF Then BuscaRegHistorico = True
 		'Fim da TAG ESO_S1005_TAB_ESTABELECIMENTO
 ExitProperty: 
 		' The set is released here, so a LeProximo after this method returns 1 instead of moving
@@ -780,6 +781,7 @@ TrataErro:
 			Else
 				HmOperacao = dSet.Fields("Operacao").Value
 			End If
+			BuscaChaveHistorico = True
 		End If
 		'Fim da TAG ESO_S1005_TAB_ESTABELECIMENTO
 ExitProperty: 

@@ -247,6 +247,7 @@ Partial Friend Class o77ESOS1010Rubrica
 			Else
 				HmOperacao = CStr(xDset.Fields("Operacao").Value)
 			End If
+			BuscaChaveHistorico = True
 
 
 		End If
@@ -301,6 +302,7 @@ BuscachaveTrata:
 		' The fields are copied only when a row exists. Otherwise they keep their earlier values.
 		If Not mDset.EOF Then
 			Call sMoveDados()
+			BuscaRegHistorico = True
 		End If
 BuscaRegSai:
 		' mDset is released on every exit, so the recordset does not outlive this call.

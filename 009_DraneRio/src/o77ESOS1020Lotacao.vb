@@ -202,6 +202,7 @@ Friend Class o77ESOS1020Lotacao
 		If mDset.EOF Then
 		Else
 			Call sMoveDados()
+			BuscaRegHistorico = True
 		End If
 Sai: 
 
@@ -643,6 +644,7 @@ RefazSet:
 			Else
 				HmChaveAlteracao = rNew.Fields("ChaveAlteracao").Value
 			End If
+			BuscaChaveHistorico = True
 		End If
 Sai: 
 

@@ -86,6 +86,7 @@ Friend Class o77ESOS1030Cargos
 
         If mDset.EOF = False Then
             Call sMoveDados()
+            BuscaRegHistorico = True
         End If
 TrataEOF:
         ' This is the field mDset, not a local one. After this call a set opened by MontaSet can

@@ -1212,6 +1212,7 @@ TrataErro:
             Else
                 HmsitCarr = rsHistorico.Fields("sitCarr").Value
             End If
+            BuscaChaveHistorico = True
         End If
 
 SaiDaFuncao: 
@@ -1262,6 +1263,7 @@ TrataErro:
 
         If Not mDset.EOF Then
             sMoveDados()
+            BuscaRegHistorico = True
         Else
             '--- Não encontrou nada
         End If

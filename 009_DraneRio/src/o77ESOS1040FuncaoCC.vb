@@ -113,6 +113,7 @@ Friend Class o77ESOS1040FuncaoCC
 		If mDset.EOF Then
 		Else
 			Call sMoveDados()
+			BuscaRegHistorico = True
 		End If
 		
 SaiFunction: 
@@ -221,6 +222,7 @@ Trata_Erro:
 			Else
 				HmCodCBO = CInt(wDset.Fields.Item("CodCBO").Value)
 			End If
+			BuscaChaveHistorico = True
 			
 			
 		End If

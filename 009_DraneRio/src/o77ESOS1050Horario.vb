@@ -1439,6 +1439,7 @@ Function BuscaChaveHistorico() As Boolean
 		Else
 			HmOperacao = t_rs.Fields("Operacao").Value
 		End If
+		BuscaChaveHistorico = True
 	End If
 L_Final:
 	t_rs = Nothing
@@ -1489,6 +1490,7 @@ Function BuscaRegHistorico() As Boolean
 
 	If mDset.EOF = False Then
 		sMoveDados()
+		BuscaRegHistorico = True
 	End If
 
 L_Final:

@@ -697,6 +697,7 @@ TrataErro:
             Else
                 HmcaEPI = bReg.Fields("caEPI").Value
             End If
+            BuscaChaveHistorico = True
 
         End If
 
@@ -927,6 +928,7 @@ TrataErro:
         If mDset.EOF Then
         Else
             sMoveDados()
+            BuscaRegHistorico = True
         End If
 
 exit_function:

@@ -760,6 +760,7 @@ ErrorHandler:
             Else
                 Me.Hmobservacao = CStr(oRs.Fields("Observacao").Value)
             End If
+            BuscaChaveHistorico = True
         End If
 
 
@@ -1373,6 +1374,7 @@ ErrorHandler:
 
         If Not mDset.EOF Then
             Call sMoveDados()
+            BuscaRegHistorico = True
         End If
 
 SaidaDaFuncao:
