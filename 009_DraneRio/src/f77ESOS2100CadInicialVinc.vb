@@ -127,9 +127,7 @@ Partial Friend Class f77ESOS2100CadInicialVinc
         End If
 ' Every path, including errors, ends here so the mouse pointer is always restored.
 Rotfim:
-        If Not lRst Is Nothing Then
-            If lRst.State <> ObjectStateEnum.adStateClosed Then lRst.Close()
-        End If
+        FechaRecordset(lRst)
         MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 Roterro:
@@ -216,9 +214,7 @@ Roterro:
 
         End If
 Rotfim:
-        If Not lRst Is Nothing Then
-            If lRst.State <> ObjectStateEnum.adStateClosed Then lRst.Close()
-        End If
+        FechaRecordset(lRst)
         MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 Rotina_Erro:

@@ -352,8 +352,8 @@ Partial Friend Class f77ESOSAfastLegais
         lRst2 = Nothing
         Exit Sub
 Err_:
-        If lRst1 IsNot Nothing AndAlso lRst1.State = ADODB.ObjectStateEnum.adStateOpen Then lRst1.Close()
-        If lRst2 IsNot Nothing AndAlso lRst2.State = ADODB.ObjectStateEnum.adStateOpen Then lRst2.Close()
+        FechaRecordset(lRst1)
+        FechaRecordset(lRst2)
         iRetorno = oErr.CR_ExibeErros(Err.Number, Err.Description, vbOKOnly Or vbCritical, "Exportação XML ambiente eSocial Lin.: " & Erl, (0))
 
     End Sub

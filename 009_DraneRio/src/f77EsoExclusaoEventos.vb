@@ -129,7 +129,7 @@ Friend Class f77EsoExclusaoEventos
             End If
         End If
 Saida:
-		If Not (lsExc Is Nothing) AndAlso lsExc.State = ADODB.ObjectStateEnum.adStateOpen Then lsExc.Close()
+		FechaRecordset(lsExc)
 		lsExc = Nothing
 		MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
 		Exit Sub
@@ -640,7 +640,7 @@ TrataErro:
 		End If
 		
 Saida:
-		If Not (rsLcp Is Nothing) AndAlso rsLcp.State = ADODB.ObjectStateEnum.adStateOpen Then rsLcp.Close()
+		FechaRecordset(rsLcp)
 		rsLcp = Nothing
 		
         Exit Sub

@@ -399,7 +399,7 @@ ErrorHandler:
         '
 SaiFuncao:
         On Error Resume Next
-        If Not dset Is Nothing Then If (dset.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then dset.Close()
+        FechaRecordset(dset)
         Exit Function
         '
 ErrorHandler:

@@ -941,7 +941,7 @@ L122:
 L123: 
 		fGeraEmpregadoDetalheDescontos = True
 SaiFuncao: 
-		If rsGrupamento IsNot Nothing AndAlso rsGrupamento.State = ADODB.ObjectStateEnum.adStateOpen Then rsGrupamento.Close()
+		FechaRecordset(rsGrupamento)
 		Exit Function
 ErrTrata: 
 		vbErro = CR77Lib.oErr.CR_TrataErros(Err.Number, ErrorToString(), 0, "GeraEmprDetalheDescontos - Matr: " & dsetgro.Fields("pesMatrExterna").Value)

@@ -171,7 +171,7 @@ Friend Class o76HorarioDia
 		' not 0, never reach the grouping.
 		If mCtrFaseGer = 0 Then
 			mCodJorESocial = ""
-			Call sFechaDset()
+			FechaRecordset(mDset)
 			mDset = Nothing
 			
 			mDset = New ADODB.Recordset
@@ -751,7 +751,7 @@ L0:
 		End If
 		
 		
-        Call sFechaDset()
+        FechaRecordset(mDset)
         mDset = Nothing
 		
 		mDset = New ADODB.Recordset
@@ -1233,7 +1233,7 @@ L0:
 		End If
 		
 		
-        Call sFechaDset()
+        FechaRecordset(mDset)
         mDset = Nothing
 		
 		mDset = New ADODB.Recordset
@@ -1296,7 +1296,7 @@ L0:
         End If
 
 
-        Call sFechaDset()
+        FechaRecordset(mDset)
         mDset = Nothing
 
         mDset = New ADODB.Recordset
@@ -1390,7 +1390,7 @@ L0:
 		mBuscaChave = True
 L1: 
 		
-		If rBC IsNot Nothing AndAlso rBC.State <> 0 Then rBC.Close()
+		FechaRecordset(rBC)
 		rBC = Nothing
 		Exit Function
 L2: 
@@ -2101,10 +2101,6 @@ L0:
 			End If
 		End If
 	End Sub
-	Private Sub sFechaDset()
-		On Error Resume Next
-		If mDset IsNot Nothing AndAlso mDset.State <> 0 Then mDset.Close()
-	End Sub
 	' cria os metodos de inicializacao e terminacao da classe
 	Private Sub Class_Initialize_VB6()
     End Sub
@@ -2114,7 +2110,7 @@ L0:
     ''' </summary>
     Private Sub Class_Terminate_VB6()
         On Error Resume Next
-        Call sFechaDset()
+        FechaRecordset(mDset)
         mDset = Nothing
     End Sub
 

@@ -67,9 +67,7 @@ Friend Class o76Horarios
             Exit Sub
         End If
 
-        If Not mDset Is Nothing Then
-            If (mDset.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then mDset.Close()
-        End If
+        FechaRecordset(mDset)
         mDset = Nothing
         mDset = New ADODB.Recordset
 
@@ -827,9 +825,7 @@ TrataErro:
     ''' </summary>
     Private Sub Class_Terminate_VB6()
         On Error Resume Next
-        If Not mDset Is Nothing Then
-            If (mDset.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then mDset.Close()
-        End If
+        FechaRecordset(mDset)
         mDset = Nothing
     End Sub
 

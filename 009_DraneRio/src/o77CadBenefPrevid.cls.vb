@@ -265,7 +265,7 @@ Friend Class o77CadBenefPrevid
         End If
 
 Sai:
-        If Not RdoAux Is Nothing AndAlso RdoAux.State <> ADODB.ObjectStateEnum.adStateClosed Then RdoAux.Close()
+        FechaRecordset(RdoAux)
         RdoAux = Nothing
         Exit Function
 
@@ -442,7 +442,7 @@ Trata_Erro:
         mBuscaChave = True
 
 Sai:
-        If Not RdoAux Is Nothing AndAlso RdoAux.State <> ADODB.ObjectStateEnum.adStateClosed Then RdoAux.Close()
+        FechaRecordset(RdoAux)
         RdoAux = Nothing
         Exit Function
 
@@ -773,7 +773,7 @@ Trata_Erro:
 
     Private Sub Class_Terminate_VB6()
         On Error Resume Next
-        If Not mDset Is Nothing AndAlso mDset.State <> ADODB.ObjectStateEnum.adStateClosed Then mDset.Close()
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
     End Sub

@@ -383,9 +383,7 @@ Erro_Comando:
         End If
         mBuscaChave = True
 Erro_Retorno:
-        If Not vSet Is Nothing Then
-            If vSet.State <> ADODB.ObjectStateEnum.adStateClosed Then vSet.Close()
-        End If
+        FechaRecordset(vSet)
         vSet = Nothing
         Exit Function
 Erro_Comando:

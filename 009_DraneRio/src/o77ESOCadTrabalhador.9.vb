@@ -116,7 +116,7 @@ Erro_Verifica:
 
         CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Exclui", 0)
         mRetorno = 2
-        If RdoIn IsNot Nothing AndAlso RdoIn.State <> ADODB.ObjectStateEnum.adStateClosed Then RdoIn.Close()
+        FechaRecordset(RdoIn)
     End Sub
     Public Sub LeProximo()
 

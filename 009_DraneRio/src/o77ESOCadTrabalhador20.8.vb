@@ -433,7 +433,7 @@ TrataErro:
 
 TrataErro:
         ErrC = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Exclui", 0)
-        If mDset IsNot Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+        FechaRecordset(mDset)
         mRetorno = 2
 
     End Sub

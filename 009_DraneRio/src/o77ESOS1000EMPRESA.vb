@@ -662,7 +662,7 @@ Friend Class o77ESOS1000EMPRESA
 
         ' Each call replaces the recordset, so LeProximo afterwards walks the new result, not the
         ' earlier one.
-        If Not mDset Is Nothing AndAlso mDset.State <> ADODB.ObjectStateEnum.adStateClosed Then mDset.Close()
+        FechaRecordset(mDset)
         mDset = Nothing
 
         mDset = New ADODB.Recordset
@@ -781,7 +781,7 @@ SaidaFuncao:
         ' Reached after the query attempt on every path, including the translation failure and the
         ' error handler, so the local recordset is closed and its reference released each time.
         On Error Resume Next
-        If Not lRs Is Nothing AndAlso lRs.State <> ADODB.ObjectStateEnum.adStateClosed Then lRs.Close()
+        FechaRecordset(lRs)
         lRs = Nothing
 
         Exit Function
@@ -1494,7 +1494,7 @@ TrataErro:
     ''' </summary>
     Private Sub Class_Terminate_VB6()
         On Error Resume Next
-        If Not mDset Is Nothing AndAlso mDset.State <> ADODB.ObjectStateEnum.adStateClosed Then mDset.Close()
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
 

@@ -196,9 +196,7 @@ Friend Class o77ESOS1000EmpLmEnt
             mRetorno = 2 : Exit Sub
         End If
 
-        If Not mDset Is Nothing Then
-            If (mDset.State And ObjectStateEnum.adStateOpen) <> 0 Then mDset.Close()
-        End If
+        FechaRecordset(mDset)
         mDset = Nothing
         mDset = New ADODB.Recordset
 
@@ -297,9 +295,7 @@ MontaErr:
         mBuscaChave = True
 		
 BuscaSai: 
-        If Not Dset Is Nothing Then
-            If (Dset.State And ObjectStateEnum.adStateOpen) <> 0 Then Dset.Close()
-        End If
+        FechaRecordset(Dset)
         Dset = Nothing
 		
 		Exit Function
@@ -584,9 +580,7 @@ ExcluiErr:
 
         On Error Resume Next
 
-        If Not mDset Is Nothing Then
-            If (mDset.State And ObjectStateEnum.adStateOpen) <> 0 Then mDset.Close()
-        End If
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
 

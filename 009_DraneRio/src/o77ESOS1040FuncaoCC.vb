@@ -228,7 +228,7 @@ Trata_Erro:
 		End If
 		
 SaiFunction: 
-		If wDset IsNot Nothing AndAlso wDset.State = ADODB.ObjectStateEnum.adStateOpen Then wDset.Close()
+		FechaRecordset(wDset)
 		wDset = Nothing
 		Exit Function
 Trata_Erro: 
@@ -581,7 +581,7 @@ Trata_Erro:
 		mBuscaChave = True
 		
 SaiFunction: 
-		If wDset IsNot Nothing AndAlso wDset.State = ADODB.ObjectStateEnum.adStateOpen Then wDset.Close()
+		FechaRecordset(wDset)
 		wDset = Nothing
 		Exit Function
 Trata_Erro: 

@@ -437,9 +437,7 @@ Friend Class o77ESOS1060Estabel
 		
 		' Any earlier set is dropped first, so a failure below leaves no stale rows for LeProximo
 		' to walk.
-		If Not mDset Is Nothing Then
-			If mDset.State <> ObjectStateEnum.adStateClosed Then mDset.Close()
-		End If
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mDset = New Recordset
 		

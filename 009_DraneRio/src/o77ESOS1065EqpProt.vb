@@ -551,9 +551,7 @@ TrataErro:
         mBuscaChave = True
 
 exit_function:
-        If Not bReg Is Nothing Then
-            If bReg.State <> ADODB.ObjectStateEnum.adStateClosed Then bReg.Close()
-        End If
+        FechaRecordset(bReg)
         bReg = Nothing
         Exit Function
 
@@ -702,9 +700,7 @@ TrataErro:
         End If
 
 exit_function:
-        If Not bReg Is Nothing Then
-            If bReg.State <> ADODB.ObjectStateEnum.adStateClosed Then bReg.Close()
-        End If
+        FechaRecordset(bReg)
         bReg = Nothing
         Exit Function
 

@@ -962,7 +962,7 @@ L4:
 
         mBuscaChave = True
 
-L1:     If Not rSet Is Nothing AndAlso rSet.State = ADODB.ObjectStateEnum.adStateOpen Then rSet.Close()
+L1:     FechaRecordset(rSet)
         rSet = Nothing
 
         Exit Function

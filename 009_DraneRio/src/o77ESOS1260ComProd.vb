@@ -1623,9 +1623,7 @@ Trata_Erro:
 
   Private Sub Class_Terminate_VB6()
     On Error Resume Next
-    If Not mDset Is Nothing Then
-      If mDset.State <> 0 Then mDset.Close()
-    End If
+    FechaRecordset(mDset)
     mDset = Nothing
     mCnx = Nothing
   End Sub

@@ -1036,7 +1036,7 @@ TrataErro:
         Exit Sub
 TrataErro:
         Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: ExcluiVinc", 0)
-        If Not lRs Is Nothing AndAlso lRs.State <> 0 Then lRs.Close()
+        FechaRecordset(lRs)
         mRetorno = 2
     End Sub
 

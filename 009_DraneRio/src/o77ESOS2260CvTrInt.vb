@@ -582,7 +582,7 @@ Friend Class o77ESOS2260CvTrInt
 
 ASSINCRONIZADO:
         '-------------------------------------------------
-        If Not rs Is Nothing AndAlso (rs.State And ObjectStateEnum.adStateOpen) <> 0 Then rs.Close()
+        FechaRecordset(rs)
         rs = Nothing
         '-------------------------------------------------
         Exit Function
@@ -675,7 +675,7 @@ NOT_OK:
         '--- fim da verificação
 
         '--- montagem do statement
-        If Not mDset Is Nothing AndAlso (mDset.State And ObjectStateEnum.adStateOpen) <> 0 Then mDset.Close()
+        FechaRecordset(mDset)
         mDset = Nothing
         mDset = New Recordset
 
@@ -801,7 +801,7 @@ NOT_OK:
 
 ASSINCRONIZADO:
         '-------------------------------------------------
-        If Not rs Is Nothing AndAlso (rs.State And ObjectStateEnum.adStateOpen) <> 0 Then rs.Close()
+        FechaRecordset(rs)
         rs = Nothing
         '-------------------------------------------------
 
@@ -868,7 +868,7 @@ NOT_OK:
 
 ASSINCRONIZADO:
         '-------------------------------------------------
-        If Not rs Is Nothing AndAlso (rs.State And ObjectStateEnum.adStateOpen) <> 0 Then rs.Close()
+        FechaRecordset(rs)
         rs = Nothing
         '-------------------------------------------------
 
@@ -1756,7 +1756,7 @@ NOT_OK:
     Private Sub Class_Terminate_VB6()
         'fecha todos os sets abertos.
         On Error Resume Next
-        If Not mDset Is Nothing AndAlso (mDset.State And ObjectStateEnum.adStateOpen) <> 0 Then mDset.Close()
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
     End Sub

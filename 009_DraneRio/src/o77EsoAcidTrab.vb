@@ -899,7 +899,7 @@ Friend Class o77EsoAcidTrab
             Exit Sub
         End If
 
-        If Not mDset Is Nothing AndAlso mDset.State <> ADODB.ObjectStateEnum.adStateClosed Then mDset.Close()
+        FechaRecordset(mDset)
         mDset = Nothing
         mDset = New ADODB.Recordset
 
@@ -1191,7 +1191,7 @@ ExcluiVinc_Err:
 
         oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: ExcluiVinc")
 
-        If Not mvDset Is Nothing AndAlso mvDset.State <> ADODB.ObjectStateEnum.adStateClosed Then mvDset.Close()
+        FechaRecordset(mvDset)
         mRetorno = 2
 
     End Sub
@@ -2138,7 +2138,7 @@ Exclui_Err:
 
         oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Exclui")
 
-        If Not vDset Is Nothing AndAlso vDset.State <> ADODB.ObjectStateEnum.adStateClosed Then vDset.Close()
+        FechaRecordset(vDset)
         mRetorno = 2
 
     End Sub
@@ -2292,7 +2292,7 @@ Exclui_Err:
 
         On Error Resume Next
 
-        If Not mDset Is Nothing AndAlso mDset.State <> ADODB.ObjectStateEnum.adStateClosed Then mDset.Close()
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
 

@@ -228,7 +228,7 @@ Public Sub MontaSet()
 		Exit Sub
 	End If
 
-	If mDset IsNot Nothing AndAlso (mDset.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then mDset.Close()
+	FechaRecordset(mDset)
 	mDset = Nothing
 	mDset = New ADODB.Recordset
 	mSSQL = "SELECT * FROM ESO_ACID_TRAB_PART_ATINGIDA"
@@ -323,7 +323,7 @@ Public Function BuscaChave() As Boolean
 
 Sair: 
 	On Error Resume Next
-	If mRst IsNot Nothing AndAlso (mRst.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then mRst.Close()
+	FechaRecordset(mRst)
 	mRst = Nothing
 
 	Exit Function

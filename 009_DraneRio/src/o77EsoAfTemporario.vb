@@ -1175,7 +1175,7 @@ trata:
         End If
 
         'Cria o objeto Dataset
-        If Not mDset Is Nothing AndAlso mDset.State <> ObjectStateEnum.adStateClosed Then mDset.Close()
+        FechaRecordset(mDset)
         mDset = Nothing
         mDset = New Recordset
 
@@ -2570,7 +2570,7 @@ trata:
 
         On Error Resume Next
 
-        If Not mDset Is Nothing AndAlso mDset.State <> ObjectStateEnum.adStateClosed Then mDset.Close()
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
 

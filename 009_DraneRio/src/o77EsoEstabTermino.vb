@@ -399,7 +399,7 @@ Friend Class o77EsoEstabTermino
 			Exit Sub
 		End If
 		
-		If Not mDset Is Nothing AndAlso mDset.State <> ADODB.ObjectStateEnum.adStateClosed Then mDset.Close()
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mDset = New ADODB.Recordset
 		
@@ -495,7 +495,7 @@ TrataErro:
 		
 		mBuscaChave = True
 L1: 
-		If Not rRecordset Is Nothing AndAlso rRecordset.State <> ADODB.ObjectStateEnum.adStateClosed Then rRecordset.Close()
+		FechaRecordset(rRecordset)
 		rRecordset = Nothing
 		Exit Function
 		
@@ -554,7 +554,7 @@ TrataErro:
 		
 		mBuscaChave = True
 L1: 
-		If Not rRecordset Is Nothing AndAlso rRecordset.State <> ADODB.ObjectStateEnum.adStateClosed Then rRecordset.Close()
+		FechaRecordset(rRecordset)
 		rRecordset = Nothing
 		Exit Function
 		
@@ -1101,7 +1101,7 @@ TrataErro:
 	Private Sub Class_Terminate_VB6()
 		On Error Resume Next
 		
-		If Not mDset Is Nothing AndAlso mDset.State <> ADODB.ObjectStateEnum.adStateClosed Then mDset.Close()
+		FechaRecordset(mDset)
 		mDset = Nothing
 		mCnx = Nothing
 	End Sub

@@ -278,7 +278,7 @@ Class o77EsoExclEventos
         End If
 
 
-        If mDset IsNot Nothing AndAlso mDset.State <> ADODB.ObjectStateEnum.adStateClosed Then mDset.Close()
+        FechaRecordset(mDset)
         mDset = Nothing
         mDset = New ADODB.Recordset
 
@@ -385,7 +385,7 @@ L0:
         '
         mBuscaChave = True
 L1:     On Error Resume Next
-        If vTabGeral IsNot Nothing AndAlso vTabGeral.State <> ADODB.ObjectStateEnum.adStateClosed Then vTabGeral.Close()
+        FechaRecordset(vTabGeral)
         vTabGeral = Nothing
         Exit Function
 
@@ -717,7 +717,7 @@ L0:
     End Sub
     Private Sub Class_Terminate_VB6()
         On Error Resume Next
-        If mDset IsNot Nothing AndAlso mDset.State <> ADODB.ObjectStateEnum.adStateClosed Then mDset.Close()
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
     End Sub

@@ -274,9 +274,7 @@ Friend Class o77EsoGpsAqsProducao
             Exit Sub
         End If
 
-        If Not mDset Is Nothing Then
-            If mDset.State <> ADODB.ObjectStateEnum.adStateClosed Then mDset.Close()
-        End If
+        FechaRecordset(mDset)
         mDset = Nothing
         mDset = New ADODB.Recordset
 
@@ -810,9 +808,7 @@ TrataErro:
         On Error Resume Next
 
 
-        If Not mDset Is Nothing Then
-            If mDset.State <> ADODB.ObjectStateEnum.adStateClosed Then mDset.Close()
-        End If
+        FechaRecordset(mDset)
         mDset = Nothing
         mCnx = Nothing
 

@@ -409,9 +409,7 @@ Friend Class o77EsoGpsComplemento : Implements IDisposable
         mBuscaChave = True
 
       L1:
-        If Not dSet Is Nothing Then
-            If dSet.State <> ADODB.ObjectStateEnum.adStateClosed Then dSet.Close()
-        End If
+        FechaRecordset(dSet)
         dSet = Nothing
         Exit Function
 
