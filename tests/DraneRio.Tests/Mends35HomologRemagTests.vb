@@ -10,10 +10,6 @@ Imports Xunit
 <Collection("DraneRio")>
 Public Class Mends35HomologRemagTests
 
-    Private Shared Function Valor(pSql As String) As Object
-        Return CR77LibLogin.HSIS.BDConexao.Execute(pSql).Fields(0).Value
-    End Function
-
     ' o77HomologHeader.sMoveDados: a header loaded by MontaSet and saved in update mode keeps its
     ' employer and tomador inscriptions.
     <Fact>
@@ -34,7 +30,7 @@ Public Class Mends35HomologRemagTests
                 Assert.Equal(0, CInt(o.Retorno))
 
                 Assert.Equal("M35 HEADER ALTERADO|1|12345678000190|2|98765432000110",
-                             Valor("SELECT NomeColaborador || '|' || TpInscrEmpr || '|' || InscrEmpr || '|' || TpInscrTom || '|' || InscrTom " &
+                             Painel2Tests.Sql("SELECT NomeColaborador || '|' || TpInscrEmpr || '|' || InscrEmpr || '|' || TpInscrTom || '|' || InscrTom " &
                                    "FROM HOMOLOG_HEADER WHERE CodEmpresa = '01' AND CodPessoa = 99035"))
             Finally
                 Sessao.Executa("DELETE FROM HOMOLOG_HEADER WHERE CodEmpresa = '01' AND CodPessoa = 99035")
@@ -58,7 +54,7 @@ Public Class Mends35HomologRemagTests
                 o.Salva(2)
                 Assert.Equal(0, CInt(o.Retorno))
 
-                Assert.Equal("22222222222222", Valor("SELECT rtlInscrTom FROM REMAG_TRAB_LOTAC WHERE rtlCodPessoa = 99035"))
+                Assert.Equal("22222222222222", Painel2Tests.Sql("SELECT rtlInscrTom FROM REMAG_TRAB_LOTAC WHERE rtlCodPessoa = 99035"))
             Finally
                 Sessao.Executa("DELETE FROM REMAG_TRAB_LOTAC WHERE rtlCodPessoa = 99035")
             End Try
@@ -84,7 +80,7 @@ Public Class Mends35HomologRemagTests
                 o.Salva(2)
                 Assert.Equal(0, CInt(o.Retorno))
 
-                Assert.Equal("11111111111111", Valor("SELECT rtlInscrTom FROM REMAG_TRAB_LOTAC WHERE rtlCodPessoa = 99035"))
+                Assert.Equal("11111111111111", Painel2Tests.Sql("SELECT rtlInscrTom FROM REMAG_TRAB_LOTAC WHERE rtlCodPessoa = 99035"))
             Finally
                 Sessao.Executa("DELETE FROM REMAG_TRAB_LOTAC WHERE rtlCodPessoa = 99035")
             End Try
@@ -109,7 +105,7 @@ Public Class Mends35HomologRemagTests
                 o.Salva()
                 Assert.Equal(2, CInt(o.Retorno))
 
-                Assert.Equal("M35 ANTIGO", Valor("SELECT COALESCE(string_agg(rmlNomeColab, '|'), '(nenhum)') FROM REMAG_LOG WHERE rmlCodPessoa = 99035"))
+                Assert.Equal("M35 ANTIGO", Painel2Tests.Sql("SELECT COALESCE(string_agg(rmlNomeColab, '|'), '(nenhum)') FROM REMAG_LOG WHERE rmlCodPessoa = 99035"))
             Finally
                 Sessao.Executa("DELETE FROM REMAG_LOG WHERE rmlCodPessoa = 99035")
             End Try

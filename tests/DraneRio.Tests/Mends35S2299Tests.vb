@@ -11,10 +11,6 @@ Public Class Mends35S2299Tests
 
     Private Const CHAVE As String = "T35S2299"
 
-    Private Shared Function Valor(pSql As String) As Object
-        Return CR77LibLogin.HSIS.BDConexao.Execute(pSql).Fields(0).Value
-    End Function
-
     ''' <summary>The test's row (intermittent work days pDias, consignment flag pIdConsig) loaded by MontaSet.</summary>
     Private Shared Function Carrega(pDias As Integer, pIdConsig As String) As o77EsoS2299Rem
         Sessao.Executa("INSERT INTO ESO_S2299_REMUN (DataGeracao, HoraGeracao, CodEmpresa, Competencia, NroFilial, chvIdentificacao, " &
@@ -46,8 +42,8 @@ Public Class Mends35S2299Tests
                 o.Exportado = "S"
                 o.Salva(2)
                 Assert.Equal(0, CInt(o.Retorno))
-                Assert.Equal("S", CStr(Valor("SELECT Exportado FROM ESO_S2299_REMUN WHERE chvIdentificacao = '" & CHAVE & "'")))
-                Assert.Equal(7, CInt(Valor("SELECT infQtdDiasTrabInterm FROM ESO_S2299_REMUN WHERE chvIdentificacao = '" & CHAVE & "'")))
+                Assert.Equal("S", CStr(Painel2Tests.Sql("SELECT Exportado FROM ESO_S2299_REMUN WHERE chvIdentificacao = '" & CHAVE & "'")))
+                Assert.Equal(7, CInt(Painel2Tests.Sql("SELECT infQtdDiasTrabInterm FROM ESO_S2299_REMUN WHERE chvIdentificacao = '" & CHAVE & "'")))
             Finally
                 Sessao.Executa("DELETE FROM ESO_S2299_REMUN WHERE chvIdentificacao = ?", CHAVE)
             End Try
@@ -65,7 +61,7 @@ Public Class Mends35S2299Tests
                 o.idConsig = "S"
                 o.Salva(2)
                 Assert.Equal(0, CInt(o.Retorno))
-                Assert.Equal("S", CStr(Valor("SELECT idConsig FROM ESO_S2299_REMUN WHERE chvIdentificacao = '" & CHAVE & "'")))
+                Assert.Equal("S", CStr(Painel2Tests.Sql("SELECT idConsig FROM ESO_S2299_REMUN WHERE chvIdentificacao = '" & CHAVE & "'")))
             Finally
                 Sessao.Executa("DELETE FROM ESO_S2299_REMUN WHERE chvIdentificacao = ?", CHAVE)
             End Try

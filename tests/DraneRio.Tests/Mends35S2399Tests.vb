@@ -9,10 +9,6 @@ Imports Xunit
 <Collection("DraneRio")>
 Public Class Mends35S2399Tests
 
-    Private Shared Function Valor(pSql As String) As Object
-        Return CR77LibLogin.HSIS.BDConexao.Execute(pSql).Fields(0).Value
-    End Function
-
     ' o77EsoS2399Rem.Exclui, as the S-2399 screen deletes a grid row: the header's judicial
     ' process, other-employment and health-plan rows go with it, as ExcluiVinc's do.
     <Fact>
@@ -43,9 +39,9 @@ Public Class Mends35S2399Tests
                     .Exclui()
                     Assert.Equal(0, CInt(.Retorno))
                 End With
-                Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM ESO_S2399_REMUN WHERE" & sChave)))
+                Assert.Equal(0, CInt(Painel2Tests.Sql("SELECT COUNT(*) FROM ESO_S2399_REMUN WHERE" & sChave)))
                 For Each sTab As String In vFilhos
-                    Assert.True(CInt(Valor("SELECT COUNT(*) FROM " & sTab & " WHERE" & sChave)) = 0, sTab)
+                    Assert.True(CInt(Painel2Tests.Sql("SELECT COUNT(*) FROM " & sTab & " WHERE" & sChave)) = 0, sTab)
                 Next
             Finally
                 If CR77LibLogin.HSIS.BDConexao IsNot Nothing Then
@@ -127,7 +123,7 @@ Public Class Mends35S2399Tests
                     .Salva(2)
                     Assert.Equal(0, CInt(.Retorno))
                 End With
-                Assert.Equal(New Date(2026, 1, 10), CDate(Valor("SELECT emrDataRegistro FROM ESO_SAU_LOT_CARGO_RISCO WHERE" & sChave)))
+                Assert.Equal(New Date(2026, 1, 10), CDate(Painel2Tests.Sql("SELECT emrDataRegistro FROM ESO_SAU_LOT_CARGO_RISCO WHERE" & sChave)))
             Finally
                 If CR77LibLogin.HSIS.BDConexao IsNot Nothing Then
                     CR77LibLogin.HSIS.BDConexao.Execute("DELETE FROM ESO_SAU_LOT_CARGO_RISCO WHERE" & sChave)
