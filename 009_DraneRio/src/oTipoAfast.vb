@@ -187,6 +187,7 @@ Friend Class oTipoAfast
         ' Closes the previous recordset so that calling MontaSet again does not leave the old one
         ' open.
         If Not mvarDset Is Nothing Then mvarDset.Close()
+        mvarDset = Nothing
 
         pCriterio = "SELECT * FROM TIPO_AFASTAMENTO"
 
