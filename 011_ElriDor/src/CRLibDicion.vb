@@ -606,6 +606,7 @@ Trata_ErroV:
         ' DiaSemana must use the same numbering Weekday6 gives with first day 1.
         Dim lDia As Short = VBLibrary.VB6Support.Weekday6(Today, 1)
         Dim lHora As String
+        Dim lHoraAtual As String
         Dim lRs As ADODB.Recordset
         Dim lHor1, lMin1 As Short
         Dim lTimes As Short
@@ -652,6 +653,7 @@ Trata_ErroV:
                 Exit Do
             ElseIf lHora < lRs.Fields("iniciorestricao").Value Then
                 lTimes = 0
+                lHoraAtual = lHora
                 ' Counts whole minutes until the restriction starts, at most 5. For example, 1357
                 ' against a start of 1400 gives lTimes = 3 and a "3 Minutos" warning. A start six
                 ' or more minutes away reaches lTimes = 6 and shows nothing.
@@ -675,6 +677,7 @@ Trata_ErroV:
                     lHora = Right("0" & lHor1, 2) & Right("0" & lMin1, 2)
 
                 Loop
+                lHora = lHoraAtual
                 If lTimes <= 5 Then
                     If lTimes = 1 Then
                         oErr.CR_Msg(852, vbCritical, "Crítica  (" & lTimes & " Minuto)")
@@ -755,7 +758,7 @@ Trata_ErroV:
                     GoTo Trata_Erro
                 End If
             End With
-            DC_f77SalvaEntradaModulo = False
+            DC_f77SalvaEntradaModulo = True
         End If
 
 Trata_Erro:
@@ -829,7 +832,7 @@ Trata_ErroV:
             i = i + 1
         Loop While i <= 12
 
-        fGetTipo = 0
+        fGetTipo = i
 
     End Function
 
