@@ -65,6 +65,8 @@ Partial Friend Class DIC_ConvBD
 
 Erro_Fim:
 
+        On Error Resume Next
+        oDB.Close()
         oDB = Nothing
         oDBTabs = Nothing
 
@@ -136,6 +138,7 @@ Erro:
         DoEvents6()
         '-----------------------------------------------------------------------
         lnNumLin = 0
+        lrReg.Close()
         lsSQL = "SELECT * FROM DCN_CAMPO"
         lrReg = CRLibCnx.ORIG.Cnx.Execute(lsSQL, , 0)
         Do While Not lrReg.EOF
@@ -167,6 +170,7 @@ Erro:
         Call oProgresso.CR_SetProgresso("", 30)
         '-----------------------------------------------------------------------
         lnNumLin = 0
+        lrReg.Close()
         lsSQL = "SELECT * FROM DCN_INDICE"
         lrReg = CRLibCnx.ORIG.Cnx.Execute(lsSQL, , 0)
         Do While Not lrReg.EOF
@@ -190,6 +194,7 @@ Erro:
         Call oProgresso.CR_SetProgresso("", 45)
         '-----------------------------------------------------------------------
         lnNumLin = 0
+        lrReg.Close()
         lsSQL = "SELECT * FROM DCN_CMPINDICE"
         lrReg = CRLibCnx.ORIG.Cnx.Execute(lsSQL, , 0)
         Do While Not lrReg.EOF
@@ -212,6 +217,7 @@ Erro:
         Call oProgresso.CR_SetProgresso("", 60)
         '-----------------------------------------------------------------------
         lnNumLin = 0
+        lrReg.Close()
         lsSQL = "SELECT * FROM DCN_TIPODADO"
         lrReg = CRLibCnx.ORIG.Cnx.Execute(lsSQL, , 0)
         Do While Not lrReg.EOF
@@ -234,6 +240,7 @@ Erro:
         Call oProgresso.CR_SetProgresso("", 75)
         '-----------------------------------------------------------------------
         lnNumLin = 0
+        lrReg.Close()
         lsSQL = "SELECT * FROM DCN_RELATORIO"
         lrReg = CRLibCnx.ORIG.Cnx.Execute(lsSQL, , 0)
         Do While Not lrReg.EOF
@@ -255,6 +262,7 @@ Erro:
         Call oProgresso.CR_SetProgresso("", 90)
         '-----------------------------------------------------------------------
         lnNumLin = 0
+        lrReg.Close()
         lsSQL = "SELECT * FROM DCN_IMPORTACAO"
         lrReg = CRLibCnx.ORIG.Cnx.Execute(lsSQL, , 0)
         Do While Not lrReg.EOF
@@ -275,6 +283,7 @@ Erro:
 
         Loop
 
+        lrReg.Close()
         Call oProgresso.CR_SetProgresso("", 100)
         DoEvents6()
 
@@ -292,6 +301,7 @@ Erro:
 
 Resume_Erro:
         Me.MousePointer = 0
+        If Not lrReg Is Nothing AndAlso lrReg.State = ADODB.ObjectStateEnum.adStateOpen Then lrReg.Close()
 
 
     End Function
@@ -519,6 +529,10 @@ Resume_Erro:
 
         ' Only rows with griPropSentenca=1 are replaced here; the destination's other rows in this
         ' table stay as they are.
+        lsSQL = "DELETE FROM GRL_INFALVO_CLAUSULA WHERE griCodInfAlvo IN"
+        lsSQL = lsSQL & " (SELECT griCodInfAlvo FROM GRL_INFOR_ALVO_N WHERE griPropSentenca=1)"
+        CRLibCnx.DEST.Cnx.Execute(lsSQL)
+
         lsSQL = "DELETE FROM " & lsTabela
         lsSQL = lsSQL & " WHERE griPropSentenca=1"
         CRLibCnx.DEST.Cnx.Execute(lsSQL)
@@ -646,7 +660,7 @@ Resume_Erro:
         lrReg = CRLibCnx.ORIG.Cnx.Execute(lsSQL, , 0)
         Do While Not lrReg.EOF
             lnNumLin = lnNumLin + 1
-            Call oProgresso.CR_SetProgresso(lnNumLin, 96)
+            Call oProgresso.CR_SetProgresso(lnNumLin, 97)
             lsSQL = "INSERT INTO " & lsTabela
             lsSQL = lsSQL & " VALUES ("
             lsSQL = lsSQL & Me.fChecaCampo(lrReg.Fields("atrCodAtributo").Value, 3)
@@ -1089,7 +1103,7 @@ Erro:
             ' into a silent exit.
             .CancelError = True
             .DefaultExt = ".mdb"
-            .FileName = "HumBDIni77.mdb"
+            .FileName = "HumDBIni77.mdb"
             .DialogTitle = "Abre BD MS Access"
             .Filter = "MS Access (*.mdb)|*.mdb"
             .InitDir = VisualBasic6_Support.App6.Path
@@ -1304,7 +1318,9 @@ Erro:
         MDIDicionario.Toolbar.Buttons(2).Enabled = True
         MDIDicionario.mnuArqOpc(6).Enabled = True
 
+        If CRLibCnx.DEST.Cnx.State = ADODB.ObjectStateEnum.adStateOpen Then CRLibCnx.DEST.Cnx.Close()
         CRLibCnx.DEST.Cnx = Nothing
+        If CRLibCnx.ORIG.Cnx.State = ADODB.ObjectStateEnum.adStateOpen Then CRLibCnx.ORIG.Cnx.Close()
 
         gobjSvcPck = Nothing
 
