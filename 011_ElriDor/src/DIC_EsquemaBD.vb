@@ -133,8 +133,9 @@ ERRO_EH:
         Next 'Tabelas
         fSetPermiteStrNula = True
 saida:
-		oDB = Nothing
 		oTabs = Nothing
+		If Not oDB Is Nothing Then oDB.Close()
+		oDB = Nothing
 		Exit Function
 
 ERRO_EH:
@@ -175,6 +176,7 @@ ERRO_EH:
 		lsTrataNull = ""
 		lsNotNull = ""
 		liTotTab = 0
+		DropTab = ""
 
 		If chkPV.Value = System.Windows.Forms.CheckState.Checked Then
 			lsFimScript = ";"
@@ -192,8 +194,7 @@ ERRO_EH:
             End If
 
             lsScript = ""
-            ' DropTab is cleared only when the table part is generated; in index-only mode it
-            ' keeps its earlier value.
+            ' DropTab is cleared again before the table part is generated.
             DropTab = ""
             '================================================================================================
             With oCampo
@@ -244,9 +245,9 @@ ERRO_EH:
                     End If
 
                     ' Names are padded with spaces (character 32) to column 40, measured on the
-                    ' dictionary name; a 12-character name gets 28 spaces. Columns after the first
+                    ' generated name; a 12-character name gets 28 spaces. Columns after the first
                     ' get one leading space through lsComando.
-                    lsScript = lsScript & lsComando & lsNomeCampo & String6(40 - Len6(.Nome), 32) & lsTpDado & lsNotNull & "," & Chr(13) & Chr(10)
+                    lsScript = lsScript & lsComando & lsNomeCampo & String6(40 - Len6(lsNomeCampo), 32) & lsTpDado & lsNotNull & "," & Chr(13) & Chr(10)
                     lsComando = " "
                     .LeProximo()
                 End While
@@ -290,7 +291,7 @@ ERRO_EH:
             ' Retorno 1 means the table has no indexes, and the table script is returned alone.
             ' Any other nonzero value is treated as a failure.
             If .Retorno = 1 Then
-                fGeraScriptTab = lsScript
+                fGeraScriptTab = lsScript & " "
                 Exit Function
             End If
 
@@ -415,6 +416,8 @@ ERRO_EH:
                 lsTxFinal = lsTxFinal & lsChar
             End If
         Next
+		lsTxFinal = RTrim(lsTxFinal)
+		If Strings.Right(lsTxFinal, 1) = ";" Then lsTxFinal = Strings.Left(lsTxFinal, Len6(lsTxFinal) - 1)
 		fLimpaScript = lsTxFinal
 
 	End Function
@@ -450,7 +453,7 @@ ERRO_EH:
         With CMDialog1
             .CancelError = True
             .DefaultExt = ".mdb"
-            .FileName = "HumBDIni77.mdb"
+            .FileName = "HumDBIni77.mdb"
             .DialogTitle = "Abre BD MS Access"
             .Filter = "MS Access (*.mdb)|*.mdb"
             .InitDir = App6.Path
@@ -461,7 +464,7 @@ ERRO_EH:
         ' Only a substring of the upper-cased path is tested, so any folder or file name
         ' containing it passes.
         If InStr(UCase(txBDEstrutura.Text), "HUMDBINI77.MDB") = 0 Then
-            MsgBox6("Banco de inicialização deve ser HumBDIni77.mdb", MsgBoxStyle.Critical, "Crítica")
+            MsgBox6("Banco de inicialização deve ser HumDBIni77.mdb", MsgBoxStyle.Critical, "Crítica")
             Exit Sub
         End If
 
@@ -479,6 +482,7 @@ ERRO_EH:
 
         If Not fExisteDicionario(CRLibCnx.ORIG.Cnx) Then
             MsgBox6("Dicionário inexistente no BD!", MsgBoxStyle.Critical, "Crítica")
+            CRLibCnx.ORIG.Cnx.Close()
             Exit Sub
         End If
 
@@ -641,8 +645,8 @@ Erro_Conexao:
                 .ShowSave()
                 ' With CancelError on, cancelling the dialog raises error 32755, which the handler
                 ' turns into a silent exit.
-                If InStr(.FileName, ".") Then
-                    lsArqBase = Strings.Left(.FileName, InStr(.FileName, ".") - 1)
+                If InStrRev(.FileName, ".") > InStrRev(.FileName, "\") Then
+                    lsArqBase = Strings.Left(.FileName, InStrRev(.FileName, ".") - 1)
                 Else
                     lsArqBase = .FileName
                 End If
@@ -693,8 +697,9 @@ Reinicia:
             lsNomeTab = List1.get_List(liCont)
 
             lsScriptTab = fGeraScriptTab(lsNomeTab)
-            ' An empty result stops the whole run; other results, including "1", go on to output.
+            ' An empty result stops the whole run; "1" skips the table; other results go on to output.
             If lsScriptTab = "" Then GoTo Sai
+            If lsScriptTab = "1" Then GoTo proxtab
 
             'Gera arquivo com limite de tamanho de 64k para
             '* web\project e wizard
@@ -1090,6 +1095,9 @@ Trata_Erro:
         End While
 
 Saida:
+        If Not RS Is Nothing Then
+            If RS.State = ADODB.ObjectStateEnum.adStateOpen Then RS.Close()
+        End If
         RS = Nothing
         Exit Function
 
