@@ -5,7 +5,7 @@ Friend Class DIC_Indices
     Dim oInd As New oIndice
 
     Private Sub sMostraCampos(ByVal pIdxNome As String)
-        On Error Resume Next
+        On Error GoTo L1
 
         Label3.Caption = "Campo(s) do Índice: " & pIdxNome
         List1.Clear()
@@ -14,6 +14,11 @@ Friend Class DIC_Indices
             .CarregaCampos(pIdxNome, List1)
         End With
 
+        Exit Sub
+L1:
+        VBLibrary.VB6Methods.MsgBox6("(" & Err.Number & ")-" & ErrorToString(), MsgBoxStyle.Critical, "Campos do Índice")
+        List1.Clear()
+        Label3.Caption = "Campo(s) do Índice: "
     End Sub
 
     Private Sub CRTBAR1_Clicado(ByVal Button As VBLibrary.VB6Button) Handles CRTBAR1.Clicado
