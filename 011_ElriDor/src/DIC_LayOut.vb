@@ -186,9 +186,8 @@ DeuErroInesperado:
 	'=========================================================
 	Private Sub sMostraTela()
 		
-        ' Errors are not reported here. A failing statement is skipped and the loop continues with
-        ' whatever values the variables already hold.
-        On Error Resume Next
+        ' Errors are reported and stop the listing; the mouse pointer is restored.
+        On Error GoTo TrataErro
 
         Dim lRegistros As Short
         Dim sTipo As String
@@ -314,7 +313,7 @@ DeuErroInesperado:
 				sObservacao = .Observ
 				
 				' Only the type text and the <ilegal> remark last from here. The size is replaced
-				' from TamLayOut below and stays only if that conversion fails.
+				' from TamLayOut below.
 				Select Case .Tipo
 					Case 3
 						sTipo = "Numérico"
@@ -390,6 +389,11 @@ DeuErroInesperado:
 			Loop 
 		End With
 		
+        Me.MousePointer = VBRUN.MousePointerConstants.vbDefault
+		Exit Sub
+
+TrataErro:
+		Call oErr.CR_TrataErros(Err.Number, Err.Description, 0, "Layout da Tabela")
         Me.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
 	End Sub
