@@ -75,7 +75,7 @@ trataErro:
         frEdicao.Enabled = True
         frEdicao.Caption = "Edição"
         txCodigo.Enabled = False
-        txCodigo.SetFocus()
+        txDescricao.SetFocus()
         CRTBAR1.CR_SetBarra("2222100")
 
       Case "EXCLUI"
