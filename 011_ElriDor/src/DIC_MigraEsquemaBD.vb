@@ -95,7 +95,7 @@ L0:
 		' Rows are not read; only an error while running the query increments ind.
 		lcSQL = "SELECT * FROM MATRICULA_EXTERNA where mteCodPessoa = 0"
 		CRLibCnx.ORIG.Cnx.Execute(lcSQL, , 0)
-		If ind < 7 Then
+		If ind < 1 Then
 			fDBBancoOrigemVazio = False
 		Else
 			fDBBancoOrigemVazio = True
@@ -179,6 +179,7 @@ L1:
 		lcSQL = ""
 
 		lcAux = ""
+		ReDim CreateIdx(0)
 		If chkPV.Value = 1 Then
 			lcPrefixoVirgula = ";"
 		Else
@@ -235,12 +236,15 @@ L1:
 						lcColuna = Strings.Left(lcColuna, 30)
 					Else
 						fGeraScriptTabMigra = CStr(1)
+						lcAux = ""
+						DropTab = ""
 						GoTo L1
 					End If
 				End If
 
 				Dim iTpDado As Short
 				iTpDado = fGetTpDado(lrsRSet1.Fields("DATA_TYPE").Value, CRLibCnx.ORIG.BDTipo)
+				If iTpDado = 10 And Val("" & lrsRSet1.Fields("CHARACTER_MAXIMUM_LENGTH").Value) = -1 Then iTpDado = 12
 				' A null length becomes 0 through Val; only code 10 uses the length.
 				lcTipoDado = fTpDado(iTpDado, Val("" & lrsRSet1.Fields("CHARACTER_MAXIMUM_LENGTH").Value))
 				' fTpDado returns "" only on error 94. An unmapped type comes back as "<<tipo
@@ -248,6 +252,8 @@ L1:
 				If lcTipoDado = "" Then
 					VBLibrary.VB6Methods.MsgBox6("Falta Tipo de Dado!", MsgBoxStyle.Critical, "Geração do Esquema")
 					fGeraScriptTabMigra = CStr(1)
+					lcAux = ""
+					DropTab = ""
 					GoTo L1
 				End If
 
@@ -258,9 +264,9 @@ L1:
 				End If
 
 				' Pads with spaces so the types line up at column 40, counting from the
-				' untruncated source name. Example: a 6-character name gets 34 spaces before its
+				' name as written. Example: a 6-character name gets 34 spaces before its
 				' type.
-				lcAux = lcAux & lcSpc & lcColuna & VBLibrary.VB6Methods.String6(40 - VBLibrary.VB6Methods.Len6(lrsRSet1.Fields("COLUMN_NAME").Value), 32) & lcTipoDado & lcNulo & "," & vbCrLf
+				lcAux = lcAux & lcSpc & lcColuna & VBLibrary.VB6Methods.String6(40 - VBLibrary.VB6Methods.Len6(lcColuna), 32) & lcTipoDado & lcNulo & "," & vbCrLf
 				lcSpc = " "
 
 				lrsRSet1.MoveNext()
@@ -273,6 +279,7 @@ L1:
 			If lcColChave = "" Then
 				VBLibrary.VB6Methods.MsgBox6("Falta Chave Primária! A tabela " & pCdTab & " não será migrada.", MsgBoxStyle.Critical, "Geração do Esquema Migra")
 				lcAux = ""
+				DropTab = ""
 				GoTo L1
 			Else
 				lcAux = lcAux & lcColChave
@@ -793,8 +800,10 @@ L4:
 		lcSQL = lcSQL & "             end as [object_type], "
 		lcSQL = lcSQL & "         case when c.[type] = 'PK' then 'Primary key' "
 		lcSQL = lcSQL & "             when c.[type] = 'UQ' then 'Unique constraint' "
-		lcSQL = lcSQL & "             when i.[type] = 1 then 'Unique clustered index' "
-		lcSQL = lcSQL & "             when i.type = 2 then 'Unique index' "
+		lcSQL = lcSQL & "             when i.[type] = 1 and i.is_unique = 1 then 'Unique clustered index' "
+		lcSQL = lcSQL & "             when i.type = 2 and i.is_unique = 1 then 'Unique index' "
+		lcSQL = lcSQL & "             when i.[type] = 1 then 'Clustered index' "
+		lcSQL = lcSQL & "             when i.type = 2 then 'Index' "
 		lcSQL = lcSQL & "             end as constraint_type,  "
 		lcSQL = lcSQL & "         isnull(c.[name], i.[name]) as constraint_name, "
 		' FOR XML PATH leaves a trailing ", ". LEN ignores trailing spaces, so LEN-1 also cuts the
@@ -857,9 +866,10 @@ L4:
 		lcSQL = lcSQL & "             on con.parent_column_id = col.column_id "
 		lcSQL = lcSQL & "             and con.parent_object_id = col.object_id) a "
 		' table_view is compared with the bare table name, which only rows of the first branch
-		' carry; the other branches prefix the schema. No schema filter applies here, so
-		' same-named tables in other schemas also match.
+		' carry; the other branches prefix the schema. The schema_nm filter keeps
+		' same-named tables in other schemas out.
 		lcSQL = lcSQL & " where table_view = '" & Replace(TabN, "'", "''") & "'"
+		lcSQL = lcSQL & " and schema_nm = '" & Replace(Me.txNomeSchemaOrig.Text, "'", "''") & "'"
 		If pPK Then
 			' 'Primary Key' matches the 'Primary key' label only under a case-insensitive
 			' collation. Rows whose constraint_type is NULL (heaps, index types other than 1 and
@@ -1204,7 +1214,13 @@ L1:
 		lcSQL = lcSQL & " and constraint_type <> 'Default constraint' "
 		lcSQL = lcSQL & " order by table_view asc"
 
+		Err.Clear()
 		lrsRSet1 = CRLibCnx.ORIG.Cnx.Execute(lcSQL, , 0)
+		If Err.Number <> 0 Then
+			Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
+			VBLibrary.VB6Methods.MsgBox6("(" & Err.Number & ")-" & Err.Description, MsgBoxStyle.Critical, "Tabelas Origem")
+			Exit Sub
+		End If
 
 		Do While lrsRSet1.EOF = False
 			lcNomeTab = "" & lrsRSet1.Fields("table_view").Value
@@ -1272,15 +1288,17 @@ L1:
 			End Select
 		ElseIf pBDClasse = 2 Then 'SQL Server
 			Select Case pTipoNoBD.ToUpper
-				Case "SMALLINT"
+				Case "SMALLINT", "BIT"
 					licAux = 3
 				Case "INT"
 					licAux = 4
-				Case "NUMERIC"
+				Case "NUMERIC", "DECIMAL"
 					licAux = 6
+				Case "BIGINT", "FLOAT"
+					licAux = 7
 				Case "DATETIME", "DATE"
 					licAux = 8
-				Case "VARCHAR", "NVARCHAR"
+				Case "VARCHAR", "NVARCHAR", "CHAR", "NCHAR"
 					licAux = 10
 				Case "IMAGE"
 					licAux = 11
