@@ -185,10 +185,10 @@ Partial Friend Class DIC_TabelaEdita
 					cbFamilia.Enabled = True
 					txOrdemImp.Enabled = True
 					ChkChave.Enabled = True
+					cbFamilia.ListIndex = .FamiliaDados
+					txOrdemImp.Text = .ImportOrdem
+					ChkChave.Value = .GeraChave
 				End If
-				cbFamilia.ListIndex = .FamiliaDados
-				txOrdemImp.Text = .ImportOrdem
-				ChkChave.Value = .GeraChave
 				Tipo = .Tipo
 				' A stored Tipo or Dono outside 0 to 1 raises an error, which is reported through
 				' L1.
