@@ -38,8 +38,9 @@ Friend Class DIC_TabelaImprime
             ' the formula's string literal early.
             vSelFor = "{DCN_TABELA.tabNome} = '" & Replace(gvNomeTabela, "'", "''") & "'"
         End If
-        If DIC_Tabelas.chkTodas.Value = 0 And vSelFor <> "" Then
-            vSelFor = vSelFor & " AND {DCN_TABELA.tabTipo} = 0"
+        If DIC_Tabelas.chkTodas.Value = 0 Then
+            If vSelFor <> "" Then vSelFor = vSelFor & " AND "
+            vSelFor = vSelFor & "{DCN_TABELA.tabTipo} = 0"
         End If
 
 		oRPT.SubreportToChange = ""
