@@ -234,7 +234,6 @@ Erro_Dic_Tabelas_Barra_Botao:
                 End If
                 cmdEstrutura.Enabled = True
 				cmdIndices.Enabled = True
-                cmdLayOut.Enabled = True
                 Call CRTBAR1.CR_SetBarra("012210111")
                 ' Reading columns 1 and 4 moved Col, so the selection is reset to the code and
                 ' description columns.
