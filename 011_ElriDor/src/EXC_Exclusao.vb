@@ -139,12 +139,16 @@ Partial Friend Class EXC_Exclusao
                 Me.MousePointer = VBRUN.MousePointerConstants.vbDefault
             End If
         End With
+        rs.Close()
 
         Exit Sub
 
 Trata_erro:
 
         VB6.MsgBox6("(" & Err.Number & ")-" & Err.Description, MsgBoxStyle.Critical, "Busca")
+        If Not rs Is Nothing Then
+            If rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
+        End If
         Me.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Exit Sub
         Resume
@@ -163,7 +167,7 @@ Trata_erro:
 		Dim Pilha As New Stack(Of Integer)
 
 
-        On Error GoTo Trata_Erro
+        On Error Resume Next
 
         Dim Sql1 As String = ""   'Parte principal do Sql que vai ser passado como parâmetro
         Dim Tabela As String = "" 'Tabela que está sendo excluída
@@ -184,6 +188,7 @@ Trata_erro:
         If CRLibCnx.HDIC.BDTipo <> 2 Then
             CRLibCnx.I_Db.BeginTrans()
         End If
+        On Error GoTo Trata_Erro
 
         Dim I_brProc As Single
         Dim I_nrTotProc As Short = 0
@@ -1300,6 +1305,7 @@ Ret176:
         If CRLibCnx.HDIC.BDTipo <> 2 Then
             CRLibCnx.I_Db.CommitTrans()
         End If
+        On Error Resume Next
 
         '== Marca que houve exclusão, pois é fisica ...
         Exclusor.E_fHouveExclusao = True
@@ -1327,11 +1333,21 @@ Ret176:
         End If
         Exit Sub
 
-' When any statement in this routine raises, execution continues at the statement after it. A
-' DELETE that fails is passed over, the bar still advances, and the run goes on to the commit, the
-' flag, the audit and the notice.
+' Reached when a statement raises between the start of the transaction and the commit. A DELETE
+' on a table that this installation does not have is passed over, and the run goes on with the
+' next table. Any other error is shown and the transaction is rolled back, so the commit, the
+' flag, the audit and the notice are not reached. Statements before that span and after the
+' commit continue past errors.
 Trata_Erro:
-        Resume Next
+        Dim sErro As String = "(" & Err.Number & ")-" & Err.Description
+        If Not Exclusor.CR_fExisteTabela(Tabela) Then
+            Resume Next
+        End If
+        VB6.MsgBox6(sErro, MsgBoxStyle.Critical, "Exclusão")
+        If CRLibCnx.HDIC.BDTipo <> 2 Then
+            CRLibCnx.I_Db.RollbackTrans()
+        End If
+        Exit Sub
 
 ' Reached only from Executa after Pare is set. The DELETE that was just run is rolled back with
 ' the rest, but only under the transaction opened above.
@@ -1361,7 +1377,7 @@ Executa:
             GoTo Interrompido
         End If
         ' A jump to Executa without a push lands here and raises error 3, which the handler above
-        ' resumes past.
+        ' treats as a failure.
         If Pilha.Count = 0 Then
             Err.Raise(3)
         End If
