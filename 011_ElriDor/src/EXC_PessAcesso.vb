@@ -338,7 +338,8 @@ Procura_Erro_Query:
 		' Other errors end with no message.
 		If Err.Number = 35601 Then
 			If MsgBox6("Matrícula não existe neste bloco. Quer buscar um novo bloco?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Identificação") = MsgBoxResult.Yes Then
-				optBusca(0).Value = True
+				optBusca(2).Value = True
+				liModoBusca = 2
 				txMatrInicial.Text = txMatric.Text
 				cmdBusca_Click()
 				cmdProcura_Click()
@@ -351,7 +352,7 @@ Procura_Erro_Query:
 	Private Sub cmdReset_Click() Handles cmdReset.Click
 		Dim iMatr As Integer
 		'
-		iMatr = CR_fGetMatrInicial(I_sCodEmp, CShort(If(IMPORTACAO.P_InsNumMatr = 1, 0, cbFilial.Text)), CShort(cbFilial.Text), E_colCodAgrupMatr, E_colCandidato, True)
+		iMatr = CR_fGetMatrInicial(I_sCodEmp, CShort(If(IMPORTACAO.P_InsNumMatr = 1, 0, Val(cbFilial.Text))), CShort(Val(cbFilial.Text)), E_colCodAgrupMatr, E_colCandidato, True)
 		If iMatr > 0 Then
 			txMatrInicial.Text = CStr(iMatr)
 			optBusca(0).Value = True
@@ -376,7 +377,7 @@ Procura_Erro_Query:
 		End If
 		'
 		If txMatrInicial.Text = "" Then
-			iRet = CR_fGetMatrInicial(I_sCodEmp, CShort(If(IMPORTACAO.P_InsNumMatr = 1, 0, cbFilial.Text)), CShort(cbFilial.Text), E_colCodAgrupMatr, E_colCandidato, True)
+			iRet = CR_fGetMatrInicial(I_sCodEmp, CShort(If(IMPORTACAO.P_InsNumMatr = 1, 0, Val(cbFilial.Text))), CShort(Val(cbFilial.Text)), E_colCodAgrupMatr, E_colCandidato, True)
 			If iRet < 0 Then
 				fSetMatriculas = False
 				Exit Function
@@ -391,7 +392,7 @@ Procura_Erro_Query:
 			fSetMatriculas = False
 		Else
 			If pModo = 0 Then
-				iRet = CR_fGetMatrInicial(I_sCodEmp, CShort(If(IMPORTACAO.P_InsNumMatr = 1, 0, cbFilial.Text)), CShort(cbFilial.Text), E_colCodAgrupMatr, E_colCandidato, True)
+				iRet = CR_fGetMatrInicial(I_sCodEmp, CShort(If(IMPORTACAO.P_InsNumMatr = 1, 0, Val(cbFilial.Text))), CShort(Val(cbFilial.Text)), E_colCodAgrupMatr, E_colCandidato, True)
 				If iRet < 0 Then
 					fSetMatriculas = False
 					Exit Function
@@ -519,7 +520,7 @@ LOAD_ERR:
 		'
 		E_colCodPessoa = Node.Tag
 		i = InStr(Node.Text, "-")
-		txMatric.Text = Strings.Left(Node.Text, i - 1)
+		txMatric.Text = Strings.Left(Node.Text, i - 2)
 		txNome.Text = Mid(Node.Text, i + 1)
 		E_colNroMatric = txMatric.Text
 		'
