@@ -21,7 +21,7 @@ Partial Friend Class EXC_PessAcessoColet
     ''' </summary>
     Private liModoBusca As Short
     ''' <summary>
-    ''' Highest registration number in the current list, which the next block starts after.
+    ''' Highest registration number read in the current block, which the next block starts after.
     ''' </summary>
     Private llMatrF As Integer
     ''' <summary>
@@ -66,7 +66,7 @@ Partial Friend Class EXC_PessAcessoColet
     ''' <summary>
     ''' Fills lstPessoa with one block of people read through oMte. Only those whose PESSOA_PESS
     ''' type equals E_colTipoPessoa are kept, and llMatrF records the highest registration number
-    ''' listed. txQuantos must hold a number no greater than 32767 because it goes through CShort;
+    ''' read, listed or not. txQuantos must hold a number no greater than 32767 because it goes through CShort;
     ''' the callers cap it at 30000. In registration mode txMatrInicial must be numeric: empty text
     ''' makes CType raise error 13, which goes to HandleError.
     ''' </summary>
@@ -150,13 +150,13 @@ Partial Friend Class EXC_PessAcessoColet
                 ' delete loop depends on this position.
                 fsMontaItem = fsMontaItem & Space(250 - Len6(fsMontaItem)) & CStr(oMte.CodPessoa)
                 lstPessoa.AddItem(fsMontaItem)
-                ' 01145:
-                If oMte.NroMatrExterno > llMatrF Then
-                    ' 01150:
-                    llMatrF = oMte.NroMatrExterno
-                    ' 01155:
-                End If
                 ' 01160:
+            End If
+            ' 01145:
+            If oMte.NroMatrExterno > llMatrF Then
+                ' 01150:
+                llMatrF = oMte.NroMatrExterno
+                ' 01155:
             End If
             ' 01165:
             oMte.LeProximo()
@@ -428,7 +428,7 @@ HandleError:
     End Sub
     ''' <summary>
     ''' A name search skips fSetMatriculas. o_CarregaMatriculas still overwrites llMatrF, so a later
-    ''' next-block search starts after the highest number this name search listed.
+    ''' next-block search starts after the highest number this name search read.
     ''' </summary>
     Private Sub cmdBuscaNome_Click() Handles cmdBuscaNome.Click
         ' 02400: Evento
@@ -520,7 +520,7 @@ HandleError:
         ' 02800: Evento
         Dim fiMatrInicial As Integer
         ' 02805:
-        fiMatrInicial = CR_fGetMatrInicial(I_sCodEmp, CShort(If(P_InsNumMatr = 1, 0, cbFilial.Text)), CShort(cbFilial.Text), E_colCodAgrupMatr, E_colCandidato, True)
+        fiMatrInicial = CR_fGetMatrInicial(I_sCodEmp, CShort(If(P_InsNumMatr = 1, 0, Val(cbFilial.Text))), CShort(Val(cbFilial.Text)), E_colCodAgrupMatr, E_colCandidato, True)
         ' 02810:
         If fiMatrInicial > 0 Then
             ' 02815:
@@ -533,9 +533,9 @@ HandleError:
     End Sub
     ''' <summary>
     ''' pModo 0 restarts at the first number from CR_fGetMatrInicial, 1 continues at llMatrF + 1,
-    ''' and 2 keeps the typed number. For example, a block that listed up to 1500 makes the next
-    ''' block start at 1501, and a block that listed nobody of the chosen type leaves llMatrF at 0,
-    ''' so the next one starts at 1. A non-numeric txQuantos becomes 100 here, before the callers
+    ''' and 2 keeps the typed number. For example, a block that read up to 1500 makes the next
+    ''' block start at 1501, even when it listed nobody of the chosen type. A non-numeric txQuantos
+    ''' becomes 100 here, before the callers
     ''' apply their 30000 cap. Returns False when no first number is found (negative result) or the
     ''' typed start is non-numeric or too large.
     ''' </summary>
@@ -551,7 +551,7 @@ HandleError:
         ' 02625:
         If txMatrInicial.Text = "" Then
             ' 02630:
-            fiMatrInicial = CR_fGetMatrInicial(I_sCodEmp, CShort(If(P_InsNumMatr = 1, 0, cbFilial.Text)), CShort(cbFilial.Text), E_colCodAgrupMatr, E_colCandidato, True)
+            fiMatrInicial = CR_fGetMatrInicial(I_sCodEmp, CShort(If(P_InsNumMatr = 1, 0, Val(cbFilial.Text))), CShort(Val(cbFilial.Text)), E_colCodAgrupMatr, E_colCandidato, True)
             ' 02635:
             If fiMatrInicial < 0 Then
                 ' 02640:
@@ -582,7 +582,7 @@ HandleError:
             ' 02695:
             If pModo = 0 Then
                 ' 02700:
-                fiMatrInicial = CR_fGetMatrInicial(I_sCodEmp, CShort(If(P_InsNumMatr = 1, 0, cbFilial.Text)), CShort(cbFilial.Text), E_colCodAgrupMatr, E_colCandidato, True)
+                fiMatrInicial = CR_fGetMatrInicial(I_sCodEmp, CShort(If(P_InsNumMatr = 1, 0, Val(cbFilial.Text))), CShort(Val(cbFilial.Text)), E_colCodAgrupMatr, E_colCandidato, True)
                 ' 02705:
                 If fiMatrInicial < 0 Then
                     ' 02710:
@@ -1909,15 +1909,19 @@ GRAVA_SUSPENSO:
         Exit Sub
         ' 11605:
 HandleError:
-        ' Resume Next continues with the statement after the one that failed. A DELETE that raises
-        ' is therefore skipped: its table keeps its rows, the chain moves on to the next table,
-        ' and GRAVA_SUSPENSO still commits whatever the other statements deleted.
-        Resume Next
+        ' A DELETE on a table that this installation does not have is passed over, and the chain
+        ' moves on to the next table. Any other error ends the chain for this person: the message
+        ' below is shown and the transaction opened for this call is rolled back, so none of its
+        ' deletions are committed.
+        Dim fsErro As String = "(" & Err.Number & ")-" & Err.Description
+        If Not CR_fExisteTabela(fsSQLEx) Then
+            Resume Next
+        End If
         ' 11610:
-        Call MsgBox6("Interrompido pelo usuário!", MsgBoxStyle.Critical, "Exclusão")
+        Call MsgBox6(fsErro, MsgBoxStyle.Critical, "Exclusão")
         ' 11615:
         If HDIC.BDTipo <> 2 Then
-            CObj(I_Db).Rollback()
+            I_Db.RollbackTrans()
         End If
         Exit Sub
         ' 11560:
