@@ -31,9 +31,11 @@ Partial Class EXP_LogProcesso
         iArq = FreeFile6()
         ' Export.log in the temporary folder is appended one line at a time, so the text box shows
         ' the log in file order.
+        Err.Clear()
         FileOpen6(iArq, I_sTmpPath & "Export.log", OpenMode.Input, OpenAccess.Default, OpenShare.Default, -1)
         Do While EOF6(iArq) = False
             sMsg = FileLineInput6(iArq)
+            If Err.Number <> 0 Then Exit Do
             Me.txMsg.AppendText(sMsg & vbNewLine)
         Loop
         FileClose6(iArq)
