@@ -364,14 +364,19 @@ CR_Err:
     Public Function CR_fExisteTabela(ByRef pNomeTabela As String) As Boolean
         On Error GoTo CR_ERR
         Dim sSql As String
+        Dim Rst As ADODB.Recordset
 
         sSql = "SELECT *"
         sSql = sSql & " FROM "
         sSql = sSql & pNomeTabela
-        I_Db.Execute(sSql)
+        Rst = I_Db.Execute(sSql)
         CR_fExisteTabela = True
 
 CR_FIM:
+        If Not Rst Is Nothing Then
+            Rst.Close()
+        End If
+        Rst = Nothing
         Exit Function
 
 CR_ERR:
