@@ -108,7 +108,7 @@ Public Function IMP_fGravaRegistro(ByVal pTab As String, ByVal pSql As String, B
         w2 = "tppCodTipoPessoa='" & wAuxTipoPessoa & "'"
 
         If Not IMP_fExisteChave("TIPO_PESSOA", w2) Then
-            FilePrintLine6(ArqLog, NroReg & " - Tipo de Pessoa Inexistente! -> " & i)
+            FilePrintLine6(ArqLog, NroReg & " - Tipo de Pessoa Inexistente! -> " & wAuxTipoPessoa)
             IMP_fGravaRegistro = False
         End If
 
@@ -143,6 +143,7 @@ Public Function IMP_fGravaRegistro(ByVal pTab As String, ByVal pSql As String, B
             End If
 
             i = Mid(sBuff, Pos, wTam)
+            wOk = -1
 
             ' ------------------------
             ' Verifica campo tipo Numerico
@@ -260,7 +261,7 @@ Public Function IMP_fGravaRegistro(ByVal pTab As String, ByVal pSql As String, B
             ' --------------------------------------
             ' Verifica Chave Estrangeira
             ' --------------------------------------
-            If Not IsDBNull(Reg(intSe).Valor) Or Trim(Reg(intSe).Valor) = "" Then
+            If Not IsDBNull(Reg(intSe).Valor) AndAlso Trim(Reg(intSe).Valor) <> "" Then
                 Select Case Reg(intSe).FK_Tab
 
                     Case ""
@@ -547,13 +548,13 @@ Public Function IMP_fGravaRegistro(ByVal pTab As String, ByVal pSql As String, B
                             Case "CARGO", "CARGO_DESCRICAO", "CARGO_ESPECIFICACAO", "CARGO_TABSAL", "CARGO_TABSAL_REF"
                                 If P_EmpCargo <> "000" Then
                                     If Mid(Reg(1).Valor, 2, 3) = "000" Then
-                                        FilePrintLine6(ArqLog, NroReg & " - Código de Empresa " & Reg(1).Valor & " incompatível com parametro instalação -> '" & P_EmpBenef & "'")
+                                        FilePrintLine6(ArqLog, NroReg & " - Código de Empresa " & Reg(1).Valor & " incompatível com parametro instalação -> '" & P_EmpCargo & "'")
                                         wInter = 0
                                     End If
                                 Else
                                     If Mid(Reg(1).Valor, 2, 3) = P_EmpCargo Then
                                     Else
-                                        FilePrintLine6(ArqLog, NroReg & " - Código de Empresa " & Reg(1).Valor & " incompatível com parametro instalação -> '" & P_EmpBenef & "'")
+                                        FilePrintLine6(ArqLog, NroReg & " - Código de Empresa " & Reg(1).Valor & " incompatível com parametro instalação -> '" & P_EmpCargo & "'")
                                         wInter = 0
                                     End If
                                 End If
@@ -561,13 +562,13 @@ Public Function IMP_fGravaRegistro(ByVal pTab As String, ByVal pSql As String, B
                             Case "CENTRO_CUSTO"
                                 If P_EmpCCusto <> "000" Then
                                     If Mid(Reg(1).Valor, 2, 3) = "000" Then
-                                        FilePrintLine6(ArqLog, NroReg & " - Código de Empresa " & Reg(1).Valor & " incompatível com parametro instalação -> '" & P_EmpBenef & "'")
+                                        FilePrintLine6(ArqLog, NroReg & " - Código de Empresa " & Reg(1).Valor & " incompatível com parametro instalação -> '" & P_EmpCCusto & "'")
                                         wInter = 0
                                     End If
                                 Else
                                     If Mid(Reg(1).Valor, 2, 3) = P_EmpCCusto Then
                                     Else
-                                        FilePrintLine6(ArqLog, NroReg & " - Código de Empresa " & Reg(1).Valor & " incompatível com parametro instalação -> '" & P_EmpBenef & "'")
+                                        FilePrintLine6(ArqLog, NroReg & " - Código de Empresa " & Reg(1).Valor & " incompatível com parametro instalação -> '" & P_EmpCCusto & "'")
                                         wInter = 0
                                     End If
                                 End If
@@ -575,13 +576,13 @@ Public Function IMP_fGravaRegistro(ByVal pTab As String, ByVal pSql As String, B
                             Case "EQUIPAMENTO"
                                 If P_EmpEquip <> "000" Then
                                     If Mid(Reg(1).Valor, 2, 3) = "000" Then
-                                        FilePrintLine6(ArqLog, NroReg & " - Código de Empresa " & Reg(1).Valor & " incompatível com parametro instalação -> '" & P_EmpBenef & "'")
+                                        FilePrintLine6(ArqLog, NroReg & " - Código de Empresa " & Reg(1).Valor & " incompatível com parametro instalação -> '" & P_EmpEquip & "'")
                                         wInter = 0
                                     End If
                                 Else
                                     If Mid(Reg(1).Valor, 2, 3) = P_EmpEquip Then
                                     Else
-                                        FilePrintLine6(ArqLog, NroReg & " - Código de Empresa " & Reg(1).Valor & " incompatível com parametro instalação -> '" & P_EmpBenef & "'")
+                                        FilePrintLine6(ArqLog, NroReg & " - Código de Empresa " & Reg(1).Valor & " incompatível com parametro instalação -> '" & P_EmpEquip & "'")
                                         wInter = 0
                                     End If
                                 End If
@@ -590,13 +591,13 @@ Public Function IMP_fGravaRegistro(ByVal pTab As String, ByVal pSql As String, B
                                  "TABELA_SALARIAL_REF", "TABSAL_CLASSE_REF", "TABSAL_REF_VIGENCIA", "TABSAL_VIGENCIA"
                                 If P_EmpTabSalar <> "000" Then
                                     If Mid(Reg(1).Valor, 2, 3) = "000" Then
-                                        FilePrintLine6(ArqLog, NroReg & " - Código de Empresa " & Reg(1).Valor & " incompatível com parametro instalação -> '" & P_EmpBenef & "'")
+                                        FilePrintLine6(ArqLog, NroReg & " - Código de Empresa " & Reg(1).Valor & " incompatível com parametro instalação -> '" & P_EmpTabSalar & "'")
                                         wInter = 0
                                     End If
                                 Else
                                     If Mid(Reg(1).Valor, 2, 3) = P_EmpTabSalar Then
                                     Else
-                                        FilePrintLine6(ArqLog, NroReg & " - Código de Empresa " & Reg(1).Valor & " incompatível com parametro instalação -> '" & P_EmpBenef & "'")
+                                        FilePrintLine6(ArqLog, NroReg & " - Código de Empresa " & Reg(1).Valor & " incompatível com parametro instalação -> '" & P_EmpTabSalar & "'")
                                         wInter = 0
                                     End If
                                 End If
@@ -604,13 +605,13 @@ Public Function IMP_fGravaRegistro(ByVal pTab As String, ByVal pSql As String, B
                             Case "HORARIO"
                                 If P_EmpHorar <> "000" Then
                                     If Mid(Reg(1).Valor, 2, 3) = "000" Then
-                                        FilePrintLine6(ArqLog, NroReg & " - Código de Empresa " & Reg(1).Valor & " incompatível com parametro instalação -> '" & P_EmpBenef & "'")
+                                        FilePrintLine6(ArqLog, NroReg & " - Código de Empresa " & Reg(1).Valor & " incompatível com parametro instalação -> '" & P_EmpHorar & "'")
                                         wInter = 0
                                     End If
                                 Else
                                     If Mid(Reg(1).Valor, 2, 3) = P_EmpHorar Then
                                     Else
-                                        FilePrintLine6(ArqLog, NroReg & " - Código de Empresa " & Reg(1).Valor & " incompatível com parametro instalação -> '" & P_EmpBenef & "'")
+                                        FilePrintLine6(ArqLog, NroReg & " - Código de Empresa " & Reg(1).Valor & " incompatível com parametro instalação -> '" & P_EmpHorar & "'")
                                         wInter = 0
                                     End If
                                 End If
@@ -618,13 +619,13 @@ Public Function IMP_fGravaRegistro(ByVal pTab As String, ByVal pSql As String, B
                             Case "LOTACAO"
                                 If P_EmpLotac <> "000" Then
                                     If Mid(Reg(1).Valor, 2, 3) = "000" Then
-                                        FilePrintLine6(ArqLog, NroReg & " - Código de Empresa " & Reg(1).Valor & " incompatível com parametro instalação -> '" & P_EmpBenef & "'")
+                                        FilePrintLine6(ArqLog, NroReg & " - Código de Empresa " & Reg(1).Valor & " incompatível com parametro instalação -> '" & P_EmpLotac & "'")
                                         wInter = 0
                                     End If
                                 Else
                                     If Mid(Reg(1).Valor, 2, 3) = P_EmpLotac Then
                                     Else
-                                        FilePrintLine6(ArqLog, NroReg & " - Código de Empresa " & Reg(1).Valor & " incompatível com parametro instalação -> '" & P_EmpBenef & "'")
+                                        FilePrintLine6(ArqLog, NroReg & " - Código de Empresa " & Reg(1).Valor & " incompatível com parametro instalação -> '" & P_EmpLotac & "'")
                                         wInter = 0
                                     End If
                                 End If
@@ -632,13 +633,13 @@ Public Function IMP_fGravaRegistro(ByVal pTab As String, ByVal pSql As String, B
                             Case "PRESTADOR_BENEFICIO"
                                 If P_EmpPrest <> "000" Then
                                     If Mid(Reg(1).Valor, 2, 3) = "000" Then
-                                        FilePrintLine6(ArqLog, NroReg & " - Código de Empresa " & Reg(1).Valor & " incompatível com parametro instalação -> '" & P_EmpBenef & "'")
+                                        FilePrintLine6(ArqLog, NroReg & " - Código de Empresa " & Reg(1).Valor & " incompatível com parametro instalação -> '" & P_EmpPrest & "'")
                                         wInter = 0
                                     End If
                                 Else
                                     If Mid(Reg(1).Valor, 2, 3) = P_EmpPrest Then
                                     Else
-                                        FilePrintLine6(ArqLog, NroReg & " - Código de Empresa " & Reg(1).Valor & " incompatível com parametro instalação -> '" & P_EmpBenef & "'")
+                                        FilePrintLine6(ArqLog, NroReg & " - Código de Empresa " & Reg(1).Valor & " incompatível com parametro instalação -> '" & P_EmpPrest & "'")
                                         wInter = 0
                                     End If
                                 End If
@@ -646,13 +647,13 @@ Public Function IMP_fGravaRegistro(ByVal pTab As String, ByVal pSql As String, B
                             Case "SAU_CAD_RISCO", "SAU_DOENCA", "SAU_MEDICO"
                                 If P_EmpExMed <> "000" Then
                                     If Mid(Reg(1).Valor, 2, 3) = "000" Then
-                                        FilePrintLine6(ArqLog, NroReg & " - Código de Empresa " & Reg(1).Valor & " incompatível com parametro instalação -> '" & P_EmpBenef & "'")
+                                        FilePrintLine6(ArqLog, NroReg & " - Código de Empresa " & Reg(1).Valor & " incompatível com parametro instalação -> '" & P_EmpExMed & "'")
                                         wInter = 0
                                     End If
                                 Else
                                     If Mid(Reg(1).Valor, 2, 3) = P_EmpExMed Then
                                     Else
-                                        FilePrintLine6(ArqLog, NroReg & " - Código de Empresa " & Reg(1).Valor & " incompatível com parametro instalação -> '" & P_EmpBenef & "'")
+                                        FilePrintLine6(ArqLog, NroReg & " - Código de Empresa " & Reg(1).Valor & " incompatível com parametro instalação -> '" & P_EmpExMed & "'")
                                         wInter = 0
                                     End If
                                 End If
@@ -662,13 +663,13 @@ Public Function IMP_fGravaRegistro(ByVal pTab As String, ByVal pSql As String, B
                                  "TRN_INSTRUTOR", "TRN_RECURSO"
                                 If P_EmpCurso <> "000" Then
                                     If Mid(Reg(1).Valor, 2, 3) = "000" Then
-                                        FilePrintLine6(ArqLog, NroReg & " - Código de Empresa " & Reg(1).Valor & " incompatível com parametro instalação -> '" & P_EmpBenef & "'")
+                                        FilePrintLine6(ArqLog, NroReg & " - Código de Empresa " & Reg(1).Valor & " incompatível com parametro instalação -> '" & P_EmpCurso & "'")
                                         wInter = 0
                                     End If
                                 Else
                                     If Mid(Reg(1).Valor, 2, 3) = P_EmpCurso Then
                                     Else
-                                        FilePrintLine6(ArqLog, NroReg & " - Código de Empresa " & Reg(1).Valor & " incompatível com parametro instalação -> '" & P_EmpBenef & "'")
+                                        FilePrintLine6(ArqLog, NroReg & " - Código de Empresa " & Reg(1).Valor & " incompatível com parametro instalação -> '" & P_EmpCurso & "'")
                                         wInter = 0
                                     End If
                                 End If
@@ -1801,7 +1802,12 @@ Public Function IMP_fGravaRegistro(ByVal pTab As String, ByVal pSql As String, B
                         Case "MLTNROFILIAL"
                             Reg(intSe).Valor = wAuxPesCodPessoa
                         Case "MLTNROMATREXTERNO"
-                            Reg(intSe).Valor = wCodPessoaEmp
+                            If IsNumeric(wCodPessoaEmp) Then
+                                Reg(intSe).Valor = CStr(CLng(wCodPessoaEmp))
+                            Else
+                                FilePrintLine6(ArqLog, NroReg & " - Matrícula externa inválida -> " & wCodPessoaEmp)
+                                wOk = 0
+                            End If
                     End Select
                 ElseIf UCase(Reg(intSe).Nome) = "MLTCODMLTCONTRATO" Then
                     Reg(intSe).Valor = Reg(1).Valor
@@ -1886,7 +1892,12 @@ Public Function IMP_fGravaRegistro(ByVal pTab As String, ByVal pSql As String, B
                         Case "PESTIPOPESSOA"
                             Reg(intSe).Valor = "'" & wAuxTipoPessoa & "'"
                         Case "PESMATREXTERNA"
-                            Reg(intSe).Valor = wCodPessoaEmp
+                            If IsNumeric(wCodPessoaEmp) Then
+                                Reg(intSe).Valor = CStr(CLng(wCodPessoaEmp))
+                            Else
+                                FilePrintLine6(ArqLog, NroReg & " - Matrícula externa inválida -> " & wCodPessoaEmp)
+                                wOk = 0
+                            End If
                         Case "PESCANDIDATO"
                             Reg(intSe).Valor = wCodEntidade
                     End Select
@@ -1915,7 +1926,12 @@ Public Function IMP_fGravaRegistro(ByVal pTab As String, ByVal pSql As String, B
                         Case "PRFNROFILIAL"
                             Reg(intSe).Valor = wAuxPesCodPessoa
                         Case "PRFNROMATREXTERNO"
-                            Reg(intSe).Valor = wCodPessoaEmp
+                            If IsNumeric(wCodPessoaEmp) Then
+                                Reg(intSe).Valor = CStr(CLng(wCodPessoaEmp))
+                            Else
+                                FilePrintLine6(ArqLog, NroReg & " - Matrícula externa inválida -> " & wCodPessoaEmp)
+                                wOk = 0
+                            End If
                     End Select
                 End If
             Next
