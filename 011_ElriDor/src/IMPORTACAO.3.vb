@@ -93,6 +93,7 @@ Trata_Erro:
       sSql = sSql & pFil & ",'')"
       'GRAVA
       HDIC.Cnx.Execute(sSql, , -1)
+      IMP_fCriaMatrExterna = True
     End If
 
 Trata_Saida:
@@ -179,6 +180,8 @@ Trata_Erro:
       'Matricula não encontrada, gera uma
       If Not IsMissing6(pNome) Then
         sSql = "SELECT ctlUltColab FROM CONTROLE_GLOBAL"
+        rs.Close()
+        rs = Nothing
         rs = HDIC.Cnx.Execute(sSql, , 0)
         If rs.EOF Then
           sSql = "INSERT INTO CONTROLE_GLOBAL (ctlUltColab) VALUES (1)"
@@ -355,11 +358,17 @@ Trata_Erro:
       IMP_fExisteChave = True
     End If
 
+Trata_Saida:
+    'Fecha o "RecordSet"
+    If rs Is Nothing = False Then
+      rs.Close()
+    End If
+    rs = Nothing
     Exit Function
 Trata_Erro:
     Call MsgBox6("(" & Err.Number & ")-" & ErrorToString(), MsgBoxStyle.Critical, "IMP_fExisteChave")
     IMP_fExisteChave = False
-    Exit Function
+    Resume Trata_Saida
 
   End Function
 '.............................................................................................
