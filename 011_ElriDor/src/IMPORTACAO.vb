@@ -145,7 +145,10 @@ Err_Handler:
 			End Select
 			TabParInst.MoveNext()
 		Loop
+		fLeParamInic = True
 LeftErr:
+		If Not TabParInst Is Nothing Then TabParInst.Close()
+		TabParInst = Nothing
 		Exit Function
 
 Err_Handler:
@@ -184,10 +187,16 @@ Err_Handler:
 				VetGeral(Ind) = VetGeral(Ind) & "#" & wTab.Fields("cadCodDetAssunto").Value & "#"
 				wTab.MoveNext()
 			Loop
+			wTab.Close()
+			wTab = Nothing
 			TabParInst.MoveNext()
 		Loop
 
 LeftErr:
+		If Not wTab Is Nothing Then wTab.Close()
+		wTab = Nothing
+		If Not TabParInst Is Nothing Then TabParInst.Close()
+		TabParInst = Nothing
 		Exit Function
 
 Err_Handler:
@@ -222,6 +231,8 @@ Err_Handler:
 		End If
 
 LeftErr:
+		If Not wRst Is Nothing Then wRst.Close()
+		wRst = Nothing
 		Exit Function
 
 Err_Handler:
