@@ -190,11 +190,12 @@ Trata_Erro:
 10075:
         Dim lfRegsParcial As Boolean = False  ' - serve para verificar se selectou uma compentencia no Intervalo 
 10080:
-        ' lfRegsParcial follows whether tab 1 is enabled, not which tables are checked.
+        ' lfRegsParcial follows whether tab 1 is enabled and both competence combos have entries,
+        ' not which tables are checked.
         ' List1_Click turns the tab on or off with every click. So the range applies only when the
         ' last clicked item was a checked FICHAFINANC table, or right after connecting with
         ' FlagExisteFF set.
-        If Me.SSTab1.TabEnabled(1) Then
+        If Me.SSTab1.TabEnabled(1) AndAlso Me.cbCompIni.ListCount > 0 AndAlso Me.cbCompFim.ListCount > 0 Then
 10085:
             ' Combo text "1234/56" becomes 123456: the four leading and two trailing characters
             ' are joined without the slash. This reverses how sCarregaCompets built the text from
@@ -327,6 +328,8 @@ Trata_Erro:
                 lsSql = ksSqlCounter
                 ldsDBOBans = CRLibCnx.ORIG.Cnx.Execute(lsSql & lsSql2, , 0)
                 lTotReg = CInt(ldsDBOBans.Fields("TotReg").Value)
+                ldsDBOBans.Close()
+                ldsDBOBans = Nothing
 10320:
                 lsSql = ksSql
                 ldsDBOBans = CRLibCnx.ORIG.Cnx.Execute(lsSql & lsSql2, , 0)
@@ -576,6 +579,7 @@ PulaLaco1:
 10760:
                     ' Reset after a full pass, so the next table starts with no skipped rows.
                     LinfNumRegPress = -1
+                    lfDeletou = False
                 End If
 10765:
                 ldsDBOBans.Close()
@@ -717,8 +721,10 @@ Trata_Erro:
         ' The destination rows are opened filtered on griTipoBanco equal to the destination
         ' BDTipo; the recordset is only used to add rows.
         lsSql = lsSql & " WHERE griTipoBanco=" & CStr(CRLibCnx.HDIC.BDTipo)
-        rst_OLE = CRLibCnx.HDIC.Cnx.Execute(lsSql, , ADODB.CommandTypeEnum.adCmdText)
+        rst_OLE = New ADODB.Recordset
+        rst_OLE.Open(lsSql, CRLibCnx.HDIC.Cnx, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic, ADODB.CommandTypeEnum.adCmdText)
 
+        Try
         Do While Not dsDBI.EOF()
             rst_OLE.AddNew()
             rst_OLE.Fields("griCodInfAlvo").Value = dsDBI.Fields("griCodInfAlvo").Value
@@ -739,7 +745,10 @@ Trata_Erro:
             Me.lblCont.Caption = CStr(p1) & "/" & CStr(ContTot)
             DoEvents6()
         Loop
-        rst_OLE = Nothing
+        Finally
+            rst_OLE.Close()
+            rst_OLE = Nothing
+        End Try
 
     End Sub
 
@@ -792,6 +801,7 @@ Trata_Erro:
         Dim lsTabe As String = ""
         Dim lsEntrada As String
 
+        If CRLibCnx.ORIG.Cnx IsNot Nothing AndAlso CRLibCnx.ORIG.Cnx.State <> 0 Then CRLibCnx.ORIG.Cnx.Close()
         CRLibCnx.ORIG.Cnx = Nothing
 
         ''Grava a lista
@@ -974,6 +984,8 @@ Trata_Erro:
 
 Trata_Fim:
         Me.MousePointer = 0
+        Me.List1.Visible = True
+        Me.List2.Visible = False
         Exit Sub
 
 Trata_Erro:
