@@ -246,21 +246,20 @@ Friend Class MDIDicionario
     End Sub
     Private Sub Timer1_Timer() Handles Timer1.Timer
         Dim lis As LASTINPUTINFO
-        Dim iTempoInat As Short
+        Dim iTempoInat As Integer
         Dim fVerRestrHorario As Boolean
         'ver se já está bloqueado
         If Not CRLibDicion.I_ModBloqInatRestAcesso Then 'só deveria entrar aqui 1 vez por módulo 
             lis.cbSize = VBLibrary.VB6Methods.Len6(lis)
             CRLibDicion.GetLastInputInfo(lis)
             ' Idle time in whole seconds since the last input. For example, a tick count of 500000
-            ' minus a last input of 200000 gives 300. It is held in a Short, so it has to stay
-            ' below 32768 seconds.
+            ' minus a last input of 200000 gives 300. It is held in an Integer.
             iTempoInat = FormatNumber((CRLibDicion.GetTickCount - lis.dwTime) / 1000, 0) 'em segundos
             'ver restr hor
             If CRLibDicion.I_RestricaoHorario = 1 Then 'restrição de horário deve ser validada
                 fVerRestrHorario = CRLibDicion.DC_f77VerificaRestrHorario(CRLibCnx.HDIC.Cnx, UCase(CRLibCnx.HDIC.UsrID))
-                ' On a False result the module locks only after the inactivity limit is passed, or
-                ' at once if no limit is set. On a True result it locks at once.
+                ' On a False result the module locks only after the inactivity limit is passed, and
+                ' never if no limit is set. On a True result it locks at once.
                 If fVerRestrHorario = False Then 'entra em horario restrito
                     If CRLibDicion.I_TempoMaxInatividade > 0 Then 'e exist tempo max inatividade
                         ' The limit is in minutes, so a value of 5 locks after 300 idle seconds.
@@ -269,6 +268,8 @@ Friend Class MDIDicionario
                         Else
                             CRLibDicion.oAudit.CR_Registra("Módulo bloqueado por limite do tempo de inatividade")
                         End If
+                    Else
+                        Exit Sub
                     End If
                 Else
                     CRLibDicion.oAudit.CR_Registra("Módulo bloqueado por entrada em horário restrito")
