@@ -4,7 +4,7 @@ Friend Structure TD_Chave
     Implements ICloneable
 
     <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.ByValArray, SizeConst:=11, ArraySubType:=System.Runtime.InteropServices.UnmanagedType.BStr)> Public Campo() As String
-    <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.ByValArray, SizeConst:=11, ArraySubType:=System.Runtime.InteropServices.UnmanagedType.IDispatch)> Public Valor() As String
+    <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.ByValArray, SizeConst:=11, ArraySubType:=System.Runtime.InteropServices.UnmanagedType.BStr)> Public Valor() As String
 
     ''' <summary>
     ''' The argument is ignored; a default value leaves both arrays Nothing.
