@@ -259,7 +259,10 @@ Friend Class oCampos
             Exit Sub
         End If
 
-        mvarDset = Nothing
+        If Not mvarDset Is Nothing Then
+            Call mvarDset.Close()
+            mvarDset = Nothing
+        End If
 
         mSQL = "SELECT * FROM DCN_CAMPO "
         mSQL = mSQL & " WHERE cmpTabNome = '" & fSqlTexto(mcmpTabNome) & "'"
@@ -302,6 +305,10 @@ ErrorHandler:
         mSql = mSql & " WHERE cmpTabNome = '" & fSqlTexto(mcmpTabNome) & "'"
         If (pImportacao) Then
             mSql = mSql & " AND cmpTamLayOut <> 0"
+        End If
+        If Not mvarDset Is Nothing Then
+            Call mvarDset.Close()
+            mvarDset = Nothing
         End If
         mvarDset = mvarCn.Execute(mSql, , 0)
 
@@ -648,9 +655,9 @@ ErrorHandler:
             mSQL = mSQL & "'" & CRLibDicion.oLib.CR_fCheckTexto(mcmpDescricao) & "',"
             mSQL = mSQL & mcmpTipo & ","
             mSQL = mSQL & mcmpTamanho & ","
-            mSQL = mSQL & mcmpTamLayOut & ","
+            mSQL = mSQL & mcmpTamLayOut.ToString(System.Globalization.CultureInfo.InvariantCulture) & ","
             mSQL = mSQL & mcmpChaveEstrang & ","
-            mSQL = mSQL & "'" & fSqlTexto(mcmpTabChvEstrang) & "',"
+            mSQL = mSQL & If(mcmpTabChvEstrang = "", "Null", "'" & fSqlTexto(mcmpTabChvEstrang) & "'") & ","
             mSQL = mSQL & mcmpObrigatorio & ","
             mSQL = mSQL & "'" & CRLibDicion.oLib.CR_fCheckTexto(mcmpObserv) & "')"
         Else
@@ -664,9 +671,9 @@ ErrorHandler:
             mSQL = mSQL & " SET cmpDescricao ='" & CRLibDicion.oLib.CR_fCheckTexto(mcmpDescricao) & "'"
             mSQL = mSQL & ",cmpTipo = " & mcmpTipo
             mSQL = mSQL & ",cmpTamanho =" & mcmpTamanho
-            mSQL = mSQL & ",cmpTamLayOut =" & mcmpTamLayOut
+            mSQL = mSQL & ",cmpTamLayOut =" & mcmpTamLayOut.ToString(System.Globalization.CultureInfo.InvariantCulture)
             mSQL = mSQL & ",cmpChaveEstrang =" & mcmpChaveEstrang
-            mSQL = mSQL & ",cmpTabChvEstrang='" & fSqlTexto(mcmpTabChvEstrang) & "'"
+            mSQL = mSQL & ",cmpTabChvEstrang=" & If(mcmpTabChvEstrang = "", "Null", "'" & fSqlTexto(mcmpTabChvEstrang) & "'")
             mSQL = mSQL & ",cmpObrigatorio =" & mcmpObrigatorio
             mSQL = mSQL & ",cmpObserv ='" & CRLibDicion.oLib.CR_fCheckTexto(mcmpObserv) & "'"
             mSQL = mSQL & " WHERE cmpTabNome = '" & fSqlTexto(mcmpTabNome) & "'"
@@ -804,8 +811,8 @@ ErrorHandler:
             mvarDset = Nothing
         End If
 
-        mSQL = "SELECT * FROM CAMPO WHERE cmpTabNome<>'" & fSqlTexto(mcmpTabNome) & "'"
-        mSQL = mSQL & " AND cmpNome like '*" & fSqlTexto(Mid(pCodCmp, 4)) & "'"
+        mSQL = "SELECT * FROM DCN_CAMPO WHERE cmpTabNome<>'" & fSqlTexto(mcmpTabNome) & "'"
+        mSQL = mSQL & " AND cmpNome like '%" & fSqlTexto(Mid(pCodCmp, 4)) & "'"
 
         mvarDset = mvarCn.Execute(mSQL, , 0)
 
