@@ -164,7 +164,10 @@ Friend Class oEmpresa
 			Exit Sub
 		End If
 		On Error GoTo Err_MontaSet
-		If Not mvarDset Is Nothing Then mvarDset.Close()
+		If Not mvarDset Is Nothing Then
+			mvarDset.Close()
+			mvarDset = Nothing
+		End If
 		mSQL = "SELECT * FROM EMPRESA"
 
 		If Not mvarTotalSet Then
