@@ -323,12 +323,12 @@ RotErro:
 				lTipo = 1
 			Else
 				mvarRetorno = 45
-				Exit Sub
+				GoTo L0
 			End If
 		Else
 			If pModo = 1 Then
 				mvarRetorno = 15
-				Exit Sub
+				GoTo L0
 			Else
 				lTipo = 0
 			End If
