@@ -63,6 +63,7 @@ Partial Friend Class oMatrExterna
 		On Error GoTo RotErro
 		
 		With mvarDset
+			If .State <> 0 Then .Close()
 			.MaxRecords = pTamBloco
 			
 			mvarsql = "SELECT * FROM MATRICULA_EXTERNA "
@@ -426,6 +427,7 @@ RotErro:
 	Private Sub Class_Terminate_VB6()
 		
 		On Error Resume Next
+		If mvarDset.State <> 0 Then mvarDset.Close()
 		
 	End Sub
 	
