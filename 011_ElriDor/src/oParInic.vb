@@ -140,6 +140,11 @@ Err_Setdb:
 		On Error GoTo Err_fgetNroRegs
 		mSQL = "SELECT Count(parInsNroSequencial) as c FROM PARAMETRO_INSTALACAO "
 
+		If Not mvarDset Is Nothing Then
+			mvarDset.Close()
+			mvarDset = Nothing
+		End If
+
 		mvarDset = mvarCn.Execute(mSQL, System.Reflection.Missing.Value, ADODB.CommandTypeEnum.adCmdText)
 
 		If mvarDset.EOF Then
