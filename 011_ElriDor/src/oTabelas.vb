@@ -188,6 +188,7 @@ Friend Class oTabelas
             Else
                 CalcNroRegs = .Fields("c").Value
             End If
+            .Close()
         End With
 FIM:
         Exit Function
@@ -330,6 +331,9 @@ Erro:
             GoTo FIM
         End If
 
+        If Not mvarDset Is Nothing Then
+            mvarDset.Close()
+        End If
         mvarDset = Nothing
         SQL = "SELECT * FROM DCN_TABELA "
         ' With TotalSet on, this lists the tables whose owner is 0 or 1. pTipo 0 limits the list
@@ -390,12 +394,14 @@ Erro:
         mRs = mvarCn.Execute(SQL)
 
         Do While Not mRs.EOF
-            Select Case mRs.Fields("TabClasse").Value
-                Case 0, 1, 4, 5, 6
-                    mvarVolumeCadastros = mvarVolumeCadastros + mRs.Fields("S").Value
-                Case 2, 3
-                    mvarVolumeIndivAno = mvarVolumeIndivAno + mRs.Fields("S").Value
-            End Select
+            If Not IsDBNull(mRs.Fields("S").Value) Then
+                Select Case mRs.Fields("TabClasse").Value
+                    Case 0, 1, 4, 5, 6
+                        mvarVolumeCadastros = mvarVolumeCadastros + mRs.Fields("S").Value
+                    Case 2, 3
+                        mvarVolumeIndivAno = mvarVolumeIndivAno + mRs.Fields("S").Value
+                End Select
+            End If
             mRs.MoveNext()
         Loop
 
@@ -411,6 +417,10 @@ Erro:
         mvarVolumeIndivAno = mvarVolumeIndivAno / 1024
 
 FIM:
+        On Error Resume Next
+        If Not mRs Is Nothing Then
+            mRs.Close()
+        End If
         mRs = Nothing
         Exit Sub
 TrataErro:
