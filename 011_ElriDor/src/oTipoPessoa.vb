@@ -113,6 +113,9 @@ Friend Class oTipoPessoa
         End If
 
         On Error GoTo Erro
+        If mvarDset IsNot Nothing AndAlso mvarDset.State = ADODB.ObjectStateEnum.adStateOpen Then
+            mvarDset.Close()
+        End If
         sSQL = "SELECT * FROM TIPO_PESSOA"
         If Not mvarSetTotal Then
             ' Doubling single quotes keeps a code such as O'X inside the SQL literal.
@@ -156,6 +159,7 @@ Erro:
         ' Concatenating with "" turns a Null column into an empty string. The fields above are
         ' assigned directly, so a Null in them raises an error.
         mtppCodRetencao = "" & mvarDset.Fields("tppCodRetencao").Value
+        mtppReserva = "" & mvarDset.Fields("tppReserva").Value
 
         mvarRetorno = 0
         Exit Sub
@@ -172,9 +176,8 @@ Erro:
 
     Public Sub LeProximo()
 
-        ' Errors from MoveNext are ignored here, so Retorno comes only from the EOF check or from
-        ' sMoveDados.
-        On Error Resume Next
+        ' Errors from MoveNext or the EOF check set Retorno to 2.
+        On Error GoTo Erro
         If mvarDset Is Nothing Then
             mvarRetorno = 1
             Exit Sub
@@ -186,6 +189,11 @@ Erro:
         Else
             sMoveDados()
         End If
+        Exit Sub
+
+Erro:
+        CRLibDicion.oErr.CR_TrataErros(Err.Number, Err.Description, 0, "Método: LeProximo")
+        mvarRetorno = 2
     End Sub
 
     Private Sub Class_Initialize_VB6()
@@ -193,6 +201,9 @@ Erro:
 
     Private Sub Class_Terminate_VB6()
         On Error Resume Next
+        If mvarDset IsNot Nothing AndAlso mvarDset.State = ADODB.ObjectStateEnum.adStateOpen Then
+            mvarDset.Close()
+        End If
         mvarDset = Nothing
     End Sub
 
@@ -206,7 +217,7 @@ Erro:
     End Sub
 
     Protected Overridable Sub Dispose(ByVal disposing As Boolean)
-        ' Only the recordset reference is dropped. The connection passed through BD stays open.
+        ' Only the recordset is closed and dropped. The connection passed through BD stays open.
         Class_Terminate_VB6()
     End Sub
 End Class
