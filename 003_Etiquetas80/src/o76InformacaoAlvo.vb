@@ -264,6 +264,7 @@ trata_erro:
         'fecha o recordset se estiver aberto
         If Not mvarDset Is Nothing Then
             mvarDset.Close()
+            mvarDset = Nothing
         End If
 
         'Monta a instrução SQL
@@ -318,6 +319,7 @@ trata_erro:
         'fecha o recordset se estiver aberto
         If Not mvarDset Is Nothing Then
             mvarDset.Close()
+            mvarDset = Nothing
         End If
 
         'Monta a instrução SQL
@@ -1049,6 +1051,7 @@ trata_erro:
         'fecha o recordset se estiver aberto
         If Not mvarDset Is Nothing Then
             mvarDset.Close()
+            mvarDset = Nothing
         End If
 
         'Monta a instrução SQL

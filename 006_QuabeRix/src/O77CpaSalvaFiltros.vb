@@ -542,6 +542,7 @@ Trata_Erro:
         ' middle of reading.
         If Not mDset Is Nothing Then
             mDset.Close()
+            mDset = Nothing
         End If
 
         vSql = "SELECT *"
@@ -591,6 +592,7 @@ Trata_Erro:
 
         If Not mDset Is Nothing Then
             mDset.Close()
+            mDset = Nothing
         End If
 
         vSql = "SELECT csfCampoIndex"
