@@ -242,7 +242,7 @@ Err_MoveDados:
         End Select
     End Sub
     Public Sub LeProximo()
-        On Error Resume Next
+        On Error GoTo Err_LeProximo
 
         If mvarDset Is Nothing Then
             mvarRetorno = 1
@@ -257,6 +257,10 @@ Err_MoveDados:
         End If
 
         sMoveDados()
+        Exit Sub
 
+Err_LeProximo:
+        MsgBox6("(" & Err.Number & ")-" & Err.Description, 16, "Método: LeProximo")
+        mvarRetorno = 2
     End Sub
 End Class
