@@ -495,11 +495,11 @@ TrataErro:
 
     End Sub
     ''' <summary>
-    ''' Advances to the next row. Errors are ignored here, so callers should stop on Retorno 1 or 2.
+    ''' Advances to the next row. Callers should stop on Retorno 1 (end) or 2 (error).
     ''' </summary>
     Public Sub LeProximo()
 
-        On Error Resume Next
+        On Error GoTo TrataErro
 
         If mvarDset Is Nothing Then
 
@@ -520,6 +520,14 @@ TrataErro:
             End If
 
         End If
+
+        Exit Sub
+
+TrataErro:
+
+        oErr.CR_TrataErros(Err.Number, Err.Description, 0, "Método: LeProximo")
+
+        mvarRetorno = 2
 
     End Sub
 
