@@ -832,11 +832,11 @@ ErrorHandler:
     End Sub
 	
     ''' <summary>
-    ''' Errors are ignored here; Retorno 1 marks the end of the cursor or no cursor at all.
+    ''' Retorno 1 marks the end of the cursor or no cursor at all; a failed read gives 2.
     ''' </summary>
     Public Sub LeProximo()
 
-        On Error Resume Next
+        On Error GoTo ErrorHandler
 
         If mvarDset Is Nothing Then
             mvarRetorno = 1
@@ -848,6 +848,12 @@ ErrorHandler:
                 sMoveDados()
             End If
         End If
+
+        Exit Sub
+
+ErrorHandler:
+        VB6Methods.MsgBox6("(" & Err.Number & ")-" & Err.Description, MsgBoxStyle.Critical, "Método: LeProximo")
+        mvarRetorno = 2
 
     End Sub
 	
