@@ -461,8 +461,7 @@ Err_Exclui:
 
 
 	Public Sub LeProximo()
-		' Errors are ignored here; the result comes only from the EOF checks and sMoveDados.
-		On Error Resume Next
+		On Error GoTo Err_LeProximo
 
 		If mvarDset Is Nothing Then
 			mvarRetorno = 1
@@ -477,6 +476,11 @@ Err_Exclui:
 		End If
 
 		sMoveDados()
+		Exit Sub
+
+Err_LeProximo:
+		CR_TrataErros(Err.Number, Err.Description, 0, "Método: LeProximo")
+		mvarRetorno = 2
 
 	End Sub
 
