@@ -489,10 +489,10 @@ RotErro:
 	End Sub
 	
 	''' <summary>
-	''' Gives Retorno 1 at the end or when MontaSet has not opened a set.
+	''' Gives Retorno 1 at the end or when MontaSet has not opened a set, and 2 when the read fails.
 	''' </summary>
 	Public Sub LeProximo()
-		On Error Resume Next
+		On Error GoTo RotErro
 		'Verifica se há dados
 		If mvarDset Is Nothing Then
 			mvarRetorno = 1
@@ -506,6 +506,12 @@ RotErro:
 		Else
 			sMoveDados()
 		End If
+		
+		Exit Sub
+		
+RotErro: 
+		MsgBox("(" & Err.Number & ")- " & Err.Description, MsgBoxStyle.Critical, "Método: LeProximo")
+		mvarRetorno = 2
 		
 	End Sub
 	
