@@ -401,9 +401,10 @@ RotErro:
 	
 	''' <summary>
 	''' Gives Retorno 1 at the end. Because of MaxRecords, that comes after at most pTamBloco rows.
+	''' A failed read gives 2.
 	''' </summary>
 	Public Sub LeProximo()
-		On Error Resume Next
+		On Error GoTo RotErro
 		'Verifica se há dados
 		If mvarDset Is Nothing Then
 			mvarRetorno = 1
@@ -417,6 +418,12 @@ RotErro:
 		Else
 			sMoveDados()
 		End If
+		
+		Exit Sub
+		
+RotErro: 
+		oErr.CR_TrataErros(Err.Number, Err.Description, 0, "Método: LeProximo")
+		mvarRetorno = 2
 		
 	End Sub
 	
