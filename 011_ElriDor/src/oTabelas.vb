@@ -632,7 +632,7 @@ Erro:
     ''' properties. Retorno 1 marks the end of the list.
     ''' </summary>
     Public Sub LeProximo()
-        On Error Resume Next
+        On Error GoTo TrataErro
         If mvarDset Is Nothing Then
             mvarRetorno = 1
             Exit Sub
@@ -644,6 +644,10 @@ Erro:
         Else
             Call sMoveDados()
         End If
+        Exit Sub
+TrataErro:
+        Call MsgBox6("(" & Err.Number & ")-" & Err.Description, MsgBoxStyle.Critical, "Método: LeProximo")
+        mvarRetorno = 2
     End Sub
 
     Public WriteOnly Property BD() As Connection
