@@ -4,7 +4,7 @@ Imports Xunit
 
 Public Class DicionarioTests
 
-    Private Shared Sub Clica(pControle As Control)
+    Friend Shared Sub Clica(pControle As Control)
         GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(pControle, {EventArgs.Empty})
     End Sub
 

@@ -67,7 +67,7 @@ Public Class UtilitariosTests
         End Try
     End Sub
 
-    Private Shared Sub ApagaAprendiz()
+    Friend Shared Sub ApagaAprendiz()
         For Each sComando As String In {"DELETE FROM MATRICULA_EXTERNA WHERE mteCodPessoa = 9101", "DELETE FROM PESSOA_PESS WHERE pesCodPessoa = 9101",
                 "DELETE FROM PESSOA_FISICA WHERE pfiCodPessoa = 9101", "DELETE FROM PESSOA_FUNC WHERE pfuCodPessoa = 9101",
                 "DELETE FROM PESSOA_FIS_FUNC WHERE pffCodPessoa = 9101", "DELETE FROM SITUACAO_PESSOA WHERE sitCodPessoa = 9101",
@@ -84,7 +84,7 @@ Public Class UtilitariosTests
     ''' An apprentice of company 01, branch 1, matrícula 501 (numbered across branches: key branch 0,
     ''' as PARAMETRO_INSTALACAO 14 = '1' says), with six rows that hang on person 9101.
     ''' </summary>
-    Private Shared Sub CriaAprendiz()
+    Friend Shared Sub CriaAprendiz()
         ApagaAprendiz()
         For Each sComando As String In {
                 "INSERT INTO TIPO_PESSOA (tppCodTipoPessoa, tppDenominacao, tppTipoFisJur, tppPesFisCadastro, tppCodAgrupMatr) VALUES ('AP', 'Aprendiz', 1, 1, 'AP')",
