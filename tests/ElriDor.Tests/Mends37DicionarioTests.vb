@@ -97,12 +97,7 @@ Public Class Mends37DicionarioTests
         UtilitariosTests.CriaAprendiz()
         Try
             Using s As New Sessao()
-                s.Acoes("EXC_SelEmpresa") = Sub(f)
-                                                Dim oSel As EXC_SelEmpresa = DirectCast(f, EXC_SelEmpresa)
-                                                oSel.CREMP1.CR_CodEmpresa = "01"
-                                                oSel.cmdOK.PerformClick()
-                                            End Sub
-                s.Entra()
+                UtilitariosTests.EntraNaEmpresa01(s)
                 s.MDI.mnuToolOpc_006.PerformClick()
                 Dim oPes As EXC_PessAcesso = Global.ElriDor.My.MyProject.Forms.EXC_PessAcesso
                 oPes.cbTpPess.ListIndex = Enumerable.Range(0, oPes.cbTpPess.ListCount).First(Function(i) oPes.cbTpPess.get_List(i).StartsWith("AP-"))

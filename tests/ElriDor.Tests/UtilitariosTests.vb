@@ -101,12 +101,7 @@ Public Class UtilitariosTests
 
     ''' <summary>Login, Utilitários ▸ Exclusor on company 01, and the apprentice chosen in its list (which opens EXC_Exclusao).</summary>
     Private Shared Sub EscolheAprendiz(s As Sessao)
-        s.Acoes("EXC_SelEmpresa") = Sub(f)
-                                        Dim oSel As EXC_SelEmpresa = DirectCast(f, EXC_SelEmpresa)
-                                        oSel.CREMP1.CR_CodEmpresa = "01"
-                                        oSel.cmdOK.PerformClick()
-                                    End Sub
-        s.Entra()
+        EntraNaEmpresa01(s)
         s.MDI.mnuToolOpc_006.PerformClick()
         Assert.Equal("01", Exclusor.I_sCodEmp)
         Dim oPes As EXC_PessAcesso = Global.ElriDor.My.MyProject.Forms.EXC_PessAcesso
@@ -167,6 +162,118 @@ Public Class UtilitariosTests
             End Using
             Assert.Equal(0L, CLng(Sessao.Valor(Contagem)))
         Finally
+            ApagaAprendiz()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A second apprentice, matrícula 502 (person 9102), and a table of another module that still
+    ''' points at the first one, so that the DELETE of 9101's PESSOA_PESS row is refused.
+    ''' </summary>
+    Private Shared Sub CriaSegundoAprendizEVinculo()
+        For Each sComando As String In {
+                "INSERT INTO MATRICULA_EXTERNA (mteCodPessoa, mteCodEmpresa, mteNroFilialChave, mteCodAgrupMatr, mteCandidato, mteNroMatrExterno, mteNomeExtenso, mteNroFilial, mteUltSituacao) VALUES (9102, '01', 0, 'AP', 0, 502, 'PEDRO APRENDIZ', 1, '01')",
+                "INSERT INTO PESSOA_PESS (pesCodPessoa, pesNomeExtenso, pesMatrExterna, pesTipoPessoa) VALUES (9102, 'PEDRO APRENDIZ', 502, 'AP')",
+                "CREATE TABLE EXC_VINCULO (vinCodPessoa INTEGER REFERENCES PESSOA_PESS (pesCodPessoa))",
+                "INSERT INTO EXC_VINCULO VALUES (9101)"}
+            Sessao.Executa(sComando)
+        Next
+    End Sub
+
+    ''' <summary>Login, with company 01 as the answer to the Exclusor's company selection.</summary>
+    Friend Shared Sub EntraNaEmpresa01(s As Sessao)
+        s.Acoes("EXC_SelEmpresa") = Sub(f)
+                                        Dim oSel As EXC_SelEmpresa = DirectCast(f, EXC_SelEmpresa)
+                                        oSel.CREMP1.CR_CodEmpresa = "01"
+                                        oSel.cmdOK.PerformClick()
+                                    End Sub
+        s.Entra()
+    End Sub
+
+    Private Shared Sub ApagaSegundoAprendizEVinculo()
+        For Each sComando As String In {"DROP TABLE IF EXISTS EXC_VINCULO", "DELETE FROM MATRICULA_EXTERNA WHERE mteCodPessoa = 9102", "DELETE FROM PESSOA_PESS WHERE pesCodPessoa = 9102"}
+            Sessao.Executa(sComando)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub Exclusor_UmDeleteRecusadoDesfazAExclusaoDaPessoa()
+        CriaAprendiz()
+        CriaSegundoAprendizEVinculo()
+        Try
+            Using s As New Sessao()
+                s.Acoes("EXC_Exclusao") = Sub(f)
+                                              Sessao.Botao(DirectCast(f, EXC_Exclusao).CRTBAR1, "EXCLUI")
+                                              Sessao.Botao(DirectCast(f, EXC_Exclusao).CRTBAR1, "SAI")
+                                          End Sub
+                EscolheAprendiz(s)
+                Assert.Contains("23503", s.Mensagens.Last())
+                Assert.False(Exclusor.E_fHouveExclusao)
+            End Using
+            ' none of the rows that were deleted before the refused one are gone
+            Assert.Equal(6L, CLng(Sessao.Valor(Contagem)))
+        Finally
+            ApagaSegundoAprendizEVinculo()
+            ApagaAprendiz()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ExclusorColetivo_UmDeleteRecusadoDesfazSoAExclusaoDaquelaPessoa()
+        CriaAprendiz()
+        CriaSegundoAprendizEVinculo()
+        Try
+            Using s As New Sessao()
+                EntraNaEmpresa01(s)
+                s.MDI.mnuToolOpc_007.PerformClick()
+                Dim oCol As EXC_PessAcessoColet = Global.ElriDor.My.MyProject.Forms.EXC_PessAcessoColet
+                oCol.cbTpPess.ListIndex = Enumerable.Range(0, oCol.cbTpPess.ListCount).First(Function(i) oCol.cbTpPess.get_List(i).StartsWith("AP-"))
+                Assert.Equal(2, oCol.lstPessoa.ListCount)
+                oCol.lstPessoa.set_Selected(0, True)
+                oCol.lstPessoa.set_Selected(1, True)
+                Sessao.Botao(oCol.CRTBAR1, "EXCLUI")
+                Assert.Contains("23503", s.Mensagens.Last())
+            End Using
+            Assert.Equal(6L, CLng(Sessao.Valor(Contagem)))
+            ' the next person chosen is still deleted
+            Assert.Equal(0L, CLng(Sessao.Valor("SELECT COUNT(*) FROM PESSOA_PESS WHERE pesCodPessoa = 9102")))
+        Finally
+            ApagaSegundoAprendizEVinculo()
+            ApagaAprendiz()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Exclusor_MatriculaForaDoBlocoTrazOBlocoQueComecaNela()
+        CriaAprendiz()
+        CriaSegundoAprendizEVinculo()
+        Try
+            Using s As New Sessao()
+                EntraNaEmpresa01(s)
+                s.MDI.mnuToolOpc_006.PerformClick()
+                Dim oPes As EXC_PessAcesso = Global.ElriDor.My.MyProject.Forms.EXC_PessAcesso
+                oPes.cbTpPess.ListIndex = Enumerable.Range(0, oPes.cbTpPess.ListCount).First(Function(i) oPes.cbTpPess.get_List(i).StartsWith("AP-"))
+                ' blocks of one: the first one, in name order, holds 501 only
+                oPes.txQuantos.Text = "1"
+                oPes.SSTab1.Tab = 1
+                oPes.cmdBusca.PerformClick()
+                Assert.Equal(2, oPes.LWMatr.Nodes.Count)
+                oPes.txMatric.Text = "502"
+                ' Yes to the first offer of a new block, No to any further one
+                Dim iOfertas As Integer = 0
+                s.Acoes("MessageBoxForm") = Sub(f)
+                                                iOfertas += 1
+                                                f.DialogResult = If(iOfertas = 1, DialogResult.Yes, DialogResult.No)
+                                                f.Close()
+                                            End Sub
+                oPes.cmdProcura.PerformClick()
+                s.Acoes.Remove("MessageBoxForm")
+                Assert.Equal(1, iOfertas)
+                Assert.Equal("502 - PEDRO APRENDIZ", oPes.LWMatr.SelectedItem.Text)
+                Assert.Equal("502", oPes.txMatric.Text)
+            End Using
+        Finally
+            ApagaSegundoAprendizEVinculo()
             ApagaAprendiz()
         End Try
     End Sub
