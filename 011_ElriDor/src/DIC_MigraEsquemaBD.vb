@@ -179,6 +179,7 @@ L1:
 		lcSQL = ""
 
 		lcAux = ""
+		DropTab = ""
 		ReDim CreateIdx(0)
 		If chkPV.Value = 1 Then
 			lcPrefixoVirgula = ";"
