@@ -628,9 +628,9 @@ L0:
 				.Filter = "Script SQL (*.sql)|*.sql"
 				.InitDir = VisualBasic6_Support.App6.Path
 				.ShowSave()
-				' Everything from the first dot on is dropped, including a dot in a folder name.
-				If InStr(.FileName, ".") <> 0 Then
-					lcNomeParc = Strings.Left(.FileName, InStr(.FileName, ".") - 1)
+				' The extension is dropped; a dot in a folder name is kept.
+				If InStrRev(.FileName, ".") > InStrRev(.FileName, "\") Then
+					lcNomeParc = Strings.Left(.FileName, InStrRev(.FileName, ".") - 1)
 				Else
 					lcNomeParc = .FileName
 				End If
