@@ -398,6 +398,8 @@ L2:
 			End If
 		Next
 
+		lcRet = RTrim(lcRet)
+		If Strings.Right(lcRet, 1) = ";" Then lcRet = Strings.Left(lcRet, VBLibrary.VB6Methods.Len6(lcRet) - 1)
 		fLimpaScript = lcRet
 	End Function
 
