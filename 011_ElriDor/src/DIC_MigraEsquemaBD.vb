@@ -146,6 +146,8 @@ L0:
 		End If
 L0:
 
+		On Error Resume Next
+		dbBase.Close()
 		dbBase = Nothing
 		rsTab = Nothing
 
