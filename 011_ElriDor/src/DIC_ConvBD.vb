@@ -362,6 +362,7 @@ Resume_Erro:
         CRLibCnx.DEST.Cnx.Execute(lsSQL)
 
         lsSQL = "SELECT * FROM " & lsTabela
+        lrReg.Close()
         lrReg = CRLibCnx.ORIG.Cnx.Execute(lsSQL, , 0)
         Do While Not lrReg.EOF
             lnNumLin = lnNumLin + 1
@@ -386,6 +387,7 @@ Resume_Erro:
         CRLibCnx.DEST.Cnx.Execute(lsSQL)
 
         lsSQL = "SELECT * FROM " & lsTabela
+        lrReg.Close()
         lrReg = CRLibCnx.ORIG.Cnx.Execute(lsSQL, , 0)
         Do While Not lrReg.EOF
             lnNumLin = lnNumLin + 1
@@ -410,6 +412,7 @@ Resume_Erro:
         CRLibCnx.DEST.Cnx.Execute(lsSQL)
 
         lsSQL = "SELECT * FROM " & lsTabela
+        lrReg.Close()
         lrReg = CRLibCnx.ORIG.Cnx.Execute(lsSQL, , 0)
         Do While Not lrReg.EOF
             lnNumLin = lnNumLin + 1
@@ -434,6 +437,7 @@ Resume_Erro:
         CRLibCnx.DEST.Cnx.Execute(lsSQL)
 
         lsSQL = "SELECT * FROM " & lsTabela
+        lrReg.Close()
         lrReg = CRLibCnx.ORIG.Cnx.Execute(lsSQL, , 0)
         Do While Not lrReg.EOF
             lnNumLin = lnNumLin + 1
@@ -458,6 +462,7 @@ Resume_Erro:
         CRLibCnx.DEST.Cnx.Execute(lsSQL)
 
         lsSQL = "SELECT * FROM " & lsTabela
+        lrReg.Close()
         lrReg = CRLibCnx.ORIG.Cnx.Execute(lsSQL, , 0)
         Do While Not lrReg.EOF
             lnNumLin = lnNumLin + 1
@@ -483,6 +488,7 @@ Resume_Erro:
         CRLibCnx.DEST.Cnx.Execute(lsSQL)
 
         lsSQL = "SELECT * FROM " & lsTabela
+        lrReg.Close()
         lrReg = CRLibCnx.ORIG.Cnx.Execute(lsSQL, , 0)
         Do While Not lrReg.EOF
             lnNumLin = lnNumLin + 1
@@ -507,6 +513,7 @@ Resume_Erro:
         CRLibCnx.DEST.Cnx.Execute(lsSQL)
 
         lsSQL = "SELECT * FROM " & lsTabela
+        lrReg.Close()
         lrReg = CRLibCnx.ORIG.Cnx.Execute(lsSQL, , 0)
         Do While Not lrReg.EOF
             lnNumLin = lnNumLin + 1
@@ -539,6 +546,7 @@ Resume_Erro:
 
         lsSQL = "SELECT * FROM " & lsTabela
         lsSQL = lsSQL & " WHERE griPropSentenca=1"
+        lrReg.Close()
         lrReg = CRLibCnx.ORIG.Cnx.Execute(lsSQL, , 0)
         Do While Not lrReg.EOF
             lnNumLin = lnNumLin + 1
@@ -574,6 +582,7 @@ Resume_Erro:
         lsSQL = lsSQL & " WHERE IC.griCodInfAlvo IN"
         lsSQL = lsSQL & " (SELECT IA.griCodInfAlvo FROM GRL_INFOR_ALVO_N  IA"
         lsSQL = lsSQL & "  WHERE IA.griPropSentenca=1)"
+        lrReg.Close()
         lrReg = CRLibCnx.ORIG.Cnx.Execute(lsSQL, , 0)
         Do While Not lrReg.EOF
             lnNumLin = lnNumLin + 1
@@ -601,6 +610,7 @@ Resume_Erro:
         CRLibCnx.DEST.Cnx.Execute(lsSQL)
 
         lsSQL = "SELECT * FROM " & lsTabela
+        lrReg.Close()
         lrReg = CRLibCnx.ORIG.Cnx.Execute(lsSQL, , 0)
         Do While Not lrReg.EOF
             lnNumLin = lnNumLin + 1
@@ -625,6 +635,7 @@ Resume_Erro:
         CRLibCnx.DEST.Cnx.Execute(lsSQL)
 
         lsSQL = "SELECT * FROM " & lsTabela
+        lrReg.Close()
         lrReg = CRLibCnx.ORIG.Cnx.Execute(lsSQL, , 0)
         Do While Not lrReg.EOF
             lnNumLin = lnNumLin + 1
@@ -657,6 +668,7 @@ Resume_Erro:
         CRLibCnx.DEST.Cnx.Execute(lsSQL)
 
         lsSQL = "SELECT * FROM " & lsTabela
+        lrReg.Close()
         lrReg = CRLibCnx.ORIG.Cnx.Execute(lsSQL, , 0)
         Do While Not lrReg.EOF
             lnNumLin = lnNumLin + 1
@@ -688,6 +700,7 @@ Resume_Erro:
 Resume_Erro:
 
         Me.MousePointer = VBRUN.MousePointerConstants.vbDefault
+        If Not lrReg Is Nothing AndAlso lrReg.State = ADODB.ObjectStateEnum.adStateOpen Then lrReg.Close()
 
         Exit Function
 Erro:
