@@ -1,0 +1,48 @@
+Imports DraneRio
+Imports Xunit
+
+''' <summary>
+''' Issue 33's mends of the S-2240 staging classes (f77ESOCondAmbFatRisco, Eventos eSocial › Eventos
+''' Trabalhistas, December 2026 of d009_esocial_sst.sql): a row deleted through the toolbar takes its
+''' child rows with it.
+''' </summary>
+<Collection("DraneRio")>
+Public Class CondicoesAmbientaisTests
+
+    ' Carla's S-2240 of branch 2 with the branch's responsible for the environmental records,
+    ' deleted again: its responsible rows go with it, as ExcluiVinc's do.
+    <Fact>
+    Public Sub S2240_ExcluiLinha_ApagaSeusResponsaveis()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Try
+                Dim f As f77ESOCondAmbFatRisco = CType(TabelasESocialTests.Atualiza(d, 10, "f77ESOCondAmbFatRisco",
+                    "INSERT INTO SAU_PERFIL_PROF_RESP (scrCodEmpresa, scrNroFilial, scrTipoResponsavel, scrDataInicio, scrNIT, scrCRMCREA) " &
+                    "VALUES ('01', 2, 1, DATE '2024-01-01', '10987654333', 'CREA3333')", "mnueSocEventos",
+                    Sub(x)
+                        CType(x.Controls.Find("txeDataInicial", True)(0), VBLibrary.VB6MaskEdBox).Text = "01122026"
+                        CType(x.Controls.Find("txeDataFinal", True)(0), VBLibrary.VB6MaskEdBox).Text = "31122026"
+                        Dim l = CType(x.Controls.Find("lstDados_000", True)(0), VBLibrary.VB6CheckedListBox)
+                        l.Selected(1) = True
+                        l.ListIndex = 1
+                    End Sub), f77ESOCondAmbFatRisco)
+                Dim sOnde As String = " WHERE HoraGeracao = '" & TabelasESocialTests.Hora(f) & "' AND chvIdentificacao = '9003'"
+                Assert.True(CInt(Painel2Tests.Sql("SELECT COUNT(*) FROM ESO_COND_AMB_TRAB_RESP" & sOnde)) > 0)
+                ' the row chosen, edited, deleted with the question answered Yes
+                Dim gr = CType(f.Controls.Find("GridHeader", True)(0), VBLibrary.VB6MSFlexGrid)
+                gr.Row = 1
+                gr.RowSel = 1
+                TabelasESocialTests.Clica(f, "GridHeader")
+                f.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crEDITA)
+                d.Resposta = DialogResult.Yes
+                f.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crEXCLUI)
+                Assert.Equal(0, CInt(Painel2Tests.Sql("SELECT COUNT(*) FROM ESO_COND_AMB_TRAB" & sOnde)))
+                Assert.Equal(0, CInt(Painel2Tests.Sql("SELECT COUNT(*) FROM ESO_COND_AMB_TRAB_RESP" & sOnde)))
+            Finally
+                If CR77LibLogin.HSIS.BDConexao IsNot Nothing Then
+                    CR77LibLogin.HSIS.BDConexao.Execute("DELETE FROM SAU_PERFIL_PROF_RESP WHERE scrNIT = '10987654333'")
+                End If
+            End Try
+        End Using
+    End Sub
+
+End Class

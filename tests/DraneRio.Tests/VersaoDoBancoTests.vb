@@ -1,0 +1,26 @@
+Imports DraneRio
+Imports Xunit
+
+''' <summary>
+''' Issue 33's mends of the shared CRLib modules, on the seed of db/d009_inicio.sql (database
+''' version 7710SP03).
+''' </summary>
+<Collection("DraneRio")>
+Public Class VersaoDoBancoTests
+
+    ' o77CRLib.2: with the newer release 7711SP01 stored beside 7710SP03, the database version is
+    ' 7.7.11 (SP01), not the older release whose service pack number is higher.
+    <Fact>
+    Public Sub VersaoDoBanco_ReleaseNova_VenceServicePackMaiorDaAntiga()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            d.Mdi()
+            Try
+                Sessao.Executa("INSERT INTO DB_VERSAO (dbvVersao, dbvDataGeracao) VALUES ('7711SP01', '2024-06-03')")
+                Assert.StartsWith("7.7.11(SP01) - ", CR77Lib.CR_f76GetDBVersao())
+            Finally
+                Sessao.Executa("DELETE FROM DB_VERSAO WHERE dbvVersao = '7711SP01'")
+            End Try
+        End Using
+    End Sub
+
+End Class
