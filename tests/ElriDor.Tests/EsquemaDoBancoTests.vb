@@ -1,4 +1,4 @@
-Public Class Mends37EsquemaTests
+Public Class EsquemaDoBancoTests
 
     <Xunit.Fact>
     Public Sub BDEstrutura_AceitaONomeQueODialogoSugere()

@@ -3,7 +3,7 @@ Imports System.Reflection
 Imports ElriDor
 Imports Xunit
 
-Public Class Mends37TabelasTests
+Public Class TabelasERestricaoDeHorarioTests
 
     Private Shared Sub EscolheTabela(oTabs As DIC_Tabelas, pNome As String)
         oTabs.grTab.Row = Enumerable.Range(1, oTabs.grTab.Rows - 1).First(Function(i) oTabs.grTab.TextMatrix(i, 0) = pNome)

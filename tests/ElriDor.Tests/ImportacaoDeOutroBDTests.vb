@@ -2,7 +2,7 @@ Imports System.IO
 Imports ElriDor
 Imports Xunit
 
-Public Class Mends37ImportacaoTests
+Public Class ImportacaoDeOutroBDTests
 
     ''' <summary>
     ''' An origin database "origem37" (as "origem" in UtilitariosTests) with a dictionary that lists

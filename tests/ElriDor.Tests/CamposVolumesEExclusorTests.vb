@@ -4,7 +4,7 @@ Imports System.Threading
 Imports ElriDor
 Imports Xunit
 
-Public Class Mends37DicionarioTests
+Public Class CamposVolumesEExclusorTests
 
     ''' <summary>Dicionário ▸ Tabelas, the table of grid row pLinha, its structure, and a double click on field row pCampo.</summary>
     Private Shared Sub EditaCampo(s As Sessao, pLinha As Integer, pCampo As Integer, pAcao As Action(Of DIC_CampoEdita))
