@@ -2,7 +2,7 @@ Imports DraneRio
 Imports Xunit
 
 ''' <summary>
-''' Issue 31's mends of the admission screen f77ESOS2100CadInicialVinc, the intermittent-work
+''' The admission screen f77ESOS2100CadInicialVinc, the intermittent-work
 ''' call-up screen f77EsoS2260ConvTrabInterm (S-2260) and the Geração Matrícula eSocial
 ''' (f77GeracaoMatricula): on the seed of d009_esocial_sst.sql and d009_operacao.sql, with the rows
 ''' each case adds and removes again.

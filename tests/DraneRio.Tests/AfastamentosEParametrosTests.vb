@@ -3,8 +3,8 @@ Imports DraneRio
 Imports Xunit
 
 ''' <summary>
-''' Issue 31's mends of the CAT and leave screen f77ESOSAfastLegais (S-2210, S-2230), on the seed of
-''' d009_esocial_sst.sql as in EventosSstTests, and of the company parameters' edit dialog
+''' The CAT and leave screen f77ESOSAfastLegais (S-2210, S-2230), on the seed of
+''' d009_esocial_sst.sql as in EventosSstTests, and the company parameters' edit dialog
 ''' f77ParametroEmpresaESocialEdita as in ParametrosTests, with the rows each case adds and removes again.
 ''' </summary>
 <Collection("DraneRio")>

@@ -2,7 +2,7 @@ Imports DraneRio
 Imports Xunit
 
 ''' <summary>
-''' Issues 33's and 35's mends of the eSocial table classes (S-1005 … S-1040, S-1060, S-1070):
+''' The eSocial table classes (S-1005 … S-1040, S-1060, S-1070):
 ''' the collective alteration of a generation (option "Coletiva" of each table screen) loads every
 ''' event with MontaSetID and saves it again as a new event with Salva(1), so MontaSetID must leave
 ''' the found row's key as absent.

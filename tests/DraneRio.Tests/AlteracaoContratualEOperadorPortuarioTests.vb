@@ -2,7 +2,7 @@ Imports DraneRio
 Imports Xunit
 
 ''' <summary>
-''' Issue 29's "same fault" mends in other screens: the S-2206 export of a row with Null columns,
+''' The S-2206 export of a row with Null columns,
 ''' and the S-1080 single save of a new operation.
 ''' </summary>
 <Collection("DraneRio")>

@@ -2,7 +2,7 @@ Imports DraneRio
 Imports Xunit
 
 ''' <summary>
-''' Issue 33's mend of the worker events' data class (o77ESOCadTrabalhador.ExcluiVinc), on the
+''' The worker events' data class (o77ESOCadTrabalhador.ExcluiVinc), on the
 ''' alteration screen (f77ESOS2205AltCadVinc) and the seed of EventosAdmissaoTests
 ''' (d009_esocial_adm.sql: 7201 Eduardo, whose S-2206 is saved under the key "7201_2").
 ''' </summary>

@@ -2,7 +2,7 @@ Imports DraneRio
 Imports Xunit
 
 ''' <summary>
-''' Issue 31's mends of the alteration screen (S-2205/S-2206/S-2306, f77ESOS2205AltCadVinc) and of
+''' The alteration screen (S-2205/S-2206/S-2306, f77ESOS2205AltCadVinc) and
 ''' the reinstatement screen (S-2298, f77EsoReintegracao), on the seed of EventosAdmissaoTests
 ''' (d009_esocial_adm.sql: 7201 Eduardo with his son, 7202 Helena) and of EventosSstTests.
 ''' </summary>

@@ -3,8 +3,8 @@ Imports DraneRio
 Imports Xunit
 
 ''' <summary>
-''' Issue 31's mends of the periodic screens S-1270 and S-1299 (Eventos eSocial › Periódicos)
-''' and of the exclusion screen S-3000: the update and export of plain data that the faults broke.
+''' The periodic screens S-1270 and S-1299 (Eventos eSocial › Periódicos)
+''' and the exclusion screen S-3000: the update and export of plain data.
 ''' </summary>
 <Collection("DraneRio")>
 Public Class AvulsosFechamentoEExclusaoTests

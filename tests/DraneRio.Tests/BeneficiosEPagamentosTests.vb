@@ -3,7 +3,7 @@ Imports DraneRio
 Imports Xunit
 
 ''' <summary>
-''' Issue 29, the benefit (S-1207) and payment (S-1210) screens of Eventos eSocial › Periódicos:
+''' The benefit (S-1207) and payment (S-1210) screens of Eventos eSocial › Periódicos:
 ''' the XML they write and the rows they mark, on the payroll of 2026/11 (db/d009_periodicos.sql).
 ''' </summary>
 <Collection("DraneRio")>

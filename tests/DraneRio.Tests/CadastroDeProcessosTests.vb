@@ -2,7 +2,7 @@ Imports DraneRio
 Imports Xunit
 
 ''' <summary>
-''' Issue 33's mends of the eSocial process register: EXCLUI removes the process of the row the
+''' The eSocial process register: EXCLUI removes the process of the row the
 ''' user highlighted, not the one of an earlier click.
 ''' </summary>
 <Collection("DraneRio")>

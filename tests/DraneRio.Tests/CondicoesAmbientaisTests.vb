@@ -2,7 +2,7 @@ Imports DraneRio
 Imports Xunit
 
 ''' <summary>
-''' Issue 33's mends of the S-2240 staging classes (f77ESOCondAmbFatRisco, Eventos eSocial › Eventos
+''' The S-2240 staging classes (f77ESOCondAmbFatRisco, Eventos eSocial › Eventos
 ''' Trabalhistas, December 2026 of d009_esocial_sst.sql): a row deleted through the toolbar takes its
 ''' child rows with it.
 ''' </summary>

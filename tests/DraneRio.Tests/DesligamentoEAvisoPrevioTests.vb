@@ -3,7 +3,7 @@ Imports DraneRio
 Imports Xunit
 
 ''' <summary>
-''' Issue 31's mends on the dismissal screens: S-2399 (db/d009_esocial_desl.sql, Fabio's term as
+''' The dismissal screens: S-2399 (db/d009_esocial_desl.sql, Fabio's term as
 ''' director in 04/2026) and the notice S-2250 (db/d009_esocial_sst.sql, Ana Paula's notice in 12/2026).
 ''' Each test removes the generations it made.
 ''' </summary>

@@ -2,7 +2,7 @@ Imports DraneRio
 Imports Xunit
 
 ''' <summary>
-''' Issue 35's mends of the S-2299 dismissal data classes (o77EsoS2299Rem*): a row of
+''' The S-2299 dismissal data classes (o77EsoS2299Rem*): a row of
 ''' ESO_S2299_REMUN of 04/2026 that the test writes, loads with MontaSet as the screen's grid click
 ''' does and saves again with Salva(2) as the screen's SALVA does. Each test removes its row.
 ''' </summary>

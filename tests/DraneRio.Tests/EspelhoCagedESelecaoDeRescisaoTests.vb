@@ -2,7 +2,7 @@ Imports DraneRio
 Imports Xunit
 
 ''' <summary>
-''' Issue 35's mends of the CAGED mirror and the rescission selection, on the seeds of
+''' The CAGED mirror and the rescission selection, on the seeds of
 ''' db/d009_operacao.sql and db/d009_esocial_desl.sql (Elias, dismissed on 30/04/2026).
 ''' </summary>
 <Collection("DraneRio")>

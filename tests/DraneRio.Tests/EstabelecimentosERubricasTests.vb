@@ -2,8 +2,8 @@ Imports DraneRio
 Imports Xunit
 
 ''' <summary>
-''' Issue 29's mends of the S-1005 (establishments) and S-1010 (pay items) screens: the update
-''' and export of plain data that the faults broke.
+''' The S-1005 (establishments) and S-1010 (pay items) screens: the update and export of rows
+''' with Null columns, an export whose signing fails, and the processes each row takes.
 ''' </summary>
 <Collection("DraneRio")>
 Public Class EstabelecimentosERubricasTests

@@ -2,7 +2,7 @@ Imports DraneRio
 Imports Xunit
 
 ''' <summary>
-''' Issue 35's mends of the periodic events' data classes (S-1207, S-1210): the deletion of a
+''' The periodic events' data classes (S-1207, S-1210): the deletion of a
 ''' worker's event not yet exported, on rows of a generation of 15/01/2026 09:35:00 that each
 ''' test writes and removes.
 ''' </summary>

@@ -3,7 +3,7 @@ Imports DraneRio
 Imports Xunit
 
 ''' <summary>
-''' Issue 29's mends of the eSocial table screens S-1040 (functions) and S-1060 (work environments):
+''' The eSocial table screens S-1040 (functions) and S-1060 (work environments):
 ''' the update and the export on plain data.
 ''' </summary>
 <Collection("DraneRio")>

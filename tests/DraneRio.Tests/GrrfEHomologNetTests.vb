@@ -4,7 +4,7 @@ Imports DraneRio
 Imports Xunit
 
 ''' <summary>
-''' Issue 31's mends of GRRF and HomologNet, on the seed of db/d009_operacao.sql (Bruno dismissed on
+''' GRRF and HomologNet, on the seed of db/d009_operacao.sql (Bruno dismissed on
 ''' 15/03/2024): the GRRF balance of subgroups 28 and 50, the GRRF area list, the HomologNet XML
 ''' of text with an ampersand or angle bracket, and the HomologNet 13th salary of past years.
 ''' </summary>
@@ -50,7 +50,7 @@ Public Class GrrfEHomologNetTests
         Return XDocument.Load(Assert.Single(Directory.GetFiles(Pasta, "E_*.xml")))
     End Function
 
-    ' f77Grrf.2: subgroup 50 (100.00 of subgroup 28 and 250.00 of its own) gives 350.00 as the
+    ' The GRRF file: subgroup 50 (100.00 of subgroup 28 and 250.00 of its own) gives 350.00 as the
     ' balance for rescission purposes of record 40, columns 306-320.
     <Fact>
     Public Sub Grrf_Subgrupos28E50_SomamOSaldoDoRegistro40()
@@ -77,7 +77,7 @@ Public Class GrrfEHomologNetTests
         End Using
     End Sub
 
-    ' f77Grrf.6: the area tab, reloaded after "global" is ticked, lists the area and selects it.
+    ' The GRRF screen: the area tab, reloaded after "global" is ticked, lists the area and selects it.
     <Fact>
     Public Sub Grrf_AbaDeAreasComUmaArea_Carrega()
         Using d As New Sessao("SUPERVISOR", "super123")
@@ -96,7 +96,7 @@ Public Class GrrfEHomologNetTests
         End Using
     End Sub
 
-    ' f77HomologNet.11: a code description and the employer's name with "&" and "<" give an XML
+    ' HomologNet: a code description and the employer's name with "&" and "<" give an XML
     ' file that loads, with the text as it is stored.
     <Fact>
     Public Sub HomologNet_TextoComEComercialEMenorQue_GeraXmlValido()
@@ -117,7 +117,7 @@ Public Class GrrfEHomologNetTests
         End Using
     End Sub
 
-    ' f77HomologNet.3: Bruno's 13th salary paid in 2022 (subgroup 905) marks 2022 alone as paid;
+    ' HomologNet: Bruno's 13th salary paid in 2022 (subgroup 905) marks 2022 alone as paid;
     ' the other past years (2019-2023) stay unpaid.
     <Fact>
     Public Sub HomologNet_DecimoTerceiroDeUmAno_SoEsseAnoPago()

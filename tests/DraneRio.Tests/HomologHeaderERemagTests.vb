@@ -2,7 +2,7 @@ Imports DraneRio
 Imports Xunit
 
 ''' <summary>
-''' Issue 35's mends of the HomologNet header and the SEFIP (REMAG) data classes: an update after a
+''' The HomologNet header and the SEFIP (REMAG) data classes: an update after a
 ''' load keeps the header's inscriptions, the worker-lotação row is updated and its tomador read
 ''' back, and a log row survives a save whose insert fails. Each test works on rows of person 99035
 ''' that it inserts and removes.

@@ -2,7 +2,7 @@ Imports DraneRio
 Imports Xunit
 
 ''' <summary>
-''' Issue 35's mends of the S-1200 remuneration data classes (o77EsoS1200Rem*), on the session's
+''' The S-1200 remuneration data classes (o77EsoS1200Rem*), on the session's
 ''' own connection (database kind 3).
 ''' </summary>
 <Collection("DraneRio")>

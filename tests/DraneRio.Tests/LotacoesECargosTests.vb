@@ -2,7 +2,7 @@ Imports DraneRio
 Imports Xunit
 
 ''' <summary>
-''' Faults of issue 29 in the S-1020 (lotações), S-1030 (cargos) and S-1035 (carreiras públicas)
+''' The S-1020 (lotações), S-1030 (cargos) and S-1035 (carreiras públicas)
 ''' screens: the update of S-1020 with a GPS of collection kind 12 to 20; the validity that an
 ''' alteration closes; the mark of exported on a file not signed; the deletion of the one event chosen
 ''' in the grid.

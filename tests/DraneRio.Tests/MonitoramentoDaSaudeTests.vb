@@ -2,7 +2,7 @@ Imports DraneRio
 Imports Xunit
 
 ''' <summary>
-''' Issue 35's mends of the S-2220 staging classes (o77EsoMonitSauTrab and its children).
+''' The S-2220 staging classes (o77EsoMonitSauTrab and its children).
 ''' </summary>
 <Collection("DraneRio")>
 Public Class MonitoramentoDaSaudeTests

@@ -3,7 +3,7 @@ Imports DraneRio
 Imports Xunit
 
 ''' <summary>
-''' Issue 29's "same fault" mends on the dismissal and remuneration screens: the pay split by lotação
+''' The dismissal and remuneration screens' XML: the pay split by lotação
 ''' (branch parameter 650 = 2, RATEIO_LOTAC) of the S-2299 dismissal (db/d009_esocial_desl.sql) and of
 ''' the S-1200 remuneration (db/d009_esocial.sql, d009_periodicos.sql).
 ''' </summary>

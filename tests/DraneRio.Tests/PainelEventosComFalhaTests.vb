@@ -2,7 +2,7 @@ Imports DraneRio
 Imports Xunit
 
 ''' <summary>
-''' Issue 29's mends of the Painel de Comunicação eSocial and the S-1000 screen: a failed signing leaves the
+''' The Painel de Comunicação eSocial and the S-1000 screen: a failed signing leaves the
 ''' row to be exported again, an event that failed shows in the history, and an event's occurrences past
 ''' row 49 stay in the grid.
 ''' </summary>

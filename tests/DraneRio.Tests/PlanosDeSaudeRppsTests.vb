@@ -2,8 +2,8 @@ Imports DraneRio
 Imports Xunit
 
 ''' <summary>
-''' Issue 35's mends of the S-1202 (RPPS) data classes: the rows that the faults left behind or
-''' overwrote. A made-up servant (cpf 90000000001) of competence 2026/11, generation of 20/11/2026
+''' The S-1202 (RPPS) data classes: an event's health-plan rows go with it, and an update changes
+''' one row only. A made-up servant (cpf 90000000001) of competence 2026/11, generation of 20/11/2026
 ''' 10:00:00, not exported.
 ''' </summary>
 <Collection("DraneRio")>

@@ -2,7 +2,7 @@ Imports DraneRio
 Imports Xunit
 
 ''' <summary>
-''' Issue 29's mends of the S-1070 (processes) and S-1080 (port operators) table screens: the single
+''' The S-1070 (processes) and S-1080 (port operators) table screens: the single
 ''' delete of a chosen row, and an update stopped for want of company parameter 1.
 ''' </summary>
 <Collection("DraneRio")>

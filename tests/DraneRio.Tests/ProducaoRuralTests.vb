@@ -4,7 +4,7 @@ Imports DraneRio
 Imports Xunit
 
 ''' <summary>
-''' Issue 31's mends of the rural production screens: the S-1250 export (Eventos eSocial ›
+''' The rural production screens: the S-1250 export (Eventos eSocial ›
 ''' Periódicos, 2026/11 of db/d009_periodicos.sql), its exclusion of exported events, and the
 ''' acquisitions' text import of the GPS register.
 ''' </summary>

@@ -2,8 +2,8 @@ Imports DraneRio
 Imports Xunit
 
 ''' <summary>
-''' Issue 29, the same faults in the other periodic screens (Eventos eSocial › Periódicos), on the
-''' payroll of 2026/11 (db/d009_periodicos.sql).
+''' The S-1200 screen (Eventos eSocial › Periódicos): an export whose signing fails leaves the events
+''' to be exported again, on the payroll of 2026/11 (db/d009_periodicos.sql).
 ''' </summary>
 <Collection("DraneRio")>
 Public Class RemuneracaoNaoAssinadaTests

@@ -3,7 +3,7 @@ Imports DraneRio
 Imports Xunit
 
 ''' <summary>
-''' Mends of issue 29 on the remuneration events S-1200 (RGPS) and S-1202 (RPPS), on the payroll of
+''' The remuneration events S-1200 (RGPS) and S-1202 (RPPS), on the payroll of
 ''' competence 2026/11 (db/d009_esocial.sql, d009_periodicos.sql).
 ''' </summary>
 <Collection("DraneRio")>

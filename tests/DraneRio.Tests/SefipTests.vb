@@ -2,8 +2,8 @@ Imports DraneRio
 Imports Xunit
 
 ''' <summary>
-''' Issue 31, the SEFIP screens (SEFIP and SEFIP Rateio) on the seed of db/d009_operacao.sql: a
-''' branch or GPS group with Null columns no longer stops the file.
+''' The SEFIP screens (SEFIP and SEFIP Rateio) on the seed of db/d009_operacao.sql: a
+''' branch or GPS group with Null columns does not stop the file.
 ''' </summary>
 <Collection("DraneRio")>
 Public Class SefipTests

@@ -3,7 +3,7 @@ Imports DraneRio
 Imports Xunit
 
 ''' <summary>
-''' Issue 29's mends of the health and safety screens (S-2220 f77ESOMonitSauTrab, S-2240
+''' The health and safety screens (S-2220 f77ESOMonitSauTrab, S-2240
 ''' f77ESOCondAmbFatRisco): the generation and export of EventosSstTests, on the seed of
 ''' d009_esocial_sst.sql, and of the CAGED screen f77Caged40Port768 as in Caged40Tests, with the rows
 ''' each case adds and removes again.

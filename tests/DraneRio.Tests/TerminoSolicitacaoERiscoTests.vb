@@ -2,7 +2,7 @@ Imports DraneRio
 Imports Xunit
 
 ''' <summary>
-''' Issue 35's mends of the S-2399 staging classes, the S-4000 request class and the environment
+''' The S-2399 staging classes, the S-4000 request class and the environment
 ''' risk class of the S-2240, each called as its screen calls it, on rows the test writes (company
 ''' "01") and removes again.
 ''' </summary>

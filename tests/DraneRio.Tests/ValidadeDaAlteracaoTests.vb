@@ -2,9 +2,9 @@ Imports DraneRio
 Imports Xunit
 
 ''' <summary>
-''' The fault of issue 29 mended in S-1030/S-1035 and found again in the other table screens: the
-''' alteration closes the old validity in the month before the generation date, not before the
-''' competence typed.
+''' The S-1010 table screen, as the S-1030/S-1035 ones in LotacoesECargosTests: an alteration
+''' generated for a past competence closes the old validity in the month before that competence,
+''' not in the month before the generation date.
 ''' </summary>
 <Collection("DraneRio")>
 Public Class ValidadeDaAlteracaoTests

@@ -2,13 +2,13 @@ Imports DraneRio
 Imports Xunit
 
 ''' <summary>
-''' Issue 33's mends of the shared CRLib modules, on the seed of db/d009_inicio.sql (database
+''' The database version the shared CRLib modules read, on the seed of db/d009_inicio.sql (database
 ''' version 7710SP03).
 ''' </summary>
 <Collection("DraneRio")>
 Public Class VersaoDoBancoTests
 
-    ' o77CRLib.2: with the newer release 7711SP01 stored beside 7710SP03, the database version is
+    ' CR_f76GetDBVersao: with the newer release 7711SP01 stored beside 7710SP03, the database version is
     ' 7.7.11 (SP01), not the older release whose service pack number is higher.
     <Fact>
     Public Sub VersaoDoBanco_ReleaseNova_VenceServicePackMaiorDaAntiga()
