@@ -9,7 +9,7 @@ Imports Xunit
 <Collection("DraneRio")>
 Public Class DesligamentoS2299Tests
 
-    Private Const CHAVE As String = "T35S2299"
+    Private Const CHAVE As String = "TSTS2299"
 
     ''' <summary>The test's row (intermittent work days pDias, consignment flag pIdConsig) loaded by MontaSet.</summary>
     Private Shared Function Carrega(pDias As Integer, pIdConsig As String) As o77EsoS2299Rem

@@ -51,14 +51,14 @@ Public Class FuncoesEAmbientesTests
                                                                          "' AND CodAmbiente = '0002PRD'").Fields(0).Value)
             ' in the generation, environment 0002PRD's inclusion with two factors and an exclusion of
             ' the same environment, its rows stored between the two factors
-            Sessao.Executa("CREATE TEMP TABLE m29_amb AS SELECT * FROM ESO_S1060_TAB_AMB_TRABALHO WHERE idEvento = '" & sId & "'")
+            Sessao.Executa("CREATE TEMP TABLE amb_copia AS SELECT * FROM ESO_S1060_TAB_AMB_TRABALHO WHERE idEvento = '" & sId & "'")
             Sessao.Executa("DELETE FROM ESO_S1060_TAB_AMB_TRABALHO WHERE HoraGeracao = '" & sHora & "'")
-            Sessao.Executa("INSERT INTO ESO_S1060_TAB_AMB_TRABALHO SELECT * FROM m29_amb")
-            Sessao.Executa("UPDATE m29_amb SET idEvento = LEFT(idEvento, 35) || '9', Operacao = 'E'")
-            Sessao.Executa("INSERT INTO ESO_S1060_TAB_AMB_TRABALHO SELECT * FROM m29_amb")
-            Sessao.Executa("UPDATE m29_amb SET idEvento = '" & sId & "', Operacao = 'I', codFatorRisco = '09.01.001'")
-            Sessao.Executa("INSERT INTO ESO_S1060_TAB_AMB_TRABALHO SELECT * FROM m29_amb")
-            Sessao.Executa("DROP TABLE m29_amb")
+            Sessao.Executa("INSERT INTO ESO_S1060_TAB_AMB_TRABALHO SELECT * FROM amb_copia")
+            Sessao.Executa("UPDATE amb_copia SET idEvento = LEFT(idEvento, 35) || '9', Operacao = 'E'")
+            Sessao.Executa("INSERT INTO ESO_S1060_TAB_AMB_TRABALHO SELECT * FROM amb_copia")
+            Sessao.Executa("UPDATE amb_copia SET idEvento = '" & sId & "', Operacao = 'I', codFatorRisco = '09.01.001'")
+            Sessao.Executa("INSERT INTO ESO_S1060_TAB_AMB_TRABALHO SELECT * FROM amb_copia")
+            Sessao.Executa("DROP TABLE amb_copia")
             Dim oDoc As XmlDocument = TabelasESocialTests.Exporta(d, f, "S1060").Single(Function(x) x.DocumentElement.FirstChild.Attributes("Id").Value = sId)
             Assert.Equal({"01.01.001", "09.01.001"}, oDoc.SelectNodes("//*[local-name()='fatorRisco']/*[local-name()='codFatRis']").Cast(Of XmlNode).Select(Function(n) n.InnerText).OrderBy(Function(s) s).ToArray())
         End Using

@@ -11,7 +11,7 @@ Imports Xunit
 <Collection("DraneRio")>
 Public Class GrrfEHomologNetTests
 
-    Private Shared ReadOnly Pasta As String = Path.Combine(Path.GetTempPath(), "d009_mends31")
+    Private Shared ReadOnly Pasta As String = Path.Combine(Path.GetTempPath(), "d009_homolognet")
 
     ' The GRRF screen with competence 2024/03, its first payroll and every employee ticked.
     Private Shared Function Grrf(ByVal pMdi As MDIObteLorial) As f77Grrf
@@ -83,15 +83,15 @@ Public Class GrrfEHomologNetTests
         Using d As New Sessao("SUPERVISOR", "super123")
             Dim mdi As MDIObteLorial = d.Mdi()
             Try
-                Sessao.Executa("INSERT INTO CAD_AREA (CodArea, CodEmpresa, Denominacao) VALUES ('M31', '01', 'Area Mends 31')")
+                Sessao.Executa("INSERT INTO CAD_AREA (CodArea, CodEmpresa, Denominacao) VALUES ('TST', '01', 'Area de teste')")
                 Dim f As f77Grrf = Grrf(mdi)
                 f.chkGlobal.Value = VBLibrary.VBRUN.CheckBoxConstants.vbChecked
                 f.SSTab1.Tab = 3
                 Assert.Equal(1, f.lstArea.ListCount)
-                Assert.Contains("M31", f.lstArea.List(0))
+                Assert.Contains("TST", f.lstArea.List(0))
                 Assert.Equal(0, f.lstArea.ListIndex)
             Finally
-                Sessao.Executa("DELETE FROM CAD_AREA WHERE CodArea = 'M31'")
+                Sessao.Executa("DELETE FROM CAD_AREA WHERE CodArea = 'TST'")
             End Try
         End Using
     End Sub

@@ -18,18 +18,18 @@ Public Class HomologHeaderERemagTests
             d.Mdi()
             Sessao.Executa("INSERT INTO HOMOLOG_HEADER (CodEmpresa, CodPessoa, Competencia, TipoRescisao, NroFilial, NomeColaborador, " &
                            "TpInscrEmpr, InscrEmpr, TpInscrTom, InscrTom, NroDiasAviso) VALUES " &
-                           "('01', 99035, 202403, 1, 1, 'M35 HEADER', 1, '12345678000190', 2, '98765432000110', 30)")
+                           "('01', 99035, 202403, 1, 1, 'TST HEADER', 1, '12345678000190', 2, '98765432000110', 30)")
             Try
                 Dim o As New o77HomologHeader With {.BDConexao = CR77LibLogin.HSIS.BDConexao, .BDClasse = CR77LibLogin.HSIS.BDClasse,
                                                     .CodEmpresa = "01", .CodPessoa = 99035, .Competencia = 202403, .TipoRescisao = 1}
                 o.MontaSet()
                 Assert.Equal(0, CInt(o.Retorno))
                 Assert.True(o.BuscaChave())
-                o.NomeColaborador = "M35 HEADER ALTERADO"
+                o.NomeColaborador = "TST HEADER ALTERADO"
                 o.Salva(2)
                 Assert.Equal(0, CInt(o.Retorno))
 
-                Assert.Equal("M35 HEADER ALTERADO|1|12345678000190|2|98765432000110",
+                Assert.Equal("TST HEADER ALTERADO|1|12345678000190|2|98765432000110",
                              Painel2Tests.Sql("SELECT NomeColaborador || '|' || TpInscrEmpr || '|' || InscrEmpr || '|' || TpInscrTom || '|' || InscrTom " &
                                    "FROM HOMOLOG_HEADER WHERE CodEmpresa = '01' AND CodPessoa = 99035"))
             Finally
@@ -45,10 +45,10 @@ Public Class HomologHeaderERemagTests
         Using d As New Sessao("SUPERVISOR", "super123")
             d.Mdi()
             Sessao.Executa("INSERT INTO REMAG_TRAB_LOTAC (rtlCodEmpresa, rtlCodPessoa, rtlNroFilial, rtlCodLotacao, rtlInscrTom) " &
-                           "VALUES ('01', 99035, 1, 'M35', '11111111111111')")
+                           "VALUES ('01', 99035, 1, 'TST', '11111111111111')")
             Try
                 Dim o As New o77RemagTrabLotac With {.BDConexao = CR77LibLogin.HSIS.BDConexao, .BDClasse = CR77LibLogin.HSIS.BDClasse,
-                                                     .CodEmpresa = "01", .CodPessoa = 99035, .NroFilial = 1, .CodLotacao = "M35"}
+                                                     .CodEmpresa = "01", .CodPessoa = 99035, .NroFilial = 1, .CodLotacao = "TST"}
                 Assert.True(o.BuscaChave())
                 o.InscrTom = "22222222222222"
                 o.Salva(2)
@@ -68,10 +68,10 @@ Public Class HomologHeaderERemagTests
         Using d As New Sessao("SUPERVISOR", "super123")
             d.Mdi()
             Sessao.Executa("INSERT INTO REMAG_TRAB_LOTAC (rtlCodEmpresa, rtlCodPessoa, rtlNroFilial, rtlCodLotacao, rtlInscrTom) " &
-                           "VALUES ('01', 99035, 1, 'M35', '11111111111111')")
+                           "VALUES ('01', 99035, 1, 'TST', '11111111111111')")
             Try
                 Dim o As New o77RemagTrabLotac With {.BDConexao = CR77LibLogin.HSIS.BDConexao, .BDClasse = CR77LibLogin.HSIS.BDClasse,
-                                                     .CodEmpresa = "01", .CodPessoa = 99035, .NroFilial = 1, .CodLotacao = "M35",
+                                                     .CodEmpresa = "01", .CodPessoa = 99035, .NroFilial = 1, .CodLotacao = "TST",
                                                      .InscrTom = "99999999999999"}
                 o.MontaSet()
                 Assert.Equal(0, CInt(o.Retorno))
@@ -94,18 +94,18 @@ Public Class HomologHeaderERemagTests
         Using d As New Sessao("SUPERVISOR", "super123")
             d.Mdi()
             Sessao.Executa("INSERT INTO REMAG_LOG (rmlCodPessoa, rmlDataCompet, rmlNomeColab, rmlDtAdmissao) " &
-                           "VALUES (99035, 202403, 'M35 ANTIGO', DATE '2020-01-02')")
+                           "VALUES (99035, 202403, 'TST ANTIGO', DATE '2020-01-02')")
             Try
                 Dim o As New oRemagLog With {.BD = CR77LibLogin.HSIS.BDConexao, .TipoBanco = CR77LibLogin.HSIS.BDClasse,
                                              .CodPessoa = 99035, .DataCompet = 202403}
                 o.MontaSet()
                 Assert.Equal(0, CInt(o.Retorno))
-                o.NomeColab = "M35 NOVO"
+                o.NomeColab = "TST NOVO"
                 o.DtAdmissao = "31/02/2024"
                 o.Salva()
                 Assert.Equal(2, CInt(o.Retorno))
 
-                Assert.Equal("M35 ANTIGO", Painel2Tests.Sql("SELECT COALESCE(string_agg(rmlNomeColab, '|'), '(nenhum)') FROM REMAG_LOG WHERE rmlCodPessoa = 99035"))
+                Assert.Equal("TST ANTIGO", Painel2Tests.Sql("SELECT COALESCE(string_agg(rmlNomeColab, '|'), '(nenhum)') FROM REMAG_LOG WHERE rmlCodPessoa = 99035"))
             Finally
                 Sessao.Executa("DELETE FROM REMAG_LOG WHERE rmlCodPessoa = 99035")
             End Try

@@ -23,7 +23,7 @@ Public Class ItensDeRemuneracaoTests
                     .HoraGeracao = "23:35:35"
                     .CodEmpresa = "01"
                     .Competencia = 202611
-                    .cpfTrab = "M35TESTE"
+                    .cpfTrab = "TSTTESTE"
                     .ideRecPgto = "1"
                     .CodPessoa = 1
                     .codRubr = "0001"
@@ -35,12 +35,12 @@ Public Class ItensDeRemuneracaoTests
                     .SalvaDireto(9)
                     Assert.Equal(0, CInt(.Retorno))
                 End With
-                Dim rs As ADODB.Recordset = Sessao.Executa("SELECT codConv0, codConv9, vrRubr FROM ESO_S1200_REMUN_REC_ITENS WHERE cpfTrab = 'M35TESTE'")
+                Dim rs As ADODB.Recordset = Sessao.Executa("SELECT codConv0, codConv9, vrRubr FROM ESO_S1200_REMUN_REC_ITENS WHERE cpfTrab = 'TSTTESTE'")
                 Assert.Equal("CCT2026", "" & rs.Fields(0).Value)
                 Assert.Equal("ACT2026", "" & rs.Fields(1).Value)
                 Assert.Equal(100D, CDec(rs.Fields(2).Value))
             Finally
-                Sessao.Executa("DELETE FROM ESO_S1200_REMUN_REC_ITENS WHERE cpfTrab = 'M35TESTE'")
+                Sessao.Executa("DELETE FROM ESO_S1200_REMUN_REC_ITENS WHERE cpfTrab = 'TSTTESTE'")
             End Try
         End Using
     End Sub

@@ -7,15 +7,15 @@ Imports Xunit
 <Collection("DraneRio")>
 Public Class MonitoramentoDaSaudeTests
 
-    ' An unexported S-2220 of worker M35 with an exam and a biological monitoring row, cleared by
+    ' An unexported S-2220 of worker TST with an exam and a biological monitoring row, cleared by
     ' ExcluiVinc as the S-2220 update does before it saves the event again: the monitoring row goes
     ' with its event, as with Exclui.
     <Fact>
     Public Sub S2220_ExcluiVinc_ApagaAMonitoracaoBiologica()
         Using d As New Sessao("SUPERVISOR", "super123")
             d.Mdi()
-            Const sChave As String = " WHERE CodEmpresa = '01' AND chvIdentificacao = 'M35'"
-            Const sValores As String = "(DATE '2026-03-02', '10:00:00', '01', 1, 'M35', DATE '2026-03-01', 1"
+            Const sChave As String = " WHERE CodEmpresa = '01' AND chvIdentificacao = 'TST'"
+            Const sValores As String = "(DATE '2026-03-02', '10:00:00', '01', 1, 'TST', DATE '2026-03-01', 1"
             Try
                 Sessao.Executa("INSERT INTO ESO_MONIT_SAU_TRAB (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao, dtASO, tpASO, tpAmb) VALUES " &
                                sValores & ", " & CR77LibWS_eSocial.gTipoAmbAtualeSocial & ")")
@@ -29,7 +29,7 @@ Public Class MonitoramentoDaSaudeTests
                     .BDClasse = CR77LibLogin.HSIS.BDClasse
                     .CodEmpresa = "01"
                     .NroFilial = 1
-                    .chvIdentificacao = "M35"
+                    .chvIdentificacao = "TST"
                     .dtASO = New Date(2026, 3, 1)
                     .tpASO = 1
                     .ExcluiVinc()

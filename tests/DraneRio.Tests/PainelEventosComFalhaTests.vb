@@ -81,14 +81,14 @@ Public Class PainelEventosComFalhaTests
             Dim f As f77ESOPainelComunicacaoeSocial = Painel(d)
             ' 60 occurrences of the failed batch's event
             Sessao.Executa("INSERT INTO ESO_PROT_CONT_OCR_EVT (CodProtControle, IdEvento, Tipo, CodOcorrencia, DescOcrEvtA) " &
-                    "SELECT '" & LOTE_FALHA & "', '" & sEvento & "', 1, 'M29-' || lpad(n::text, 2, '0'), 'Ocorrencia ' || n FROM generate_series(1, 60) AS n")
+                    "SELECT '" & LOTE_FALHA & "', '" & sEvento & "', 1, 'OCR-' || lpad(n::text, 2, '0'), 'Ocorrencia ' || n FROM generate_series(1, 60) AS n")
             Try
                 f.CarregaGridOcorrEvento(LOTE_FALHA, sEvento)
                 Dim grd As VBLibrary.VB6MSFlexGrid = Ctl(Of VBLibrary.VB6MSFlexGrid)(f, "grdDetEvento")
                 Assert.Equal("Total de Ocorrências no Evento:  60", Ctl(Of Control)(f, "lblOcrEvt").Text)
-                Assert.Equal(60, Enumerable.Range(1, grd.Rows - 1).Count(Function(i) grd.TextMatrix(i, 1).StartsWith("M29-")))
+                Assert.Equal(60, Enumerable.Range(1, grd.Rows - 1).Count(Function(i) grd.TextMatrix(i, 1).StartsWith("OCR-")))
             Finally
-                Sessao.Executa("DELETE FROM ESO_PROT_CONT_OCR_EVT WHERE CodOcorrencia LIKE 'M29-%'")
+                Sessao.Executa("DELETE FROM ESO_PROT_CONT_OCR_EVT WHERE CodOcorrencia LIKE 'OCR-%'")
             End Try
         End Using
     End Sub

@@ -45,12 +45,12 @@ Public Class RemuneracaoTests
                     "tflESTpFolhaESocial, tflRegPrev) VALUES ('01', '0403', 'Ferias RPPS (eSocial)', 0, 1, 1, 1, 2);" &
                     "INSERT INTO PARAMCALC (pclCodEmpresa, pclCodFolha, pclDataCompetencia, pclDtInicVigencia, pclDtFimVigencia, pclCaracFolha, " &
                     "pclValidFolha, pclDataPagto, pclReserva) VALUES ('01', '0403', 202611, DATE '2026-11-01', DATE '2026-11-30', 0, 0, DATE '2026-12-10', '1');" &
-                    "CREATE TEMP TABLE m29h AS SELECT * FROM FICHAFINANC_HEADER WHERE fihCodPessoa = 1005 AND fihTipoFolhaSecund = '0402';" &
-                    "UPDATE m29h SET fihTipoFolhaSecund = '0403', fihDataPagto = DATE '2026-12-10';" &
-                    "INSERT INTO FICHAFINANC_HEADER SELECT * FROM m29h; DROP TABLE m29h;" &
-                    "CREATE TEMP TABLE m29d AS SELECT * FROM FICHAFINANC_DETALHE WHERE finCodPessoa = 1005 AND finTipoFolhaSecund = '0402' AND finCodigoRubrica = 101;" &
-                    "UPDATE m29d SET finTipoFolhaSecund = '0403', finValorMonetario = 2000;" &
-                    "INSERT INTO FICHAFINANC_DETALHE SELECT * FROM m29d; DROP TABLE m29d;")
+                    "CREATE TEMP TABLE ficha_h AS SELECT * FROM FICHAFINANC_HEADER WHERE fihCodPessoa = 1005 AND fihTipoFolhaSecund = '0402';" &
+                    "UPDATE ficha_h SET fihTipoFolhaSecund = '0403', fihDataPagto = DATE '2026-12-10';" &
+                    "INSERT INTO FICHAFINANC_HEADER SELECT * FROM ficha_h; DROP TABLE ficha_h;" &
+                    "CREATE TEMP TABLE ficha_d AS SELECT * FROM FICHAFINANC_DETALHE WHERE finCodPessoa = 1005 AND finTipoFolhaSecund = '0402' AND finCodigoRubrica = 101;" &
+                    "UPDATE ficha_d SET finTipoFolhaSecund = '0403', finValorMonetario = 2000;" &
+                    "INSERT INTO FICHAFINANC_DETALHE SELECT * FROM ficha_d; DROP TABLE ficha_d;")
             Try
                 Dim oDoc As XmlDocument = GeraS1202(d).Single()
                 Dim sDemonst As List(Of String) = oDoc.SelectNodes("//*[local-name()='dmDev']/*[local-name()='ideDmDev']").Cast(Of XmlNode)().Select(Function(n) n.InnerText).ToList()
@@ -111,11 +111,11 @@ Public Class RemuneracaoTests
             Dim sAntes As String = UltimaGeracao("S1200")
             PeriodicosTests.GeraS1200(d)
             ' a generation of 28 workers of branch 2 (more rows than the grid's height shows, fewer than 30)
-            Sessao.Executa("CREATE TEMP TABLE m29r AS SELECT r.* FROM (SELECT * FROM ESO_S1200_REMUN WHERE cpfTrab = '34567891228' AND Competencia = 202611 LIMIT 1) r, " &
+            Sessao.Executa("CREATE TEMP TABLE remun_copia AS SELECT r.* FROM (SELECT * FROM ESO_S1200_REMUN WHERE cpfTrab = '34567891228' AND Competencia = 202611 LIMIT 1) r, " &
                     "generate_series(1, 28);" &
-                    "UPDATE m29r SET DataGeracao = DATE '2026-11-20', HoraGeracao = '10:00:00', idEvento = NULL;" &
-                    "UPDATE m29r m SET cpfTrab = lpad(x.n::text, 11, '0') FROM (SELECT ctid AS c, row_number() OVER () AS n FROM m29r) x WHERE m.ctid = x.c;" &
-                    "INSERT INTO ESO_S1200_REMUN SELECT * FROM m29r; DROP TABLE m29r;")
+                    "UPDATE remun_copia SET DataGeracao = DATE '2026-11-20', HoraGeracao = '10:00:00', idEvento = NULL;" &
+                    "UPDATE remun_copia m SET cpfTrab = lpad(x.n::text, 11, '0') FROM (SELECT ctid AS c, row_number() OVER () AS n FROM remun_copia) x WHERE m.ctid = x.c;" &
+                    "INSERT INTO ESO_S1200_REMUN SELECT * FROM remun_copia; DROP TABLE remun_copia;")
             Try
                 Dim f = Application.OpenForms.OfType(Of f77ESOS1200RemunRGPS)().Last()
                 ' the competence typed again lists the generations; the user picks that one

@@ -13,17 +13,17 @@ Public Class TerminoSolicitacaoERiscoTests
     ' process, other-employment and health-plan rows go with it, as ExcluiVinc's do.
     <Fact>
     Public Sub S2399_Exclui_ApagaTodosOsFilhos()
-        Const sChave As String = " DataGeracao = DATE '2026-05-04' AND HoraGeracao = '10:35:00' AND CodEmpresa = '01' AND Competencia = 202605 AND chvIdentificacao = 'M35'"
+        Const sChave As String = " DataGeracao = DATE '2026-05-04' AND HoraGeracao = '10:35:00' AND CodEmpresa = '01' AND Competencia = 202605 AND chvIdentificacao = 'TST'"
         Dim vFilhos() As String = {"ESO_S2399_REMUN_REC", "ESO_S2399_REMUN_REC_ITENS", "ESO_S2399_REMUN_PROC_JUDICIAL", "ESO_S2399_REMUN_OUTR_REM_MV",
                                    "ESO_S2399_REMUN_REC_PLSAUOP", "ESO_S2399_REMUN_REC_PLSAUOPDP"}
         Using d As New Sessao("SUPERVISOR", "super123")
             d.Mdi()
             Try
                 Sessao.Executa("INSERT INTO ESO_S2399_REMUN (DataGeracao, HoraGeracao, CodEmpresa, Competencia, NroFilial, chvIdentificacao, cpfTrab) " &
-                               "VALUES (DATE '2026-05-04', '10:35:00', '01', 202605, 1, 'M35', '35353535353')")
+                               "VALUES (DATE '2026-05-04', '10:35:00', '01', 202605, 1, 'TST', '35353535353')")
                 For Each sTab As String In vFilhos
                     Sessao.Executa("INSERT INTO " & sTab & " (DataGeracao, HoraGeracao, CodEmpresa, Competencia, chvIdentificacao) " &
-                                   "VALUES (DATE '2026-05-04', '10:35:00', '01', 202605, 'M35')")
+                                   "VALUES (DATE '2026-05-04', '10:35:00', '01', 202605, 'TST')")
                 Next
                 Dim o As New o77EsoS2399Rem
                 With o
@@ -35,7 +35,7 @@ Public Class TerminoSolicitacaoERiscoTests
                     .Competencia = 202605
                     .NroFilial = 1
                     .cpfTrab = "35353535353"
-                    .chvIdentificacao = "M35"
+                    .chvIdentificacao = "TST"
                     .Exclui()
                     Assert.Equal(0, CInt(.Retorno))
                 End With
@@ -81,7 +81,7 @@ Public Class TerminoSolicitacaoERiscoTests
                     .perSolicit = "2026-05"
                     .cpfTrab = "35353535353"
                     .CodPessoa = 3535
-                    .matricula = "M35"
+                    .matricula = "TST"
                     .BuscaChave()
                     .Salva(2)
                     Assert.Equal(0, CInt(.Retorno))
@@ -90,7 +90,7 @@ Public Class TerminoSolicitacaoERiscoTests
                 Assert.Equal("2026-05", CStr(rs.Fields("perSolicit").Value))
                 Assert.Equal("35353535353", CStr(rs.Fields("cpfTrab").Value))
                 Assert.Equal(3535, CInt(rs.Fields("CodPessoa").Value))
-                Assert.Equal("M35", CStr(rs.Fields("matricula").Value))
+                Assert.Equal("TST", CStr(rs.Fields("matricula").Value))
             Finally
                 If CR77LibLogin.HSIS.BDConexao IsNot Nothing Then
                     CR77LibLogin.HSIS.BDConexao.Execute("DELETE FROM ESO_SOLICIT_TOT_BASES WHERE" & sChave)
@@ -103,18 +103,18 @@ Public Class TerminoSolicitacaoERiscoTests
     ' the earlier date of the row is kept, not replaced by NULL.
     <Fact>
     Public Sub RiscoAmbiente_Altera_MantemDataDeRegistroAnterior()
-        Const sChave As String = " emrCodEmpresa = '01' AND emrCodAmbiente = 'M35' AND emrCodGrupoRisco = 1 AND emrCodRisco = 35"
+        Const sChave As String = " emrCodEmpresa = '01' AND emrCodAmbiente = 'TST' AND emrCodGrupoRisco = 1 AND emrCodRisco = 35"
         Using d As New Sessao("SUPERVISOR", "super123")
             d.Mdi()
             Try
                 Sessao.Executa("INSERT INTO ESO_SAU_LOT_CARGO_RISCO (emrCodEmpresa, emrCodAmbiente, emrCodGrupoRisco, emrCodRisco, emrNroFilial, emrDataRegistro) " &
-                               "VALUES ('01', 'M35', 1, 35, 1, DATE '2026-01-10')")
+                               "VALUES ('01', 'TST', 1, 35, 1, DATE '2026-01-10')")
                 Dim o As New o77EsoSauLotCrgRisco
                 With o
                     .BDConexao = CR77LibLogin.HSIS.BDConexao
                     .BDClasse = CR77LibLogin.HSIS.BDClasse
                     .CodEmpresa = "01"
-                    .CodAmbiente = "M35"
+                    .CodAmbiente = "TST"
                     .CodGrupoRisco = 1
                     .CodRisco = 35
                     .NroFilial = 1

@@ -5,15 +5,15 @@ Imports Xunit
 Public Class ImportacaoDeOutroBDTests
 
     ''' <summary>
-    ''' An origin database "origem37" (as "origem" in UtilitariosTests) with a dictionary that lists
+    ''' An origin database "origemimp" (as "origem" in UtilitariosTests) with a dictionary that lists
     ''' pTabelas, then pComandos run on it.
     ''' </summary>
     Private Shared Sub CriaOrigem(pTabelas As String(), ParamArray pComandos As String())
-        Sessao.CriaBaseLocal("origem37")
+        Sessao.CriaBaseLocal("origemimp")
         ' (dropping the database ended the pooled connections to it)
         Npgsql.NpgsqlConnection.ClearAllPools()
         Dim oOrig As New ADODB.Connection
-        oOrig.Open("DSN=ORIGEM37")
+        oOrig.Open("DSN=ORIGEMIMP")
         oOrig.Execute("CREATE TABLE DB_VERSAO (dbvVersao VARCHAR(10), dbvDataGeracao DATE)")
         oOrig.Execute("INSERT INTO DB_VERSAO VALUES ('770', '2024-01-02')")
         oOrig.Execute("CREATE TABLE DCN_TABELA (tabNome VARCHAR(40) PRIMARY KEY, tabDescricao VARCHAR(60), tabObserv VARCHAR(255), tabClasse SMALLINT, tabOcorrencias INTEGER, tabTamRegistro SMALLINT, tabNomeExterno VARCHAR(12), tabTipo SMALLINT, tabFatorIndividual SMALLINT, tabDono SMALLINT, tabPodeImportar SMALLINT, tabFamiliaDados SMALLINT, tabOrdemImport SMALLINT, tabGeraChave SMALLINT)")
@@ -26,34 +26,34 @@ Public Class ImportacaoDeOutroBDTests
         oOrig.Close()
     End Sub
 
-    ''' <summary>Login, Utilitários ▸ Importação via outro BD, and the connection to "origem37".</summary>
+    ''' <summary>Login, Utilitários ▸ Importação via outro BD, and the connection to "origemimp".</summary>
     Private Shared Function Conecta(s As Sessao) As IMP_ImpTabs
-        s.Acoes("DIC_ConexaoIndep") = Sub(f) Sessao.ConectaDSN(f, "origem37")
+        s.Acoes("DIC_ConexaoIndep") = Sub(f) Sessao.ConectaDSN(f, "origemimp")
         s.Entra()
         File.Delete(CRLibCnx.I_sSisPath.Replace("\", "/") & "DbExp70.ini")
         s.MDI.mnuToolOpc_003.PerformClick()
         Dim oImp As IMP_ImpTabs = Global.ElriDor.My.MyProject.Forms.IMP_ImpTabs
         oImp.optBDConvCnx(1).Value = True
         oImp.cmdConectaBDConv.PerformClick()
-        Assert.Equal("Conectado: origem37 (POSTGRESQL)", oImp.lblConvStatus.Caption)
+        Assert.Equal("Conectado: origemimp (POSTGRESQL)", oImp.lblConvStatus.Caption)
         Return oImp
     End Function
 
     <Fact>
     Public Sub ImportacaoDeOutroBD_ErroNaUltimaLinhaNaoPulaAExclusaoDaTabelaSeguinte()
-        Sessao.Executa("CREATE TABLE MENDS_A (cod VARCHAR(2) PRIMARY KEY, descr VARCHAR(10))")
-        Sessao.Executa("CREATE TABLE MENDS_B (cod VARCHAR(2) PRIMARY KEY, descr VARCHAR(10))")
-        Sessao.Executa("INSERT INTO MENDS_B VALUES ('B1', 'antiga'), ('B9', 'antiga')")
-        ' the last row of MENDS_A is too long for the destination
-        CriaOrigem({"MENDS_A", "MENDS_B"},
-                   "CREATE TABLE MENDS_A (cod VARCHAR(2), descr VARCHAR(40))",
-                   "INSERT INTO MENDS_A VALUES ('A1', 'curta'), ('A2', 'longa demais para o destino')",
-                   "CREATE TABLE MENDS_B (cod VARCHAR(2), descr VARCHAR(10))",
-                   "INSERT INTO MENDS_B VALUES ('B1', 'nova')")
+        Sessao.Executa("CREATE TABLE IMPORTA_A (cod VARCHAR(2) PRIMARY KEY, descr VARCHAR(10))")
+        Sessao.Executa("CREATE TABLE IMPORTA_B (cod VARCHAR(2) PRIMARY KEY, descr VARCHAR(10))")
+        Sessao.Executa("INSERT INTO IMPORTA_B VALUES ('B1', 'antiga'), ('B9', 'antiga')")
+        ' the last row of IMPORTA_A is too long for the destination
+        CriaOrigem({"IMPORTA_A", "IMPORTA_B"},
+                   "CREATE TABLE IMPORTA_A (cod VARCHAR(2), descr VARCHAR(40))",
+                   "INSERT INTO IMPORTA_A VALUES ('A1', 'curta'), ('A2', 'longa demais para o destino')",
+                   "CREATE TABLE IMPORTA_B (cod VARCHAR(2), descr VARCHAR(10))",
+                   "INSERT INTO IMPORTA_B VALUES ('B1', 'nova')")
         Try
             Using s As New Sessao()
                 Dim oImp As IMP_ImpTabs = Conecta(s)
-                Assert.Equal({"MENDS_A", "MENDS_B"}, oImp.List1.Items.Cast(Of Object).Select(Function(x) x.ToString()))
+                Assert.Equal({"IMPORTA_A", "IMPORTA_B"}, oImp.List1.Items.Cast(Of Object).Select(Function(x) x.ToString()))
                 ' the refused row is reported and "Continua?" answered Yes, with the option that the code
                 ' reads as "Despreza registro e continua"
                 oImp.optTratErro(0).Value = True
@@ -61,12 +61,12 @@ Public Class ImportacaoDeOutroBDTests
                 Assert.Equal("Continua?", Assert.Single(s.Mensagens.Skip(1)))
                 Assert.Equal("Concluído com sucesso!", oImp.lblStatus.Caption)
             End Using
-            Assert.Equal("A1 curta", Sessao.Valor("SELECT string_agg(cod || ' ' || descr, ',' ORDER BY cod) FROM MENDS_A"))
-            ' MENDS_B is replaced by the origin's rows
-            Assert.Equal("B1 nova", Sessao.Valor("SELECT string_agg(cod || ' ' || descr, ',' ORDER BY cod) FROM MENDS_B"))
+            Assert.Equal("A1 curta", Sessao.Valor("SELECT string_agg(cod || ' ' || descr, ',' ORDER BY cod) FROM IMPORTA_A"))
+            ' IMPORTA_B is replaced by the origin's rows
+            Assert.Equal("B1 nova", Sessao.Valor("SELECT string_agg(cod || ' ' || descr, ',' ORDER BY cod) FROM IMPORTA_B"))
         Finally
-            Sessao.Executa("DROP TABLE IF EXISTS MENDS_A, MENDS_B")
-            Environment.SetEnvironmentVariable("DB_DSN_ORIGEM37", Nothing)
+            Sessao.Executa("DROP TABLE IF EXISTS IMPORTA_A, IMPORTA_B")
+            Environment.SetEnvironmentVariable("DB_DSN_ORIGEMIMP", Nothing)
         End Try
     End Sub
 
@@ -86,7 +86,7 @@ Public Class ImportacaoDeOutroBDTests
                 Assert.Empty(s.Mensagens)
             End Using
         Finally
-            Environment.SetEnvironmentVariable("DB_DSN_ORIGEM37", Nothing)
+            Environment.SetEnvironmentVariable("DB_DSN_ORIGEMIMP", Nothing)
         End Try
     End Sub
 
@@ -101,7 +101,7 @@ Public Class ImportacaoDeOutroBDTests
                 Assert.False(oImp.List2.Visible)
             End Using
         Finally
-            Environment.SetEnvironmentVariable("DB_DSN_ORIGEM37", Nothing)
+            Environment.SetEnvironmentVariable("DB_DSN_ORIGEMIMP", Nothing)
         End Try
     End Sub
 
