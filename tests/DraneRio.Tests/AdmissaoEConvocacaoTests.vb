@@ -16,7 +16,7 @@ Public Class AdmissaoEConvocacaoTests
 
     Private Shared Function Executa(ByVal pSql As String) As Object
         Dim rs As ADODB.Recordset = CR77LibLogin.HSIS.BDConexao.Execute(pSql)
-        If rs Is Nothing OrElse rs.State = 0 OrElse rs.EOF Then Return Nothing
+        If rs Is Nothing OrElse rs.State = ADODB.ObjectStateEnum.adStateClosed OrElse rs.EOF Then Return Nothing
         Return rs.Fields(0).Value
     End Function
 

@@ -33,7 +33,7 @@ Public Class BeneficiosEPagamentosTests
 
     Private Shared Function Executa(pSql As String) As Object
         Dim rs = CR77LibLogin.HSIS.BDConexao.Execute(pSql)
-        If rs Is Nothing OrElse rs.State = 0 Then Return Nothing
+        If rs Is Nothing OrElse rs.State = ADODB.ObjectStateEnum.adStateClosed Then Return Nothing
         Return rs.Fields(0).Value
     End Function
 

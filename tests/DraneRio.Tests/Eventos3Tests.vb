@@ -19,7 +19,7 @@ Public Class Eventos3Tests
 
     Private Shared Function Executa(pSql As String) As Object
         Dim rs = CR77LibLogin.HSIS.BDConexao.Execute(pSql)
-        If rs Is Nothing OrElse rs.State = 0 Then Return Nothing
+        If rs Is Nothing OrElse rs.State = ADODB.ObjectStateEnum.adStateClosed Then Return Nothing
         Return rs.Fields(0).Value
     End Function
 

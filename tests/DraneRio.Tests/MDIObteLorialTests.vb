@@ -23,7 +23,7 @@ Public Class MDIObteLorialTests
         oCnx.Open("DSN=suite")
         Try
             Dim rs As ADODB.Recordset = oCnx.Execute(pSql)
-            Return If(rs.State = 0 OrElse rs.EOF, Nothing, "" & rs.Fields(0).Value)
+            Return If(rs.State = ADODB.ObjectStateEnum.adStateClosed OrElse rs.EOF, Nothing, "" & rs.Fields(0).Value)
         Finally
             oCnx.Close()
         End Try
