@@ -8,7 +8,7 @@ Imports Xunit
 ''' export takes it again; an S-1020 lotação without judicial processes (null columns) is exported.
 ''' </summary>
 <Collection("DraneRio")>
-Public Class Eventos3Tests
+Public Class EventosExportacaoTests
 
     Private Const PASTA_XML As String = "/tmp/suite-sistema/eSocial/01/XML/"
 

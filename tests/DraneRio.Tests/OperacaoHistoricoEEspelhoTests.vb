@@ -8,7 +8,7 @@ Imports Xunit
 ''' from the Operação menu as the user opens it, on the seed of db/d009_operacao.sql.
 ''' </summary>
 <Collection("DraneRio")>
-Public Class Operacao2Tests
+Public Class OperacaoHistoricoEEspelhoTests
 
     ' The report request the renderer stand-in wrote for report pNome ("rahscg").
     Private Shared Function Relatorio(ByVal pNome As String) As String()

@@ -7,7 +7,7 @@ Imports Xunit
 ''' event sent, and the detail windows of S-2240. Seeds of EventosSstTests (d009_esocial_sst.sql).
 ''' </summary>
 <Collection("DraneRio")>
-Public Class Eventos2Tests
+Public Class EventosEdicaoEDetalheTests
 
     Private Shared Function Valor(pSql As String) As Object
         Return CR77LibLogin.HSIS.BDConexao.Execute(pSql).Fields(0).Value
