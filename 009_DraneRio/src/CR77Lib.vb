@@ -1157,7 +1157,7 @@ TrataErro:
         I_RestricaoHorario = 0
         oRs = fConsulta("SELECT PR.InicioRestricao, PR.FimRestricao FROM SIS_PERFIL_RESTRICAO PR, SIS_USUARIO_PERFIL UP, SIS_PERFIL P" &
                         " WHERE UP.CodUsuario = ? AND UP.CodPerfil = PR.CodPerfil AND UP.CodPerfil = P.Codigo AND P.Supervisor <> 0" &
-                        " AND PR.DiaSemana = ?", UCase(HSIS.UsrNome), CInt(Weekday(Today, FirstDayOfWeek.Sunday)))
+                        " AND PR.DiaSemana = ?", UCase(HSIS.UsrNome), Weekday(Today, FirstDayOfWeek.Sunday))
         Do While Not oRs.EOF
             I_RestricaoHorario = 1
             If sHora >= Trim("" & oRs.Fields("InicioRestricao").Value) And sHora <= Trim("" & oRs.Fields("FimRestricao").Value) Then
