@@ -96,11 +96,11 @@ Namespace CRLgnMgr80
 
         ''' <summary>True when the two passwords are the same; each may be stored (hashed) or as typed.</summary>
         Public Function CR_ComparaSenhas(ByVal pSenha1 As Object, ByVal pSenha2 As Object) As Boolean
-            Dim s1 As String = "" & If(IsDBNull(pSenha1), "", pSenha1)
-            Dim s2 As String = "" & If(IsDBNull(pSenha2), "", pSenha2)
-            If Not EhHash(s1) Then s1 = HashSenha(s1)
-            If Not EhHash(s2) Then s2 = HashSenha(s2)
-            Return String.Equals(s1, s2, StringComparison.OrdinalIgnoreCase)
+            Dim sSenha1 As String = "" & If(IsDBNull(pSenha1), "", pSenha1)
+            Dim sSenha2 As String = "" & If(IsDBNull(pSenha2), "", pSenha2)
+            If Not EhHash(sSenha1) Then sSenha1 = HashSenha(sSenha1)
+            If Not EhHash(sSenha2) Then sSenha2 = HashSenha(sSenha2)
+            Return String.Equals(sSenha1, sSenha2, StringComparison.OrdinalIgnoreCase)
         End Function
 
         '---------------------------------------------------------------- perfil
