@@ -49,16 +49,16 @@ Namespace CRSelMat80
             MyBase.New()
             mQuadro.Text = "Seleção Individual"
             mQuadro.Dock = DockStyle.Fill
-            Dim l1 As New Label() With {.Text = "Filial", .AutoSize = True, .Location = New Point(8, 22)}
+            Dim lblFilial As New Label() With {.Text = "Filial", .AutoSize = True, .Location = New Point(8, 22)}
             txFilial.SetBounds(8, 38, 48, 20)
-            Dim l2 As New Label() With {.Text = "Matrícula", .AutoSize = True, .Location = New Point(62, 22)}
+            Dim lblMatricula As New Label() With {.Text = "Matrícula", .AutoSize = True, .Location = New Point(62, 22)}
             txMatricula.SetBounds(62, 38, 80, 20)
             cmdBusca.Text = "..."
             cmdBusca.SetBounds(146, 37, 26, 22)
             lblNome.SetBounds(178, 41, 228, 16)
             lblNome.Anchor = AnchorStyles.Left Or AnchorStyles.Top Or AnchorStyles.Right
             lblNome.AutoEllipsis = True
-            mQuadro.Controls.AddRange(New Control() {l1, txFilial, l2, txMatricula, cmdBusca, lblNome})
+            mQuadro.Controls.AddRange(New Control() {lblFilial, txFilial, lblMatricula, txMatricula, cmdBusca, lblNome})
             Me.Controls.Add(mQuadro)
             AddHandler txMatricula.KeyDown, AddressOf sTeclaMatricula
             AddHandler txMatricula.Validated, Sub() sBuscaDigitada()
