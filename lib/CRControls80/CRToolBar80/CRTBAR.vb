@@ -38,7 +38,7 @@ Namespace CRToolBar80
             For i As Integer = 0 To sChaves.Length - 1
                 Dim b As New ToolStripButton(sTitulos(i))
                 b.Name = "btn" & sChaves(i)
-                b.Tag = "Key" & ChrW(13) & sChaves(i) & ChrW(10)
+                b.Tag = "Key" & vbCr & sChaves(i) & vbLf
                 b.ToolTipText = sTitulos(i)
                 b.Image = fDesenhaIcone(sTitulos(i))
                 b.TextImageRelation = TextImageRelation.ImageAboveText
@@ -163,8 +163,8 @@ Namespace CRToolBar80
         ''' <summary>The pointer over the bar as a VB6 MousePointer value (0 default, 11 hourglass).</summary>
         Public ReadOnly Property CR_MousePointer() As Short
             Get
-                If Me.Cursor Is Cursors.WaitCursor Then Return 11
-                Return 0
+                If Me.Cursor Is Cursors.WaitCursor Then Return VBLibrary.VBRUN.MousePointerConstants.vbHourglass
+                Return VBLibrary.VBRUN.MousePointerConstants.vbDefault
             End Get
         End Property
 
