@@ -168,7 +168,7 @@ Friend Module CR77Lib
         Exit Function
 
 TrataErro:
-        Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Abertura da Conexão", 0)
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Abertura da Conexão", 0)
         CR_f77AbreConexao = False
     End Function
 
@@ -216,7 +216,7 @@ TrataErro:
         If Not fVerificaEntradaEstacao() Then Exit Function
         If HSIS.UsrNivel <> 0 Then
             If fVerificaRestrHorario() Then
-                Call oErr.CR_Msg(852, 16, "Inicialização")
+                Call oErr.CR_Msg(852, vbCritical, "Inicialização")
                 Exit Function
             End If
         End If
@@ -244,7 +244,7 @@ TrataErro:
         Exit Function
 
 TrataErro:
-        Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Inicialização", 0)
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Inicialização", 0)
         CR_f77BootUp = False
     End Function
 
@@ -258,12 +258,12 @@ TrataErro:
 
         CR_f77Inicializa = False
         If CBool(pPrevInstance) Then
-            Call oErr.CR_Msg(5, 16, "Inicialização")
+            Call oErr.CR_Msg(5, vbCritical, "Inicialização")
             Exit Function
         End If
 
         If Not fCarregaParametros(HSIS.CodEmpresa) Then
-            Call oErr.CR_Msg(23, 16, "Inicialização")
+            Call oErr.CR_Msg(23, vbCritical, "Inicialização")
             Exit Function
         End If
         Call CR_sGetRPreviewDim()
@@ -272,7 +272,7 @@ TrataErro:
         Exit Function
 
 TrataErro:
-        Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Inicialização", 0)
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Inicialização", 0)
         CR_f77Inicializa = False
     End Function
 
@@ -288,14 +288,14 @@ TrataErro:
 
         CR_f77IniciaEmpresa = False
         If Trim(HSIS.CodEmpresa & "") = "" Then
-            Call oErr.CR_Msg(504, 16, "Seleção de Empresa")
+            Call oErr.CR_Msg(504, vbCritical, "Seleção de Empresa")
             Exit Function
         End If
 
         oRs = fConsulta("SELECT empRazaoSocial FROM EMPRESA WHERE empCodEmpresa = ?", HSIS.CodEmpresa)
         If oRs.EOF Then
             oRs.Close()
-            Call oErr.CR_Msg(504, 16, "Seleção de Empresa")
+            Call oErr.CR_Msg(504, vbCritical, "Seleção de Empresa")
             Exit Function
         End If
         oRs.Close()
@@ -310,7 +310,7 @@ TrataErro:
         Exit Function
 
 TrataErro:
-        Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Seleção de Empresa", 0)
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Seleção de Empresa", 0)
         CR_f77IniciaEmpresa = False
     End Function
 
@@ -338,7 +338,7 @@ TrataErro:
         Exit Function
 
 TrataErro:
-        Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Carga das Empresas", 0)
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Carga das Empresas", 0)
         CR_f76CarregaEmpresasUsuario = False
     End Function
 
@@ -374,7 +374,7 @@ TrataErro:
         End If
         Exit Function
 TrataErro:
-        Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Verificação da Versão", 0)
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Verificação da Versão", 0)
         CR_f77VerificaAtualizacao = -1
     End Function
 
@@ -460,7 +460,7 @@ TrataErro:
 
     ''' <summary>Shows the current error (pErr) with its catalogue text.</summary>
     Public Sub CR_s77ExibeMsg(ByVal pErr As ErrObject, ByVal pTitulo As String)
-        Call oErr.CR_ExibeErros(pErr.Number, pErr.Description, 16, pTitulo, 1)
+        Call oErr.CR_ExibeErros(pErr.Number, pErr.Description, vbCritical, pTitulo, 1)
     End Sub
 
     ''' <summary>pCod 0 shows pTexto as a "please wait" note; any other value takes it away.</summary>
@@ -523,7 +523,7 @@ TrataErro:
         End If
         Exit Function
 TrataErro:
-        Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Identificação da Estação", 0)
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Identificação da Estação", 0)
         CR_f77GetIDEstacao = 0
     End Function
 
@@ -582,7 +582,7 @@ TrataErro:
         CR_TrataErros = oErr.CR_TrataErros(pCod, pDescr, pEstilo, pOnde)
     End Function
 
-    Public Function CR_ExibeErros(ByVal pCod As Integer, Optional ByVal pDescr As String = "", Optional ByVal pEstilo As Integer = 16, Optional ByVal pOnde As String = "", Optional ByVal pModo As Short = 0) As Short
+    Public Function CR_ExibeErros(ByVal pCod As Integer, Optional ByVal pDescr As String = "", Optional ByVal pEstilo As Integer = vbCritical, Optional ByVal pOnde As String = "", Optional ByVal pModo As Short = 0) As Short
         CR_ExibeErros = oErr.CR_ExibeErros(pCod, pDescr, pEstilo, pOnde, pModo)
     End Function
 
@@ -712,7 +712,7 @@ TrataErro:
         oRs.Close()
         Exit Function
 TrataErro:
-        Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Contagem de Registros - " & pTabela, 0)
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Contagem de Registros - " & pTabela, 0)
         ESO_ContaReg = 0
     End Function
 
@@ -798,11 +798,11 @@ TrataErro:
         oRel.SetFormula("NomEmpr= '" & Replace(HSIS.NomeEmpresa & "", "'", "''") & "'", 1)
         oRel.ReportFileName = CR_f76MontaNomeExterno("eso_" & Replace(Mid(pEvtRet, 3), "-", ""), False, 0)
         If Not oRel.Action(1) Then
-            Call oErr.CR_ExibeErros(oRel.CodErro, oRel.MsgErro, 16, "Retorno " & pEvtRet, 0)
+            Call oErr.CR_ExibeErros(oRel.CodErro, oRel.MsgErro, vbCritical, "Retorno " & pEvtRet, 0)
         End If
         Exit Sub
 TrataErro:
-        Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Retorno " & pEvtRet, 0)
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Retorno " & pEvtRet, 0)
     End Sub
 
     ''' <summary>
@@ -843,7 +843,7 @@ TrataErro:
         VB6Methods.MsgBox6("Planilha gravada em " & sArq, MsgBoxStyle.Information, "Exporta para Excel")
         Exit Sub
 TrataErro:
-        Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Exporta para Excel", 0)
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Exporta para Excel", 0)
     End Sub
 
     ''' <summary>
@@ -906,7 +906,7 @@ TrataErro:
         oRs.Close()
         Exit Function
 TrataErro:
-        Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Busca da Função", 0)
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Busca da Função", 0)
         CR_fGetFuncao = False
     End Function
 
@@ -944,7 +944,7 @@ TrataErro:
         CR_GetSqlRelRestricao = sSql
         Exit Function
 TrataErro:
-        Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Restrição de Acesso", 0)
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Restrição de Acesso", 0)
         CR_GetSqlRelRestricao = ""
     End Function
 
@@ -990,7 +990,7 @@ TrataErro:
         CR_f77CarregaCustomizacoes = vChaves.Count
         Exit Function
 TrataErro:
-        Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Customizações", 0)
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Customizações", 0)
     End Function
 
     ''' <summary>Runs the command of customisation pTag of module pNroModulo (nothing for the empty list).</summary>
@@ -1009,7 +1009,7 @@ TrataErro:
         Shell(sComando, AppWinStyle.NormalFocus)
         Exit Sub
 TrataErro:
-        Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Customização do módulo " & pNroModulo, 0)
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Customização do módulo " & pNroModulo, 0)
     End Sub
 
     ''' <summary>Takes the customisations out of the menu when the main window closes, leaving "&lt;lista vazia&gt;".</summary>
@@ -1123,7 +1123,7 @@ TrataErro:
         iNroRegs = CShort(oRs.Fields("N").Value)
         oRs.Close()
         If iNroRegs >= Val(sEstWS) Then
-            Call oErr.CR_Msg(848, 16, "Inicialização")
+            Call oErr.CR_Msg(848, vbCritical, "Inicialização")
             fVerificaEntradaEstacao = False
         End If
     End Function

@@ -13,7 +13,7 @@ Namespace CRErro80
         ''' pEstilo: MsgBox style (16 critical, 64 information, 292 Yes/No...); 0 gives
         ''' Abort/Retry/Ignore, as the callers that answer 4 (retry) and 5 (resume next) expect.
         ''' </summary>
-        Public Function CR_ExibeErros(ByVal pCod As Integer, Optional ByVal pDescr As String = "", Optional ByVal pEstilo As Integer = 16, Optional ByVal pOnde As String = "", Optional ByVal pModo As Short = 0) As Short
+        Public Function CR_ExibeErros(ByVal pCod As Integer, Optional ByVal pDescr As String = "", Optional ByVal pEstilo As Integer = vbCritical, Optional ByVal pOnde As String = "", Optional ByVal pModo As Short = 0) As Short
             Dim sTexto As String = ""
             Dim sCat As String = CRCatalogo.Texto(pCod)
 
