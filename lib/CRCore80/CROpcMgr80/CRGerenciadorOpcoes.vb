@@ -37,7 +37,7 @@ Namespace CROpcMgr80
             grd.Columns.Add("NroOpcao", "Opção")
             grd.Columns.Add("Conteudo", "Conteúdo")
             grd.Columns(0).ReadOnly = True
-            grd.Columns(1).ReadOnly = CR_UserNivel <> 0
+            grd.Columns(1).ReadOnly = CR_UserNivel <> CRSegMgr80.crEnumUsrNivel.Supervisor
             Dim oRs As ADODB.Recordset = CRLibFAD80.modAcessoDados.Consulta(oCnx, "SELECT NroOpcao, Conteudo FROM SIS_OPCAO_MODULO WHERE NroModulo = ? ORDER BY NroOpcao", CInt(CR_NroModulo))
             Do While Not oRs.EOF
                 grd.Rows.Add(oRs.Fields("NroOpcao").Value, "" & oRs.Fields("Conteudo").Value)
@@ -54,7 +54,7 @@ Namespace CROpcMgr80
                 f.Controls.Add(grd)
                 f.Controls.Add(pnl)
                 f.CancelButton = cmdCancela
-                If f.ShowDialog() <> DialogResult.OK OrElse CR_UserNivel <> 0 Then Return 0
+                If f.ShowDialog() <> DialogResult.OK OrElse CR_UserNivel <> CRSegMgr80.crEnumUsrNivel.Supervisor Then Return 0
                 For Each r As DataGridViewRow In grd.Rows
                     CRLibFAD80.modAcessoDados.Executa(oCnx, "UPDATE SIS_OPCAO_MODULO SET Conteudo = ? WHERE NroModulo = ? AND NroOpcao = ?",
                                                       "" & r.Cells(1).Value, CInt(CR_NroModulo), CInt(r.Cells(0).Value))
