@@ -73,7 +73,7 @@ Namespace ADODB
         End Function
 
         Public Function BeginTrans() As Integer
-            Open_()
+            MustBeOpen()
             If mTransaction IsNot Nothing Then Throw AdoError(3251, "Only one transaction at a time is supported.")
             mTransaction = mDb.BeginTransaction()
             Return 1
@@ -88,7 +88,7 @@ Namespace ADODB
         End Sub
 
         Private Sub EndTransaction(commit As Boolean)
-            Open_()
+            MustBeOpen()
             If mTransaction Is Nothing Then Throw AdoError(3251, "No transaction is active.")
             Try
                 If commit Then mTransaction.Commit() Else mTransaction.Rollback()
@@ -100,7 +100,7 @@ Namespace ADODB
             End Try
         End Sub
 
-        Private Sub Open_()
+        Private Sub MustBeOpen()
             If mDb Is Nothing Then Throw AdoError(ErrorValueEnum.adErrObjectClosed, "Operation is not allowed when the object is closed.")
         End Sub
 
@@ -109,7 +109,7 @@ Namespace ADODB
         ''' servers the code was written for do, and the transaction goes on.</summary>
         Friend Function Run(sql As String, parameters As IList(Of NpgsqlParameter), ByRef affected As Integer,
                             maxRecords As Integer, target As Recordset) As Recordset
-            Open_()
+            MustBeOpen()
             mErrors.Clear()
             Dim rs As Recordset = If(target, New RecordsetClass())
             affected = 0
