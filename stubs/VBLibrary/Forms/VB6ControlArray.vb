@@ -30,7 +30,7 @@ Namespace VBLibrary
             Dim position As Integer = 0
             For Each item As T In items
                 If item IsNot Nothing Then
-                    Dim idx As Integer = IndexFromName(NameOf_(item))
+                    Dim idx As Integer = IndexFromName(ElementName(item))
                     If idx < 0 OrElse mItems.ContainsKey(idx) Then idx = position
                     mItems(idx) = item
                     Register(item)
@@ -99,7 +99,7 @@ Namespace VBLibrary
             Next
         End Sub
 
-        Friend Shared Function NameOf_(ByVal item As Object) As String
+        Friend Shared Function ElementName(ByVal item As Object) As String
             If TypeOf item Is Control Then Return DirectCast(item, Control).Name
             If TypeOf item Is ToolStripItem Then Return DirectCast(item, ToolStripItem).Name
             Dim p As PropertyInfo = item.GetType().GetProperty("Name", GetType(String))

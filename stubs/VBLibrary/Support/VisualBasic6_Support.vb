@@ -181,14 +181,14 @@ Public Module VisualBasic6_Support
         End Property
 
         Private Function CheckPrevInstance() As Boolean
-            Dim me_ As Process = Process.GetCurrentProcess()
+            Dim thisProcess As Process = Process.GetCurrentProcess()
             Dim pidFile As String = IO.Path.Combine(IO.Path.GetTempPath(), EXEName & ".vb6app.pid")
             Try
                 If File.Exists(pidFile) Then
                     Dim parts() As String = File.ReadAllText(pidFile).Trim().Split(" "c)
                     Dim pid As Integer
                     Dim started As Long
-                    If parts.Length = 2 AndAlso Integer.TryParse(parts(0), pid) AndAlso Long.TryParse(parts(1), started) AndAlso pid <> me_.Id Then
+                    If parts.Length = 2 AndAlso Integer.TryParse(parts(0), pid) AndAlso Long.TryParse(parts(1), started) AndAlso pid <> thisProcess.Id Then
                         Try
                             Dim other As Process = Process.GetProcessById(pid)
                             If Not other.HasExited AndAlso Math.Abs(other.StartTime.Ticks - started) < TimeSpan.TicksPerSecond Then Return True
@@ -197,7 +197,7 @@ Public Module VisualBasic6_Support
                         End Try
                     End If
                 End If
-                File.WriteAllText(pidFile, me_.Id.ToString() & " " & me_.StartTime.Ticks.ToString())
+                File.WriteAllText(pidFile, thisProcess.Id.ToString() & " " & thisProcess.StartTime.Ticks.ToString())
             Catch ex As IOException
             Catch ex As UnauthorizedAccessException
             End Try
