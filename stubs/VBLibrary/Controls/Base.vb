@@ -141,10 +141,10 @@ Namespace VBLibrary
 
         Friend Shared Function AlignToDock(ByVal align As Integer) As DockStyle
             Select Case align
-                Case 1 : Return DockStyle.Top
-                Case 2 : Return DockStyle.Bottom
-                Case 3 : Return DockStyle.Left
-                Case 4 : Return DockStyle.Right
+                Case VBRUN.AlignConstants.vbAlignTop : Return DockStyle.Top
+                Case VBRUN.AlignConstants.vbAlignBottom : Return DockStyle.Bottom
+                Case VBRUN.AlignConstants.vbAlignLeft : Return DockStyle.Left
+                Case VBRUN.AlignConstants.vbAlignRight : Return DockStyle.Right
                 Case Else : Return DockStyle.None
             End Select
         End Function

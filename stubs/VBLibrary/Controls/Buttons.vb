@@ -256,9 +256,9 @@ Namespace VBLibrary
                 Return CType(CInt(Me.CheckState), VBRUN.CheckBoxConstants)
             End Get
             Set(ByVal value As VBRUN.CheckBoxConstants)
-                Select Case CInt(value)
-                    Case 0 : Me.CheckState = CheckState.Unchecked
-                    Case 2 : Me.CheckState = CheckState.Indeterminate
+                Select Case value
+                    Case VBRUN.CheckBoxConstants.vbUnchecked : Me.CheckState = CheckState.Unchecked
+                    Case VBRUN.CheckBoxConstants.vbGrayed : Me.CheckState = CheckState.Indeterminate
                     Case Else : Me.CheckState = CheckState.Checked
                 End Select
             End Set

@@ -25,7 +25,7 @@ Namespace VBLibrary
 
     Friend NotInheritable Class VB6GridCol
         Public Width As Integer = -1            ' twips; -1: default
-        Public Alignment As Short = 9           ' flexAlignGeneral
+        Public Alignment As Short = MSFlexGridLib.AlignmentSettings.flexAlignGeneral
         Public FixedAlignment As Short = -1     ' -1: as Alignment
         Public Merge As Boolean
     End Class

@@ -735,7 +735,7 @@ Namespace VBLibrary
                                           If(r < mFixedRows, FixedAlignment(c), mColList(c).Alignment))
                 Dim sf As New StringFormat(StringFormat.GenericTypographic)
                 sf.HotkeyPrefix = Drawing.Text.HotkeyPrefix.None
-                If align = 9 OrElse align < 0 OrElse align > 9 Then align = If(IsNumeric(text), 7, 1)
+                If align = AlignmentSettings.flexAlignGeneral OrElse align < 0 OrElse align > AlignmentSettings.flexAlignGeneral Then align = If(IsNumeric(text), AlignmentSettings.flexAlignRightCenter, AlignmentSettings.flexAlignLeftCenter)
                 sf.Alignment = CType(align \ 3, StringAlignment)
                 sf.LineAlignment = CType(align Mod 3, StringAlignment)
                 If Not WordWrap Then sf.FormatFlags = sf.FormatFlags Or StringFormatFlags.NoWrap
@@ -775,7 +775,7 @@ Namespace VBLibrary
 
         ' Where a picture of size sz goes in rect for an AlignmentSettings value (0-8; others: left centre).
         Private Shared Function Place(ByVal rect As Rectangle, ByVal sz As Size, ByVal align As Integer) As Rectangle
-            If align < 0 OrElse align > 8 Then align = 1
+            If align < 0 OrElse align > AlignmentSettings.flexAlignRightBottom Then align = AlignmentSettings.flexAlignLeftCenter
             Dim x As Integer = rect.Left + Choose3(align \ 3, 1, (rect.Width - sz.Width) \ 2, rect.Width - sz.Width - 1)
             Dim y As Integer = rect.Top + Choose3(align Mod 3, 0, (rect.Height - sz.Height) \ 2, rect.Height - sz.Height)
             Return New Rectangle(x, y, sz.Width, sz.Height)

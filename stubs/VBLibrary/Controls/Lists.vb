@@ -180,9 +180,9 @@ Namespace VBLibrary
                 End Select
             End Get
             Set(ByVal value As VBRUN.MultiSelectConstants)
-                Select Case CInt(value)
-                    Case 1 : Me.SelectionMode = SelectionMode.MultiSimple
-                    Case 2 : Me.SelectionMode = SelectionMode.MultiExtended
+                Select Case value
+                    Case VBRUN.MultiSelectConstants.vbMultiSelectSimple : Me.SelectionMode = SelectionMode.MultiSimple
+                    Case VBRUN.MultiSelectConstants.vbMultiSelectExtended : Me.SelectionMode = SelectionMode.MultiExtended
                     Case Else : Me.SelectionMode = SelectionMode.One
                 End Select
             End Set
@@ -653,9 +653,9 @@ Namespace VBLibrary
                 End Select
             End Get
             Set(ByVal value As VBRUN.ComboBoxConstants)
-                Select Case CInt(value)
-                    Case 1 : Me.DropDownStyle = ComboBoxStyle.Simple
-                    Case 2 : Me.DropDownStyle = ComboBoxStyle.DropDownList
+                Select Case value
+                    Case VBRUN.ComboBoxConstants.vbComboSimple : Me.DropDownStyle = ComboBoxStyle.Simple
+                    Case VBRUN.ComboBoxConstants.vbComboDropdownList : Me.DropDownStyle = ComboBoxStyle.DropDownList
                     Case Else : Me.DropDownStyle = ComboBoxStyle.DropDown
                 End Select
             End Set

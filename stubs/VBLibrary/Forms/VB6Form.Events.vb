@@ -69,12 +69,12 @@ Namespace VBLibrary
             End If
             Dim mode As Short
             Select Case e.CloseReason
-                Case CloseReason.MdiFormClosing : mode = 4
-                Case CloseReason.WindowsShutDown : mode = 2
-                Case CloseReason.TaskManagerClosing : mode = 3
-                Case CloseReason.FormOwnerClosing : mode = 5
-                Case CloseReason.ApplicationExitCall : mode = 1
-                Case Else : mode = If(UnloadingByCode, 1S, 0S)
+                Case CloseReason.MdiFormClosing : mode = VBRUN.QueryUnloadConstants.vbFormMDIForm
+                Case CloseReason.WindowsShutDown : mode = VBRUN.QueryUnloadConstants.vbAppWindows
+                Case CloseReason.TaskManagerClosing : mode = VBRUN.QueryUnloadConstants.vbAppTaskManager
+                Case CloseReason.FormOwnerClosing : mode = VBRUN.QueryUnloadConstants.vbFormOwner
+                Case CloseReason.ApplicationExitCall : mode = VBRUN.QueryUnloadConstants.vbFormCode
+                Case Else : mode = If(UnloadingByCode, VBRUN.QueryUnloadConstants.vbFormCode, VBRUN.QueryUnloadConstants.vbFormControlMenu)
             End Select
             UnloadingByCode = False
             Dim cancel As Short = 0
@@ -95,7 +95,7 @@ Namespace VBLibrary
         ' VB6 Unload of a form that was never shown: the events run and the form goes.
         Friend Function UnloadHidden() As Boolean
             Dim cancel As Short = 0
-            Dim mode As Short = 1
+            Dim mode As Short = VBRUN.QueryUnloadConstants.vbFormCode
             UnloadingByCode = False
             RaiseEvent QueryUnload(cancel, mode)
             If cancel = 0 Then RaiseEvent Unload(cancel)

@@ -48,12 +48,12 @@ Namespace VBLibrary
             End Get
             Set(ByVal value As VBRUN.FormBorderStyleConstants)
                 mBorderStyle = value
-                Select Case CInt(value)
-                    Case 0 : Me.FormBorderStyle = FormBorderStyle.None
-                    Case 1 : Me.FormBorderStyle = FormBorderStyle.FixedSingle
-                    Case 3 : Me.FormBorderStyle = FormBorderStyle.FixedDialog
-                    Case 4 : Me.FormBorderStyle = FormBorderStyle.FixedToolWindow
-                    Case 5 : Me.FormBorderStyle = FormBorderStyle.SizableToolWindow
+                Select Case value
+                    Case VBRUN.FormBorderStyleConstants.vbBSNone : Me.FormBorderStyle = FormBorderStyle.None
+                    Case VBRUN.FormBorderStyleConstants.vbFixedSingle : Me.FormBorderStyle = FormBorderStyle.FixedSingle
+                    Case VBRUN.FormBorderStyleConstants.vbFixedDialog : Me.FormBorderStyle = FormBorderStyle.FixedDialog
+                    Case VBRUN.FormBorderStyleConstants.vbFixedToolWindow : Me.FormBorderStyle = FormBorderStyle.FixedToolWindow
+                    Case VBRUN.FormBorderStyleConstants.vbSizableToolWindow : Me.FormBorderStyle = FormBorderStyle.SizableToolWindow
                     Case Else : Me.FormBorderStyle = FormBorderStyle.Sizable
                 End Select
             End Set
@@ -92,10 +92,10 @@ Namespace VBLibrary
             End Get
             Set(ByVal value As VBRUN.StartUpPositionConstants)
                 mStartUpPosition = value
-                Select Case CInt(value)
-                    Case 0 : Me.StartPosition = FormStartPosition.Manual
-                    Case 1 : Me.StartPosition = FormStartPosition.CenterParent
-                    Case 2 : Me.StartPosition = FormStartPosition.CenterScreen
+                Select Case value
+                    Case VBRUN.StartUpPositionConstants.vbStartUpManual : Me.StartPosition = FormStartPosition.Manual
+                    Case VBRUN.StartUpPositionConstants.vbStartUpOwner : Me.StartPosition = FormStartPosition.CenterParent
+                    Case VBRUN.StartUpPositionConstants.vbStartUpScreen : Me.StartPosition = FormStartPosition.CenterScreen
                     Case Else : Me.StartPosition = FormStartPosition.WindowsDefaultLocation
                 End Select
             End Set
@@ -269,19 +269,19 @@ Namespace VBLibrary
     Friend NotInheritable Class VB6Cursors
         Public Shared Function FromPointer(ByVal p As Integer) As Cursor
             Select Case p
-                Case 1 : Return Cursors.Arrow
-                Case 2 : Return Cursors.Cross
-                Case 3 : Return Cursors.IBeam
-                Case 5, 15 : Return Cursors.SizeAll
-                Case 6 : Return Cursors.SizeNESW
-                Case 7 : Return Cursors.SizeNS
-                Case 8 : Return Cursors.SizeNWSE
-                Case 9 : Return Cursors.SizeWE
-                Case 10 : Return Cursors.UpArrow
-                Case 11 : Return Cursors.WaitCursor
-                Case 12 : Return Cursors.No
-                Case 13 : Return Cursors.AppStarting
-                Case 14 : Return Cursors.Help
+                Case VBRUN.MousePointerConstants.vbArrow : Return Cursors.Arrow
+                Case VBRUN.MousePointerConstants.vbCrosshair : Return Cursors.Cross
+                Case VBRUN.MousePointerConstants.vbIbeam : Return Cursors.IBeam
+                Case VBRUN.MousePointerConstants.vbSizePointer, VBRUN.MousePointerConstants.vbSizeAll : Return Cursors.SizeAll
+                Case VBRUN.MousePointerConstants.vbSizeNESW : Return Cursors.SizeNESW
+                Case VBRUN.MousePointerConstants.vbSizeNS : Return Cursors.SizeNS
+                Case VBRUN.MousePointerConstants.vbSizeNWSE : Return Cursors.SizeNWSE
+                Case VBRUN.MousePointerConstants.vbSizeWE : Return Cursors.SizeWE
+                Case VBRUN.MousePointerConstants.vbUpArrow : Return Cursors.UpArrow
+                Case VBRUN.MousePointerConstants.vbHourglass : Return Cursors.WaitCursor
+                Case VBRUN.MousePointerConstants.vbNoDrop : Return Cursors.No
+                Case VBRUN.MousePointerConstants.vbArrowHourglass : Return Cursors.AppStarting
+                Case VBRUN.MousePointerConstants.vbArrowQuestion : Return Cursors.Help
                 Case Else : Return Cursors.Default
             End Select
         End Function
@@ -316,16 +316,16 @@ Namespace VBLibrary
         ' VB6 Alignment (0 left, 1 right, 2 centre) as a top-aligned content alignment.
         Public Shared Function TopAlignment(ByVal a As Integer) As ContentAlignment
             Select Case a
-                Case 1 : Return ContentAlignment.TopRight
-                Case 2 : Return ContentAlignment.TopCenter
+                Case VBRUN.AlignmentConstants.vbRightJustify : Return ContentAlignment.TopRight
+                Case VBRUN.AlignmentConstants.vbCenter : Return ContentAlignment.TopCenter
                 Case Else : Return ContentAlignment.TopLeft
             End Select
         End Function
 
         Public Shared Function HorizontalAlignment(ByVal a As Integer) As HorizontalAlignment
             Select Case a
-                Case 1 : Return Windows.Forms.HorizontalAlignment.Right
-                Case 2 : Return Windows.Forms.HorizontalAlignment.Center
+                Case VBRUN.AlignmentConstants.vbRightJustify : Return Windows.Forms.HorizontalAlignment.Right
+                Case VBRUN.AlignmentConstants.vbCenter : Return Windows.Forms.HorizontalAlignment.Center
                 Case Else : Return Windows.Forms.HorizontalAlignment.Left
             End Select
         End Function

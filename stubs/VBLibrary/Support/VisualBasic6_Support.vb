@@ -39,8 +39,8 @@ Public Module VisualBasic6_Support
     ' VB6 names used by files without the library's imports.
     Public Const vbDefault As VBLibrary.VBRUN.MousePointerConstants = VBLibrary.VBRUN.MousePointerConstants.vbDefault
     Public Const vbHourglass As VBLibrary.VBRUN.MousePointerConstants = VBLibrary.VBRUN.MousePointerConstants.vbHourglass
-    Public Const vbKeyF4 As Short = 115
-    Public Const vbKeyReturn As Short = 13
+    Public Const vbKeyF4 As Short = VBLibrary.KeyCodeConstants.vbKeyF4
+    Public Const vbKeyReturn As Short = VBLibrary.KeyCodeConstants.vbKeyReturn
 
     Public Function LoadPicture(Optional ByVal FileName As Object = Nothing) As System.Drawing.Image
         Return VB6Methods.LoadPicture6(FileName)
