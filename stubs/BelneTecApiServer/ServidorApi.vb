@@ -117,8 +117,7 @@ Public Class ServidorApi
                 Return Dados(corpo("id"))
             Case "PATCH colaborador/2"
                 If Not Colaboradores.ContainsKey(seg(1)) Then Return NaoEncontrado(seg(1), Status)
-                Dim atual = Colaboradores(seg(1))
-                corpo("id") = atual("id")
+                corpo("id") = Colaboradores(seg(1))("id")
                 Colaboradores(seg(1)) = corpo
                 Return Dados(corpo("id"))
             Case "PUT colaborador/3"

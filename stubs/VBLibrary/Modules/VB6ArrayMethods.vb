@@ -97,8 +97,7 @@ Namespace VBLibrary
         End Sub
 
         Public Function CreateArray6(Of T)(ByVal LowerBound As Integer, ByVal UpperBound As Integer) As T()
-            Dim a As T() = DirectCast(NewArray(GetType(T), New Integer() {LowerBound, UpperBound}), T())
-            Return a
+            Return DirectCast(NewArray(GetType(T), New Integer() {LowerBound, UpperBound}), T())
         End Function
 
     End Module

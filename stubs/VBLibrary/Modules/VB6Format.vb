@@ -25,7 +25,6 @@ Namespace VBLibrary
                     If Not AsDate(value, d) Then Return CStr(value)
                     Return DateFormat(d, style, dow, woy)
                 Case Else
-                    Dim n As Double
                     Dim dec As Decimal
                     If value Is Nothing Then Return NumberFormat(0.0R, style)
                     If TypeOf value Is Decimal Then
@@ -37,11 +36,9 @@ Namespace VBLibrary
                     If TypeOf value Is String Then
                         If Not VB6Methods.IsNumeric6(value) Then Return CStr(value)
                         If Decimal.TryParse(CStr(value), NumberStyles.Any, CultureInfo.CurrentCulture, dec) Then Return NumberFormat(dec, style)
-                        n = CDbl(value)
-                        Return NumberFormat(n, style)
+                        Return NumberFormat(CDbl(value), style)
                     End If
-                    n = CDbl(value)
-                    Return NumberFormat(n, style)
+                    Return NumberFormat(CDbl(value), style)
             End Select
         End Function
 
