@@ -19,25 +19,25 @@ Namespace VBLibrary
             Dim style As Integer = CInt(Buttons)
             Dim mbButtons As MessageBoxButtons
             Select Case style And 7
-                Case 1 : mbButtons = MessageBoxButtons.OKCancel
-                Case 2 : mbButtons = MessageBoxButtons.AbortRetryIgnore
-                Case 3 : mbButtons = MessageBoxButtons.YesNoCancel
-                Case 4 : mbButtons = MessageBoxButtons.YesNo
-                Case 5 : mbButtons = MessageBoxButtons.RetryCancel
+                Case MsgBoxStyle.OkCancel : mbButtons = MessageBoxButtons.OKCancel
+                Case MsgBoxStyle.AbortRetryIgnore : mbButtons = MessageBoxButtons.AbortRetryIgnore
+                Case MsgBoxStyle.YesNoCancel : mbButtons = MessageBoxButtons.YesNoCancel
+                Case MsgBoxStyle.YesNo : mbButtons = MessageBoxButtons.YesNo
+                Case MsgBoxStyle.RetryCancel : mbButtons = MessageBoxButtons.RetryCancel
                 Case Else : mbButtons = MessageBoxButtons.OK
             End Select
             Dim icon As MessageBoxIcon
             Select Case style And &H70
-                Case 16 : icon = MessageBoxIcon.Error
-                Case 32 : icon = MessageBoxIcon.Question
-                Case 48 : icon = MessageBoxIcon.Warning
-                Case 64 : icon = MessageBoxIcon.Information
+                Case MsgBoxStyle.Critical : icon = MessageBoxIcon.Error
+                Case MsgBoxStyle.Question : icon = MessageBoxIcon.Question
+                Case MsgBoxStyle.Exclamation : icon = MessageBoxIcon.Warning
+                Case MsgBoxStyle.Information : icon = MessageBoxIcon.Information
                 Case Else : icon = MessageBoxIcon.None
             End Select
             Dim defButton As MessageBoxDefaultButton
             Select Case style And &H300
-                Case 256 : defButton = MessageBoxDefaultButton.Button2
-                Case 512 : defButton = MessageBoxDefaultButton.Button3
+                Case MsgBoxStyle.DefaultButton2 : defButton = MessageBoxDefaultButton.Button2
+                Case MsgBoxStyle.DefaultButton3 : defButton = MessageBoxDefaultButton.Button3
                 Case Else : defButton = MessageBoxDefaultButton.Button1
             End Select
             Dim owner As Form = Form.ActiveForm
