@@ -28,8 +28,8 @@ namespace MSMAPI {
 			IConnectionPoint point = null;
 			// IID of the event interface requested from the container; wrong bytes make
 			// FindConnectionPoint fail.
-			Guid g = new Guid(new byte[] { 0xa2, 0x2c, 0xc6, 0x20, 0xda, 0x15, 0x1b, 0x10, 0xb9, 0xa8, 0x44, 0x45, 0x53, 0x54, 0, 0 });
-			((IConnectionPointContainer) this.m_wkConnectionPointContainer.Target).FindConnectionPoint(ref g, out point);
+			Guid iid = new Guid(new byte[] { 0xa2, 0x2c, 0xc6, 0x20, 0xda, 0x15, 0x1b, 0x10, 0xb9, 0xa8, 0x44, 0x45, 0x53, 0x54, 0, 0 });
+			((IConnectionPointContainer) this.m_wkConnectionPointContainer.Target).FindConnectionPoint(ref iid, out point);
 			this.m_ConnectionPoint = point;
 			this.m_aEventSinkHelpers = new ArrayList();
 		}
