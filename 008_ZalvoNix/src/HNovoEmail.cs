@@ -86,18 +86,18 @@ namespace ZalvoNix
 
         public int EnviarEmail(string pAssunto, string pMensagem)
         {
-            string vRetorno = default;
-            return fEnviarEmail(pAssunto, pMensagem, ref vRetorno);
+            string vRetornoErro = default;
+            return fEnviarEmail(pAssunto, pMensagem, ref vRetornoErro);
         }
 
 
         private int fEnviarEmail(string pAssunto, string pMensagem, ref string pRetornoErro)
         {
             int vRetorno;
-            MailMessage mMail = new MailMessage();
+            MailMessage vMail = new MailMessage();
             string[] vDestinatarios;
             int vCont;
-            string vDestinatarios2;
+            string vListaDestinatarios;
             Attachment vAttachment;
             SmtpClient vSmtp;
             // Empty sender, recipient list or server fails at once with 1 and leaves the error
@@ -105,42 +105,42 @@ namespace ZalvoNix
             if (mRemetenteEmail.Trim() == "") return 1;
             if (mDestinatariosEmail.Trim() == "") return 1;
             if (mSMTP.Trim() == "") return 1;
-            mMail.From = new MailAddress(mRemetenteEmail);
-            mMail.To.Clear();
-            vDestinatarios2 = mDestinatariosEmail;
+            vMail.From = new MailAddress(mRemetenteEmail);
+            vMail.To.Clear();
+            vListaDestinatarios = mDestinatariosEmail;
             // Drops the trailing ";" so Split does not yield an empty last entry, which
             // MailAddress would reject.
             if (mDestinatariosEmail.Substring(mDestinatariosEmail.Length - 1, 1) == ";")
-                vDestinatarios2 = mDestinatariosEmail.Substring(0, mDestinatariosEmail.Length - 1);
-            vDestinatarios = vDestinatarios2.Split(';');
+                vListaDestinatarios = mDestinatariosEmail.Substring(0, mDestinatariosEmail.Length - 1);
+            vDestinatarios = vListaDestinatarios.Split(';');
             try
             {
                 for (vCont = 0; vCont <= Information.UBound(vDestinatarios, 1); vCont++)
-                    mMail.To.Add(new MailAddress(vDestinatarios[vCont]));
+                    vMail.To.Add(new MailAddress(vDestinatarios[vCont]));
             }
             catch (Exception ex)
             {
                 pRetornoErro = ex.Message + " - " + ex.StackTrace;
-                mMail.Dispose();
+                vMail.Dispose();
                 return 1;
             }
-            mMail.Subject = pAssunto;
-            mMail.Body = pMensagem;
-            mMail.IsBodyHtml = true;
+            vMail.Subject = pAssunto;
+            vMail.Body = pMensagem;
+            vMail.IsBodyHtml = true;
             if (!Information.IsDBNull(mAnexo))
             {
                 if (!string.IsNullOrEmpty(mAnexo))
                 {
-                    mMail.Attachments.Clear();
+                    vMail.Attachments.Clear();
                     vAttachment = new Attachment(mAnexo);
-                    mMail.Attachments.Add(vAttachment);
+                    vMail.Attachments.Add(vAttachment);
                 }
             }
 
             // Set again here to carry the display name alongside the address.
-            mMail.From = new MailAddress(mRemetenteEmail, mRemetenteNome);
-            mMail.Priority = MailPriority.Normal;
-            mMail.BodyEncoding = Encoding.UTF8;
+            vMail.From = new MailAddress(mRemetenteEmail, mRemetenteNome);
+            vMail.Priority = MailPriority.Normal;
+            vMail.BodyEncoding = Encoding.UTF8;
             vSmtp = new SmtpClient(mSMTP, mPorta);
             vSmtp.UseDefaultCredentials = false;
             vSmtp.PickupDirectoryLocation = Conversions.ToString(2);
@@ -166,7 +166,7 @@ namespace ZalvoNix
 
             try
             {
-                vSmtp.Send(mMail);
+                vSmtp.Send(vMail);
                 vRetorno = 0;
             }
             catch (Exception ex)
@@ -178,7 +178,7 @@ namespace ZalvoNix
             finally
             {
                 // Disposing the message also releases the attachment file handle.
-                mMail.Dispose();
+                vMail.Dispose();
             }
 
             return vRetorno;
