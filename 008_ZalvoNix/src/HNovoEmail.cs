@@ -98,7 +98,6 @@ namespace ZalvoNix
             string[] vDestinatarios;
             int vCont;
             string vListaDestinatarios;
-            Attachment vAttachment;
             SmtpClient vSmtp;
             // Empty sender, recipient list or server fails at once with 1 and leaves the error
             // text unchanged.
@@ -132,8 +131,7 @@ namespace ZalvoNix
                 if (!string.IsNullOrEmpty(mAnexo))
                 {
                     vMail.Attachments.Clear();
-                    vAttachment = new Attachment(mAnexo);
-                    vMail.Attachments.Add(vAttachment);
+                    vMail.Attachments.Add(new Attachment(mAnexo));
                 }
             }
 
