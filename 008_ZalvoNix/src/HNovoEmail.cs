@@ -4,7 +4,6 @@ using System.Net;
 using System.Runtime.InteropServices;
 using System.Text;
 using Microsoft.VisualBasic;
-using Microsoft.VisualBasic.CompilerServices;
 
 namespace ZalvoNix
 {
@@ -141,7 +140,7 @@ namespace ZalvoNix
             vMail.BodyEncoding = Encoding.UTF8;
             vSmtp = new SmtpClient(mSMTP, mPorta);
             vSmtp.UseDefaultCredentials = false;
-            vSmtp.PickupDirectoryLocation = Conversions.ToString(2);
+            vSmtp.PickupDirectoryLocation = "2";
             vSmtp.Credentials = new NetworkCredential(mRemetenteEmail, mRemetentePwd);
             // Ports 465, 587 and 993 always force encryption; any other port uses the flag from
             // ConfiguraServidor.
