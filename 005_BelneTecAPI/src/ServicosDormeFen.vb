@@ -79,16 +79,14 @@ Public Class ServicosDormeFen
     Private Async Function ColaboradorPost(Colaborador As ColaboradorModel) As Task(Of RetornoAPIDTO(Of DormeFenResponseDTO))
         ' seta retorno do servidor 
         Dim ColaboradorDTO = ModelParaDTO.ConversorColaborador(Colaborador)
-        Dim retornoRest = Await _servico.Post(Of DormeFenResponseDTO)("colaborador", ColaboradorDTO)
         ' retorna retorno do servidor 
-        Return retornoRest
+        Return Await _servico.Post(Of DormeFenResponseDTO)("colaborador", ColaboradorDTO)
     End Function
     Private Async Function ColaboradorPatch(EmaiCorporativo As String, Colaborador As ColaboradorModel) As Task(Of RetornoAPIDTO(Of DormeFenResponseDTO))
         ' seta retorno do servidor 
         Dim ColaboradorDTO = ModelParaDTO.ConversorColaborador(Colaborador)
-        Dim retornoRest = Await _servico.Patch(Of DormeFenResponseDTO)($"colaborador/{EmaiCorporativo}", ColaboradorDTO)
         ' retorna retorno do servidor 
-        Return retornoRest
+        Return Await _servico.Patch(Of DormeFenResponseDTO)($"colaborador/{EmaiCorporativo}", ColaboradorDTO)
     End Function
     Public Async Function ColaboradorDemitir(EmaiCorporativo As String) As Task(Of SucessoModel)
         Dim Retorno As New SucessoModel
@@ -147,8 +145,7 @@ Public Class ServicosDormeFen
     Public Async Function InformePagamentoConfirmaParcelaNaoRepassada(IdInforme As String, Parcelas As List(Of ParcelaConfirmacaoDTO)) As Task(Of RetornoAPIDTO(Of DormeFenResponseDTO))
         ' seta retorno do servidor 
         Dim DTO = New With {.parcelas = Parcelas}
-        Dim retornoRest = Await _servico.Put(Of DormeFenResponseDTO)($"informe-pagamento/{IdInforme}/confirmar", DTO)
         ' retorna retorno do servidor 
-        Return retornoRest
+        Return Await _servico.Put(Of DormeFenResponseDTO)($"informe-pagamento/{IdInforme}/confirmar", DTO)
     End Function
 End Class
