@@ -29,16 +29,16 @@ Public Class SoapNet
             importer.Style = ServiceDescriptionImportStyle.Client
             importer.CodeGenerationOptions = CodeGenerationOptions.GenerateProperties
             Dim nmspace As CodeNamespace = New CodeNamespace()
-            Dim unit1 As CodeCompileUnit = New CodeCompileUnit()
-            unit1.Namespaces.Add(nmspace)
-            Dim warning As ServiceDescriptionImportWarnings = importer.Import(nmspace, unit1)
+            Dim compileUnit As CodeCompileUnit = New CodeCompileUnit()
+            compileUnit.Namespaces.Add(nmspace)
+            Dim warning As ServiceDescriptionImportWarnings = importer.Import(nmspace, compileUnit)
             If (warning = 0) Then
-                Dim provider1 As CodeDomProvider = CodeDomProvider.CreateProvider("VB")
-                Dim references1() As String = {"System.dll", "System.Web.Services.dll", "System.Web.dll", "System.Xml.dll", "System.Data.dll"}
+                Dim provider As CodeDomProvider = CodeDomProvider.CreateProvider("VB")
+                Dim references() As String = {"System.dll", "System.Web.Services.dll", "System.Web.dll", "System.Xml.dll", "System.Data.dll"}
 
-                Dim parms As CompilerParameters = New CompilerParameters(references1)
+                Dim parms As CompilerParameters = New CompilerParameters(references)
                 parms.GenerateInMemory = True
-                Dim results As CompilerResults = provider1.CompileAssemblyFromDom(parms, unit1)
+                Dim results As CompilerResults = provider.CompileAssemblyFromDom(parms, compileUnit)
                 If (results.Errors.Count > 0) Then
                     Dim oops As CompilerError
                     For Each oops In results.Errors
@@ -86,16 +86,16 @@ Public Class SoapNet
             importer.CodeGenerationOptions = CodeGenerationOptions.GenerateProperties
 
             Dim nmspace As CodeNamespace = New CodeNamespace()
-            Dim unit1 As CodeCompileUnit = New CodeCompileUnit()
-            unit1.Namespaces.Add(nmspace)
-            Dim warning As ServiceDescriptionImportWarnings = importer.Import(nmspace, unit1)
+            Dim compileUnit As CodeCompileUnit = New CodeCompileUnit()
+            compileUnit.Namespaces.Add(nmspace)
+            Dim warning As ServiceDescriptionImportWarnings = importer.Import(nmspace, compileUnit)
             If (warning = 0) Then
-                Dim provider1 As CodeDomProvider = CodeDomProvider.CreateProvider("VB")
-                Dim references1() As String = {"System.dll", "System.Web.Services.dll", "System.Web.dll", "System.Xml.dll", "System.Data.dll"}
+                Dim provider As CodeDomProvider = CodeDomProvider.CreateProvider("VB")
+                Dim references() As String = {"System.dll", "System.Web.Services.dll", "System.Web.dll", "System.Xml.dll", "System.Data.dll"}
 
-                Dim parms As CompilerParameters = New CompilerParameters(references1)
+                Dim parms As CompilerParameters = New CompilerParameters(references)
                 parms.GenerateInMemory = True
-                Dim results As CompilerResults = provider1.CompileAssemblyFromDom(parms, unit1)
+                Dim results As CompilerResults = provider.CompileAssemblyFromDom(parms, compileUnit)
                 If (results.Errors.Count > 0) Then
                     Dim oops As CompilerError
                     For Each oops In results.Errors
@@ -142,23 +142,23 @@ Public Class SoapNet
                 importer.CodeGenerationOptions = CodeGenerationOptions.GenerateProperties
 
                 Dim nmspace As CodeNamespace = New CodeNamespace()
-                Dim unit1 As CodeCompileUnit = New CodeCompileUnit()
-                unit1.Namespaces.Add(nmspace)
-                Dim warning As ServiceDescriptionImportWarnings = importer.Import(nmspace, unit1)
-                Dim provider1 As CodeDomProvider = Nothing
-                Dim references1() As String
+                Dim compileUnit As CodeCompileUnit = New CodeCompileUnit()
+                compileUnit.Namespaces.Add(nmspace)
+                Dim warning As ServiceDescriptionImportWarnings = importer.Import(nmspace, compileUnit)
+                Dim provider As CodeDomProvider = Nothing
+                Dim references() As String
                 Dim parms As CompilerParameters
                 Dim results As CompilerResults
                 Dim oops As CompilerError
                 Dim o As Object
                 Dim mi As MethodInfo
                 If (warning = 0) Then
-                    provider1 = CodeDomProvider.CreateProvider("VB")
-                    references1 = New String() {"System.dll", "System.Web.Services.dll", "System.Web.dll", "System.Xml.dll", "System.Data.dll"}
+                    provider = CodeDomProvider.CreateProvider("VB")
+                    references = New String() {"System.dll", "System.Web.Services.dll", "System.Web.dll", "System.Xml.dll", "System.Data.dll"}
 
-                    parms = New CompilerParameters(references1)
+                    parms = New CompilerParameters(references)
                     parms.GenerateInMemory = True
-                    results = provider1.CompileAssemblyFromDom(parms, unit1)
+                    results = provider.CompileAssemblyFromDom(parms, compileUnit)
                     If (results.Errors.Count > 0) Then
                         For Each oops In results.Errors
                         Next
@@ -180,10 +180,10 @@ Public Class SoapNet
                 description = Nothing
                 importer = Nothing
                 nmspace = Nothing
-                unit1 = Nothing
+                compileUnit = Nothing
                 warning = Nothing
-                If provider1 IsNot Nothing Then provider1.Dispose()
-                references1 = Nothing
+                If provider IsNot Nothing Then provider.Dispose()
+                references = Nothing
                 parms = Nothing
                 results = Nothing
                 oops = Nothing
@@ -226,16 +226,16 @@ Public Class SoapNet
             importer.Style = ServiceDescriptionImportStyle.Client
             importer.CodeGenerationOptions = CodeGenerationOptions.GenerateProperties
             Dim nmspace As CodeNamespace = New CodeNamespace()
-            Dim unit1 As CodeCompileUnit = New CodeCompileUnit()
-            unit1.Namespaces.Add(nmspace)
-            Dim warning As ServiceDescriptionImportWarnings = importer.Import(nmspace, unit1)
+            Dim compileUnit As CodeCompileUnit = New CodeCompileUnit()
+            compileUnit.Namespaces.Add(nmspace)
+            Dim warning As ServiceDescriptionImportWarnings = importer.Import(nmspace, compileUnit)
             If (warning = 0) Then
-                Dim provider1 As CodeDomProvider = CodeDomProvider.CreateProvider("VB")
-                Dim references1() As String = {"System.dll", "System.Web.Services.dll", "System.Web.dll", "System.Xml.dll", "System.Data.dll"}
+                Dim provider As CodeDomProvider = CodeDomProvider.CreateProvider("VB")
+                Dim references() As String = {"System.dll", "System.Web.Services.dll", "System.Web.dll", "System.Xml.dll", "System.Data.dll"}
 
-                Dim parms As CompilerParameters = New CompilerParameters(references1)
+                Dim parms As CompilerParameters = New CompilerParameters(references)
                 parms.GenerateInMemory = True
-                Dim results As CompilerResults = provider1.CompileAssemblyFromDom(parms, unit1)
+                Dim results As CompilerResults = provider.CompileAssemblyFromDom(parms, compileUnit)
                 If (results.Errors.Count > 0) Then
                     Dim oops As CompilerError
                     For Each oops In results.Errors
