@@ -49,8 +49,7 @@ Public Class SoapNet
                 End If
                 Dim o As Object = results.CompiledAssembly.CreateInstance(serviceName)
                 Dim mi As MethodInfo = o.GetType.GetMethod(methodName)
-                Dim returnValue As Object = mi.Invoke(o, Nothing)
-                Return returnValue
+                Return mi.Invoke(o, Nothing)
             End If
             Return Nothing
         Catch ex As Exception
@@ -106,8 +105,7 @@ Public Class SoapNet
                 End If
                 Dim o As Object = results.CompiledAssembly.CreateInstance(serviceName)
                 Dim mi As MethodInfo = o.GetType.GetMethod(methodName)
-                Dim returnValue As Object = mi.Invoke(o, args)
-                Return returnValue
+                Return mi.Invoke(o, args)
             End If
             Return Nothing
         Catch ex As Exception
@@ -275,8 +273,7 @@ Public Class SoapNet
     Private Sub gravaLog(Optional linha As String = "")
         Try
             Dim strW As New StreamWriter("log.txt", True)
-            Dim linha1 As String = String.Format("{0:G}", Now()) & " : " & linha & vbNewLine
-            strW.WriteLine(linha1)
+            strW.WriteLine(String.Format("{0:G}", Now()) & " : " & linha & vbNewLine)
             strW.Close()
         Catch ex1 As Exception
             ' se der problemas a gravação descartar o erro, senão fica eternamente buscando gravar o erro que impede a gravação da linha.
