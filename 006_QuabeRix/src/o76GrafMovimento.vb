@@ -287,18 +287,18 @@ Friend Class o76GrafMovimento
 		mSql = mSql & " AND CodPessoa = %" & CStr(mCodPessoa)
 		mSql = mSql & " AND Competencia = %" & CStr(mCompetencia)
 		mSql = mSql & " AND CodQuebra = %" & CStr(mCodQuebra)
-		Dim tmpSQL4 As CRSql80.CRSql
-		tmpSQL4 = CR77Lib.oSQL
-		If tmpSQL4.CR_Traduz(mSql, False) Then 
+		Dim oSql As CRSql80.CRSql
+		oSql = CR77Lib.oSQL
+		If oSql.CR_Traduz(mSql, False) Then 
 			'SQL traduzido com sucesso
-			mDset = mCnx.Execute(tmpSQL4.CR_SQLGerado, , 0)
+			mDset = mCnx.Execute(oSql.CR_SQLGerado, , 0)
 		Else
 			' erro na Traducao do SQL
-			CR77Lib.oErr.CR_ExibeErros(1019, tmpSQL4.CR_MsgErro & vbNewLine & tmpSQL4.CR_SQLGerado, 16, "Método: MontaSet", 0)
+			CR77Lib.oErr.CR_ExibeErros(1019, oSql.CR_MsgErro & vbNewLine & oSql.CR_SQLGerado, 16, "Método: MontaSet", 0)
 			mRetorno = 2
 			Exit Sub
 		End If
-		tmpSQL4 = Nothing
+		oSql = Nothing
 		
 		If mDset.EOF Then
 			mRetorno = 1
@@ -353,17 +353,17 @@ ErrCarregaSet:
 		mSql = mSql & " AND CodPessoa = %" & CStr(mCodPessoa)
 		mSql = mSql & " AND Competencia = %" & CStr(mCompetencia)
 		mSql = mSql & " AND CodQuebra = %" & CStr(mCodQuebra)
-		Dim tmpSQL5 As CRSql80.CRSql
-		tmpSQL5 = CR77Lib.oSQL
-		If tmpSQL5.CR_Traduz(mSql, False) Then 
+		Dim oSql As CRSql80.CRSql
+		oSql = CR77Lib.oSQL
+		If oSql.CR_Traduz(mSql, False) Then 
 			'SQL traduzido com sucesso
-			mDs = mCnx.Execute(tmpSQL5.CR_SQLGerado, , 0)
+			mDs = mCnx.Execute(oSql.CR_SQLGerado, , 0)
 		Else
 			' erro na Traducao do SQL
-			CR77Lib.oErr.CR_ExibeErros(1019, tmpSQL5.CR_MsgErro & vbNewLine & tmpSQL5.CR_SQLGerado, 16, "Método: BuscaChave", 0)
+			CR77Lib.oErr.CR_ExibeErros(1019, oSql.CR_MsgErro & vbNewLine & oSql.CR_SQLGerado, 16, "Método: BuscaChave", 0)
 			GoTo BuscaChave_Fim
 		End If
-		tmpSQL5 = Nothing
+		oSql = Nothing
 		
 		If mDs.EOF Then
 			mChaveExiste = False
@@ -463,18 +463,18 @@ BuscaChave_Error:
 				mSql = mSql & " AND Competencia = %" & CStr(mCompetencia)
 				mSql = mSql & " AND CodQuebra = %" & CStr(mCodQuebra)
 		End Select
-		Dim tmpSQL2 As CRSql80.CRSql
-		tmpSQL2 = CR77Lib.oSQL
-		If tmpSQL2.CR_Traduz(mSql, False) Then 
+		Dim oSql As CRSql80.CRSql
+		oSql = CR77Lib.oSQL
+		If oSql.CR_Traduz(mSql, False) Then 
 			'SQL traduzido com sucesso
-			mCnx.Execute(tmpSQL2.CR_SQLGerado)
+			mCnx.Execute(oSql.CR_SQLGerado)
 		Else
 			' erro na Traducao do SQL
-			CR77Lib.oErr.CR_ExibeErros(1019, tmpSQL2.CR_MsgErro & vbNewLine & tmpSQL2.CR_SQLGerado, 16, "Método: Salva", 0)
+			CR77Lib.oErr.CR_ExibeErros(1019, oSql.CR_MsgErro & vbNewLine & oSql.CR_SQLGerado, 16, "Método: Salva", 0)
 			mRetorno = 2
 			Exit Sub
 		End If
-		tmpSQL2 = Nothing
+		oSql = Nothing
 		mRetorno = 0
 		
 Salva_Fim: 
@@ -570,32 +570,32 @@ Salva_Error:
 		' Types other than 1 and 2 run each insert at once. Types 1 and 2 append the translated
 		' statement to SqlDr and send it later.
 		If (mTipoBanco <> 1) And (mTipoBanco <> 2) Then
-			Dim tmpSQL2 As CRSql80.CRSql
-			tmpSQL2 = CR77Lib.oSQL
-			If tmpSQL2.CR_Traduz(mSql, False) Then 
+			Dim oSql As CRSql80.CRSql
+			oSql = CR77Lib.oSQL
+			If oSql.CR_Traduz(mSql, False) Then 
 				'SQL traduzido com sucesso
-				mCnx.Execute(tmpSQL2.CR_SQLGerado)
+				mCnx.Execute(oSql.CR_SQLGerado)
 			Else
 				' erro na Traducao do SQL
-				CR77Lib.oErr.CR_ExibeErros(1019, tmpSQL2.CR_MsgErro & vbNewLine & tmpSQL2.CR_SQLGerado, 16, "Método: Salva", 0)
+				CR77Lib.oErr.CR_ExibeErros(1019, oSql.CR_MsgErro & vbNewLine & oSql.CR_SQLGerado, 16, "Método: Salva", 0)
 				mRetorno = 2
 				Exit Sub
 			End If
-			tmpSQL2 = Nothing
+			oSql = Nothing
 			mRetorno = 0
 		Else
-			Dim tmpSQL As CRSql80.CRSql
-			tmpSQL = CR77Lib.oSQL
-			If tmpSQL.CR_Traduz(mSql, False) Then 
+			Dim oSql As CRSql80.CRSql
+			oSql = CR77Lib.oSQL
+			If oSql.CR_Traduz(mSql, False) Then 
 				'SQL traduzido com sucesso
-				SqlDr = SqlDr & tmpSQL.CR_SQLGerado
+				SqlDr = SqlDr & oSql.CR_SQLGerado
 			Else
 				' erro na Traducao do SQL
-				CR77Lib.oErr.CR_ExibeErros(1019, tmpSQL.CR_MsgErro & vbNewLine & tmpSQL.CR_SQLGerado, 16, "Método: Salva", 0)
+				CR77Lib.oErr.CR_ExibeErros(1019, oSql.CR_MsgErro & vbNewLine & oSql.CR_SQLGerado, 16, "Método: Salva", 0)
 				mRetorno = 2
 				Exit Sub
 			End If
-			tmpSQL = Nothing
+			oSql = Nothing
 			' The batch is sent once 50 statements are queued. For example, 120 inserts go out as
 			' 50 and 50, and the last 20 wait for a mode 9 call. Callers must end with
 			' SalvaDireto(9), or the tail is never written.
@@ -776,18 +776,18 @@ MoveDados_Error:
 		If pCodGPS > - 1 Then
 			mSql = mSql & " AND CodGPS = %" & CStr(pCodGPS)
 		End If
-		Dim tmpSQL3 As CRSql80.CRSql
-		tmpSQL3 = CR77Lib.oSQL
-		If tmpSQL3.CR_Traduz(mSql, False) Then 
+		Dim oSql As CRSql80.CRSql
+		oSql = CR77Lib.oSQL
+		If oSql.CR_Traduz(mSql, False) Then 
 			'SQL traduzido com sucesso
-			mCnx.Execute(tmpSQL3.CR_SQLGerado)
+			mCnx.Execute(oSql.CR_SQLGerado)
 		Else
 			' erro na Traducao do SQL
-			CR77Lib.oErr.CR_ExibeErros(1019, tmpSQL3.CR_MsgErro & vbNewLine & tmpSQL3.CR_SQLGerado, 16, "Método: Exclui", 0)
+			CR77Lib.oErr.CR_ExibeErros(1019, oSql.CR_MsgErro & vbNewLine & oSql.CR_SQLGerado, 16, "Método: Exclui", 0)
 			mRetorno = 2
 			Exit Sub
 		End If
-		tmpSQL3 = Nothing
+		oSql = Nothing
 		mRetorno = 0
 		
 		Exit Sub
