@@ -872,7 +872,7 @@ Trata_Erro:
         End If
 
         If IsDBNull(mDset("mteUltSituacao").Value) Then
-            meccUltSituacao = CStr("")
+            meccUltSituacao = ""
         Else
             meccUltSituacao = CStr(mDset("mteUltSituacao").Value)
         End If

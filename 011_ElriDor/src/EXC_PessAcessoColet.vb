@@ -543,7 +543,7 @@ HandleError:
         ' 02600: Função
         Dim fiMatrInicial As Integer
         ' 02605:
-        If IsNumeric6(CStr(txQuantos.Text)) = False Then
+        If IsNumeric6(txQuantos.Text) = False Then
             ' 02615:
             txQuantos.Text = 100
             ' 02620:
