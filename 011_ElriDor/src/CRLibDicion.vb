@@ -262,9 +262,9 @@ Module CRLibDicion
             Select Case P_Rec(lComp).CodRecurso
 
                 Case "DICIONARIO"
-                    ' Operation 1 with pQuieto 1 checks silently, so no error 470 box is shown for
+                    ' Executar with pQuieto 1 checks silently, so no error 470 box is shown for
                     ' each denied resource.
-                    If Not CR_f76ChecaUsrPriv(P_Rec(lComp).Privilegio, 1, 1) Then
+                    If Not CR_f76ChecaUsrPriv(P_Rec(lComp).Privilegio, CRSegMgr80.crEnumPrivilegios.Executar, 1) Then
                         CType(MDIDicionario.mnuDicion, ToolStripMenuItem).Enabled = False
                         lPodeExecutar = 1
                     Else
@@ -273,7 +273,7 @@ Module CRLibDicion
                 Case "TABELAS"
                     If lPodeExecutar = 0 Then
                         P_Priv.Tabelas = P_Rec(lComp).Privilegio
-                        If Not CR_f76ChecaUsrPriv(P_Priv.Tabelas, 1, 1) Then
+                        If Not CR_f76ChecaUsrPriv(P_Priv.Tabelas, CRSegMgr80.crEnumPrivilegios.Executar, 1) Then
                             CType(MDIDicionario.mnuDicOpc(0), ToolStripMenuItem).Enabled = False
                             MDIDicionario.Toolbar.Buttons("DICIONARIO").Enabled = False
                         End If
@@ -285,26 +285,26 @@ Module CRLibDicion
                 Case "PESQNOME"
                     If lPodeExecutar = 0 Then
                         P_Priv.PesqNome = P_Rec(lComp).Privilegio
-                        If Not CR_f76ChecaUsrPriv(P_Priv.PesqNome, 1, 1) Then
+                        If Not CR_f76ChecaUsrPriv(P_Priv.PesqNome, CRSegMgr80.crEnumPrivilegios.Executar, 1) Then
                             CType(MDIDicionario.mnuDicOpc(2), ToolStripMenuItem).Enabled = False
                         End If
                     End If
                 Case "LISTRELAT"
                     If lPodeExecutar = 0 Then
                         P_Priv.ListRelat = P_Rec(lComp).Privilegio
-                        If Not CR_f76ChecaUsrPriv(P_Priv.ListRelat, 1, 1) Then
+                        If Not CR_f76ChecaUsrPriv(P_Priv.ListRelat, CRSegMgr80.crEnumPrivilegios.Executar, 1) Then
                             CType(MDIDicionario.mnuDicOpc(4), ToolStripMenuItem).Enabled = False
                         End If
                     End If
                 Case "CALCVOL"
                     If lPodeExecutar = 0 Then
                         P_Priv.CalcVol = P_Rec(lComp).Privilegio
-                        If Not CR_f76ChecaUsrPriv(P_Priv.CalcVol, 1, 1) Then
+                        If Not CR_f76ChecaUsrPriv(P_Priv.CalcVol, CRSegMgr80.crEnumPrivilegios.Executar, 1) Then
                             CType(MDIDicionario.mnuDicOpc(5), ToolStripMenuItem).Enabled = False
                         End If
                     End If
                 Case "UTILIT"
-                    If Not CR_f76ChecaUsrPriv(P_Rec(lComp).Privilegio, 1, 1) Then
+                    If Not CR_f76ChecaUsrPriv(P_Rec(lComp).Privilegio, CRSegMgr80.crEnumPrivilegios.Executar, 1) Then
                         CType(MDIDicionario.mnuTools, ToolStripMenuItem).Enabled = False
                         lPodeExecutar = 1
                     Else
@@ -313,7 +313,7 @@ Module CRLibDicion
                 Case "ESQBD"
                     If lPodeExecutar = 0 Then
                         P_Priv.EsqBD = P_Rec(lComp).Privilegio
-                        If Not CR_f76ChecaUsrPriv(P_Priv.EsqBD, 1, 1) Then
+                        If Not CR_f76ChecaUsrPriv(P_Priv.EsqBD, CRSegMgr80.crEnumPrivilegios.Executar, 1) Then
                             CType(MDIDicionario.mnuToolOpc(0), ToolStripMenuItem).Enabled = False
                             MDIDicionario.Toolbar.Buttons("BDESQUEMA").Enabled = False
                         End If
@@ -325,14 +325,14 @@ Module CRLibDicion
                 Case "IMPOUTRBD"
                     If lPodeExecutar = 0 Then
                         P_Priv.ImpOutrBD = P_Rec(lComp).Privilegio
-                        If Not CR_f76ChecaUsrPriv(P_Priv.ImpOutrBD, 1, 1) Then
+                        If Not CR_f76ChecaUsrPriv(P_Priv.ImpOutrBD, CRSegMgr80.crEnumPrivilegios.Executar, 1) Then
                             CType(MDIDicionario.mnuToolOpc(3), ToolStripMenuItem).Enabled = False
                         End If
                     End If
                 Case "EXCLUSOR"
                     If lPodeExecutar = 0 Then
                         P_Priv.Exclusor = P_Rec(lComp).Privilegio
-                        If Not CR_f76ChecaUsrPriv(P_Priv.Exclusor, 1, 1) Then
+                        If Not CR_f76ChecaUsrPriv(P_Priv.Exclusor, CRSegMgr80.crEnumPrivilegios.Executar, 1) Then
                             CType(MDIDicionario.mnuToolOpc(6), ToolStripMenuItem).Enabled = False
                         End If
                     End If

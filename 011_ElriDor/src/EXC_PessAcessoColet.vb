@@ -624,7 +624,7 @@ HandleError:
             ' After a confirmed run the form unloads even when nothing was selected.
             Case "EXCLUI"
                 ' 31010:
-                If Not CR_f76ChecaUsrPriv(P_Priv.Exclusor, CType(3, CRSegMgr80.crEnumPrivilegios), 0) Then
+                If Not CR_f76ChecaUsrPriv(P_Priv.Exclusor, CRSegMgr80.crEnumPrivilegios.crPrivExclusao, 0) Then
                     ' 31015:
                     Exit Sub
                     ' 31020:
