@@ -353,7 +353,7 @@ Erro_Salva:
                     If mTipoBanco = 1 Then
                         sLote &= "End;"
                     End If
-                    mCnx.Execute(sLote, , CType(-1, Integer))
+                    mCnx.Execute(sLote, , -1)
                 End If
                 mRetorno = 0
                 SqlDr = ""
@@ -422,7 +422,7 @@ RetrySalvaDireto:
                 End If
                 SqlDr = sSqlDrAnt
                 mControleQuebra -= 1
-                mCnx.Execute(sLote, , CType(-1, Integer))
+                mCnx.Execute(sLote, , -1)
 
                 SqlDr = ""
                 If mTipoBanco = 1 Then
@@ -433,7 +433,7 @@ RetrySalvaDireto:
         Else
             Dim mvarSql As CRSql80.CRSql = oSQL
             If mvarSql.CR_Traduz(sSql, False) Then
-                mCnx.Execute(mvarSql.CR_SQLGerado, , CType(-1, Integer))
+                mCnx.Execute(mvarSql.CR_SQLGerado, , -1)
             Else
                 Call oErr.CR_ExibeErros(1019, mvarSql.CR_MsgErro & vbNewLine & mvarSql.CR_SQLGerado, 16, "Método: Salva", 0)
                 mRetorno = 2
