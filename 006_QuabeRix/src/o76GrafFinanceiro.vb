@@ -261,7 +261,7 @@ Friend Class o76GrafFinanceiro
 
 		' A new recordset is opened on every call, so LeProximo moves through the result of the
 		' latest MontaSet only.
-		If mDset IsNot Nothing AndAlso mDset.State <> 0 Then mDset.Close()
+		If mDset IsNot Nothing AndAlso mDset.State <> ADODB.ObjectStateEnum.adStateClosed Then mDset.Close()
 		mDset = Nothing
 		mDset = New ADODB.Recordset
 
@@ -799,7 +799,7 @@ TrataErro:
 	''' </summary>
 	Private Sub Class_Terminate_VB6()
 		On Error Resume Next
-		If mDset IsNot Nothing AndAlso mDset.State <> 0 Then mDset.Close()
+		If mDset IsNot Nothing AndAlso mDset.State <> ADODB.ObjectStateEnum.adStateClosed Then mDset.Close()
 		mDset = Nothing
 		mCnx = Nothing
 	End Sub

@@ -84,7 +84,7 @@ Public Class o77CadCadastroEmail
         Catch ex As Exception
             Throw New Exception(ctObj & "BuscaChave: " & ex.Message & " " & vbCrLf & ex.StackTrace)
         Finally
-            If oReg IsNot Nothing AndAlso oReg.State <> 0 Then oReg.Close()
+            If oReg IsNot Nothing AndAlso oReg.State <> ADODB.ObjectStateEnum.adStateClosed Then oReg.Close()
             oReg = Nothing
         End Try
     End Function
@@ -367,7 +367,7 @@ Public Class o77CadCadastroEmail
                 lSQL = lSQL & " CodTipoEmail = '" & TrataAspas(pCodTipoEmail) & "'"
                 ' The edited row must exist. If it does not, reading Habilitado below fails and
                 ' the error is rethrown.
-                If lRegs.State <> 0 Then lRegs.Close()
+                If lRegs.State <> ADODB.ObjectStateEnum.adStateClosed Then lRegs.Close()
                 lRegs = oCon.Execute(lSQL, , 0)
                 Select Case lCont
                     Case 0
@@ -391,7 +391,7 @@ Public Class o77CadCadastroEmail
         Catch ex As Exception
             Throw New Exception(ctObj & "ExisteHabilitado: " & ex.Message & " " & vbCrLf & ex.StackTrace)
         Finally
-            If lRegs IsNot Nothing AndAlso lRegs.State <> 0 Then lRegs.Close()
+            If lRegs IsNot Nothing AndAlso lRegs.State <> ADODB.ObjectStateEnum.adStateClosed Then lRegs.Close()
             lRegs = Nothing
         End Try
 

@@ -81,7 +81,7 @@ Public Class o77CadEmailCorpor
             Throw New Exception(ctObj & "BuscaChave: " & e.Message & " " & vbNewLine & e.StackTrace)
 
         Finally
-            If rsTemp.State <> 0 Then
+            If rsTemp.State <> ADODB.ObjectStateEnum.adStateClosed Then
                 rsTemp.Close()
             End If
             rsTemp = Nothing
@@ -136,7 +136,7 @@ Public Class o77CadEmailCorpor
             Throw New Exception(ctObj & "Carrega: " & e.Message & " " & vbNewLine & e.StackTrace)
 
         Finally
-            If rsTemp.State <> 0 Then
+            If rsTemp.State <> ADODB.ObjectStateEnum.adStateClosed Then
                 rsTemp.Close()
             End If
             rsTemp = Nothing
@@ -183,7 +183,7 @@ Public Class o77CadEmailCorpor
             Throw New Exception(ctObj & "BuscaDescricao: " & e.Message & " " & vbNewLine & e.StackTrace)
 
         Finally
-            If rsTemp.State <> 0 Then
+            If rsTemp.State <> ADODB.ObjectStateEnum.adStateClosed Then
                 rsTemp.Close()
             End If
             rsTemp = Nothing
@@ -425,7 +425,7 @@ Public Class o77CadEmailCorpor
         Dim sBanco As String = ""
         Dim sSql As String = ""
 
-        If oCon.State = 0 Then
+        If oCon.State = ADODB.ObjectStateEnum.adStateClosed Then
             oCon.Open()
         End If
         sBanco = CStr(oCon.Properties.Item("DBMS Name").Value)

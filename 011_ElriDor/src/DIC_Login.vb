@@ -121,7 +121,7 @@ Friend Class DIC_Login
 
             Case "SAI"
                 ' A state of 1 is adStateOpen, so the connection is closed only if it is open.
-                If HDIC.Cnx.State = 1 Then
+                If HDIC.Cnx.State = ADODB.ObjectStateEnum.adStateOpen Then
                     HDIC.Cnx.Close()
                     HDIC.BDAberto = False
                 End If
@@ -214,7 +214,7 @@ Erro_CRTBar_Click:
 		' closed.
 		If LoginOK = False Then
 			' Se estiver aberto, fecha o banco de dados.
-			If HDIC.Cnx.State = 1 Then
+			If HDIC.Cnx.State = ADODB.ObjectStateEnum.adStateOpen Then
 				HDIC.Cnx.Close()
 				HDIC.BDAberto = False
 			End If

@@ -801,7 +801,7 @@ Trata_Erro:
         Dim lsTabe As String = ""
         Dim lsEntrada As String
 
-        If CRLibCnx.ORIG.Cnx IsNot Nothing AndAlso CRLibCnx.ORIG.Cnx.State <> 0 Then CRLibCnx.ORIG.Cnx.Close()
+        If CRLibCnx.ORIG.Cnx IsNot Nothing AndAlso CRLibCnx.ORIG.Cnx.State <> ADODB.ObjectStateEnum.adStateClosed Then CRLibCnx.ORIG.Cnx.Close()
         CRLibCnx.ORIG.Cnx = Nothing
 
         ''Grava a lista

@@ -63,7 +63,7 @@ Partial Friend Class oMatrExterna
 		On Error GoTo RotErro
 		
 		With mvarDset
-			If .State <> 0 Then .Close()
+			If .State <> ADODB.ObjectStateEnum.adStateClosed Then .Close()
 			.MaxRecords = pTamBloco
 			
 			mvarsql = "SELECT * FROM MATRICULA_EXTERNA "
@@ -154,7 +154,7 @@ RotErro:
 		
 		' State 0 means closed. An open recordset has to be closed before Open is called on it
 		' again.
-		If mvarDset.State <> 0 Then
+		If mvarDset.State <> ADODB.ObjectStateEnum.adStateClosed Then
 			mvarDset.Close()
 		End If
 		
@@ -434,7 +434,7 @@ RotErro:
 	Private Sub Class_Terminate_VB6()
 		
 		On Error Resume Next
-		If mvarDset.State <> 0 Then mvarDset.Close()
+		If mvarDset.State <> ADODB.ObjectStateEnum.adStateClosed Then mvarDset.Close()
 		
 	End Sub
 	
