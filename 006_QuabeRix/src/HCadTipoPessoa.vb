@@ -100,13 +100,13 @@ Public Class HCadTipoPessoa
 			
 			' These checks report the problem and stop before any SQL is built or run.
 			If oCon Is Nothing Then
-				CR77Lib.oErr.CR_ExibeErros(1002, "", 16, "Método: " & Reflection.MethodInfo.GetCurrentMethod.Name, 1)
+				CR77Lib.oErr.CR_ExibeErros(1002, "", vbCritical, "Método: " & Reflection.MethodInfo.GetCurrentMethod.Name, 1)
 				mvarRetorno = 2
 				Exit Function
 			End If
 			
 			If mvarTipoBanco = -1 Then
-				CR77Lib.oErr.CR_ExibeErros(1020, "", 16, "Método: " & Reflection.MethodInfo.GetCurrentMethod.Name, 1)
+				CR77Lib.oErr.CR_ExibeErros(1020, "", vbCritical, "Método: " & Reflection.MethodInfo.GetCurrentMethod.Name, 1)
 				mvarRetorno = 2
 				Exit Function
 			End If
@@ -180,7 +180,7 @@ Public Class HCadTipoPessoa
 			oRs.Close()
 			
 		Catch ex As Exception
-			CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & vbCrLf & ex.StackTrace, 16, "HTiposPessoa - " & Reflection.MethodInfo.GetCurrentMethod.Name, 0)
+			CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & vbCrLf & ex.StackTrace, vbCritical, "HTiposPessoa - " & Reflection.MethodInfo.GetCurrentMethod.Name, 0)
 			mvarRetorno = 2
 		End Try
 	End Function
@@ -199,13 +199,13 @@ Public Class HCadTipoPessoa
 		Try
 			
 			If oCon Is Nothing Then
-				CR77Lib.oErr.CR_ExibeErros(1002, "", 16, "Método: " & Reflection.MethodInfo.GetCurrentMethod.Name, 1)
+				CR77Lib.oErr.CR_ExibeErros(1002, "", vbCritical, "Método: " & Reflection.MethodInfo.GetCurrentMethod.Name, 1)
 				mvarRetorno = 2
 				Return oTipoPessoa
 			End If
 			
 			If mvarTipoBanco = -1 Then
-				CR77Lib.oErr.CR_ExibeErros(1020, "", 16, "Método: " & Reflection.MethodInfo.GetCurrentMethod.Name, 1)
+				CR77Lib.oErr.CR_ExibeErros(1020, "", vbCritical, "Método: " & Reflection.MethodInfo.GetCurrentMethod.Name, 1)
 				mvarRetorno = 2
 				Return oTipoPessoa
 			End If
@@ -246,7 +246,7 @@ Public Class HCadTipoPessoa
 			oRs.Close()
 			
 		Catch ex As Exception
-			CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & vbCrLf & ex.StackTrace, 16, "HTiposPessoa - " & Reflection.MethodInfo.GetCurrentMethod.Name, 0)
+			CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & vbCrLf & ex.StackTrace, vbCritical, "HTiposPessoa - " & Reflection.MethodInfo.GetCurrentMethod.Name, 0)
 			mvarRetorno = 2
 		End Try
 		BuscaTipoPessoa = oTipoPessoa

@@ -97,7 +97,7 @@ End Sub
         GoTo AbortaCargaMDI
 
 ErrLoadMDI:
-        iResp = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Carga da MDI", 0)
+        iResp = oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Carga da MDI", 0)
 
 ' The error handler falls through here, so both failure paths flag the load error and unload the
 ' form.

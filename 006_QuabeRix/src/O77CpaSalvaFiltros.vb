@@ -141,13 +141,13 @@ Friend Class o77CpaSalvaFiltros
         Dim vSql As String = ""
 
         If mCnx Is Nothing Then
-            Call CR77Lib.oErr.CR_ExibeErros(1002, "", 16, "Método: MontaSet", 1)
+            Call CR77Lib.oErr.CR_ExibeErros(1002, "", vbCritical, "Método: MontaSet", 1)
             mRetorno = 2
             Exit Sub
         End If
 
         If mTipoBanco = -1 Then
-            Call CR77Lib.oErr.CR_ExibeErros(1020, "", 16, "Método: MontaSet", 1)
+            Call CR77Lib.oErr.CR_ExibeErros(1020, "", vbCritical, "Método: MontaSet", 1)
             mRetorno = 2
             Exit Sub
         End If
@@ -180,7 +180,7 @@ Friend Class o77CpaSalvaFiltros
             If .CR_Traduz(vSql, False) Then
                 mDset = mCnx.Execute(.CR_SQLGerado, , 0)
             Else
-                Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: MontaSet", 0)
+                Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: MontaSet", 0)
                 mRetorno = 2
                 Exit Sub
             End If
@@ -196,7 +196,7 @@ Friend Class o77CpaSalvaFiltros
         Exit Sub
 
 Trata_Erro:
-        Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: MontaSet", 0)
+        Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: MontaSet", 0)
         mRetorno = 2
 
     End Sub
@@ -215,12 +215,12 @@ Trata_Erro:
         BuscaChave = False
 
         If mCnx Is Nothing Then
-            Call CR77Lib.oErr.CR_ExibeErros(1002, "", 16, "Método: BuscaChave", 1)
+            Call CR77Lib.oErr.CR_ExibeErros(1002, "", vbCritical, "Método: BuscaChave", 1)
             Exit Function
         End If
 
         If mTipoBanco = -1 Then
-            Call CR77Lib.oErr.CR_ExibeErros(1020, "", 16, "Método: BuscaChave", 1)
+            Call CR77Lib.oErr.CR_ExibeErros(1020, "", vbCritical, "Método: BuscaChave", 1)
             Exit Function
         End If
 
@@ -236,7 +236,7 @@ Trata_Erro:
             If .CR_Traduz(vSql, False) Then
                 vDset = mCnx.Execute(.CR_SQLGerado, , 0)
             Else
-                Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: BuscaChave", 0)
+                Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: BuscaChave", 0)
                 GoTo Trata_Fim
             End If
         End With
@@ -261,7 +261,7 @@ Trata_Fim:
         Exit Function
 
 Trata_Err:
-        Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: BuscaChave", 0)
+        Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: BuscaChave", 0)
         mBuscaChave = False
         BuscaChave = False
         Resume Trata_Fim
@@ -280,7 +280,7 @@ Trata_Err:
         Dim vModo As Short
 
         If mBuscaChave = False Then
-            Call CR77Lib.oErr.CR_ExibeErros(1024, "", 16, "Método: Salva", 1)
+            Call CR77Lib.oErr.CR_ExibeErros(1024, "", vbCritical, "Método: Salva", 1)
             mRetorno = 2
             Exit Sub
         End If
@@ -289,7 +289,7 @@ Trata_Err:
             If pModo = 1 Then
                 vModo = 1
             Else
-                Call CR77Lib.oErr.CR_ExibeErros(45, "", 16, "Método: Salva", 0)
+                Call CR77Lib.oErr.CR_ExibeErros(45, "", vbCritical, "Método: Salva", 0)
                 mRetorno = 2
                 Exit Sub
             End If
@@ -297,7 +297,7 @@ Trata_Err:
             If pModo <> 1 Then
                 vModo = 0
             Else
-                Call CR77Lib.oErr.CR_ExibeErros(15, "", 16, "Método: Salva", 0)
+                Call CR77Lib.oErr.CR_ExibeErros(15, "", vbCritical, "Método: Salva", 0)
                 mRetorno = 2
                 Exit Sub
             End If
@@ -338,7 +338,7 @@ Monta_Sql:
             If .CR_Traduz(vSql, False) Then
                 mCnx.Execute(.CR_SQLGerado)
             Else
-                Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+                Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: Salva", 0)
                 mRetorno = 2
                 Exit Sub
             End If
@@ -353,7 +353,7 @@ Trata_Fim:
 Trata_Err:
         ' A result of 4 from the error dialog repeats the statement from Monta_Sql. Any other
         ' result ends the call with Retorno 2.
-        If CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Salva", 0) = 4 Then
+        If CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Salva", 0) = 4 Then
             Resume Monta_Sql
         Else
             mRetorno = 2
@@ -424,7 +424,7 @@ Trata_Err:
         Exit Sub
 
 Trata_Erro:
-        Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: MoveDados", 0)
+        Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: MoveDados", 0)
         mRetorno = 2
 
     End Sub
@@ -447,7 +447,7 @@ Trata_Erro:
             If .CR_Traduz(vSql, False) Then
                 mCnx.Execute(.CR_SQLGerado)
             Else
-                Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Exclui", 0)
+                Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: Exclui", 0)
                 mRetorno = 2
                 Exit Sub
             End If
@@ -458,7 +458,7 @@ Trata_Erro:
         Exit Sub
 
 Trata_Erro:
-        Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Exclui", 0)
+        Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Exclui", 0)
         mRetorno = 2
 
     End Sub
@@ -608,7 +608,7 @@ Trata_Erro:
             If .CR_Traduz(vSql, False) Then
                 mDset = mCnx.Execute(.CR_SQLGerado, , 0)
             Else
-                Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: BuscaCampoIndex", 0)
+                Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: BuscaCampoIndex", 0)
                 mRetorno = 2
                 Exit Function
             End If

@@ -1055,7 +1055,7 @@ JUMPFIM:
 ' Any choice other than RETRY (4) or IGNORE (5) ends the whole chart for this manager through
 ' JUMPFIM.
 Erro:
-        opNaoProc = CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Gráficos Movimentação", 0)
+        opNaoProc = CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Gráficos Movimentação", 0)
         Select Case opNaoProc
             Case 4          'RETRY
                 Resume
@@ -1691,7 +1691,7 @@ JUMPFIM:
 ' Any error ends this break level for the manager. Rows already saved stay, but the closing
 ' SalvaDireto(9) is skipped.
 Erro:
-        opNaoProc = CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Impressão", 0)
+        opNaoProc = CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Impressão", 0)
         Resume JUMPFIM
         Resume
 
@@ -2227,7 +2227,7 @@ JUMPFIM:
         Exit Sub
 
 Erro:
-        outraVariavel = CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Impressão", 0)
+        outraVariavel = CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Impressão", 0)
         Resume JUMPFIM
     End Sub
 
@@ -2535,7 +2535,7 @@ JUMPFIM:
 
         'TRATAMENTO DE ERROS
 Erro:
-        opNaoProc = CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Impressão", 0)
+        opNaoProc = CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Impressão", 0)
         Resume JUMPFIM
 
 ' The subgroup code is the index into VetOT, so codes must be between 1 and 5000. Code 0 is never

@@ -297,7 +297,7 @@ Friend Class o76BancoHoras
 		sSql = ""
 		
 		If mCnx Is Nothing Then
-			Call oErr.CR_ExibeErros(1002, "", 16, "Método: MontaSet", 1)
+			Call oErr.CR_ExibeErros(1002, "", vbCritical, "Método: MontaSet", 1)
 			mRetorno = 2
 			Exit Sub
 		End If
@@ -305,7 +305,7 @@ Friend Class o76BancoHoras
 		' mTipoBanco starts at -1 in New, so BDClasse must be set before MontaSet or BuscaChave
 		' will query.
 		If mTipoBanco = -1 Then
-			Call oErr.CR_ExibeErros(1020, "", 16, "Método: MontaSet", 1)
+			Call oErr.CR_ExibeErros(1020, "", vbCritical, "Método: MontaSet", 1)
 			mRetorno = 2
 			Exit Sub
 		End If
@@ -337,7 +337,7 @@ Friend Class o76BancoHoras
 			If .CR_Traduz(sSql, False) = True Then
 				mDset = fCriaComando(.CR_SQLGerado, False).Execute()
 			Else
-				Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: MontaSet", 0)
+				Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: MontaSet", 0)
 				mRetorno = 2
 				Exit Sub
 			End If
@@ -356,7 +356,7 @@ Friend Class o76BancoHoras
 		Exit Sub
 		
 Erro_MontaSet: 
-		Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: MontaSet", 0)
+		Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: MontaSet", 0)
 		mRetorno = 2
 	End Sub
 	
@@ -373,12 +373,12 @@ Erro_MontaSet:
 		BuscaChave = False
 		
 		If mCnx Is Nothing Then
-			Call oErr.CR_ExibeErros(1002, "", 16, "Método: BuscaChave", 1)
+			Call oErr.CR_ExibeErros(1002, "", vbCritical, "Método: BuscaChave", 1)
 			Exit Function
 		End If
 		
 		If mTipoBanco = -1 Then
-			Call oErr.CR_ExibeErros(1020, "", 16, "Método: BuscaChave", 1)
+			Call oErr.CR_ExibeErros(1020, "", vbCritical, "Método: BuscaChave", 1)
 			Exit Function
 		End If
 		
@@ -403,7 +403,7 @@ Erro_MontaSet:
 			If .CR_Traduz(sSql, False) = True Then
 				rsSet = fCriaComando(.CR_SQLGerado, False).Execute()
 			Else
-				Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: BuscaChave", 0)
+				Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: BuscaChave", 0)
 				GoTo Fim
 			End If
 		End With
@@ -434,7 +434,7 @@ Fim:
 		Exit Function
 		
 ErroTr: 
-		Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: BuscaChave", 0)
+		Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: BuscaChave", 0)
 		mBuscaChave = False
 		BuscaChave = False
 		Resume Fim
@@ -484,7 +484,7 @@ Reexecuta:
 			If .CR_Traduz(sSql, False) = True Then
 				Call fCriaComando(.CR_SQLGerado, False).Execute()
 			Else
-				Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+				Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: Salva", 0)
 				mRetorno = 2
 				Exit Sub
 			End If
@@ -499,7 +499,7 @@ Erro_Salva:
 		' A return of 4 from the error handler resumes at Reexecuta. The statement and every
 		' parameter are rebuilt from the current field values, and the insert runs again with no
 		' count of attempts.
-		If oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Salva", 0) = 4 Then
+		If oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Salva", 0) = 4 Then
 			Resume Reexecuta
 		End If
 		' Any other handler result ends the insert with Retorno 2.
@@ -609,7 +609,7 @@ Erro_Salva:
 ' If a read fails partway, fields already copied hold the new row while later ones keep the
 ' previous row's values.
 Erro_MoveDados: 
-		Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: MoveDados", 0)
+		Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: MoveDados", 0)
 		mRetorno = 2
 	End Sub
 	
@@ -631,7 +631,7 @@ Erro_MoveDados:
 			If .CR_Traduz(sSql, False) = True Then
 				Call fCriaComando(.CR_SQLGerado, True).Execute()
 			Else
-				Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Exclui", 0)
+				Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: Exclui", 0)
 				mRetorno = 2
 				Exit Sub
 			End If
@@ -641,7 +641,7 @@ Erro_MoveDados:
 		Exit Sub
 		
 Erro_Exclui: 
-		Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Exclui", 0)
+		Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Exclui", 0)
 		mRetorno = 2
 	End Sub
 	

@@ -275,7 +275,7 @@ Friend Class o76CadFolhas
 
         'se nao tiver conexao ... erro
         If mvarCn Is Nothing Then
-            Call oErr.CR_ExibeErros(1002, "", 16, "Método: MontaSet", 1)
+            Call oErr.CR_ExibeErros(1002, "", vbCritical, "Método: MontaSet", 1)
             mvarRetorno = 2
             Exit Sub
         End If
@@ -338,7 +338,7 @@ MontaSet_Err:
 
         'se nao tiver conexao ... erro
         If mvarCn Is Nothing Then
-            Call oErr.CR_ExibeErros(1002, "", 16, "Método: MontaSet(Tfr)", 1)
+            Call oErr.CR_ExibeErros(1002, "", vbCritical, "Método: MontaSet(Tfr)", 1)
             mvarRetorno = 2
             Exit Sub
         End If
@@ -378,7 +378,7 @@ MontaSet_Err:
 MontaSetTfr_sai:
         Exit Sub
 MontaSetTfr_Err:
-        Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: MontaSet(Tfr)", 0)
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: MontaSet(Tfr)", 0)
         mvarRetorno = 2
         Resume MontaSetTfr_sai
         '********************************
@@ -421,13 +421,13 @@ MontaSetTfr_Err:
             If pModo = 1 Then
                 pInclusao = 1
             Else
-                Call oErr.CR_ExibeErros(45, "", 16, "Método: Salva", 1)
+                Call oErr.CR_ExibeErros(45, "", vbCritical, "Método: Salva", 1)
                 mvarRetorno = 2
                 GoTo Salva_Sai
             End If
         Else
             If pModo = 1 Then
-                Call oErr.CR_ExibeErros(15, "", 16, "Método: Salva", 1)
+                Call oErr.CR_ExibeErros(15, "", vbCritical, "Método: Salva", 1)
                 mvarRetorno = 2
                 GoTo Salva_Sai
             Else
@@ -505,7 +505,7 @@ Salva_Sai:
         rs = Nothing
         Exit Sub
 Salva_Err:
-        Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Salva", 0)
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Salva", 0)
         mvarRetorno = 2
         Resume Salva_Sai
         '********************************
@@ -622,7 +622,7 @@ Salva_Err:
 sMoveDados_Sai:
         Exit Sub
 sMoveDados_Err:
-        Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: MoveDados", 0)
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: MoveDados", 0)
         mvarRetorno = 2
         Resume sMoveDados_Sai
         '********************************
@@ -654,7 +654,7 @@ sMoveDados_Err:
 sMoveDadosTfr_Sai:
         Exit Sub
 sMoveDadosTfr_Err:
-        Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: MoveDados(Tfr)", 0)
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: MoveDados(Tfr)", 0)
         mvarRetorno = 2
         Resume sMoveDadosTfr_Sai
         '********************************
@@ -688,7 +688,7 @@ sMoveDadosTfr_Err:
 GravaTfr_Sai:
         Exit Sub
 GravaTfr_Err:
-        Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: GravaTfr", 0)
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: GravaTfr", 0)
         mvarRetorno = 2
         Resume GravaTfr_Sai
         '********************************
@@ -719,7 +719,7 @@ GravaTfr_Err:
 LimpaTfr_Sai:
         Exit Sub
 LimpaTfr_Err:
-        Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: LimpaTfr", 0)
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: LimpaTfr", 0)
         mvarRetorno = 2
         Resume LimpaTfr_Sai
         '********************************

@@ -214,7 +214,7 @@ LblSaida:
         wrs = Nothing
         Exit Function
 Trata_Erro:
-        Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Calcula Nro. Registos", 0)
+        Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Calcula Nro. Registos", 0)
 		Resume LblSaida
 		
 	End Function
@@ -235,7 +235,7 @@ Trata_Erro:
         On Error GoTo Trata_Erro
 
         If mvarCn Is Nothing Then
-            Call CR77Lib.oErr.CR_ExibeErros(1002, "", 16, "Método: MontaSet", 1)
+            Call CR77Lib.oErr.CR_ExibeErros(1002, "", vbCritical, "Método: MontaSet", 1)
             mvarRetorno = 2
             Exit Sub
         End If
@@ -284,7 +284,7 @@ Trata_Erro:
         Exit Sub
 
 Trata_Erro:
-        Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: MontaSet", 0)
+        Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: MontaSet", 0)
 
         mvarRetorno = 2
 
@@ -346,7 +346,7 @@ Trata_Erro:
             If pModo = 1 Then 'inclusão
                 iInsere = 1
             Else
-                Call CR77Lib.oErr.CR_ExibeErros(45, "", 16, "Salva", 1)
+                Call CR77Lib.oErr.CR_ExibeErros(45, "", vbCritical, "Salva", 1)
                 mvarRetorno = 2
                 GoTo LblSaida
             End If
@@ -354,7 +354,7 @@ Trata_Erro:
             If pModo <> 1 Then
                 iInsere = 0
             Else 'Inclusão
-                Call CR77Lib.oErr.CR_ExibeErros(15, "", 16, "Salva", 1)
+                Call CR77Lib.oErr.CR_ExibeErros(15, "", vbCritical, "Salva", 1)
                 mvarRetorno = 2
                 GoTo LblSaida
             End If
@@ -435,13 +435,13 @@ Trata_Erro:
             If pModo = 1 Then 'inclusão
                 iInsere = 1
             Else
-                Call CR77Lib.oErr.CR_ExibeErros(45, "", 16, "Salva", 1)
+                Call CR77Lib.oErr.CR_ExibeErros(45, "", vbCritical, "Salva", 1)
                 mvarRetorno = 2
                 Exit Sub
             End If
         Else
             If pModo = 1 Then 'inclusão
-                Call CR77Lib.oErr.CR_ExibeErros(15, "", 16, "Salva", 1)
+                Call CR77Lib.oErr.CR_ExibeErros(15, "", vbCritical, "Salva", 1)
                 mvarRetorno = 2
                 Exit Sub
             Else
@@ -477,7 +477,7 @@ Trata_Erro:
 LblSaida:
         Exit Sub
 Trata_Erro:
-        Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: SalvaEstrutura", 0)
+        Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: SalvaEstrutura", 0)
         mvarRetorno = 2
         Resume LblSaida
 	End Sub
@@ -593,7 +593,7 @@ Trata_Erro:
         Exit Sub
 
 Trata_Erro:
-        Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: MoveDadoseStrut", 0)
+        Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: MoveDadoseStrut", 0)
 
         mvarRetorno = 2
 	End Sub
@@ -637,7 +637,7 @@ Trata_Erro:
         Exit Sub
 
 Trata_Erro:
-        Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: ExcluiEstrutura", 0)
+        Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: ExcluiEstrutura", 0)
 
         mvarRetorno = 2
 	End Sub
@@ -682,7 +682,7 @@ LblSaida:
         wrs = Nothing
         Exit Function
 Trata_Erro:
-        Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: EstruturaEstaCorreta", 0)
+        Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: EstruturaEstaCorreta", 0)
         EstruturaEstaCorreta = - 1
         Resume LblSaida
 	End Function

@@ -65,14 +65,14 @@ Friend Class o76GrafAfastamento
         mValorOrig = Nothing
 
         If mCnx Is Nothing Then
-            nRet = oErr.CR_ExibeErros(1002, "", 16, "Método: BuscaChavePrincipal", 1)
+            nRet = oErr.CR_ExibeErros(1002, "", vbCritical, "Método: BuscaChavePrincipal", 1)
             Exit Function
         End If
 
         ' New sets the type to -1. BDClasse must be assigned before any lookup, or this reports
         ' error 1020.
         If mTipoBanco = -1 Then
-            nRet = oErr.CR_ExibeErros(1020, "", 16, "Método: BuscaChavePrincipal", 1)
+            nRet = oErr.CR_ExibeErros(1020, "", vbCritical, "Método: BuscaChavePrincipal", 1)
             Exit Function
         End If
 
@@ -124,7 +124,7 @@ Sair_BuscaChavePrincipal:
         Exit Function
 
 Erro_BuscaChavePrincipal:
-        nRet = oErr.CR_ExibeErros(Err().Number, Err().Description, 16, "Método: BuscaChavePrincipal", 0)
+        nRet = oErr.CR_ExibeErros(Err().Number, Err().Description, vbCritical, "Método: BuscaChavePrincipal", 0)
         mBuscaChave = False
         BuscaChavePrincipal = False
         Resume Sair_BuscaChavePrincipal
@@ -325,13 +325,13 @@ Erro_BuscaChavePrincipal:
         vSql = ""
 
         If mCnx Is Nothing Then
-            nRet = oErr.CR_ExibeErros(1002, "", 16, "Método: MontaSet", 1)
+            nRet = oErr.CR_ExibeErros(1002, "", vbCritical, "Método: MontaSet", 1)
             mRetorno = 2
             Exit Sub
         End If
 
         If mTipoBanco = -1 Then
-            nRet = oErr.CR_ExibeErros(1020, "", 16, "Método: MontaSet", 1)
+            nRet = oErr.CR_ExibeErros(1020, "", vbCritical, "Método: MontaSet", 1)
             mRetorno = 2
             Exit Sub
         End If
@@ -377,7 +377,7 @@ Erro_BuscaChavePrincipal:
 
 Erro_MontaSet:
 
-        nRet = oErr.CR_ExibeErros(Err().Number, Err().Description, 16, "Método: MontaSet", 0)
+        nRet = oErr.CR_ExibeErros(Err().Number, Err().Description, vbCritical, "Método: MontaSet", 0)
         mRetorno = 2
 
     End Sub
@@ -404,12 +404,12 @@ Erro_MontaSet:
         mValorOrig = Nothing
 
         If mCnx Is Nothing Then
-            nRet = oErr.CR_ExibeErros(1002, "", 16, "Método: BuscaChave", 1)
+            nRet = oErr.CR_ExibeErros(1002, "", vbCritical, "Método: BuscaChave", 1)
             Exit Function
         End If
 
         If mTipoBanco = -1 Then
-            nRet = oErr.CR_ExibeErros(1020, "", 16, "Método: BuscaChave", 1)
+            nRet = oErr.CR_ExibeErros(1020, "", vbCritical, "Método: BuscaChave", 1)
             Exit Function
         End If
 
@@ -457,7 +457,7 @@ Sair_BuscaChave:
         Exit Function
 
 Erro_BuscaChave:
-        nRet = oErr.CR_ExibeErros(Err().Number, Err().Description, 16, "Método: BuscaChave", 0)
+        nRet = oErr.CR_ExibeErros(Err().Number, Err().Description, vbCritical, "Método: BuscaChave", 0)
         mBuscaChave = False
         BuscaChave = False
         Resume Sair_BuscaChave
@@ -559,7 +559,7 @@ Sair_Salva:
 Erro_Salva:
         ' A result of 4 from CR_ExibeErros makes Resume retry the statement that raised. Any other
         ' result sets Retorno to 2.
-        Select case oErr.CR_ExibeErros(Err().Number, Err().Description, 16, "Método: Salva", 0)
+        Select case oErr.CR_ExibeErros(Err().Number, Err().Description, vbCritical, "Método: Salva", 0)
             Case 4
                 Resume
         End Select
@@ -698,7 +698,7 @@ Sair_SalvaDireto:
 Erro_SalvaDireto:
             ' A result of 4 from CR_ExibeErros re-runs the failing statement. When that statement
             ' is a batch Execute, the whole accumulated batch is sent again.
-            Select Case oErr.CR_ExibeErros(Err().Number, Err().Description, 16, "Método: Salva", 0)
+            Select Case oErr.CR_ExibeErros(Err().Number, Err().Description, vbCritical, "Método: Salva", 0)
                 Case 4
                     Resume
             End Select
@@ -820,7 +820,7 @@ Erro_SalvaDireto:
         Exit Sub
 
 Erro_sMoveDados:
-        nRet = oErr.CR_ExibeErros(Err().Number, Err().Description, 16, "Método: MoveDados", 0)
+        nRet = oErr.CR_ExibeErros(Err().Number, Err().Description, vbCritical, "Método: MoveDados", 0)
         mRetorno = 2
 
     End Sub
@@ -867,7 +867,7 @@ Erro_sMoveDados:
 
 Erro_Exclui:
 
-        nRet = oErr.CR_ExibeErros(Err().Number, Err().Description, 16, "Método: Exclui", 0)
+        nRet = oErr.CR_ExibeErros(Err().Number, Err().Description, vbCritical, "Método: Exclui", 0)
         mRetorno = 2
 
     End Sub

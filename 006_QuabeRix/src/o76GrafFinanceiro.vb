@@ -248,13 +248,13 @@ Friend Class o76GrafFinanceiro
 		Dim Sql As String = ""
 
 		If mCnx Is Nothing Then
-			CR77Lib.oErr.CR_ExibeErros(1002, "", 16, "Método: MontaSet", 1)
+			CR77Lib.oErr.CR_ExibeErros(1002, "", vbCritical, "Método: MontaSet", 1)
 			mRetorno = 2
 			Exit Sub
 		End If
 
 		If mTipoBanco = -1 Then
-			CR77Lib.oErr.CR_ExibeErros(1020, "", 16, "Método: MontaSet", 1)
+			CR77Lib.oErr.CR_ExibeErros(1020, "", vbCritical, "Método: MontaSet", 1)
 			mRetorno = 2
 			Exit Sub
 		End If
@@ -289,7 +289,7 @@ Friend Class o76GrafFinanceiro
 			If .CR_Traduz(Sql, False) Then
 				mDset = mCnx.Execute(.CR_SQLGerado, , 0)
 			Else
-				CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: MontaSet", 0)
+				CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: MontaSet", 0)
 				mRetorno = 2
 				Exit Sub
 			End If
@@ -307,7 +307,7 @@ Friend Class o76GrafFinanceiro
 		Exit Sub
 
 TrataErro: 
-		CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: MontaSet", 0)
+		CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: MontaSet", 0)
 		mRetorno = 2
 
 	End Sub
@@ -322,12 +322,12 @@ TrataErro:
 		BuscaChave = False
 
 		If mCnx Is Nothing Then
-			CR77Lib.oErr.CR_ExibeErros(1002, "", 16, "Método: BuscaChave", 1)
+			CR77Lib.oErr.CR_ExibeErros(1002, "", vbCritical, "Método: BuscaChave", 1)
 			Exit Function
 		End If
 
 		If mTipoBanco = -1 Then
-			CR77Lib.oErr.CR_ExibeErros(1020, "", 16, "Método: BuscaChave", 1)
+			CR77Lib.oErr.CR_ExibeErros(1020, "", vbCritical, "Método: BuscaChave", 1)
 			Exit Function
 		End If
 
@@ -350,7 +350,7 @@ TrataErro:
 			If .CR_Traduz(Sql, False) Then
 				pDs = mCnx.Execute(.CR_SQLGerado, , 0)
 			Else
-				CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: BuscaChave", 0)
+				CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: BuscaChave", 0)
 				GoTo Fim
 			End If
 		End With
@@ -371,7 +371,7 @@ Fim:
 		Exit Function
 
 TrataErro: 
-		CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: BuscaChave", 0)
+		CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: BuscaChave", 0)
 		mBuscaChave = False
 		BuscaChave = False
 		Resume Fim
@@ -463,7 +463,7 @@ Inicio:
 			If .CR_Traduz(Sql, False) Then
 				mCnx.Execute(.CR_SQLGerado)
 			Else
-				CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+				CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: Salva", 0)
 				mRetorno = 2
 				Exit Sub
 			End If
@@ -475,7 +475,7 @@ Fim:
 TrataErro: 
 		' When CR_ExibeErros returns 4, control goes back to Inicio and the whole statement is
 		' rebuilt and run again.
-		If CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Salva", 0) = 4 Then Resume Inicio
+		If CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Salva", 0) = 4 Then Resume Inicio
 		mRetorno = 2
 		Resume Fim
     End Sub
@@ -565,7 +565,7 @@ Inicio:
 				If .CR_Traduz(Sql, False) Then
 					mCnx.Execute(.CR_SQLGerado)
 				Else
-					CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+					CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: Salva", 0)
 					mRetorno = 2
 					Exit Sub
 				End If
@@ -576,7 +576,7 @@ Inicio:
 				If .CR_Traduz(Sql, False) Then
 					SqlDr = SqlDr & .CR_SQLGerado
 				Else
-					CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+					CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: Salva", 0)
 					mRetorno = 2
 					Exit Sub
 				End If
@@ -603,7 +603,7 @@ Inicio:
 Fim:
 		Exit Sub
 TrataErro: 
-		If CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Salva", 0) = 4 Then Resume
+		If CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Salva", 0) = 4 Then Resume
 		mRetorno = 2
 		Resume Fim
 	End Sub
@@ -726,7 +726,7 @@ TrataErro:
 
 		Exit Sub
 TrataErro: 
-		CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: MoveDados", 0)
+		CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: MoveDados", 0)
 		mRetorno = 2
 	End Sub
 
@@ -749,7 +749,7 @@ TrataErro:
 			If .CR_Traduz(Sql, False) Then
 				mCnx.Execute(.CR_SQLGerado)
 			Else
-				CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Exclui", 0)
+				CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: Exclui", 0)
 				mRetorno = 2
 				Exit Sub
 			End If
@@ -758,7 +758,7 @@ TrataErro:
 		mRetorno = 0
 		Exit Sub
 TrataErro: 
-		CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Exclui", 0)
+		CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Exclui", 0)
 		mRetorno = 2
 
 	End Sub

@@ -158,12 +158,12 @@ Friend Class o76GrafMovTrab
 
         If (Not mCnx Is Nothing) Then
             If mTipoBanco = -1 Then
-                Call oErr.CR_ExibeErros(1020, "", 16, "Método: MontaSet", 1)
+                Call oErr.CR_ExibeErros(1020, "", vbCritical, "Método: MontaSet", 1)
                 mRetorno = 2
                 Exit Sub
             End If
         Else
-            Call oErr.CR_ExibeErros(1002, "", 16, "Método: MontaSet", 1)
+            Call oErr.CR_ExibeErros(1002, "", vbCritical, "Método: MontaSet", 1)
             mRetorno = 2
             Exit Sub
         End If
@@ -188,7 +188,7 @@ Friend Class o76GrafMovTrab
         If mvarSql.CR_Traduz(sSql, False) Then
             Me.mDset = mCnx.Execute(mvarSql.CR_SQLGerado, , 0)
         Else
-            Call oErr.CR_ExibeErros(1019, mvarSql.CR_MsgErro & vbNewLine & mvarSql.CR_SQLGerado, 16, "Método: MontaSet", 0)
+            Call oErr.CR_ExibeErros(1019, mvarSql.CR_MsgErro & vbNewLine & mvarSql.CR_SQLGerado, vbCritical, "Método: MontaSet", 0)
             mRetorno = 2
             Exit Sub
         End If
@@ -202,7 +202,7 @@ Friend Class o76GrafMovTrab
         Call sMoveDados()
         Exit Sub
 Erro_MontaSet:
-        Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: MontaSet", 0)
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: MontaSet", 0)
         mRetorno = 2
     End Sub
 
@@ -215,11 +215,11 @@ Erro_MontaSet:
 
         If (Not mCnx Is Nothing) Then
             If mTipoBanco = -1 Then
-                Call oErr.CR_ExibeErros(1020, "", 16, "Método: BuscaChave", 1)
+                Call oErr.CR_ExibeErros(1020, "", vbCritical, "Método: BuscaChave", 1)
                 Exit Function
             End If
         Else
-            Call oErr.CR_ExibeErros(1002, "", 16, "Método: BuscaChave", 1)
+            Call oErr.CR_ExibeErros(1002, "", vbCritical, "Método: BuscaChave", 1)
             Exit Function
         End If
         sSql = "SELECT * FROM RGL_GRAF_MOV_TRAB" & If(pTemp, "_TMP", "")
@@ -236,7 +236,7 @@ Erro_MontaSet:
         If mvarSql.CR_Traduz(sSql, False) Then
             hSet = mCnx.Execute(mvarSql.CR_SQLGerado, , 0)
         Else
-            Call oErr.CR_ExibeErros(1019, mvarSql.CR_MsgErro & vbNewLine & mvarSql.CR_SQLGerado, 16, "Método: BuscaChave", 0)
+            Call oErr.CR_ExibeErros(1019, mvarSql.CR_MsgErro & vbNewLine & mvarSql.CR_SQLGerado, vbCritical, "Método: BuscaChave", 0)
             GoTo Fim_BuscaChave
         End If
         mvarSql = Nothing
@@ -261,7 +261,7 @@ Fim_BuscaChave:
         hSet = Nothing
         Exit Function
 Erro_BuscaChave:
-        Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: BuscaChave", 0)
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: BuscaChave", 0)
         mBuscaChave = False
         BuscaChave = False
         Resume Fim_BuscaChave
@@ -315,7 +315,7 @@ Select Case pModo
         If mvarSql.CR_Traduz(sSql, False) Then
             mCnx.Execute(mvarSql.CR_SQLGerado)
         Else
-            Call oErr.CR_ExibeErros(1019, mvarSql.CR_MsgErro & vbNewLine & mvarSql.CR_SQLGerado, 16, "Método: Salva", 0)
+            Call oErr.CR_ExibeErros(1019, mvarSql.CR_MsgErro & vbNewLine & mvarSql.CR_SQLGerado, vbCritical, "Método: Salva", 0)
             mRetorno = 2
             Exit Sub
         End If
@@ -325,7 +325,7 @@ Select Case pModo
 Fim_Salva:
         Exit Sub
 Erro_Salva:
-        If oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Salva", 0) = 4 Then
+        If oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Salva", 0) = 4 Then
             Resume Retry
         End If
         mRetorno = 2
@@ -401,7 +401,7 @@ RetrySalvaDireto:
             If mvarSql.CR_Traduz(sSql, False) Then
                 SqlDr &= mvarSql.CR_SQLGerado
             Else
-                Call oErr.CR_ExibeErros(1019, mvarSql.CR_MsgErro & vbNewLine & mvarSql.CR_SQLGerado, 16, "Método: Salva", 0)
+                Call oErr.CR_ExibeErros(1019, mvarSql.CR_MsgErro & vbNewLine & mvarSql.CR_SQLGerado, vbCritical, "Método: Salva", 0)
                 mRetorno = 2
                 Exit Sub
             End If
@@ -435,7 +435,7 @@ RetrySalvaDireto:
             If mvarSql.CR_Traduz(sSql, False) Then
                 mCnx.Execute(mvarSql.CR_SQLGerado, , -1)
             Else
-                Call oErr.CR_ExibeErros(1019, mvarSql.CR_MsgErro & vbNewLine & mvarSql.CR_SQLGerado, 16, "Método: Salva", 0)
+                Call oErr.CR_ExibeErros(1019, mvarSql.CR_MsgErro & vbNewLine & mvarSql.CR_SQLGerado, vbCritical, "Método: Salva", 0)
                 mRetorno = 2
                 Exit Sub
             End If
@@ -446,7 +446,7 @@ RetrySalvaDireto:
 Fim_SalvaDireto:
         Exit Sub
 Erro_SalvaDireto:
-        If oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Salva", 0) = 4 Then
+        If oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Salva", 0) = 4 Then
             Resume RetrySalvaDireto
         End If
         mRetorno = 2
@@ -504,7 +504,7 @@ Erro_SalvaDireto:
         mRetorno = 0
         Exit Sub
 Erro_MoveDados:
-        Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: MoveDados", 0)
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: MoveDados", 0)
         mRetorno = 2
     End Sub
     ''' <summary>
@@ -527,7 +527,7 @@ Erro_MoveDados:
         If mvarSql.CR_Traduz(sSql, False) Then
             mCnx.Execute(mvarSql.CR_SQLGerado)
         Else
-            Call oErr.CR_ExibeErros(1019, mvarSql.CR_MsgErro & vbNewLine & mvarSql.CR_SQLGerado, 16, "Método: Exclui", 0)
+            Call oErr.CR_ExibeErros(1019, mvarSql.CR_MsgErro & vbNewLine & mvarSql.CR_SQLGerado, vbCritical, "Método: Exclui", 0)
             mRetorno = 2
             Exit Sub
         End If
@@ -536,7 +536,7 @@ Erro_MoveDados:
 Fim_Exclui:
         Exit Sub
 Erro_Exclui:
-        Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Exclui", 0)
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Exclui", 0)
         mRetorno = 2
     End Sub
 

@@ -259,14 +259,14 @@ Friend Class o76GrafMovimento
 		
 		'verifica se Conexao foi definida
 		If mCnx Is Nothing Then
-			CR77Lib.oErr.CR_ExibeErros(1002, "", 16, "Método: MontaSet", 1)
+			CR77Lib.oErr.CR_ExibeErros(1002, "", vbCritical, "Método: MontaSet", 1)
 			mRetorno = 2
 			Exit Sub
 		End If
 		
 		'verifica banco a ser acessado
 		If mTipoBanco = -1 Then
-			CR77Lib.oErr.CR_ExibeErros(1020, "", 16, "Método: MontaSet", 1)
+			CR77Lib.oErr.CR_ExibeErros(1020, "", vbCritical, "Método: MontaSet", 1)
 			mRetorno = 2
 			Exit Sub
 		End If
@@ -294,7 +294,7 @@ Friend Class o76GrafMovimento
 			mDset = mCnx.Execute(oSql.CR_SQLGerado, , 0)
 		Else
 			' erro na Traducao do SQL
-			CR77Lib.oErr.CR_ExibeErros(1019, oSql.CR_MsgErro & vbNewLine & oSql.CR_SQLGerado, 16, "Método: MontaSet", 0)
+			CR77Lib.oErr.CR_ExibeErros(1019, oSql.CR_MsgErro & vbNewLine & oSql.CR_SQLGerado, vbCritical, "Método: MontaSet", 0)
 			mRetorno = 2
 			Exit Sub
 		End If
@@ -310,7 +310,7 @@ Friend Class o76GrafMovimento
 		
 ErrCarregaSet: 
 		
-		CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: MontaSet", 0)
+		CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: MontaSet", 0)
 		mRetorno = 2
 	End Sub
 	
@@ -331,13 +331,13 @@ ErrCarregaSet:
 		
 		'verifica se Conexao foi definida
 		If mCnx Is Nothing Then
-			CR77Lib.oErr.CR_ExibeErros(1002, "", 16, "Método: BuscaChave", 1)
+			CR77Lib.oErr.CR_ExibeErros(1002, "", vbCritical, "Método: BuscaChave", 1)
 			Exit Function
 		End If
 		
 		'verifica banco a ser acessado
 		If mTipoBanco = -1 Then
-			CR77Lib.oErr.CR_ExibeErros(1020, "", 16, "Método: BuscaChave", 1)
+			CR77Lib.oErr.CR_ExibeErros(1020, "", vbCritical, "Método: BuscaChave", 1)
 			Exit Function
 		End If
 		
@@ -360,7 +360,7 @@ ErrCarregaSet:
 			mDs = mCnx.Execute(oSql.CR_SQLGerado, , 0)
 		Else
 			' erro na Traducao do SQL
-			CR77Lib.oErr.CR_ExibeErros(1019, oSql.CR_MsgErro & vbNewLine & oSql.CR_SQLGerado, 16, "Método: BuscaChave", 0)
+			CR77Lib.oErr.CR_ExibeErros(1019, oSql.CR_MsgErro & vbNewLine & oSql.CR_SQLGerado, vbCritical, "Método: BuscaChave", 0)
 			GoTo BuscaChave_Fim
 		End If
 		oSql = Nothing
@@ -389,7 +389,7 @@ BuscaChave_Fim:
 		
 BuscaChave_Error: 
 		
-		CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: BuscaChave", 0)
+		CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: BuscaChave", 0)
 		mBuscaChave = False
 		BuscaChave = False
 		Resume BuscaChave_Fim
@@ -470,7 +470,7 @@ BuscaChave_Error:
 			mCnx.Execute(oSql.CR_SQLGerado)
 		Else
 			' erro na Traducao do SQL
-			CR77Lib.oErr.CR_ExibeErros(1019, oSql.CR_MsgErro & vbNewLine & oSql.CR_SQLGerado, 16, "Método: Salva", 0)
+			CR77Lib.oErr.CR_ExibeErros(1019, oSql.CR_MsgErro & vbNewLine & oSql.CR_SQLGerado, vbCritical, "Método: Salva", 0)
 			mRetorno = 2
 			Exit Sub
 		End If
@@ -486,7 +486,7 @@ Salva_Error:
 		
 		' A return of 4 from the error display means retry. Resume runs the failing statement
 		' again.
-		If CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Salva", 0) = 4 Then
+		If CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Salva", 0) = 4 Then
 			' tentar novamente
 			Resume 
 		End If
@@ -577,7 +577,7 @@ Salva_Error:
 				mCnx.Execute(oSql.CR_SQLGerado)
 			Else
 				' erro na Traducao do SQL
-				CR77Lib.oErr.CR_ExibeErros(1019, oSql.CR_MsgErro & vbNewLine & oSql.CR_SQLGerado, 16, "Método: Salva", 0)
+				CR77Lib.oErr.CR_ExibeErros(1019, oSql.CR_MsgErro & vbNewLine & oSql.CR_SQLGerado, vbCritical, "Método: Salva", 0)
 				mRetorno = 2
 				Exit Sub
 			End If
@@ -591,7 +591,7 @@ Salva_Error:
 				SqlDr = SqlDr & oSql.CR_SQLGerado
 			Else
 				' erro na Traducao do SQL
-				CR77Lib.oErr.CR_ExibeErros(1019, oSql.CR_MsgErro & vbNewLine & oSql.CR_SQLGerado, 16, "Método: Salva", 0)
+				CR77Lib.oErr.CR_ExibeErros(1019, oSql.CR_MsgErro & vbNewLine & oSql.CR_SQLGerado, vbCritical, "Método: Salva", 0)
 				mRetorno = 2
 				Exit Sub
 			End If
@@ -624,7 +624,7 @@ Salva_Fim:
 		
 Salva_Error: 
 		
-		If CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Salva", 0) = 4 Then
+		If CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Salva", 0) = 4 Then
 			' tentar novamente
 			Resume 
 		End If
@@ -752,7 +752,7 @@ Salva_Error:
 		Exit Sub
 		
 MoveDados_Error: 
-		CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: MoveDados", 0)
+		CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: MoveDados", 0)
 		mRetorno = 2
 	End Sub
 	
@@ -783,7 +783,7 @@ MoveDados_Error:
 			mCnx.Execute(oSql.CR_SQLGerado)
 		Else
 			' erro na Traducao do SQL
-			CR77Lib.oErr.CR_ExibeErros(1019, oSql.CR_MsgErro & vbNewLine & oSql.CR_SQLGerado, 16, "Método: Exclui", 0)
+			CR77Lib.oErr.CR_ExibeErros(1019, oSql.CR_MsgErro & vbNewLine & oSql.CR_SQLGerado, vbCritical, "Método: Exclui", 0)
 			mRetorno = 2
 			Exit Sub
 		End If
@@ -793,7 +793,7 @@ MoveDados_Error:
 		Exit Sub
 		
 Exclui_Error: 
-		CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Exclui", 0)
+		CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Exclui", 0)
 		mRetorno = 2
 		Exit Sub
 	End Sub

@@ -103,7 +103,7 @@ Friend Class o76Grupamento
 		vSql = ""
 		
 		If mvarCn Is Nothing Then
-			oErr.CR_ExibeErros(2002, "", 16, "Método: MontaSet", 1)
+			oErr.CR_ExibeErros(2002, "", vbCritical, "Método: MontaSet", 1)
 			mvarRetorno = 2
 			Exit Sub
 		End If
@@ -139,7 +139,7 @@ Friend Class o76Grupamento
 		Exit Sub
 		
 TrataErro: 
-		oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: MontaSet", 0)
+		oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: MontaSet", 0)
 		mvarRetorno = 2
 		
 	End Sub
@@ -183,12 +183,12 @@ TrataErro:
             If pModo = 1 Then
                 vInclui = 1
             Else
-                oErr.CR_ExibeErros(45, "", 16, "Método: Salva", 1)
+                oErr.CR_ExibeErros(45, "", vbCritical, "Método: Salva", 1)
                 mvarRetorno = 45
                 Exit Sub
             End If
         ElseIf pModo = 1 Then
-            oErr.CR_ExibeErros(15, "", 16, "Método: Salva", 1)
+            oErr.CR_ExibeErros(15, "", vbCritical, "Método: Salva", 1)
             mvarRetorno = 15
             Exit Sub
         Else
@@ -229,7 +229,7 @@ SaiSalva:
         Exit Sub
 
 TrataErro:
-        oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Salva", 0)
+        oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Salva", 0)
         mvarRetorno = 2
         ' Resume clears the error state before leaving.
         Resume SaiSalva
@@ -294,7 +294,7 @@ TrataErro:
 		Exit Sub
 		
 TrataErro: 
-		oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: MoveDados", 0)
+		oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: MoveDados", 0)
 		mvarRetorno = 2
 		
 	End Sub
@@ -322,7 +322,7 @@ TrataErro:
 		Exit Sub
 
 TrataErro: 
-		oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Exclui", 0)
+		oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Exclui", 0)
 		mvarRetorno = 2
 		
 	End Sub

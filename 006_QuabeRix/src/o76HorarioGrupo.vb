@@ -174,13 +174,13 @@ Friend Class o76HorarioGrupo
 		Dim sSql As String
 		sSql = ""
 		If mCnx Is Nothing Then
-			Call CR77Lib.oErr.CR_ExibeErros(1002, "", 16, "Método: MontaSet", 1)
+			Call CR77Lib.oErr.CR_ExibeErros(1002, "", vbCritical, "Método: MontaSet", 1)
 			mRetorno = 2
 			Exit Sub
 		End If
 		
 		If mTipoBanco = - 1 Then
-			Call CR77Lib.oErr.CR_ExibeErros(1020, "", 16, "Método: MontaSet", 1)
+			Call CR77Lib.oErr.CR_ExibeErros(1020, "", vbCritical, "Método: MontaSet", 1)
 			mRetorno = 2
 			Exit Sub
 		End If
@@ -219,7 +219,7 @@ Friend Class o76HorarioGrupo
 			If .CR_Traduz(sSql, False) Then
 				mDset = mCnx.Execute(.CR_SQLGerado, , 0)
 			Else
-				Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: MontaSet", 0)
+				Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: MontaSet", 0)
 				mRetorno = 2
 				Exit Sub
 			End If
@@ -234,7 +234,7 @@ Friend Class o76HorarioGrupo
 		
 		Exit Sub
 TrataErro: 
-		Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: MontaSet", 0)
+		Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: MontaSet", 0)
 		mRetorno = 2
 		Exit Sub
 	End Sub
@@ -252,12 +252,12 @@ TrataErro:
 		BuscaChave = False
 		
 		If mCnx Is Nothing Then
-			Call CR77Lib.oErr.CR_ExibeErros(1002, "", 16, "Método: BuscaChave", 1)
+			Call CR77Lib.oErr.CR_ExibeErros(1002, "", vbCritical, "Método: BuscaChave", 1)
 			Exit Function
 		End If
 		
 		If mTipoBanco = - 1 Then
-			Call CR77Lib.oErr.CR_ExibeErros(1020, "", 16, "Método: BuscaChave", 1)
+			Call CR77Lib.oErr.CR_ExibeErros(1020, "", vbCritical, "Método: BuscaChave", 1)
 			Exit Function
 		End If
 		
@@ -272,7 +272,7 @@ TrataErro:
 			If .CR_Traduz(sSql, False) Then
 				rs = mCnx.Execute(.CR_SQLGerado, , 0)
 			Else
-				Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: BuscaChave", 0)
+				Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: BuscaChave", 0)
 				GoTo Sair
 			End If
 		End With
@@ -297,7 +297,7 @@ Sair:
 		
 		Exit Function
 TrataErro: 
-		Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: BuscaChave", 0)
+		Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: BuscaChave", 0)
 		mBuscaChave = False
 		BuscaChave = False
 		Resume Sair
@@ -313,7 +313,7 @@ TrataErro:
 		sSql = ""
 		
 		If Not mBuscaChave Then
-			Call CR77Lib.oErr.CR_ExibeErros(1024, "", 16, "Método: Salva", 1)
+			Call CR77Lib.oErr.CR_ExibeErros(1024, "", vbCritical, "Método: Salva", 1)
 			mRetorno = 2
 			Exit Sub
 		End If
@@ -323,13 +323,13 @@ TrataErro:
 			If pModo = 1 Then
 				bExiste = 1
 			Else
-				Call CR77Lib.oErr.CR_ExibeErros(45, "", 16, "Método: Salva", 1)
+				Call CR77Lib.oErr.CR_ExibeErros(45, "", vbCritical, "Método: Salva", 1)
 				mRetorno = 2
 				Exit Sub
 			End If
 		Else 
 			If pModo = 1 Then
-				Call CR77Lib.oErr.CR_ExibeErros(15, "", 16, "Método: Salva", 1)
+				Call CR77Lib.oErr.CR_ExibeErros(15, "", vbCritical, "Método: Salva", 1)
 				mRetorno = 2
 				Exit Sub
 			End If
@@ -388,7 +388,7 @@ MontaSql:
 			If .CR_Traduz(sSql, False) Then
 				mCnx.Execute(.CR_SQLGerado)
 			Else
-				Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+				Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: Salva", 0)
 				mRetorno = 2
 				Exit Sub
 			End If
@@ -402,7 +402,7 @@ Sair:
 		Exit Sub
 TrataErro: 
 		' When the error dialog returns 4, the statement is rebuilt and executed again.
-		If CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Salva", 0) = 4 Then
+		If CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Salva", 0) = 4 Then
 			Resume MontaSql
 		End If
 		
@@ -487,7 +487,7 @@ TrataErro:
 		Exit Sub
 		
 TrataErro: 
-		Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: MoveDados", 0)
+		Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: MoveDados", 0)
 		mRetorno = 2
 		Exit Sub
 	End Sub
@@ -508,7 +508,7 @@ TrataErro:
 			If .CR_Traduz(sSql, False) Then
 				mCnx.Execute(.CR_SQLGerado)
 			Else
-				Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Exclui", 0)
+				Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: Exclui", 0)
 				mRetorno = 2
 				Exit Sub
 			End If
@@ -519,7 +519,7 @@ TrataErro:
 		
 		Exit Sub
 TrataErro: 
-		Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Exclui", 0)
+		Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Exclui", 0)
 		mRetorno = 2
 		Exit Sub
 	End Sub

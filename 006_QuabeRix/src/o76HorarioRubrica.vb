@@ -173,13 +173,13 @@ Friend Class o76HorarioRubrica
 		On Error GoTo MontaSet_Error
 		
 		If mCnx Is Nothing Then
-			Call CR77Lib.oErr.CR_ExibeErros(1002, "", 16, "Método: MontaSet", 1)
+			Call CR77Lib.oErr.CR_ExibeErros(1002, "", vbCritical, "Método: MontaSet", 1)
 			mRetorno = 2
 			Exit Sub
 		End If
 		
 		If mTipoBanco = -1 Then
-			Call CR77Lib.oErr.CR_ExibeErros(1020, "", 16, "Método: MontaSet", 1)
+			Call CR77Lib.oErr.CR_ExibeErros(1020, "", vbCritical, "Método: MontaSet", 1)
 			mRetorno = 2
 			Exit Sub
 		End If
@@ -210,7 +210,7 @@ Friend Class o76HorarioRubrica
 			If .CR_Traduz(SQL, False) Then
 				mDset = mCnx.Execute(.CR_SQLGerado, , 0)
 			Else
-				Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: MontaSet", 0)
+				Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "Método: MontaSet", 0)
 				mRetorno = 2
 				Exit Sub
 			End If
@@ -227,7 +227,7 @@ Friend Class o76HorarioRubrica
 		Exit Sub
 		
 MontaSet_Error: 
-		Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: MontaSet", 0)
+		Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: MontaSet", 0)
 		mRetorno = 2
 		
 	End Sub
@@ -247,12 +247,12 @@ MontaSet_Error:
 		BuscaChave = False
 		
 		If mCnx Is Nothing Then
-			Call CR77Lib.oErr.CR_ExibeErros(1002, "", 16, "Método: BuscaChave", 1)
+			Call CR77Lib.oErr.CR_ExibeErros(1002, "", vbCritical, "Método: BuscaChave", 1)
 			Exit Function
 		End If
 		
 		If mTipoBanco = -1 Then
-			Call CR77Lib.oErr.CR_ExibeErros(1020, "", 16, "Método: BuscaChave", 1)
+			Call CR77Lib.oErr.CR_ExibeErros(1020, "", vbCritical, "Método: BuscaChave", 1)
 			Exit Function
 		End If
 		
@@ -268,7 +268,7 @@ MontaSet_Error:
 			If .CR_Traduz(SQL, False) Then
 				mSet = mCnx.Execute(.CR_SQLGerado, , 0)
 			Else
-				Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: BuscaChave", 0)
+				Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "Método: BuscaChave", 0)
 				GoTo Buscaveve_Sai
 			End If
 		End With
@@ -293,7 +293,7 @@ Buscaveve_Sai:
 		Exit Function
 		
 BuscaChave_Error: 
-		Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: BuscaChave", 0)
+		Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: BuscaChave", 0)
 		mBuscaChave = False
 		BuscaChave = False
 		
@@ -314,7 +314,7 @@ BuscaChave_Error:
 		On Error GoTo Salva_Error
 		
 		If Not mBuscaChave Then
-			Call CR77Lib.oErr.CR_ExibeErros(1024, "", 16, "Método: Salva", 1)
+			Call CR77Lib.oErr.CR_ExibeErros(1024, "", vbCritical, "Método: Salva", 1)
 			mRetorno = 2
 			Exit Sub
 		End If
@@ -325,13 +325,13 @@ BuscaChave_Error:
 			If pModo = 1 Then
 				iModo = 1
 			Else
-				Call CR77Lib.oErr.CR_ExibeErros(45, "", 16, "Método: Salva", 1)
+				Call CR77Lib.oErr.CR_ExibeErros(45, "", vbCritical, "Método: Salva", 1)
 				mRetorno = 2
 				Exit Sub
 			End If
 		Else
 			If pModo = 1 Then
-				Call CR77Lib.oErr.CR_ExibeErros(15, "", 16, "Método: Salva", 1)
+				Call CR77Lib.oErr.CR_ExibeErros(15, "", vbCritical, "Método: Salva", 1)
 				mRetorno = 2
 				Exit Sub
 			Else
@@ -374,7 +374,7 @@ BuscaChave_Error:
 			If .CR_Traduz(SQL, False) Then
 				mCnx.Execute(.CR_SQLGerado, , -1)
 			Else
-				Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: Salva", 0)
+				Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "Método: Salva", 0)
 				mRetorno = 2
 				Exit Sub
 			End If
@@ -390,7 +390,7 @@ Salva_Sai:
 		
 Salva_Error: 
 		' When the error dialog returns 4, Resume runs the failing statement again.
-		If CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Salva", 0) = 4 Then
+		If CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Salva", 0) = 4 Then
 			Resume 
 		End If
 		
@@ -463,7 +463,7 @@ Salva_Error:
 		Exit Sub
 		
 sMoveDados_Error: 
-		Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: MoveDados", 0)
+		Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: MoveDados", 0)
 		mRetorno = 2
 		
 	End Sub
@@ -490,7 +490,7 @@ sMoveDados_Error:
 			If .CR_Traduz(SQL, False) Then
 				mCnx.Execute(.CR_SQLGerado, , -1)
 			Else
-				Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: Exclui", 0)
+				Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "Método: Exclui", 0)
 				mRetorno = 2
 				Exit Sub
 			End If
@@ -501,7 +501,7 @@ sMoveDados_Error:
 		Exit Sub
 		
 Exclui_Error: 
-		Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Exclui", 0)
+		Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Exclui", 0)
 		mRetorno = 2
 		
 	End Sub

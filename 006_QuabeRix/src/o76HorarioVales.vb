@@ -152,7 +152,7 @@ Class o76HorarioVales
         'Verifica criação pelo BD
         If mCnx Is Nothing Then
             ' Without a connection nothing is queried and Retorno is 2.
-            Call CR77Lib.oErr.CR_ExibeErros(1002, "", 16, "Método: MontaSet", 1)
+            Call CR77Lib.oErr.CR_ExibeErros(1002, "", vbCritical, "Método: MontaSet", 1)
             mRetorno = 2
             Exit Sub
         End If
@@ -160,7 +160,7 @@ Class o76HorarioVales
         'Verifica se foi definido o tipo do banco de dados
         'Executa operações ADO sem suas constantes
         If mTipoBanco = -1 Then
-            Call CR77Lib.oErr.CR_ExibeErros(1020, "", 16, "Método: MontaSet", 1)
+            Call CR77Lib.oErr.CR_ExibeErros(1020, "", vbCritical, "Método: MontaSet", 1)
             mRetorno = 2
             Exit Sub
         End If

@@ -362,7 +362,7 @@ Fim:
 		Exit Sub
 		
 TrataErro: 
-		Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: CarregaIdentMov", 0)
+		Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: CarregaIdentMov", 0)
 		Resume Fim
 		
 	End Sub
@@ -391,7 +391,7 @@ TrataErro:
 		Exit Sub
 		
 TrataErro: 
-		Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: DesfazImportacao", 0)
+		Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: DesfazImportacao", 0)
 		mvarRetorno = 2
 		
 		
@@ -409,7 +409,7 @@ TrataErro:
 		vSQLAux = ""
 		
 		If mvarCn Is Nothing Then
-			Call oErr.CR_ExibeErros(1002, "", 16, "Método: MontaSet", 1)
+			Call oErr.CR_ExibeErros(1002, "", vbCritical, "Método: MontaSet", 1)
 			mvarRetorno = 2
 			Exit Sub
 		End If
@@ -487,7 +487,7 @@ TrataErro:
 		Exit Sub
 		
 TrataErro: 
-		Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: MontaSet", 0)
+		Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: MontaSet", 0)
 		mvarRetorno = 2
 		Exit Sub
 		
@@ -506,7 +506,7 @@ TrataErro:
 		vSQLAux = ""
 		
 		If mvarCn Is Nothing Then
-			Call oErr.CR_ExibeErros(1002, "", 16, "Método: MontaSetExportacao", 1)
+			Call oErr.CR_ExibeErros(1002, "", vbCritical, "Método: MontaSetExportacao", 1)
 			mvarRetorno = 2
 			Exit Sub
 		End If
@@ -557,7 +557,7 @@ Fim:
 		Exit Sub
 		
 TrataErro: 
-		Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: MontaSetExportacao", 0)
+		Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: MontaSetExportacao", 0)
 		mvarRetorno = 2
 		Resume Fim
 		
@@ -617,7 +617,7 @@ Fim:
 		Exit Function
 		
 TrataErro: 
-		verro = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: fTotalRegistros", 0)
+		verro = oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: fTotalRegistros", 0)
 		' When CR_ExibeErros returns 5, execution continues with the statement after the failing
 		' one instead of returning 0.
 		If verro = 5 Then
@@ -869,7 +869,7 @@ EXECUTA:
 			If .CR_Traduz(vSQLAux, False) Then
 				mvarCn.Execute(.CR_SQLGerado, , -1)
 			Else
-				Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+				Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: Salva", 0)
 				GoTo FIM
 			End If
 		End With
@@ -905,7 +905,7 @@ TrataErro:
 			vcodigo = vcodigo + 1
 			Resume EXECUTA
 		End If
-		Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Salva", 0)
+		Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Salva", 0)
 		mvarRetorno = 2
 		Resume FIM
 		Resume
@@ -1049,7 +1049,7 @@ TrataErro:
 		Exit Sub
 		
 TrataErro: 
-		Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: MoveDados", 0)
+		Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: MoveDados", 0)
 		mvarRetorno = 2
 		Exit Sub
 		

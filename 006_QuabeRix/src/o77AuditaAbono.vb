@@ -305,13 +305,13 @@ Friend Class o77AuditaAbono
 		
 		mSQL = ""
 		If mCnx Is Nothing Then 
-            ret = CR77Lib.oErr.CR_ExibeErros(1002, "", 16, "Método: MontaSet", 1)
+            ret = CR77Lib.oErr.CR_ExibeErros(1002, "", vbCritical, "Método: MontaSet", 1)
             mRetorno = 2 'Erro
             Exit Sub
         End If
 		
 		If mTipoBanco = - 1 Then
-            ret = CR77Lib.oErr.CR_ExibeErros(1020, "", 16, "Método: MontaSet", 1)
+            ret = CR77Lib.oErr.CR_ExibeErros(1020, "", vbCritical, "Método: MontaSet", 1)
             mRetorno = 2 'Erro
             Exit Sub
         End If
@@ -334,7 +334,7 @@ Friend Class o77AuditaAbono
 		If mSQLObj.CR_Traduz(mSQL, False) = True Then 
             mDset = mCnx.Execute(mSQLObj.CR_SQLGerado, , 0)
         Else
-            ret = CR77Lib.oErr.CR_ExibeErros(1019, mSQLObj.CR_MsgErro & vbCrLf & mSQLObj.CR_SQLGerado, 16, "Método: MontaSet", 0)
+            ret = CR77Lib.oErr.CR_ExibeErros(1019, mSQLObj.CR_MsgErro & vbCrLf & mSQLObj.CR_SQLGerado, vbCritical, "Método: MontaSet", 0)
             mRetorno = 2 'Erro
             Exit Sub
         End If
@@ -348,7 +348,7 @@ Friend Class o77AuditaAbono
 		Exit Sub
 		
 MontaSet_Err: 
-        ret = CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: MontaSet", 0)
+        ret = CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: MontaSet", 0)
         mRetorno = 2 'Erro
 	End Sub
 	
@@ -364,12 +364,12 @@ MontaSet_Err:
 		mBuscaChave = False
 		BuscaChave = False
 		If mCnx Is Nothing Then 
-            ret = CR77Lib.oErr.CR_ExibeErros(1002, "", 16, "Método: BuscaChave", 1)
+            ret = CR77Lib.oErr.CR_ExibeErros(1002, "", vbCritical, "Método: BuscaChave", 1)
             Exit Function
         End If
 		
 		If mTipoBanco = - 1 Then 
-            ret = CR77Lib.oErr.CR_ExibeErros(1020, "", 16, "Método: BuscaChave", 1)
+            ret = CR77Lib.oErr.CR_ExibeErros(1020, "", vbCritical, "Método: BuscaChave", 1)
             Exit Function
         End If
 		
@@ -390,7 +390,7 @@ MontaSet_Err:
 		If mSQLObj.CR_Traduz(mSQL, False) = True Then 
             mDset = mCnx.Execute(mSQLObj.CR_SQLGerado, , 0)
         Else
-            ret = CR77Lib.oErr.CR_ExibeErros(1019, mSQLObj.CR_MsgErro & vbCrLf & mSQLObj.CR_SQLGerado, 16, "Método: BuscaChave", 0)
+            ret = CR77Lib.oErr.CR_ExibeErros(1019, mSQLObj.CR_MsgErro & vbCrLf & mSQLObj.CR_SQLGerado, vbCritical, "Método: BuscaChave", 0)
             GoTo BuscaChave_Exit
         End If
 		mSQLObj = Nothing
@@ -412,7 +412,7 @@ BuscaChave_Exit:
         Exit Function
 		
 BuscaChave_Err: 
-        ret = CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: BuscaChave", 0)
+        ret = CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: BuscaChave", 0)
 		mBuscaChave = False
 		BuscaChave = False
 		Resume BuscaChave_Exit
@@ -494,7 +494,7 @@ BuscaChave_Err:
 		If mSQLObj.CR_Traduz(mSQL, False) = True Then 
             mCnx.Execute((mSQLObj.CR_SQLGerado))
         Else
-            ret = CR77Lib.oErr.CR_ExibeErros(1019, mSQLObj.CR_MsgErro & vbCrLf & mSQLObj.CR_SQLGerado, 16, "Método: Salva", 0)
+            ret = CR77Lib.oErr.CR_ExibeErros(1019, mSQLObj.CR_MsgErro & vbCrLf & mSQLObj.CR_SQLGerado, vbCritical, "Método: Salva", 0)
             mRetorno = 2 'Erro
             Exit Sub
         End If
@@ -505,7 +505,7 @@ Salva_Exit:
         Exit Sub
 
 Salva_Err: 
-        ret = CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Salva", 0)
+        ret = CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Salva", 0)
 		mRetorno = 2 'Erro
 		Resume Salva_Exit
 	End Sub
@@ -662,7 +662,7 @@ Salva_Err:
 		Exit Sub
 MoveDados_Err: 
         Dim ret As Short
-        ret = CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: MoveDados", 0)
+        ret = CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: MoveDados", 0)
 		mRetorno = 2
 	End Sub
 	
@@ -688,7 +688,7 @@ MoveDados_Err:
 		If mSQLObj.CR_Traduz(mSQL, False) = True Then 
             mCnx.Execute((mSQLObj.CR_SQLGerado))
         Else
-            ret = CR77Lib.oErr.CR_ExibeErros(1019, mSQLObj.CR_MsgErro & vbCrLf & mSQLObj.CR_SQLGerado, 16, "Método: Exclui", 0)
+            ret = CR77Lib.oErr.CR_ExibeErros(1019, mSQLObj.CR_MsgErro & vbCrLf & mSQLObj.CR_SQLGerado, vbCritical, "Método: Exclui", 0)
             mRetorno = 2 'Erro
             Exit Sub
         End If
@@ -698,7 +698,7 @@ MoveDados_Err:
 		Exit Sub
 
 Exclui_Err: 
-        ret = CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Exclui", 0)
+        ret = CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Exclui", 0)
 		mRetorno = 2
 	End Sub
 	

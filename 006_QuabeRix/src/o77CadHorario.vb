@@ -209,7 +209,7 @@ L0:
         mDset = Nothing
         Exit Sub
 L1:
-        Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Carrega.", 0)
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Carrega.", 0)
         Resume L0
     End Sub
 
@@ -1017,12 +1017,12 @@ L1:
         BuscaCalendario = Nothing
 
         If mCnx Is Nothing Then
-            Call oErr.CR_ExibeErros(1002, "", 16, "Método: MontaSet", 1)
+            Call oErr.CR_ExibeErros(1002, "", vbCritical, "Método: MontaSet", 1)
             Exit Function
         End If
 
         If mTipoBanco = -1 Then
-            Call oErr.CR_ExibeErros(1020, "", 16, "Método: MontaSet", 1)
+            Call oErr.CR_ExibeErros(1020, "", vbCritical, "Método: MontaSet", 1)
             Exit Function
         End If
 
@@ -1040,7 +1040,7 @@ L1:
             If .CR_Traduz(lsCriterio, False) Then
                 lDSet = mCnx.Execute(.CR_SQLGerado, , 0)
             Else
-                Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: MontaSet", 0)
+                Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: MontaSet", 0)
                 Exit Function
             End If
         End With
@@ -1060,7 +1060,7 @@ L0:
         lDSet = Nothing
         Exit Function
 L1:
-        Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: BuscaCalendario", 0)
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: BuscaCalendario", 0)
         Resume L0
     End Function
 

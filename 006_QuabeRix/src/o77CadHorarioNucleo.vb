@@ -125,7 +125,7 @@ L0:
         Exit Sub
 
 L1:
-        oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: " & [cObj] & ".", 0)
+        oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: " & [cObj] & ".", 0)
         Resume L0
     End Sub
 

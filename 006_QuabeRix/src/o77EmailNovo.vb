@@ -402,7 +402,7 @@ ProxNroErr:
             If .CR_Traduz(wSQL, False) Then
                 mCnx.Execute(.CR_SQLGerado)
             Else
-                Call CR77Lib.oErr.CR_ExibeErros(1019, (.CR_MsgErro & ControlChars.CrLf & .CR_SQLGerado), 16, "Método: Salva", 0)
+                Call CR77Lib.oErr.CR_ExibeErros(1019, (.CR_MsgErro & ControlChars.CrLf & .CR_SQLGerado), vbCritical, "Método: Salva", 0)
                 Exit Sub
             End If
         End With
@@ -410,7 +410,7 @@ ProxNroErr:
 GravouSai:
         Exit Sub
 GravouErr:
-        Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Salva", 0)
+        Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Salva", 0)
         mRetorno = CStr(2)
         Resume GravouSai
     End Sub

@@ -311,7 +311,7 @@ Exit_MontaSetEstrut:
         Exit Sub
 
 Trata_Erro:
-        Call CR77Lib.oErr.CR_ExibeErros(Err().Number, Err().Description, 16, "Método: MontaSetEstrutura", False)
+        Call CR77Lib.oErr.CR_ExibeErros(Err().Number, Err().Description, vbCritical, "Método: MontaSetEstrutura", False)
         mRetorno = 2
         Resume Exit_MontaSetEstrut
     End Sub
@@ -370,7 +370,7 @@ Exit_BuscaChave:
         Exit Function
 
 Trata_Erro:
-        Call CR77Lib.oErr.CR_ExibeErros(Err().Number, Err().Description, 16, "Método: BuscaChave", False)
+        Call CR77Lib.oErr.CR_ExibeErros(Err().Number, Err().Description, vbCritical, "Método: BuscaChave", False)
         mBuscaChave = False
         BuscaChave = False
         Resume Exit_BuscaChave
@@ -461,7 +461,7 @@ Exit_BuscaSupervisor:
         Exit Function
 
 Trata_Erro:
-        Call CR77Lib.oErr.CR_ExibeErros(Err().Number, Err().Description, 16, "Método: BuscaSupervisor", False)
+        Call CR77Lib.oErr.CR_ExibeErros(Err().Number, Err().Description, vbCritical, "Método: BuscaSupervisor", False)
         BuscaSupervisor = CInt(0)
         Resume Exit_BuscaSupervisor
     End Function
@@ -515,7 +515,7 @@ Exit_VerifSupervisor:
         Exit Function
 
 Trata_Erro:
-        Call CR77Lib.oErr.CR_ExibeErros(Err().Number, Err().Description, 16, "Método: VerifSupervisor", False)
+        Call CR77Lib.oErr.CR_ExibeErros(Err().Number, Err().Description, vbCritical, "Método: VerifSupervisor", False)
         VerifSupervisor = CShort(0)
         Resume Exit_VerifSupervisor
     End Function
@@ -565,7 +565,7 @@ Exit_VerifSupervisor:
         Exit Function
 
 Trata_Erro:
-        Call CR77Lib.oErr.CR_ExibeErros(Err().Number, Err().Description, 16, "Método: VerifSupervisor", False)
+        Call CR77Lib.oErr.CR_ExibeErros(Err().Number, Err().Description, vbCritical, "Método: VerifSupervisor", False)
         VerifSupervisorGeral = CShort(0)
         Resume Exit_VerifSupervisor
     End Function
@@ -623,7 +623,7 @@ Exit_Salva:
 Trata_Erro:
         ' The retry answer (4) rebuilds and reruns the insert. Any other answer sets mRetorno
         ' 2.
-        Select Case CShort(CR77Lib.oErr.CR_ExibeErros(Err().Number, Err().Description, 16, "Método: Salva", False))
+        Select Case CShort(CR77Lib.oErr.CR_ExibeErros(Err().Number, Err().Description, vbCritical, "Método: Salva", False))
             Case 4
                 Resume Exec_Salva    'Tentar novamente
         End Select
@@ -747,7 +747,7 @@ Exit_Salva:
         Exit Sub
 
 Trata_Erro:
-        retornoErro = CShort(CR77Lib.oErr.CR_ExibeErros(Err().Number, Err().Description, 16, "Método: Salva", False))
+        retornoErro = CShort(CR77Lib.oErr.CR_ExibeErros(Err().Number, Err().Description, vbCritical, "Método: Salva", False))
 
         ' A return of 4 from CR_ExibeErros is the retry answer. Execution restarts at the
         ' INSERT build with the same property values, or resends the closed batch if that
@@ -884,7 +884,7 @@ Exit_sMoveDados:
         Exit Sub
 
 Trata_Erro:
-        Call CR77Lib.oErr.CR_ExibeErros(Err().Number, Err().Description, 16, "Método: MoveDados", False)
+        Call CR77Lib.oErr.CR_ExibeErros(Err().Number, Err().Description, vbCritical, "Método: MoveDados", False)
         mRetorno = 2
         Resume Exit_sMoveDados
     End Sub
@@ -951,7 +951,7 @@ Exit_sMoveDadosEstrut:
         Exit Sub
 
 Trata_Erro:
-        Call CR77Lib.oErr.CR_ExibeErros(Err().Number, Err().Description, 16, "Método: MoveDadosEstrut", False)
+        Call CR77Lib.oErr.CR_ExibeErros(Err().Number, Err().Description, vbCritical, "Método: MoveDadosEstrut", False)
         mRetorno = 2
         Resume Exit_sMoveDadosEstrut
     End Sub
@@ -993,7 +993,7 @@ Exit_Exclui:
         Exit Sub
 
 Trata_Erro:
-        Call CR77Lib.oErr.CR_ExibeErros(Err().Number, Err().Description, 16, "Método: Exclui", False)
+        Call CR77Lib.oErr.CR_ExibeErros(Err().Number, Err().Description, vbCritical, "Método: Exclui", False)
         mRetorno = 2
         Resume Exit_Exclui
     End Sub
@@ -1030,7 +1030,7 @@ Exit_ExcluiPessoa:
         Exit Sub
 
 Trata_Erro:
-        Call CR77Lib.oErr.CR_ExibeErros(Err().Number, Err().Description, 16, "Método: ExcluiEstrChefiaPessoa", False)
+        Call CR77Lib.oErr.CR_ExibeErros(Err().Number, Err().Description, vbCritical, "Método: ExcluiEstrChefiaPessoa", False)
         mRetorno = 2
         Resume Exit_ExcluiPessoa
     End Sub
@@ -1201,7 +1201,7 @@ Exit_MontaSet:
         Exit Sub
 
 Trata_Erro:
-        Call CR77Lib.oErr.CR_ExibeErros(Err().Number, Err().Description, 16, "Método: CarregaColaboradoresBasico", False)
+        Call CR77Lib.oErr.CR_ExibeErros(Err().Number, Err().Description, vbCritical, "Método: CarregaColaboradoresBasico", False)
         mRetorno = 2
         Resume Exit_MontaSet
     End Sub
@@ -1322,7 +1322,7 @@ Exit_CarregaColaboradores:
         Exit Sub
 
 Trata_Erro:
-        Call CR77Lib.oErr.CR_ExibeErros(Err().Number, Err().Description, 16, "Método: CarregaColaboradores", False)
+        Call CR77Lib.oErr.CR_ExibeErros(Err().Number, Err().Description, vbCritical, "Método: CarregaColaboradores", False)
         mRetorno = 2
         Resume Exit_CarregaColaboradores
     End Sub
@@ -1386,7 +1386,7 @@ Exit_PossuiSubordinados:
         Exit Function
 
 Trata_Erro:
-        Call CR77Lib.oErr.CR_ExibeErros(Err().Number, Err().Description, 16, "Método: PossuiSubordinados", False)
+        Call CR77Lib.oErr.CR_ExibeErros(Err().Number, Err().Description, vbCritical, "Método: PossuiSubordinados", False)
         mRetorno = 2
         Resume Exit_PossuiSubordinados
     End Function
@@ -1446,7 +1446,7 @@ Exit_PossuiSubordinados:
         Exit Function
 
 Trata_Erro:
-        Call CR77Lib.oErr.CR_ExibeErros(Err().Number, Err().Description, 16, "Método: PossuiSubordinadosEmpCorrente", False)
+        Call CR77Lib.oErr.CR_ExibeErros(Err().Number, Err().Description, vbCritical, "Método: PossuiSubordinadosEmpCorrente", False)
         mRetorno = 2
         Resume Exit_PossuiSubordinados
     End Function
@@ -1520,7 +1520,7 @@ Exit_SetaGestor:
         Exit Sub
 
 Trata_Erro:
-        Call CR77Lib.oErr.CR_ExibeErros(Err().Number, Err().Description, 16, "Método: MontaSet", False)
+        Call CR77Lib.oErr.CR_ExibeErros(Err().Number, Err().Description, vbCritical, "Método: MontaSet", False)
         mRetorno = 2
         Resume Exit_SetaGestor
     End Sub

@@ -241,7 +241,7 @@ MontaSetErr:
 			If (.CR_Traduz(sSql, False)) Then
 				mvarDset = mvarCn.Execute(.CR_SQLGerado)
 			Else
-				Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "", 0)
+				Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "", 0)
 				Exit Sub
 			End If
 		End With
@@ -321,7 +321,7 @@ MontaSetErr:
 			If (.CR_Traduz(sSql, False)) Then
 				mvarDset = mvarCn.Execute(.CR_SQLGerado)
 			Else
-				Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "", 0)
+				Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "", 0)
 				Exit Sub
 			End If
 		End With

@@ -146,13 +146,13 @@ Public Class HCadastroChefias
             ' reports 1020, each setting Retorno to 2. Exit Try returns the empty collection,
             ' while methods using Exit Function return the type's default.
             If oCon Is Nothing Then
-                CR77Lib.oErr.CR_ExibeErros(1002, "", 16, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
+                CR77Lib.oErr.CR_ExibeErros(1002, "", vbCritical, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
                 mvarRetorno = 2
                 Exit Try
             End If
 
             If mvarTipoBanco = -1 Then
-                CR77Lib.oErr.CR_ExibeErros(1020, "", 16, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
+                CR77Lib.oErr.CR_ExibeErros(1020, "", vbCritical, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
                 mvarRetorno = 2
                 Exit Try
             End If
@@ -192,7 +192,7 @@ Public Class HCadastroChefias
             mvarDset.Close()
 
         Catch e As Exception
-            CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, 16, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
+            CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, vbCritical, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
             mvarRetorno = 2
         End Try
 
@@ -215,13 +215,13 @@ Public Class HCadastroChefias
 
         Try
             If oCon Is Nothing Then
-                CR77Lib.oErr.CR_ExibeErros(1002, "", 16, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
+                CR77Lib.oErr.CR_ExibeErros(1002, "", vbCritical, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
                 mvarRetorno = 2
                 Exit Function
             End If
 
             If mvarTipoBanco = -1 Then
-                CR77Lib.oErr.CR_ExibeErros(1020, "", 16, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
+                CR77Lib.oErr.CR_ExibeErros(1020, "", vbCritical, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
                 mvarRetorno = 2
                 Exit Function
             End If
@@ -241,7 +241,7 @@ Public Class HCadastroChefias
             End If
 
         Catch e As Exception
-            CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, 16, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
+            CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, vbCritical, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
             mvarRetorno = 2
 
         End Try
@@ -265,13 +265,13 @@ Public Class HCadastroChefias
 
         Try
             If oCon Is Nothing Then
-                CR77Lib.oErr.CR_ExibeErros(1002, "", 16, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
+                CR77Lib.oErr.CR_ExibeErros(1002, "", vbCritical, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
                 mvarRetorno = 2
                 Exit Try
             End If
 
             If mvarTipoBanco = -1 Then
-                CR77Lib.oErr.CR_ExibeErros(1020, "", 16, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
+                CR77Lib.oErr.CR_ExibeErros(1020, "", vbCritical, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
                 mvarRetorno = 2
                 Exit Try
             End If
@@ -308,7 +308,7 @@ Public Class HCadastroChefias
             mvarDset.Close()
 
         Catch e As Exception
-            CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, 16, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
+            CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, vbCritical, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
             mvarRetorno = 2
         End Try
 
@@ -339,13 +339,13 @@ Public Class HCadastroChefias
 
         Try
             If oCon Is Nothing Then
-                CR77Lib.oErr.CR_ExibeErros(1002, "", 16, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
+                CR77Lib.oErr.CR_ExibeErros(1002, "", vbCritical, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
                 mvarRetorno = 2
                 Exit Try
             End If
 
             If mvarTipoBanco = -1 Then
-                CR77Lib.oErr.CR_ExibeErros(1020, "", 16, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
+                CR77Lib.oErr.CR_ExibeErros(1020, "", vbCritical, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
                 mvarRetorno = 2
                 Exit Try
             End If
@@ -387,7 +387,7 @@ Public Class HCadastroChefias
             mvarDset.Close()
 
         Catch e As Exception
-            CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, 16, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
+            CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, vbCritical, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
             mvarRetorno = 2
         End Try
 
@@ -419,13 +419,13 @@ Public Class HCadastroChefias
 
         Try
             If oCon Is Nothing Then
-                CR77Lib.oErr.CR_ExibeErros(1002, "", 16, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
+                CR77Lib.oErr.CR_ExibeErros(1002, "", vbCritical, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
                 mvarRetorno = 2
                 Exit Try
             End If
 
             If mvarTipoBanco = -1 Then
-                CR77Lib.oErr.CR_ExibeErros(1020, "", 16, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
+                CR77Lib.oErr.CR_ExibeErros(1020, "", vbCritical, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
                 mvarRetorno = 2
                 Exit Try
             End If
@@ -464,7 +464,7 @@ Public Class HCadastroChefias
             mvarDset.Close()
 
         Catch e As Exception
-            CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, 16, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
+            CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, vbCritical, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
             mvarRetorno = 2
         End Try
 
@@ -495,13 +495,13 @@ Public Class HCadastroChefias
 
         Try
             If oCon Is Nothing Then
-                CR77Lib.oErr.CR_ExibeErros(1002, "", 16, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
+                CR77Lib.oErr.CR_ExibeErros(1002, "", vbCritical, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
                 mvarRetorno = 2
                 Exit Try
             End If
 
             If mvarTipoBanco = -1 Then
-                CR77Lib.oErr.CR_ExibeErros(1020, "", 16, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
+                CR77Lib.oErr.CR_ExibeErros(1020, "", vbCritical, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
                 mvarRetorno = 2
                 Exit Try
             End If
@@ -564,7 +564,7 @@ Public Class HCadastroChefias
             mvarDset.Close()
 
         Catch e As Exception
-            CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, 16, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
+            CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, vbCritical, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
             mvarRetorno = 2
         End Try
 
@@ -584,13 +584,13 @@ Public Class HCadastroChefias
 
         Try
             If oCon Is Nothing Then
-                CR77Lib.oErr.CR_ExibeErros(1002, "", 16, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
+                CR77Lib.oErr.CR_ExibeErros(1002, "", vbCritical, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
                 mvarRetorno = 2
                 Exit Function
             End If
 
             If mvarTipoBanco = -1 Then
-                CR77Lib.oErr.CR_ExibeErros(1020, "", 16, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
+                CR77Lib.oErr.CR_ExibeErros(1020, "", vbCritical, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
                 mvarRetorno = 2
                 Exit Function
             End If
@@ -624,7 +624,7 @@ Public Class HCadastroChefias
             mvarDset.Close()
 
         Catch e As Exception
-            CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, 16, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
+            CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, vbCritical, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
             mvarRetorno = 2
         End Try
 
@@ -644,13 +644,13 @@ Public Class HCadastroChefias
 
         Try
             If oCon Is Nothing Then
-                CR77Lib.oErr.CR_ExibeErros(1002, "", 16, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
+                CR77Lib.oErr.CR_ExibeErros(1002, "", vbCritical, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
                 mvarRetorno = 2
                 Exit Function
             End If
 
             If mvarTipoBanco = -1 Then
-                CR77Lib.oErr.CR_ExibeErros(1020, "", 16, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
+                CR77Lib.oErr.CR_ExibeErros(1020, "", vbCritical, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
                 mvarRetorno = 2
                 Exit Function
             End If
@@ -698,7 +698,7 @@ Public Class HCadastroChefias
             mvarDset.Close()
 
         Catch e As Exception
-            CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, 16, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
+            CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, vbCritical, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
             mvarRetorno = 2
         End Try
 
@@ -717,13 +717,13 @@ Public Class HCadastroChefias
 
         Try
             If oCon Is Nothing Then
-                CR77Lib.oErr.CR_ExibeErros(1002, "", 16, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
+                CR77Lib.oErr.CR_ExibeErros(1002, "", vbCritical, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
                 mvarRetorno = 2
                 Exit Function
             End If
 
             If mvarTipoBanco = -1 Then
-                CR77Lib.oErr.CR_ExibeErros(1020, "", 16, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
+                CR77Lib.oErr.CR_ExibeErros(1020, "", vbCritical, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
                 mvarRetorno = 2
                 Exit Function
             End If
@@ -743,7 +743,7 @@ Public Class HCadastroChefias
             mvarDset.Close()
 
         Catch e As Exception
-            CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, 16, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
+            CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, vbCritical, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
             mvarRetorno = 2
         End Try
 
@@ -764,13 +764,13 @@ Public Class HCadastroChefias
 
         Try
             If oCon Is Nothing Then
-                CR77Lib.oErr.CR_ExibeErros(1002, "", 16, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
+                CR77Lib.oErr.CR_ExibeErros(1002, "", vbCritical, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
                 mvarRetorno = 2
                 Exit Try
             End If
 
             If mvarTipoBanco = -1 Then
-                CR77Lib.oErr.CR_ExibeErros(1020, "", 16, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
+                CR77Lib.oErr.CR_ExibeErros(1020, "", vbCritical, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
                 mvarRetorno = 2
                 Exit Try
             End If
@@ -793,7 +793,7 @@ Public Class HCadastroChefias
             mvarDset.Close()
 
         Catch e As Exception
-            CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, 16, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
+            CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, vbCritical, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
             mvarRetorno = 2
         End Try
 
@@ -830,13 +830,13 @@ Public Class HCadastroChefias
 
         Try
             If oCon Is Nothing Then
-                CR77Lib.oErr.CR_ExibeErros(1002, "", 16, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
+                CR77Lib.oErr.CR_ExibeErros(1002, "", vbCritical, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
                 mvarRetorno = 2
                 Exit Try
             End If
 
             If mvarTipoBanco = -1 Then
-                CR77Lib.oErr.CR_ExibeErros(1020, "", 16, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
+                CR77Lib.oErr.CR_ExibeErros(1020, "", vbCritical, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
                 mvarRetorno = 2
                 Exit Try
             End If
@@ -966,7 +966,7 @@ Public Class HCadastroChefias
             mvarDset.Close()
 
         Catch e As Exception
-            CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, 16, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
+            CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, vbCritical, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
             mvarRetorno = 2
         End Try
 
@@ -1001,13 +1001,13 @@ Public Class HCadastroChefias
 
         Try
             If oCon Is Nothing Then
-                mvarRetorno = CR77Lib.oErr.CR_ExibeErros(1002, "", 16, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
+                mvarRetorno = CR77Lib.oErr.CR_ExibeErros(1002, "", vbCritical, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
                 Me.mvarRetorno = 2
                 Exit Try
             End If
 
             If Me.mvarTipoBanco = -1 Then
-                mvarRetorno = CR77Lib.oErr.CR_ExibeErros(1020, "", 16, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
+                mvarRetorno = CR77Lib.oErr.CR_ExibeErros(1020, "", vbCritical, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
                 Me.mvarRetorno = 2
                 Exit Try
             End If
@@ -1166,7 +1166,7 @@ Public Class HCadastroChefias
             mvarDset.Close()
 
         Catch e As Exception
-            mvarRetorno = CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, 16, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
+            mvarRetorno = CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, vbCritical, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
             Me.mvarRetorno = 2
         End Try
 
@@ -1186,13 +1186,13 @@ Public Class HCadastroChefias
 
         Try
             If oCon Is Nothing Then
-                CR77Lib.oErr.CR_ExibeErros(1002, "", 16, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
+                CR77Lib.oErr.CR_ExibeErros(1002, "", vbCritical, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
                 mvarRetorno = 2
                 Exit Try
             End If
 
             If mvarTipoBanco = -1 Then
-                CR77Lib.oErr.CR_ExibeErros(1020, "", 16, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
+                CR77Lib.oErr.CR_ExibeErros(1020, "", vbCritical, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
                 mvarRetorno = 2
                 Exit Try
             End If
@@ -1235,7 +1235,7 @@ Public Class HCadastroChefias
             mvarDset.Close()
 
         Catch e As Exception
-            CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, 16, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
+            CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, vbCritical, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
             mvarRetorno = 2
         End Try
 
@@ -1253,13 +1253,13 @@ Public Class HCadastroChefias
 
         Try
             If oCon Is Nothing Then
-                CR77Lib.oErr.CR_ExibeErros(1002, "", 16, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
+                CR77Lib.oErr.CR_ExibeErros(1002, "", vbCritical, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
                 mvarRetorno = 2
                 Exit Sub
             End If
 
             If mvarTipoBanco = -1 Then
-                CR77Lib.oErr.CR_ExibeErros(1020, "", 16, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
+                CR77Lib.oErr.CR_ExibeErros(1020, "", vbCritical, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
                 mvarRetorno = 2
                 Exit Sub
             End If
@@ -1272,7 +1272,7 @@ Public Class HCadastroChefias
             oCon.Execute(mvarSQL, , ADODB.CommandTypeEnum.adCmdUnspecified)
 
         Catch e As Exception
-            CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, 16, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
+            CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, vbCritical, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
             mvarRetorno = 2
         End Try
 
@@ -1285,13 +1285,13 @@ Public Class HCadastroChefias
 
         Try
             If oCon Is Nothing Then
-                CR77Lib.oErr.CR_ExibeErros(1002, "", 16, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
+                CR77Lib.oErr.CR_ExibeErros(1002, "", vbCritical, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
                 mvarRetorno = 2
                 Exit Sub
             End If
 
             If mvarTipoBanco = -1 Then
-                CR77Lib.oErr.CR_ExibeErros(1020, "", 16, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
+                CR77Lib.oErr.CR_ExibeErros(1020, "", vbCritical, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
                 mvarRetorno = 2
                 Exit Sub
             End If
@@ -1307,7 +1307,7 @@ Public Class HCadastroChefias
             oCon.Execute(mvarSQL, , ADODB.CommandTypeEnum.adCmdUnspecified)
 
         Catch e As Exception
-            CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, 16, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
+            CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, vbCritical, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
             mvarRetorno = 2
         End Try
 
@@ -1341,7 +1341,7 @@ Public Class HCadastroChefias
             oEstutura.PosicaoEstrutura = mvarPosEstrutura
             oEstutura.EstruturaNavegacao = mvarEstruturaNav
         Catch e As Exception
-            CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, 16, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
+            CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, vbCritical, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
             mvarRetorno = 2
         End Try
 
@@ -1400,13 +1400,13 @@ Public Class HCadastroChefias
 
         Try
             If oCon Is Nothing Then
-                CR77Lib.oErr.CR_ExibeErros(1002, "", 16, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
+                CR77Lib.oErr.CR_ExibeErros(1002, "", vbCritical, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
                 mvarRetorno = 2
                 Exit Try
             End If
 
             If mvarTipoBanco = -1 Then
-                CR77Lib.oErr.CR_ExibeErros(1020, "", 16, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
+                CR77Lib.oErr.CR_ExibeErros(1020, "", vbCritical, "Método: " + System.Reflection.MethodBase.GetCurrentMethod().Name, 1)
                 mvarRetorno = 2
                 Exit Try
             End If
@@ -1518,7 +1518,7 @@ Public Class HCadastroChefias
             mvarDset.Close()
 
         Catch e As Exception
-            CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, 16, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
+            CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & ControlChars.NewLine & e.StackTrace, vbCritical, "Cadastro Chefias - " + System.Reflection.MethodBase.GetCurrentMethod().Name, 0)
             mvarRetorno = 2
         End Try
 

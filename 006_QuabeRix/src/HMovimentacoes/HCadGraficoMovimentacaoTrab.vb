@@ -60,7 +60,7 @@ Public Class HCadGraficoMovimentacaoTrab
 
         Try
             If oCon Is Nothing Then
-                Call CR77Lib.oErr.CR_ExibeErros(1002, "", 16, "Método: " & System.Reflection.MethodInfo.GetCurrentMethod.Name, 1)
+                Call CR77Lib.oErr.CR_ExibeErros(1002, "", vbCritical, "Método: " & System.Reflection.MethodInfo.GetCurrentMethod.Name, 1)
                 mvarRetorno = 2
                 ' Exit Try still reaches the return, so the caller gets an empty object and
                 ' Retorno set to 2.
@@ -69,7 +69,7 @@ Public Class HCadGraficoMovimentacaoTrab
 
             ' -1 means the database type has not been set through the constructor or TipoBanco.
             If mvarTipoBanco = -1 Then
-                Call CR77Lib.oErr.CR_ExibeErros(1020, "", 16, "Método: " & System.Reflection.MethodInfo.GetCurrentMethod.Name, 1)
+                Call CR77Lib.oErr.CR_ExibeErros(1020, "", vbCritical, "Método: " & System.Reflection.MethodInfo.GetCurrentMethod.Name, 1)
                 mvarRetorno = 2
                 Exit Try
             End If
@@ -110,7 +110,7 @@ Public Class HCadGraficoMovimentacaoTrab
             lDr.Close()
 
         Catch ex As Exception
-            Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & vbNewLine & ex.StackTrace, 16, "Graf. Movimentação Trab - " & System.Reflection.MethodInfo.GetCurrentMethod.Name, 0)
+            Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & vbNewLine & ex.StackTrace, vbCritical, "Graf. Movimentação Trab - " & System.Reflection.MethodInfo.GetCurrentMethod.Name, 0)
             mvarRetorno = 2
         End Try
 
@@ -123,13 +123,13 @@ Public Class HCadGraficoMovimentacaoTrab
 
         Try
             If oCon Is Nothing Then
-                Call CR77Lib.oErr.CR_ExibeErros(1002, "", 16, "Método: " & System.Reflection.MethodInfo.GetCurrentMethod.Name, 1)
+                Call CR77Lib.oErr.CR_ExibeErros(1002, "", vbCritical, "Método: " & System.Reflection.MethodInfo.GetCurrentMethod.Name, 1)
                 mvarRetorno = 2
                 Exit Function
             End If
 
             If mvarTipoBanco = -1 Then
-                Call CR77Lib.oErr.CR_ExibeErros(1020, "", 16, "Método: " & System.Reflection.MethodInfo.GetCurrentMethod.Name, 1)
+                Call CR77Lib.oErr.CR_ExibeErros(1020, "", vbCritical, "Método: " & System.Reflection.MethodInfo.GetCurrentMethod.Name, 1)
                 mvarRetorno = 2
                 Exit Function
             End If
@@ -155,7 +155,7 @@ Public Class HCadGraficoMovimentacaoTrab
 
             BuscaChave = False
         Catch ex As Exception
-            Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & vbNewLine & ex.StackTrace, 16, "Graf. Movimentação Trab - " & System.Reflection.MethodInfo.GetCurrentMethod.Name, 0)
+            Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & vbNewLine & ex.StackTrace, vbCritical, "Graf. Movimentação Trab - " & System.Reflection.MethodInfo.GetCurrentMethod.Name, 0)
             mvarRetorno = 2
         End Try
     End Function
@@ -166,13 +166,13 @@ Public Class HCadGraficoMovimentacaoTrab
 
         Try
             If oCon Is Nothing Then
-                Call CR77Lib.oErr.CR_ExibeErros(1002, "", 16, "Método: " & System.Reflection.MethodInfo.GetCurrentMethod.Name, 1)
+                Call CR77Lib.oErr.CR_ExibeErros(1002, "", vbCritical, "Método: " & System.Reflection.MethodInfo.GetCurrentMethod.Name, 1)
                 mvarRetorno = 2
                 Exit Sub
             End If
 
             If mvarTipoBanco = -1 Then
-                Call CR77Lib.oErr.CR_ExibeErros(1020, "", 16, "Método: " & System.Reflection.MethodInfo.GetCurrentMethod.Name, 1)
+                Call CR77Lib.oErr.CR_ExibeErros(1020, "", vbCritical, "Método: " & System.Reflection.MethodInfo.GetCurrentMethod.Name, 1)
                 mvarRetorno = 2
                 Exit Sub
             End If
@@ -206,7 +206,7 @@ Public Class HCadGraficoMovimentacaoTrab
                 oCon.Execute(lSql)
             End If
         Catch ex As Exception
-            Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & vbNewLine & ex.StackTrace, 16, "Graf. Movimentação Trab - " & System.Reflection.MethodInfo.GetCurrentMethod.Name, 0)
+            Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & vbNewLine & ex.StackTrace, vbCritical, "Graf. Movimentação Trab - " & System.Reflection.MethodInfo.GetCurrentMethod.Name, 0)
             mvarRetorno = 2
         End Try
 
@@ -218,13 +218,13 @@ Public Class HCadGraficoMovimentacaoTrab
 
         Try
             If oCon Is Nothing Then
-                Call CR77Lib.oErr.CR_ExibeErros(1002, "", 16, "Método: " & System.Reflection.MethodInfo.GetCurrentMethod.Name, 1)
+                Call CR77Lib.oErr.CR_ExibeErros(1002, "", vbCritical, "Método: " & System.Reflection.MethodInfo.GetCurrentMethod.Name, 1)
                 mvarRetorno = 2
                 Exit Function
             End If
 
             If mvarTipoBanco = -1 Then
-                Call CR77Lib.oErr.CR_ExibeErros(1020, "", 16, "Método: " & System.Reflection.MethodInfo.GetCurrentMethod.Name, 1)
+                Call CR77Lib.oErr.CR_ExibeErros(1020, "", vbCritical, "Método: " & System.Reflection.MethodInfo.GetCurrentMethod.Name, 1)
                 mvarRetorno = 2
                 Exit Function
             End If
@@ -330,7 +330,7 @@ Public Class HCadGraficoMovimentacaoTrab
 
             pControleQuebra = 0
         Catch ex As Exception
-            Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & vbNewLine & ex.StackTrace, 16, "Graf. Movimentação Trab - " & System.Reflection.MethodInfo.GetCurrentMethod.Name, 0)
+            Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & vbNewLine & ex.StackTrace, vbCritical, "Graf. Movimentação Trab - " & System.Reflection.MethodInfo.GetCurrentMethod.Name, 0)
             mvarRetorno = 2
         End Try
 
@@ -342,13 +342,13 @@ Public Class HCadGraficoMovimentacaoTrab
 
         Try
             If oCon Is Nothing Then
-                Call CR77Lib.oErr.CR_ExibeErros(1002, "", 16, "Método: " & System.Reflection.MethodInfo.GetCurrentMethod.Name, 1)
+                Call CR77Lib.oErr.CR_ExibeErros(1002, "", vbCritical, "Método: " & System.Reflection.MethodInfo.GetCurrentMethod.Name, 1)
                 mvarRetorno = 2
                 Exit Sub
             End If
 
             If mvarTipoBanco = -1 Then
-                Call CR77Lib.oErr.CR_ExibeErros(1020, "", 16, "Método: " & System.Reflection.MethodInfo.GetCurrentMethod.Name, 1)
+                Call CR77Lib.oErr.CR_ExibeErros(1020, "", vbCritical, "Método: " & System.Reflection.MethodInfo.GetCurrentMethod.Name, 1)
                 mvarRetorno = 2
                 Exit Sub
             End If
@@ -365,7 +365,7 @@ Public Class HCadGraficoMovimentacaoTrab
 
             oCon.Execute(lSql)
         Catch ex As Exception
-            Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & vbNewLine & ex.StackTrace, 16, "Graf. Movimentação Trab - " & System.Reflection.MethodInfo.GetCurrentMethod.Name, 0)
+            Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description & vbNewLine & ex.StackTrace, vbCritical, "Graf. Movimentação Trab - " & System.Reflection.MethodInfo.GetCurrentMethod.Name, 0)
             mvarRetorno = 2
         End Try
     End Sub
