@@ -88,7 +88,7 @@ Partial Friend Class MDICustom
 ' The error path falls through into AcessoFim, so every path except a successful load unloads this
 ' window.
 AcessoError:
-        Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Carga da MDI", 0)
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Carga da MDI", 0)
 AcessoFim:
         CR_sExibeMsg(1, "")
         VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault

@@ -204,7 +204,7 @@ Friend Class fEtiqCTPS
 		' Action returns False when printing fails, and the report's own code and message are then
 		' shown.
 		If Not Report1.Action(1) Then
-			ErrNum = oErr.CR_ExibeErros(Report1.CodErro, Report1.MsgErro, 16, "Impressão", 0)
+			ErrNum = oErr.CR_ExibeErros(Report1.CodErro, Report1.MsgErro, vbCritical, "Impressão", 0)
 		End If
 		
 Saida: 

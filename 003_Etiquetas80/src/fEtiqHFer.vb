@@ -245,7 +245,7 @@ Partial Friend Class fEtiqHFer
         If Not Report1.Action(1) Then
             ' Action(1) sends the report to the screen. A False result shows the report's own
             ' error code and message instead.
-            vResp = oErr.CR_ExibeErros(Report1.CodErro, Report1.MsgErro, 16, "Impressão", 0)
+            vResp = oErr.CR_ExibeErros(Report1.CodErro, Report1.MsgErro, vbCritical, "Impressão", 0)
         End If
         'UPGRADE_WARNING: Label Saida has a new behavior. Click for more: 'ms-help://MS.VSCC.v80/dv_commoner/local/redirect.htm?keyword="6BA9B8D2-2A32-4B6E-8D36-44949974A5B4"'
 saida:

@@ -176,14 +176,14 @@ Partial Friend Class frmEiquetaModelo6182
                 Report1.ReportFileName = CR77Lib.CR_f76MontaNomeExterno("EtiquetaModelo6182.rpt", True, 0)
                 '
                 If Report1.Action(1) = False Then
-                    lErro = CR77Lib.oErr.CR_ExibeErros(Report1.CodErro, Report1.MsgErro, 16, "Impressão", 0)
+                    lErro = CR77Lib.oErr.CR_ExibeErros(Report1.CodErro, Report1.MsgErro, vbCritical, "Impressão", 0)
                 End If
         End Select
 Trata_Fim:
         MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 Trata_Erro:
-        lErro = CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "CRTBAR1_Clicado - Botão: " & Button.Key & " - Linha: " & Erl(), 0)
+        lErro = CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRTBAR1_Clicado - Botão: " & Button.Key & " - Linha: " & Erl(), 0)
         ' A result of 5 resumes after the failing statement; otherwise Trata_Fim restores the
         ' mouse pointer.
         If lErro = 5 Then Resume Next
@@ -591,7 +591,7 @@ Saida:
 10225:
 Trata_Erro:
 10230:
-        vErro = CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "sMarcaBancos - Linha: " & Erl(), 0)
+        vErro = CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "sMarcaBancos - Linha: " & Erl(), 0)
 10235:
         ' A result of 5 from the error dialog resumes at the statement after the failing one; any
         ' other result goes to Saida.

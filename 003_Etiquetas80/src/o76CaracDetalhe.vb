@@ -611,7 +611,7 @@ Trata_erro1:
 		On Error GoTo TrataErro
 		
 		If mvarCn Is Nothing Then
-			Call CR77Lib.oErr.CR_ExibeErros(1002, "", 16, "Método: MontaSet", 1)
+			Call CR77Lib.oErr.CR_ExibeErros(1002, "", vbCritical, "Método: MontaSet", 1)
 			mvarRetorno = 2
 			Exit Sub
 		End If

@@ -171,7 +171,7 @@ Friend Class oBancoAgrupamento
 		Dim rst As ADODB.Recordset
 		'
 		If mTipoBanco = - 1 Then
-			Call CR77Lib.oErr.CR_ExibeErros(1020, "", 16, "Método: CalcNroRegs", 1)
+			Call CR77Lib.oErr.CR_ExibeErros(1020, "", vbCritical, "Método: CalcNroRegs", 1)
 			Exit Function
 		End If
 		'
@@ -189,7 +189,7 @@ Friend Class oBancoAgrupamento
 			If .CR_Traduz(sSQL, False) = True Then
 				rst = mCnx.Execute(.CR_SQLGerado, , 0)
 			Else
-				Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: CalcNroRegs", 0)
+				Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "Método: CalcNroRegs", 0)
 				GoTo Final
 			End If
 		End With
@@ -201,7 +201,7 @@ Final:
 		Exit Function
 		'
 Trata_Erro: 
-		Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: CalcNroRegs", 0)
+		Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: CalcNroRegs", 0)
 		CalcNroRegs = 0
 		Resume Final
 	End Function
@@ -234,7 +234,7 @@ Trata_Erro:
 			If .CR_Traduz(sSQL, False) = True Then
 				Call mCnx.Execute(.CR_SQLGerado)
 			Else
-				Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: Edita", 0)
+				Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "Método: Edita", 0)
 				mRetorno = 2
 				Exit Sub
 			End If
@@ -245,7 +245,7 @@ Final:
 		Exit Sub
 		'
 Trata_Erro: 
-		Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Edita", 0)
+		Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Edita", 0)
 		mRetorno = 2
 		Resume Final
 	End Sub
@@ -267,7 +267,7 @@ Trata_Erro:
 			If .CR_Traduz(sSQL, False) = True Then
 				Call mCnx.Execute(.CR_SQLGerado)
 			Else
-				Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: Exclui", 0)
+				Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "Método: Exclui", 0)
 				mRetorno = 2
 				Exit Sub
 			End If
@@ -278,7 +278,7 @@ Final:
 		Exit Sub
 		'
 Trata_Erro: 
-		Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Exclui", 0)
+		Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Exclui", 0)
 		mRetorno = 2
 		Resume Final
 	End Sub
@@ -323,7 +323,7 @@ Trata_Erro:
 			If .CR_Traduz(sSQL, False) = True Then
 				Call mCnx.Execute(.CR_SQLGerado)
 			Else
-				Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: Inclui", 0)
+				Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "Método: Inclui", 0)
 				mRetorno = 2
 				Exit Sub
 			End If
@@ -340,7 +340,7 @@ Trata_Erro:
 			mRetorno = 15
 			Resume Final
 		End If
-		Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Inclui", 0)
+		Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Inclui", 0)
 		mRetorno = 2
 		Resume Final
 	End Sub
@@ -375,13 +375,13 @@ Trata_Erro:
 		Dim sSQL As String = ""
 		'
 		If mCnx Is Nothing Then
-			Call CR77Lib.oErr.CR_ExibeErros(1002, "", 16, "Método: MontaSet", 1)
+			Call CR77Lib.oErr.CR_ExibeErros(1002, "", vbCritical, "Método: MontaSet", 1)
 			mRetorno = 2
 			Exit Sub
 		End If
 		'
 		If mTipoBanco = - 1 Then
-			Call CR77Lib.oErr.CR_ExibeErros(1020, "", 16, "Método: MontaSet", 1)
+			Call CR77Lib.oErr.CR_ExibeErros(1020, "", vbCritical, "Método: MontaSet", 1)
 			mRetorno = 2
 			Exit Sub
 		End If
@@ -409,7 +409,7 @@ Trata_Erro:
 			If .CR_Traduz(sSQL, False) = True Then
 				mRst = mCnx.Execute(.CR_SQLGerado, , 0)
 			Else
-				Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: MontaSet", 0)
+				Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "Método: MontaSet", 0)
 				mRetorno = 2
 				Exit Sub
 			End If
@@ -425,7 +425,7 @@ Final:
 		Exit Sub
 		'
 Trata_Erro: 
-		Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: MontaSet", 0)
+		Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: MontaSet", 0)
 		mRetorno = 2
 		Resume Final
 	End Sub
@@ -467,7 +467,7 @@ Final:
 		Exit Sub
 		'
 Trata_Erro: 
-		Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: MoveDados", 0)
+		Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: MoveDados", 0)
 		mRetorno = 2
 		Resume Final
 	End Sub

@@ -174,7 +174,7 @@ Friend Class oCST_CUSTOMIZACAO
 		
 		'Verifica o tipo de conexao (ODBC ou SQL)
 		If mTipoBanco = Etiquetas80.eTipoConexao.tpNoValid Then
-			xRetorno = oErr.CR_ExibeErros(Etiquetas80.eErr.errBDTipoConexaoInvalida, "", 16, "Método: CalcNroRegs", eTpMsgProg.MsgProg)
+			xRetorno = oErr.CR_ExibeErros(Etiquetas80.eErr.errBDTipoConexaoInvalida, "", vbCritical, "Método: CalcNroRegs", eTpMsgProg.MsgProg)
 			Exit Function
 		End If
 		
@@ -197,7 +197,7 @@ Friend Class oCST_CUSTOMIZACAO
 				'executa a query
 				VAux = mCnx.Execute(CStr(.CR_SQLGerado))
 			Else
-				xRetorno = oErr.CR_ExibeErros(Etiquetas80.eErr.errMtdErroTraducao, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: CalcNroRegs", eTpMsgProg.MsgSis)
+				xRetorno = oErr.CR_ExibeErros(Etiquetas80.eErr.errMtdErroTraducao, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: CalcNroRegs", eTpMsgProg.MsgSis)
 				GoTo TrataSaida
 			End If
 		End With
@@ -213,7 +213,7 @@ TrataSaida:
 		Exit Function
 		
 TrataErro: 
-		xRetorno = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: CalcNroRegs", eTpMsgProg.MsgSis)
+		xRetorno = oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: CalcNroRegs", eTpMsgProg.MsgSis)
 		CalcNroRegs = 0
 		Resume TrataSaida
 	End Function
@@ -249,7 +249,7 @@ TrataErro:
 				'Executa a query
 				mCnx.Execute(CStr(.CR_SQLGerado))
 			Else
-				xRetorno = oErr.CR_ExibeErros(Etiquetas80.eErr.errMtdErroTraducao, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Edita", eTpMsgProg.MsgSis)
+				xRetorno = oErr.CR_ExibeErros(Etiquetas80.eErr.errMtdErroTraducao, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: Edita", eTpMsgProg.MsgSis)
 				mRetorno = Etiquetas80.eRetorno.TrataErro
 				Exit Sub
 			End If
@@ -261,7 +261,7 @@ TrataSaida:
 		Exit Sub
 		
 TrataErro: 
-		xRetorno = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Edita", eTpMsgProg.MsgSis)
+		xRetorno = oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Edita", eTpMsgProg.MsgSis)
 		mRetorno = Etiquetas80.eRetorno.TrataErro
 		Resume TrataSaida
 	End Sub
@@ -294,7 +294,7 @@ TrataErro:
 				'Executa a query
 				mCnx.Execute(CStr(.CR_SQLGerado))
 			Else
-				xRetorno = oErr.CR_ExibeErros(Etiquetas80.eErr.errMtdErroTraducao, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Exclui", eTpMsgProg.MsgSis)
+				xRetorno = oErr.CR_ExibeErros(Etiquetas80.eErr.errMtdErroTraducao, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: Exclui", eTpMsgProg.MsgSis)
 				mRetorno = Etiquetas80.eRetorno.TrataErro
 				Exit Sub
 			End If
@@ -306,7 +306,7 @@ TrataSaida:
 		Exit Sub
 		
 TrataErro: 
-		xRetorno = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Exclui", eTpMsgProg.MsgSis)
+		xRetorno = oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Exclui", eTpMsgProg.MsgSis)
 		mRetorno = Etiquetas80.eRetorno.TrataErro
 		Resume TrataSaida
 	End Sub
@@ -355,7 +355,7 @@ TrataErro:
 				'Executa a query
 				mCnx.Execute(CStr(.CR_SQLGerado))
 			Else
-				xRetorno = oErr.CR_ExibeErros(Etiquetas80.eErr.errMtdErroTraducao, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Inclui", eTpMsgProg.MsgSis)
+				xRetorno = oErr.CR_ExibeErros(Etiquetas80.eErr.errMtdErroTraducao, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: Inclui", eTpMsgProg.MsgSis)
 				mRetorno = Etiquetas80.eRetorno.TrataErro
 				Exit Sub
 			End If
@@ -367,7 +367,7 @@ TrataSaida:
 		Exit Sub
 		
 TrataErro: 
-		xRetorno = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Inclui", eTpMsgProg.MsgSis)
+		xRetorno = oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Inclui", eTpMsgProg.MsgSis)
 		mRetorno = Etiquetas80.eRetorno.TrataErro
 		Resume TrataSaida
 	End Sub
@@ -413,14 +413,14 @@ TrataErro:
 		Sql = ""
 		
 		If mCnx Is Nothing Then
-			xRetorno = oErr.CR_ExibeErros(Etiquetas80.eErr.errBDConexaoNaoAberta, "", 16, "Método: MontaSet", eTpMsgProg.MsgProg)
+			xRetorno = oErr.CR_ExibeErros(Etiquetas80.eErr.errBDConexaoNaoAberta, "", vbCritical, "Método: MontaSet", eTpMsgProg.MsgProg)
 			mRetorno = Etiquetas80.eRetorno.TrataErro
 			Exit Sub
 		End If
 		
 		
 		If mTipoBanco = Etiquetas80.eTipoConexao.tpNoValid Then
-			xRetorno = oErr.CR_ExibeErros(Etiquetas80.eErr.errBDTipoConexaoInvalida, "", 16, "Método: MontaSet", eTpMsgProg.MsgProg)
+			xRetorno = oErr.CR_ExibeErros(Etiquetas80.eErr.errBDTipoConexaoInvalida, "", vbCritical, "Método: MontaSet", eTpMsgProg.MsgProg)
 			mRetorno = Etiquetas80.eRetorno.TrataErro
 			Exit Sub
 		End If
@@ -446,7 +446,7 @@ TrataErro:
 				'Executa a query
 				mDset = mCnx.Execute(CStr(.CR_SQLGerado))
 			Else
-				xRetorno = oErr.CR_ExibeErros(Etiquetas80.eErr.errMtdErroTraducao, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: MontaSet", eTpMsgProg.MsgSis)
+				xRetorno = oErr.CR_ExibeErros(Etiquetas80.eErr.errMtdErroTraducao, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: MontaSet", eTpMsgProg.MsgSis)
 				mRetorno = Etiquetas80.eRetorno.TrataErro
 				Exit Sub
 			End If
@@ -470,7 +470,7 @@ TrataErro:
 		If Err.Number = -2147217865 Then
 			mRetorno = Etiquetas80.eRetorno.TrataErro
 		Else
-			xRetorno = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: MontaSet", eTpMsgProg.MsgSis)
+			xRetorno = oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: MontaSet", eTpMsgProg.MsgSis)
 			mRetorno = Etiquetas80.eRetorno.TrataErro
 			Resume TrataSaida
 		End If
@@ -513,7 +513,7 @@ TrataErro:
 ' If a field cannot be read, the fields copied before it keep their new values and Retorno becomes
 ' TrataErro.
 TrataErro: 
-		xRetorno = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: MoveDados", eTpMsgProg.MsgSis)
+		xRetorno = oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: MoveDados", eTpMsgProg.MsgSis)
 		mRetorno = Etiquetas80.eRetorno.TrataErro
 	End Sub
 	
