@@ -27,7 +27,7 @@ L0:
 L1:
         Dim X As Short
 
-        X = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Operação", 0)
+        X = oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Operação", 0)
 
         Resume L0
 

@@ -185,7 +185,7 @@ L0:
         Exit Sub
 ' After showing the error it resumes at L0, so lfLoading is always reset.
 L1:
-        CRLibDicion.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Busca Tabela", 0)
+        CRLibDicion.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Busca Tabela", 0)
         Resume L0
     End Sub
     Private Sub PL1_Change(ByVal Indice As Short, ByVal Status As Boolean) Handles PL1.Change

@@ -22,7 +22,7 @@ Exit_Renamed:
         '
 Err_Renamed: 
         ' After the error is shown, control goes to the exit so the mouse pointer is reset.
-        Dim Resp As Short = CRLibDicion.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Operação", 0)
+        Dim Resp As Short = CRLibDicion.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Operação", 0)
         Resume Exit_Renamed
         '
     End Sub

@@ -918,7 +918,7 @@ PROXIMO:
         Exit Sub
 
 Erro_ToolBar:
-        liRet = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Operação", 0)
+        liRet = oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Operação", 0)
         Resume PROXIMO
 
     End Sub

@@ -33,7 +33,7 @@ Fim:
         MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 L1:
-        Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Operação", 0)
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Operação", 0)
         Resume Fim
     End Sub
 

@@ -50,7 +50,7 @@ DeuErro:
 		
 TrataErro: 
 		Dim I_Msg As Short
-        I_Msg = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Operação", 0)
+        I_Msg = oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Operação", 0)
         ' EXIBE A MENSAGEM DE ERRO
         Resume DeuErro
 		
@@ -167,7 +167,7 @@ End Sub
 		If Not rptImprime.Action(1) Then
 			' A False result is reported with the report manager's own code and message; raised
 			' errors go to DeuErroInesperado instead.
-			I_Msg = oErr.CR_ExibeErros(rptImprime.CodErro, rptImprime.MsgErro, 16, "Impressão", 0)
+			I_Msg = oErr.CR_ExibeErros(rptImprime.CodErro, rptImprime.MsgErro, vbCritical, "Impressão", 0)
 		End If
 		
 FimImprime: 

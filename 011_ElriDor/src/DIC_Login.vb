@@ -135,7 +135,7 @@ Sai_CRTBar_Click:
         Exit Sub
 
 Erro_CRTBar_Click:
-        X = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Operação", 0)
+        X = oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Operação", 0)
         Resume Sai_CRTBar_Click
         Resume
     End Sub

@@ -121,7 +121,7 @@ Sai:
     Exit Sub
 
 Trata_Erro:
-    iRet = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Operação", 0)
+    iRet = oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Operação", 0)
     Resume Sai
     Resume
 

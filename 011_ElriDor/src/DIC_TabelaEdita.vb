@@ -207,7 +207,7 @@ L0:
 		Exit Sub
 
 L1:
-		oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Busca Tabela", 0)
+		oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Busca Tabela", 0)
 		' Resuming at L0 clears the loading flag and restores the pointer even after an error.
 		Resume L0
 

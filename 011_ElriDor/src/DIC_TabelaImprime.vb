@@ -93,7 +93,7 @@ Imprime_Acao:
             If (opRel(2).Value = True) And (fImpPorPadrao = 0) Then
                 GoTo Imporet
             End If
-			Call oErr.CR_ExibeErros(oRPT.CodErro, oRPT.MsgErro, 16, "Impressão", 0)
+			Call oErr.CR_ExibeErros(oRPT.CodErro, oRPT.MsgErro, vbCritical, "Impressão", 0)
 		End If
 
 ' Every path ends here, so the hourglass set earlier is reset even after an error.
@@ -102,7 +102,7 @@ Imprime_Exit:
 		Exit Sub
 
 Imprime_Erro: 
-		Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Impressão", 0)
+		Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Impressão", 0)
 		Resume Imprime_Exit
 
 	End Sub
@@ -122,7 +122,7 @@ CRTBAR1_Exit:
 		Exit Sub
 
 CRTBAR1_Erro: 
-		Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Operação", 0)
+		Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Operação", 0)
 		Resume CRTBAR1_Exit
 	End Sub
 

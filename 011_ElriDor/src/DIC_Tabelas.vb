@@ -117,7 +117,7 @@ Fim_Dic_Tabelas_Barra_Botao:
 		'=======================
 Erro_Dic_Tabelas_Barra_Botao: 
 		
-		Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Operação", 0)
+		Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Operação", 0)
 		Resume Fim_Dic_Tabelas_Barra_Botao
 	End Sub
 	

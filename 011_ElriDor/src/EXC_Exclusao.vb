@@ -1599,7 +1599,7 @@ Fim:
 
 Trata_Erro:
         Dim i As Short ' Codigo de Erro
-        i = CRLibDicion.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Operação", vbOKOnly)
+        i = CRLibDicion.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Operação", vbOKOnly)
         Resume Fim
     End Sub
 

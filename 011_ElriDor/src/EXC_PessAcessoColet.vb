@@ -698,7 +698,7 @@ Finaliza:
         ' 31165:
 TrataErro:
         ' 31170:
-        Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Operação", 0)
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Operação", 0)
         ' 31175:
         Resume Finaliza
     End Sub

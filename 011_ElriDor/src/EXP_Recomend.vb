@@ -20,7 +20,7 @@ End Select
 ' Normal and error paths both end here, so the pointer always resets.
 L0: MousePointer = 0
     Exit Sub
-L1: oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Operação", 0)
+L1: oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Operação", 0)
     Resume L0
 End Sub
 Private Sub Form_Load() Handles MyBase.Load

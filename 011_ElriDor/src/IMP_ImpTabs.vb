@@ -767,7 +767,7 @@ Trata_Fim:
         Exit Sub
 
 Trata_Erro:
-        oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Operação", 0)
+        oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Operação", 0)
         Resume Trata_Fim
     End Sub
 

@@ -69,7 +69,7 @@ Class o77EmlControleAviso
         Exit Sub
 
 Err_Salva:
-        MsgBox6("(" & Err.Number & ")-" & Err.Description, 16, "Método: Salva")
+        MsgBox6("(" & Err.Number & ")-" & Err.Description, vbCritical, "Método: Salva")
         mvarRetorno = 2
     End Sub
 

@@ -159,7 +159,7 @@ Friend Class oEmpresa
 		mSQL = ""
 
 		If mvarCn Is Nothing Then
-			MsgBox6("oEmpresa:Banco de Dados não informado!", 16, "Método: MontaSet")
+			MsgBox6("oEmpresa:Banco de Dados não informado!", vbCritical, "Método: MontaSet")
 			mvarRetorno = 2
 			Exit Sub
 		End If

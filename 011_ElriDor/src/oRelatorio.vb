@@ -89,7 +89,7 @@ Class oRelatorio
 
         Exit Sub
 Err_Salva:
-        MsgBox6("(" & Err.Number & ")-" & Err.Description, 16, "Método: Exclui")
+        MsgBox6("(" & Err.Number & ")-" & Err.Description, vbCritical, "Método: Exclui")
         mvarRetorno = 2
 
     End Sub
@@ -100,7 +100,7 @@ Err_Salva:
         mSQL = ""
 
         If mvarCn Is Nothing Then
-            MsgBox6("oRelatorio:Banco de Dados não informado!", 16, "Método: MontaSet")
+            MsgBox6("oRelatorio:Banco de Dados não informado!", vbCritical, "Método: MontaSet")
             mvarRetorno = 2
             Exit Sub
         End If
@@ -134,7 +134,7 @@ Err_Salva:
         Exit Sub
 
 Err_MontaSet:
-        MsgBox6("(" & Err.Number & ")-" & Err.Description, 16, "Método: MontaSet")
+        MsgBox6("(" & Err.Number & ")-" & Err.Description, vbCritical, "Método: MontaSet")
         mvarRetorno = 2
     End Sub
     ''' <summary>
@@ -158,7 +158,7 @@ Err_MontaSet:
 
         If rs.EOF Then
             If pModo <> 1 Then
-                MsgBox6("Tabela não existe!", 16, "Método: Salva")
+                MsgBox6("Tabela não existe!", vbCritical, "Método: Salva")
                 mvarRetorno = 3
                 GoTo Fim
 
@@ -174,7 +174,7 @@ Err_MontaSet:
 
         Else
             If pModo = 1 Then
-                MsgBox6("Tabela já existe!", 16, "Método: Salva")
+                MsgBox6("Tabela já existe!", vbCritical, "Método: Salva")
                 mvarRetorno = 3
                 GoTo Fim
 
@@ -194,7 +194,7 @@ Err_MontaSet:
 
 Err_Salva:
 
-        MsgBox6("(" & Err.Number & ")-" & Err.Description, 16, "Método: Salva")
+        MsgBox6("(" & Err.Number & ")-" & Err.Description, vbCritical, "Método: Salva")
         mvarRetorno = 2
         Resume Fim
 
@@ -233,7 +233,7 @@ Fim:
 ' The message is shown first. Error number 5 then skips the failing field, which keeps its old
 ' value.
 Err_MoveDados:
-        MsgBox6("(" & Err.Number & ")-" & Err.Description, 16, "Método: MoveDados")
+        MsgBox6("(" & Err.Number & ")-" & Err.Description, vbCritical, "Método: MoveDados")
         Select Case Err.Number
             Case 5 'Campo não encontrado
                 Resume Next
@@ -260,7 +260,7 @@ Err_MoveDados:
         Exit Sub
 
 Err_LeProximo:
-        MsgBox6("(" & Err.Number & ")-" & Err.Description, 16, "Método: LeProximo")
+        MsgBox6("(" & Err.Number & ")-" & Err.Description, vbCritical, "Método: LeProximo")
         mvarRetorno = 2
     End Sub
 End Class
