@@ -68,7 +68,7 @@ Partial Friend Class MDICustom
             If CR_f76CarregaEmpresasUsuario() Then
                 ' With no branches set up, the message is shown and the window unloads.
                 If oModObj.CR_fCadFilialVazio() Then
-                    Call oErr.CR_Msg(149, 16, "Inicialização")
+                    Call oErr.CR_Msg(149, vbCritical, "Inicialização")
                     GoTo AcessoFim
                 End If
                 ' Option 3 stays hidden unless the custom ID is "CST0083".

@@ -427,7 +427,7 @@ Trata_Erro:
 		pLstFil.Clear()
 		' An empty result shows message 149 and leaves the list cleared.
 		If rs.EOF Then
-			ErrNum = oErr.CR_Msg(149, 16, "Filiais")
+			ErrNum = oErr.CR_Msg(149, vbCritical, "Filiais")
 		Else
 			Do Until rs.EOF
 				pLstFil.AddItem(oLib.CR_fAjustaDireita(rs.Fields("FilNroFilial").Value, 4, "0") & " - " & rs.Fields("filNomeFilial").Value, -1)
@@ -471,7 +471,7 @@ Trata_Erro:
 		
 		pLstLot.Clear()
 		If rs.EOF Then
-			ErrNum = oErr.CR_Msg(149, 16, "Lotações")
+			ErrNum = oErr.CR_Msg(149, vbCritical, "Lotações")
 		Else
 			Do Until rs.EOF
 				pLstLot.AddItem(rs.Fields("lotCodlotacao").Value & " - " & rs.Fields("lotDenominacao").Value, -1)

@@ -509,7 +509,7 @@ Tratar_Erro:
 
         ' An empty result shows message 149, skips setting ListIndex and leaves the list empty.
         If vRs.EOF Then
-            vResp = oErr.CR_Msg(149, 16, "Filiais")
+            vResp = oErr.CR_Msg(149, vbCritical, "Filiais")
             GoTo Saida
         End If
 
@@ -557,7 +557,7 @@ Tratar_Erro:
         pLstLot.Clear()
 
         If vRs.EOF Then
-            vResp = oErr.CR_Msg(149, 16, "Lotações")
+            vResp = oErr.CR_Msg(149, vbCritical, "Lotações")
             GoTo Saida
         End If
 

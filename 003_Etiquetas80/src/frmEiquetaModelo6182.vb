@@ -221,7 +221,7 @@ Trata_Erro:
             Call CR77Lib.oFAD.CR_fGetParamGEF(0, "", 0, 2000, sValor)
             '
             If Val(Trim(sValor)) = 0 Then
-                I = CR77Lib.oErr.CR_Msg(47, 16, "Parâmetro Global 2000")
+                I = CR77Lib.oErr.CR_Msg(47, vbCritical, "Parâmetro Global 2000")
             End If
         End If
 
@@ -301,7 +301,7 @@ SAIDA:
             ' A nonzero result means the competence is invalid, and the user is sent back to the
             ' payroll tab.
             If CR77Lib.oLib.CR_fValidaCompetencia(CStr(CRLib80.CRBiblioteca.GetTextBoxValue(mskCompetencia))) <> 0 Then
-                Call CR77Lib.oErr.CR_Msg(535, 16, "Crítica")
+                Call CR77Lib.oErr.CR_Msg(535, vbCritical, "Crítica")
                 TabStrip1.SelectedItem = TabStrip1.Tabs(iIdxFolha)
                 mskCompetencia.SetFocus()
                 Exit Sub
@@ -369,7 +369,7 @@ SAIDA:
     End Sub
     '
     Private Sub PL1_TrapError(ByVal Tipo As Short, ByVal CodErro As Integer, ByVal Descricao As String, ByVal OndeOcorreu As String)
-        CR77Lib.oErr.CR_TrataErros(CodErro, Descricao, 16, "Picklist")
+        CR77Lib.oErr.CR_TrataErros(CodErro, Descricao, vbCritical, "Picklist")
         MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
     End Sub
     '
@@ -414,7 +414,7 @@ SAIDA:
 
             If iSelecionado = 0 Then
                 ' 02244
-                iIndex = CR77Lib.oErr.CR_Msg(267, 16, "Crítica")
+                iIndex = CR77Lib.oErr.CR_Msg(267, vbCritical, "Crítica")
                 TabStrip1.SelectedItem = TabStrip1.Tabs(iIdxFolha)
                 mskCompetencia.SetFocus()
                 Exit Sub
@@ -428,7 +428,7 @@ SAIDA:
             ' triggers message 126.
             If vFiltros(iIdxRubri).Grupo = True And Val(txtCodGrupo(1).Text) = 0 And vFiltros(iIndex).Dados = 11 Then
                 ' 02908
-                iIndex = CR77Lib.oErr.CR_Msg(126, 16, "Crítica")
+                iIndex = CR77Lib.oErr.CR_Msg(126, vbCritical, "Crítica")
                 TabStrip1.SelectedItem = TabStrip1.Tabs(iIdxRubri)
                 txtCodGrupo(1).SetFocus()
                 Exit Sub

@@ -687,13 +687,13 @@ TrataErro:
 			
 			'Controle para recupera Referencia e valor e testar se aceita o sinal
 			If mmovReferencia > vRefMax Or mmovReferencia < vRefMin Then
-				Call oErr.CR_Msg(537, 16, "Crítica - Matricula: " & mmovNroMatrExterno)
+				Call oErr.CR_Msg(537, vbCritical, "Crítica - Matricula: " & mmovNroMatrExterno)
 				mvarRetorno = 2
 				GoTo FIM
 			End If
 			
 			If mmovValor > vValMax Or mmovValor < vValMin Then
-				Call oErr.CR_Msg(538, 16, "Crítica - Matricula: " & mmovNroMatrExterno)
+				Call oErr.CR_Msg(538, vbCritical, "Crítica - Matricula: " & mmovNroMatrExterno)
 				mvarRetorno = 2
 				GoTo FIM
 			End If
@@ -750,23 +750,23 @@ TrataErro:
 			' even though 5 alone would pass.
 			If mvarFlagSoma Then
 				If mmovReferencia + vRefPessoa > vRefMax Or mmovReferencia + vRefPessoa < vRefMin Then
-					Call oErr.CR_Msg(537, 16, "Crítica - Matricula: " & mmovNroMatrExterno)
+					Call oErr.CR_Msg(537, vbCritical, "Crítica - Matricula: " & mmovNroMatrExterno)
 					mvarRetorno = 2
 					GoTo FIM
 				End If
 				If (mmovValor + vValPessoa) > vValMax Or (mmovValor + vValPessoa) < vValMin Then
-					Call oErr.CR_Msg(538, 16, "Crítica - Matricula: " & mmovNroMatrExterno)
+					Call oErr.CR_Msg(538, vbCritical, "Crítica - Matricula: " & mmovNroMatrExterno)
 					mvarRetorno = 2
 					GoTo FIM
 				End If
 			Else
 				If mmovReferencia > vRefMax Or mmovReferencia < vRefMin Then
-					Call oErr.CR_Msg(537, 16, "Crítica - Matricula: " & mmovNroMatrExterno)
+					Call oErr.CR_Msg(537, vbCritical, "Crítica - Matricula: " & mmovNroMatrExterno)
 					mvarRetorno = 2
 					GoTo FIM
 				End If
 				If mmovValor > vValMax Or mmovValor < vValMin Then
-					Call oErr.CR_Msg(538, 16, "Crítica - Matricula: " & mmovNroMatrExterno)
+					Call oErr.CR_Msg(538, vbCritical, "Crítica - Matricula: " & mmovNroMatrExterno)
 					mvarRetorno = 2
 					GoTo FIM
 				End If

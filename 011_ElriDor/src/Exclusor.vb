@@ -39,14 +39,14 @@ Module Exclusor
         ' message 5 and returns False.
         If pRunning Then
             vRetorno = 5
-            oErr.CR_Msg(vRetorno, 16, "Inicialização")
+            oErr.CR_Msg(vRetorno, vbCritical, "Inicialização")
             Exit Function
         End If
         ' The company name must be set before the parameters are read, because every Case below
         ' falls back to I_sCodEmp.
         If I_sEmpNome = "" Then
             'Empresa não informada!
-            oErr.CR_Msg(504, 16, "Inicialização")
+            oErr.CR_Msg(504, vbCritical, "Inicialização")
             Exit Function
         End If
         'módulo
@@ -58,7 +58,7 @@ Module Exclusor
             ' with the function still False.
             If .Retorno = 1 Then    'erro de acesso
                 vRetorno = 23
-                oErr.CR_Msg(vRetorno, 16, "Inicialização")
+                oErr.CR_Msg(vRetorno, vbCritical, "Inicialização")
                 Exit Function
             ElseIf .Retorno = 2 Then    'erro de conteudo
                 Call MsgBox6("Erro nos Parâmetros de Inicialização!", MsgBoxStyle.Critical, "Inicialização")
@@ -340,7 +340,7 @@ CR_Err:
         Rst = I_Db.Execute(Sql)
         ' With no branches, message 149 is shown and the combo is left untouched.
         If Rst.EOF = True Then
-            oErr.CR_Msg(149, 16, "Filiais")
+            oErr.CR_Msg(149, vbCritical, "Filiais")
         Else
             If pModo = 1 Then
                 pCbFil.AddItem("TODAS", -1)
