@@ -597,7 +597,7 @@ fim_salva:
 trata_erro: 
         ' When the error handler answers 4, the existence check is tried again if it did not
         ' complete, else the insert or update from grava_registro. Any other answer ends with Retorno 2.
-        If oErr.CR_TrataErros(Err.Number, Err.Description, 0, "Método: Salva") = 4 Then
+        If oErr.CR_TrataErros(Err.Number, Err.Description, 0, "Método: Salva") = vbRetry Then
             If mvarDsetAux Is Nothing Then Resume verifica_registro
             Resume grava_registro
         End If
@@ -682,7 +682,7 @@ fim_salva:
 trata_erro: 
         ' An answer of 4 from the error handler retries the write from grava_registro. Otherwise
         ' Retorno is 2.
-        If oErr.CR_TrataErros(Err.Number, Err.Description, 0, "Método: ConsultaSalva") = 4 Then
+        If oErr.CR_TrataErros(Err.Number, Err.Description, 0, "Método: ConsultaSalva") = vbRetry Then
             Resume grava_registro
         End If
         mvarRetorno = 2
@@ -763,7 +763,7 @@ Altera_erro:
 		Exit Sub
 		
 trata_erro: 
-		If oErr.CR_TrataErros(Err.Number, Err.Description, 0, "Método: MoveDados") = 5 Then
+		If oErr.CR_TrataErros(Err.Number, Err.Description, 0, "Método: MoveDados") = vbIgnore Then
 			Resume Next
 		End If
 		
@@ -818,7 +818,7 @@ trata_erro:
 		Exit Sub
 		
 trata_erro: 
-		If oErr.CR_TrataErros(Err.Number, Err.Description, 0, "Método: sMoveDadosCons") = 5 Then
+		If oErr.CR_TrataErros(Err.Number, Err.Description, 0, "Método: sMoveDadosCons") = vbIgnore Then
 			Resume Next
 		End If
 		
@@ -1146,7 +1146,7 @@ trata_erro:
 		Exit Sub
 		
 trata_erro: 
-		If oErr.CR_TrataErros(Err.Number, Err.Description, 0, "Método: sMoveDadosClausulaCons") = 5 Then
+		If oErr.CR_TrataErros(Err.Number, Err.Description, 0, "Método: sMoveDadosClausulaCons") = vbIgnore Then
 			Resume Next
 		End If
 		

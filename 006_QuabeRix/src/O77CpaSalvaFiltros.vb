@@ -353,7 +353,7 @@ Trata_Fim:
 Trata_Err:
         ' A result of 4 from the error dialog repeats the statement from Monta_Sql. Any other
         ' result ends the call with Retorno 2.
-        If CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Salva", 0) = 4 Then
+        If CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Salva", 0) = vbRetry Then
             Resume Monta_Sql
         Else
             mRetorno = 2

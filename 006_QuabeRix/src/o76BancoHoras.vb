@@ -499,7 +499,7 @@ Erro_Salva:
 		' A return of 4 from the error handler resumes at Reexecuta. The statement and every
 		' parameter are rebuilt from the current field values, and the insert runs again with no
 		' count of attempts.
-		If oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Salva", 0) = 4 Then
+		If oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Salva", 0) = vbRetry Then
 			Resume Reexecuta
 		End If
 		' Any other handler result ends the insert with Retorno 2.

@@ -475,7 +475,7 @@ Fim:
 TrataErro: 
 		' When CR_ExibeErros returns 4, control goes back to Inicio and the whole statement is
 		' rebuilt and run again.
-		If CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Salva", 0) = 4 Then Resume Inicio
+		If CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Salva", 0) = vbRetry Then Resume Inicio
 		mRetorno = 2
 		Resume Fim
     End Sub
@@ -603,7 +603,7 @@ Inicio:
 Fim:
 		Exit Sub
 TrataErro: 
-		If CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Salva", 0) = 4 Then Resume
+		If CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Salva", 0) = vbRetry Then Resume
 		mRetorno = 2
 		Resume Fim
 	End Sub

@@ -348,7 +348,7 @@ saida:
 
 ErrorHandler:
 
-        If oErr.CR_ExibeErros(Err.Number,Err.Description,,"Método: Salva",0) = 4 Then
+        If oErr.CR_ExibeErros(Err.Number,Err.Description,,"Método: Salva",0) = vbRetry Then
             Resume Reaplica
         End If
 

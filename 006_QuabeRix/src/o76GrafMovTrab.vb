@@ -325,7 +325,7 @@ Select Case pModo
 Fim_Salva:
         Exit Sub
 Erro_Salva:
-        If oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Salva", 0) = 4 Then
+        If oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Salva", 0) = vbRetry Then
             Resume Retry
         End If
         mRetorno = 2
@@ -446,7 +446,7 @@ RetrySalvaDireto:
 Fim_SalvaDireto:
         Exit Sub
 Erro_SalvaDireto:
-        If oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Salva", 0) = 4 Then
+        If oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Salva", 0) = vbRetry Then
             Resume RetrySalvaDireto
         End If
         mRetorno = 2

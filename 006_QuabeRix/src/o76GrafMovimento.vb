@@ -486,7 +486,7 @@ Salva_Error:
 		
 		' A return of 4 from the error display means retry. Resume runs the failing statement
 		' again.
-		If CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Salva", 0) = 4 Then
+		If CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Salva", 0) = vbRetry Then
 			' tentar novamente
 			Resume 
 		End If
@@ -624,7 +624,7 @@ Salva_Fim:
 		
 Salva_Error: 
 		
-		If CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Salva", 0) = 4 Then
+		If CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Salva", 0) = vbRetry Then
 			' tentar novamente
 			Resume 
 		End If

@@ -402,7 +402,7 @@ Sair:
 		Exit Sub
 TrataErro: 
 		' When the error dialog returns 4, the statement is rebuilt and executed again.
-		If CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Salva", 0) = 4 Then
+		If CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Salva", 0) = vbRetry Then
 			Resume MontaSql
 		End If
 		

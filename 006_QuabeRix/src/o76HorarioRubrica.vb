@@ -390,7 +390,7 @@ Salva_Sai:
 		
 Salva_Error: 
 		' When the error dialog returns 4, Resume runs the failing statement again.
-		If CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Salva", 0) = 4 Then
+		If CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Salva", 0) = vbRetry Then
 			Resume 
 		End If
 		

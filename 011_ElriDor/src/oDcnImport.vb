@@ -198,7 +198,7 @@ CleanUp:
 
 TrataErro:
 
-        If oErr.CR_TrataErros(Err.Number, Err.Description, 0, "Método: Salva") = 4 Then
+        If oErr.CR_TrataErros(Err.Number, Err.Description, 0, "Método: Salva") = vbRetry Then
 
             Resume Grava
 

@@ -337,7 +337,7 @@ Err_Salva:
 
 		' Code 4 from the handler retries the statement that failed. Error 3021 skips that
 		' statement and carries on with the next one.
-		If CR_TrataErros(Err.Number, Err.Description, 0, "Método: Salva") = 4 Then
+		If CR_TrataErros(Err.Number, Err.Description, 0, "Método: Salva") = vbRetry Then
 			Resume  'Erro sequencia - detectado na Classe
 		ElseIf Err.Number = 3021 Then
 			Resume Next 'Usuario detectado no classe tratada em Value
