@@ -3,8 +3,9 @@ Option Explicit On
 
 Partial Friend Class f77ESOS2205AltCadVinc
 
-    ' The queries of the .9 piece name the session's connection and database kind bare, as members
-    ' of HSIS (that file's Imports CR77LibLogin.HSIS cannot bring a variable's members).
+    ' The queries of f77ESOS2205AltCadVinc.GetDataAltHistCargoSalarioGratif.vb name the session's
+    ' connection and database kind bare, as members of HSIS (an Imports CR77LibLogin.HSIS could not
+    ' bring a variable's members).
     Private ReadOnly Property BDConexao() As ADODB.Connection
         Get
             Return HSIS.BDConexao
