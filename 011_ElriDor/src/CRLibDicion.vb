@@ -108,7 +108,7 @@ Module CRLibDicion
 
     Public LoginInternoOK As Boolean
 
-    ' GetPrivateProfileString and WritePrivateprofileString (kernel32's INI files) are in CRLibDicion.2.vb.
+    ' GetPrivateProfileString and WritePrivateprofileString (kernel32's INI files) are in CRLibDicion.Complementos.vb.
 
     Public Const DB_SYSTEMOBJECT As Integer = -2147483646
 
@@ -147,7 +147,7 @@ Module CRLibDicion
     Public Const SWP_SHOWWINDOW As Short = &H40S
 
     Public Declare Function FindWindow Lib "user32" Alias "FindWindowA" (ByVal lpClassName As Integer, ByVal lpWindowName As String) As Integer
-    ' GetTickCount and GetLastInputInfo (the inactivity lock's clock) are in CRLibDicion.2.vb.
+    ' GetTickCount and GetLastInputInfo (the inactivity lock's clock) are in CRLibDicion.Complementos.vb.
 
     Public Function CR_fGetNomeComputador() As String
         On Error Resume Next
