@@ -115,7 +115,7 @@ L_FIM:
 L_Erro:
         ' A result of 5 continues after the failing statement. Anything else leaves through L_FIM
         ' without deleting.
-        Select Case oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "sLimpa_Restricao_EFL - Linha: " & CStr(Erl()), 0)
+        Select Case oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "sLimpa_Restricao_EFL - Linha: " & CStr(Erl()), 0)
             Case 5 : Resume Next
         End Select
         Resume L_FIM

@@ -106,7 +106,7 @@ Partial Module B_FiltrosNovo
         Exit Sub
 
 TrataErro:
-        Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "sCarregaDados", 0)
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "sCarregaDados", 0)
     End Sub
 
     ''' <summary>

@@ -368,7 +368,7 @@ L_Erro:
             Resume Next
         End If
         '
-        iRetorno = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "sMonta_Restricao_EFL - Linha: " & Erl, 0)
+        iRetorno = oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "sMonta_Restricao_EFL - Linha: " & Erl, 0)
         ' When the error display returns 5, the failing statement is skipped and processing
         ' continues. Any other return goes to L_Sair.
         If iRetorno = 5 Then

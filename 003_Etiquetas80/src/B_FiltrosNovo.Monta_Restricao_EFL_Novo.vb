@@ -281,7 +281,7 @@ L1:
 
 msg_erro:
 
-        iResp = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "sMonta_Restricao_EFL_Novo - Linha: " & CStr(Erl), 0)
+        iResp = oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "sMonta_Restricao_EFL_Novo - Linha: " & CStr(Erl), 0)
 
         ' A response of 5 resumes at the statement after the one that failed. Any other response
         ' goes to cleanup at L1.

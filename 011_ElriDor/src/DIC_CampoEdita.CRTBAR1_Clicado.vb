@@ -69,7 +69,7 @@ Sai_CRTBAR1_Clicado:
         Exit Sub
 
 Erro_CRTBAR1_Clicado:
-        CRLibDicion.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Operação", 0)
+        CRLibDicion.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Operação", 0)
         Resume Sai_CRTBAR1_Clicado
     End Sub
 

@@ -50,7 +50,7 @@ Fim_cmdPesquisa:
         Exit Sub
 
 Erro_cmdPesquisa:
-        Call CRLibDicion.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Pesquisa", 0)
+        Call CRLibDicion.oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Pesquisa", 0)
         Resume Fim_cmdPesquisa
     End Sub
 

@@ -53,7 +53,7 @@ Fim_sListaTabelas:
 		Exit Sub
 
 Erro_sListaTabelas:
-		Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Lista Tabelas", 0)
+		Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Lista Tabelas", 0)
 		Resume Fim_sListaTabelas
 	End Sub
 
