@@ -26,16 +26,16 @@ Public Class ImportacaoDeOutroBDTests
         oOrig.Close()
     End Sub
 
-    ''' <summary>Login, Utilitários ▸ Importação via outro BD, and the connection to "origemimp".</summary>
-    Private Shared Function Conecta(s As Sessao) As IMP_ImpTabs
-        s.Acoes("DIC_ConexaoIndep") = Sub(f) Sessao.ConectaDSN(f, "origemimp")
+    ''' <summary>Login, Utilitários ▸ Importação via outro BD, and the connection to the origin pDsn.</summary>
+    Friend Shared Function Conecta(s As Sessao, Optional pDsn As String = "origemimp") As IMP_ImpTabs
+        s.Acoes("DIC_ConexaoIndep") = Sub(f) Sessao.ConectaDSN(f, pDsn)
         s.Entra()
         File.Delete(CRLibCnx.I_sSisPath.Replace("\", "/") & "DbExp70.ini")
         s.MDI.mnuToolOpc_003.PerformClick()
         Dim oImp As IMP_ImpTabs = Global.ElriDor.My.MyProject.Forms.IMP_ImpTabs
         oImp.optBDConvCnx(1).Value = True
         oImp.cmdConectaBDConv.PerformClick()
-        Assert.Equal("Conectado: origemimp (POSTGRESQL)", oImp.lblConvStatus.Caption)
+        Assert.Equal("Conectado: " & pDsn & " (POSTGRESQL)", oImp.lblConvStatus.Caption)
         Return oImp
     End Function
 

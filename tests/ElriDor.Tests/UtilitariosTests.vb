@@ -298,14 +298,7 @@ Public Class UtilitariosTests
 
         Try
             Using s As New Sessao()
-                s.Acoes("DIC_ConexaoIndep") = Sub(f) Sessao.ConectaDSN(f, "origem")
-                s.Entra()
-                File.Delete(CRLibCnx.I_sSisPath.Replace("\", "/") & "DbExp70.ini")
-                s.MDI.mnuToolOpc_003.PerformClick()
-                Dim oImp As IMP_ImpTabs = Global.ElriDor.My.MyProject.Forms.IMP_ImpTabs
-                oImp.optBDConvCnx(1).Value = True
-                oImp.cmdConectaBDConv.PerformClick()
-                Assert.Equal("Conectado: origem (POSTGRESQL)", oImp.lblConvStatus.Caption)
+                Dim oImp As IMP_ImpTabs = ImportacaoDeOutroBDTests.Conecta(s, "origem")
                 Assert.Equal({"DCN_RELATORIO"}, oImp.List1.Items.Cast(Of Object).Select(Function(x) x.ToString()))
                 Assert.True(oImp.List1.get_Selected(0))
                 oImp.cmdProcessa.PerformClick()
