@@ -34,9 +34,10 @@ for dll in $(find tests -path '*/bin/*' -name '*.Tests.dll' | sort); do
         BelneTecAPI) files=belnetec.sql ;;
         *) files=$(cd db && ls 2>/dev/null | grep -ix "${part%80}.sql") ;;
     esac
+    echo "== $part $(date +%T)"  # where a run stands, when its output is cut
     export DB_NAME=test_${part,,} DB_FILES="$files"
     bash db/start.sh --reset >/dev/null || { echo "db/start.sh failed for $part"; failed=$((failed + 1)); continue; }
-    out=$(cd "$(dirname "$dll")" && "${xvfb[@]}" mono "$runner" "$(basename "$dll")" -noshadow 2>&1)
+    out=$(cd "$(dirname "$dll")" && timeout 1800 "${xvfb[@]}" mono "$runner" "$(basename "$dll")" -noshadow 2>&1)
     echo "$out"
     summary=$(echo "$out" | grep -oE 'Total: [0-9]+, Errors: [0-9]+, Failed: [0-9]+, Skipped: [0-9]+' | tail -1)
     if [ -z "$summary" ]; then
