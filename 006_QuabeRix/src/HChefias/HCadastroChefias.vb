@@ -841,12 +841,6 @@ Public Class HCadastroChefias
                 Exit Try
             End If
 
-            ' A blank company returns Nothing, not an empty collection, so callers must check for
-            ' it.
-            If pCodEmp.Trim = "" Then
-                Return Nothing
-            End If
-
             ' The level is kept so callers can read it through NivelChefia after the search.
             mNivelChefia = GetNivelChefia(pCodPessoaSuperv)
             mvarPos = mNivelChefia * 12
@@ -891,7 +885,10 @@ Public Class HCadastroChefias
                 mvarSQL = mvarSQL & " AND tppPesFisCadastro =" & CInt(pTipoCadastro)
             End If
 
-            mvarSQL = mvarSQL & " AND mteCodEmpresa='" & Replace(pCodEmp, "'", "''") & "'"
+            ' A blank company means all companies.
+            If pCodEmp.Trim <> "" Then
+                mvarSQL = mvarSQL & " AND mteCodEmpresa='" & Replace(pCodEmp, "'", "''") & "'"
+            End If
 
             If mSubordinadosDiretos Then
                 ' Direct subordinates sit exactly one level below. Example: a supervisor at level
@@ -1012,7 +1009,7 @@ Public Class HCadastroChefias
                 Exit Try
             End If
 
-            ' A blank company returns Nothing here too.
+            ' A blank company returns Nothing here.
             If pCodEmpresa.Trim = "" Then
                 Return Nothing
             End If
