@@ -39,9 +39,9 @@ Partial Class f77EsoAvisoPrevio
             Exit Sub
         End If
 
-        ' A True result skips generation and goes straight to the closing steps.
+        ' A True result (the user declined) ends the click before the summary is made.
         If oModObj.CR_f77CtrGerEventoPrevio("S-2250") Then
-            GoTo Sai_Processo
+            Exit Sub
         End If
 
         If nArqLog <> 0 Then

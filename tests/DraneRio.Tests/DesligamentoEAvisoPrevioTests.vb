@@ -143,4 +143,43 @@ Public Class DesligamentoEAvisoPrevioTests
         End Using
     End Sub
 
+    ' In production (branch parameter 630 = 1) with S-1080 still to be generated, the update asks
+    ' whether to go on; the user answers No, and it ends at once without generating anything.
+    <Fact>
+    Public Sub S2250_EventosPreviosPendentes_NaoProssegue_TerminaSemGerar()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim mdi As MDIObteLorial = d.Mdi()
+            Dim sParam As String = " WHERE parFilCodEmpresa = '01' AND parFilNroSequencial = 630"
+            Dim sAntigo As String = CStr(Valor("SELECT max(parFilConteudoParam) FROM PARAMETRO_ESOCIAL_FILIAL" & sParam))
+            Sessao.Executa("UPDATE PARAMETRO_ESOCIAL_FILIAL SET parFilConteudoParam = '1'" & sParam)
+            Sessao.Executa("INSERT INTO ESO_CONTRL_GER_EVENTOS (CodEmpresa, CodEvento, MesCompet, NrSeq, Situacao) VALUES ('01', 'S-1080', 0, 99, 0)")
+            ' a click that does not come back within 30 s is stopped
+            Dim oTeste As Threading.Thread = Threading.Thread.CurrentThread
+            Dim bParado As Boolean = False
+            Dim oVigia As New Threading.Timer(Sub(x)
+                                                  bParado = True
+                                                  oTeste.Abort()
+                                              End Sub, Nothing, 30000, Threading.Timeout.Infinite)
+            Try
+                Dim nGeracoes As Integer = CInt(Valor("SELECT COUNT(*) FROM ESO_AVISO_PREVIO"))
+                Sessao.Menu(mdi, "mnueSocEventos", 12)
+                Dim f As f77EsoAvisoPrevio = Application.OpenForms.OfType(Of f77EsoAvisoPrevio)().Single()
+                d.Resposta = DialogResult.No
+                Try
+                    TabelasESocialTests.Clica(f, "cmdAtualizacao")
+                Catch ex As Exception When bParado
+                    Threading.Thread.ResetAbort()
+                End Try
+                oVigia.Dispose()
+                Assert.False(bParado, "the update did not end")
+                Assert.Contains(d.Mensagens, Function(m) m.StartsWith("Os seguintes eventos devem ser gerados"))
+                Assert.Equal(nGeracoes, CInt(Valor("SELECT COUNT(*) FROM ESO_AVISO_PREVIO")))
+            Finally
+                oVigia.Dispose()
+                Sessao.Executa("DELETE FROM ESO_CONTRL_GER_EVENTOS WHERE CodEmpresa = '01' AND CodEvento = 'S-1080' AND NrSeq = 99")
+                Sessao.Executa("UPDATE PARAMETRO_ESOCIAL_FILIAL SET parFilConteudoParam = ?" & sParam, sAntigo)
+            End Try
+        End Using
+    End Sub
+
 End Class
