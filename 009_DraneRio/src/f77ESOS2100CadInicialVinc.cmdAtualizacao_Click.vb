@@ -1174,7 +1174,7 @@ Partial Friend Class f77ESOS2100CadInicialVinc
                                 .bairroInstEnsTSVES = ESO_Valida_Texto(ByVal6(oInstEns.BairroInst), 60)
                                 .cepInstEnsTSVES = oInstEns.CEPInst
                                 .codMunicipioInstEnsTSVES = oInstEns.CodMunicipioInst
-                                .ufAgIntTSVES = oInstEns.UFInst
+                                .ufInstEnsTSVES = oInstEns.UFInst
                             End If
                             oAgInt.CodAgenteIntegr = F_LEGAIS.oCadPes.CR_PFFESESCodAgenteIntegracao
                             oAgInt.TotalSet = False

@@ -107,6 +107,36 @@ Public Class AdmissaoEConvocacaoTests
         End Using
     End Sub
 
+    ' Helena (d009_esocial_adm.sql) as an intern (kind of person of category type 8) of a teaching
+    ' institution in SP, without an integration agent: her S-2300 carries the institution's state in
+    ' the institution's group, not in the agent's.
+    <Fact>
+    Public Sub S2300_Estagiario_UFDaInstituicaoDeEnsino()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim sAntes As String = Now.ToString("yyyy-MM-dd HH:mm:ss")
+            d.Mdi()
+            Executa("UPDATE TIPO_PESSOA SET tppESTipoCategoria = 8 WHERE tppCodTipoPessoa = '73'")
+            Executa("UPDATE PESSOA_FIS_FUNC SET pffESESCodInstEnsino = 'IE1', pffESESNatEstagio = '1', pffESESNivEstagio = '2' WHERE pffCodPessoa = 7202")
+            Executa("INSERT INTO ESO_INST_ENSINO (eieCodInstEnsino, eieNomeInstEnsino, eieCNPJInstEnsino, eieUFInst, eieCodMunicipioInst) " &
+                    "VALUES ('IE1', 'Faculdade Modelo', '60701190000104', 'SP', '3550308')")
+            Try
+                Dim oDoc As Xml.XmlDocument = TabelasESocialTests.GeraEvento(d, 2, "f77ESOS2100CadInicialVinc", "S2300", , "mnueSocEventos",
+                    Sub(f)
+                        CType(f.Controls.Find("txeDataInicial", True)(0), VBLibrary.VB6MaskEdBox).Text = "01032026"
+                        CType(f.Controls.Find("txeDataFinal", True)(0), VBLibrary.VB6MaskEdBox).Text = "31032026"
+                    End Sub).Single()
+                Assert.Equal("Faculdade Modelo", TabelasESocialTests.Valor(oDoc, "instEnsino/nmRazao"))
+                Assert.Equal("SP", TabelasESocialTests.Valor(oDoc, "instEnsino/uf"))
+                Assert.Null(TabelasESocialTests.Valor(oDoc, "ageIntegracao/uf"))
+            Finally
+                Executa("DELETE FROM ESO_INST_ENSINO WHERE eieCodInstEnsino = 'IE1'")
+                Executa("UPDATE PESSOA_FIS_FUNC SET pffESESCodInstEnsino = NULL, pffESESNatEstagio = NULL, pffESESNivEstagio = NULL WHERE pffCodPessoa = 7202")
+                Executa("UPDATE TIPO_PESSOA SET tppESTipoCategoria = 0 WHERE tppCodTipoPessoa = '73'")
+                RemuneracaoTests.ApagaGeracoes("CAD_TRABALHADOR", sAntes)
+            End Try
+        End Using
+    End Sub
+
     ' The branch's start of validity (branch parameter 1) empty: the log of the Geração Matrícula shows
     ' its error once and ends, it does not show it again from its exit (where no summary exists).
     <Fact>
