@@ -27,8 +27,8 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
         Dim rsServidor As Object = Nothing
         Dim clsGeraXML As New NS_ClsGeraXML.ClsGeraXML
         Dim clsAssinaXML As New HAssinaXML.ClsAssinaXML
-        ' vIdePgtoExt is created once for the whole run, not per worker or group, and each use
-        ' overwrites its fields. vInfoPgtoBenPr is created anew for each type 6 detail row.
+        ' vIdePgtoExt is created anew for each detail row, and vInfoPgtoBenPr for each type 6
+        ' detail row.
         Dim vInfoPgtoBenPr As New NS_evtPgtos.EvtPgtosIdeBenefInfoPgtoDetPgtoBenPr
         Dim vIdePgtoExt As Object = New Object
         Dim vInfoPgto() As NS_evtPgtos.EvtPgtosIdeBenefInfoPgto
