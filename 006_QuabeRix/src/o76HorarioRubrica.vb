@@ -283,7 +283,7 @@ MontaSet_Error:
 		
 		mBuscaChave = True
 		
-		BuscaChave = True
+		BuscaChave = mChaveExiste
 		
 Buscaveve_Sai: 
 		On Error Resume Next
