@@ -167,6 +167,39 @@ Public Class ParametrosTests
         End Using
     End Sub
 
+    ' The operator reads the parameters only: the federal entity limit of the branch is not
+    ' edited by him.
+    <Fact>
+    Public Sub LimiteEnteFederativo_SemPrivilegioNaoEdita()
+        Const sSql As String = "SELECT parFilConteudoParam FROM PARAMETRO_ESOCIAL_FIL_LIMENT WHERE parFilCodEmpresa = '01' AND parFilNroFilial = 1 AND parFilNroDetalhe = 1 AND ParFilNroSequencial = 30"
+        Using d As New Sessao("OPERADOR", "oper123")
+            Dim mdi As MDIObteLorial = d.Mdi()
+            CR77LibLogin.HSIS.BDConexao.Execute("DELETE FROM PARAMETRO_ESOCIAL_FIL_LIMENT WHERE parFilCodEmpresa = '01'")
+            CR77LibLogin.HSIS.BDConexao.Execute("INSERT INTO PARAMETRO_ESOCIAL_FIL_LIMENT (parFilCodEmpresa, parFilNroFilial, ParFilNroSequencial, parFilNroDetalhe, parFilNomeParametro, parFilConteudoParam) VALUES " &
+                                                "('01', 1, 10, 1, 'LimiteEnteFederativo - Tipo Poder', '1'), ('01', 1, 20, 1, 'LimiteEnteFederativo - Valor do Subteto', '1000'), ('01', 1, 30, 1, 'LimiteEnteFederativo - Maioridade', '21')")
+            Try
+                Sessao.Menu(mdi, "mnuCadOpcParam", 2)
+                Dim f As f77ParametroFilialESocial = Global.DraneRio.My.MyProject.Forms.f77ParametroFilialESocial
+                Dim l As f77ParametroFilESocialLimEnt = Global.DraneRio.My.MyProject.Forms.f77ParametroFilESocialLimEnt
+                l.Show()
+                Application.DoEvents()
+
+                GpsTests.ClicaLinha(l, l.grCot, 1, "grCot_Click")
+                Assert.Equal("21", l.txtMaioridade.Text)
+                Clica(l.CRTBAR1, CRToolBar80.crEnumTBBotoes.crEDITA)
+                ' the save, where the toolbar offers it
+                l.txtMaioridade.Text = "18"
+                If l.CRTBAR1.CR_BotaoAtivo(CRToolBar80.crEnumTBBotoes.crSALVA) Then Clica(l.CRTBAR1, CRToolBar80.crEnumTBBotoes.crSALVA)
+                Assert.Equal("21", Valor(sSql))
+                Assert.Contains(d.Mensagens, Function(m) m.Contains("Usuário sem privilégio para esta operação."))
+                l.Close()
+                f.Close()
+            Finally
+                CR77LibLogin.HSIS.BDConexao.Execute("DELETE FROM PARAMETRO_ESOCIAL_FIL_LIMENT WHERE parFilCodEmpresa = '01'")
+            End Try
+        End Using
+    End Sub
+
     <Fact>
     Public Sub ParametrosGps_IncluiEditaEExcluiDaGuia()
         Using d As New Sessao("SUPERVISOR", "super123")
