@@ -33,11 +33,9 @@ Partial Friend Class f77ParametroGlobalESocialEdita
 		Select Case Button.Key
 			Case "SAI"
 				
-				' Only inclusion treats leaving as a cancel. While editing, "SAI" closes with
-				' lfCancela False, so Form_Unload writes the fields back and returns ecrOK.
-				If P_ModoOperacao = eModoOperacao.emoIncluindo Then
-					lfCancela = True
-				End If
+				' Leaving is a cancel in both modes: only SALVA, after its checks, hands the fields
+				' back.
+				lfCancela = True
 				
 				Me.Close()
 				Exit Sub
@@ -148,8 +146,7 @@ TrataErro:
             txContParam.Text = ""
         End If
 
-        ' lfCancela starts False, so only "CANCELA", or "SAI" while including, makes Form_Unload
-        ' discard the fields.
+        ' lfCancela starts False, so only "CANCELA" or "SAI" makes Form_Unload discard the fields.
         lfCancela = False
         lfLoading = False
 

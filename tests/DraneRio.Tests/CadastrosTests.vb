@@ -101,6 +101,37 @@ Public Class CadastrosTests
     End Sub
 
     <Fact>
+    Public Sub ParametrosGlobais_SairDaEdicaoNaoGravaConteudoInvalido()
+        Const sSql As String = "SELECT parGloConteudoParam FROM PARAMETRO_ESOCIAL_GLOBAL WHERE parGloNroSequencial = 3"
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim mdi As MDIObteLorial = d.Mdi()
+            Sessao.Menu(mdi, "mnuCadOpcParam", 0)
+            Dim f As f77ParametroGlobalESocial = Global.DraneRio.My.MyProject.Forms.f77ParametroGlobalESocial
+            Dim sNro As String = ""
+            Try
+                ' the matriculation type changed to an option that does not exist, then the dialog left
+                d.Dialogo = Sub(dlg As Form)
+                                Dim e As f77ParametroGlobalESocialEdita = TryCast(dlg, f77ParametroGlobalESocialEdita)
+                                If e Is Nothing OrElse Not e.Visible Then Exit Sub
+                                sNro = e.txNroParam.Text
+                                e.txContParam.Text = "7"
+                                e.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crSAI)
+                            End Sub
+                For i As Integer = 1 To f.grCot.Rows - 1
+                    If f.grCot.get_TextMatrix(i, 0) = "3" Then GpsTests.ClicaLinha(f, f.grCot, i, "grCot_Click")
+                Next
+                Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crEDITA)
+
+                Assert.Equal("3", sNro)
+                Assert.Equal("1", Valor(sSql))
+            Finally
+                CR77LibLogin.HSIS.BDConexao.Execute("UPDATE PARAMETRO_ESOCIAL_GLOBAL SET parGloConteudoParam = '1' WHERE parGloNroSequencial = 3")
+            End Try
+            Fecha(f)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub S2190_RegistraEEnviaGerandoOXML()
         Using d As New Sessao("SUPERVISOR", "super123")
             Dim mdi As MDIObteLorial = d.Mdi()
