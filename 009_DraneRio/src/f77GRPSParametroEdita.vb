@@ -160,7 +160,7 @@ L3:
         ElseIf Trim(txNroParam.Text) = "550" Or Trim(txNroParam.Text) = "560" Or Trim(txNroParam.Text) = "570" Or Trim(txNroParam.Text) = "580" Or Trim(txNroParam.Text) = "590" Or _
          Trim(txNroParam.Text) = "600" Or Trim(txNroParam.Text) = "610" Or Trim(txNroParam.Text) = "620" Or Trim(txNroParam.Text) = "630" Or Trim(txNroParam.Text) = "640" Or _
          Trim(txNroParam.Text) = "60" Or Trim(txNroParam.Text) = "62" Or Trim(txNroParam.Text) = "64" Or Trim(txNroParam.Text) = "66" Then
-            If (VBLibrary.VB6Methods.Len6(Trim(txContParam.Text)) <> 14) And (Not VBLibrary.VB6Methods.IsNumeric6(Trim(txContParam.Text))) Then
+            If (VBLibrary.VB6Methods.Len6(Trim(txContParam.Text)) <> 14) Or (Not VBLibrary.VB6Methods.IsNumeric6(Trim(txContParam.Text))) Then
                 VBLibrary.VB6Methods.MsgBox6("Parâmetro inválido!", vbInformation, "Parâmetros de Filial")
                 txContParam.SetFocus()
                 Exit Sub

@@ -251,6 +251,50 @@ Public Class ParametrosTests
         End Using
     End Sub
 
+    ' The educational entity's CNPJ takes 14 digits: a short number is refused.
+    <Fact>
+    Public Sub ParametrosGps_CnpjDaEntidadeEducativaCurtoERecusado()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim mdi As MDIObteLorial = d.Mdi()
+            Const sSql As String = "SELECT parGrpConteudoParametro FROM PARAMETRO_GRPS WHERE parGrpCodEmpresa = '01' AND parGrpCodGrps = 1 AND parGrpNroSequencial = 550"
+            CR77LibLogin.HSIS.BDConexao.Execute("DELETE FROM PARAMETRO_GRPS WHERE parGrpCodEmpresa = '01' AND parGrpNroSequencial = 550")
+            Sessao.Menu(mdi, "mnuCadOpc", 0)
+            Dim c As f77GRPSCadastro = Global.DraneRio.My.MyProject.Forms.f77GRPSCadastro
+            Dim sInclui As String = Nothing
+            d.Dialogo = GpsTests.Responde(New Dictionary(Of String, Action(Of Form)) From {
+                {"f77GRPSParametros", Sub(dlg)
+                                          Dim p As f77GRPSParametros = dlg
+                                          p.cmdPList(0).PerformClick()
+                                          p.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crINCLUI)
+                                          sInclui = Valor(sSql)
+                                          p.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crSAI)
+                                      End Sub},
+                {"Gps", Sub(dlg) GpsTests.Escolhe(dlg, "1")},
+                {"f77GRPSParametroLista", Sub(dlg) Linha(dlg, CallByName(dlg, "grCot", CallType.Get), "550")},
+                {"f77GRPSParametroEdita", Sub(dlg)
+                                              Dim e As f77GRPSParametroEdita = dlg
+                                              e.cmdPList(0).PerformClick()
+                                              e.txContParam.Text = "12345"
+                                              e.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crSALVA)
+                                              If e.Visible Then
+                                                  e.txContParam.Text = "00123456000178"
+                                                  e.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crSALVA)
+                                              End If
+                                          End Sub}})
+
+            Try
+                c.SSTab1.SelectedIndex = 0
+                c.cmdParametros.PerformClick()
+
+                Assert.Contains("Parâmetro inválido!", d.Mensagens)
+                Assert.Equal("00123456000178", sInclui)
+            Finally
+                CR77LibLogin.HSIS.BDConexao.Execute("DELETE FROM PARAMETRO_GRPS WHERE parGrpCodEmpresa = '01' AND parGrpNroSequencial = 550")
+            End Try
+            c.Close()
+        End Using
+    End Sub
+
     <Fact>
     Public Sub CadastroGps_ImprimeAGuiaMostrada()
         Using d As New Sessao("SUPERVISOR", "super123")
