@@ -9,13 +9,15 @@ Partial Friend Class o76Rubricas
         
         Dim mvarSQL As String
 		Dim rsTemp As ADODB.Recordset
+		Dim cmdSalva As ADODB.Command
         Dim vModoExecucao As Short
 		
 		
+		cmdSalva = New ADODB.Command
 		mvarSQL = "SELECT * FROM RUBRICA "
-		mvarSQL = mvarSQL & " WHERE rubCodEmpresa='" & mrubCodEmpresa & "'"
+		mvarSQL = mvarSQL & " WHERE rubCodEmpresa=" & fParam(cmdSalva, mrubCodEmpresa)
 		mvarSQL = mvarSQL & " AND rubCodigoRubrica=" & mrubCodigoRubrica
-		rsTemp = mvarCn.Execute(mvarSQL, , 0)
+		rsTemp = fExecuta(cmdSalva, mvarSQL)
 		If rsTemp.EOF Then 
 			If pModo = 1 Then 
                 vModoExecucao = 1
@@ -34,6 +36,7 @@ Partial Friend Class o76Rubricas
             End If 
         End If
 
+        cmdSalva = New ADODB.Command
         If (vModoExecucao = 1) Then
             mvarSQL = "INSERT INTO RUBRICA"
             mvarSQL = mvarSQL & "(rubCodEmpresa,rubCodigoRubrica,rubDenominacao,"
@@ -47,7 +50,7 @@ Partial Friend Class o76Rubricas
             mvarSQL = mvarSQL & "rubESRepResc,rubESFator, rubESInformativa, rubESObservacao, rubESAlimFator,"
             mvarSQL = mvarSQL & "rubESVlUnit,rubESAlimVlUnit, rubESCompEvento, rubESRefDivCHDia,rubESCPRP,rubESCPRPProc,rubEStetoRemun) " 'Inserido em 25/10/16    'Inserido em 19/11/2018
             mvarSQL = mvarSQL & "VALUES ("
-            mvarSQL = mvarSQL & "'" & mrubCodEmpresa & "',"
+            mvarSQL = mvarSQL & fParam(cmdSalva, mrubCodEmpresa) & ","
             mvarSQL = mvarSQL & mrubCodigoRubrica & ","
             mvarSQL = mvarSQL & "'" & oLib.CR_fCheckTexto(mrubDenominacao) & "',"
             mvarSQL = mvarSQL & "'" & oLib.CR_fCheckTexto(mrubNomeReduzido) & "',"
@@ -133,24 +136,26 @@ Partial Friend Class o76Rubricas
             mvarSQL = mvarSQL & "rubESCPRP = " & mrubESCPRP & "," 'Inserido em 02/10/2018
             mvarSQL = mvarSQL & "rubESCPRPProc = " & mrubESCPRPProc & "," 'Inserido em 19/11/2018
             mvarSQL = mvarSQL & "rubEStetoRemun = " & mrubEStetoRemun 'Inserido em 19/11/2018
-            mvarSQL = mvarSQL & " WHERE rubCodEmpresa='" & mrubCodEmpresa & "'"
+            mvarSQL = mvarSQL & " WHERE rubCodEmpresa=" & fParam(cmdSalva, mrubCodEmpresa)
 			mvarSQL = mvarSQL & " AND rubCodigoRubrica=" & mrubCodigoRubrica 
 		End If 
-			mvarCn.Execute(mvarSQL)
+			fExecuta(cmdSalva, mvarSQL)
 			
 			
+			cmdSalva = New ADODB.Command
 			mvarSQL = "SELECT * FROM RUBRICA_ESOCIAL_PROCESSOS "
-			mvarSQL = mvarSQL & " WHERE rubCodEmpresa='" & mrubCodEmpresa & "'"
+			mvarSQL = mvarSQL & " WHERE rubCodEmpresa=" & fParam(cmdSalva, mrubCodEmpresa)
 			mvarSQL = mvarSQL & " AND rubCodigoRubrica=" & mrubCodigoRubrica
-			mvarSQL = mvarSQL & " AND rubCodEmpLocal='" & mrubCodEmpLocal & "'"
+			mvarSQL = mvarSQL & " AND rubCodEmpLocal=" & fParam(cmdSalva, mrubCodEmpLocal)
 			mvarSQL = mvarSQL & " AND rubNroFilLocal=" & mrubNroFilLocal
-			rsTemp = mvarCn.Execute(mvarSQL, , 0)
+			rsTemp = fExecuta(cmdSalva, mvarSQL)
 			If rsTemp.EOF Then 
                 vModoExecucao = 1
             Else
                 vModoExecucao = 0
             End If 
 
+            cmdSalva = New ADODB.Command
             If vModoExecucao = 1 Then
 			
 			    mvarSQL = "INSERT INTO RUBRICA_ESOCIAL_PROCESSOS"
@@ -294,305 +299,305 @@ Partial Friend Class o76Rubricas
                 mvarSQL = mvarSQL & "rubESNroProcesso9RPPS,"
                 mvarSQL = mvarSQL & "rubESExtDecProcesso9RPPS)"
 			    mvarSQL = mvarSQL & "VALUES ("
-			    mvarSQL = mvarSQL & "'" & mrubCodEmpresa & "',"
+			    mvarSQL = mvarSQL & fParam(cmdSalva, mrubCodEmpresa) & ","
 			    mvarSQL = mvarSQL & mrubCodigoRubrica & ","
-			    mvarSQL = mvarSQL & "'" & mrubCodEmpLocal & "',"
+			    mvarSQL = mvarSQL & fParam(cmdSalva, mrubCodEmpLocal) & ","
 			    mvarSQL = mvarSQL & mrubNroFilLocal & ","
 			    mvarSQL = mvarSQL & mrubESTipoProcessoINSS & ","
-			    mvarSQL = mvarSQL & "'" & mrubESNroProcessoINSS & "',"
+			    mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcessoINSS) & ","
 			    mvarSQL = mvarSQL & mrubESExtDecProcessoINSS & ","
 			    mvarSQL = mvarSQL & mrubESTipoProcessoIRRF & ","
-			    mvarSQL = mvarSQL & "'" & mrubESNroProcessoIRRF & "',"
+			    mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcessoIRRF) & ","
 			    mvarSQL = mvarSQL & mrubESTipoProcessoFGTS & ","
-			    mvarSQL = mvarSQL & "'" & mrubESNroProcessoFGTS & "',"
+			    mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcessoFGTS) & ","
 			    mvarSQL = mvarSQL & mrubESTipoProcessoSIND & ","
-			    mvarSQL = mvarSQL & "'" & mrubESNroProcessoSIND & "',"
+			    mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcessoSIND) & ","
                 mvarSQL = mvarSQL & mrubESTipoProcesso1INSS & ","
-                mvarSQL = mvarSQL & "'" & mrubESNroProcesso1INSS & "',"
+                mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso1INSS) & ","
 			    mvarSQL = mvarSQL & mrubESExtDecProcesso1INSS & ","
 			    mvarSQL = mvarSQL & mrubESTipoProcesso1IRRF & ","
-			    mvarSQL = mvarSQL & "'" & mrubESNroProcesso1IRRF & "',"
+			    mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso1IRRF) & ","
 			    mvarSQL = mvarSQL & mrubESTipoProcesso1FGTS & ","
-			    mvarSQL = mvarSQL & "'" & mrubESNroProcesso1FGTS & "',"
+			    mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso1FGTS) & ","
 			    mvarSQL = mvarSQL & mrubESTipoProcesso1SIND & ","
-			    mvarSQL = mvarSQL & "'" & mrubESNroProcesso1SIND & "',"
+			    mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso1SIND) & ","
                 mvarSQL = mvarSQL & mrubESTipoProcesso2INSS & ","
-                mvarSQL = mvarSQL & "'" & mrubESNroProcesso2INSS & "',"
+                mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso2INSS) & ","
                 mvarSQL = mvarSQL & mrubESExtDecProcesso2INSS & ","
 			    mvarSQL = mvarSQL & mrubESTipoProcesso2IRRF & ","
-			    mvarSQL = mvarSQL & "'" & mrubESNroProcesso2IRRF & "',"
+			    mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso2IRRF) & ","
 			    mvarSQL = mvarSQL & mrubESTipoProcesso2FGTS & ","
-			    mvarSQL = mvarSQL & "'" & mrubESNroProcesso2FGTS & "',"
+			    mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso2FGTS) & ","
 			    mvarSQL = mvarSQL & mrubESTipoProcesso2SIND & ","
-                mvarSQL = mvarSQL & "'" & mrubESNroProcesso2SIND & "',"
+                mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso2SIND) & ","
                 mvarSQL = mvarSQL & mrubESTipoProcesso3INSS & ","
-                mvarSQL = mvarSQL & "'" & mrubESNroProcesso3INSS & "',"
+                mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso3INSS) & ","
                 mvarSQL = mvarSQL & mrubESExtDecProcesso3INSS & ","
                 mvarSQL = mvarSQL & mrubESTipoProcesso3IRRF & ","
-                mvarSQL = mvarSQL & "'" & mrubESNroProcesso3IRRF & "',"
+                mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso3IRRF) & ","
                 mvarSQL = mvarSQL & mrubESTipoProcesso3FGTS & ","
-                mvarSQL = mvarSQL & "'" & mrubESNroProcesso3FGTS & "',"
+                mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso3FGTS) & ","
                 mvarSQL = mvarSQL & mrubESTipoProcesso3SIND & ","
-                mvarSQL = mvarSQL & "'" & mrubESNroProcesso3SIND & "',"
+                mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso3SIND) & ","
                 mvarSQL = mvarSQL & mrubESTipoProcesso4INSS & ","
-                mvarSQL = mvarSQL & "'" & mrubESNroProcesso4INSS & "',"
+                mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso4INSS) & ","
                 mvarSQL = mvarSQL & mrubESExtDecProcesso4INSS & ","
                 mvarSQL = mvarSQL & mrubESTipoProcesso4IRRF & ","
-                mvarSQL = mvarSQL & "'" & mrubESNroProcesso4IRRF & "',"
+                mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso4IRRF) & ","
                 mvarSQL = mvarSQL & mrubESTipoProcesso4FGTS & ","
-                mvarSQL = mvarSQL & "'" & mrubESNroProcesso4FGTS & "',"
+                mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso4FGTS) & ","
                 mvarSQL = mvarSQL & mrubESTipoProcesso4SIND & ","
-                mvarSQL = mvarSQL & "'" & mrubESNroProcesso4SIND & "',"
+                mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso4SIND) & ","
                 mvarSQL = mvarSQL & mrubESTipoProcesso5INSS & ","
-                mvarSQL = mvarSQL & "'" & mrubESNroProcesso5INSS & "',"
+                mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso5INSS) & ","
                 mvarSQL = mvarSQL & mrubESExtDecProcesso5INSS & ","
                 mvarSQL = mvarSQL & mrubESTipoProcesso5IRRF & ","
-                mvarSQL = mvarSQL & "'" & mrubESNroProcesso5IRRF & "',"
+                mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso5IRRF) & ","
                 mvarSQL = mvarSQL & mrubESTipoProcesso5FGTS & ","
-                mvarSQL = mvarSQL & "'" & mrubESNroProcesso5FGTS & "',"
+                mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso5FGTS) & ","
                 mvarSQL = mvarSQL & mrubESTipoProcesso5SIND & ","
-                mvarSQL = mvarSQL & "'" & mrubESNroProcesso5SIND & "',"
+                mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso5SIND) & ","
                 mvarSQL = mvarSQL & mrubESTipoProcesso6INSS & ","
-                mvarSQL = mvarSQL & "'" & mrubESNroProcesso6INSS & "',"
+                mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso6INSS) & ","
                 mvarSQL = mvarSQL & mrubESExtDecProcesso6INSS & ","
                 mvarSQL = mvarSQL & mrubESTipoProcesso6IRRF & ","
-                mvarSQL = mvarSQL & "'" & mrubESNroProcesso6IRRF & "',"
+                mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso6IRRF) & ","
                 mvarSQL = mvarSQL & mrubESTipoProcesso6FGTS & ","
-                mvarSQL = mvarSQL & "'" & mrubESNroProcesso6FGTS & "',"
+                mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso6FGTS) & ","
                 mvarSQL = mvarSQL & mrubESTipoProcesso6SIND & ","
-                mvarSQL = mvarSQL & "'" & mrubESNroProcesso6SIND & "',"
+                mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso6SIND) & ","
                 mvarSQL = mvarSQL & mrubESTipoProcesso7INSS & ","
-                mvarSQL = mvarSQL & "'" & mrubESNroProcesso7INSS & "',"
+                mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso7INSS) & ","
                 mvarSQL = mvarSQL & mrubESExtDecProcesso7INSS & ","
                 mvarSQL = mvarSQL & mrubESTipoProcesso7IRRF & ","
-                mvarSQL = mvarSQL & "'" & mrubESNroProcesso7IRRF & "',"
+                mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso7IRRF) & ","
                 mvarSQL = mvarSQL & mrubESTipoProcesso7FGTS & ","
-                mvarSQL = mvarSQL & "'" & mrubESNroProcesso7FGTS & "',"
+                mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso7FGTS) & ","
                 mvarSQL = mvarSQL & mrubESTipoProcesso7SIND & ","
-                mvarSQL = mvarSQL & "'" & mrubESNroProcesso7SIND & "',"
+                mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso7SIND) & ","
                 mvarSQL = mvarSQL & mrubESTipoProcesso8INSS & ","
-                mvarSQL = mvarSQL & "'" & mrubESNroProcesso8INSS & "',"
+                mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso8INSS) & ","
                 mvarSQL = mvarSQL & mrubESExtDecProcesso8INSS & ","
                 mvarSQL = mvarSQL & mrubESTipoProcesso8IRRF & ","
-                mvarSQL = mvarSQL & "'" & mrubESNroProcesso8IRRF & "',"
+                mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso8IRRF) & ","
                 mvarSQL = mvarSQL & mrubESTipoProcesso8FGTS & ","
-                mvarSQL = mvarSQL & "'" & mrubESNroProcesso8FGTS & "',"
+                mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso8FGTS) & ","
                 mvarSQL = mvarSQL & mrubESTipoProcesso8SIND & ","
-                mvarSQL = mvarSQL & "'" & mrubESNroProcesso8SIND & "',"
+                mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso8SIND) & ","
                 mvarSQL = mvarSQL & mrubESTipoProcesso9INSS & ","
-                mvarSQL = mvarSQL & "'" & mrubESNroProcesso9INSS & "',"
+                mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso9INSS) & ","
                 mvarSQL = mvarSQL & mrubESExtDecProcesso9INSS & ","
                 mvarSQL = mvarSQL & mrubESTipoProcesso9IRRF & ","
-                mvarSQL = mvarSQL & "'" & mrubESNroProcesso9IRRF & "',"
+                mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso9IRRF) & ","
                 mvarSQL = mvarSQL & mrubESTipoProcesso9FGTS & ","
-                mvarSQL = mvarSQL & "'" & mrubESNroProcesso9FGTS & "',"
+                mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso9FGTS) & ","
                 mvarSQL = mvarSQL & mrubESTipoProcesso9SIND & ","
                 'eSocial v2.4.02
                 If Not mvarExpProc Then
-                    mvarSQL = mvarSQL & "'" & mrubESNroProcesso9SIND & "'," 'rubESNroProcesso9SIND
+                    mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso9SIND) & "," 'rubESNroProcesso9SIND
                 Else
-                    mvarSQL = mvarSQL & "'" & mrubESNroProcesso9SIND & "'," 'rubESNroProcesso9SIND
+                    mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso9SIND) & "," 'rubESNroProcesso9SIND
                     mvarSQL = mvarSQL & mrubESTipoProcesso10INSS & ","
-                    mvarSQL = mvarSQL & "'" & mrubESNroProcesso10INSS & "',"
+                    mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso10INSS) & ","
                     mvarSQL = mvarSQL & mrubESExtDecProcesso10INSS & ","
                     mvarSQL = mvarSQL & mrubESTipoProcesso11INSS & ","
-                    mvarSQL = mvarSQL & "'" & mrubESNroProcesso11INSS & "',"
+                    mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso11INSS) & ","
                     mvarSQL = mvarSQL & mrubESExtDecProcesso11INSS & ","
                     mvarSQL = mvarSQL & mrubESTipoProcesso12INSS & ","
-                    mvarSQL = mvarSQL & "'" & mrubESNroProcesso12INSS & "',"
+                    mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso12INSS) & ","
                     mvarSQL = mvarSQL & mrubESExtDecProcesso12INSS & ","
                     mvarSQL = mvarSQL & mrubESTipoProcesso13INSS & ","
-                    mvarSQL = mvarSQL & "'" & mrubESNroProcesso13INSS & "',"
+                    mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso13INSS) & ","
                     mvarSQL = mvarSQL & mrubESExtDecProcesso13INSS & ","
                     mvarSQL = mvarSQL & mrubESTipoProcesso14INSS & ","
-                    mvarSQL = mvarSQL & "'" & mrubESNroProcesso14INSS & "',"
+                    mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso14INSS) & ","
                     mvarSQL = mvarSQL & mrubESExtDecProcesso14INSS & ","
                     mvarSQL = mvarSQL & mrubESTipoProcesso15INSS & ","
-                    mvarSQL = mvarSQL & "'" & mrubESNroProcesso15INSS & "',"
+                    mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso15INSS) & ","
                     mvarSQL = mvarSQL & mrubESExtDecProcesso15INSS & ","
                 End If
                 mvarSQL = mvarSQL & mrubESTipoProcessoRPPS & ","
-                mvarSQL = mvarSQL & "'" & mrubESNroProcessoRPPS & "',"
+                mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcessoRPPS) & ","
                 mvarSQL = mvarSQL & mrubESExtDecProcessoRPPS & ","
                 mvarSQL = mvarSQL & mrubESTipoProcesso1RPPS & ","
-                mvarSQL = mvarSQL & "'" & mrubESNroProcesso1RPPS & "',"
+                mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso1RPPS) & ","
                 mvarSQL = mvarSQL & mrubESExtDecProcesso1RPPS & ","
                 mvarSQL = mvarSQL & mrubESTipoProcesso2RPPS & ","
-                mvarSQL = mvarSQL & "'" & mrubESNroProcesso2RPPS & "',"
+                mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso2RPPS) & ","
                 mvarSQL = mvarSQL & mrubESExtDecProcesso2RPPS & ","
                 mvarSQL = mvarSQL & mrubESTipoProcesso3RPPS & ","
-                mvarSQL = mvarSQL & "'" & mrubESNroProcesso3RPPS & "',"
+                mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso3RPPS) & ","
                 mvarSQL = mvarSQL & mrubESExtDecProcesso3RPPS & ","
                 mvarSQL = mvarSQL & mrubESTipoProcesso4RPPS & ","
-                mvarSQL = mvarSQL & "'" & mrubESNroProcesso4RPPS & "',"
+                mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso4RPPS) & ","
                 mvarSQL = mvarSQL & mrubESExtDecProcesso4RPPS & ","
                 mvarSQL = mvarSQL & mrubESTipoProcesso5RPPS & ","
-                mvarSQL = mvarSQL & "'" & mrubESNroProcesso5RPPS & "',"
+                mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso5RPPS) & ","
                 mvarSQL = mvarSQL & mrubESExtDecProcesso5RPPS & ","
                 mvarSQL = mvarSQL & mrubESTipoProcesso6RPPS & ","
-                mvarSQL = mvarSQL & "'" & mrubESNroProcesso6RPPS & "',"
+                mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso6RPPS) & ","
                 mvarSQL = mvarSQL & mrubESExtDecProcesso6RPPS & ","
                 mvarSQL = mvarSQL & mrubESTipoProcesso7RPPS & ","
-                mvarSQL = mvarSQL & "'" & mrubESNroProcesso7RPPS & "',"
+                mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso7RPPS) & ","
                 mvarSQL = mvarSQL & mrubESExtDecProcesso7RPPS & ","
                 mvarSQL = mvarSQL & mrubESTipoProcesso8RPPS & ","
-                mvarSQL = mvarSQL & "'" & mrubESNroProcesso8RPPS & "',"
+                mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso8RPPS) & ","
                 mvarSQL = mvarSQL & mrubESExtDecProcesso8RPPS & ","
                 mvarSQL = mvarSQL & mrubESTipoProcesso9RPPS & ","
-                mvarSQL = mvarSQL & "'" & mrubESNroProcesso9RPPS & "',"
+                mvarSQL = mvarSQL & fParam(cmdSalva, mrubESNroProcesso9RPPS) & ","
                 mvarSQL = mvarSQL & mrubESExtDecProcesso9RPPS & ")"
 			
             Else
                 mvarSQL = "UPDATE RUBRICA_ESOCIAL_PROCESSOS SET "
                 mvarSQL = mvarSQL & "rubESTipoProcessoINSS=" & mrubESTipoProcessoINSS & ","
-                mvarSQL = mvarSQL & "rubESNroProcessoINSS='" & mrubESNroProcessoINSS & "',"
+                mvarSQL = mvarSQL & "rubESNroProcessoINSS=" & fParam(cmdSalva, mrubESNroProcessoINSS) & ","
                 mvarSQL = mvarSQL & "rubESExtDecProcessoINSS=" & mrubESExtDecProcessoINSS & ","
                 mvarSQL = mvarSQL & "rubESTipoProcessoIRRF=" & mrubESTipoProcessoIRRF & ","
-                mvarSQL = mvarSQL & "rubESNroProcessoIRRF='" & mrubESNroProcessoIRRF & "',"
+                mvarSQL = mvarSQL & "rubESNroProcessoIRRF=" & fParam(cmdSalva, mrubESNroProcessoIRRF) & ","
                 mvarSQL = mvarSQL & "rubESTipoProcessoFGTS=" & mrubESTipoProcessoFGTS & ","
-			    mvarSQL = mvarSQL & "rubESNroProcessoFGTS='" & mrubESNroProcessoFGTS & "',"
+			    mvarSQL = mvarSQL & "rubESNroProcessoFGTS=" & fParam(cmdSalva, mrubESNroProcessoFGTS) & ","
 			    mvarSQL = mvarSQL & "rubESTipoProcessoSIND=" & mrubESTipoProcessoSIND & ","
-                mvarSQL = mvarSQL & "rubESNroProcessoSIND='" & mrubESNroProcessoSIND & "'," 'Inserido em 31/08/17
+                mvarSQL = mvarSQL & "rubESNroProcessoSIND=" & fParam(cmdSalva, mrubESNroProcessoSIND) & "," 'Inserido em 31/08/17
                 mvarSQL = mvarSQL & "rubESTipoProcesso1INSS=" & mrubESTipoProcesso1INSS & ","
-                mvarSQL = mvarSQL & "rubESNroProcesso1INSS='" & mrubESNroProcesso1INSS & "',"
+                mvarSQL = mvarSQL & "rubESNroProcesso1INSS=" & fParam(cmdSalva, mrubESNroProcesso1INSS) & ","
                 mvarSQL = mvarSQL & "rubESExtDecProcesso1INSS=" & mrubESExtDecProcesso1INSS & ","
                 mvarSQL = mvarSQL & "rubESTipoProcesso1IRRF=" & mrubESTipoProcesso1IRRF & ","
-			    mvarSQL = mvarSQL & "rubESNroProcesso1IRRF='" & mrubESNroProcesso1IRRF & "',"
+			    mvarSQL = mvarSQL & "rubESNroProcesso1IRRF=" & fParam(cmdSalva, mrubESNroProcesso1IRRF) & ","
 			    mvarSQL = mvarSQL & "rubESTipoProcesso1FGTS=" & mrubESTipoProcesso1FGTS & ","
-			    mvarSQL = mvarSQL & "rubESNroProcesso1FGTS='" & mrubESNroProcesso1FGTS & "',"
+			    mvarSQL = mvarSQL & "rubESNroProcesso1FGTS=" & fParam(cmdSalva, mrubESNroProcesso1FGTS) & ","
 			    mvarSQL = mvarSQL & "rubESTipoProcesso1SIND=" & mrubESTipoProcesso1SIND & ","
-                mvarSQL = mvarSQL & "rubESNroProcesso1SIND='" & mrubESNroProcesso1SIND & "',"
+                mvarSQL = mvarSQL & "rubESNroProcesso1SIND=" & fParam(cmdSalva, mrubESNroProcesso1SIND) & ","
                 mvarSQL = mvarSQL & "rubESTipoProcesso2INSS=" & mrubESTipoProcesso2INSS & ","
-                mvarSQL = mvarSQL & "rubESNroProcesso2INSS='" & mrubESNroProcesso2INSS & "',"
+                mvarSQL = mvarSQL & "rubESNroProcesso2INSS=" & fParam(cmdSalva, mrubESNroProcesso2INSS) & ","
                 mvarSQL = mvarSQL & "rubESExtDecProcesso2INSS=" & mrubESExtDecProcesso2INSS & ","
                 mvarSQL = mvarSQL & "rubESTipoProcesso2IRRF=" & mrubESTipoProcesso2IRRF & ","
-                mvarSQL = mvarSQL & "rubESNroProcesso2IRRF='" & mrubESNroProcesso2IRRF & "',"
+                mvarSQL = mvarSQL & "rubESNroProcesso2IRRF=" & fParam(cmdSalva, mrubESNroProcesso2IRRF) & ","
                 mvarSQL = mvarSQL & "rubESTipoProcesso2FGTS=" & mrubESTipoProcesso2FGTS & ","
-                mvarSQL = mvarSQL & "rubESNroProcesso2FGTS='" & mrubESNroProcesso2FGTS & "',"
+                mvarSQL = mvarSQL & "rubESNroProcesso2FGTS=" & fParam(cmdSalva, mrubESNroProcesso2FGTS) & ","
                 mvarSQL = mvarSQL & "rubESTipoProcesso2SIND=" & mrubESTipoProcesso2SIND & ","
-                mvarSQL = mvarSQL & "rubESNroProcesso2SIND='" & mrubESNroProcesso2SIND & "',"
+                mvarSQL = mvarSQL & "rubESNroProcesso2SIND=" & fParam(cmdSalva, mrubESNroProcesso2SIND) & ","
                 mvarSQL = mvarSQL & "rubESTipoProcesso3INSS=" & mrubESTipoProcesso3INSS & ","
-                mvarSQL = mvarSQL & "rubESNroProcesso3INSS='" & mrubESNroProcesso3INSS & "',"
+                mvarSQL = mvarSQL & "rubESNroProcesso3INSS=" & fParam(cmdSalva, mrubESNroProcesso3INSS) & ","
                 mvarSQL = mvarSQL & "rubESExtDecProcesso3INSS=" & mrubESExtDecProcesso3INSS & ","
                 mvarSQL = mvarSQL & "rubESTipoProcesso3IRRF=" & mrubESTipoProcesso3IRRF & ","
-                mvarSQL = mvarSQL & "rubESNroProcesso3IRRF='" & mrubESNroProcesso3IRRF & "',"
+                mvarSQL = mvarSQL & "rubESNroProcesso3IRRF=" & fParam(cmdSalva, mrubESNroProcesso3IRRF) & ","
                 mvarSQL = mvarSQL & "rubESTipoProcesso3FGTS=" & mrubESTipoProcesso3FGTS & ","
-                mvarSQL = mvarSQL & "rubESNroProcesso3FGTS='" & mrubESNroProcesso3FGTS & "',"
+                mvarSQL = mvarSQL & "rubESNroProcesso3FGTS=" & fParam(cmdSalva, mrubESNroProcesso3FGTS) & ","
                 mvarSQL = mvarSQL & "rubESTipoProcesso3SIND=" & mrubESTipoProcesso3SIND & ","
-                mvarSQL = mvarSQL & "rubESNroProcesso3SIND='" & mrubESNroProcesso3SIND & "',"
+                mvarSQL = mvarSQL & "rubESNroProcesso3SIND=" & fParam(cmdSalva, mrubESNroProcesso3SIND) & ","
                 mvarSQL = mvarSQL & "rubESTipoProcesso4INSS=" & mrubESTipoProcesso4INSS & ","
-                mvarSQL = mvarSQL & "rubESNroProcesso4INSS='" & mrubESNroProcesso4INSS & "',"
+                mvarSQL = mvarSQL & "rubESNroProcesso4INSS=" & fParam(cmdSalva, mrubESNroProcesso4INSS) & ","
                 mvarSQL = mvarSQL & "rubESExtDecProcesso4INSS=" & mrubESExtDecProcesso4INSS & ","
                 mvarSQL = mvarSQL & "rubESTipoProcesso4IRRF=" & mrubESTipoProcesso4IRRF & ","
-                mvarSQL = mvarSQL & "rubESNroProcesso4IRRF='" & mrubESNroProcesso4IRRF & "',"
+                mvarSQL = mvarSQL & "rubESNroProcesso4IRRF=" & fParam(cmdSalva, mrubESNroProcesso4IRRF) & ","
                 mvarSQL = mvarSQL & "rubESTipoProcesso4FGTS=" & mrubESTipoProcesso4FGTS & ","
-                mvarSQL = mvarSQL & "rubESNroProcesso4FGTS='" & mrubESNroProcesso4FGTS & "',"
+                mvarSQL = mvarSQL & "rubESNroProcesso4FGTS=" & fParam(cmdSalva, mrubESNroProcesso4FGTS) & ","
                 mvarSQL = mvarSQL & "rubESTipoProcesso4SIND=" & mrubESTipoProcesso4SIND & ","
-                mvarSQL = mvarSQL & "rubESNroProcesso4SIND='" & mrubESNroProcesso4SIND & "',"
+                mvarSQL = mvarSQL & "rubESNroProcesso4SIND=" & fParam(cmdSalva, mrubESNroProcesso4SIND) & ","
                 mvarSQL = mvarSQL & "rubESTipoProcesso5INSS=" & mrubESTipoProcesso5INSS & ","
-                mvarSQL = mvarSQL & "rubESNroProcesso5INSS='" & mrubESNroProcesso5INSS & "',"
+                mvarSQL = mvarSQL & "rubESNroProcesso5INSS=" & fParam(cmdSalva, mrubESNroProcesso5INSS) & ","
                 mvarSQL = mvarSQL & "rubESExtDecProcesso5INSS=" & mrubESExtDecProcesso5INSS & ","
                 mvarSQL = mvarSQL & "rubESTipoProcesso5IRRF=" & mrubESTipoProcesso5IRRF & ","
-                mvarSQL = mvarSQL & "rubESNroProcesso5IRRF='" & mrubESNroProcesso5IRRF & "',"
+                mvarSQL = mvarSQL & "rubESNroProcesso5IRRF=" & fParam(cmdSalva, mrubESNroProcesso5IRRF) & ","
                 mvarSQL = mvarSQL & "rubESTipoProcesso5FGTS=" & mrubESTipoProcesso5FGTS & ","
-                mvarSQL = mvarSQL & "rubESNroProcesso5FGTS='" & mrubESNroProcesso5FGTS & "',"
+                mvarSQL = mvarSQL & "rubESNroProcesso5FGTS=" & fParam(cmdSalva, mrubESNroProcesso5FGTS) & ","
                 mvarSQL = mvarSQL & "rubESTipoProcesso5SIND=" & mrubESTipoProcesso5SIND & ","
-                mvarSQL = mvarSQL & "rubESNroProcesso5SIND='" & mrubESNroProcesso5SIND & "',"
+                mvarSQL = mvarSQL & "rubESNroProcesso5SIND=" & fParam(cmdSalva, mrubESNroProcesso5SIND) & ","
                 mvarSQL = mvarSQL & "rubESTipoProcesso6INSS=" & mrubESTipoProcesso6INSS & ","
-                mvarSQL = mvarSQL & "rubESNroProcesso6INSS='" & mrubESNroProcesso6INSS & "',"
+                mvarSQL = mvarSQL & "rubESNroProcesso6INSS=" & fParam(cmdSalva, mrubESNroProcesso6INSS) & ","
                 mvarSQL = mvarSQL & "rubESExtDecProcesso6INSS=" & mrubESExtDecProcesso6INSS & ","
                 mvarSQL = mvarSQL & "rubESTipoProcesso6IRRF=" & mrubESTipoProcesso6IRRF & ","
-                mvarSQL = mvarSQL & "rubESNroProcesso6IRRF='" & mrubESNroProcesso6IRRF & "',"
+                mvarSQL = mvarSQL & "rubESNroProcesso6IRRF=" & fParam(cmdSalva, mrubESNroProcesso6IRRF) & ","
                 mvarSQL = mvarSQL & "rubESTipoProcesso6FGTS=" & mrubESTipoProcesso6FGTS & ","
-                mvarSQL = mvarSQL & "rubESNroProcesso6FGTS='" & mrubESNroProcesso6FGTS & "',"
+                mvarSQL = mvarSQL & "rubESNroProcesso6FGTS=" & fParam(cmdSalva, mrubESNroProcesso6FGTS) & ","
                 mvarSQL = mvarSQL & "rubESTipoProcesso6SIND=" & mrubESTipoProcesso6SIND & ","
-                mvarSQL = mvarSQL & "rubESNroProcesso6SIND='" & mrubESNroProcesso6SIND & "',"
+                mvarSQL = mvarSQL & "rubESNroProcesso6SIND=" & fParam(cmdSalva, mrubESNroProcesso6SIND) & ","
                 mvarSQL = mvarSQL & "rubESTipoProcesso7INSS=" & mrubESTipoProcesso7INSS & ","
-                mvarSQL = mvarSQL & "rubESNroProcesso7INSS='" & mrubESNroProcesso7INSS & "',"
+                mvarSQL = mvarSQL & "rubESNroProcesso7INSS=" & fParam(cmdSalva, mrubESNroProcesso7INSS) & ","
                 mvarSQL = mvarSQL & "rubESExtDecProcesso7INSS=" & mrubESExtDecProcesso7INSS & ","
                 mvarSQL = mvarSQL & "rubESTipoProcesso7IRRF=" & mrubESTipoProcesso7IRRF & ","
-                mvarSQL = mvarSQL & "rubESNroProcesso7IRRF='" & mrubESNroProcesso7IRRF & "',"
+                mvarSQL = mvarSQL & "rubESNroProcesso7IRRF=" & fParam(cmdSalva, mrubESNroProcesso7IRRF) & ","
                 mvarSQL = mvarSQL & "rubESTipoProcesso7FGTS=" & mrubESTipoProcesso7FGTS & ","
-                mvarSQL = mvarSQL & "rubESNroProcesso7FGTS='" & mrubESNroProcesso7FGTS & "',"
+                mvarSQL = mvarSQL & "rubESNroProcesso7FGTS=" & fParam(cmdSalva, mrubESNroProcesso7FGTS) & ","
                 mvarSQL = mvarSQL & "rubESTipoProcesso7SIND=" & mrubESTipoProcesso7SIND & ","
-                mvarSQL = mvarSQL & "rubESNroProcesso7SIND='" & mrubESNroProcesso7SIND & "',"
+                mvarSQL = mvarSQL & "rubESNroProcesso7SIND=" & fParam(cmdSalva, mrubESNroProcesso7SIND) & ","
                 mvarSQL = mvarSQL & "rubESTipoProcesso8INSS=" & mrubESTipoProcesso8INSS & ","
-                mvarSQL = mvarSQL & "rubESNroProcesso8INSS='" & mrubESNroProcesso8INSS & "',"
+                mvarSQL = mvarSQL & "rubESNroProcesso8INSS=" & fParam(cmdSalva, mrubESNroProcesso8INSS) & ","
                 mvarSQL = mvarSQL & "rubESExtDecProcesso8INSS=" & mrubESExtDecProcesso8INSS & ","
                 mvarSQL = mvarSQL & "rubESTipoProcesso8IRRF=" & mrubESTipoProcesso8IRRF & ","
-                mvarSQL = mvarSQL & "rubESNroProcesso8IRRF='" & mrubESNroProcesso8IRRF & "',"
+                mvarSQL = mvarSQL & "rubESNroProcesso8IRRF=" & fParam(cmdSalva, mrubESNroProcesso8IRRF) & ","
                 mvarSQL = mvarSQL & "rubESTipoProcesso8FGTS=" & mrubESTipoProcesso8FGTS & ","
-                mvarSQL = mvarSQL & "rubESNroProcesso8FGTS='" & mrubESNroProcesso8FGTS & "',"
+                mvarSQL = mvarSQL & "rubESNroProcesso8FGTS=" & fParam(cmdSalva, mrubESNroProcesso8FGTS) & ","
                 mvarSQL = mvarSQL & "rubESTipoProcesso8SIND=" & mrubESTipoProcesso8SIND & ","
-                mvarSQL = mvarSQL & "rubESNroProcesso8SIND='" & mrubESNroProcesso8SIND & "',"
+                mvarSQL = mvarSQL & "rubESNroProcesso8SIND=" & fParam(cmdSalva, mrubESNroProcesso8SIND) & ","
                 mvarSQL = mvarSQL & "rubESTipoProcesso9INSS=" & mrubESTipoProcesso9INSS & ","
-                mvarSQL = mvarSQL & "rubESNroProcesso9INSS='" & mrubESNroProcesso9INSS & "',"
+                mvarSQL = mvarSQL & "rubESNroProcesso9INSS=" & fParam(cmdSalva, mrubESNroProcesso9INSS) & ","
                 mvarSQL = mvarSQL & "rubESExtDecProcesso9INSS=" & mrubESExtDecProcesso9INSS & ","
                 mvarSQL = mvarSQL & "rubESTipoProcesso9IRRF=" & mrubESTipoProcesso9IRRF & ","
-                mvarSQL = mvarSQL & "rubESNroProcesso9IRRF='" & mrubESNroProcesso9IRRF & "',"
+                mvarSQL = mvarSQL & "rubESNroProcesso9IRRF=" & fParam(cmdSalva, mrubESNroProcesso9IRRF) & ","
                 mvarSQL = mvarSQL & "rubESTipoProcesso9FGTS=" & mrubESTipoProcesso9FGTS & ","
-                mvarSQL = mvarSQL & "rubESNroProcesso9FGTS='" & mrubESNroProcesso9FGTS & "',"
+                mvarSQL = mvarSQL & "rubESNroProcesso9FGTS=" & fParam(cmdSalva, mrubESNroProcesso9FGTS) & ","
                 mvarSQL = mvarSQL & "rubESTipoProcesso9SIND=" & mrubESTipoProcesso9SIND & ","
                 'eSocial v2.4.02
                 If Not mvarExpProc Then
-                    mvarSQL = mvarSQL & "rubESNroProcesso9SIND='" & mrubESNroProcesso9SIND & "'," 'rubESNroProcesso9SIND
+                    mvarSQL = mvarSQL & "rubESNroProcesso9SIND=" & fParam(cmdSalva, mrubESNroProcesso9SIND) & "," 'rubESNroProcesso9SIND
                 Else
-                    mvarSQL = mvarSQL & "rubESNroProcesso9SIND='" & mrubESNroProcesso9SIND & "'," 'rubESNroProcesso9SIND
+                    mvarSQL = mvarSQL & "rubESNroProcesso9SIND=" & fParam(cmdSalva, mrubESNroProcesso9SIND) & "," 'rubESNroProcesso9SIND
                     mvarSQL = mvarSQL & "rubESTipoProcesso10INSS=" & mrubESTipoProcesso10INSS & ","
-                    mvarSQL = mvarSQL & "rubESNroProcesso10INSS='" & mrubESNroProcesso10INSS & "',"
+                    mvarSQL = mvarSQL & "rubESNroProcesso10INSS=" & fParam(cmdSalva, mrubESNroProcesso10INSS) & ","
                     mvarSQL = mvarSQL & "rubESExtDecProcesso10INSS=" & mrubESExtDecProcesso10INSS & ","
                     mvarSQL = mvarSQL & "rubESTipoProcesso11INSS=" & mrubESTipoProcesso11INSS & ","
-                    mvarSQL = mvarSQL & "rubESNroProcesso11INSS='" & mrubESNroProcesso11INSS & "',"
+                    mvarSQL = mvarSQL & "rubESNroProcesso11INSS=" & fParam(cmdSalva, mrubESNroProcesso11INSS) & ","
                     mvarSQL = mvarSQL & "rubESExtDecProcesso11INSS=" & mrubESExtDecProcesso11INSS & ","
                     mvarSQL = mvarSQL & "rubESTipoProcesso12INSS=" & mrubESTipoProcesso12INSS & ","
-                    mvarSQL = mvarSQL & "rubESNroProcesso12INSS='" & mrubESNroProcesso12INSS & "',"
+                    mvarSQL = mvarSQL & "rubESNroProcesso12INSS=" & fParam(cmdSalva, mrubESNroProcesso12INSS) & ","
                     mvarSQL = mvarSQL & "rubESExtDecProcesso12INSS=" & mrubESExtDecProcesso12INSS & ","
                     mvarSQL = mvarSQL & "rubESTipoProcesso13INSS=" & mrubESTipoProcesso13INSS & ","
-                    mvarSQL = mvarSQL & "rubESNroProcesso13INSS='" & mrubESNroProcesso13INSS & "',"
+                    mvarSQL = mvarSQL & "rubESNroProcesso13INSS=" & fParam(cmdSalva, mrubESNroProcesso13INSS) & ","
                     mvarSQL = mvarSQL & "rubESExtDecProcesso13INSS=" & mrubESExtDecProcesso13INSS & ","
                     mvarSQL = mvarSQL & "rubESTipoProcesso14INSS=" & mrubESTipoProcesso14INSS & ","
-                    mvarSQL = mvarSQL & "rubESNroProcesso14INSS='" & mrubESNroProcesso14INSS & "',"
+                    mvarSQL = mvarSQL & "rubESNroProcesso14INSS=" & fParam(cmdSalva, mrubESNroProcesso14INSS) & ","
                     mvarSQL = mvarSQL & "rubESExtDecProcesso14INSS=" & mrubESExtDecProcesso14INSS & ","
                     mvarSQL = mvarSQL & "rubESTipoProcesso15INSS=" & mrubESTipoProcesso15INSS & ","
-                    mvarSQL = mvarSQL & "rubESNroProcesso15INSS='" & mrubESNroProcesso15INSS & "',"
+                    mvarSQL = mvarSQL & "rubESNroProcesso15INSS=" & fParam(cmdSalva, mrubESNroProcesso15INSS) & ","
                     mvarSQL = mvarSQL & "rubESExtDecProcesso15INSS=" & mrubESExtDecProcesso15INSS & ","
                 End If
                 mvarSQL = mvarSQL & "rubESTipoProcessoRPPS = " & mrubESTipoProcessoRPPS & ","
-                mvarSQL = mvarSQL & "rubESNroProcessoRPPS ='" & mrubESNroProcessoRPPS & "',"
+                mvarSQL = mvarSQL & "rubESNroProcessoRPPS =" & fParam(cmdSalva, mrubESNroProcessoRPPS) & ","
                 mvarSQL = mvarSQL & "rubESExtDecProcessoRPPS = " & mrubESExtDecProcessoRPPS & ","
                 mvarSQL = mvarSQL & "rubESTipoProcesso1RPPS = " & mrubESTipoProcesso1RPPS & ","
-                mvarSQL = mvarSQL & "rubESNroProcesso1RPPS ='" & mrubESNroProcesso1RPPS & "',"
+                mvarSQL = mvarSQL & "rubESNroProcesso1RPPS =" & fParam(cmdSalva, mrubESNroProcesso1RPPS) & ","
                 mvarSQL = mvarSQL & "rubESExtDecProcesso1RPPS = " & mrubESExtDecProcesso1RPPS & ","
                 mvarSQL = mvarSQL & "rubESTipoProcesso2RPPS = " & mrubESTipoProcesso2RPPS & ","
-                mvarSQL = mvarSQL & "rubESNroProcesso2RPPS ='" & mrubESNroProcesso2RPPS & "',"
+                mvarSQL = mvarSQL & "rubESNroProcesso2RPPS =" & fParam(cmdSalva, mrubESNroProcesso2RPPS) & ","
                 mvarSQL = mvarSQL & "rubESExtDecProcesso2RPPS = " & mrubESExtDecProcesso2RPPS & ","
                 mvarSQL = mvarSQL & "rubESTipoProcesso3RPPS = " & mrubESTipoProcesso3RPPS & ","
-                mvarSQL = mvarSQL & "rubESNroProcesso3RPPS ='" & mrubESNroProcesso3RPPS & "',"
+                mvarSQL = mvarSQL & "rubESNroProcesso3RPPS =" & fParam(cmdSalva, mrubESNroProcesso3RPPS) & ","
                 mvarSQL = mvarSQL & "rubESExtDecProcesso3RPPS = " & mrubESExtDecProcesso3RPPS & ","
                 mvarSQL = mvarSQL & "rubESTipoProcesso4RPPS = " & mrubESTipoProcesso4RPPS & ","
-                mvarSQL = mvarSQL & "rubESNroProcesso4RPPS ='" & mrubESNroProcesso4RPPS & "',"
+                mvarSQL = mvarSQL & "rubESNroProcesso4RPPS =" & fParam(cmdSalva, mrubESNroProcesso4RPPS) & ","
                 mvarSQL = mvarSQL & "rubESExtDecProcesso4RPPS = " & mrubESExtDecProcesso4RPPS & ","
                 mvarSQL = mvarSQL & "rubESTipoProcesso5RPPS = " & mrubESTipoProcesso5RPPS & ","
-                mvarSQL = mvarSQL & "rubESNroProcesso5RPPS ='" & mrubESNroProcesso5RPPS & "',"
+                mvarSQL = mvarSQL & "rubESNroProcesso5RPPS =" & fParam(cmdSalva, mrubESNroProcesso5RPPS) & ","
                 mvarSQL = mvarSQL & "rubESExtDecProcesso5RPPS = " & mrubESExtDecProcesso5RPPS & ","
                 mvarSQL = mvarSQL & "rubESTipoProcesso6RPPS = " & mrubESTipoProcesso6RPPS & ","
-                mvarSQL = mvarSQL & "rubESNroProcesso6RPPS ='" & mrubESNroProcesso6RPPS & "',"
+                mvarSQL = mvarSQL & "rubESNroProcesso6RPPS =" & fParam(cmdSalva, mrubESNroProcesso6RPPS) & ","
                 mvarSQL = mvarSQL & "rubESExtDecProcesso6RPPS = " & mrubESExtDecProcesso6RPPS & ","
                 mvarSQL = mvarSQL & "rubESTipoProcesso7RPPS = " & mrubESTipoProcesso7RPPS & ","
-                mvarSQL = mvarSQL & "rubESNroProcesso7RPPS ='" & mrubESNroProcesso7RPPS & "',"
+                mvarSQL = mvarSQL & "rubESNroProcesso7RPPS =" & fParam(cmdSalva, mrubESNroProcesso7RPPS) & ","
                 mvarSQL = mvarSQL & "rubESExtDecProcesso7RPPS = " & mrubESExtDecProcesso7RPPS & ","
                 mvarSQL = mvarSQL & "rubESTipoProcesso8RPPS = " & mrubESTipoProcesso8RPPS & ","
-                mvarSQL = mvarSQL & "rubESNroProcesso8RPPS ='" & mrubESNroProcesso8RPPS & "',"
+                mvarSQL = mvarSQL & "rubESNroProcesso8RPPS =" & fParam(cmdSalva, mrubESNroProcesso8RPPS) & ","
                 mvarSQL = mvarSQL & "rubESExtDecProcesso8RPPS = " & mrubESExtDecProcesso8RPPS & ","
                 mvarSQL = mvarSQL & "rubESTipoProcesso9RPPS = " & mrubESTipoProcesso9RPPS & ","
-                mvarSQL = mvarSQL & "rubESNroProcesso9RPPS ='" & mrubESNroProcesso9RPPS & "',"
+                mvarSQL = mvarSQL & "rubESNroProcesso9RPPS =" & fParam(cmdSalva, mrubESNroProcesso9RPPS) & ","
                 mvarSQL = mvarSQL & "rubESExtDecProcesso9RPPS = " & mrubESExtDecProcesso9RPPS
-                mvarSQL = mvarSQL & " WHERE rubCodEmpresa='" & mrubCodEmpresa & "'"
+                mvarSQL = mvarSQL & " WHERE rubCodEmpresa=" & fParam(cmdSalva, mrubCodEmpresa)
                 mvarSQL = mvarSQL & " AND rubCodigoRubrica=" & mrubCodigoRubrica
-                mvarSQL = mvarSQL & " AND rubCodEmpLocal='" & mrubCodEmpLocal & "'"
+                mvarSQL = mvarSQL & " AND rubCodEmpLocal=" & fParam(cmdSalva, mrubCodEmpLocal)
                 mvarSQL = mvarSQL & " AND rubNroFilLocal=" & mrubNroFilLocal
             End If
-			mvarCn.Execute(mvarSQL)
+			fExecuta(cmdSalva, mvarSQL)
 
             mvarRetorno = 0
             mvarModo = 1
@@ -608,4 +613,22 @@ SalvaErro:
 			mvarRetorno = 1
 			Resume SalvaFim
 	End Sub
+
+    ''' <summary>
+    ''' Appends pValor to pCmd as its next text parameter and returns the "?" that stands for it in
+    ''' the SQL text, so the markers take the values in the order they are appended.
+    ''' </summary>
+    Private Function fParam(ByVal pCmd As ADODB.Command, ByVal pValor As String) As String
+        pCmd.Parameters.Append(pCmd.CreateParameter(, ADODB.DataTypeEnum.adVarChar, ADODB.ParameterDirectionEnum.adParamInput, Math.Max(Len(pValor), 1), "" & pValor))
+        fParam = "?"
+    End Function
+
+    ''' <summary>
+    ''' Runs pSql on the class connection with the parameters appended to pCmd.
+    ''' </summary>
+    Private Function fExecuta(ByVal pCmd As ADODB.Command, ByVal pSql As String) As ADODB.Recordset
+        pCmd.ActiveConnection = mvarCn
+        pCmd.CommandText = pSql
+        fExecuta = pCmd.Execute()
+    End Function
 End Class
