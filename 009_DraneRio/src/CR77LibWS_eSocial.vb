@@ -170,6 +170,8 @@ TrataErro:
         VBLibrary.VB6ArrayMethods.Redim6(vS5003, New Integer(1) {})
 
         Dim vEmp As CREmpMgr80.CRGerenciadorEmpresas
+        ' TrataSaida releases oEmp, so a later run in the session makes a new one.
+        If oEmp Is Nothing Then oEmp = New CRGerenciadorEmpresas
         vEmp = oEmp
         vEmp.CR_BDClasse = HSIS.BDClasse
         vEmp.CR_BDConexao = HSIS.BDConexao
@@ -737,6 +739,8 @@ Trata_Erro:
         VBLibrary.VB6ArrayMethods.Redim6(vS5003, New Integer(1) {})
 
         Dim vEmp As CREmpMgr80.CRGerenciadorEmpresas
+        ' TrataSaida releases oEmp, so a later run in the session makes a new one.
+        If oEmp Is Nothing Then oEmp = New CRGerenciadorEmpresas
         vEmp = oEmp
         vEmp.CR_BDClasse = HSIS.BDClasse
         vEmp.CR_BDConexao = HSIS.BDConexao
