@@ -484,7 +484,7 @@ TrataErr0:
 
         RS = CR77LibLogin.HSIS.BDConexao.Execute(SQL, , 0)
         If Not RS.EOF Then
-            If Not VB6VariantMethods.IsNull6(RS.Fields("tppCodAgrupMatr").Value) Then
+            If Not VB6VariantMethods.IsNull6(RS.Fields("tppESTipoVinculo").Value) Then
                 CR_f77GetTipoVinculo = 0 & RS.Fields("tppESTipoVinculo").Value
             End If
         End If
