@@ -162,6 +162,9 @@ Partial Friend Class f77ParametroFilESocialSHouse
                 End With
 
             Case "EDITA"
+                If CR_f76ChecaUsrPriv(lsUsrPrivInd, crPrivAltera, 0) = False Then
+                    Exit Sub
+                End If
                 P_ModoOperacao = 0
                 Me.frmDados.Enabled = True
                 Me.frmDados.Caption = "Edição"

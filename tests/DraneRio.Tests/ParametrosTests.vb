@@ -200,6 +200,38 @@ Public Class ParametrosTests
         End Using
     End Sub
 
+    ' Nor is the software house of the branch, reached from the branch parameters.
+    <Fact>
+    Public Sub SoftwareHouse_SemPrivilegioNaoEdita()
+        Const sSql As String = "SELECT parFilConteudoParam FROM PARAMETRO_ESOCIAL_FIL_SHOUSE WHERE parFilCodEmpresa = '01' AND parFilNroFilial = 1 AND parFilNroDetalhe = 1 AND ParFilNroSequencial = 40"
+        Using d As New Sessao("OPERADOR", "oper123")
+            Dim mdi As MDIObteLorial = d.Mdi()
+            CR77LibLogin.HSIS.BDConexao.Execute("DELETE FROM PARAMETRO_ESOCIAL_FIL_SHOUSE WHERE parFilCodEmpresa = '01'")
+            CR77LibLogin.HSIS.BDConexao.Execute("INSERT INTO PARAMETRO_ESOCIAL_FIL_SHOUSE (parFilCodEmpresa, parFilNroFilial, ParFilNroSequencial, parFilNroDetalhe, parFilNomeParametro, parFilConteudoParam) VALUES " &
+                                                "('01', 1, 10, 1, 'SoftwareHouse - CNPJ', '11222333000181'), ('01', 1, 20, 1, 'SoftwareHouse - Razão Social', 'Sistemas Sul Ltda'), ('01', 1, 30, 1, 'SoftwareHouse - Nome do Contato', 'Ana'), " &
+                                                "('01', 1, 40, 1, 'SoftwareHouse - Telefone', '5133334444'), ('01', 1, 50, 1, 'SoftwareHouse - Email', 'ana@sul.com')")
+            Try
+                Sessao.Menu(mdi, "mnuCadOpcParam", 2)
+                Dim f As f77ParametroFilialESocial = Global.DraneRio.My.MyProject.Forms.f77ParametroFilialESocial
+                f.cmdSHouse.PerformClick()
+                Dim s As f77ParametroFilESocialSHouse = Global.DraneRio.My.MyProject.Forms.f77ParametroFilESocialSHouse
+
+                GpsTests.ClicaLinha(s, s.grCot, 1, "grCot_Click")
+                Assert.Equal("5133334444", s.txtTelefone.Text)
+                Clica(s.CRTBAR1, CRToolBar80.crEnumTBBotoes.crEDITA)
+                ' the save, where the toolbar offers it
+                s.txtTelefone.Text = "5199990000"
+                If s.CRTBAR1.CR_BotaoAtivo(CRToolBar80.crEnumTBBotoes.crSALVA) Then Clica(s.CRTBAR1, CRToolBar80.crEnumTBBotoes.crSALVA)
+                Assert.Equal("5133334444", Valor(sSql))
+                Assert.Contains(d.Mensagens, Function(m) m.Contains("Usuário sem privilégio para esta operação."))
+                s.Close()
+                f.Close()
+            Finally
+                CR77LibLogin.HSIS.BDConexao.Execute("DELETE FROM PARAMETRO_ESOCIAL_FIL_SHOUSE WHERE parFilCodEmpresa = '01'")
+            End Try
+        End Using
+    End Sub
+
     <Fact>
     Public Sub ParametrosGps_IncluiEditaEExcluiDaGuia()
         Using d As New Sessao("SUPERVISOR", "super123")
