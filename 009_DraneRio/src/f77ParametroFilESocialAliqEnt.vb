@@ -166,6 +166,8 @@ Private Sub CRTBAR1_Clicado(ByVal button As VBLibrary.VB6Button) Handles CRTBAR1
       End With
       
     Case "EDITA"
+      If Not CR_f76ChecaUsrPriv(lsUsrPrivInd, CRSegMgr80.crEnumPrivilegios.crPrivAltera, 0) Then Exit Sub
+      
       P_ModoOperacao = 0
       frmDados.Enabled = True
       frmDados.Caption = "Edição"

@@ -232,6 +232,40 @@ Public Class ParametrosTests
         End Using
     End Sub
 
+    ' Nor is the federal entity rate of the branch.
+    <Fact>
+    Public Sub AliquotaEnteFederativo_SemPrivilegioNaoEdita()
+        Const sSql As String = "SELECT parFilConteudoParam FROM PARAMETRO_ESOCIAL_FIL_ALIQENT WHERE parFilCodEmpresa = '01' AND parFilNroFilial = 1 AND parFilNroDetalhe = 1 AND ParFilNroSequencial = 50"
+        Using d As New Sessao("OPERADOR", "oper123")
+            Dim mdi As MDIObteLorial = d.Mdi()
+            CR77LibLogin.HSIS.BDConexao.Execute("DELETE FROM PARAMETRO_ESOCIAL_FIL_ALIQENT WHERE parFilCodEmpresa = '01'")
+            CR77LibLogin.HSIS.BDConexao.Execute("INSERT INTO PARAMETRO_ESOCIAL_FIL_ALIQENT (parFilCodEmpresa, parFilNroFilial, ParFilNroSequencial, parFilNroDetalhe, parFilNomeParametro, parFilConteudoParam) VALUES " &
+                                                "('01', 1, 10, 1, 'AliquotaEnteFederativo - Tipo de Publico', '1'), ('01', 1, 20, 1, 'AliquotaEnteFederativo - Percentual do Segurado/Benef.', '11'), " &
+                                                "('01', 1, 30, 1, 'AliquotaEnteFederativo - Percentual do Ente Federativo', '22'), ('01', 1, 40, 1, 'AliquotaEnteFederativo - Percentual Suplementar', '0'), " &
+                                                "('01', 1, 50, 1, 'AliquotaEnteFederativo - Lei de Enquadramento', 'Lei 100/2019')")
+            Try
+                Sessao.Menu(mdi, "mnuCadOpcParam", 2)
+                Dim f As f77ParametroFilialESocial = Global.DraneRio.My.MyProject.Forms.f77ParametroFilialESocial
+                Dim a As f77ParametroFilESocialAliqEnt = Global.DraneRio.My.MyProject.Forms.f77ParametroFilESocialAliqEnt
+                a.Show()
+                Application.DoEvents()
+
+                GpsTests.ClicaLinha(a, a.grCot, 1, "grCot_Click")
+                Assert.Equal("Lei 100/2019", a.txtLeiEnquadramento.Text)
+                Clica(a.CRTBAR1, CRToolBar80.crEnumTBBotoes.crEDITA)
+                ' the save, where the toolbar offers it
+                a.txtLeiEnquadramento.Text = "Lei 200/2020"
+                If a.CRTBAR1.CR_BotaoAtivo(CRToolBar80.crEnumTBBotoes.crSALVA) Then Clica(a.CRTBAR1, CRToolBar80.crEnumTBBotoes.crSALVA)
+                Assert.Equal("Lei 100/2019", Valor(sSql))
+                Assert.Contains(d.Mensagens, Function(m) m.Contains("Usuário sem privilégio para esta operação."))
+                a.Close()
+                f.Close()
+            Finally
+                CR77LibLogin.HSIS.BDConexao.Execute("DELETE FROM PARAMETRO_ESOCIAL_FIL_ALIQENT WHERE parFilCodEmpresa = '01'")
+            End Try
+        End Using
+    End Sub
+
     <Fact>
     Public Sub ParametrosGps_IncluiEditaEExcluiDaGuia()
         Using d As New Sessao("SUPERVISOR", "super123")
