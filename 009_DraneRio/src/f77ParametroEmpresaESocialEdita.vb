@@ -44,11 +44,9 @@ Partial Friend Class f77ParametroEmpresaESocialEdita
 		
 		Select Case button.Key
 			Case "SAI"
-				' SAI counts as a cancel only in include mode (1). In edit mode it closes with
-				' lfCancela still False, so Form_Unload returns the current values.
-				If P_ModoOperacao = 1 Then
-					lfCancela = True
-				End If
+				' SAI counts as a cancel in both modes: only SALVA, after its checks, hands the
+				' values back.
+				lfCancela = True
 				Me.Close()
 				Exit Sub
 				
@@ -184,9 +182,8 @@ ERR_CRTBAR1:
 	
 	Private Sub Form_Unload(ByRef Cancel As Short) Handles MyBase.Unload
 		
-		' Cancel and include-mode exit return 0 and leave the P_EmpES* globals untouched. Every
-		' other close, including SAI in edit mode and a successful SALVA, publishes the three
-		' fields and returns -1.
+		' Cancel and exit return 0 and leave the P_EmpES* globals untouched. Every other close,
+		' such as a successful SALVA, publishes the three fields and returns -1.
 		If lfCancela Then
 			P_CodRetorno = 0
 			Exit Sub

@@ -266,6 +266,34 @@ Public Class ParametrosTests
         End Using
     End Sub
 
+    ' Leaving the edit of a company parameter keeps the stored content: the folder typed without
+    ' its closing backslash, which the save refuses, is not saved by the exit.
+    <Fact>
+    Public Sub ParametrosEmpresa_SairDaEdicaoNaoGravaConteudoInvalido()
+        Const sSql As String = "SELECT parEmpConteudoParam FROM PARAMETRO_ESOCIAL_EMPRESA WHERE parEmpCodEmpresa = '01' AND parEmpNroSequencial = 5"
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim mdi As MDIObteLorial = d.Mdi()
+            Dim sAntes As String = Valor(sSql)
+            Sessao.Menu(mdi, "mnuCadOpcParam", 1)
+            Dim f As f77ParametroEmpresaESocial = Global.DraneRio.My.MyProject.Forms.f77ParametroEmpresaESocial
+            Try
+                d.Dialogo = GpsTests.Responde(New Dictionary(Of String, Action(Of Form)) From {
+                    {"f77ParametroEmpresaESocialEdita", Sub(dlg)
+                                                            Dim e As f77ParametroEmpresaESocialEdita = dlg
+                                                            e.txContParam.Text = "\tmp\lotes"
+                                                            e.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crSAI)
+                                                        End Sub}})
+                Linha(f, f.grCot, "5")
+                Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crEDITA)
+
+                Assert.Equal(sAntes, Valor(sSql))
+            Finally
+                CR77LibLogin.HSIS.BDConexao.Execute("UPDATE PARAMETRO_ESOCIAL_EMPRESA SET parEmpConteudoParam = '" & Replace(sAntes, "\", "\\") & "' WHERE parEmpCodEmpresa = '01' AND parEmpNroSequencial = 5")
+            End Try
+            f.Close()
+        End Using
+    End Sub
+
     <Fact>
     Public Sub ParametrosGps_IncluiEditaEExcluiDaGuia()
         Using d As New Sessao("SUPERVISOR", "super123")
