@@ -89,11 +89,9 @@ Friend Class f77ParametroFilialESocialEdita
         Select Case Button.Key
 
             Case "SAI"
-                ' Leaving counts as cancel only in include mode (1). In edit mode (0), SAI closes
-                ' without validation, and Unload still copies the fields back and returns -1.
-                If L_LIB.P_ModoOperacao = 1 Then
-                    lfCancela = True
-                End If
+                ' Leaving counts as cancel in both modes: only SALVA, after its checks, has Unload
+                ' copy the fields back and return -1.
+                lfCancela = True
                 Close()
                 Exit Sub
 

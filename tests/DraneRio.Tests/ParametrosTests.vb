@@ -294,6 +294,32 @@ Public Class ParametrosTests
         End Using
     End Sub
 
+    ' Likewise for a branch parameter: a tax classification of one digit, which the save refuses.
+    <Fact>
+    Public Sub ParametrosFilial_SairDaEdicaoNaoGravaConteudoInvalido()
+        Const sSql As String = "SELECT parFilConteudoParam FROM PARAMETRO_ESOCIAL_FILIAL WHERE parFilCodEmpresa = '01' AND parFilNroFilial = 1 AND parFilNroSequencial = 10"
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim mdi As MDIObteLorial = d.Mdi()
+            Sessao.Menu(mdi, "mnuCadOpcParam", 2)
+            Dim f As f77ParametroFilialESocial = Global.DraneRio.My.MyProject.Forms.f77ParametroFilialESocial
+            Try
+                d.Dialogo = GpsTests.Responde(New Dictionary(Of String, Action(Of Form)) From {
+                    {"f77ParametroFilialESocialEdita", Sub(dlg)
+                                                           Dim e As f77ParametroFilialESocialEdita = dlg
+                                                           e.txContParam.Text = "1"
+                                                           e.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crSAI)
+                                                       End Sub}})
+                Linha(f, f.grCot, "10")
+                Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crEDITA)
+
+                Assert.Equal("99", Valor(sSql))
+            Finally
+                CR77LibLogin.HSIS.BDConexao.Execute("UPDATE PARAMETRO_ESOCIAL_FILIAL SET parFilConteudoParam = '99' WHERE parFilCodEmpresa = '01' AND parFilNroFilial = 1 AND parFilNroSequencial = 10")
+            End Try
+            f.Close()
+        End Using
+    End Sub
+
     <Fact>
     Public Sub ParametrosGps_IncluiEditaEExcluiDaGuia()
         Using d As New Sessao("SUPERVISOR", "super123")
