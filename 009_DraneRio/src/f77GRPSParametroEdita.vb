@@ -6,8 +6,8 @@ Friend Class f77GRPSParametroEdita
     Inherits VBLibrary.VB6Form
 
     ''' <summary>
-    ''' A nonzero value means the user pressed CANCELA. Form_Unload then returns code 0 without
-    ''' copying the fields.
+    ''' A nonzero value means the user pressed CANCELA or SAI. Form_Unload then returns code 0
+    ''' without copying the fields.
     ''' </summary>
     Private lfCancela As Short
     ''' <summary>
@@ -80,6 +80,7 @@ Friend Class f77GRPSParametroEdita
         Select Case button.Key
 
             Case "SAI"
+                lfCancela = True
                 Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
                 Me.Close()
 

@@ -415,6 +415,46 @@ Public Class ParametrosTests
         End Using
     End Sub
 
+    ' Leaving the edit of a guide parameter keeps the stored content: a content not S or N, which
+    ' the save refuses, is not saved by the exit.
+    <Fact>
+    Public Sub ParametrosGps_SairDaEdicaoNaoGravaConteudoInvalido()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim mdi As MDIObteLorial = d.Mdi()
+            Const sSql As String = "SELECT parGrpConteudoParametro FROM PARAMETRO_GRPS WHERE parGrpCodEmpresa = '01' AND parGrpCodGrps = 1 AND parGrpNroSequencial = 520"
+            CR77LibLogin.HSIS.BDConexao.Execute("DELETE FROM PARAMETRO_GRPS WHERE parGrpCodEmpresa = '01' AND parGrpNroSequencial = 520")
+            CR77LibLogin.HSIS.BDConexao.Execute("INSERT INTO PARAMETRO_GRPS (parGrpCodEmpresa, parGrpCodGrps, parGrpNroSequencial, parGrpNomeParametro, parGrpConteudoParametro) VALUES ('01', 1, 520, 'Entidade educativa', 'S')")
+            Sessao.Menu(mdi, "mnuCadOpc", 0)
+            Dim c As f77GRPSCadastro = Global.DraneRio.My.MyProject.Forms.f77GRPSCadastro
+            Dim sEdita As String = Nothing
+            d.Dialogo = GpsTests.Responde(New Dictionary(Of String, Action(Of Form)) From {
+                {"f77GRPSParametros", Sub(dlg)
+                                          Dim p As f77GRPSParametros = dlg
+                                          p.cmdPList(0).PerformClick()
+                                          Linha(p, p.grCot, "520")
+                                          p.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crEDITA)
+                                          sEdita = Valor(sSql)
+                                          p.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crSAI)
+                                      End Sub},
+                {"Gps", Sub(dlg) GpsTests.Escolhe(dlg, "1")},
+                {"f77GRPSParametroEdita", Sub(dlg)
+                                              Dim e As f77GRPSParametroEdita = dlg
+                                              e.txContParam.Text = "X"
+                                              e.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crSAI)
+                                          End Sub}})
+
+            Try
+                c.SSTab1.SelectedIndex = 0
+                c.cmdParametros.PerformClick()
+
+                Assert.Equal("S", sEdita)
+            Finally
+                CR77LibLogin.HSIS.BDConexao.Execute("DELETE FROM PARAMETRO_GRPS WHERE parGrpCodEmpresa = '01' AND parGrpNroSequencial = 520")
+            End Try
+            c.Close()
+        End Using
+    End Sub
+
     <Fact>
     Public Sub CadastroGps_ImprimeAGuiaMostrada()
         Using d As New Sessao("SUPERVISOR", "super123")
