@@ -366,6 +366,7 @@ Partial Friend Class f77ESOS1200RemunRGPS
 									' with "4".
 									If Not IsNull6(rsTrabRemItensDet.Fields("grauExp").Value) AndAlso rsTrabRemItensDet.Fields("grauExp").Value <> 0 Then
 										If Not IsNull6(rsTrabRem.Fields("codCateg").Value) AndAlso VB.Left(rsTrabRem.Fields("codCateg").Value, 1) <> "4" Then
+											infoAgNocivo = New HGeraXML.NS_evtRemun.EvtRemunDmDevIdeEstabLotRemunPerApurInfoAgNocivo
 											infoAgNocivo.grauExp = If(IsNull6(rsTrabRemItensDet.Fields("grauExp").Value), 0, rsTrabRemItensDet.Fields("grauExp").Value)
 											fInfoAgNocivo = True
 										Else
@@ -558,15 +559,15 @@ Partial Friend Class f77ESOS1200RemunRGPS
 									Loop
 									aRemunPerApur(UBound6(aRemunPerApur, 1)).infoSaudeColet = CloneArray6(aInfoSaudeColet, False)
 								End If
+								If fInfoAgNocivo Then
+									aRemunPerApur(UBound6(aRemunPerApur, 1)).infoAgNocivo = infoAgNocivo
+								Else
+									aRemunPerApur(UBound6(aRemunPerApur, 1)).infoAgNocivo = Nothing
+								End If
+								aRemunPerApur(UBound6(aRemunPerApur, 1)).infoTrabInterm = CloneArray6(aInfoTrabInterm, False)
+								aIdeEstabLot(UBound6(aIdeEstabLot, 1)).remunPerApur = CloneArray6(aRemunPerApur, False)
 								rsTrabRemItens.MoveNext()
 							Loop
-							If fInfoAgNocivo Then
-								aRemunPerApur(UBound6(aRemunPerApur, 1)).infoAgNocivo = infoAgNocivo
-							Else
-								aRemunPerApur(UBound6(aRemunPerApur, 1)).infoAgNocivo = Nothing
-							End If
-							aRemunPerApur(UBound6(aRemunPerApur, 1)).infoTrabInterm = CloneArray6(aInfoTrabInterm, False)
-							aIdeEstabLot(UBound6(aIdeEstabLot, 1)).remunPerApur = CloneArray6(aRemunPerApur, False)
 							aDmDev(UBound6(aDmDev, 1)).infoPerApur = CloneArray6(aIdeEstabLot, False)
 						End If
 
