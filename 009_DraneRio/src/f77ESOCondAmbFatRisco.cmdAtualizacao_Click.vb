@@ -660,6 +660,8 @@ Partial Friend Class f77ESOCondAmbFatRisco
                                             ' 01/07/2021.
                                             If Format6(dtInicial, "yyyy/mm/dd") > Format6(.DataRegistro, "yyyy/mm/dd") Then
                                                 ttDataRegAmb = dtInicial
+                                            Else
+                                                ttDataRegAmb = .DataRegistro
                                             End If
                                             If Format6(ttDataRegAmb, "yyyy/mm/dd") < Format6(DtIniVigencia, "yyyy/mm/dd") Then
                                                 ttDataRegAmb = DtIniVigencia
@@ -1627,6 +1629,8 @@ Partial Friend Class f77ESOCondAmbFatRisco
 
                                             If Format6(dtInicial, "yyyy/mm/dd") > Format6(oEsoSLCRisco.DataRegistro, "yyyy/mm/dd") Then
                                                 ttDataRegAmb = dtInicial
+                                            Else
+                                                ttDataRegAmb = oEsoSLCRisco.DataRegistro
                                             End If
                                             If Format6(ttDataRegAmb, "yyyy/mm/dd") < Format6(DtIniVigencia, "yyyy/mm/dd") Then
                                                 ttDataRegAmb = DtIniVigencia

@@ -4,7 +4,8 @@ Imports Xunit
 ''' <summary>
 ''' The S-2240 staging classes (f77ESOCondAmbFatRisco, Eventos eSocial › Eventos
 ''' Trabalhistas, December 2026 of d009_esocial_sst.sql): a row deleted through the toolbar takes its
-''' child rows with it.
+''' child rows with it, and a worker's condition starts at the later of the risk's registration and
+''' the worker's entry.
 ''' </summary>
 <Collection("DraneRio")>
 Public Class CondicoesAmbientaisTests
@@ -40,6 +41,32 @@ Public Class CondicoesAmbientaisTests
             Finally
                 If CR77LibLogin.HSIS.BDConexao IsNot Nothing Then
                     CR77LibLogin.HSIS.BDConexao.Execute("DELETE FROM SAU_PERFIL_PROF_RESP WHERE scrNIT = '10987654333'")
+                End If
+            End Try
+        End Using
+    End Sub
+
+    ' The noise of PRD registered on 01/12/2026, after Carla's entry into PRD (04/03/2024): her condition
+    ' starts on the registration date.
+    <Fact>
+    Public Sub S2240_RiscoRegistradoDepoisDaEntrada_IniciaNoRegistro()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Try
+                Dim f As Form = TabelasESocialTests.Atualiza(d, 10, "f77ESOCondAmbFatRisco",
+                    "UPDATE SAU_LOT_CARGO_RISCO SET slrDataRegistro = DATE '2026-12-01' WHERE slrCodEmpresa = '01' AND slrNroFilial = 2 AND slrCodLotacao = 'PRD'",
+                    "mnueSocEventos",
+                    Sub(x)
+                        CType(x.Controls.Find("txeDataInicial", True)(0), VBLibrary.VB6MaskEdBox).Text = "01122026"
+                        CType(x.Controls.Find("txeDataFinal", True)(0), VBLibrary.VB6MaskEdBox).Text = "31122026"
+                        Dim l = CType(x.Controls.Find("lstDados_000", True)(0), VBLibrary.VB6CheckedListBox)
+                        l.Selected(1) = True
+                        l.ListIndex = 1
+                    End Sub)
+                Assert.Equal(New Date(2026, 12, 1), CDate(Painel2Tests.Sql("SELECT dtIniCondicao FROM ESO_COND_AMB_TRAB WHERE HoraGeracao = '" &
+                                                                          TabelasESocialTests.Hora(f) & "' AND chvIdentificacao = '9003'")))
+            Finally
+                If CR77LibLogin.HSIS.BDConexao IsNot Nothing Then
+                    CR77LibLogin.HSIS.BDConexao.Execute("UPDATE SAU_LOT_CARGO_RISCO SET slrDataRegistro = DATE '2024-01-01' WHERE slrCodEmpresa = '01' AND slrNroFilial = 2 AND slrCodLotacao = 'PRD'")
                 End If
             End Try
         End Using
