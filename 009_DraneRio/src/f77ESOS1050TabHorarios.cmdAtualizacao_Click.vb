@@ -488,13 +488,13 @@ LoopBuscaSocial:
                 If oHorarDia.ESTipoIntervalo1 = 1 Then
                     .tpIntervaloAd1 = 1
 
-                    If VB6Methods.IsNumeric6(oHorarDia.ESTpIntervFx1Fim) Then
-                        ss_3 = Val(Strings.Left(oHorarDia.ESTpIntervFx1Fim, 2)) * 60 + Val(Strings.Right(oHorarDia.ESTpIntervFx1Fim, 2))
+                    If VB6Methods.IsNumeric6(oHorarDia.ESTpIntervFx1Ini) Then
+                        ss_3 = Val(Strings.Left(oHorarDia.ESTpIntervFx1Ini, 2)) * 60 + Val(Strings.Right(oHorarDia.ESTpIntervFx1Ini, 2))
                     Else
                         ss_3 = 0
                     End If
-                    If VB6Methods.IsNumeric6(oHorarDia.ESTpIntervFx1Ini) Then
-                        ss_4 = Val(Strings.Left(oHorarDia.ESTpIntervFx1Ini, 2)) * 60 + Val(Strings.Right(oHorarDia.ESTpIntervFx1Ini, 2))
+                    If VB6Methods.IsNumeric6(oHorarDia.ESTpIntervFx1Fim) Then
+                        ss_4 = Val(Strings.Left(oHorarDia.ESTpIntervFx1Fim, 2)) * 60 + Val(Strings.Right(oHorarDia.ESTpIntervFx1Fim, 2))
                     Else
                         ss_4 = 0
                     End If
@@ -543,13 +543,13 @@ LoopBuscaSocial:
                 ' Intervalos de Refeição adicionais
                 If oHorarDia.ESTipoIntervalo2 = 1 Then
                     .tpIntervaloAd2 = 1
-                    If VB6Methods.IsNumeric6(oHorarDia.ESTpIntervFx2Fim) Then
-                        ss_5 = Val(Strings.Left(oHorarDia.ESTpIntervFx2Fim, 2)) * 60 + Val(Strings.Right(oHorarDia.ESTpIntervFx2Fim, 2))
+                    If VB6Methods.IsNumeric6(oHorarDia.ESTpIntervFx2Ini) Then
+                        ss_5 = Val(Strings.Left(oHorarDia.ESTpIntervFx2Ini, 2)) * 60 + Val(Strings.Right(oHorarDia.ESTpIntervFx2Ini, 2))
                     Else
                         ss_5 = 0
                     End If
-                    If VB6Methods.IsNumeric6(oHorarDia.ESTpIntervFx2Ini) Then
-                        ss_6 = Val(Strings.Left(oHorarDia.ESTpIntervFx2Ini, 2)) * 60 + Val(Strings.Right(oHorarDia.ESTpIntervFx2Ini, 2))
+                    If VB6Methods.IsNumeric6(oHorarDia.ESTpIntervFx2Fim) Then
+                        ss_6 = Val(Strings.Left(oHorarDia.ESTpIntervFx2Fim, 2)) * 60 + Val(Strings.Right(oHorarDia.ESTpIntervFx2Fim, 2))
                     Else
                         ss_6 = 0
                     End If
@@ -597,13 +597,13 @@ LoopBuscaSocial:
                 ' Intervalos de Refeição adicionais
                 If oHorarDia.ESTipoIntervalo3 = 1 Then
                     .tpIntervaloAd3 = 1
-                    If VB6Methods.IsNumeric6(oHorarDia.ESTpIntervFx3Fim) Then
-                        ss_7 = Val(Strings.Left(oHorarDia.ESTpIntervFx3Fim, 2)) * 60 + Val(Strings.Right(oHorarDia.ESTpIntervFx3Fim, 2))
+                    If VB6Methods.IsNumeric6(oHorarDia.ESTpIntervFx3Ini) Then
+                        ss_7 = Val(Strings.Left(oHorarDia.ESTpIntervFx3Ini, 2)) * 60 + Val(Strings.Right(oHorarDia.ESTpIntervFx3Ini, 2))
                     Else
                         ss_7 = 0
                     End If
-                    If VB6Methods.IsNumeric6(oHorarDia.ESTpIntervFx3Ini) Then
-                        ss_8 = Val(Strings.Left(oHorarDia.ESTpIntervFx3Ini, 2)) * 60 + Val(Strings.Right(oHorarDia.ESTpIntervFx3Ini, 2))
+                    If VB6Methods.IsNumeric6(oHorarDia.ESTpIntervFx3Fim) Then
+                        ss_8 = Val(Strings.Left(oHorarDia.ESTpIntervFx3Fim, 2)) * 60 + Val(Strings.Right(oHorarDia.ESTpIntervFx3Fim, 2))
                     Else
                         ss_8 = 0
                     End If
@@ -652,13 +652,13 @@ LoopBuscaSocial:
                 ' Intervalos de Refeição adicionais
                 If oHorarDia.ESTipoIntervalo4 = 1 Then
                     .tpIntervaloAd4 = 1
-                    If VB6Methods.IsNumeric6(oHorarDia.ESTpIntervFx4Fim) Then
-                        ss_1 = Val(Strings.Left(oHorarDia.ESTpIntervFx4Fim, 2)) * 60 + Val(Strings.Right(oHorarDia.ESTpIntervFx4Fim, 2))
+                    If VB6Methods.IsNumeric6(oHorarDia.ESTpIntervFx4Ini) Then
+                        ss_1 = Val(Strings.Left(oHorarDia.ESTpIntervFx4Ini, 2)) * 60 + Val(Strings.Right(oHorarDia.ESTpIntervFx4Ini, 2))
                     Else
                         ss_1 = 0
                     End If
-                    If VB6Methods.IsNumeric6(oHorarDia.ESTpIntervFx4Ini) Then
-                        ss_2 = Val(Strings.Left(oHorarDia.ESTpIntervFx4Ini, 2)) * 60 + Val(Strings.Right(oHorarDia.ESTpIntervFx4Ini, 2))
+                    If VB6Methods.IsNumeric6(oHorarDia.ESTpIntervFx4Fim) Then
+                        ss_2 = Val(Strings.Left(oHorarDia.ESTpIntervFx4Fim, 2)) * 60 + Val(Strings.Right(oHorarDia.ESTpIntervFx4Fim, 2))
                     Else
                         ss_2 = 0
                     End If
@@ -707,14 +707,14 @@ LoopBuscaSocial:
                 ' Intervalos de Refeição adicionais
                 If oHorarDia.ESTipoIntervalo5 = 1 Then
                     .tpIntervaloAd5 = 1
-                    If VB6Methods.IsNumeric6(oHorarDia.ESTpIntervFx5Fim) Then
-                        ss_3 = Val(Strings.Left(oHorarDia.ESTpIntervFx5Fim, 2)) * 60 + Val(Strings.Right(oHorarDia.ESTpIntervFx5Fim, 2))
+                    If VB6Methods.IsNumeric6(oHorarDia.ESTpIntervFx5Ini) Then
+                        ss_3 = Val(Strings.Left(oHorarDia.ESTpIntervFx5Ini, 2)) * 60 + Val(Strings.Right(oHorarDia.ESTpIntervFx5Ini, 2))
 
                     Else
                         ss_3 = 0
                     End If
-                    If VB6Methods.IsNumeric6(oHorarDia.ESTpIntervFx5Ini) Then
-                        ss_4 = Val(Strings.Left(oHorarDia.ESTpIntervFx5Ini, 2)) * 60 + Val(Strings.Right(oHorarDia.ESTpIntervFx5Ini, 2))
+                    If VB6Methods.IsNumeric6(oHorarDia.ESTpIntervFx5Fim) Then
+                        ss_4 = Val(Strings.Left(oHorarDia.ESTpIntervFx5Fim, 2)) * 60 + Val(Strings.Right(oHorarDia.ESTpIntervFx5Fim, 2))
                     Else
                         ss_4 = 0
                     End If
@@ -762,13 +762,13 @@ LoopBuscaSocial:
                 ' Intervalos de Refeição adicionais
                 If oHorarDia.ESTipoIntervalo6 = 1 Then
                     .tpIntervaloAd6 = 1
-                    If VB6Methods.IsNumeric6(oHorarDia.ESTpIntervFx6Fim) Then
-                        ss_5 = Val(Strings.Left(oHorarDia.ESTpIntervFx6Fim, 2)) * 60 + Val(Strings.Right(oHorarDia.ESTpIntervFx6Fim, 2))
+                    If VB6Methods.IsNumeric6(oHorarDia.ESTpIntervFx6Ini) Then
+                        ss_5 = Val(Strings.Left(oHorarDia.ESTpIntervFx6Ini, 2)) * 60 + Val(Strings.Right(oHorarDia.ESTpIntervFx6Ini, 2))
                     Else
                         ss_5 = 0
                     End If
-                    If VB6Methods.IsNumeric6(oHorarDia.ESTpIntervFx6Ini) Then
-                        ss_6 = Val(Strings.Left(oHorarDia.ESTpIntervFx6Ini, 2)) * 60 + Val(Strings.Right(oHorarDia.ESTpIntervFx6Ini, 2))
+                    If VB6Methods.IsNumeric6(oHorarDia.ESTpIntervFx6Fim) Then
+                        ss_6 = Val(Strings.Left(oHorarDia.ESTpIntervFx6Fim, 2)) * 60 + Val(Strings.Right(oHorarDia.ESTpIntervFx6Fim, 2))
                     Else
                         ss_6 = 0
                     End If
@@ -817,13 +817,13 @@ LoopBuscaSocial:
 
                 If oHorarDia.ESTipoIntervalo7 = 1 Then
                     .tpIntervaloAd7 = 1
-                    If VB6Methods.IsNumeric6(oHorarDia.ESTpIntervFx7Fim) Then
-                        ss_1 = Val(Strings.Left(oHorarDia.ESTpIntervFx7Fim, 2)) * 60 + Val(Strings.Right(oHorarDia.ESTpIntervFx7Fim, 2))
+                    If VB6Methods.IsNumeric6(oHorarDia.ESTpIntervFx7Ini) Then
+                        ss_1 = Val(Strings.Left(oHorarDia.ESTpIntervFx7Ini, 2)) * 60 + Val(Strings.Right(oHorarDia.ESTpIntervFx7Ini, 2))
                     Else
                         ss_1 = 0
                     End If
-                    If VB6Methods.IsNumeric6(oHorarDia.ESTpIntervFx7Ini) Then
-                        ss_2 = Val(Strings.Left(oHorarDia.ESTpIntervFx7Ini, 2)) * 60 + Val(Strings.Right(oHorarDia.ESTpIntervFx7Ini, 2))
+                    If VB6Methods.IsNumeric6(oHorarDia.ESTpIntervFx7Fim) Then
+                        ss_2 = Val(Strings.Left(oHorarDia.ESTpIntervFx7Fim, 2)) * 60 + Val(Strings.Right(oHorarDia.ESTpIntervFx7Fim, 2))
                     Else
                         ss_2 = 0
                     End If
@@ -872,13 +872,13 @@ LoopBuscaSocial:
 
                 If oHorarDia.ESTipoIntervalo8 = 1 Then
                     .tpIntervaloAd8 = 1
-                    If VB6Methods.IsNumeric6(oHorarDia.ESTpIntervFx8Fim) Then
-                        se_1 = Val(Strings.Left(oHorarDia.ESTpIntervFx8Fim, 2)) * 60 + Val(Strings.Right(oHorarDia.ESTpIntervFx8Fim, 2))
+                    If VB6Methods.IsNumeric6(oHorarDia.ESTpIntervFx8Ini) Then
+                        se_1 = Val(Strings.Left(oHorarDia.ESTpIntervFx8Ini, 2)) * 60 + Val(Strings.Right(oHorarDia.ESTpIntervFx8Ini, 2))
                     Else
                         se_1 = 0
                     End If
-                    If VB6Methods.IsNumeric6(oHorarDia.ESTpIntervFx8Ini) Then
-                        se_2 = Val(Strings.Left(oHorarDia.ESTpIntervFx8Ini, 2)) * 60 + Val(Strings.Right(oHorarDia.ESTpIntervFx8Ini, 2))
+                    If VB6Methods.IsNumeric6(oHorarDia.ESTpIntervFx8Fim) Then
+                        se_2 = Val(Strings.Left(oHorarDia.ESTpIntervFx8Fim, 2)) * 60 + Val(Strings.Right(oHorarDia.ESTpIntervFx8Fim, 2))
                     Else
                         se_2 = 0
                     End If

@@ -206,6 +206,16 @@ Public Class TabelasESocialTests
     End Sub
 
     <Fact>
+    Public Sub S1050_IntervaloFixoAdicional_DuracaoEHorarios()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            ' H01's weekdays: the additional fixed break from 12:00 to 13:00 (d009_esocial.sql), its start and end kept in minutes
+            Dim f As Form = Atualiza(d, 7, "f77ESOS1050TabHorarios")
+            Assert.Equal("60|720|780", CStr(Painel2Tests.Sql("SELECT durIntervaloAd1 || '|' || inicioIntervaloAd1 || '|' || terminoIntervaloAd1 " &
+                                                             "FROM ESO_S1050_TAB_HORARIO WHERE HoraGeracao = '" & Hora(f) & "' AND tpIntervaloAd1 = 1")))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub S1060_GeraAssinaAmbientesDeTrabalho()
         Using d As New Sessao("SUPERVISOR", "super123")
             Dim oDoc As XmlDocument = GeraEvento(d, 8, "f77ESOS1060AmbTrabalho", "S1060").First(Function(x) Valor(x, "ideAmbiente/codAmb") = "0002PRD")
