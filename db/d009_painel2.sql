@@ -1,8 +1,9 @@
 -- 009_DraneRio, the communication panel's grids and the S-1200 staging rows (Painel2Tests).
 -- Loaded after d009_esocial.sql, whose tables it completes.
 
--- The panel's events of a batch show eSocial's answer to each event (code and text in eight parts).
-ALTER TABLE ESO_PROT_CONT_EVT ADD COLUMN IF NOT EXISTS codRespostaEvento VARCHAR,
+-- The panel's events of a batch show eSocial's answer to each event (code and text in eight parts;
+-- the summary window also its application version).
+ALTER TABLE ESO_PROT_CONT_EVT ADD COLUMN IF NOT EXISTS codRespostaEvento VARCHAR, ADD COLUMN IF NOT EXISTS versaoAplicEvento VARCHAR,
     ADD COLUMN IF NOT EXISTS DescRespEventoA VARCHAR, ADD COLUMN IF NOT EXISTS DescRespEventoB VARCHAR,
     ADD COLUMN IF NOT EXISTS DescRespEventoC VARCHAR, ADD COLUMN IF NOT EXISTS DescRespEventoD VARCHAR,
     ADD COLUMN IF NOT EXISTS DescRespEventoE VARCHAR, ADD COLUMN IF NOT EXISTS DescRespEventoF VARCHAR,

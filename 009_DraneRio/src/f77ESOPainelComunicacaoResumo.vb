@@ -203,7 +203,7 @@ Trata_Erro:
                 ' The *** markers wrap the event description only when part A has text. For
                 ' example, A="Erro" and B=" x" give "*** Erro x ***". When A is empty, the later
                 ' parts are joined with no markers.
-                If IsNull6(rs.Fields("DescRespEventoA").Value) = False And rs.Fields("DescRespEventoA").Value <> "" Then
+                If IsNull6(rs.Fields("DescRespEventoA").Value) = False AndAlso rs.Fields("DescRespEventoA").Value <> "" Then
                     vRespProc = "*** "
                 End If
                 vRespProc = vRespProc & If(IsNull6(rs.Fields("DescRespEventoA").Value) = True, "", rs.Fields("DescRespEventoA").Value)
@@ -214,7 +214,7 @@ Trata_Erro:
                 vRespProc = vRespProc & If(IsNull6(rs.Fields("DescRespEventoF").Value) = True, "", rs.Fields("DescRespEventoF").Value)
                 vRespProc = vRespProc & If(IsNull6(rs.Fields("DescRespEventoG").Value) = True, "", rs.Fields("DescRespEventoG").Value)
                 vRespProc = vRespProc & If(IsNull6(rs.Fields("DescRespEventoH").Value) = True, "", rs.Fields("DescRespEventoH").Value)
-                If IsNull6(rs.Fields("DescRespEventoA").Value) = False And rs.Fields("DescRespEventoA").Value <> "" Then
+                If IsNull6(rs.Fields("DescRespEventoA").Value) = False AndAlso rs.Fields("DescRespEventoA").Value <> "" Then
                     vRespProc = vRespProc & " ***"
                 End If
                 vImprime = ""
@@ -246,7 +246,7 @@ Trata_Erro:
                         vRespProc = vRespProc & If(IsNull6(rsE.Fields("DescOcrEvtH").Value) = True, "", rsE.Fields("DescOcrEvtH").Value)
                         ' The location block is added only when LocalEvtA has text. Parts B to H
                         ' are then appended with no separator.
-                        If IsNull6(rsE.Fields("LocalEvtA").Value) = False And rsE.Fields("LocalEvtA").Value <> "" Then
+                        If IsNull6(rsE.Fields("LocalEvtA").Value) = False AndAlso rsE.Fields("LocalEvtA").Value <> "" Then
                             vRespProc = vRespProc & vbNewLine
                             ' Pads "Local: " to 20 characters. The location text therefore starts
                             ' at column 20, past the 13-character code prefix ("code" plus " - "),

@@ -112,6 +112,35 @@ Public Class Painel2Tests
     End Sub
 
     <Fact>
+    Public Sub Painel_ResumoDeEventoSemTextoDeResposta_MostraOCodigoDaResposta()
+        ' the S-1000 of the processed batch (d009_esocial.sql): eSocial answered it with code 201 and no text
+        Const sId As String = "ID1112223330001812026111009300000001"
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim mdi As MDIObteLorial = d.Mdi()
+            Executa("UPDATE ESO_PROT_CONT_EVT SET codRespostaEvento = '201' WHERE IdEvento = '" & sId & "'")
+            Try
+                Sessao.Botao(mdi, "PAINEL")
+                Dim f As Form = Tela("f77ESOPainelComunicacaoeSocial")
+                Ctl(Of Control)(f, "txeDataInicial").Text = "01/11/2026"
+                Ctl(Of Control)(f, "txeDataFinal").Text = "30/11/2026"
+                TabelasESocialTests.Clica(f, "cmdBusca")
+                Clique(f, "grdLoteProcessado", 2)
+                Clique(f, "grdEventoProcessado", 1, pDuplo:=True)
+                Dim fRes As Form = Tela("f77ESOPainelComunicacaoResumo")
+                Application.DoEvents()
+                Dim t0 As Date = Now
+                Do While Ctl(Of Control)(fRes, "txCampo_000").Text = "" AndAlso (Now - t0).TotalSeconds < 3
+                    Application.DoEvents()
+                Loop
+                Assert.Equal({"1.1.202611.0000000000000000101", "201"}, {Ctl(Of Control)(fRes, "txCampo_000").Text, Ctl(Of Control)(fRes, "txCampo_014").Text})
+                fRes.Close()
+            Finally
+                Executa("UPDATE ESO_PROT_CONT_EVT SET codRespostaEvento = NULL WHERE IdEvento = '" & sId & "'")
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub S1200_DetalhesEdicaoExclusaoDeLinhaESolicitacaoS3000()
         Using d As New Sessao("SUPERVISOR", "super123")
             ' branch 2's generation of 2026/11, exported: Carla's and Diego's events
