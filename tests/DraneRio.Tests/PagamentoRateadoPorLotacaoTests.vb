@@ -72,7 +72,7 @@ Public Class PagamentoRateadoPorLotacaoTests
             d.Mdi()
             Dim sAntes As String = UltimaGeracao("S1200_REMUN")
             ' The pay of sheet 01.02 of 2026/11 read from its split by lotação: each worker's items in the sheet's own
-            ' lotação, Ana's code 101 (4800.00) split 3000.00 ADM / 1800.00 PRD; branch 2's ADM gets a GPS map row.
+            ' lotação, Ana's code 101 (4800.00) split 3000.00 ADM / 1800.00 PRD, each in its own ideEstabLot; branch 2's ADM gets a GPS map row.
             Dim bMapa As Boolean = Valor("SELECT count(*) FROM GPS_MAPA WHERE CodEmpresa = '01' AND NroFilial = 2 AND CodLotacao = 'ADM'") = "0"
             If bMapa Then Sessao.Executa("INSERT INTO GPS_MAPA (CodEmpresa, NroFilial, CodLotacao, CodGps) VALUES ('01', 2, 'ADM', 1)")
             Sessao.Executa("UPDATE PARAMETRO_ESOCIAL_FILIAL SET parFilConteudoParam = '2' WHERE parFilCodEmpresa = '01' AND parFilNroSequencial = 650;" &
@@ -89,37 +89,6 @@ Public Class PagamentoRateadoPorLotacaoTests
             Try
                 Dim oAna As XmlDocument = PeriodicosTests.GeraS1200(d).Single(Function(x) TabelasESocialTests.Valor(x, "ideTrabalhador/cpfTrab") = "12345678909")
                 Assert.Equal("1800", Item(oAna, "PRD", "101"))
-            Finally
-                Sessao.Executa("DELETE FROM RATEIO_LOTAC WHERE rtlDataCompet = 202611;" &
-                        "UPDATE PARAMETRO_ESOCIAL_FILIAL SET parFilConteudoParam = '1' WHERE parFilCodEmpresa = '01' AND parFilNroSequencial = 650")
-                If bMapa Then Sessao.Executa("DELETE FROM GPS_MAPA WHERE CodEmpresa = '01' AND NroFilial = 2 AND CodLotacao = 'ADM'")
-                RemuneracaoTests.ApagaGeracoes("S1200", sAntes)
-            End Try
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub S1200_CadaLotacaoDoRateioLevaSeusItens()
-        Using d As New Sessao("SUPERVISOR", "super123")
-            d.Mdi()
-            Dim sAntes As String = UltimaGeracao("S1200_REMUN")
-            ' The split of S1200_RemuneracaoRateadaPorLotacaoVaiAoXml: Ana's code 101 (4800.00) 3000.00 ADM / 1800.00 PRD.
-            ' Her receipt spans two lotações: the first one (ADM) keeps its own items too.
-            Dim bMapa As Boolean = Valor("SELECT count(*) FROM GPS_MAPA WHERE CodEmpresa = '01' AND NroFilial = 2 AND CodLotacao = 'ADM'") = "0"
-            If bMapa Then Sessao.Executa("INSERT INTO GPS_MAPA (CodEmpresa, NroFilial, CodLotacao, CodGps) VALUES ('01', 2, 'ADM', 1)")
-            Sessao.Executa("UPDATE PARAMETRO_ESOCIAL_FILIAL SET parFilConteudoParam = '2' WHERE parFilCodEmpresa = '01' AND parFilNroSequencial = 650;" &
-                    "INSERT INTO RATEIO_LOTAC (rtlCodEmpresa, rtlNroFilial, rtlCodLotacao, rtlCodPessoa, rtlDataCompet, rtlTipoFolha, rtlTipoFolhaSecund, " &
-                    "rtlDtInicVigencia, rtlDtFimVigencia, rtlCaracFolha, rtlCodigoRubrica, rtlValorReferencia, rtlValorMonetario) " &
-                    "SELECT fihCodEmpresa, fihNroFilial, fihCodLotacao, fihCodPessoa, fihDataCompet, fihTipoFolha, fihTipoFolhaSecund, fihDtInicVigencia, " &
-                    "fihDtFimVigencia, fihCaracFolha, finCodigoRubrica, finValorReferencia, finValorMonetario FROM FICHAFINANC_HEADER, FICHAFINANC_DETALHE " &
-                    "WHERE finCodPessoa = fihCodPessoa AND finDataCompet = fihDataCompet AND finTipoFolha = fihTipoFolha AND finTipoFolhaSecund = fihTipoFolhaSecund " &
-                    "AND finDtInicVigencia = fihDtInicVigencia AND finCaracFolha = fihCaracFolha AND fihDataCompet = 202611 AND fihTipoFolhaSecund = '0102';" &
-                    "UPDATE RATEIO_LOTAC SET rtlValorMonetario = 3000.00 WHERE rtlCodPessoa = 1001 AND rtlDataCompet = 202611 AND rtlCodigoRubrica = 101;" &
-                    "INSERT INTO RATEIO_LOTAC SELECT * FROM RATEIO_LOTAC WHERE rtlCodPessoa = 1001 AND rtlDataCompet = 202611 AND rtlCodigoRubrica = 101;" &
-                    "UPDATE RATEIO_LOTAC SET rtlCodLotacao = 'PRD', rtlValorMonetario = 1800.00 WHERE ctid = (SELECT max(ctid) FROM RATEIO_LOTAC " &
-                    "WHERE rtlCodPessoa = 1001 AND rtlDataCompet = 202611 AND rtlCodigoRubrica = 101)")
-            Try
-                Dim oAna As XmlDocument = PeriodicosTests.GeraS1200(d).Single(Function(x) TabelasESocialTests.Valor(x, "ideTrabalhador/cpfTrab") = "12345678909")
                 Assert.Equal("3000", Item(oAna, "ADM", "101"))
             Finally
                 Sessao.Executa("DELETE FROM RATEIO_LOTAC WHERE rtlDataCompet = 202611;" &
