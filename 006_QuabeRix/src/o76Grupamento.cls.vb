@@ -304,7 +304,7 @@ TrataErro:
 		
 		Dim vSql As String
 		
-		vSql = "DELETE FROM GRUPAMENTO WHERE gsgCodEmpresa='" & Replace(P_EmpRubrica, "'", "''") & "'"
+		vSql = "DELETE FROM GRUPAMENTO WHERE gsgCodEmpresa='" & Replace(mgsgCodEmpresa, "'", "''") & "'"
         vSql = vSql & " AND gsgCodGrupo=" & mgsgCodGrupo
         vSql = vSql & " AND gsgCodSubgrupo=" & mgsgCodSubGrupo
 
@@ -312,7 +312,7 @@ TrataErro:
 
         ' The two deletes are separate statements. If this one fails, Retorno is 2 but the
         ' grouping row is already deleted.
-        vSql = "DELETE FROM GRUPAMENTO_RUBRICA WHERE grrCodEmpresa='" & Replace(P_EmpRubrica, "'", "''") & "'"
+        vSql = "DELETE FROM GRUPAMENTO_RUBRICA WHERE grrCodEmpresa='" & Replace(mgsgCodEmpresa, "'", "''") & "'"
         vSql = vSql & " AND grrCodGrupo=" & mgsgCodGrupo
         vSql = vSql & " AND grrCodSubgrupo=" & mgsgCodSubGrupo
 
