@@ -1,6 +1,6 @@
 ''' <summary>
-''' Stack of o77ObjPilha held in a Collection with a separate pointer. Pop moves only the pointer
-''' and never removes items, so Count stays the number pushed since Limpa.
+''' Stack of o77ObjPilha held in a Collection with a separate pointer. Pop removes the item it
+''' returns, so the next Push goes on top of what is left and Count is the number of items held.
 ''' </summary>
 Friend Class o77PilhA
 
@@ -23,6 +23,7 @@ Friend Class o77PilhA
         mPointer = mPointer - 1
         If mPointer >= 0 Then
             Pop = CType(mPilha.Item(mPointer + 1), o77ObjPilha)
+            mPilha.Remove(mPointer + 1)
         Else
             Pop = Nothing
         End If
