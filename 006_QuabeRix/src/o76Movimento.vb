@@ -829,7 +829,8 @@ TrataErro:
 		
 		' Somente alguns eventos sao foco da rotina oTaskAlerta
 		If InStr(mvarListaFolhas, mmovTipoFolhaSecund) > 0 Then
-			If InStr(mvarListaRubricas, mmovCodRubrica) > 0 Then
+			' A pay code counts only as a whole number between non-digits, so 1 is not found in "10,21".
+			If ("," & mvarListaRubricas & ",") Like "*[!0-9]" & mmovCodRubrica & "[!0-9]*" Then
 			Else
 				GoTo EXECUCAO_CONCLUIDA
 			End If
