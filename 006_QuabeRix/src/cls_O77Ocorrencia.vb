@@ -355,8 +355,6 @@ Friend Class o77Ocorrencia
                 vR = "Adicional Noturno intervalo não usufruído"
             Case crEnumOcorrenciaPonto.crHorasIntervaloNusuNotReducaoNot
                 vR = "Horas de Redução Noturna intervalo Not. não usuf."
-            ' These four members have a name here but no case in PermiteEditarGeracao. That
-            ' method's Case Else therefore reports their generation as editable.
             Case crEnumOcorrenciaPonto.crAfastLicMaternidade180diasLei2016 ' @LicMaternidade180diasLei2016
                 vR = "Licença Maternidade 180 dias"
             Case crEnumOcorrenciaPonto.crAfastInatTrabAvulso90dias ' @TrabAvulsoPorto90diasInatLIG-1646,LIG-1689
@@ -593,11 +591,12 @@ Friend Class o77Ocorrencia
                 PermiteEditarGeracao = False
             Case crEnumOcorrenciaPonto.crHorasIntervaloNusuNotReducaoNot
                 PermiteEditarGeracao = False
+            Case crEnumOcorrenciaPonto.crAfastLicMaternidade180diasLei2016, crEnumOcorrenciaPonto.crAfastInatTrabAvulso90dias, crEnumOcorrenciaPonto.crAfastLicMaternidadeAntecipaçãopror, crEnumOcorrenciaPonto.crAfastPrimeiros15DiasCovid19
+                PermiteEditarGeracao = False
 
             ' The default here is True, the opposite of most listed cases. Any member with no case
             ' of its own is treated as editable unless a False case is written for it. That covers
-            ' the last four members named in GetNomeOcorrPreDefinida and any member added to the
-            ' enum later.
+            ' any member added to the enum later.
             Case Else
                 PermiteEditarGeracao = True
         End Select
