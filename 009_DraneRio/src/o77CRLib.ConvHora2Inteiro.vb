@@ -21,10 +21,12 @@ Partial Friend Class o77CRLib
             Exit Function
         End If
 
-        ' "8" becomes "08:00" (480). "0830" becomes "08:30" (510). "08:30:15" is cut to "08:30"
-        ' (510).
+        ' "8" becomes "08:00" (480). "10" becomes "10:00" (600). "0830" becomes "08:30" (510).
+        ' "08:30:15" is cut to "08:30" (510).
         If VB6Methods.Len6(pHora) = 1 Then
             CorrHora = "0" & pHora & ":00"
+        ElseIf VB6Methods.Len6(pHora) = 2 Then
+            CorrHora = pHora & ":00"
         ElseIf VB6Methods.Len6(pHora) < 5 Then
             If Mid(pHora, 3, 1) <> ":" Then
                 CorrHora = Left(pHora, 2) & ":" & Right(pHora, 2)
