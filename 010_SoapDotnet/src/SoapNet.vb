@@ -283,6 +283,11 @@ Public Class SoapNet
         UrlWS = webServiceAsmxUrl
         Dim args() As String
         args = Split(pArgs, ",")
+        ' o histórico (8º campo) é texto livre e pode ter vírgulas: os 7 campos seguintes são contados do fim
+        If UBound(args) > 14 Then
+            args(7) = String.Join(",", args, 7, UBound(args) - 13)
+            Array.Copy(args, UBound(args) - 6, args, 8, 7)
+        End If
 
         gravaLog("GravaLancamento: " & UrlWS)
 

@@ -61,6 +61,18 @@ Public Class SoapNetTests
     End Sub
 
     <Fact>
+    Public Sub GravaLancamentoComVirgulaNoHistoricoMantemOsCampos()
+        Dim campos As String = "01,L1,2026-12-01,202612,3.1.1,CC1,D,Folha, dezembro,1234.56,c10,c11,c12,7,c14,c15"
+        Assert.Equal(mServico.RespostaJson, mSoap.GravaLancamento(mServico.HostPorta, "USER=u;PASS=p;BASE=HML", campos))
+
+        Dim json = New JavaScriptSerializer().DeserializeObject(mServico.Lancamentos(mServico.Lancamentos.Count - 1))
+        Dim detalhe = json("Data")("InterfacedaContabilidade")(0)("InterfaceDetalhedaContabilidade")(0)
+        Assert.Equal("Folha, dezembro", detalhe("HistoricodoLancamento"))
+        Assert.Equal("1234.56", detalhe("ValordoLancamento"))
+        Assert.Equal("7", detalhe("SequencialdoLancamento"))
+    End Sub
+
+    <Fact>
     Public Sub GravaLancamentoComErroNaRespostaAvisa()
         Using servico As New ServicoPonto With {.RespostaJson = "{""error"":""conta inexistente""}"}
             Assert.Equal("Um erro cocorreu na webApi MXM! Vide log do WebService.",
