@@ -51,7 +51,7 @@ Friend Class DIC_TabelaImprime
         ' BDTipo values other than 0, 1, 2 and 4 set neither formula 1 nor formula 2.
         If CRLibCnx.HDIC.BDTipo = 0 Then
             oRPT.SetFormula("TpBanco= 0", 1)
-            oRPT.SetFormula("TpBanco= 0", 2)
+            oRPT.SetFormula("TpDadoSelec= 0", 2)
         ElseIf CRLibCnx.HDIC.BDTipo = 1 Then
             oRPT.SetFormula("TpBanco= 1", 1)
             oRPT.SetFormula("TpDadoSelec= 0", 2)

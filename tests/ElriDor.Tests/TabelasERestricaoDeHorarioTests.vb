@@ -46,6 +46,31 @@ Public Class TabelasERestricaoDeHorarioTests
         Assert.Contains("Selecao: {DCN_TABELA.tabTipo} = 0", File.ReadAllLines(sArquivo))
     End Sub
 
+    <Fact>
+    Public Sub ImpressaoDasTabelas_EmAccessPassaOTipoDeDadoSelecionado()
+        Dim sArquivo As String = Path.Combine(Path.GetTempPath(), "rdtbgr_o.txt")
+        If File.Exists(sArquivo) Then File.Delete(sArquivo)
+        Using s As New Sessao()
+            s.Entra()
+            s.MDI.mnuDicOpc_000.PerformClick()
+            Sessao.Botao(Global.ElriDor.My.MyProject.Forms.DIC_Tabelas.CRTBAR1, "IMPRIME")
+            Dim oImp As DIC_TabelaImprime = Global.ElriDor.My.MyProject.Forms.DIC_TabelaImprime
+            Dim iTipo As Short = CRLibCnx.HDIC.BDTipo
+            CRLibCnx.HDIC.BDTipo = 0 ' a dictionary in Access
+            Try
+                Sessao.Botao(oImp.CRTBAR1, "IMPRIME")
+            Finally
+                CRLibCnx.HDIC.BDTipo = iTipo
+            End Try
+            For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(j) Not TypeOf j Is VBLibrary.VB6Form).ToList()
+                f.Close()
+            Next
+        End Using
+        Dim linhas As String() = File.ReadAllLines(sArquivo)
+        Assert.Contains("Formula: TpBanco= 0", linhas)
+        Assert.Contains("Formula: TpDadoSelec= 0", linhas)
+    End Sub
+
     ''' <summary>
     ''' Two profiles of the user (the login checks the restrictions of the one marked Supervisor,
     ''' Timer1 runs for the other) restricted from a few minutes from now, in two rows that start at
