@@ -539,7 +539,8 @@ Salva_Alterar:
         sSQL = sSQL & "srsIdVibracao = " & msrsIdVibracao & ","
         sSQL = sSQL & "srsIdPressao = " & msrsIdPressao & ","
         sSQL = sSQL & "srsCodAgente ='" & Replace(msrsCodAgente, "'", "''") & "',"
-        sSQL = sSQL & "srsHabilitado ='" & msrsHabilitado & "',"
+        ' Written only where sMoveDados loads it, so the stored flag is kept on other packs.
+        If mvarPackAtual = 24 Then sSQL = sSQL & "srsHabilitado ='" & msrsHabilitado & "',"
         sSQL = sSQL & "srsCodAgenteInsPerPen ='" & Replace(msrsCodAgenteInsPerPen, "'", "''") & "',"
         sSQL = sSQL & "srsCodAgenteAposEsp ='" & Replace(msrsCodAgenteAposEsp, "'", "''") & "',"
         sSQL = sSQL & "srsIdCalorFrio = " & msrsIdCalorFrio & ","
@@ -778,7 +779,8 @@ Err_Rotina:
         ' -1 marks the database type as unset. MontaSet, BuscaChave and fBuscaRscFisico stop with
         ' a message until TipoBanco is assigned.
         mvarTipoBanco = -1
-        ' Read once per instance; sMoveDados uses it to decide whether srsHabilitado is loaded.
+        ' Read once per instance; sMoveDados uses it to decide whether srsHabilitado is loaded, and
+        ' Salva whether an update writes it.
         mvarPackAtual = CR77Lib.oModObj.fGetNroPackAtual()
         '-----------------------------------------------------------------------
         msrsCodEmpresa = ""

@@ -3,8 +3,8 @@ Imports Xunit
 
 ''' <summary>
 ''' The S-2399 staging classes, the S-4000 request class and the environment
-''' risk class of the S-2240, each called as its screen calls it, on rows the test writes (company
-''' "01") and removes again.
+''' risk class of the S-2240, each called as its screen calls it, and the risk register's load and
+''' update, on rows the test writes (company "01") and removes again.
 ''' </summary>
 <Collection("DraneRio")>
 Public Class TerminoSolicitacaoERiscoTests
@@ -127,6 +127,40 @@ Public Class TerminoSolicitacaoERiscoTests
             Finally
                 If CR77LibLogin.HSIS.BDConexao IsNot Nothing Then
                     CR77LibLogin.HSIS.BDConexao.Execute("DELETE FROM ESO_SAU_LOT_CARGO_RISCO WHERE" & sChave)
+                End If
+            End Try
+        End Using
+    End Sub
+
+    ' oSauCadRiscoNew.Salva(2) of a risk loaded by MontaSet, on a database whose service pack is
+    ' not 24 (7710SP03): the stored enabled flag, which the load does not read, is kept.
+    <Fact>
+    Public Sub CadRisco_CarregaESalvaAlteracao_MantemHabilitado()
+        Const sChave As String = " srsCodEmpresa = '01' AND srsCodGrupoRisco = 9 AND srsCodRisco = 99"
+        Using d As New Sessao("SUPERVISOR", "super123")
+            d.Mdi()
+            Try
+                Sessao.Executa("INSERT INTO SAU_CAD_RISCO (srsCodEmpresa, srsCodGrupoRisco, srsCodRisco, srsDenominacao, srsHabilitado) " &
+                               "VALUES ('01', 9, 99, 'TST RISCO', '1')")
+                Dim o As New oSauCadRiscoNew
+                With o
+                    .BD = CR77LibLogin.HSIS.BDConexao
+                    .TipoBanco = CR77LibLogin.HSIS.BDClasse
+                    .TotalSet = False
+                    .CodEmpresa = "01"
+                    .CodGrupoRisco = 9
+                    .CodRisco = 99
+                    .MontaSet()
+                    Assert.Equal(0, CInt(.Retorno))
+                    Assert.True(.BuscaChave())
+                    .Denominacao = "TST RISCO ALTERADO"
+                    .Salva(2)
+                    Assert.Equal(0, CInt(.Retorno))
+                End With
+                Assert.Equal("TST RISCO ALTERADO|1", Painel2Tests.Sql("SELECT srsDenominacao || '|' || srsHabilitado FROM SAU_CAD_RISCO WHERE" & sChave))
+            Finally
+                If CR77LibLogin.HSIS.BDConexao IsNot Nothing Then
+                    CR77LibLogin.HSIS.BDConexao.Execute("DELETE FROM SAU_CAD_RISCO WHERE" & sChave)
                 End If
             End Try
         End Using
