@@ -296,6 +296,7 @@ MontaSQL:
             mSQL = mSQL & "%" & CStr(mCodGPS) & ")"
         Else
             mSQL = "UPDATE GPS_MAPA SET "
+            mSQL = mSQL & "CodGPS = %" & CStr(mCodGPS)
             mSQL = mSQL & " WHERE "
             mSQL = mSQL & " CodEmpresa =$[" & mcodEmpresa & "]"
             mSQL = mSQL & " AND NroFilial = %" & CStr(mNroFilial)

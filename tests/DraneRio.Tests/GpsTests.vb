@@ -6,7 +6,8 @@ Imports Xunit
 ''' <summary>
 ''' The screens the GPS register opens (retained values, GPS map, rural production purchases and
 ''' sales with their text imports) and the GPS print of the Relatórios menu, run as the user runs
-''' them: modal screens are answered from Sessao.Dialogo, each once.
+''' them: modal screens are answered from Sessao.Dialogo, each once. The GPS map's data class is
+''' also saved in change mode, which its screen does not use.
 ''' </summary>
 <Collection("DraneRio")>
 Public Class GpsTests
@@ -215,6 +216,21 @@ Public Class GpsTests
             p.Close()
             m.Close()
             f.Close()
+        End Using
+    End Sub
+
+    ' o77GpsMapa.Salva in change mode: the map row ADM/1 of the seed, found by BuscaChave, saves
+    ' with Retorno 0.
+    <Fact>
+    Public Sub MapaGps_SalvaAlteracao_RetornaZero()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            d.Mdi()
+            Dim o As New o77GpsMapa With {.BDConexao = CR77LibLogin.HSIS.BDConexao, .BDClasse = CR77LibLogin.HSIS.BDClasse,
+                                          .CodEmpresa = "01", .NroFilial = 1, .CodLotacao = "ADM", .codGPS = 1}
+            Assert.True(o.BuscaChave())
+            o.Salva(CR77Lib.Modo.Alterar)
+            Assert.Equal(0, CInt(o.Retorno))
+            Assert.Equal("1", Valor("SELECT COUNT(*) FROM GPS_MAPA WHERE CodEmpresa = '01' AND NroFilial = 1 AND CodLotacao = 'ADM' AND CodGps = 1"))
         End Using
     End Sub
 
