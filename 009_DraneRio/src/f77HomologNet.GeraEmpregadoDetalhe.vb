@@ -219,7 +219,7 @@ Partial Friend Class f77HomologNet
                     Case 24
                         dd = VBLibrary.VB6Methods.Format6(Day(dsetgro!sinDataDissidio.Value), "0#", 0, 0)
                         mm = VBLibrary.VB6Methods.Format6(Month(dsetgro!sinDataDissidio.Value), "0#", 0, 0)
-                        .Informacao = CInt(mm) & CInt(dd)
+                        .Informacao = mm & dd
 
                         If GravaRegDetalhe() = False Then
                             Exit Function

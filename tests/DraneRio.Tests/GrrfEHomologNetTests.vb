@@ -6,7 +6,8 @@ Imports Xunit
 ''' <summary>
 ''' GRRF and HomologNet, on the seed of db/d009_operacao.sql (Bruno dismissed on
 ''' 15/03/2024): the GRRF balance of subgroups 28 and 50, the GRRF area list, the HomologNet XML
-''' of text with an ampersand or angle bracket, and the HomologNet 13th salary of past years.
+''' of text with an ampersand or angle bracket, the HomologNet 13th salary of past years and the
+''' union's base date.
 ''' </summary>
 <Collection("DraneRio")>
 Public Class GrrfEHomologNetTests
@@ -139,6 +140,18 @@ Public Class GrrfEHomologNetTests
                 Sessao.Executa("DELETE FROM FICHAFINANC_HEADER WHERE fihCodPessoa = 9002 AND fihDataCompet = 202212")
                 Sessao.Executa("DELETE FROM GRUPAMENTO_RUBRICA WHERE grrCodGrupo = 12 AND grrCodigoRubrica = 933")
             End Try
+        End Using
+    End Sub
+
+    ' HomologNet: the union's base date of 01/05 (sinDataDissidio 2024-05-01) is written as 0501,
+    ' month and day with their leading zeros.
+    <Fact>
+    Public Sub HomologNet_DataBaseDaCategoria_MesEDiaComZeros()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim mdi As MDIObteLorial = d.Mdi()
+            Dim doc As XDocument = HomologNet(d, mdi)
+            Dim ns As XNamespace = doc.Root.Name.Namespace
+            Assert.Equal("0501", doc.Root.Descendants(ns + "DTBaseCategoriaProfissional").First().Value)
         End Using
     End Sub
 
