@@ -485,7 +485,7 @@ CR_sBuscaEmpresas_Err:
     ''' <summary>
     ''' Returns the name of the training grade, or "" when no row is found or an error occurs.
     ''' </summary>
-    Public Function CR_TRN_fGetConceito(ByVal pAprov As String, Optional ByVal pCat As Short = 0) As String
+    Public Function CR_TRN_fGetConceito(ByVal pAprov As String, Optional ByVal pCat As Object = Nothing) As String
         Dim sSql As String
         Dim rRs As ADODB.Recordset
 
@@ -494,7 +494,7 @@ CR_sBuscaEmpresas_Err:
         sSql = "SELECT * FROM TRN_CONCEITO"
         sSql = sSql & " WHERE conCodConceito='" & Replace(pAprov, "'", "''") & "'"
         If Not VB6VariantMethods.IsMissing6(pCat) Then
-            sSql = sSql & " AND conCategoria=" & pCat
+            sSql = sSql & " AND conCategoria=" & CShort(pCat)
         End If
 
         rRs = CR77LibLogin.HSIS.BDConexao.Execute(sSql)
