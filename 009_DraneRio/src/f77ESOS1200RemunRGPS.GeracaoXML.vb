@@ -604,7 +604,7 @@ Partial Friend Class f77ESOS1200RemunRGPS
 								'Preenche dados do sub1200_Remuneração
 								If IsDate6(rsTrabRemPerAnt.Fields("dtAcConv").Value) Then
 									aIdeADC(UBound6(aIdeADC, 1)).dtAcConvSpecified = True
-									aIdeADC(UBound6(aIdeADC, 1)).dtAcConv = DoubleToDate6(If(IsNull6(rsTrabRemPerAnt.Fields("dtAcConv").Value), Empty6, If(rsTrabRemPerAnt.Fields("dtAcConv").Value = "", Empty6, CR77Lib.ESO_Valida_Data(CStr(rsTrabRemPerAnt.Fields("dtAcConv").Value)))))
+									aIdeADC(UBound6(aIdeADC, 1)).dtAcConv = DoubleToDate6(If(IsNull6(rsTrabRemPerAnt.Fields("dtAcConv").Value), Empty6, If(CStr(rsTrabRemPerAnt.Fields("dtAcConv").Value) = "", Empty6, CR77Lib.ESO_Valida_Data(CStr(rsTrabRemPerAnt.Fields("dtAcConv").Value)))))
 								Else
 									aIdeADC(UBound6(aIdeADC, 1)).dtAcConvSpecified = False
 								End If

@@ -134,4 +134,28 @@ Public Class RemuneracaoTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub S1200_AcordoDePeriodoAnteriorEmDuasLotacoesVaiAoXml()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            d.Mdi()
+            Dim sAntes As String = UltimaGeracao("S1200")
+            Try
+                Dim f As Form = PeriodicosTests.Atualiza(d, 0, "f77ESOS1200RemunRGPS", "txeCompetFiltro", pFolhas:=True)
+                ' Ana's receipt also pays an agreement of 2026/10: code 101, 100.00 in lotação ADM and 200.00 in PRD
+                Dim sRec As String = " FROM ESO_S1200_REMUN_REC WHERE cpfTrab = '12345678909' AND HoraGeracao = '" & TabelasESocialTests.Hora(f) & "'"
+                Sessao.Executa("INSERT INTO ESO_S1200_REMUN_REC_PA (CodEmpresa, DataGeracao, HoraGeracao, Competencia, CpfTrab, ideRecPgto, CodPessoa, codCateg, " &
+                        "ideChavePeriodo, dtAcConv, tpAcConv, compAcConv, dsc) SELECT CodEmpresa, DataGeracao, HoraGeracao, Competencia, CpfTrab, ideRecPgto, " &
+                        "CodPessoa, codCateg, 'PA1', DATE '2026-10-15', 'A', '2026-10', 'Acordo coletivo'" & sRec & ";" &
+                        "INSERT INTO ESO_S1200_REMUN_REC_ITENS_PA (CodEmpresa, DataGeracao, HoraGeracao, Competencia, CpfTrab, CodPessoa, ideChavePeriodo, perRef, " &
+                        "ideEstabLotTpInsc, ideEstabLotNrInsc, ideEstabLotCodLotacao, CodRubr, ideTabRubr, vrRubr) SELECT CodEmpresa, DataGeracao, HoraGeracao, " &
+                        "Competencia, CpfTrab, CodPessoa, 'PA1', '2026-10', 1, '11222333000181', x.l, '101', 'HUMARUBR', x.v" &
+                        sRec.Replace(" WHERE", ", (VALUES ('ADM', 100), ('PRD', 200)) x(l, v) WHERE"))
+                Dim oAna As XmlDocument = TabelasESocialTests.Exporta(d, f, "S1200").Single(Function(x) TabelasESocialTests.Valor(x, "ideTrabalhador/cpfTrab") = "12345678909")
+                Assert.Equal("2026-10-15", TabelasESocialTests.Valor(oAna, "ideADC/dtAcConv"))
+            Finally
+                ApagaGeracoes("S1200", sAntes)
+            End Try
+        End Using
+    End Sub
+
 End Class
