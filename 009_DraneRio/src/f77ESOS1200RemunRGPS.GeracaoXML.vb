@@ -677,10 +677,10 @@ Partial Friend Class f77ESOS1200RemunRGPS
 										' FIM CABEÇALHO ITENS-REMUNERAÇÃO
 
 										Redim6(aIdeEstabLotPerAnt, 0, 0)
-										Redim6(aRemunPerAnt, 0, 0)
 										If Not rsTrabRemPlSaudDet.EOF Then
 											Do While Not rsTrabRemPlSaudDet.EOF
 												RedimPreserve6(aIdeEstabLotPerAnt, 0, UBound6(aIdeEstabLotPerAnt, 1) + 1)
+												Redim6(aRemunPerAnt, 0, 0)
 												'Preenche ideEstabLot
 												aIdeEstabLotPerAnt(UBound6(aIdeEstabLotPerAnt, 1)).tpInsc = If(IsNull6(rsTrabRemPlSaudDet.Fields("ideEstabLotTpInsc").Value), 0, rsTrabRemPlSaudDet.Fields("ideEstabLotTpInsc").Value)
 												aIdeEstabLotPerAnt(UBound6(aIdeEstabLotPerAnt, 1)).nrInsc = If(IsNull6(rsTrabRemPlSaudDet.Fields("ideEstabLotNrInsc").Value), "", rsTrabRemPlSaudDet.Fields("ideEstabLotNrInsc").Value)
@@ -778,9 +778,9 @@ Partial Friend Class f77ESOS1200RemunRGPS
 													Loop
 													aRemunPerAnt(UBound6(aRemunPerAnt, 1)).itensRemun = CloneArray6(aItensRemun, False)
 												End If
+												aIdeEstabLotPerAnt(UBound6(aIdeEstabLotPerAnt, 1)).remunPerAnt = CloneArray6(aRemunPerAnt, False)
 												rsTrabRemPlSaudDet.MoveNext()
 											Loop
-											aIdeEstabLotPerAnt(UBound6(aIdeEstabLotPerAnt, 1)).remunPerAnt = CloneArray6(aRemunPerAnt, False)
 											aIdePeriodo(UBound6(aIdePeriodo, 1)).ideEstabLot = CloneArray6(aIdeEstabLotPerAnt, False)
 										End If
 										rsTrabRemItensPerAnt.MoveNext()

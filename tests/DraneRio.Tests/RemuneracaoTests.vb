@@ -141,8 +141,8 @@ Public Class RemuneracaoTests
             Dim sAntes As String = UltimaGeracao("S1200")
             Try
                 Dim f As Form = PeriodicosTests.Atualiza(d, 0, "f77ESOS1200RemunRGPS", "txeCompetFiltro", pFolhas:=True)
-                ' Ana's receipt also pays an agreement of 2026/10: code 101, 100.00 in lotação ADM and 200.00 in PRD
-                Dim sRec As String = " FROM ESO_S1200_REMUN_REC WHERE cpfTrab = '12345678909' AND HoraGeracao = '" & TabelasESocialTests.Hora(f) & "'"
+                ' each receipt of the generation also pays an agreement of 2026/10: code 101, 100.00 in lotação ADM and 200.00 in PRD
+                Dim sRec As String = " FROM ESO_S1200_REMUN_REC WHERE HoraGeracao = '" & TabelasESocialTests.Hora(f) & "'"
                 Sessao.Executa("INSERT INTO ESO_S1200_REMUN_REC_PA (CodEmpresa, DataGeracao, HoraGeracao, Competencia, CpfTrab, ideRecPgto, CodPessoa, codCateg, " &
                         "ideChavePeriodo, dtAcConv, tpAcConv, compAcConv, dsc) SELECT CodEmpresa, DataGeracao, HoraGeracao, Competencia, CpfTrab, ideRecPgto, " &
                         "CodPessoa, codCateg, 'PA1', DATE '2026-10-15', 'A', '2026-10', 'Acordo coletivo'" & sRec & ";" &
@@ -150,8 +150,12 @@ Public Class RemuneracaoTests
                         "ideEstabLotTpInsc, ideEstabLotNrInsc, ideEstabLotCodLotacao, CodRubr, ideTabRubr, vrRubr) SELECT CodEmpresa, DataGeracao, HoraGeracao, " &
                         "Competencia, CpfTrab, CodPessoa, 'PA1', '2026-10', 1, '11222333000181', x.l, '101', 'HUMARUBR', x.v" &
                         sRec.Replace(" WHERE", ", (VALUES ('ADM', 100), ('PRD', 200)) x(l, v) WHERE"))
-                Dim oAna As XmlDocument = TabelasESocialTests.Exporta(d, f, "S1200").Single(Function(x) TabelasESocialTests.Valor(x, "ideTrabalhador/cpfTrab") = "12345678909")
-                Assert.Equal("2026-10-15", TabelasESocialTests.Valor(oAna, "ideADC/dtAcConv"))
+                Dim oDoc As XmlDocument = TabelasESocialTests.Exporta(d, f, "S1200").First()
+                Assert.Equal("2026-10-15", TabelasESocialTests.Valor(oDoc, "ideADC/dtAcConv"))
+                ' each lotação of the period carries its own items
+                Dim Item = Function(pLotacao As String) oDoc.SelectSingleNode("//*[local-name()='idePeriodo']/*[local-name()='ideEstabLot'][*[local-name()='codLotacao']='" &
+                                                                             pLotacao & "']/*[local-name()='remunPerAnt']/*[local-name()='itensRemun']/*[local-name()='vrRubr']")?.InnerText
+                Assert.Equal({"100", "200"}, {Item("ADM"), Item("PRD")})
             Finally
                 ApagaGeracoes("S1200", sAntes)
             End Try
