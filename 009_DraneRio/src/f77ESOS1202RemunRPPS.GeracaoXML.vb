@@ -225,7 +225,7 @@ Partial Friend Class f77ESOS1202RemunRPPS
                             ' Judicial processes with a null or zero ProcJudTpTrib are skipped.
                             ' procJudTrab is assigned only when the query returned at least one
                             ' row.
-                            If Not IsDBNull(rsT2.Fields("ProcJudTpTrib").Value) And rsT2.Fields("ProcJudTpTrib").Value <> 0 Then
+                            If Not IsDBNull(rsT2.Fields("ProcJudTpTrib").Value) AndAlso rsT2.Fields("ProcJudTpTrib").Value <> 0 Then
                                 VB6ArrayMethods.RedimPreserve6(ProcJudTrab, 0, UBound(ProcJudTrab) + 1)
 
                                 ProcJudTrab(UBound(ProcJudTrab)).tpTrib = If(IsDBNull(rsT2.Fields("ProcJudTpTrib").Value), 0, rsT2.Fields("ProcJudTpTrib").Value)
@@ -273,7 +273,7 @@ Partial Friend Class f77ESOS1202RemunRPPS
                             ' For categories whose code starts with "4", the matricula is always
                             ' left empty. Both branches append exactly one remunPerApur entry per
                             ' receipt.
-                            If Not IsDBNull(rsT1.Fields("codCateg").Value) And VB.Left((rsT1.Fields("codCateg").Value), 1) <> "4" Then
+                            If Not IsDBNull(rsT1.Fields("codCateg").Value) AndAlso VB.Left((rsT1.Fields("codCateg").Value), 1) <> "4" Then
                                 VB6ArrayMethods.RedimPreserve6(evtRmnRPPSDmDevIdeEstabRemunPerApur, 0, UBound(evtRmnRPPSDmDevIdeEstabRemunPerApur) + 1)
                                 evtRmnRPPSDmDevIdeEstabRemunPerApur(UBound(evtRmnRPPSDmDevIdeEstabRemunPerApur)).matricula = If(IsDBNull(rsT1.Fields("matricula").Value), VB6VariantMethods.Empty6, If(rsT1.Fields("matricula").Value = "", VB6VariantMethods.Empty6, rsT1.Fields("matricula").Value))
                                 evtRmnRPPSDmDevIdeEstabRemunPerApur(UBound(evtRmnRPPSDmDevIdeEstabRemunPerApur)).codCateg = If(IsDBNull(rsT1.Fields("codCateg").Value), 0, rsT1.Fields("codCateg").Value)
@@ -348,17 +348,17 @@ Partial Friend Class f77ESOS1202RemunRPPS
                                             ' unit value is treated as absent. The flag follows
                                             ' the XML serializer convention of controlling whether
                                             ' an optional element is written.
-                                            If Not IsDBNull(rsT3.Fields("qtdRubr").Value) And rsT3.Fields("qtdRubr").Value <> 0 Then
+                                            If Not IsDBNull(rsT3.Fields("qtdRubr").Value) AndAlso rsT3.Fields("qtdRubr").Value <> 0 Then
                                                 itensRemun(UBound(itensRemun)).qtdRubrSpecified = True
                                             Else
                                                 itensRemun(UBound(itensRemun)).qtdRubrSpecified = False
                                             End If
-                                            If Not IsDBNull(rsT3.Fields("fatorRubr").Value) And rsT3.Fields("fatorRubr").Value <> 0 Then
+                                            If Not IsDBNull(rsT3.Fields("fatorRubr").Value) AndAlso rsT3.Fields("fatorRubr").Value <> 0 Then
                                                 itensRemun(UBound(itensRemun)).fatorRubrSpecified = True
                                             Else
                                                 itensRemun(UBound(itensRemun)).fatorRubrSpecified = False
                                             End If
-                                            If Not IsDBNull(rsT3.Fields("vrUnit").Value) And rsT3.Fields("vrUnit").Value <> 0 Then
+                                            If Not IsDBNull(rsT3.Fields("vrUnit").Value) AndAlso rsT3.Fields("vrUnit").Value <> 0 Then
                                                 itensRemun(UBound(itensRemun)).vrUnitSpecified = True
                                             Else
                                                 itensRemun(UBound(itensRemun)).vrUnitSpecified = False
@@ -534,7 +534,7 @@ Partial Friend Class f77ESOS1202RemunRPPS
 
                             ' The same category rule applies as in the current period: codes
                             ' starting with "4" send no matricula.
-                            If Not IsDBNull(rsT1.Fields("codCateg").Value) And VB.Left((rsT1.Fields("codCateg").Value), 1) <> "4" Then
+                            If Not IsDBNull(rsT1.Fields("codCateg").Value) AndAlso VB.Left((rsT1.Fields("codCateg").Value), 1) <> "4" Then
                                 VB6ArrayMethods.RedimPreserve6(evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt, 0, UBound(evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt) + 1)
                                 evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt(UBound(evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt)).matricula = If(IsDBNull(rsT1.Fields("matricula").Value), VB6VariantMethods.Empty6, If(rsT1.Fields("matricula").Value = "", VB6VariantMethods.Empty6, rsT1.Fields("matricula").Value))
                                 evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt(UBound(evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt)).codCateg = If(IsDBNull(rsT1.Fields("codCateg").Value), 0, rsT1.Fields("codCateg").Value)
@@ -634,17 +634,17 @@ Partial Friend Class f77ESOS1202RemunRPPS
                                                 Do While Not rsT4.EOF
                                                     VB6ArrayMethods.RedimPreserve6(itensRemun, 0, UBound(itensRemun) + 1)
 
-                                                    If Not IsDBNull(rsT4.Fields("qtdRubr").Value) And rsT4.Fields("qtdRubr").Value <> 0 Then
+                                                    If Not IsDBNull(rsT4.Fields("qtdRubr").Value) AndAlso rsT4.Fields("qtdRubr").Value <> 0 Then
                                                         itensRemun(UBound(itensRemun)).qtdRubrSpecified = True
                                                     Else
                                                         itensRemun(UBound(itensRemun)).qtdRubrSpecified = False
                                                     End If
-                                                    If Not IsDBNull(rsT4.Fields("fatorRubr").Value) And rsT4.Fields("fatorRubr").Value <> 0 Then
+                                                    If Not IsDBNull(rsT4.Fields("fatorRubr").Value) AndAlso rsT4.Fields("fatorRubr").Value <> 0 Then
                                                         itensRemun(UBound(itensRemun)).fatorRubrSpecified = True
                                                     Else
                                                         itensRemun(UBound(itensRemun)).fatorRubrSpecified = False
                                                     End If
-                                                    If Not IsDBNull(rsT4.Fields("vrUnit").Value) And rsT4.Fields("vrUnit").Value <> 0 Then
+                                                    If Not IsDBNull(rsT4.Fields("vrUnit").Value) AndAlso rsT4.Fields("vrUnit").Value <> 0 Then
                                                         itensRemun(UBound(itensRemun)).vrUnitSpecified = True
                                                     Else
                                                         itensRemun(UBound(itensRemun)).vrUnitSpecified = False

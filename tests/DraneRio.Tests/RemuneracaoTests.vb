@@ -162,4 +162,21 @@ Public Class RemuneracaoTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub S1202_ItemSemQuantidadeVaiAoXml()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            d.Mdi()
+            Dim sAntes As String = UltimaGeracao("S1202")
+            Try
+                Dim f As Form = PeriodicosTests.Atualiza(d, 1, "f77ESOS1202RemunRPPS", "txeCompetFiltro", pFolhas:=True)
+                ' Elisa's items of the generation have no quantity
+                Sessao.Executa("UPDATE ESO_S1202_RMRPPS_REC_ITENS SET qtdRubr = NULL WHERE cpfTrab = '78912345079' AND HoraGeracao = '" & TabelasESocialTests.Hora(f) & "'")
+                Dim oDoc As XmlDocument = TabelasESocialTests.Exporta(d, f, "S1202").Single()
+                Assert.Equal("6000", TabelasESocialTests.Valor(oDoc, "itensRemun/vrRubr"))
+            Finally
+                ApagaGeracoes("S1202", sAntes)
+            End Try
+        End Using
+    End Sub
+
 End Class
