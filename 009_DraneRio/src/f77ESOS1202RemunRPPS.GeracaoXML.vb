@@ -514,7 +514,6 @@ Partial Friend Class f77ESOS1202RemunRPPS
                     ' All previous-period arrays are reset once per worker before the
                     ' ESO_S1202_RMRPPS_REC_PA rows are read.
                     ReDim evtRmnRPPSDmDevIdeADC(0)
-                    ReDim evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt(0)
 
                     ReDim evtRmnRPPSDmDevIdeADCIdePeriodo(0)
                     ReDim evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstab(0)
@@ -531,19 +530,6 @@ Partial Friend Class f77ESOS1202RemunRPPS
                             evtRmnRPPSDmDevIdeADC(UBound(evtRmnRPPSDmDevIdeADC)).nrLei = If(IsDBNull(rsT1.Fields("NrLei").Value), "", rsT1.Fields("NrLei").Value)
                             evtRmnRPPSDmDevIdeADC(UBound(evtRmnRPPSDmDevIdeADC)).dtEf = VB6Support.DoubleToDate6(If(IsDBNull(rsT1.Fields("dtEfLei").Value), VB6VariantMethods.Empty6, ESO_Valida_Data(rsT1.Fields("dtEfLei").Value)))
 
-
-                            ' The same category rule applies as in the current period: codes
-                            ' starting with "4" send no matricula.
-                            If Not IsDBNull(rsT1.Fields("codCateg").Value) AndAlso VB.Left((rsT1.Fields("codCateg").Value), 1) <> "4" Then
-                                VB6ArrayMethods.RedimPreserve6(evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt, 0, UBound(evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt) + 1)
-                                evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt(UBound(evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt)).matricula = If(IsDBNull(rsT1.Fields("matricula").Value), VB6VariantMethods.Empty6, If(rsT1.Fields("matricula").Value = "", VB6VariantMethods.Empty6, rsT1.Fields("matricula").Value))
-                                evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt(UBound(evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt)).codCateg = If(IsDBNull(rsT1.Fields("codCateg").Value), 0, rsT1.Fields("codCateg").Value)
-                            Else
-                                VB6ArrayMethods.RedimPreserve6(evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt, 0, UBound(evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt) + 1)
-                                evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt(UBound(evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt)).matricula = VB6VariantMethods.Empty6
-                                evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt(UBound(evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt)).codCateg = If(IsDBNull(rsT1.Fields("codCateg").Value), 0, rsT1.Fields("codCateg").Value)
-
-                            End If
 
                             'idePeriodo -INFORMAÇÕES DA COMPETENCIA    @ ESO_S1202_RMRPPS_REC_ITENS_PA
                             sSql = ""
@@ -604,6 +590,19 @@ Partial Friend Class f77ESOS1202RemunRPPS
                                             VB6ArrayMethods.RedimPreserve6(evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstab, 0, UBound(evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstab) + 1)
                                             evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstab(UBound(evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstab)).tpInsc = If(IsDBNull(rsT3.Fields("ideEstabLotTpInsc").Value), 0, rsT3.Fields("ideEstabLotTpInsc").Value)
                                             evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstab(UBound(evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstab)).nrInsc = If(IsDBNull(rsT3.Fields("ideEstabLotNrInsc").Value), "", rsT3.Fields("ideEstabLotNrInsc").Value)
+                                            ReDim evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt(0)
+                                            ' The same category rule applies as in the current period: codes
+                                            ' starting with "4" send no matricula.
+                                            If Not IsDBNull(rsT1.Fields("codCateg").Value) AndAlso VB.Left((rsT1.Fields("codCateg").Value), 1) <> "4" Then
+                                                VB6ArrayMethods.RedimPreserve6(evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt, 0, UBound(evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt) + 1)
+                                                evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt(UBound(evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt)).matricula = If(IsDBNull(rsT1.Fields("matricula").Value), VB6VariantMethods.Empty6, If(rsT1.Fields("matricula").Value = "", VB6VariantMethods.Empty6, rsT1.Fields("matricula").Value))
+                                                evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt(UBound(evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt)).codCateg = If(IsDBNull(rsT1.Fields("codCateg").Value), 0, rsT1.Fields("codCateg").Value)
+                                            Else
+                                                VB6ArrayMethods.RedimPreserve6(evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt, 0, UBound(evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt) + 1)
+                                                evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt(UBound(evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt)).matricula = VB6VariantMethods.Empty6
+                                                evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt(UBound(evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt)).codCateg = If(IsDBNull(rsT1.Fields("codCateg").Value), 0, rsT1.Fields("codCateg").Value)
+
+                                            End If
 
                                             sSql = ""
                                             sSql = sSql & " SELECT * FROM ESO_S1202_RMRPPS_REC_ITENS_PA "
@@ -626,8 +625,8 @@ Partial Friend Class f77ESOS1202RemunRPPS
                                             End If
 
                                             ' Items are reset for each establishment of a
-                                            ' reference period. They are copied onto the last
-                                            ' remunPerAnt entry below.
+                                            ' reference period. They are copied onto this
+                                            ' establishment's remunPerAnt entry below.
                                             ReDim itensRemun(0)
 
                                             If Not rsT4.EOF Then
@@ -667,6 +666,7 @@ Partial Friend Class f77ESOS1202RemunRPPS
 
                                             End If
 
+                                            evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstab(UBound(evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstab)).remunPerAnt = DirectCast(evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt.Clone, HGeraXML.NS_evtRmnRPPS.EvtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt())
                                             rsT3.MoveNext()
                                         Loop
 
@@ -687,7 +687,6 @@ Partial Friend Class f77ESOS1202RemunRPPS
                             rsT1.MoveNext()
                         Loop
                         ' =============================================================================================================
-                        evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstab(UBound(evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstab)).remunPerAnt = DirectCast(evtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt.Clone, HGeraXML.NS_evtRmnRPPS.EvtRmnRPPSDmDevIdeADCIdePeriodoIdeEstabRemunPerAnt())
                         evtRmnRPPSDmDev(UBound(evtRmnRPPSDmDev)).infoPerAnt = DirectCast(evtRmnRPPSDmDevIdeADC.Clone, HGeraXML.NS_evtRmnRPPS.EvtRmnRPPSDmDevIdeADC())
                     End If
 

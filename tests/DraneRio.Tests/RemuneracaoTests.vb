@@ -179,4 +179,31 @@ Public Class RemuneracaoTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub S1202_PeriodoAnteriorEmDoisEstabelecimentosVaiAoXml()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            d.Mdi()
+            Dim sAntes As String = UltimaGeracao("S1202")
+            Try
+                Dim f As Form = PeriodicosTests.Atualiza(d, 1, "f77ESOS1202RemunRPPS", "txeCompetFiltro", pFolhas:=True)
+                ' Elisa's receipt of the generation also pays a law for 2026/10: code 101, 100.00 in one establishment and 200.00 in another
+                Dim sRec As String = " FROM ESO_S1202_RMRPPS_REC WHERE HoraGeracao = '" & TabelasESocialTests.Hora(f) & "'"
+                Sessao.Executa("INSERT INTO ESO_S1202_RMRPPS_REC_PA (CodEmpresa, DataGeracao, HoraGeracao, Competencia, CpfTrab, ideRecPgto, CodPessoa, codCateg, " &
+                        "matricula, ideChavePeriodo, dtLei, nrLei) SELECT CodEmpresa, DataGeracao, HoraGeracao, Competencia, CpfTrab, ideRecPgto, CodPessoa, codCateg, " &
+                        "matricula, 'PA1', DATE '2026-10-15', '123/2026'" & sRec & ";" &
+                        "INSERT INTO ESO_S1202_RMRPPS_REC_ITENS_PA (CodEmpresa, DataGeracao, HoraGeracao, Competencia, CpfTrab, CodPessoa, ideChavePeriodo, perRef, " &
+                        "ideEstabLotTpInsc, ideEstabLotNrInsc, CodRubr, ideTabRubr, vrRubr) SELECT CodEmpresa, DataGeracao, HoraGeracao, Competencia, CpfTrab, " &
+                        "CodPessoa, 'PA1', '2026-10', 1, x.n, '101', 'HUMARUBR', x.v" &
+                        sRec.Replace(" WHERE", ", (VALUES ('11222333000181', 100), ('11222333000262', 200)) x(n, v) WHERE"))
+                Dim oDoc As XmlDocument = TabelasESocialTests.Exporta(d, f, "S1202").Single()
+                ' each establishment of the period carries its own items
+                Dim Item = Function(pNrInsc As String) oDoc.SelectSingleNode("//*[local-name()='idePeriodo']/*[local-name()='ideEstab'][*[local-name()='nrInsc']='" &
+                                                                             pNrInsc & "']/*[local-name()='remunPerAnt']/*[local-name()='itensRemun']/*[local-name()='vrRubr']")?.InnerText
+                Assert.Equal({"100", "200"}, {Item("11222333000181"), Item("11222333000262")})
+            Finally
+                ApagaGeracoes("S1202", sAntes)
+            End Try
+        End Using
+    End Sub
+
 End Class
