@@ -586,7 +586,7 @@ TrataErro:
 
     End Sub
 
-    Public Function ProximoRegistro() As Short
+    Public Function ProximoRegistro() As Integer
 
         On Error GoTo TrataErro
 

@@ -169,6 +169,23 @@ Public Class CadastrosTests
     End Sub
 
     <Fact>
+    Public Sub S2190_IncluiAposOCodigo32767()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim mdi As MDIObteLorial = d.Mdi()
+            CR77LibLogin.HSIS.BDConexao.Execute("DELETE FROM ESO_REG_PRELIMINAR")
+            CR77LibLogin.HSIS.BDConexao.Execute("INSERT INTO ESO_REG_PRELIMINAR (Codigo, CodEmpresa, NroFilial, NomeExtenso, NroCPF, DtNascimento, DtAdmissao, Admitido, Gerado, Desabilitado) VALUES (40000, '01', 1, 'Fernanda Alves', '78912345664', DATE '1999-03-15', DATE '2027-01-04', 0, 0, 0)")
+            Sessao.Menu(mdi, "mnuCadOpc", 11)
+            Dim f As f77ESORegPrelimS2190 = Global.DraneRio.My.MyProject.Forms.f77ESORegPrelimS2190
+
+            ' the next record takes the code after the highest one, past the range of a Short
+            Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crINCLUI)
+            Assert.Equal("40001", f.txCodigo.Text)
+            Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crCANCELA)
+            Fecha(f)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub S2190_CPFInvalidoNaoSalva()
         Using d As New Sessao("SUPERVISOR", "super123")
             Dim mdi As MDIObteLorial = d.Mdi()
