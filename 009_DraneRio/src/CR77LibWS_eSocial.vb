@@ -974,10 +974,10 @@ ArquivoCopiado:
                             vEventos.ideTransmissor.tpInsc = Val(vTipoAmbiente)
                             vEventos.ideTransmissor.nrInsc = vTipoProcEventos
                             vEventos.Grupo = 1
-                            VBLibrary.VB6ArrayMethods.RedimPreserve6(iValues, 0, xCont)
-                            iValues(xCont) = New TArquivoEsocial
-                            iValues(xCont).id = vS5001(xCont)
-                            iValues(xCont).Any = oPubFunc.LoadXmlFromXmlElement(CR_77BuscaArquivoEvento(vS5001(xCont)))
+                            VBLibrary.VB6ArrayMethods.RedimPreserve6(iValues, 0, vCont1)
+                            iValues(vCont1) = New TArquivoEsocial
+                            iValues(vCont1).id = vS5001(xCont)
+                            iValues(vCont1).Any = oPubFunc.LoadXmlFromXmlElement(CR_77BuscaArquivoEvento(vS5001(xCont)))
 
                             xCont2 = xCont2 + 1
                             If pExibe = True Then
@@ -1025,10 +1025,10 @@ ArquivoCopiado:
                             vEventos.ideTransmissor.tpInsc = Val(vTipoAmbiente)
                             vEventos.ideTransmissor.nrInsc = vTipoProcEventos
                             vEventos.Grupo = 2
-                            VBLibrary.VB6ArrayMethods.RedimPreserve6(iValues, 0, xCont)
-                            iValues(xCont) = New TArquivoEsocial
-                            iValues(xCont).id = vS5002(xCont)
-                            iValues(xCont).Any = oPubFunc.LoadXmlFromXmlElement(CR_77BuscaArquivoEvento(vS5002(xCont)))
+                            VBLibrary.VB6ArrayMethods.RedimPreserve6(iValues, 0, vCont1)
+                            iValues(vCont1) = New TArquivoEsocial
+                            iValues(vCont1).id = vS5002(xCont)
+                            iValues(vCont1).Any = oPubFunc.LoadXmlFromXmlElement(CR_77BuscaArquivoEvento(vS5002(xCont)))
 
                             xCont2 = xCont2 + 1
                             If pExibe = True Then
@@ -1075,10 +1075,10 @@ ArquivoCopiado:
                             vEventos.ideTransmissor.tpInsc = Val(vTipoAmbiente)
                             vEventos.ideTransmissor.nrInsc = vTipoProcEventos
                             vEventos.Grupo = 3
-                            VBLibrary.VB6ArrayMethods.RedimPreserve6(iValues, 0, xCont)
-                            iValues(xCont) = New TArquivoEsocial
-                            iValues(xCont).id = vS5003(xCont)
-                            iValues(xCont).Any = oPubFunc.LoadXmlFromXmlElement(CR_77BuscaArquivoEvento(vS5003(xCont)))
+                            VBLibrary.VB6ArrayMethods.RedimPreserve6(iValues, 0, vCont1)
+                            iValues(vCont1) = New TArquivoEsocial
+                            iValues(vCont1).id = vS5003(xCont)
+                            iValues(vCont1).Any = oPubFunc.LoadXmlFromXmlElement(CR_77BuscaArquivoEvento(vS5003(xCont)))
 
                             xCont2 = xCont2 + 1
                             If pExibe = True Then
