@@ -422,9 +422,9 @@ ArquivoCopiado:
 
                             'Faz o sort pela operacao
                             VBLibrary.VB6ArrayMethods.Redim6(vS5001, New Integer(1) {})
-                            ' Rows come back sorted by idEvento descending first; the operation
-                            ' only orders rows that share the same id.
-                            vSql = "SELECT * FROM ESO_TEMP_GRUPO1 ORDER BY idEvento DESC, Operacao ASC"
+                            ' This station's and company's rows come back as in memory: "E" first,
+                            ' then "A", then "I", each by id.
+                            vSql = "SELECT * FROM ESO_TEMP_GRUPO1 WHERE NroEstacao = " & HSIS.NroEstacao & " AND CodEmpresa = '" & HSIS.CodEmpresa & "' ORDER BY CASE Operacao WHEN 'E' THEN 1 WHEN 'A' THEN 2 ELSE 3 END, idEvento"
                             RsTemp = HSIS.BDConexao.Execute(vSql)
                             If Not RsTemp.EOF Then
                                 While Not RsTemp.EOF
