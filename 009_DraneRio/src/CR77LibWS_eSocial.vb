@@ -409,6 +409,7 @@ ArquivoCopiado:
                             HSIS.BDConexao.Execute(vSql)
 
                             For xCont = 1 To VBLibrary.VB6ArrayMethods.UBound6(vS5001, 1)
+                                vSql = ""
                                 If CR_77GetOperacaoEvento(vS5001(xCont)) = "E" Then
                                     vSql = "INSERT INTO ESO_TEMP_GRUPO1 (NroEstacao, CodEmpresa, idEvento, Operacao) VALUES (" & HSIS.NroEstacao & ", '" & HSIS.CodEmpresa & "', '" & fSqlTexto(vS5001(xCont)) & "', 'E')"
                                 ElseIf CR_77GetOperacaoEvento(vS5001(xCont)) = "A" Then
@@ -417,7 +418,7 @@ ArquivoCopiado:
                                     vSql = "INSERT INTO ESO_TEMP_GRUPO1 (NroEstacao, CodEmpresa, idEvento, Operacao) VALUES (" & HSIS.NroEstacao & ", '" & HSIS.CodEmpresa & "', '" & fSqlTexto(vS5001(xCont)) & "', 'I')"
                                 End If
 
-                                HSIS.BDConexao.Execute(vSql)
+                                If vSql <> "" Then HSIS.BDConexao.Execute(vSql)
                             Next
 
                             'Faz o sort pela operacao
