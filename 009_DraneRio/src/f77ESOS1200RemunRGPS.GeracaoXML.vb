@@ -787,9 +787,9 @@ Partial Friend Class f77ESOS1200RemunRGPS
 									Loop
 								End If
 
+								aIdeADC(UBound6(aIdeADC, 1)).idePeriodo = CloneArray6(aIdePeriodo, False)
 								rsTrabRemPerAnt.MoveNext()
 							Loop
-							aIdeADC(UBound6(aIdeADC, 1)).idePeriodo = CloneArray6(aIdePeriodo, False)
 							aDmDev(UBound6(aDmDev, 1)).infoPerAnt = CloneArray6(aIdeADC, False)
 						End If
 

@@ -163,6 +163,33 @@ Public Class RemuneracaoTests
     End Sub
 
     <Fact>
+    Public Sub S1200_DoisAcordosDePeriodoAnteriorLevamSeusPeriodos()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            d.Mdi()
+            Dim sAntes As String = UltimaGeracao("S1200")
+            Try
+                Dim f As Form = PeriodicosTests.Atualiza(d, 0, "f77ESOS1200RemunRGPS", "txeCompetFiltro", pFolhas:=True)
+                ' each receipt of the generation also pays two agreements, one of 2026/10 and one of 2026/09: code 101, 100.00 in lotação ADM
+                Dim sRec As String = " FROM ESO_S1200_REMUN_REC WHERE HoraGeracao = '" & TabelasESocialTests.Hora(f) & "'"
+                Dim sAcordos As String = sRec.Replace(" WHERE", ", (VALUES ('PA1', '2026-10'), ('PA2', '2026-09')) x(k, p) WHERE")
+                Sessao.Executa("INSERT INTO ESO_S1200_REMUN_REC_PA (CodEmpresa, DataGeracao, HoraGeracao, Competencia, CpfTrab, ideRecPgto, CodPessoa, codCateg, " &
+                        "ideChavePeriodo, dtAcConv, tpAcConv, compAcConv, dsc) SELECT CodEmpresa, DataGeracao, HoraGeracao, Competencia, CpfTrab, ideRecPgto, " &
+                        "CodPessoa, codCateg, x.k, DATE '2026-10-15', 'A', x.p, 'Acordo coletivo'" & sAcordos & ";" &
+                        "INSERT INTO ESO_S1200_REMUN_REC_ITENS_PA (CodEmpresa, DataGeracao, HoraGeracao, Competencia, CpfTrab, CodPessoa, ideChavePeriodo, perRef, " &
+                        "ideEstabLotTpInsc, ideEstabLotNrInsc, ideEstabLotCodLotacao, CodRubr, ideTabRubr, vrRubr) SELECT CodEmpresa, DataGeracao, HoraGeracao, " &
+                        "Competencia, CpfTrab, CodPessoa, x.k, x.p, 1, '11222333000181', 'ADM', '101', 'HUMARUBR', 100" & sAcordos)
+                Dim oDoc As XmlDocument = TabelasESocialTests.Exporta(d, f, "S1200").First()
+                ' each agreement carries its own period
+                Dim Periodo = Function(pComp As String) oDoc.SelectSingleNode("//*[local-name()='ideADC'][*[local-name()='compAcConv']='" & pComp &
+                                                                              "']/*[local-name()='idePeriodo']/*[local-name()='perRef']")?.InnerText
+                Assert.Equal({"2026-10", "2026-09"}, {Periodo("2026-10"), Periodo("2026-09")})
+            Finally
+                ApagaGeracoes("S1200", sAntes)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub S1202_ItemSemQuantidadeVaiAoXml()
         Using d As New Sessao("SUPERVISOR", "super123")
             d.Mdi()
