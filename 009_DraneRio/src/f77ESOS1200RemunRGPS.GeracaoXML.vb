@@ -767,6 +767,7 @@ Partial Friend Class f77ESOS1200RemunRGPS
 														aItensRemun(UBound6(aItensRemun, 1)).vrRubr = If(IsNull6(rsTrabRemItensPerAntDet.Fields("vrRubr").Value), 0, CR77Lib.ESO_Valida_Valor(rsTrabRemItensPerAntDet.Fields("vrRubr").Value, 2))
 														If Not IsNull6(rsTrabRemItensPerAntDet.Fields("grauExp").Value) AndAlso rsTrabRemItensPerAntDet.Fields("grauExp").Value <> 0 Then
 															If Not IsNull6(rsTrabRemPerAnt.Fields("codCateg").Value) AndAlso VB.Left(rsTrabRemPerAnt.Fields("codCateg").Value, 1) <> "4" Then
+																aRemunPerAnt(UBound6(aRemunPerAnt, 1)).infoAgNocivo = New HGeraXML.NS_evtRemun.EvtRemunDmDevIdeADCIdePeriodoIdeEstabLotRemunPerAntInfoAgNocivo
 																aRemunPerAnt(UBound6(aRemunPerAnt, 1)).infoAgNocivo.grauExp = If(IsNull6(rsTrabRemItensPerAntDet.Fields("grauExp").Value), 0, rsTrabRemItensPerAntDet.Fields("grauExp").Value)
 															Else
 																aRemunPerAnt(UBound6(aRemunPerAnt, 1)).infoAgNocivo = Nothing

@@ -190,6 +190,30 @@ Public Class RemuneracaoTests
     End Sub
 
     <Fact>
+    Public Sub S1200_ItemSemGrauDeExposicaoAntesDeUmComGrauNoPeriodoAnterior()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            d.Mdi()
+            Dim sAntes As String = UltimaGeracao("S1200")
+            Try
+                Dim f As Form = PeriodicosTests.Atualiza(d, 0, "f77ESOS1200RemunRGPS", "txeCompetFiltro", pFolhas:=True)
+                ' each receipt of the generation also pays an agreement of 2026/10 in lotação ADM: code 101 with no exposure grade, then code 102 with grade 2
+                Dim sRec As String = " FROM ESO_S1200_REMUN_REC WHERE HoraGeracao = '" & TabelasESocialTests.Hora(f) & "'"
+                Sessao.Executa("INSERT INTO ESO_S1200_REMUN_REC_PA (CodEmpresa, DataGeracao, HoraGeracao, Competencia, CpfTrab, ideRecPgto, CodPessoa, codCateg, " &
+                        "ideChavePeriodo, dtAcConv, tpAcConv, compAcConv, dsc) SELECT CodEmpresa, DataGeracao, HoraGeracao, Competencia, CpfTrab, ideRecPgto, " &
+                        "CodPessoa, codCateg, 'PA1', DATE '2026-10-15', 'A', '2026-10', 'Acordo coletivo'" & sRec & ";" &
+                        "INSERT INTO ESO_S1200_REMUN_REC_ITENS_PA (CodEmpresa, DataGeracao, HoraGeracao, Competencia, CpfTrab, CodPessoa, ideChavePeriodo, perRef, " &
+                        "ideEstabLotTpInsc, ideEstabLotNrInsc, ideEstabLotCodLotacao, CodRubr, ideTabRubr, vrRubr, grauExp) SELECT CodEmpresa, DataGeracao, HoraGeracao, " &
+                        "Competencia, CpfTrab, CodPessoa, 'PA1', '2026-10', 1, '11222333000181', 'ADM', x.c, 'HUMARUBR', 100, x.g" &
+                        sRec.Replace(" WHERE", ", (VALUES ('101', 0), ('102', 2)) x(c, g) WHERE"))
+                Dim oDoc As XmlDocument = TabelasESocialTests.Exporta(d, f, "S1200").First()
+                Assert.Equal("2", TabelasESocialTests.Valor(oDoc, "remunPerAnt/infoAgNocivo/grauExp"))
+            Finally
+                ApagaGeracoes("S1200", sAntes)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub S1202_ItemSemQuantidadeVaiAoXml()
         Using d As New Sessao("SUPERVISOR", "super123")
             d.Mdi()
