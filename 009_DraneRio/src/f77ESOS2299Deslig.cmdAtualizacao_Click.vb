@@ -622,7 +622,7 @@ Partial Friend Class f77ESOS2299Deslig
             sWhere = sWhere & " AND mteCodPessoa =  fihCodPessoa"
             sWhere = sWhere & " AND fihTipoFolhaSecund = tflCodFolha"
             sWhere = sWhere & " AND  fihDtInicVigencia BETWEEN " & CR77Lib.oLib.CR_FormatData(CStr(DtRefIni), CR77LibLogin.HSIS.BDClasse)
-            sWhere = sWhere & " AND " & CR77Lib.oLib.CR_FormatData(CStr(DtRefIni), CR77LibLogin.HSIS.BDClasse)
+            sWhere = sWhere & " AND " & CR77Lib.oLib.CR_FormatData(CStr(DtRefFim), CR77LibLogin.HSIS.BDClasse)
             sWhere = sWhere & " AND mteCodEmpresa = filCodEmpresa And mteNroFilial = filNroFilial"
             sWhere = sWhere & " AND fihCodEmpresa = grpCodEmpresa And fihCodGRPS = grpCodGRPS"
             sWhere = sWhere & " AND tppCodTipoPessoa=fihTipoPessoa"

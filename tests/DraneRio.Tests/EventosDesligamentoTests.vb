@@ -34,6 +34,21 @@ Public Class EventosDesligamentoTests
         f.txeDataFinal.Text = "30042026"
     End Sub
 
+    ''' <summary>Update of the S-2299 screen for April 2026, every sheet marked; the newest generation is selected.</summary>
+    Private Shared Function AtualizaS2299(d As Sessao) As Form
+        Return TabelasESocialTests.Atualiza(d, 18, "f77ESOS2299Deslig", , "mnueSocEventos",
+            Sub(x As Form)
+                Periodo(x)
+                CType(x, f77ESOS2299Deslig).chkVerifTransfEmpresa.Checked = False
+                TabelasESocialTests.Clica(x, "CmdSelTodasFolhas")
+            End Sub)
+    End Function
+
+    ''' <summary>The newest S-2299 generation (date and time), so that a test removes the generations it made.</summary>
+    Private Shared Function UltimaGeracao() As String
+        Return CStr(Valor("SELECT COALESCE(max(DataGeracao + HoraGeracao::time), TIMESTAMP '2000-01-01')::text FROM ESO_S2299_REMUN"))
+    End Function
+
     <Fact>
     Public Sub S2299_GeraAssinaImprimeEPedeExclusao()
         Using d As New Sessao("SUPERVISOR", "super123")
@@ -108,6 +123,27 @@ Public Class EventosDesligamentoTests
             Assert.Equal("S-2299|1.2.0000000000000000321|32165498791",
                          Valor("SELECT Evento || '|' || nrReciboEvento || '|' || cpfTrab FROM ESO_EXCLUSAO_EVENTOS WHERE cpfTrab = '32165498791'"))
             Assert.Equal("E", Valor("SELECT Exportado FROM ESO_S2299_REMUN WHERE cpfTrab = '32165498791'"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub S2299_FolhaQueComecaNoMeioDoMesEntraNaGeracao()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            d.Mdi()
+            Dim sAntes As String = UltimaGeracao()
+            ' Elias's dismissal sheet 03.02 of 2026/04 runs from 15/04/2026
+            Dim sFolha As String = "UPDATE PARAMCALC SET pclDtInicVigencia = DATE '{0}' WHERE pclCodFolha = '0302' AND pclDataCompetencia = 202604;" &
+                    "UPDATE FICHAFINANC_HEADER SET fihDtInicVigencia = DATE '{0}' WHERE fihCodPessoa = 1051 AND fihDataCompet = 202604;" &
+                    "UPDATE FICHAFINANC_DETALHE SET finDtInicVigencia = DATE '{0}' WHERE finCodPessoa = 1051 AND finDataCompet = 202604"
+            Sessao.Executa(String.Format(sFolha, "2026-04-15"))
+            Try
+                Dim oDoc As XmlDocument = TabelasESocialTests.Exporta(d, AtualizaS2299(d), "S2299").Single(Function(x) TabelasESocialTests.Valor(x, "ideVinculo/cpfTrab") = "32165498791")
+                Assert.StartsWith("0302_2026/04_15/04/2026", TabelasESocialTests.Valor(oDoc, "dmDev/ideDmDev"))
+                Assert.Equal("3000", Verba(oDoc, "101"))
+            Finally
+                Sessao.Executa(String.Format(sFolha, "2026-04-01"))
+                RemuneracaoTests.ApagaGeracoes("S2299", sAntes)
+            End Try
         End Using
     End Sub
 
