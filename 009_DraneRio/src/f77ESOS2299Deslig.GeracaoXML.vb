@@ -51,8 +51,6 @@ Partial Friend Class f77ESOS2299Deslig
 		Dim oAssinaXML As New HAssinaXML.ClsAssinaXML
 		Dim oInfoAgNoc As New HGeraXML.NS_evtDeslig.EvtDesligInfoDesligVerbasRescDmDevIdeEstabLotInfoAgNocivo
 		Dim oInfoSimp As New HGeraXML.NS_evtDeslig.EvtDesligInfoDesligVerbasRescDmDevIdeEstabLotInfoSimples
-		Dim oDetPeriodo As New HGeraXML.NS_evtDeslig.EvtDesligInfoDesligVerbasRescDmDevIdeADCIdePeriodoIdeEstabLotInfoAgNocivo
-		Dim oDetPeriodoS As New HGeraXML.NS_evtDeslig.EvtDesligInfoDesligVerbasRescDmDevIdeADCIdePeriodoIdeEstabLotInfoSimples
 		
 		Dim lReturn As Short
 		Dim vTpArq As String = ""
@@ -597,6 +595,19 @@ Partial Friend Class f77ESOS2299Deslig
 												vIdeEstabLotPA(UBound6(vIdeEstabLotPA, 1)).tpInsc = If(IsNull6(loRs8.Fields("ideEstabLotTpInsc").Value), 0, loRs8.Fields("ideEstabLotTpInsc").Value)
 												vIdeEstabLotPA(UBound6(vIdeEstabLotPA, 1)).nrInsc = If(IsNull6(loRs8.Fields("ideEstabLotNrInsc").Value), "", loRs8.Fields("ideEstabLotNrInsc").Value)
 												vIdeEstabLotPA(UBound6(vIdeEstabLotPA, 1)).codLotacao = If(IsNull6(loRs8.Fields("ideEstabLotCodLotacao").Value), "", loRs8.Fields("ideEstabLotCodLotacao").Value)
+												' The agreement's grauExp and indSimples go to each of its
+												' establishments; a null or zero value removes the whole
+												' infoAgNocivo or infoSimples element, as in the main items.
+												If Not IsNull6(loRs4.Fields("grauExp").Value) AndAlso loRs4.Fields("grauExp").Value <> 0 Then
+													vIdeEstabLotPA(UBound6(vIdeEstabLotPA, 1)).infoAgNocivo.grauExp = If(IsNull6(loRs4.Fields("grauExp").Value), 0, loRs4.Fields("grauExp").Value)
+												Else
+													vIdeEstabLotPA(UBound6(vIdeEstabLotPA, 1)).infoAgNocivo = Nothing
+												End If
+												If Not IsNull6(loRs4.Fields("indSimples").Value) AndAlso loRs4.Fields("indSimples").Value <> 0 Then
+													vIdeEstabLotPA(UBound6(vIdeEstabLotPA, 1)).infoSimples.indSimples = If(IsNull6(loRs4.Fields("indSimples").Value), 0, loRs4.Fields("indSimples").Value)
+												Else
+													vIdeEstabLotPA(UBound6(vIdeEstabLotPA, 1)).infoSimples = Nothing
+												End If
 												
 												lsSQL = ""
 												lsSQL = lsSQL & " SELECT * FROM ESO_S2299_REMUN_REC_ITENS_PA "
@@ -663,8 +674,6 @@ Partial Friend Class f77ESOS2299Deslig
 										
 									Loop 'loRs7
 								End If
-								oDetPeriodo.grauExp = If(IsNull6(loRs4.Fields("grauExp").Value), 0, loRs4.Fields("grauExp").Value)
-								oDetPeriodoS.indSimples = If(IsNull6(loRs4.Fields("indSimples").Value), 0, loRs4.Fields("indSimples").Value)
 								vADC(UBound6(vADC, 1)).idePeriodo = CloneArray6(vPeri)
 								loRs4.MoveNext()
 								

@@ -148,6 +148,31 @@ Public Class EventosDesligamentoTests
     End Sub
 
     <Fact>
+    Public Sub S2299_AcordoDePeriodoAnteriorLevaGrauDeExposicaoESimples()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            d.Mdi()
+            Dim sAntes As String = UltimaGeracao()
+            Try
+                Dim f As Form = AtualizaS2299(d)
+                ' each receipt also pays an agreement of 2026/01 (exposure grade 2, Simples 1): code 101, 150.00 in lotação PRD
+                Dim sRec As String = " FROM ESO_S2299_REMUN_REC WHERE HoraGeracao = '" & TabelasESocialTests.Hora(f) & "'"
+                Sessao.Executa("INSERT INTO ESO_S2299_REMUN_REC_PA (CodEmpresa, DataGeracao, HoraGeracao, Competencia, chvIdentificacao, ideRecPgto, " &
+                        "ideChavePeriodo, dtAcConv, tpAcConv, compAcConv, dsc, grauExp, indSimples) SELECT CodEmpresa, DataGeracao, HoraGeracao, Competencia, " &
+                        "chvIdentificacao, ideRecPgto, 'PA1', DATE '2026-01-15', 'A', '2026-01', 'Acordo coletivo', 2, 1" & sRec & ";" &
+                        "INSERT INTO ESO_S2299_REMUN_REC_ITENS_PA (CodEmpresa, DataGeracao, HoraGeracao, Competencia, chvIdentificacao, ideChavePeriodo, perRef, " &
+                        "ideEstabLotTpInsc, ideEstabLotNrInsc, ideEstabLotCodLotacao, CodRubr, ideTabRubr, vrRubr) SELECT CodEmpresa, DataGeracao, HoraGeracao, " &
+                        "Competencia, chvIdentificacao, 'PA1', '2026-01', 1, '11222333000181', 'PRD', '101', 'HUMARUBR', 150" & sRec)
+                Dim oDoc As XmlDocument = TabelasESocialTests.Exporta(d, f, "S2299").Single(Function(x) TabelasESocialTests.Valor(x, "ideVinculo/cpfTrab") = "32165498791")
+                Assert.Equal("150", TabelasESocialTests.Valor(oDoc, "idePeriodo/ideEstabLot/detVerbas/vrRubr"))
+                Assert.Equal("2", TabelasESocialTests.Valor(oDoc, "idePeriodo/ideEstabLot/infoAgNocivo/grauExp"))
+                Assert.Equal("1", TabelasESocialTests.Valor(oDoc, "idePeriodo/ideEstabLot/infoSimples/indSimples"))
+            Finally
+                RemuneracaoTests.ApagaGeracoes("S2299", sAntes)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub S2399_GeraAssinaTerminoTSV()
         Using d As New Sessao("SUPERVISOR", "super123")
             ' Fabio's term as director ended on 30/04/2026; a final date before the initial one is refused first

@@ -229,6 +229,8 @@ Namespace HGeraXML.NS_evtDeslig
         Public Property nrInsc As String
         Public Property codLotacao As String
         <XmlElement("detVerbas")> Public Property detVerbas As EvtDesligInfoDesligVerbasRescDmDevIdeADCIdePeriodoIdeEstabLotDetVerbas()
+        Public Property infoAgNocivo As New EvtDesligInfoDesligVerbasRescDmDevIdeADCIdePeriodoIdeEstabLotInfoAgNocivo
+        Public Property infoSimples As New EvtDesligInfoDesligVerbasRescDmDevIdeADCIdePeriodoIdeEstabLotInfoSimples
     End Class
 
     Public Class EvtDesligInfoDesligVerbasRescDmDevIdeADCIdePeriodoIdeEstabLotDetVerbas
