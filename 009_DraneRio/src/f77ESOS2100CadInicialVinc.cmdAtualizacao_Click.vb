@@ -1391,9 +1391,11 @@ err_tratador:
             Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "S-2300 Trabalhador Sem Vínculo Lin.: " & Erl(), False)
         ElseIf mTipoEvento = 4 Then
             Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "S-2190 Admissões Preliminares Lin.: " & Erl(), False)
+        ElseIf mTipoEvento = 8 Then
+            Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "S-2300 Cadastramento Inicial sem Vínculo Lin.: " & Erl(), False)
         End If
-        ' After the error is shown for event types 1 to 4, execution resumes at Saida so the
-        ' screen is restored.
+        ' After the error is shown for event types 1 to 4 and 8, execution resumes at Saida so
+        ' the screen is restored.
         Resume Saida
 
     End Sub

@@ -155,6 +155,22 @@ Public Class EventosAdmissaoTests
     End Sub
 
     <Fact>
+    Public Sub CadastroInicial_SemVinculoMostraOErroQueParaAGeracao()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim f As Form = Abre(d, "mnueSocialTipoEventosCadINI", 2, "f77ESOS2100CadInicialVinc", "txeDataReferencia", "31032026")
+            ' the environment of the branches (branch parameter 630) saved blank: the run stops on Helena with the error shown
+            Dim sParam As String = " WHERE parFilCodEmpresa = '01' AND parFilNroSequencial = 630"
+            CR77LibLogin.HSIS.BDConexao.Execute("UPDATE PARAMETRO_ESOCIAL_FILIAL SET parFilConteudoParam = ''" & sParam)
+            Try
+                TabelasESocialTests.Clica(f, "cmdAtualizacao")
+                Assert.Contains(d.Mensagens, Function(m) m.StartsWith("Erro ") AndAlso m.Contains("S-2300"))
+            Finally
+                CR77LibLogin.HSIS.BDConexao.Execute("UPDATE PARAMETRO_ESOCIAL_FILIAL SET parFilConteudoParam = '2'" & sParam)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub S2200_IntervaloEmDoisMeses_Recusado()
         Using d As New Sessao("SUPERVISOR", "super123")
             Dim f As Form = Abre(d, "mnueSocEventos", 1, "f77ESOS2100CadInicialVinc", "txeDataInicial", "01032026", "txeDataFinal", "10042026")
