@@ -77,6 +77,7 @@ Partial Class f77EsoS2400BenefPrevid
             If oLib.CR_fValidaCompetencia(sPeriodicidade) Then
                 oErr.CR_Msg(535, 16, "Crítica")
                 txeCompetFiltro.SetFocus()
+                Exit Sub
             End If
         End If
 

@@ -223,6 +223,22 @@ Public Class EventosDesligamentoTests
     End Sub
 
     <Fact>
+    Public Sub S2400_CompetenciaInvalidaNaoGera()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            ' a month 13 is refused: after the message nothing is read, generated nor summed up
+            Dim mdi As MDIObteLorial = d.Mdi()
+            Sessao.Menu(mdi, "mnueSocialTipoEventos", 4)
+            Dim f As f77EsoS2400BenefPrevid = Application.OpenForms.OfType(Of f77EsoS2400BenefPrevid)().Single()
+            d.Dialogo = Sub(x As Form) x.Close()
+            f.txeCompetFiltro.Text = "202613"
+            d.Mensagens.Clear()
+            TabelasESocialTests.Clica(f, "cmdAtualizacao")
+            Assert.Equal({"Competência inválida."}, d.Mensagens)
+            Assert.Empty(d.Dialogos)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub S3000_GeraAssinaExclusao()
         Using d As New Sessao("SUPERVISOR", "super123")
             ' the exclusion of an S-2299 sent: without its receipt number it is refused first
