@@ -18,6 +18,7 @@ Partial Friend Class f77EsoS2400BenefPrevid
     Dim idEvExcl As Boolean
     Dim dtIniValidade As Object
     Dim iTipoMatricula As Short
+    Dim bCarregaId As Boolean
 
 #Region "Código gerado pelo Windows Form Designer"
     'Exigido pelo Windows Form Designer
@@ -33,12 +34,15 @@ Partial Friend Class f77EsoS2400BenefPrevid
     Public WriteOnly Property CR_IdEvento() As String
         Set(ByVal vIdEvento As String)
             midEvento = vIdEvento
+            bCarregaId = True
         End Set
     End Property
     Private Sub Form_Activate() Handles Me.Activate
 
-        ' midEvento is never cleared here, so every activation reloads the event.
-        If midEvento <> "" Then
+        ' The event is loaded on the first activation after its id is set; later activations keep
+        ' the user's list and search.
+        If midEvento <> "" And bCarregaId Then
+            bCarregaId = False
             sCarregaTelaId()
         End If
 

@@ -239,6 +239,34 @@ Public Class EventosDesligamentoTests
     End Sub
 
     <Fact>
+    Public Sub S2400_AbertaPeloIdDoEventoGuardaANovaGeracao()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            ' Gilda's change of 04/2026 generated and exported, then the screen opened on that event, as the
+            ' communication panel opens it
+            TabelasESocialTests.GeraEvento(d, 4, "f77EsoS2400BenefPrevid", "S2400", , "mnueSocialTipoEventos",
+                Sub(x As Form) CType(x, f77EsoS2400BenefPrevid).txeCompetFiltro.Text = "202604")
+            Dim sId As String = CStr(Valor("SELECT idEvento FROM ESO_S2400_BENEF_PREVID WHERE cpfTrab = '74185296355' ORDER BY DataGeracao DESC, HoraGeracao DESC"))
+            Application.OpenForms.OfType(Of f77EsoS2400BenefPrevid)().Single().Close()
+            Dim f As f77EsoS2400BenefPrevid = Global.DraneRio.My.MyProject.Forms.f77EsoS2400BenefPrevid
+            f.CR_IdEvento = sId
+            f.Show()
+            Application.DoEvents()
+            Assert.Equal(1, f.lstLista.ListCount)
+            Dim sEvento As String = f.lstLista.List(0)
+            ' a new generation of the month shows first; it stays when the user goes to another screen and back
+            f.txeCompetFiltro.Text = "202604"
+            TabelasESocialTests.Clica(f, "cmdAtualizacao")
+            Dim sNova As String = f.lstLista.List(0)
+            Assert.NotEqual(sEvento, sNova)
+            Sessao.Menu(Global.DraneRio.My.MyProject.Forms.MDIObteLorial, "mnueSocialTipoEventos", 9)
+            Application.DoEvents()
+            CType(f, Form).Activate()
+            Application.DoEvents()
+            Assert.Equal(sNova, f.lstLista.List(0))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub S3000_GeraAssinaExclusao()
         Using d As New Sessao("SUPERVISOR", "super123")
             ' the exclusion of an S-2299 sent: without its receipt number it is refused first
