@@ -456,8 +456,8 @@ HandleError:
         ' 02455:
     End Sub
     ''' <summary>
-    ''' Only a numeric, non-zero registration number reaches sMostraTela. Error 35601 is taken to
-    ''' mean the number is not in the loaded block. On Yes the start is set to that number, a new
+    ''' Only a numeric, non-zero registration number found in the loaded block reaches sMostraTela,
+    ''' with that row's name and CodPessoa. Error 35601 means the number is not in the block. On Yes the start is set to that number, a new
     ''' search runs and the lookup repeats, which can ask again. Any other error ends the click
     ''' without a message.
     ''' </summary>
@@ -485,6 +485,16 @@ HandleError:
         End If
         ' 03055:
         Dim fsMatExt As String = "P" & Trim(txMatric.Text)
+        ' The number is looked up in the loaded block, in columns 1–10 of each row. When it is not
+        ' there, error 35601 is raised, as a keyed lookup would.
+        Dim iItem As Integer
+        For iItem = 0 To lstPessoa.ListCount - 1
+            If "P" & Trim(Strings.Left(lstPessoa.List(iItem), 10)) = fsMatExt Then Exit For
+        Next iItem
+        If iItem = lstPessoa.ListCount Then Err.Raise(35601)
+        lstPessoa.TopIndex = iItem
+        E_colCodPessoa = Val(Mid(lstPessoa.List(iItem), 250, 10))
+        txNome.Text = Trim(Mid(lstPessoa.List(iItem), 13, 58))
         ' 03060:
         Call sMostraTela(0)
         ' 03065:
