@@ -506,7 +506,7 @@ HandleError:
             ' 03080:
             If MsgBox6("Matrícula não existe neste bloco. Quer buscar um novo bloco?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Identificação") = MsgBoxResult.Yes Then
                 ' 03085:
-                optBusca(0).Value = True
+                optBusca(2).Value = True
                 ' 03090:
                 txMatrInicial.Text = txMatric.Text
                 ' 03095:

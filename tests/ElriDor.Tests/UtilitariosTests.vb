@@ -279,6 +279,41 @@ Public Class UtilitariosTests
     End Sub
 
     <Fact>
+    Public Sub ExclusorColetivo_ProcuraAchaAMatriculaForaDoBloco()
+        CriaAprendiz()
+        CriaSegundoAprendizEVinculo()
+        Try
+            Using s As New Sessao()
+                EntraNaEmpresa01(s)
+                s.MDI.mnuToolOpc_007.PerformClick()
+                Dim oCol As EXC_PessAcessoColet = Global.ElriDor.My.MyProject.Forms.EXC_PessAcessoColet
+                oCol.cbTpPess.ListIndex = Enumerable.Range(0, oCol.cbTpPess.ListCount).First(Function(i) oCol.cbTpPess.get_List(i).StartsWith("AP-"))
+                ' blocks of one: the first one holds 501 only
+                oCol.txQuantos.Text = "1"
+                oCol.SSTab1.Tab = 1
+                oCol.cmdBusca.PerformClick()
+                Assert.Equal(1, oCol.lstPessoa.ListCount)
+                oCol.txMatric.Text = "502"
+                ' Yes to the first offer of a new block, No to any further one
+                Dim iOfertas As Integer = 0
+                s.Acoes("MessageBoxForm") = Sub(f)
+                                                iOfertas += 1
+                                                f.DialogResult = If(iOfertas = 1, DialogResult.Yes, DialogResult.No)
+                                                f.Close()
+                                            End Sub
+                oCol.cmdProcura.PerformClick()
+                s.Acoes.Remove("MessageBoxForm")
+                Assert.Equal(1, iOfertas)
+                Assert.Equal("PEDRO APRENDIZ", oCol.txNome.Text)
+                Assert.Equal(9102, Exclusor.E_colCodPessoa)
+            End Using
+        Finally
+            ApagaSegundoAprendizEVinculo()
+            ApagaAprendiz()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ImportacaoDeOutroBD_CopiaAsTabelasMarcadas()
         ' The origin is a second database of the local server, reached through its ODBC data source
         ' "origem" (HKLM\SOFTWARE\ODBC\ODBC.INI), which the ADO stand-in maps by DB_DSN_ORIGEM.
