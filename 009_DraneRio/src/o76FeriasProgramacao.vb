@@ -340,8 +340,8 @@ Err_MoveDados:
         mvarRetorno = CR77Lib.CR_ERR_CANCELA
 
     End Sub
-    WriteOnly Property CrgoF() As Short
-        Set(ByVal pCargoF As Short)
+    WriteOnly Property CrgoF() As String
+        Set(ByVal pCargoF As String)
             mvarCargoF = pCargoF
         End Set
     End Property
