@@ -1252,12 +1252,12 @@ Partial Friend Class f77ESOCondAmbFatRisco
 
                                                 .CodAmbiente = strLotacao
                                                 .nroSeql = 1
-                                                ' Only the first 250 characters of the activity text
-                                                ' go into dscAtivDes.
+                                                ' The activity text goes into dscAtivDes to dscAtivDes3,
+                                                ' 250 characters each.
                                                 .dscAtivDes = Mid(strLotacaoAnt, 1, 250)
-                                                .dscAtivDes1 = Mid(strLotacaoAnt, 251, 150)
-                                                .dscAtivDes1 = Mid(strLotacaoAnt, 501, 150)
-                                                .dscAtivDes1 = Mid(strLotacaoAnt, 751, 150)
+                                                .dscAtivDes1 = Mid(strLotacaoAnt, 251, 250)
+                                                .dscAtivDes2 = Mid(strLotacaoAnt, 501, 250)
+                                                .dscAtivDes3 = Mid(strLotacaoAnt, 751, 250)
                                                 .BuscaChave()
                                                 .Salva(1)
                                             End With

@@ -72,4 +72,36 @@ Public Class CondicoesAmbientaisTests
         End Using
     End Sub
 
+    ' Global parameter 11 = 1: the activities are the position's summary, here a text of 900
+    ' characters for OPR, Carla's position. The whole text goes into her activity row.
+    <Fact>
+    Public Sub S2240_AtividadeLonga_GravaOTextoInteiro()
+        Dim sTexto As String = String.Concat(Enumerable.Range(0, 90).Select(Function(i) (i Mod 10) & "atividade"))
+        Using d As New Sessao("SUPERVISOR", "super123")
+            d.Mdi()
+            Sessao.Executa("CREATE TABLE IF NOT EXISTS CES_CARGO_DESCRICAO (CodEmpresa VARCHAR, CodCargo VARCHAR, DescrSumaria VARCHAR, " &
+                           "DescrSumaria1 VARCHAR, DescrSumaria2 VARCHAR, DescrSumaria3 VARCHAR)")
+            Sessao.Executa("INSERT INTO CES_CARGO_DESCRICAO (CodEmpresa, CodCargo, DescrSumaria) VALUES ('01', 'OPR', ?)", sTexto)
+            Sessao.Executa("UPDATE PARAMETRO_GLOBAL SET parGloConteudoParam = '1' WHERE parGloNroSequencial = 11")
+            Try
+                Dim f As Form = TabelasESocialTests.Atualiza(d, 10, "f77ESOCondAmbFatRisco", "", "mnueSocEventos",
+                    Sub(x)
+                        CType(x.Controls.Find("txeDataInicial", True)(0), VBLibrary.VB6MaskEdBox).Text = "01122026"
+                        CType(x.Controls.Find("txeDataFinal", True)(0), VBLibrary.VB6MaskEdBox).Text = "31122026"
+                        Dim l = CType(x.Controls.Find("lstDados_000", True)(0), VBLibrary.VB6CheckedListBox)
+                        l.Selected(1) = True
+                        l.ListIndex = 1
+                    End Sub)
+                Assert.Equal(sTexto, CStr(Painel2Tests.Sql("SELECT COALESCE(dscAtivDes, '') || COALESCE(dscAtivDes1, '') || COALESCE(dscAtivDes2, '') || " &
+                                                      "COALESCE(dscAtivDes3, '') FROM ESO_COND_AMB_TRAB_ATIV WHERE HoraGeracao = '" &
+                                                      TabelasESocialTests.Hora(f) & "' AND chvIdentificacao = '9003'")))
+            Finally
+                If CR77LibLogin.HSIS.BDConexao IsNot Nothing Then
+                    CR77LibLogin.HSIS.BDConexao.Execute("UPDATE PARAMETRO_GLOBAL SET parGloConteudoParam = '3' WHERE parGloNroSequencial = 11")
+                    CR77LibLogin.HSIS.BDConexao.Execute("DELETE FROM CES_CARGO_DESCRICAO WHERE CodCargo = 'OPR'")
+                End If
+            End Try
+        End Using
+    End Sub
+
 End Class
