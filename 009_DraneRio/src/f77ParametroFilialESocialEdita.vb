@@ -353,16 +353,15 @@ Erro_bar1_Click:
 
     ''' <summary>
     ''' The result goes back through L_LIB. When saved, P_CodRetorno is -1 and the three fields are
-    ''' copied back. When cancelled, it is 0 and nothing is copied.
+    ''' copied back. When cancelled, or closed with no number, it is 0 and nothing is copied.
     ''' </summary>
     Private Sub Form_Unload(ByRef Cancel As Short) Handles MyBase.Unload
-        If lfCancela Then
+        If lfCancela OrElse Trim(txNroParam.Text) = "" Then
             L_LIB.P_CodRetorno = 0
             Exit Sub
         End If
 
-        ' CShort raises on empty or non-numeric text. This relies on SALVA rejecting an empty
-        ' number and on edit mode loading one. MaxLength 4 keeps an all-digit entry in range,
+        ' CShort raises on non-numeric text. MaxLength 4 keeps an all-digit entry in range,
         ' since 9999 is well below the Short limit of 32767.
         L_LIB.P_FilESNroSeql = CShort(txNroParam.Text)
         L_LIB.P_FilESNomeParam = txDenom.Text
