@@ -182,15 +182,16 @@ ERR_CRTBAR1:
 	
 	Private Sub Form_Unload(ByRef Cancel As Short) Handles MyBase.Unload
 		
-		' Cancel and exit return 0 and leave the P_EmpES* globals untouched. Every other close,
-		' such as a successful SALVA, publishes the three fields and returns -1.
-		If lfCancela Then
+		' Cancel, exit and a close with no number return 0 and leave the P_EmpES* globals
+		' untouched. Every other close, such as a successful SALVA, publishes the three fields and
+		' returns -1.
+		If lfCancela OrElse Trim(txNroParam.Text) = "" Then
 			P_CodRetorno = 0
 			Exit Sub
 		End If
 		
-		' Only a non-cancelled close gets here. The text is converted implicitly to the numeric
-		' global; the SALVA checks keep the number from being empty.
+		' Only a non-cancelled close with a number gets here. The text is converted implicitly to
+		' the numeric global.
 		P_EmpESNroSeql = txNroParam.Text
 		P_EmpESNomeParam = txDenom.Text
 		P_EmpESContParam = txContParam.Text

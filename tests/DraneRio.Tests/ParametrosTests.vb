@@ -355,6 +355,39 @@ Public Class ParametrosTests
         End Using
     End Sub
 
+    ' Likewise for a new company parameter.
+    <Fact>
+    Public Sub ParametrosEmpresa_FecharAInclusaoSemNumeroCancela()
+        Const sSql As String = "SELECT COUNT(*) FROM PARAMETRO_ESOCIAL_EMPRESA WHERE parEmpCodEmpresa = '01'"
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim mdi As MDIObteLorial = d.Mdi()
+            Dim sAntes As String = Valor(sSql)
+            Sessao.Menu(mdi, "mnuCadOpcParam", 1)
+            Dim f As f77ParametroEmpresaESocial = Global.DraneRio.My.MyProject.Forms.f77ParametroEmpresaESocial
+            Dim sErro As String = ""
+            Dim bAberto As Boolean
+            Dim oErro As Threading.ThreadExceptionEventHandler = Sub(s, ev) sErro = ev.Exception.Message
+            d.Dialogo = GpsTests.Responde(New Dictionary(Of String, Action(Of Form)) From {
+                {"f77ParametroEmpresaESocialEdita", Sub(dlg)
+                                                        Dim e As f77ParametroEmpresaESocialEdita = dlg
+                                                        e.Close()
+                                                        bAberto = e.Visible
+                                                        If bAberto Then e.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crCANCELA)
+                                                    End Sub}})
+            AddHandler Application.ThreadException, oErro
+            Try
+                Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crINCLUI)
+            Finally
+                RemoveHandler Application.ThreadException, oErro
+            End Try
+
+            Assert.Equal("", sErro)
+            Assert.False(bAberto)
+            Assert.Equal(sAntes, Valor(sSql))
+            f.Close()
+        End Using
+    End Sub
+
     <Fact>
     Public Sub ParametrosGps_IncluiEditaEExcluiDaGuia()
         Using d As New Sessao("SUPERVISOR", "super123")
