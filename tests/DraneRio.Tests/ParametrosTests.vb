@@ -324,56 +324,35 @@ Public Class ParametrosTests
     ' as a cancel, with no error and nothing added.
     <Fact>
     Public Sub ParametrosFilial_FecharAInclusaoSemNumeroCancela()
-        Const sSql As String = "SELECT COUNT(*) FROM PARAMETRO_ESOCIAL_FILIAL WHERE parFilCodEmpresa = '01'"
-        Using d As New Sessao("SUPERVISOR", "super123")
-            Dim mdi As MDIObteLorial = d.Mdi()
-            Dim sAntes As String = Valor(sSql)
-            Sessao.Menu(mdi, "mnuCadOpcParam", 2)
-            Dim f As f77ParametroFilialESocial = Global.DraneRio.My.MyProject.Forms.f77ParametroFilialESocial
-            ' an error of the closing is noted here, and the dialog left open is then cancelled
-            Dim sErro As String = ""
-            Dim bAberto As Boolean
-            Dim oErro As Threading.ThreadExceptionEventHandler = Sub(s, ev) sErro = ev.Exception.Message
-            d.Dialogo = GpsTests.Responde(New Dictionary(Of String, Action(Of Form)) From {
-                {"f77ParametroFilialESocialEdita", Sub(dlg)
-                                                       Dim e As f77ParametroFilialESocialEdita = dlg
-                                                       e.Close()
-                                                       bAberto = e.Visible
-                                                       If bAberto Then e.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crCANCELA)
-                                                   End Sub}})
-            AddHandler Application.ThreadException, oErro
-            Try
-                Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crINCLUI)
-            Finally
-                RemoveHandler Application.ThreadException, oErro
-            End Try
-
-            Assert.Equal("", sErro)
-            Assert.False(bAberto)
-            Assert.Equal(sAntes, Valor(sSql))
-            f.Close()
-        End Using
+        FechaAInclusaoSemNumero(2, Function() Global.DraneRio.My.MyProject.Forms.f77ParametroFilialESocial, "f77ParametroFilialESocialEdita",
+                                "SELECT COUNT(*) FROM PARAMETRO_ESOCIAL_FILIAL WHERE parFilCodEmpresa = '01'")
     End Sub
 
     ' Likewise for a new company parameter.
     <Fact>
     Public Sub ParametrosEmpresa_FecharAInclusaoSemNumeroCancela()
-        Const sSql As String = "SELECT COUNT(*) FROM PARAMETRO_ESOCIAL_EMPRESA WHERE parEmpCodEmpresa = '01'"
+        FechaAInclusaoSemNumero(1, Function() Global.DraneRio.My.MyProject.Forms.f77ParametroEmpresaESocial, "f77ParametroEmpresaESocialEdita",
+                                "SELECT COUNT(*) FROM PARAMETRO_ESOCIAL_EMPRESA WHERE parEmpCodEmpresa = '01'")
+    End Sub
+
+    ''' <summary>Opens parameter screen pMenu, clicks Incluir and closes the edit dialog pDialogo as its
+    ''' close box does. An error of the closing is noted here, and a dialog left open is then cancelled.</summary>
+    Private Shared Sub FechaAInclusaoSemNumero(pMenu As Integer, pTela As Func(Of Object), pDialogo As String, pContagem As String)
         Using d As New Sessao("SUPERVISOR", "super123")
             Dim mdi As MDIObteLorial = d.Mdi()
-            Dim sAntes As String = Valor(sSql)
-            Sessao.Menu(mdi, "mnuCadOpcParam", 1)
-            Dim f As f77ParametroEmpresaESocial = Global.DraneRio.My.MyProject.Forms.f77ParametroEmpresaESocial
+            Dim sAntes As String = Valor(pContagem)
+            Sessao.Menu(mdi, "mnuCadOpcParam", pMenu)
+            Dim f As Object = pTela()
             Dim sErro As String = ""
             Dim bAberto As Boolean
             Dim oErro As Threading.ThreadExceptionEventHandler = Sub(s, ev) sErro = ev.Exception.Message
             d.Dialogo = GpsTests.Responde(New Dictionary(Of String, Action(Of Form)) From {
-                {"f77ParametroEmpresaESocialEdita", Sub(dlg)
-                                                        Dim e As f77ParametroEmpresaESocialEdita = dlg
-                                                        e.Close()
-                                                        bAberto = e.Visible
-                                                        If bAberto Then e.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crCANCELA)
-                                                    End Sub}})
+                {pDialogo, Sub(dlg)
+                               Dim e As Object = dlg
+                               e.Close()
+                               bAberto = e.Visible
+                               If bAberto Then e.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crCANCELA)
+                           End Sub}})
             AddHandler Application.ThreadException, oErro
             Try
                 Clica(f.CRTBAR1, CRToolBar80.crEnumTBBotoes.crINCLUI)
@@ -383,7 +362,7 @@ Public Class ParametrosTests
 
             Assert.Equal("", sErro)
             Assert.False(bAberto)
-            Assert.Equal(sAntes, Valor(sSql))
+            Assert.Equal(sAntes, Valor(pContagem))
             f.Close()
         End Using
     End Sub
