@@ -134,31 +134,39 @@ Public Class RemuneracaoTests
         End Using
     End Sub
 
+    ' A new S-1200 generation of 2026/11, exported after each of its receipts is given agreements of an earlier period:
+    ' pAcordos lists (ideChavePeriodo, compAcConv), all signed 15/10/2026, and pItens lists their items
+    ' (ideChavePeriodo, perRef, lotação, code, value, exposure grade). The generations made are removed.
+    Private Shared Function ExportaS1200ComAcordos(d As Sessao, pAcordos As String, pItens As String) As XmlDocument
+        Dim sAntes As String = UltimaGeracao("S1200")
+        Try
+            Dim f As Form = PeriodicosTests.Atualiza(d, 0, "f77ESOS1200RemunRGPS", "txeCompetFiltro", pFolhas:=True)
+            Dim sRec As String = " FROM ESO_S1200_REMUN_REC WHERE HoraGeracao = '" & TabelasESocialTests.Hora(f) & "'"
+            Sessao.Executa("INSERT INTO ESO_S1200_REMUN_REC_PA (CodEmpresa, DataGeracao, HoraGeracao, Competencia, CpfTrab, ideRecPgto, CodPessoa, codCateg, " &
+                    "ideChavePeriodo, dtAcConv, tpAcConv, compAcConv, dsc) SELECT CodEmpresa, DataGeracao, HoraGeracao, Competencia, CpfTrab, ideRecPgto, " &
+                    "CodPessoa, codCateg, x.k, DATE '2026-10-15', 'A', x.p, 'Acordo coletivo'" & sRec.Replace(" WHERE", ", (VALUES " & pAcordos & ") x(k, p) WHERE") & ";" &
+                    "INSERT INTO ESO_S1200_REMUN_REC_ITENS_PA (CodEmpresa, DataGeracao, HoraGeracao, Competencia, CpfTrab, CodPessoa, ideChavePeriodo, perRef, " &
+                    "ideEstabLotTpInsc, ideEstabLotNrInsc, ideEstabLotCodLotacao, CodRubr, ideTabRubr, vrRubr, grauExp) SELECT CodEmpresa, DataGeracao, HoraGeracao, " &
+                    "Competencia, CpfTrab, CodPessoa, x.k, x.p, 1, '11222333000181', x.l, x.c, 'HUMARUBR', x.v, x.g::int" &
+                    sRec.Replace(" WHERE", ", (VALUES " & pItens & ") x(k, p, l, c, v, g) WHERE"))
+            Return TabelasESocialTests.Exporta(d, f, "S1200").First()
+        Finally
+            ApagaGeracoes("S1200", sAntes)
+        End Try
+    End Function
+
     <Fact>
     Public Sub S1200_AcordoDePeriodoAnteriorEmDuasLotacoesVaiAoXml()
         Using d As New Sessao("SUPERVISOR", "super123")
             d.Mdi()
-            Dim sAntes As String = UltimaGeracao("S1200")
-            Try
-                Dim f As Form = PeriodicosTests.Atualiza(d, 0, "f77ESOS1200RemunRGPS", "txeCompetFiltro", pFolhas:=True)
-                ' each receipt of the generation also pays an agreement of 2026/10: code 101, 100.00 in lotação ADM and 200.00 in PRD
-                Dim sRec As String = " FROM ESO_S1200_REMUN_REC WHERE HoraGeracao = '" & TabelasESocialTests.Hora(f) & "'"
-                Sessao.Executa("INSERT INTO ESO_S1200_REMUN_REC_PA (CodEmpresa, DataGeracao, HoraGeracao, Competencia, CpfTrab, ideRecPgto, CodPessoa, codCateg, " &
-                        "ideChavePeriodo, dtAcConv, tpAcConv, compAcConv, dsc) SELECT CodEmpresa, DataGeracao, HoraGeracao, Competencia, CpfTrab, ideRecPgto, " &
-                        "CodPessoa, codCateg, 'PA1', DATE '2026-10-15', 'A', '2026-10', 'Acordo coletivo'" & sRec & ";" &
-                        "INSERT INTO ESO_S1200_REMUN_REC_ITENS_PA (CodEmpresa, DataGeracao, HoraGeracao, Competencia, CpfTrab, CodPessoa, ideChavePeriodo, perRef, " &
-                        "ideEstabLotTpInsc, ideEstabLotNrInsc, ideEstabLotCodLotacao, CodRubr, ideTabRubr, vrRubr) SELECT CodEmpresa, DataGeracao, HoraGeracao, " &
-                        "Competencia, CpfTrab, CodPessoa, 'PA1', '2026-10', 1, '11222333000181', x.l, '101', 'HUMARUBR', x.v" &
-                        sRec.Replace(" WHERE", ", (VALUES ('ADM', 100), ('PRD', 200)) x(l, v) WHERE"))
-                Dim oDoc As XmlDocument = TabelasESocialTests.Exporta(d, f, "S1200").First()
-                Assert.Equal("2026-10-15", TabelasESocialTests.Valor(oDoc, "ideADC/dtAcConv"))
-                ' each lotação of the period carries its own items
-                Dim Item = Function(pLotacao As String) oDoc.SelectSingleNode("//*[local-name()='idePeriodo']/*[local-name()='ideEstabLot'][*[local-name()='codLotacao']='" &
-                                                                             pLotacao & "']/*[local-name()='remunPerAnt']/*[local-name()='itensRemun']/*[local-name()='vrRubr']")?.InnerText
-                Assert.Equal({"100", "200"}, {Item("ADM"), Item("PRD")})
-            Finally
-                ApagaGeracoes("S1200", sAntes)
-            End Try
+            ' an agreement of 2026/10: code 101, 100.00 in lotação ADM and 200.00 in PRD
+            Dim oDoc As XmlDocument = ExportaS1200ComAcordos(d, "('PA1', '2026-10')",
+                                                             "('PA1', '2026-10', 'ADM', '101', 100, NULL), ('PA1', '2026-10', 'PRD', '101', 200, NULL)")
+            Assert.Equal("2026-10-15", TabelasESocialTests.Valor(oDoc, "ideADC/dtAcConv"))
+            ' each lotação of the period carries its own items
+            Dim Item = Function(pLotacao As String) oDoc.SelectSingleNode("//*[local-name()='idePeriodo']/*[local-name()='ideEstabLot'][*[local-name()='codLotacao']='" &
+                                                                         pLotacao & "']/*[local-name()='remunPerAnt']/*[local-name()='itensRemun']/*[local-name()='vrRubr']")?.InnerText
+            Assert.Equal({"100", "200"}, {Item("ADM"), Item("PRD")})
         End Using
     End Sub
 
@@ -166,26 +174,13 @@ Public Class RemuneracaoTests
     Public Sub S1200_DoisAcordosDePeriodoAnteriorLevamSeusPeriodos()
         Using d As New Sessao("SUPERVISOR", "super123")
             d.Mdi()
-            Dim sAntes As String = UltimaGeracao("S1200")
-            Try
-                Dim f As Form = PeriodicosTests.Atualiza(d, 0, "f77ESOS1200RemunRGPS", "txeCompetFiltro", pFolhas:=True)
-                ' each receipt of the generation also pays two agreements, one of 2026/10 and one of 2026/09: code 101, 100.00 in lotação ADM
-                Dim sRec As String = " FROM ESO_S1200_REMUN_REC WHERE HoraGeracao = '" & TabelasESocialTests.Hora(f) & "'"
-                Dim sAcordos As String = sRec.Replace(" WHERE", ", (VALUES ('PA1', '2026-10'), ('PA2', '2026-09')) x(k, p) WHERE")
-                Sessao.Executa("INSERT INTO ESO_S1200_REMUN_REC_PA (CodEmpresa, DataGeracao, HoraGeracao, Competencia, CpfTrab, ideRecPgto, CodPessoa, codCateg, " &
-                        "ideChavePeriodo, dtAcConv, tpAcConv, compAcConv, dsc) SELECT CodEmpresa, DataGeracao, HoraGeracao, Competencia, CpfTrab, ideRecPgto, " &
-                        "CodPessoa, codCateg, x.k, DATE '2026-10-15', 'A', x.p, 'Acordo coletivo'" & sAcordos & ";" &
-                        "INSERT INTO ESO_S1200_REMUN_REC_ITENS_PA (CodEmpresa, DataGeracao, HoraGeracao, Competencia, CpfTrab, CodPessoa, ideChavePeriodo, perRef, " &
-                        "ideEstabLotTpInsc, ideEstabLotNrInsc, ideEstabLotCodLotacao, CodRubr, ideTabRubr, vrRubr) SELECT CodEmpresa, DataGeracao, HoraGeracao, " &
-                        "Competencia, CpfTrab, CodPessoa, x.k, x.p, 1, '11222333000181', 'ADM', '101', 'HUMARUBR', 100" & sAcordos)
-                Dim oDoc As XmlDocument = TabelasESocialTests.Exporta(d, f, "S1200").First()
-                ' each agreement carries its own period
-                Dim Periodo = Function(pComp As String) oDoc.SelectSingleNode("//*[local-name()='ideADC'][*[local-name()='compAcConv']='" & pComp &
-                                                                              "']/*[local-name()='idePeriodo']/*[local-name()='perRef']")?.InnerText
-                Assert.Equal({"2026-10", "2026-09"}, {Periodo("2026-10"), Periodo("2026-09")})
-            Finally
-                ApagaGeracoes("S1200", sAntes)
-            End Try
+            ' two agreements, one of 2026/10 and one of 2026/09: code 101, 100.00 in lotação ADM
+            Dim oDoc As XmlDocument = ExportaS1200ComAcordos(d, "('PA1', '2026-10'), ('PA2', '2026-09')",
+                                                             "('PA1', '2026-10', 'ADM', '101', 100, NULL), ('PA2', '2026-09', 'ADM', '101', 100, NULL)")
+            ' each agreement carries its own period
+            Dim Periodo = Function(pComp As String) oDoc.SelectSingleNode("//*[local-name()='ideADC'][*[local-name()='compAcConv']='" & pComp &
+                                                                          "']/*[local-name()='idePeriodo']/*[local-name()='perRef']")?.InnerText
+            Assert.Equal({"2026-10", "2026-09"}, {Periodo("2026-10"), Periodo("2026-09")})
         End Using
     End Sub
 
@@ -193,23 +188,10 @@ Public Class RemuneracaoTests
     Public Sub S1200_ItemSemGrauDeExposicaoAntesDeUmComGrauNoPeriodoAnterior()
         Using d As New Sessao("SUPERVISOR", "super123")
             d.Mdi()
-            Dim sAntes As String = UltimaGeracao("S1200")
-            Try
-                Dim f As Form = PeriodicosTests.Atualiza(d, 0, "f77ESOS1200RemunRGPS", "txeCompetFiltro", pFolhas:=True)
-                ' each receipt of the generation also pays an agreement of 2026/10 in lotação ADM: code 101 with no exposure grade, then code 102 with grade 2
-                Dim sRec As String = " FROM ESO_S1200_REMUN_REC WHERE HoraGeracao = '" & TabelasESocialTests.Hora(f) & "'"
-                Sessao.Executa("INSERT INTO ESO_S1200_REMUN_REC_PA (CodEmpresa, DataGeracao, HoraGeracao, Competencia, CpfTrab, ideRecPgto, CodPessoa, codCateg, " &
-                        "ideChavePeriodo, dtAcConv, tpAcConv, compAcConv, dsc) SELECT CodEmpresa, DataGeracao, HoraGeracao, Competencia, CpfTrab, ideRecPgto, " &
-                        "CodPessoa, codCateg, 'PA1', DATE '2026-10-15', 'A', '2026-10', 'Acordo coletivo'" & sRec & ";" &
-                        "INSERT INTO ESO_S1200_REMUN_REC_ITENS_PA (CodEmpresa, DataGeracao, HoraGeracao, Competencia, CpfTrab, CodPessoa, ideChavePeriodo, perRef, " &
-                        "ideEstabLotTpInsc, ideEstabLotNrInsc, ideEstabLotCodLotacao, CodRubr, ideTabRubr, vrRubr, grauExp) SELECT CodEmpresa, DataGeracao, HoraGeracao, " &
-                        "Competencia, CpfTrab, CodPessoa, 'PA1', '2026-10', 1, '11222333000181', 'ADM', x.c, 'HUMARUBR', 100, x.g" &
-                        sRec.Replace(" WHERE", ", (VALUES ('101', 0), ('102', 2)) x(c, g) WHERE"))
-                Dim oDoc As XmlDocument = TabelasESocialTests.Exporta(d, f, "S1200").First()
-                Assert.Equal("2", TabelasESocialTests.Valor(oDoc, "remunPerAnt/infoAgNocivo/grauExp"))
-            Finally
-                ApagaGeracoes("S1200", sAntes)
-            End Try
+            ' an agreement of 2026/10 in lotação ADM: code 101 with no exposure grade, then code 102 with grade 2
+            Dim oDoc As XmlDocument = ExportaS1200ComAcordos(d, "('PA1', '2026-10')",
+                                                             "('PA1', '2026-10', 'ADM', '101', 100, 0), ('PA1', '2026-10', 'ADM', '102', 100, 2)")
+            Assert.Equal("2", TabelasESocialTests.Valor(oDoc, "remunPerAnt/infoAgNocivo/grauExp"))
         End Using
     End Sub
 
