@@ -35,18 +35,13 @@ Public Class EventosDesligamentoTests
     End Sub
 
     ''' <summary>Update of the S-2299 screen for April 2026, every sheet marked; the newest generation is selected.</summary>
-    Private Shared Function AtualizaS2299(d As Sessao) As Form
+    Friend Shared Function AtualizaS2299(d As Sessao) As Form
         Return TabelasESocialTests.Atualiza(d, 18, "f77ESOS2299Deslig", , "mnueSocEventos",
             Sub(x As Form)
                 Periodo(x)
                 CType(x, f77ESOS2299Deslig).chkVerifTransfEmpresa.Checked = False
                 TabelasESocialTests.Clica(x, "CmdSelTodasFolhas")
             End Sub)
-    End Function
-
-    ''' <summary>The newest S-2299 generation (date and time), so that a test removes the generations it made.</summary>
-    Private Shared Function UltimaGeracao() As String
-        Return CStr(Valor("SELECT COALESCE(max(DataGeracao + HoraGeracao::time), TIMESTAMP '2000-01-01')::text FROM ESO_S2299_REMUN"))
     End Function
 
     <Fact>
@@ -130,7 +125,7 @@ Public Class EventosDesligamentoTests
     Public Sub S2299_FolhaQueComecaNoMeioDoMesEntraNaGeracao()
         Using d As New Sessao("SUPERVISOR", "super123")
             d.Mdi()
-            Dim sAntes As String = UltimaGeracao()
+            Dim sAntes As String = PagamentoRateadoPorLotacaoTests.UltimaGeracao("S2299_REMUN")
             ' Elias's dismissal sheet 03.02 of 2026/04 runs from 15/04/2026
             Dim sFolha As String = "UPDATE PARAMCALC SET pclDtInicVigencia = DATE '{0}' WHERE pclCodFolha = '0302' AND pclDataCompetencia = 202604;" &
                     "UPDATE FICHAFINANC_HEADER SET fihDtInicVigencia = DATE '{0}' WHERE fihCodPessoa = 1051 AND fihDataCompet = 202604;" &
@@ -151,7 +146,7 @@ Public Class EventosDesligamentoTests
     Public Sub S2299_AcordoDePeriodoAnteriorLevaGrauDeExposicaoESimples()
         Using d As New Sessao("SUPERVISOR", "super123")
             d.Mdi()
-            Dim sAntes As String = UltimaGeracao()
+            Dim sAntes As String = PagamentoRateadoPorLotacaoTests.UltimaGeracao("S2299_REMUN")
             Try
                 Dim f As Form = AtualizaS2299(d)
                 ' each receipt also pays an agreement of 2026/01 (exposure grade 2, Simples 1): code 101, 150.00 in lotação PRD

@@ -78,15 +78,7 @@ Public Class EventosExportacaoTests
                 File.Delete(s)
             Next
             ' Elias dismissed on 30/04/2026 (as EventosDesligamentoTests), every sheet of the period
-            Dim f As Form = TabelasESocialTests.Atualiza(d, 18, "f77ESOS2299Deslig", , "mnueSocEventos",
-                Sub(x As Form)
-                    Dim f2299 As f77ESOS2299Deslig = CType(x, f77ESOS2299Deslig)
-                    f2299.txeCompetFiltro.Text = "202604"
-                    f2299.txeDataInicial.Text = "01042026"
-                    f2299.txeDataFinal.Text = "30042026"
-                    f2299.chkVerifTransfEmpresa.Checked = False
-                    TabelasESocialTests.Clica(f2299, "CmdSelTodasFolhas")
-                End Sub)
+            Dim f As Form = EventosDesligamentoTests.AtualizaS2299(d)
             Dim sGeracao As String = " WHERE CodEmpresa = '01' AND HoraGeracao = '" &
                 TabelasESocialTests.Hora(f) & "'"
             Try

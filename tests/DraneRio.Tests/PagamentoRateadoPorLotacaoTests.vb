@@ -19,7 +19,7 @@ Public Class PagamentoRateadoPorLotacaoTests
     End Function
 
     ' The newest generation (date and time) of the rows of ESO_pTabela, so that a test removes the generations it made.
-    Private Shared Function UltimaGeracao(pTabela As String) As String
+    Friend Shared Function UltimaGeracao(pTabela As String) As String
         Return Valor("SELECT COALESCE(max(DataGeracao + HoraGeracao::time), TIMESTAMP '2000-01-01')::text FROM ESO_" & pTabela)
     End Function
 
