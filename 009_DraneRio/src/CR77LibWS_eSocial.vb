@@ -1341,6 +1341,8 @@ TrataErro:
                 vTable = "ESO_S1050_TAB_HORARIO"
             ElseIf RsTemp.Fields("Evento").Value = "S-1060" Then
                 vTable = "ESO_S1060_TAB_AMB_TRABALHO"
+            ElseIf RsTemp.Fields("Evento").Value = "S-1065" Then
+                vTable = "ESO_S1065_TAB_EQP_PROT"
             ElseIf RsTemp.Fields("Evento").Value = "S-1070" Then
                 vTable = "ESO_S1070_TAB_PROCESSO"
             ElseIf RsTemp.Fields("Evento").Value = "S-1080" Then

@@ -259,6 +259,23 @@ Public Class PainelTests
     End Sub
 
     <Fact>
+    Public Sub Lote_S1065_OperacaoLidaDaSuaTabela()
+        Dim sId As Object = "ID1112223330001812026121010000001065"
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Assert.True(d.AteLicenca())
+            Sessao.Executa("INSERT INTO ESO_EVENTO_CONTROLE (IdEvento, Evento, IdChave) VALUES ('ID', 'S-1065', ?)", sId)
+            Sessao.Executa("INSERT INTO ESO_S1065_TAB_EQP_PROT (CodEmpresa, Idevento, Operacao) VALUES ('01', ?, 'A')", sId)
+            Try
+                ' the batch orders group 1 by this operation
+                Assert.Equal("A", CR77LibWS_eSocial.CR_77GetOperacaoEvento(sId))
+            Finally
+                Sessao.Executa("DELETE FROM ESO_EVENTO_CONTROLE WHERE IdChave = ?", sId)
+                Sessao.Executa("DELETE FROM ESO_S1065_TAB_EQP_PROT WHERE Idevento = ?", sId)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TimerXML_LotesAutomaticos_FicamNaLicenca()
         Dim sPendente As String = "/tmp/suite-sistema/eSocial/01/XML/S1298_timer.xml"
         Directory.CreateDirectory(Path.GetDirectoryName(sPendente))
