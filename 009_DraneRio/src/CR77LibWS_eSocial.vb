@@ -283,7 +283,8 @@ TrataErro:
 
                         ' Group 1 takes S1000-S1080, group 2 takes S2xxx and S3000, and group 3
                         ' takes S1200-S1300. The group number also goes into each batch's Grupo
-                        ' field and into its control code.
+                        ' field and into its control code. Any other type gets 0 and is not queued.
+                        vTipoEvento = 0
                         If vTypeName = "S1000" Then
                             vTipoEvento = 1
                         ElseIf vTypeName = "S1005" Or vTypeName = "S1010" Or vTypeName = "S1020" Or vTypeName = "S1030" Or vTypeName = "S1035" Or vTypeName = "S1040" Or vTypeName = "S1050" Or vTypeName = "S1060" Or vTypeName = "S1065" Or vTypeName = "S1070" Or vTypeName = "S1080" Then
@@ -843,6 +844,7 @@ Trata_Erro:
                         vTypeName = Left(vListaArquivos, 5)
                         vIdEvento = Mid(vListaArquivos, 7, 36)
 
+                        vTipoEvento = 0
                         If vTypeName = "S1000" Then
                             vTipoEvento = 1
                         ElseIf vTypeName = "S1005" Or vTypeName = "S1010" Or vTypeName = "S1020" Or vTypeName = "S1030" Or vTypeName = "S1035" Or vTypeName = "S1040" Or vTypeName = "S1050" Or vTypeName = "S1060" Or vTypeName = "S1070" Or vTypeName = "S1080" Then
