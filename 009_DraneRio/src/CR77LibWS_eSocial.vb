@@ -511,8 +511,9 @@ ArquivoCopiado:
                         For xCont = 1 To VBLibrary.VB6ArrayMethods.UBound6(vS5002, 1)
                             ' An S-2230 event closes the current batch so that it always starts a
                             ' new one. For example, ids A, B, then an S-2230 C, then D give the
-                            ' batches {A, B} and {C, D}.
-                            If CR_77GetEvento2230(vS5002(xCont)) = True Then
+                            ' batches {A, B} and {C, D}. A batch that holds no event yet is not
+                            ' written.
+                            If CR_77GetEvento2230(vS5002(xCont)) = True And vCont1 > 0 Then
                                 vEventos.eventos.Evento = iValues
 
                                 vEvento = New eSocial
