@@ -462,9 +462,8 @@ Partial Friend Class f77ESOS2399Deslig
 
                         QryRecPgto.MoveNext()
                     End While
+                    sArqGerado.evtTSVTermino.infoTSVTermino.verbasResc.dmDev = vetDmDev
                 End If
-
-                sArqGerado.evtTSVTermino.infoTSVTermino.verbasResc.dmDev = vetDmDev
 
                 ' In environment 1 the whole verbasResc block is dropped when the termination
                 ' date falls before the start of periodic-event validity. Both dates are

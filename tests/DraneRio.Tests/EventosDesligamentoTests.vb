@@ -200,6 +200,30 @@ Public Class EventosDesligamentoTests
     End Sub
 
     <Fact>
+    Public Sub S2399_EventoSemReciboNaoLevaOsDoEventoAnterior()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            d.Mdi()
+            Dim sAntes As String = PagamentoRateadoPorLotacaoTests.UltimaGeracao("S2399_REMUN")
+            Try
+                Dim f As Form = TabelasESocialTests.Atualiza(d, 20, "f77ESOS2399Deslig", , "mnueSocEventos",
+                    Sub(x As Form)
+                        Periodo(x)
+                        TabelasESocialTests.Clica(x, "CmdSelTodasFolhas")
+                    End Sub)
+                ' after Fabio's event, in the same generation, one of another worker with no receipt
+                Sessao.Executa("CREATE TEMP TABLE s2399 AS SELECT * FROM ESO_S2399_REMUN WHERE HoraGeracao = '" & TabelasESocialTests.Hora(f) & "';" &
+                        "UPDATE s2399 SET chvIdentificacao = '1099', cpfTrab = '11144477735', idEvento = left(idEvento, 31) || '99999';" &
+                        "INSERT INTO ESO_S2399_REMUN SELECT * FROM s2399; DROP TABLE s2399")
+                Dim oDocs As List(Of XmlDocument) = TabelasESocialTests.Exporta(d, f, "S2399")
+                Assert.Equal("9000", Verba(oDocs.Single(Function(x) TabelasESocialTests.Valor(x, "ideTrabSemVinculo/cpfTrab") = "65432198746"), "101"))
+                Assert.Null(TabelasESocialTests.Valor(oDocs.Single(Function(x) TabelasESocialTests.Valor(x, "ideTrabSemVinculo/cpfTrab") = "11144477735"), "dmDev"))
+            Finally
+                RemuneracaoTests.ApagaGeracoes("S2399", sAntes)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub S2400_GeraAssinaAlteracaoDeBeneficio()
         Using d As New Sessao("SUPERVISOR", "super123")
             ' Gilda's retirement changed in 04/2026 (no filter ticked); a competence without any change is refused first
