@@ -922,8 +922,8 @@ Partial Friend Class f77ESOS2299Deslig
                             .nrContr2 = "" & rsSelResc.Fields("rscConsNrContr3").Value
                             .insConsig3 = "" & rsSelResc.Fields("rscConsInsConsig4").Value
                             .nrContr3 = "" & rsSelResc.Fields("rscConsNrContr4").Value
-                            .insConsig3 = "" & rsSelResc.Fields("rscConsInsConsig5").Value
-                            .nrContr3 = "" & rsSelResc.Fields("rscConsNrContr5").Value
+                            .insConsig4 = "" & rsSelResc.Fields("rscConsInsConsig5").Value
+                            .nrContr4 = "" & rsSelResc.Fields("rscConsNrContr5").Value
 
                             ' Intermittent days worked are looked up by CPF and by the competence
                             ' typed.

@@ -168,6 +168,27 @@ Public Class EventosDesligamentoTests
     End Sub
 
     <Fact>
+    Public Sub S2299_SeisConsignacoesDaRescisaoVaoAoXml()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            d.Mdi()
+            Dim sAntes As String = PagamentoRateadoPorLotacaoTests.UltimaGeracao("S2299_REMUN")
+            ' Elias's rescission records six FGTS loan consignments, C0 to C5
+            Sessao.Executa("UPDATE SELECAO_RESCISAO SET rscConsInsConsig = '00001', rscConsNrContr = 'C0', rscConsInsConsig1 = '00001', rscConsNrContr1 = 'C1', " &
+                    "rscConsInsConsig2 = '00001', rscConsNrContr2 = 'C2', rscConsInsConsig3 = '00001', rscConsNrContr3 = 'C3', " &
+                    "rscConsInsConsig4 = '00001', rscConsNrContr4 = 'C4', rscConsInsConsig5 = '00001', rscConsNrContr5 = 'C5' WHERE rscCodPessoa = 1051")
+            Try
+                Dim oDoc As XmlDocument = TabelasESocialTests.Exporta(d, AtualizaS2299(d), "S2299").Single(Function(x) TabelasESocialTests.Valor(x, "ideVinculo/cpfTrab") = "32165498791")
+                Assert.Equal("C0,C1,C2,C3,C4,C5", String.Join(",", oDoc.SelectNodes("//*[local-name()='consigFGTS']/*[local-name()='nrContr']").Cast(Of XmlNode)().Select(Function(n) n.InnerText)))
+            Finally
+                Sessao.Executa("UPDATE SELECAO_RESCISAO SET rscConsInsConsig = NULL, rscConsNrContr = NULL, rscConsInsConsig1 = NULL, rscConsNrContr1 = NULL, " &
+                        "rscConsInsConsig2 = NULL, rscConsNrContr2 = NULL, rscConsInsConsig3 = NULL, rscConsNrContr3 = NULL, " &
+                        "rscConsInsConsig4 = NULL, rscConsNrContr4 = NULL, rscConsInsConsig5 = NULL, rscConsNrContr5 = NULL WHERE rscCodPessoa = 1051")
+                RemuneracaoTests.ApagaGeracoes("S2299", sAntes)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub S2399_GeraAssinaTerminoTSV()
         Using d As New Sessao("SUPERVISOR", "super123")
             ' Fabio's term as director ended on 30/04/2026; a final date before the initial one is refused first
