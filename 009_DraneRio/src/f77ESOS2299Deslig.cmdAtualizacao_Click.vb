@@ -1031,7 +1031,7 @@ Partial Friend Class f77ESOS2299Deslig
                                 .CodEmpresa = CR77LibLogin.HSIS.CodEmpresa
                                 .Competencia = iCompetProc
                                 .chvIdentificacao = F_LEGAIS.oCadPes.CR_EEMCodPessoa
-                                .ProcJudTpTrib = 2
+                                .ProcJudTpTrib = 4
                                 .ProcJudNrProcJud = F_LEGAIS.oCadPes.CR_PFFESProcJudCSindNro
                                 .ProcJudCodSusp = CR77Lib.oModObj.CR_f77GetCodSuspProcesso(.CodEmpresa, .ProcJudNrProcJud)
                                 If .BuscaChave() = False Then

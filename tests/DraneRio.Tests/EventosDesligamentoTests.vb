@@ -193,14 +193,16 @@ Public Class EventosDesligamentoTests
         Using d As New Sessao("SUPERVISOR", "super123")
             d.Mdi()
             Dim sAntes As String = PagamentoRateadoPorLotacaoTests.UltimaGeracao("S2299_REMUN")
-            ' Elias has a judicial process on FGTS
-            Sessao.Executa("UPDATE PESSOA_FIS_FUNC SET pffESProcJudFGTS = '1', pffESProcJudFGTSNro = '00000011120265090001' WHERE pffCodPessoa = 1051")
+            ' Elias has a judicial process on FGTS and one on the union contribution
+            Sessao.Executa("UPDATE PESSOA_FIS_FUNC SET pffESProcJudFGTS = '1', pffESProcJudFGTSNro = '00000011120265090001', " &
+                    "pffESProcJudCSind = '1', pffESProcJudCSindNro = '00000022120265090001' WHERE pffCodPessoa = 1051")
             Try
                 Dim oDoc As XmlDocument = TabelasESocialTests.Exporta(d, AtualizaS2299(d), "S2299").Single(Function(x) TabelasESocialTests.Valor(x, "ideVinculo/cpfTrab") = "32165498791")
-                Assert.Equal("3:00000011120265090001", String.Join(",", oDoc.SelectNodes("//*[local-name()='procJudTrab']").Cast(Of XmlNode)().Select(
+                Assert.Equal("3:00000011120265090001,4:00000022120265090001", String.Join(",", oDoc.SelectNodes("//*[local-name()='procJudTrab']").Cast(Of XmlNode)().Select(
                     Function(n) n("tpTrib", n.NamespaceURI).InnerText & ":" & n("nrProcJud", n.NamespaceURI).InnerText)))
             Finally
-                Sessao.Executa("UPDATE PESSOA_FIS_FUNC SET pffESProcJudFGTS = NULL, pffESProcJudFGTSNro = NULL WHERE pffCodPessoa = 1051")
+                Sessao.Executa("UPDATE PESSOA_FIS_FUNC SET pffESProcJudFGTS = NULL, pffESProcJudFGTSNro = NULL, pffESProcJudCSind = NULL, pffESProcJudCSindNro = NULL " &
+                        "WHERE pffCodPessoa = 1051")
                 RemuneracaoTests.ApagaGeracoes("S2299", sAntes)
             End Try
         End Using
