@@ -257,11 +257,10 @@ Partial Friend Class f77ESOS1202RemunRPPS
                         Exit Sub
                     End If
 
-                    ' dmDev and remunPerApur are reset once per worker, not once per receipt. Each
+                    ' dmDev is reset once per worker and remunPerApur once per receipt. Each
                     ' ESO_S1202_RMRPPS_REC row appends one entry to both arrays, and later steps
                     ' always write to the last entry (UBound).
                     ReDim evtRmnRPPSDmDev(0)
-                    ReDim evtRmnRPPSDmDevIdeEstabRemunPerApur(0)
 
                     If Not rsT1.EOF Then
 
@@ -269,6 +268,7 @@ Partial Friend Class f77ESOS1202RemunRPPS
                             VB6ArrayMethods.RedimPreserve6(evtRmnRPPSDmDev, 0, UBound(evtRmnRPPSDmDev) + 1)
 
                             evtRmnRPPSDmDev(UBound(evtRmnRPPSDmDev)).ideDmDev = If(IsDBNull(rsT1.Fields("ideRecPgto").Value), "", rsT1.Fields("ideRecPgto").Value)
+                            ReDim evtRmnRPPSDmDevIdeEstabRemunPerApur(0)
 
                             ' For categories whose code starts with "4", the matricula is always
                             ' left empty. Both branches append exactly one remunPerApur entry per
@@ -486,10 +486,10 @@ Partial Friend Class f77ESOS1202RemunRPPS
                                 evtRmnRPPSDmDevIdeEstab(UBound(evtRmnRPPSDmDevIdeEstab)).remunPerApur = DirectCast(evtRmnRPPSDmDevIdeEstabRemunPerApur.Clone, HGeraXML.NS_evtRmnRPPS.EvtRmnRPPSDmDevIdeEstabRemunPerApur())
                             End If
 
+                            ' =============================================================================================================
+                            evtRmnRPPSDmDev(UBound(evtRmnRPPSDmDev)).infoPerApur = DirectCast(evtRmnRPPSDmDevIdeEstab.Clone, HGeraXML.NS_evtRmnRPPS.EvtRmnRPPSDmDevIdeEstab())
                             rsT1.MoveNext()
                         Loop
-                        ' =============================================================================================================
-                        evtRmnRPPSDmDev(UBound(evtRmnRPPSDmDev)).infoPerApur = DirectCast(evtRmnRPPSDmDevIdeEstab.Clone, HGeraXML.NS_evtRmnRPPS.EvtRmnRPPSDmDevIdeEstab())
 
                     End If
                     ' -------------------------------------------------------------------------------------------------------------------------------------------------

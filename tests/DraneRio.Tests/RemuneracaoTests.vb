@@ -56,6 +56,11 @@ Public Class RemuneracaoTests
                 Dim sDemonst As List(Of String) = oDoc.SelectNodes("//*[local-name()='dmDev']/*[local-name()='ideDmDev']").Cast(Of XmlNode)().Select(Function(n) n.InnerText).ToList()
                 Assert.Equal(2, sDemonst.Count)
                 Assert.Contains(sDemonst, Function(s) s.StartsWith("0403_"))
+                ' each receipt carries its own items: the holiday sheet's code 101 of 2000.00 only in its own
+                Dim Itens = Function(pFolha As String) oDoc.SelectNodes("//*[local-name()='dmDev'][starts-with(*[local-name()='ideDmDev'], '" & pFolha &
+                                                                        "')]//*[local-name()='itensRemun']/*[local-name()='vrRubr']").Cast(Of XmlNode)().Select(Function(n) n.InnerText).ToList()
+                Assert.Contains("6000", Itens("0402_"))
+                Assert.Equal({"2000"}, Itens("0403_"))
             Finally
                 Sessao.Executa("DELETE FROM FICHAFINANC_DETALHE WHERE finTipoFolhaSecund = '0403'; DELETE FROM FICHAFINANC_HEADER WHERE fihTipoFolhaSecund = '0403';" &
                         "DELETE FROM PARAMCALC WHERE pclCodFolha = '0403'; DELETE FROM TIPOFOLHA WHERE tflCodFolha = '0403';")
