@@ -326,9 +326,15 @@ Partial Friend Class f77HomologNet
                                                 ' always a dot, whatever the regional settings. For
                                                 ' example, 1234,5 becomes "1234.50".
                                                 .Informacao = Replace(.Informacao, ",", ".")
+                                                If GravaRegDetalhe() = False Then
+                                                    Exit Function
+                                                End If
                                             ElseIf oEstCUs.VcuValorInt Then
                                                 .Informacao = VBLibrary.VB6Methods.Format6(oEstCUs.VcuValorInt, "0.00", 0, 0)
                                                 .Informacao = Replace(.Informacao, ",", ".")
+                                                If GravaRegDetalhe() = False Then
+                                                    Exit Function
+                                                End If
                                             End If
                                         End If
                                     Else
@@ -336,6 +342,9 @@ Partial Friend Class f77HomologNet
                                         ' PensaoAlimFicha instead.
                                         .Informacao = VBLibrary.VB6Methods.Format6(PensaoAlimFicha, "0.00", 0, 0)
                                         .Informacao = Replace(.Informacao, ",", ".")
+                                        If GravaRegDetalhe() = False Then
+                                            Exit Function
+                                        End If
                                     End If
                                 End If
                             End If

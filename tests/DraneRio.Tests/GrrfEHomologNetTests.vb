@@ -6,8 +6,8 @@ Imports Xunit
 ''' <summary>
 ''' GRRF and HomologNet, on the seed of db/d009_operacao.sql (Bruno dismissed on
 ''' 15/03/2024): the GRRF balance of subgroups 28 and 50, the GRRF area list, the HomologNet XML
-''' of text with an ampersand or angle bracket, the HomologNet 13th salary of past years and the
-''' union's base date.
+''' of text with an ampersand or angle bracket, the HomologNet 13th salary of past years, the
+''' union's base date and the alimony tags.
 ''' </summary>
 <Collection("DraneRio")>
 Public Class GrrfEHomologNetTests
@@ -152,6 +152,26 @@ Public Class GrrfEHomologNetTests
             Dim doc As XDocument = HomologNet(d, mdi)
             Dim ns As XNamespace = doc.Root.Name.Namespace
             Assert.Equal("0501", doc.Root.Descendants(ns + "DTBaseCategoriaProfissional").First().Value)
+        End Using
+    End Sub
+
+    ' HomologNet: the alimony tags take the user fields that global parameters name: 45 the kind
+    ' ("V" a value, "P" a percent), then 46 the value, 10 the percent on the TRCT, 17 on the FGTS.
+    <Theory>
+    <InlineData("V", 46, "VLPensaoAlimenticiaTRCT")>
+    Public Sub HomologNet_PensaoAlimenticia_GravaOValor(ByVal sTipo As String, ByVal iParam As Integer, ByVal sTag As String)
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim mdi As MDIObteLorial = d.Mdi()
+            Try
+                Sessao.Executa("INSERT INTO PARAMETRO_GLOBAL (parGloNroSequencial, parGloConteudoParam) VALUES (45, '50'), (?, '51')", iParam)
+                Sessao.Executa("INSERT INTO CAMPO_USUARIO (cusCodPessoa, cusUsuNroSeql, cusString, cusValorDbl) VALUES (9002, 50, ?, 0), (9002, 51, '', 30.5)", sTipo)
+                Dim doc As XDocument = HomologNet(d, mdi)
+                Dim ns As XNamespace = doc.Root.Name.Namespace
+                Assert.Equal({"30.50"}, doc.Root.Descendants(ns + sTag).Select(Function(x) x.Value))
+            Finally
+                Sessao.Executa("DELETE FROM CAMPO_USUARIO WHERE cusCodPessoa = 9002")
+                Sessao.Executa("DELETE FROM PARAMETRO_GLOBAL WHERE parGloNroSequencial IN (45, ?)", iParam)
+            End Try
         End Using
     End Sub
 
