@@ -159,6 +159,7 @@ Public Class GrrfEHomologNetTests
     ' ("V" a value, "P" a percent), then 46 the value, 10 the percent on the TRCT, 17 on the FGTS.
     <Theory>
     <InlineData("V", 46, "VLPensaoAlimenticiaTRCT")>
+    <InlineData("P", 10, "PCPensaoAlimenticiaTRCT")>
     Public Sub HomologNet_PensaoAlimenticia_GravaOValor(ByVal sTipo As String, ByVal iParam As Integer, ByVal sTag As String)
         Using d As New Sessao("SUPERVISOR", "super123")
             Dim mdi As MDIObteLorial = d.Mdi()
