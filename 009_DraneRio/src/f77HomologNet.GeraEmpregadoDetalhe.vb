@@ -388,9 +388,15 @@ Partial Friend Class f77HomologNet
                             If oEstCUs.VcuValorDbl Then
                                 .Informacao = VBLibrary.VB6Methods.Format6(oEstCUs.VcuValorDbl, "0.00", 0, 0)
                                 .Informacao = Replace(.Informacao, ",", ".")
+                                If GravaRegDetalhe() = False Then
+                                    Exit Function
+                                End If
                             ElseIf oEstCUs.VcuValorInt Then
                                 .Informacao = VBLibrary.VB6Methods.Format6(oEstCUs.VcuValorInt, "0.00", 0, 0)
                                 .Informacao = Replace(.Informacao, ",", ".")
+                                If GravaRegDetalhe() = False Then
+                                    Exit Function
+                                End If
                             End If
                         End If
 

@@ -160,6 +160,7 @@ Public Class GrrfEHomologNetTests
     <Theory>
     <InlineData("V", 46, "VLPensaoAlimenticiaTRCT")>
     <InlineData("P", 10, "PCPensaoAlimenticiaTRCT")>
+    <InlineData("", 17, "PCPensaoAlimenticiaFGTS")>
     Public Sub HomologNet_PensaoAlimenticia_GravaOValor(ByVal sTipo As String, ByVal iParam As Integer, ByVal sTag As String)
         Using d As New Sessao("SUPERVISOR", "super123")
             Dim mdi As MDIObteLorial = d.Mdi()
