@@ -249,7 +249,7 @@ Partial Friend Class f77HomologNet
                         ' The notice date is written only for the termination causes listed. Every
                         ' other cause skips tag 27.
                         Select Case "" & dsetgro!rscCausaRscHomologNet.Value
-                            Case "SJ1", "SJ2", "JC2", "RA1", "RA2", " FE1", "FE2"
+                            Case "SJ1", "SJ2", "JC2", "RA1", "RA2", "FE1", "FE2"
                                 dd = VBLibrary.VB6Methods.Format6(Day(dsetgro!pffDtAvisoPrevio.Value), "0#", 0, 0)
                                 mm = VBLibrary.VB6Methods.Format6(Month(dsetgro!pffDtAvisoPrevio.Value), "0#", 0, 0)
                                 aa = Year(dsetgro!pffDtAvisoPrevio.Value)

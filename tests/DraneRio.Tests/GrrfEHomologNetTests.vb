@@ -7,7 +7,7 @@ Imports Xunit
 ''' GRRF and HomologNet, on the seed of db/d009_operacao.sql (Bruno dismissed on
 ''' 15/03/2024): the GRRF balance of subgroups 28 and 50, the GRRF area list, the HomologNet XML
 ''' of text with an ampersand or angle bracket, the HomologNet 13th salary of past years, the
-''' union's base date and the alimony tags.
+''' union's base date, the alimony tags and the notice date of a termination of cause FE1.
 ''' </summary>
 <Collection("DraneRio")>
 Public Class GrrfEHomologNetTests
@@ -173,6 +173,22 @@ Public Class GrrfEHomologNetTests
             Finally
                 Sessao.Executa("DELETE FROM CAMPO_USUARIO WHERE cusCodPessoa = 9002")
                 Sessao.Executa("DELETE FROM PARAMETRO_GLOBAL WHERE parGloNroSequencial IN (45, ?)", iParam)
+            End Try
+        End Using
+    End Sub
+
+    ' HomologNet: a termination of cause FE1 writes the notice date (pffDtAvisoPrevio 2024-03-15).
+    <Fact>
+    Public Sub HomologNet_CausaFE1_GravaADataDoAviso()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim mdi As MDIObteLorial = d.Mdi()
+            Try
+                Sessao.Executa("UPDATE SELECAO_RESCISAO SET rscCausaRscHomologNet = 'FE1' WHERE rscCodPessoa = 9002")
+                Dim doc As XDocument = HomologNet(d, mdi)
+                Dim ns As XNamespace = doc.Root.Name.Namespace
+                Assert.Equal({"20240315"}, doc.Root.Descendants(ns + "DTAvisoPrevio").Select(Function(x) x.Value))
+            Finally
+                Sessao.Executa("UPDATE SELECAO_RESCISAO SET rscCausaRscHomologNet = 'SJ2' WHERE rscCodPessoa = 9002")
             End Try
         End Using
     End Sub
