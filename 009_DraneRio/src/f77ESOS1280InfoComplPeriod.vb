@@ -1041,11 +1041,21 @@ TrataProximo:
 
                 Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbHourglass
                 With oEsoS1280
-                    .DataGeracao = GridHeader.TextMatrix(GridHeader.RowSel, 1)
-                    .HoraGeracao = GridHeader.TextMatrix(GridHeader.RowSel, 2)
-                    .CodEmpresa = GridHeader.TextMatrix(GridHeader.RowSel, 3)
-                    .Competencia = CInt(VB.Left(GridHeader.TextMatrix(GridHeader.RowSel, 4), 4) & VB.Right(GridHeader.TextMatrix(GridHeader.RowSel, 4), 2))
-                    .NroFilial = Val(GridHeader.TextMatrix(GridHeader.RowSel, 5))
+                    If iExclGeracao Then
+                        ' The generation picked in the list, "date - time - branch" as sCarregaTelaId
+                        ' reads it.
+                        .DataGeracao = VB.Left(lstLista.Text, 10)
+                        .HoraGeracao = Mid(lstLista.Text, 14, 8)
+                        .CodEmpresa = HSIS.CodEmpresa
+                        .Competencia = CInt(txeCompet.ClipText)
+                        .NroFilial = Val(Mid(lstLista.Text, 25, 4))
+                    Else
+                        .DataGeracao = GridHeader.TextMatrix(GridHeader.RowSel, 1)
+                        .HoraGeracao = GridHeader.TextMatrix(GridHeader.RowSel, 2)
+                        .CodEmpresa = GridHeader.TextMatrix(GridHeader.RowSel, 3)
+                        .Competencia = CInt(VB.Left(GridHeader.TextMatrix(GridHeader.RowSel, 4), 4) & VB.Right(GridHeader.TextMatrix(GridHeader.RowSel, 4), 2))
+                        .NroFilial = Val(GridHeader.TextMatrix(GridHeader.RowSel, 5))
+                    End If
                     .Exclui()
                     If .Retorno = crOK Then
                         ' Auditoria

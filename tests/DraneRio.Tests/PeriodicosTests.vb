@@ -258,6 +258,19 @@ Public Class PeriodicosTests
         End Using
     End Sub
 
+    ' The S-1280 generation that the update leaves selected, deleted whole through the toolbar.
+    <Fact>
+    Public Sub S1280_BarraExcluiAGeracao()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim f = CType(Atualiza(d, 7, "f77ESOS1280InfoComplPeriod"), f77ESOS1280InfoComplPeriod)
+            Dim sGeracao As String = f.lstLista.Text
+            d.Resposta = DialogResult.Yes
+            Barra(f, CRToolBar80.crEnumTBBotoes.crEXCLUI)
+            Assert.Equal(0, CInt(Consulta("SELECT COUNT(*) FROM ESO_S1280_INFO_COMPL_PERIODIC WHERE HoraGeracao = '" & Mid(sGeracao, 14, 8) & "'")))
+            Assert.DoesNotContain(d.Mensagens, Function(m) m.StartsWith("Erro "))
+        End Using
+    End Sub
+
     <Theory>
     <InlineData(4S, "f77ESOS1250MensalAqsProducao")>
     <InlineData(5S, "f77ESOS1260MensalComProducao")>
