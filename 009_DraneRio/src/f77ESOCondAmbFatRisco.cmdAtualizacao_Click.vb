@@ -1069,7 +1069,7 @@ Partial Friend Class f77ESOCondAmbFatRisco
                                     ' eliminated inside the interval. The event is then sent as an
                                     ' end of condition even if nothing else changed. When no row
                                     ' had a factor code, both counts are 0 and selRisco is also
-                                    ' True.
+                                    ' True, but then nothing is written (below).
                                     If RegHistorico = UBound6(vCodFatorRisco) Then
                                         selRisco = True
                                     Else
@@ -1091,9 +1091,11 @@ Partial Friend Class f77ESOCondAmbFatRisco
                                         End If
                                     End If
 
-                                    If tipoInteracao = 1 Or
+                                    ' A worker whose environment has no row with a factor code has
+                                    ' no risk to send, so nothing is written for him.
+                                    If UBound6(vCodFatorRisco) > 0 And (tipoInteracao = 1 Or
                                         tipoInteracao = 2 Or
-                                        selRisco = True Then
+                                        selRisco = True) Then
                                         With oEsoCnAmTr
                                             .DataGeracao = hj
                                             .HoraGeracao = hora

@@ -72,6 +72,31 @@ Public Class CondicoesAmbientaisTests
         End Using
     End Sub
 
+    ' The noise of PRD without its environmental factor code in the risk catalogue: Carla's
+    ' environment, never sent, has no risk to send and gets no end of condition.
+    <Fact>
+    Public Sub S2240_RiscoSemCodigoDeFator_NaoEncerraAmbienteNuncaEnviado()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            d.Dialogo = Sub(x) x.Close()
+            Sessao.Menu(d.Mdi(), "mnueSocEventos", 10)
+            Dim f As Form = Application.OpenForms.Cast(Of Form).First(Function(x) x.GetType().Name = "f77ESOCondAmbFatRisco")
+            Sessao.Executa("UPDATE SAU_CAD_RISCO SET srsCodAgente = NULL WHERE srsCodEmpresa = '01' AND srsCodGrupoRisco = 1 AND srsCodRisco = 1")
+            Try
+                CType(f.Controls.Find("txeDataInicial", True)(0), VBLibrary.VB6MaskEdBox).Text = "01122026"
+                CType(f.Controls.Find("txeDataFinal", True)(0), VBLibrary.VB6MaskEdBox).Text = "31122026"
+                Dim l = CType(f.Controls.Find("lstDados_000", True)(0), VBLibrary.VB6CheckedListBox)
+                l.Selected(1) = True
+                l.ListIndex = 1
+                TabelasESocialTests.Clica(f, "cmdAtualizacao")
+                Assert.Equal(0, CInt(Painel2Tests.Sql("SELECT COUNT(*) FROM ESO_COND_AMB_TRAB WHERE chvIdentificacao = '9003' AND COALESCE(CodAmbienteFim, '') <> ''")))
+            Finally
+                If CR77LibLogin.HSIS.BDConexao IsNot Nothing Then
+                    CR77LibLogin.HSIS.BDConexao.Execute("UPDATE SAU_CAD_RISCO SET srsCodAgente = '01.01.001' WHERE srsCodEmpresa = '01' AND srsCodGrupoRisco = 1 AND srsCodRisco = 1")
+                End If
+            End Try
+        End Using
+    End Sub
+
     ' Global parameter 11 = 1: the activities are the position's summary, here a text of 900
     ' characters for OPR, Carla's position. The whole text goes into her activity row.
     <Fact>
