@@ -525,7 +525,7 @@ reenvia:
 352:
             response.Close()
 356:
-            If response.ContentLength > 0 Then
+            If responseFromServer <> "" Then
 357:
                 If CType(response, System.Net.HttpWebResponse).StatusCode = 200 Then
 358:

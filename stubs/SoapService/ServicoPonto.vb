@@ -1,7 +1,8 @@
 ' Stand-in for the outside services that 010_SoapDotnet calls, for its tests: on 127.0.0.1 it
 ' serves the WSDL of a SOAP service "Ponto" (statusWS and Soma, SOAP 1.1 and 1.2 bindings) at
 ' Url & "?wsdl", answers its SOAP calls, and takes the accounting entries that GravaLancamento
-' posts as JSON to /InterfacedaContabilidade/Gravar/, keeping each body and answering RespostaJson.
+' posts as JSON to /InterfacedaContabilidade/Gravar/, keeping each body and answering RespostaJson
+' (chunked, with no length header, when SemTamanho is set).
 Imports System.Collections.Generic
 Imports System.IO
 Imports System.Net
@@ -17,6 +18,7 @@ Public Class ServicoPonto
     Public ReadOnly HostPorta As String
     Public ReadOnly Lancamentos As New List(Of String)
     Public RespostaJson As String = "{""Sucesso"":true,""Mensagem"":""Lancamento gravado""}"
+    Public SemTamanho As Boolean
 
     Public Sub New()
         Dim livre As New TcpListener(IPAddress.Loopback, 0)
@@ -66,7 +68,7 @@ Public Class ServicoPonto
             End If
             Dim bytes As Byte() = Encoding.UTF8.GetBytes(resposta)
             ctx.Response.ContentType = tipo
-            ctx.Response.ContentLength64 = bytes.Length
+            If Not SemTamanho Then ctx.Response.ContentLength64 = bytes.Length
             ctx.Response.OutputStream.Write(bytes, 0, bytes.Length)
             ctx.Response.Close()
         Loop

@@ -73,6 +73,13 @@ Public Class SoapNetTests
     End Sub
 
     <Fact>
+    Public Sub GravaLancamentoSemTamanhoNaRespostaRetornaAResposta()
+        Using servico As New ServicoPonto With {.SemTamanho = True}
+            Assert.Equal(servico.RespostaJson, mSoap.GravaLancamento(servico.HostPorta, "USER=u;PASS=p;BASE=HML", "01,L1,2026-12-01,202612,3.1.1,CC1,D,Folha,1,,,,1,,"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub GravaLancamentoComErroNaRespostaAvisa()
         Using servico As New ServicoPonto With {.RespostaJson = "{""error"":""conta inexistente""}"}
             Assert.Equal("Um erro cocorreu na webApi MXM! Vide log do WebService.",
