@@ -227,13 +227,23 @@ Partial Friend Class f77ESOS1250MensalAqsProducao
                 Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbHourglass
 
                 With oEsoS1250
-                    .DataGeracao = GridHeader.TextMatrix(GridHeader.RowSel, 1)
-                    .HoraGeracao = GridHeader.TextMatrix(GridHeader.RowSel, 2)
-                    .CodEmpresa = GridHeader.TextMatrix(GridHeader.RowSel, 3)
-                    ' Column 4 holds the competence with a slash; removing it and applying Val
-                    ' gives the number stored.
-                    .Competencia = Val(Replace(GridHeader.TextMatrix(GridHeader.RowSel, 4), "/", ""))
-                    .NroFilial = GridHeader.TextMatrix(GridHeader.RowSel, 5)
+                    If iExclGeracao = True Then
+                        ' The generation picked in the list, "date - time - branch" as
+                        ' CmdBusca_Click reads it.
+                        .DataGeracao = Microsoft.VisualBasic.Left(lstLista.Text, 10)
+                        .HoraGeracao = Mid(lstLista.Text, 14, 8)
+                        .CodEmpresa = HSIS.CodEmpresa
+                        .Competencia = txeCompet.ClipText
+                        .NroFilial = CShort(Mid(lstLista.Text, 25, 4))
+                    Else
+                        .DataGeracao = GridHeader.TextMatrix(GridHeader.RowSel, 1)
+                        .HoraGeracao = GridHeader.TextMatrix(GridHeader.RowSel, 2)
+                        .CodEmpresa = GridHeader.TextMatrix(GridHeader.RowSel, 3)
+                        ' Column 4 holds the competence with a slash; removing it and applying Val
+                        ' gives the number stored.
+                        .Competencia = Val(Replace(GridHeader.TextMatrix(GridHeader.RowSel, 4), "/", ""))
+                        .NroFilial = GridHeader.TextMatrix(GridHeader.RowSel, 5)
+                    End If
                     ' An empty idEvento is what tells Exclui to act on the whole generation
                     ' instead of a single event.
                     If iExclGeracao = True Then

@@ -271,6 +271,20 @@ Public Class PeriodicosTests
         End Using
     End Sub
 
+    ' The same for the S-1250 generation.
+    <Theory>
+    <InlineData(4S, "f77ESOS1250MensalAqsProducao", "ESO_S1250_MENSAL_AQS_PRODUCAO")>
+    Public Sub BarraExcluiAGeracao(pItem As Short, pForm As String, pTabela As String)
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim f As Form = Atualiza(d, pItem, pForm)
+            Dim sHora As String = TabelasESocialTests.Hora(f)
+            d.Resposta = DialogResult.Yes
+            Barra(f, CRToolBar80.crEnumTBBotoes.crEXCLUI)
+            Assert.Equal(0, CInt(Consulta("SELECT COUNT(*) FROM " & pTabela & " WHERE HoraGeracao = '" & sHora & "'")))
+            Assert.DoesNotContain(d.Mensagens, Function(m) m.StartsWith("Erro "))
+        End Using
+    End Sub
+
     <Theory>
     <InlineData(4S, "f77ESOS1250MensalAqsProducao")>
     <InlineData(5S, "f77ESOS1260MensalComProducao")>
