@@ -210,12 +210,22 @@ Partial Class f77ESOS1260MensalComProducao
 
                     MousePointer = vbHourglass
                     With oEsoS1260
-                        .DataGeracao = GridHeader.TextMatrix(GridHeader.RowSel, 1)
-                        .HoraGeracao = GridHeader.TextMatrix(GridHeader.RowSel, 2)
-                        .CodEmpresa = GridHeader.TextMatrix(GridHeader.RowSel, 3)
-                        .Competencia = CInt(VB.Left(GridHeader.TextMatrix(GridHeader.RowSel, 4), 4) &
-                               VB.Right(GridHeader.TextMatrix(GridHeader.RowSel, 4), 2))
-                        .NroFilial = Val(GridHeader.TextMatrix(GridHeader.RowSel, 5))
+                        If iExclGeracao Then
+                            ' The generation picked in the list, "date - time - branch" as
+                            ' CmdBusca_Click reads it.
+                            .DataGeracao = VB.Left(lstLista.Text, 10)
+                            .HoraGeracao = Mid(lstLista.Text, 14, 8)
+                            .CodEmpresa = CR77LibLogin.HSIS.CodEmpresa
+                            .Competencia = txeCompet.ClipText
+                            .NroFilial = CShort(Mid(lstLista.Text, 25, 4))
+                        Else
+                            .DataGeracao = GridHeader.TextMatrix(GridHeader.RowSel, 1)
+                            .HoraGeracao = GridHeader.TextMatrix(GridHeader.RowSel, 2)
+                            .CodEmpresa = GridHeader.TextMatrix(GridHeader.RowSel, 3)
+                            .Competencia = CInt(VB.Left(GridHeader.TextMatrix(GridHeader.RowSel, 4), 4) &
+                                   VB.Right(GridHeader.TextMatrix(GridHeader.RowSel, 4), 2))
+                            .NroFilial = Val(GridHeader.TextMatrix(GridHeader.RowSel, 5))
+                        End If
                         ' An empty idEvento is used when the whole generation is being excluded,
                         ' which happens when iExclGeracao is set. Otherwise only the clicked event
                         ' is excluded.

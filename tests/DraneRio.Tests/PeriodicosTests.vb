@@ -271,9 +271,10 @@ Public Class PeriodicosTests
         End Using
     End Sub
 
-    ' The same for the S-1250 generation.
+    ' The same for the S-1250 and S-1260 generations.
     <Theory>
     <InlineData(4S, "f77ESOS1250MensalAqsProducao", "ESO_S1250_MENSAL_AQS_PRODUCAO")>
+    <InlineData(5S, "f77ESOS1260MensalComProducao", "ESO_S1260_MENSAL_COM_PRODUCAO")>
     Public Sub BarraExcluiAGeracao(pItem As Short, pForm As String, pTabela As String)
         Using d As New Sessao("SUPERVISOR", "super123")
             Dim f As Form = Atualiza(d, pItem, pForm)
