@@ -1117,7 +1117,7 @@ Trata_Erro:
                 End If
 
                 ' iExclGeracao is True after a list click, so the confirmation names the whole
-                ' generation. Both paths then call Exclui with the keys of the selected row.
+                ' generation and Exclui gets the keys of the list entry, else of the selected row.
                 If iExclGeracao Then
                     If MsgBox6(" Você confirma a exclusão de toda geração Data: " & Strings.Left(lstLista.Text, 10) & "  Hora: " & Mid(lstLista.Text, 13 + 1, 8), vbQuestion + vbYesNo + vbDefaultButton2, "Exclusão") <> MsgBoxResult.Yes Then
                         ' Exit Select falls through to Trata_Sai, which restores the cursor.
@@ -1131,12 +1131,22 @@ Trata_Erro:
                 Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbHourglass
 
                 With oEsoS1270
-                    .DataGeracao = GridHeader.TextMatrix(GridHeader.RowSel, 1)
-                    .HoraGeracao = GridHeader.TextMatrix(GridHeader.RowSel, 2)
-                    .CodEmpresa = GridHeader.TextMatrix(GridHeader.RowSel, 3)
-                    .Competencia = Strings.Left(GridHeader.TextMatrix(GridHeader.RowSel, 4), 4) & Strings.Right(GridHeader.TextMatrix(GridHeader.RowSel, 4), 2)
+                    If iExclGeracao Then
+                        ' The generation picked in the list, "date - time - branch" as
+                        ' sCarregaTelaId reads it.
+                        .DataGeracao = Strings.Left(lstLista.Text, 10)
+                        .HoraGeracao = Mid(lstLista.Text, 13 + 1, 8)
+                        .CodEmpresa = HSIS.CodEmpresa
+                        .Competencia = txeCompet.ClipText
+                        .NroFilial = Val(Mid(lstLista.Text, 24 + 1, 4))
+                    Else
+                        .DataGeracao = GridHeader.TextMatrix(GridHeader.RowSel, 1)
+                        .HoraGeracao = GridHeader.TextMatrix(GridHeader.RowSel, 2)
+                        .CodEmpresa = GridHeader.TextMatrix(GridHeader.RowSel, 3)
+                        .Competencia = Strings.Left(GridHeader.TextMatrix(GridHeader.RowSel, 4), 4) & Strings.Right(GridHeader.TextMatrix(GridHeader.RowSel, 4), 2)
 
-                    .NroFilial = Val(GridHeader.TextMatrix(GridHeader.RowSel, 5))
+                        .NroFilial = Val(GridHeader.TextMatrix(GridHeader.RowSel, 5))
+                    End If
                     .Exclui()
                     If .Retorno = 0 Then
                         oAudit.CR_Registra("S1270 Mensal Com. Produção/Exclui/Empresa " & .CodEmpresa & " /Filial " & CStr(.NroFilial))

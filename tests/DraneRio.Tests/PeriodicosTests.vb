@@ -271,10 +271,11 @@ Public Class PeriodicosTests
         End Using
     End Sub
 
-    ' The same for the S-1250 and S-1260 generations.
+    ' The same for the S-1250, S-1260 and S-1270 generations.
     <Theory>
     <InlineData(4S, "f77ESOS1250MensalAqsProducao", "ESO_S1250_MENSAL_AQS_PRODUCAO")>
     <InlineData(5S, "f77ESOS1260MensalComProducao", "ESO_S1260_MENSAL_COM_PRODUCAO")>
+    <InlineData(6S, "f77ESOS1270CadTrabAvulNP", "ESO_S1270_CAD_TRAB_AVUL_NP")>
     Public Sub BarraExcluiAGeracao(pItem As Short, pForm As String, pTabela As String)
         Using d As New Sessao("SUPERVISOR", "super123")
             Dim f As Form = Atualiza(d, pItem, pForm)
