@@ -1014,7 +1014,7 @@ prox:
     End Sub
     ''' <summary>
     ''' Toolbar actions. SALVA writes the four edit fields onto the selected row. EXCLUI deletes by
-    ''' the selected row's key.
+    ''' the selected row's key, or after a list click by the picked generation's.
     ''' </summary>
     Private Sub CRTBAR1_Clicado(ByVal Button As VBLibrary.VB6Button) Handles CRTBAR1.Clicado
 
@@ -1074,8 +1074,8 @@ prox:
                     Exit Sub
                 End If
 
-                ' Set by lstLista_Click. It only changes which confirmation is asked; the delete
-                ' below uses the selected row's key either way.
+                ' Set by lstLista_Click. It changes which confirmation is asked, and the delete
+                ' below then uses the list entry's key instead of the selected row's.
                 If iExclGeracao Then
                     If MsgBox(" Você confirma a exclusão de toda geração Data: " & VB.Left(lstLista.Text, 10) & "  " & "Hora: " & Mid(lstLista.Text, 14, 8), (MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2), "Exclusão") = MsgBoxResult.Yes Then
                     Else
@@ -1089,11 +1089,21 @@ prox:
 
                 Me.MousePointer = VBRUN.MousePointerConstants.vbHourglass
                 With oEsoS1300
-                    .DataGeracao = GridHeader.TextMatrix(GridHeader.RowSel, 1)
-                    .HoraGeracao = GridHeader.TextMatrix(GridHeader.RowSel, 2)
-                    .CodEmpresa = GridHeader.TextMatrix(GridHeader.RowSel, 3)
-                    .Competencia = VB.Left(GridHeader.TextMatrix(GridHeader.RowSel, 4), 4) & VB.Right(GridHeader.TextMatrix(GridHeader.RowSel, 4), 2)
-                    .NroFilial = Val(GridHeader.TextMatrix(GridHeader.RowSel, 5))
+                    If iExclGeracao Then
+                        ' The generation picked in the list, "date - time - branch" as
+                        ' sCarregaTelaId reads it.
+                        .DataGeracao = VB.Left(lstLista.Text, 10)
+                        .HoraGeracao = Mid(lstLista.Text, 14, 8)
+                        .CodEmpresa = HSIS.CodEmpresa
+                        .Competencia = txeCompet.ClipText
+                        .NroFilial = Val(Mid(lstLista.Text, 25, 4))
+                    Else
+                        .DataGeracao = GridHeader.TextMatrix(GridHeader.RowSel, 1)
+                        .HoraGeracao = GridHeader.TextMatrix(GridHeader.RowSel, 2)
+                        .CodEmpresa = GridHeader.TextMatrix(GridHeader.RowSel, 3)
+                        .Competencia = VB.Left(GridHeader.TextMatrix(GridHeader.RowSel, 4), 4) & VB.Right(GridHeader.TextMatrix(GridHeader.RowSel, 4), 2)
+                        .NroFilial = Val(GridHeader.TextMatrix(GridHeader.RowSel, 5))
+                    End If
 
                     .Exclui()
 

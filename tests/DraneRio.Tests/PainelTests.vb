@@ -100,6 +100,19 @@ Public Class PainelTests
         End Using
     End Sub
 
+    ' The S-1300 generation that the update leaves selected, deleted whole through the toolbar.
+    <Fact>
+    Public Sub S1300_BarraExcluiAGeracao()
+        Using d As New Sessao("SUPERVISOR", "super123")
+            Dim f As Form = TabelasESocialTests.Atualiza(d, 15, "f77ESOS1300CSindPatr", pMenu:="mnueSocMensal")
+            Dim sHora As String = TabelasESocialTests.Hora(f)
+            d.Resposta = DialogResult.Yes
+            Ctl(Of CRToolBar80.CRTBAR)(f, "CRTBAR1").CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crEXCLUI)
+            Assert.Equal(0L, CLng(Sql("SELECT COUNT(*) FROM ESO_S1300_CONTR_SIND_PATRON WHERE HoraGeracao = '" & sHora & "'")))
+            Assert.DoesNotContain(d.Mensagens, Function(m) m.StartsWith("Erro "))
+        End Using
+    End Sub
+
     <Theory>
     <InlineData(9, "F77ESOS1295SolTotPagCont", "ESO_S1295_SOL_TOT_PAG")>
     <InlineData(11, "f77ESOS1298ReabEventosPeriodicos", "ESO_S1298_REABERTURA_EVENTO")>
