@@ -45,7 +45,7 @@ fi
 
 if ! as_owner "$pgbin/pg_ctl" -D "$DB_DATA" status >/dev/null 2>&1; then
     as_owner "$pgbin/pg_ctl" -D "$DB_DATA" -w -t 60 -l "$DB_DATA/server.log" \
-        -o "-c listen_addresses=$DB_HOST -p $DB_PORT -c unix_socket_directories=''" start >/dev/null
+        -o "-c listen_addresses=$DB_HOST -p $DB_PORT -c unix_socket_directories='' -c max_connections=400" start >/dev/null
 fi
 
 sqlfiles=(schema.sql ${DB_FILES-$(cd "$here" && ls *.sql | grep -vx "schema.sql\|seed.sql")} seed.sql)

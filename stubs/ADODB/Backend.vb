@@ -17,6 +17,10 @@ Namespace ADODB
 
     Friend Module AdoBackend
 
+        ' ADO sets no cap of 100 open connections, and the code opens one for each data object it sets up
+        ' (SetaConexao) and closes none: the pool takes as many as db/start.sh lets the server take.
+        Private Const MaxConnections As Integer = 400
+
         ' Day-first dates as the code writes them ('31/12/2024'), and backslash escapes in string
         ' literals, which the code doubles for kind 3.
         Private Const SessionOptions As String =
@@ -64,7 +68,7 @@ Namespace ADODB
             Dim builder As New NpgsqlConnectionStringBuilder With {
                 .Host = settings("DB_HOST"), .Port = CInt(settings("DB_PORT")), .Database = settings("DB_NAME"),
                 .Username = settings("DB_USER"), .Password = settings("DB_PASSWORD"), .Options = SessionOptions,
-                .Enlist = False, .CommandTimeout = 0, .SslMode = SslMode.Disable}
+                .Enlist = False, .CommandTimeout = 0, .SslMode = SslMode.Disable, .MaxPoolSize = MaxConnections}
             mSettings = settings
             mConnectionString = builder.ConnectionString
             Return mConnectionString
