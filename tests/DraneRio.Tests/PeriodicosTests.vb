@@ -258,24 +258,13 @@ Public Class PeriodicosTests
         End Using
     End Sub
 
-    ' The S-1280 generation that the update leaves selected, deleted whole through the toolbar.
-    <Fact>
-    Public Sub S1280_BarraExcluiAGeracao()
-        Using d As New Sessao("SUPERVISOR", "super123")
-            Dim f = CType(Atualiza(d, 7, "f77ESOS1280InfoComplPeriod"), f77ESOS1280InfoComplPeriod)
-            Dim sGeracao As String = f.lstLista.Text
-            d.Resposta = DialogResult.Yes
-            Barra(f, CRToolBar80.crEnumTBBotoes.crEXCLUI)
-            Assert.Equal(0, CInt(Consulta("SELECT COUNT(*) FROM ESO_S1280_INFO_COMPL_PERIODIC WHERE HoraGeracao = '" & Mid(sGeracao, 14, 8) & "'")))
-            Assert.DoesNotContain(d.Mensagens, Function(m) m.StartsWith("Erro "))
-        End Using
-    End Sub
-
-    ' The same for the S-1250, S-1260 and S-1270 generations.
+    ' The S-1250, S-1260, S-1270 and S-1280 generation that the update leaves selected, deleted
+    ' whole through the toolbar.
     <Theory>
     <InlineData(4S, "f77ESOS1250MensalAqsProducao", "ESO_S1250_MENSAL_AQS_PRODUCAO")>
     <InlineData(5S, "f77ESOS1260MensalComProducao", "ESO_S1260_MENSAL_COM_PRODUCAO")>
     <InlineData(6S, "f77ESOS1270CadTrabAvulNP", "ESO_S1270_CAD_TRAB_AVUL_NP")>
+    <InlineData(7S, "f77ESOS1280InfoComplPeriod", "ESO_S1280_INFO_COMPL_PERIODIC")>
     Public Sub BarraExcluiAGeracao(pItem As Short, pForm As String, pTabela As String)
         Using d As New Sessao("SUPERVISOR", "super123")
             Dim f As Form = Atualiza(d, pItem, pForm)
